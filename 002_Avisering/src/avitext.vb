@@ -1,0 +1,5 @@
+''' <summary>
+''' Has no members; an instance carries no data.
+''' </summary>
+Public Class Avitext
+End Class

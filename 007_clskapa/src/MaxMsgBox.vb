@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout live in this class's designer partial.
+''' </summary>
+Public Class MaxMsgBox
+
+End Class

@@ -1,0 +1,12 @@
+Public Class serviceavtal
+
+    Public id As Long = 0
+    Public namn As String = ""
+    ''' <summary>
+    ''' Returns namn so list controls show the agreement's name.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        Return namn
+    End Function
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class Skapa
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class Skapa
+    Inherits System.Windows.Forms.Form
+
+End Class

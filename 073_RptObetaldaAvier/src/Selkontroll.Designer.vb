@@ -1,0 +1,171 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Selkontroll
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents ComboTree2 As DevComponents.DotNetBar.Controls.ComboTree
+    Friend WithEvents ComboTree1 As DevComponents.DotNetBar.Controls.ComboTree
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.ComboTree2 = New DevComponents.DotNetBar.Controls.ComboTree()
+        Me.ComboTree1 = New DevComponents.DotNetBar.Controls.ComboTree()
+        Me.ComboBox3 = New System.Windows.Forms.ComboBox()
+        Me.RadioButton3 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.GroupBox1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.CheckBox1)
+        Me.GroupBox1.Controls.Add(Me.ComboTree2)
+        Me.GroupBox1.Controls.Add(Me.ComboTree1)
+        Me.GroupBox1.Controls.Add(Me.ComboBox3)
+        Me.GroupBox1.Controls.Add(Me.RadioButton3)
+        Me.GroupBox1.Controls.Add(Me.RadioButton2)
+        Me.GroupBox1.Controls.Add(Me.RadioButton1)
+        Me.GroupBox1.Controls.Add(Me.DateTimePicker1)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GroupBox1.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(240, 264)
+        Me.GroupBox1.TabIndex = 6
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "Urval"
+        '
+        'ComboTree2
+        '
+        Me.ComboTree2.BackColor = System.Drawing.SystemColors.Window
+        '
+        '
+        '
+        Me.ComboTree2.BackgroundStyle.Class = "TextBoxBorder"
+        Me.ComboTree2.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.ComboTree2.ButtonDropDown.Visible = True
+        Me.ComboTree2.Enabled = False
+        Me.ComboTree2.LicenseKey = "YOUR-DOTNETBAR-LICENSE-KEY"
+        Me.ComboTree2.Location = New System.Drawing.Point(24, 91)
+        Me.ComboTree2.Name = "ComboTree2"
+        Me.ComboTree2.Size = New System.Drawing.Size(210, 21)
+        Me.ComboTree2.Style = CType(8, DevComponents.DotNetBar.eDotNetBarStyle)
+        Me.ComboTree2.TabIndex = 15
+        '
+        'ComboTree1
+        '
+        Me.ComboTree1.BackColor = System.Drawing.SystemColors.Window
+        '
+        '
+        '
+        Me.ComboTree1.BackgroundStyle.Class = "TextBoxBorder"
+        Me.ComboTree1.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.ComboTree1.ButtonDropDown.Visible = True
+        Me.ComboTree1.LicenseKey = "YOUR-DOTNETBAR-LICENSE-KEY"
+        Me.ComboTree1.Location = New System.Drawing.Point(24, 44)
+        Me.ComboTree1.Name = "ComboTree1"
+        Me.ComboTree1.Size = New System.Drawing.Size(210, 21)
+        Me.ComboTree1.Style = CType(8, DevComponents.DotNetBar.eDotNetBarStyle)
+        Me.ComboTree1.TabIndex = 14
+        '
+        'ComboBox3
+        '
+        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox3.Enabled = False
+        Me.ComboBox3.Location = New System.Drawing.Point(24, 137)
+        Me.ComboBox3.Name = "ComboBox3"
+        Me.ComboBox3.Size = New System.Drawing.Size(210, 21)
+        Me.ComboBox3.TabIndex = 13
+        '
+        'RadioButton3
+        '
+        Me.RadioButton3.Location = New System.Drawing.Point(8, 119)
+        Me.RadioButton3.Name = "RadioButton3"
+        Me.RadioButton3.Size = New System.Drawing.Size(168, 17)
+        Me.RadioButton3.TabIndex = 12
+        Me.RadioButton3.Text = "Hyresgäst:"
+        '
+        'RadioButton2
+        '
+        Me.RadioButton2.Location = New System.Drawing.Point(8, 72)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(168, 17)
+        Me.RadioButton2.TabIndex = 9
+        Me.RadioButton2.Text = "Fastighet:"
+        '
+        'RadioButton1
+        '
+        Me.RadioButton1.Checked = True
+        Me.RadioButton1.Location = New System.Drawing.Point(8, 25)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(126, 17)
+        Me.RadioButton1.TabIndex = 8
+        Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Text = "Fastighetsägare:"
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DateTimePicker1.Location = New System.Drawing.Point(24, 181)
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(99, 21)
+        Me.DateTimePicker1.TabIndex = 7
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(22, 166)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(147, 16)
+        Me.Label1.TabIndex = 6
+        Me.Label1.Text = "Datum:"
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.Location = New System.Drawing.Point(25, 208)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(192, 31)
+        Me.CheckBox1.TabIndex = 16
+        Me.CheckBox1.Text = "Ta EJ med gamla uppsagda avtal"
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CheckBox1.Visible = False
+        '
+        'Selkontroll
+        '
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Name = "Selkontroll"
+        Me.Size = New System.Drawing.Size(240, 264)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
