@@ -37,6 +37,7 @@ namespace HooverBtn
             this.BackColor = Color.FromArgb(127, 191, 192, 184);
         }
 
+        private bool pushed = false;
         private bool mypush = false;
         /// <summary>
         /// Turns toggle mode on or off. Changing it does not clear an existing pushed state.
@@ -62,6 +63,7 @@ namespace HooverBtn
                     (this.BackColor) = Color.FromArgb(127, 191, 192, 184);
                     pushed = false;
                 }
+            base.OnClick(e);
         }
 
      }
