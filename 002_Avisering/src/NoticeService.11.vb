@@ -518,7 +518,7 @@ Partial Public Class NoticeService
                                 Try
                                     If progsetting.boendeportal = True Then
                                         If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
-                                            Dim f As New cl_skapa.AccountHelper
+                                            Dim f As New cl_skapa.Class1
                                             f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & k1.avi.rest & ", Fullbetald = '" & k1.avi.fullbetald & "' WHERE [Avi-ID] = " & k1.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                                         End If
                                     End If
@@ -594,7 +594,7 @@ Partial Public Class NoticeService
                             Try
                                 If progsetting.boendeportal = True Then
                                     If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
-                                        Dim f As New cl_skapa.AccountHelper
+                                        Dim f As New cl_skapa.Class1
                                         f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avibetalning.avi.rest & ", Fullbetald = '" & avibetalning.avi.fullbetald & "' WHERE [Avi-ID] = " & avibetalning.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                                     End If
                                 End If

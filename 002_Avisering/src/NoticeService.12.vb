@@ -146,7 +146,7 @@ Partial Public Class NoticeService
 
                         If progsetting.boendeportal Then
                             If Not currinbetalning.avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                Dim cls = New cl_skapa.AccountHelper
+                                Dim cls = New cl_skapa.Class1
                                 cls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & currkontorad.avi.rest & ", Fullbetald = '" & fullbetaldDatum & "' WHERE [Avi-ID] = " & currinbetalning.avi.id & " AND [Kund-ID] = " & currkontorad.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, currinbetalning.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                             End If
                         End If

@@ -814,7 +814,7 @@ Partial Public Class NoticeService
                                                     underskottsrad.notering = "Hyresförlust"
                                                     note = note & CStr(underskottsrad.belopp1) & " kr konterades som hyresförlust mot konto " & bets.konto & " samt ett tillägg på motsvarande belopp lades på avtalet avseende objekt " & betalning.curravi.avtal.Hyresobjekt.Namn & ", " & krad.avi.avtal.Hyresobjekt.Typ.Namn & vbCrLf
 
-                                                    Dim c As New AccountHelper
+                                                    Dim c As New cl_skapa.Class1
                                                     Dim datum As String = ""
                                                     c.progsetting = progsetting
                                                     c.Conn = DbConnection
@@ -876,7 +876,7 @@ Partial Public Class NoticeService
                                                         rs.Fields("SkapadAv").Value = 0
                                                         ' The text on the notice names the From date of the
                                                         ' current notice, formatted as ÅÅÅÅMMDD.
-                                                        rs.Fields("Textpåavi").Value = "Restbelopp avi " & c.GörOmDatum(betalning.curravi.from, AccountHelper.Datumformat.ÅÅÅÅMMDD)
+                                                        rs.Fields("Textpåavi").Value = "Restbelopp avi " & c.GörOmDatum(betalning.curravi.from, cl_skapa.Class1.Datumformat.ÅÅÅÅMMDD)
                                                         rs.Fields("årmånad").Value = 1
                                                         rs.Update()
                                                         rs.Close()
@@ -1829,7 +1829,7 @@ Partial Public Class NoticeService
                                         ' Unlike the co-notified case, the charge here is written
                                         ' without comparing its start date with the agreement's
                                         ' end.
-                                        Dim c As New AccountHelper
+                                        Dim c As New cl_skapa.Class1
                                         Dim datum As String = ""
                                         c.progsetting = progsetting
                                         c.Conn = DbConnection
@@ -1866,7 +1866,7 @@ Partial Public Class NoticeService
                                         rs.Fields("LåstAv").Value = 0
                                         rs.Fields("Period").Value = 12
                                         rs.Fields("SkapadAv").Value = 0
-                                        rs.Fields("Textpåavi").Value = "Restbelopp avi " & c.GörOmDatum(betalning.curravi.from, AccountHelper.Datumformat.ÅÅÅÅMMDD)
+                                        rs.Fields("Textpåavi").Value = "Restbelopp avi " & c.GörOmDatum(betalning.curravi.from, cl_skapa.Class1.Datumformat.ÅÅÅÅMMDD)
                                         rs.Fields("årmånad").Value = 1
                                         rs.Update()
                                         rs.Close()

@@ -21,7 +21,7 @@ Partial Public Class NoticeService
 		Dim summoa As New Avibatch
 		Dim inrefondjournalnr As String = ""
 
-		Dim _cl_skapa As New cl_skapa.AccountHelper
+		Dim _cl_skapa As New cl_skapa.Class1
 
 		' Read once, so every notice in this batch carries the same batch number.
 		batchnr = LastAviBatchnr()

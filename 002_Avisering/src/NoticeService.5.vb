@@ -222,7 +222,7 @@ Partial Public Class NoticeService
                 sparavi &= "kreditavi" & lopnr & ".pdf"
                 Dim kreditavi As New BGPGFörsätt
 
-                Dim cls1 As New cl_skapa.AccountHelper
+                Dim cls1 As New cl_skapa.Class1
                 Dim aviavi As GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport = New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport()
                 cls1.progsetting = progsetting
                 ' The message asked for here appears only on the printed credit note. The original
@@ -469,7 +469,7 @@ Partial Public Class NoticeService
                     Try
                         If progsetting.boendeportal Then
                             If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
-                                Dim bpcls As New cl_skapa.AccountHelper
+                                Dim bpcls As New cl_skapa.Class1
                                 ' Apostrophes are doubled because Fullbetald is placed inside a
                                 ' quoted SQL literal.
                                 bpcls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest & ", Fullbetald = '" & Replace(avin.fullbetald, "'", "''") & "' WHERE [Avi-ID] = " & avin.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)

@@ -269,7 +269,7 @@ Partial Public Class NoticeService
                         If API.API_progsetting.boendeportal = True Then
                             ' Only owners with a portal user name are updated.
                             If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
-                                Dim clh As New AccountHelper
+                                Dim clh As New cl_skapa.Class1
                                 clh.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest & ", Fullbetald = '" & avin.fullbetald & "' WHERE [Avi-ID] = " & kredit.avi.id & " AND [Kund-ID] = " & kredit.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                             End If
                         End If
@@ -463,7 +463,7 @@ Partial Public Class NoticeService
 
                 append += "kreditavi" & appendnr & ".pdf"
                 Dim fsection As New BGPGFörsätt
-                Dim cls As New AccountHelper
+                Dim cls As New cl_skapa.Class1
                 Dim Pdf As New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
 
                 cls.progsetting = progsetting

@@ -83,7 +83,7 @@ Partial Public Class NoticeService
                 Skomplettering = MsgBox("Avin har samaviserade avier." & cr & cr & "Vill Ni backa de samaviserade avierna också?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Backa samaviserade avier")
             End If
 
-            Dim classnew1 As New cl_skapa.AccountHelper
+            Dim classnew1 As New cl_skapa.Class1
             ' A 3-, 6- or 12-month interval with its matching periodization setting selects
             ' periodized reversal. Journal rows are then mirrored from the notice's existing AJ1
             ' and AJ2 rows instead of built from the billing rows, and the row loop below writes
@@ -648,7 +648,7 @@ Partial Public Class NoticeService
                                 rs2.Fields("Journal").Value = 0
                                 rs2.Fields("Journalförd").Value = 0
                                 ' The period follows each copied row's own date.
-                                rs2.Fields("Period").Value = classnew1.GörOmDatum(rs3.Fields("Datum").Value, cl_skapa.AccountHelper.Datumformat.ÅÅÅÅMM)
+                                rs2.Fields("Period").Value = classnew1.GörOmDatum(rs3.Fields("Datum").Value, cl_skapa.Class1.Datumformat.ÅÅÅÅMM)
                                 If progsetting.skrivjournalerdirekt Then
                                     If progsetting.AJIJval = 2 Then
                                         rs2.Fields("Journal").Value = GetLastAvijournalnr(b.avi.hyresobjekt.Fastighet.Ägare.ID) + 1
@@ -849,7 +849,7 @@ Partial Public Class NoticeService
                         rs3.Fields("Belopp").Value = (-1) * SummaHyra
                         rs3.Fields("Notering").Value = "Backad"
                         rs3.Fields("Journal").Value = 0
-                        rs3.Fields("Period").Value = classnew1.GörOmDatum(b.datum, cl_skapa.AccountHelper.Datumformat.ÅÅÅÅMM)
+                        rs3.Fields("Period").Value = classnew1.GörOmDatum(b.datum, cl_skapa.Class1.Datumformat.ÅÅÅÅMM)
                         If progsetting.skrivjournalerdirekt Then
                             If progsetting.AJIJval = 2 Then
                                 rs3.Fields("Journal").Value = GetLastAvijournalnr(b.avi.hyresobjekt.Fastighet.Ägare.ID) + 1

@@ -164,7 +164,7 @@ Partial Public Class NoticeService
                         Try
                             If progsetting.boendeportal Then
                                 If Not avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                    Dim boendeportalcl As cl_skapa.AccountHelper = New cl_skapa.AccountHelper
+                                    Dim boendeportalcl As cl_skapa.Class1 = New cl_skapa.Class1
                                     boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & seqRad.Fields("Rest").Value & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                 End If
                             End If
@@ -302,7 +302,7 @@ Partial Public Class NoticeService
                     Try
                         If progsetting.boendeportal Then
                             If Not avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                Dim boendeportalcl As cl_skapa.AccountHelper = New cl_skapa.AccountHelper
+                                Dim boendeportalcl As cl_skapa.Class1 = New cl_skapa.Class1
                                 boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & seqRad.Fields("Rest").Value & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                             End If
                         End If

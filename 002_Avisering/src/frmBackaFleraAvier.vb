@@ -120,7 +120,7 @@ Public Class frmBackaFleraAvier
 
         Dim lastnr As String
 
-        Dim mysc As New cl_skapa.AccountHelper
+        Dim mysc As New cl_skapa.Class1
 
         Dim mydb As New NoticeService
         mydb.DbConnection = Connection
@@ -358,7 +358,7 @@ Public Class frmBackaFleraAvier
                                         ' as the Kund-ID value in the portal delete.
                                         If API.API_progsetting.boendeportal Then
                                             If Not myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                                Dim cl As New cl_skapa.AccountHelper
+                                                Dim cl As New cl_skapa.Class1
                                                 cl.UppdateraBoendeportal("DELETE FROM Boendeportal_Avier WHERE [Avi-ID] = " & myobjekt.id & " AND [Kund-ID] = " & myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                             End If
                                         End If
@@ -515,7 +515,7 @@ Public Class frmBackaFleraAvier
                                 myitem.Checked = False
                                 If API.API_progsetting.boendeportal Then
                                     If Not myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                        Dim cl As New cl_skapa.AccountHelper
+                                        Dim cl As New cl_skapa.Class1
                                         cl.UppdateraBoendeportal("DELETE FROM Boendeportal_Avier WHERE [Avi-ID] = " & myobjekt.id & " AND [Kund-ID] = " & myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                     End If
                                 End If
@@ -639,7 +639,7 @@ Public Class frmBackaFleraAvier
 
                                                 If API.API_progsetting.boendeportal Then
                                                     If Not myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                                        Dim cl As New cl_skapa.AccountHelper
+                                                        Dim cl As New cl_skapa.Class1
                                                         cl.UppdateraBoendeportal("DELETE FROM Boendeportal_Avier WHERE [Avi-ID] = " & myobjekt.id & " AND [Kund-ID] = " & myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                                     End If
                                                 End If
@@ -1106,7 +1106,7 @@ Public Class frmBackaFleraAvier
                                 myrec5.Fields("Notering").Value = "Backad"
                                 myrec5.Fields("Journal").Value = 0
                                 myrec5.Fields("Journalförd").Value = 0
-                                myrec5.Fields("Period").Value = mysc.GörOmDatum(myrec.Fields("Datum").Value, cl_skapa.AccountHelper.Datumformat.ÅrMånad)
+                                myrec5.Fields("Period").Value = mysc.GörOmDatum(myrec.Fields("Datum").Value, cl_skapa.Class1.Datumformat.ÅrMånad)
 
                                 If Me.progsetting.skrivjournalerdirekt Then
                                     If Me.progsetting.AJIJval = 2 Then
@@ -1198,7 +1198,7 @@ Public Class frmBackaFleraAvier
 
                             If API.API_progsetting.boendeportal Then
                                 If Not myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                    Dim cl As New cl_skapa.AccountHelper
+                                    Dim cl As New cl_skapa.Class1
                                     cl.UppdateraBoendeportal("DELETE FROM Boendeportal_Avier WHERE [Avi-ID] = " & myobjekt.id & " AND [Kund-ID] = " & myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                 End If
                             End If
@@ -1308,7 +1308,7 @@ Public Class frmBackaFleraAvier
                             myrec4.Fields("Hyresgäst-ID").Value = myobjekt.hyresgäst.HyresgästID
                             myrec4.Fields("Avi-ID").Value = myback.avi.id
                             myrec4.Fields("Datum").Value = myback.datum
-                            myrec4.Fields("Period").Value = mysc.GörOmDatum(myback.datum, cl_skapa.AccountHelper.Datumformat.ÅrMånad)
+                            myrec4.Fields("Period").Value = mysc.GörOmDatum(myback.datum, cl_skapa.Class1.Datumformat.ÅrMånad)
                             myrec4.Fields("Moms").Value = -1 * myobjekthistoy
                             myrec4.Fields("Belopp").Value = -1 * myobjekthistorik
                             myrec4.Fields("Notering").Value = "Backad"
@@ -1339,7 +1339,7 @@ Public Class frmBackaFleraAvier
 
                             If API.API_progsetting.boendeportal Then
                                 If Not myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
-                                    Dim cl As New cl_skapa.AccountHelper
+                                    Dim cl As New cl_skapa.Class1
                                     cl.UppdateraBoendeportal("DELETE FROM Boendeportal_Avier WHERE [Avi-ID] = " & myobjekt.id & " AND [Kund-ID] = " & myobjekt.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                 End If
                             End If

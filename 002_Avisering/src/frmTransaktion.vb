@@ -17,7 +17,7 @@ Public Class frmTransaktion
     End Property
 
     Private Sub Get_Bokfkonto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Get_Bokfkonto.Click
-        Dim h As New AccountHelper
+        Dim h As New cl_skapa.Class1
         h.ägcol = ägcol
         h.progsetting = progsetting
         Dim x As String

@@ -669,7 +669,7 @@ Public Class BudgetReport
         Dim myfastcol As cl_skapa.FastCollection = Nothing
         Dim returstring As String = "-1:"
         Dim exporten As GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport = New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
-        Dim sendmail As MailSender
+        Dim sendmail As cl_skapa.Class1
 
         ' Today is only a default until the period is read from the job row.
         myrapportdatum.From = Now.ToShortDateString
@@ -835,7 +835,7 @@ Public Class BudgetReport
                     End If
                     exporten.Export(rapport.Document, mypath & "\" & rs2.Fields("Rapport").Value & ".pdf")
                     Dim retur As String = ""
-                    sendmail = New MailSender
+                    sendmail = New cl_skapa.Class1
                     sendmail.Conn = conn
                     sendmail.progsetting = progsettings
                     retur = sendmail.SendEmailDirect(mypath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
@@ -848,7 +848,7 @@ Public Class BudgetReport
                     Dim mypath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
                     Dim direct As New IO.DirectoryInfo(mypath)
                     Dim namn As String = ""
-                    Dim sendmail2 As New MailSender
+                    Dim sendmail2 As New cl_skapa.Class1
                     mypath = direct.Parent.FullName
                     ' When ersätt is 0, the name is stamped with date and time so each upload
                     ' is a new file. Otherwise the fixed name is sent with the replace flag

@@ -316,7 +316,7 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                     End If
                     pdfexport.Export(rpt2.Document, currentFolder & "\" & rsKopia.Fields("Rapport").Value & ".pdf")
                     Dim retStr As String = ""
-                    Dim cl As New cl_skapa.ReportValueReader
+                    Dim cl As New cl_skapa.Class1
                     cl.Conn = conn
                     cl.progsetting = progsettings
                     retStr = cl.SendEmailDirect(currentFolder & "\" & rsKopia.Fields("Rapport").Value & ".pdf", rsKopia.Fields("Rapport").Value, rsKopia.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rsKopia.Fields("Rapport").Value, False, -1)
@@ -330,7 +330,7 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                     Dim currentFolder As String = System.Reflection.Assembly.GetExecutingAssembly.Location
                     Dim info As New System.IO.DirectoryInfo(currentFolder)
                     Dim replacedfilnamn As String = ""
-                    Dim cl As New cl_skapa.ReportValueReader
+                    Dim cl As New cl_skapa.Class1
                     currentFolder = info.Parent.FullName
 
                     ' When ersätt is 0, a time stamp is appended so each upload gets its own file

@@ -4,7 +4,7 @@ Public Class Selkontroll
 
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
 
-        Dim P1 As New cl_skapa.ReportValueReader
+        Dim P1 As New cl_skapa.Class1
 
         Dim fakid1 As Long = -2
         Dim fakid2 As Long = -2

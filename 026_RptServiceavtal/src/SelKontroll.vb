@@ -21,7 +21,7 @@ Public Class SelKontroll
         Dim myrecord As ADODB.Recordset
         Dim myagare As cl_skapa.Fastägare
         Dim newgrp As cl_skapa.Fastighet
-        Dim klass1 As New MailSender
+        Dim klass1 As New cl_skapa.Class1
 
         ' -2 sits below the -1 used for the "[Alla]" entries. An id still at -2 selects nothing,
         ' while -1 checks the "[Alla]" node.

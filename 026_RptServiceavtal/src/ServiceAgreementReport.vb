@@ -903,7 +903,7 @@ Public Class ServiceAgreementReport
                     pdfExport.Export(utrapport.Document, sPath & "\" & paramrs.Fields("Rapport").Value & ".pdf")
                     'Kör initieringsfunktionen i specialklassen och låt den göra sitt jobb
                     Dim retmedd As String = ""
-                    Dim MyMail As New cl_skapa.MailSender
+                    Dim MyMail As New cl_skapa.Class1
                     MyMail.Conn = conn
                     MyMail.progsetting = progsettings
                     ' Sender name and address come from the portal manager settings in
@@ -924,7 +924,7 @@ Public Class ServiceAgreementReport
                     Dim objParentDir As New DirectoryInfo(sPath)
                     Dim filnamn As String = ""
 
-                    Dim MyMail As New cl_skapa.MailSender
+                    Dim MyMail As New cl_skapa.Class1
                     sPath = objParentDir.Parent.FullName
                     ' With ersätt 0 each upload gets a name made unique by date and time. Any
                     ' other value reuses the plain report name, so the portal copy is replaced.

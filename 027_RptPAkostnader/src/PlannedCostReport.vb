@@ -404,7 +404,7 @@ Public Class PlannedCostReport
                     If IO.File.Exists(runpath & "\" & rs.Fields("Rapport").Value & ".pdf") Then IO.File.Delete(runpath & "\" & rs.Fields("Rapport").Value & ".pdf")
                     export.Export(rpt.Document, runpath & "\" & rs.Fields("Rapport").Value & ".pdf")
                     Dim resstring As String = ""
-                    Dim clskapa As New cl_skapa.PortalMailer
+                    Dim clskapa As New cl_skapa.Class1
                     clskapa.Conn = conn
                     clskapa.progsetting = progsettings
                     resstring = clskapa.SendEmailDirect(runpath & "\" & rs.Fields("Rapport").Value & ".pdf", rs.Fields("Rapport").Value, rs.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs.Fields("Rapport").Value, False, -1)
@@ -416,7 +416,7 @@ Public Class PlannedCostReport
                     Dim runpath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
                     Dim di As New IO.DirectoryInfo(runpath)
                     Dim resstring As String = ""
-                    Dim clskapa As New cl_skapa.PortalMailer
+                    Dim clskapa As New cl_skapa.Class1
                     Dim reppath As String
                     runpath = di.Parent.FullName
                     ' When ersätt is 0, the date and time are added to the name so each upload

@@ -35,7 +35,7 @@ Public Class SelKontroll
         Dim aktFastighet As Fastighet
 
 
-        Dim mailer As New PortalMailer
+        Dim mailer As New cl_skapa.Class1
         Dim FnrFrom As Long = -2
         Dim FnrTo As Long = -2
         Dim OnrFrom As Long = -2

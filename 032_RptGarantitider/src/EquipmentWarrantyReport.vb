@@ -386,7 +386,7 @@ Public Class EquipmentWarrantyReport
                     End If
                     mypdfex.Export(HO_Lista.Document, exepath & "\" & myReader2.Fields("Rapport").Value & ".pdf")
                     Dim mess As String = ""
-                    Dim eclass As New cl_skapa.ReportValueReader
+                    Dim eclass As New cl_skapa.Class1
                     eclass.Conn = conn
                     eclass.progsetting = progsettings
                     mess = eclass.SendEmailDirect(exepath & "\" & myReader2.Fields("Rapport").Value & ".pdf", myReader2.Fields("Rapport").Value, myReader2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & myReader2.Fields("Rapport").Value, False, -1)
@@ -398,7 +398,7 @@ Public Class EquipmentWarrantyReport
                     Dim exepath As String = Reflection.Assembly.GetExecutingAssembly.Location
                     Dim di As New IO.DirectoryInfo(exepath)
                     Dim mypdf As String = ""
-                    Dim epclass As New cl_skapa.ReportValueReader
+                    Dim epclass As New cl_skapa.Class1
                     exepath = di.Parent.FullName
                     ' When ersätt is 0, the date and time are appended so each upload keeps its
                     ' own file. Time parts are not padded, so 9:05:07 gives "957". Otherwise a

@@ -17,7 +17,7 @@ Public Class Selkontroll
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
 
         Dim machinecode As String = ""
-        Dim xma As New cl_skapa.ReportValueReader
+        Dim xma As New cl_skapa.Class1
         ' -2 means "no saved value", because -1 is taken by the [Alla] nodes.
         Dim knr As Long = -2
         Dim fknr As Long = -2

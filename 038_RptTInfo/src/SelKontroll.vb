@@ -25,7 +25,7 @@ Public Class SelKontroll
     ''' before this is called, because CurrentUser is read from it.
     ''' </summary>
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
-        Dim cli As New ReportDelivery
+        Dim cli As New cl_skapa.Class1
         Dim val As Long = -2
         Dim fastval As Long = -2
         Dim hyroval As Long = -2

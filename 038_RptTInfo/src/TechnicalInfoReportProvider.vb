@@ -384,7 +384,7 @@ Public Class TechnicalInfoReportProvider
                     pdfexp.Export(rapp.Document, path2 & "\" & autokoll.Fields("Rapport").Value & ".pdf")
                     'sätt path till fil
                     Dim sendMailResult As String = ""
-                    Dim [myclass] As New cl_skapa.ReportDelivery
+                    Dim [myclass] As New cl_skapa.Class1
                     [myclass].Conn = connection
                     [myclass].progsetting = progsettings
                     ' The email result does not change the return value.
@@ -399,7 +399,7 @@ Public Class TechnicalInfoReportProvider
                     Dim path2 As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim dirInfo2 As New System.IO.DirectoryInfo(path2)
                     Dim reportFileName As String = ""
-                    Dim [myclass] As New cl_skapa.ReportDelivery
+                    Dim [myclass] As New cl_skapa.Class1
                     path2 = dirInfo2.Parent.FullName
                     If autokoll.Fields("ersätt").Value = 0 Then
                         ' With ersätt 0, each upload gets a name from the date and the unpadded

@@ -33,7 +33,7 @@ Public Class SelKontroll
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
         Dim myfeestr As String = ""
         Dim fasti As cl_skapa.Fastighet
-        Dim mycl As New ReportSender
+        Dim mycl As New cl_skapa.Class1
         ' -2 means "not set"; -1 is taken by the "[Alla]" node.
         Dim mylghnr As Long = -2
         Dim myfastid As Long = -2

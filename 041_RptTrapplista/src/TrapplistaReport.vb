@@ -349,7 +349,7 @@ Public Class TrapplistaReport
                     End If
                     section.Export(rapp.Document, path & "\" & autorapp.Fields("Rapport").Value & ".pdf")
                     Dim retstr As String = ""
-                    Dim mail As New cl_skapa.ReportSender
+                    Dim mail As New cl_skapa.Class1
                     mail.Conn = conn
                     mail.progsetting = progsettings
                     retstr = mail.SendEmailDirect(path & "\" & autorapp.Fields("Rapport").Value & ".pdf", autorapp.Fields("Rapport").Value, autorapp.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & autorapp.Fields("Rapport").Value, False, -1)
@@ -363,7 +363,7 @@ Public Class TrapplistaReport
                             Dim path As String = [assembly].Location
                             Dim divide As IO.DirectoryInfo = New IO.DirectoryInfo(path)
                             Dim filen As String = ""
-                            Dim mail As New cl_skapa.ReportSender
+                            Dim mail As New cl_skapa.Class1
                             path = divide.Parent.FullName
                             ' When ersätt is 0, a time stamp is added so that each upload gets its
                             ' own file name. Otherwise the same name is reused.

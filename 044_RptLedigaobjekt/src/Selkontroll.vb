@@ -17,7 +17,7 @@ Public Class Selkontroll
     Public conn As ADODB.Connection
 
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
-        Dim cAH As New cl_skapa.SelectionReader()
+        Dim cAH As New cl_skapa.Class1()
         ' -2 means "not in the saved selection"; the checks below treat anything above -2 as a
         ' saved value, and -1 matches the "[Alla]" nodes.
         Dim ägID As Long = -2, fastID As Long = -2, objektID As Long = -2, kategoriID As Long = -2

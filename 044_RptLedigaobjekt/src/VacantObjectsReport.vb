@@ -331,7 +331,7 @@ Partial Public Class VacantObjectsReport
                     End If
                     pdfex.Export(rapp.Document, appDir & "\" & rsx.Fields("Rapport").Value & ".pdf")
                     Dim eres As String = ""
-                    Dim sdhand As New cl_skapa.SelectionReader
+                    Dim sdhand As New cl_skapa.Class1
                     sdhand.Conn = dbconn
                     sdhand.progsetting = progsettings
                     eres = sdhand.SendEmailDirect(appDir & "\" & rsx.Fields("Rapport").Value & ".pdf", rsx.Fields("Rapport").Value, rsx.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rsx.Fields("Rapport").Value, False, -1)
@@ -346,7 +346,7 @@ Partial Public Class VacantObjectsReport
                     Dim appDir As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim di As New IO.DirectoryInfo(appDir)
                     Dim sfilename As String = ""
-                    Dim sdhand As New cl_skapa.SelectionReader
+                    Dim sdhand As New cl_skapa.Class1
                     appDir = di.Parent.FullName
                     ' When ersätt is 0, a time stamp is added to the name so each upload is a
                     ' separate file. Otherwise the same name is reused, and ersätt is also passed

@@ -1273,7 +1273,7 @@ Public Class DebitListReport
         Dim mybeloppöre As Double
         Dim raknvardet As Double
         Dim hittat As Boolean
-        Dim classdatum As New cl_skapa.DateFormatter
+        Dim classdatum As New cl_skapa.Class1
         Dim mystartdate As String = ""
         Dim myslutdate As String
         Dim tillgone As Boolean = False

@@ -30,7 +30,7 @@ Partial Public Class Selkontroll
         Dim ua As ADODB.Recordset
         Dim Fastägare As cl_skapa.Fastägare
         Dim Fastighet As cl_skapa.Fastighet
-        Dim globals As New cl_skapa.DateFormatter
+        Dim globals As New cl_skapa.Class1
         ' -2 is below every real id and below the -1 of the [Alla] nodes, so the checks further
         ' down treat it as nothing to preselect.
         Dim fastid As Long = -2
@@ -114,7 +114,7 @@ Partial Public Class Selkontroll
         Dim c As Integer
         Dim dat As Date
 
-        Dim newglob As New cl_skapa.DateFormatter
+        Dim newglob As New cl_skapa.Class1
         dat = Date.Now
 
         ' AddMonths clamps to the month's last day and dat accumulates, so starting on the 31st
@@ -124,7 +124,7 @@ Partial Public Class Selkontroll
         ' 48 entries: index 0 is 24 months back, index 24 the current month, index 47 23 months
         ' ahead.
         For c = 1 To 48
-            ComboBox3.Items.Add(newglob.GörOmDatum(dat.ToShortDateString.ToString, cl_skapa.DateFormatter.Datumformat.interntdatum))
+            ComboBox3.Items.Add(newglob.GörOmDatum(dat.ToShortDateString.ToString, cl_skapa.Class1.Datumformat.interntdatum))
             dat = dat.AddMonths(1)
         Next
         ' Selecting index 24 raises SelectedIndexChanged, so period is set even when the loop

@@ -701,7 +701,7 @@ Public Class Form1
     ''' Intern field is 0.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim hgdbs As New TenantFetcher
+        Dim hgdbs As New cl_skapa.Class1
         Dim hg As cl_skapa.hyresgäst
         Dim hgcoll As New cl_skapa.HGCollection
         Dim rstsök As ADODB.Recordset

@@ -375,7 +375,7 @@ Partial Public Class ContractDocumentFiller
         Dim vakrst As ADODB.Recordset
         Dim vsk As String = ""
         Dim res As Integer = 1
-        Dim formatter As New cl_skapa.DateFormatter
+        Dim formatter As New cl_skapa.Class1
 
         Try
             strsql = "SELECT Avier.[Avtals-ID], Avier.Rest, Avier.Period, Avier.[From]"
@@ -388,8 +388,8 @@ Partial Public Class ContractDocumentFiller
             While Not vakrst.EOF
                 ' The substring check keeps the first occurrence of a month. Three notices from
                 ' one month produce a single entry.
-                If vsk.IndexOf(formatter.GörOmDatum(vakrst.Fields("From").Value, cl_skapa.DateFormatter.Datumformat.ÅrMånad)) < 0 Then
-                    vsk = vsk & formatter.GörOmDatum(vakrst.Fields("From").Value, cl_skapa.DateFormatter.Datumformat.ÅrMånad) & ", "
+                If vsk.IndexOf(formatter.GörOmDatum(vakrst.Fields("From").Value, cl_skapa.Class1.Datumformat.ÅrMånad)) < 0 Then
+                    vsk = vsk & formatter.GörOmDatum(vakrst.Fields("From").Value, cl_skapa.Class1.Datumformat.ÅrMånad) & ", "
                 End If
                 vakrst.MoveNext()
             End While

@@ -382,7 +382,7 @@ Public Class AgreementReportProvider
                     If System.IO.File.Exists(executingAssemblyPath & "\" & rs2.Fields("Rapport").Value & ".pdf") = True Then System.IO.File.Delete(executingAssemblyPath & "\" & rs2.Fields("Rapport").Value & ".pdf")
                     myPdfExport.Export(private_Avtrep.Document, executingAssemblyPath & "\" & rs2.Fields("Rapport").Value & ".pdf")
                     Dim returkod As String = ""
-                    Dim myfunc As cl_skapa.SelectionReader = New cl_skapa.SelectionReader
+                    Dim myfunc As cl_skapa.Class1 = New cl_skapa.Class1
                     myfunc.Conn = conn
                     myfunc.progsetting = progsettings
                     returkod = myfunc.SendEmailDirect(executingAssemblyPath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
@@ -394,7 +394,7 @@ Public Class AgreementReportProvider
                     executingAssemblyPath = System.Reflection.Assembly.GetExecutingAssembly.Location
                     Dim di As New System.IO.DirectoryInfo(executingAssemblyPath)
                     Dim pdfnamn As String = ""
-                    Dim myfunc As cl_skapa.SelectionReader = New cl_skapa.SelectionReader
+                    Dim myfunc As cl_skapa.Class1 = New cl_skapa.Class1
                     executingAssemblyPath = di.Parent.FullName
                     ' When ersätt is 0, a time stamp makes each upload a separate document;
                     ' otherwise the fixed name lets the portal replace the earlier file. The parts

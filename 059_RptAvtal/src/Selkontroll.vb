@@ -32,7 +32,7 @@ Public Class Selkontroll
         Dim rapDat As New Rapportdatum
 
         Dim hres As hyresgäst
-        Dim klass As New SelectionReader
+        Dim klass As New cl_skapa.Class1
         ' -2 means "nothing restored". GetValues overwrites these only when the saved selection
         ' holds a value, and -1 is kept for the "[Alla]" nodes.
         Dim ÄGID As Long = -2

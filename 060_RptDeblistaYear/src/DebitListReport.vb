@@ -410,7 +410,7 @@ Public Class DebitListReport
                     swedishPDFExport.Export(rpt.Document, strExeFilePath & "\" & rs2.Fields.Item("Rapport").Value & ".pdf")
 
                     Dim res As String = ""
-                    Dim xx As New cl_skapa.ReportSender
+                    Dim xx As New cl_skapa.Class1
                     xx.Conn = conn
                     xx.progsetting = progsettings
                     res = xx.SendEmailDirect(strExeFilePath & "\" & rs2.Fields.Item("Rapport").Value & ".pdf", _
@@ -428,7 +428,7 @@ Public Class DebitListReport
                     Dim strExeFilePath As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim strWorkPath As New System.IO.DirectoryInfo(strExeFilePath)
                     Dim filenamn As String = ""
-                    Dim xx As New cl_skapa.ReportSender
+                    Dim xx As New cl_skapa.Class1
 
                     strExeFilePath = strWorkPath.Parent.FullName
                     ' When ersätt is 0, a date and time suffix makes each upload a new file.

@@ -367,7 +367,7 @@ Public Class HoListReportProvider
                     End If
                     pdfExp.Export(myrapport.Document, path & "\" & sqlrec.Fields("Rapport").Value & ".pdf")
                     Dim retstr As String = ""
-                    With New cl_skapa.PortalMailer
+                    With New cl_skapa.Class1
                         .Conn = conn
                         .progsetting = progsettings
                         retstr = .SendEmailDirect(path & "\" & sqlrec.Fields("Rapport").Value & ".pdf", sqlrec.Fields("Rapport").Value, sqlrec.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & sqlrec.Fields("Rapport").Value, False, -1)
@@ -379,7 +379,7 @@ Public Class HoListReportProvider
                     Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim dir As New System.IO.DirectoryInfo(path)
                     Dim namn As String = ""
-                    Dim myrep As New cl_skapa.PortalMailer
+                    Dim myrep As New cl_skapa.Class1
                     path = dir.Parent.FullName
                     ' When ersätt is 0, a date and time stamp keeps earlier uploads from being
                     ' overwritten. Hour, minute and second are not zero-padded, so 9:05:07 becomes

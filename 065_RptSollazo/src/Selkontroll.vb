@@ -21,7 +21,7 @@ Public Class Selkontroll
         Dim rst As ADODB.Recordset
         Dim Fastägare As cl_skapa.Fastägare
         Dim Fastighet As cl_skapa.Fastighet
-        Dim km As New PortalMailer
+        Dim km As New cl_skapa.Class1
         ' -2 is below every node ID used here (the [Alla] nodes use -1), so restoring at the end
         ' only happens if GetValues replaces it.
         Dim FastId As Long = -2

@@ -371,7 +371,7 @@ Public Class ApartmentListReport
                     End If
                     pdfExport.Export(myrapport.Document, (path & "\" & myautoreader.Fields("Rapport").Value & ".pdf"))
                     Dim eposttext As String = ""
-                    Dim myinst As New cl_skapa.SelectionLoader
+                    Dim myinst As New cl_skapa.Class1
                     myinst.Conn = connection
                     myinst.progsetting = progsettings
                     eposttext = myinst.SendEmailDirect(path & "\" & myautoreader.Fields("Rapport").Value & ".pdf", myautoreader.Fields("Rapport").Value, myautoreader.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & myautoreader.Fields("Rapport").Value, False, -1)
@@ -387,7 +387,7 @@ Public Class ApartmentListReport
 
                     Dim path As String
                     Dim retfil As String = ""
-                    Dim mytostr As New cl_skapa.SelectionLoader
+                    Dim mytostr As New cl_skapa.Class1
                     path = dirinfo.Parent.FullName
 
                     If myautoreader.Fields("ersätt").Value = 0 Then

@@ -16,7 +16,7 @@ Public Class SelKontroll
     End Property
 
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
-        Dim loader As New cl_skapa.SelectionLoader
+        Dim loader As New cl_skapa.Class1
         ' -2 marks a value as not chosen. The owner "[Alla]" uses -1, so the checks below test for
         ' greater than -2.
         Dim AgarID As Long = -2

@@ -15,7 +15,7 @@ Public Class Selkontroll
         Dim fastägare As Fastägare
         Dim fastighet As Fastighet
         Dim hyresgäst As cl_skapa.hyresgäst
-        Dim clInvoices As New cl_skapa.DocumentSender
+        Dim clInvoices As New cl_skapa.Class1
         ' -2 means "no preset". It has to differ from -1, which tags the "[Alla]" nodes, so a
         ' preset of -1 checks the "[Alla]" node.
         Dim fasID As Long = -2

@@ -411,7 +411,7 @@ Public Class UnpaidNoticeReport
                     Pdf.Export(rapport.Document, YOURPROG & "\" & rs2.Fields.Item("Rapport").Value & ".pdf")
                     Dim retur As String = "" 'skickad, eller andra status
 
-                    Dim skick As New cl_skapa.DocumentSender
+                    Dim skick As New cl_skapa.Class1
                     skick.Conn = conn
                     skick.progsetting = progsettings
                     retur = skick.SendEmailDirect(YOURPROG & "\" & rs2.Fields.Item("Rapport").Value & ".pdf", rs2.Fields.Item("Rapport").Value, rs2.Fields.Item("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields.Item("Rapport").Value, False, -1)
@@ -428,7 +428,7 @@ Public Class UnpaidNoticeReport
                     Dim YOURPROG As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim di As New System.IO.DirectoryInfo(YOURPROG)
                     Dim nyttfilnamn As String = ""
-                    Dim replacer As New cl_skapa.DocumentSender
+                    Dim replacer As New cl_skapa.Class1
                     YOURPROG = di.Parent.FullName
                     ' When ersätt is 0, the name gets the date and an unpadded time stamp so that
                     ' each run makes a new file; 9:05:03 gives "953". Otherwise the fixed name
@@ -447,7 +447,7 @@ Public Class UnpaidNoticeReport
 
                     Dim retur As String = "" 'skickad, eller andra status
 
-                    Dim skick As cl_skapa.DocumentSender = replacer
+                    Dim skick As cl_skapa.Class1 = replacer
                     skick.Conn = conn
                     skick.progsetting = progsettings
                     retur = skick.send_förvaltarportal_dokument(YOURPROG & "\" & nyttfilnamn & ".pdf", rs2.Fields.Item("visningsnamn").Value, rs2.Fields.Item("mottagare").Value, rs2.Fields.Item("mapp").Value, rs2.Fields.Item("ersätt").Value)

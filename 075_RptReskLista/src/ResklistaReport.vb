@@ -359,7 +359,7 @@ Public Class ResklistaReport
                     End If
                     eEx.Export(rpt.Document, filegentemplate & "\" & myrs2.Fields("Rapport").Value & ".pdf")
                     Dim returstr As String = ""
-                    Dim cl1 As New cl_skapa.ReportValueCalculator
+                    Dim cl1 As New cl_skapa.Class1
                     cl1.Conn = connection
                     cl1.progsetting = progsettings
                     returstr = cl1.SendEmailDirect(filegentemplate & "\" & myrs2.Fields("Rapport").Value & ".pdf",
@@ -373,7 +373,7 @@ Public Class ResklistaReport
                     Dim filegentemplate As String = Reflection.Assembly.GetExecutingAssembly().Location
                     Dim dinf As New DirectoryInfo(filegentemplate)
                     Dim nyttnamn As String = ""
-                    Dim cls1 As New cl_skapa.ReportValueCalculator
+                    Dim cls1 As New cl_skapa.Class1
                     filegentemplate = dinf.Parent.FullName
                     If myrs2.Fields("ersätt").Value = 0 Then 'ny fil varje gång
                         ' With ersätt = 0 each run gets a time-stamped file name. Otherwise the

@@ -395,7 +395,7 @@ Public Class RoomEquipmentReport
                     pdfExport.Export(rapp.Document, s & "\" & rs.Fields("Rapport").Value & ".pdf")
 
                     Dim mittacc As String = ""
-                    Dim svar1 As New cl_skapa.ReportDelivery
+                    Dim svar1 As New cl_skapa.Class1
                     svar1.Conn = conn
                     svar1.progsetting = progsettings
                     mittacc = svar1.SendEmailDirect(s & "\" & rs.Fields("Rapport").Value & ".pdf", rs.Fields("Rapport").Value, rs.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs.Fields("Rapport").Value, False, -1)
@@ -409,7 +409,7 @@ Public Class RoomEquipmentReport
                     Dim s As String = Assembly.GetExecutingAssembly.Location
                     Dim fisub As New DirectoryInfo(s)
                     Dim filenamn As String = ""
-                    Dim svar1 As New cl_skapa.ReportDelivery
+                    Dim svar1 As New cl_skapa.Class1
 
                     s = fisub.Parent.FullName
 

@@ -549,7 +549,7 @@ Public Class ApplicantReport
 
                         'försök skicka e-posten
                         Dim retur2 As String = ""
-                        Dim clEmail As New cl_skapa.EmailSender
+                        Dim clEmail As New cl_skapa.Class1
                         clEmail.Conn = connection
                         clEmail.progsetting = progsettings
                         retur2 = clEmail.SendEmailDirect(sparapath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
@@ -563,7 +563,7 @@ Public Class ApplicantReport
                         sparapath = System.Reflection.Assembly.GetExecutingAssembly().Location
                         Dim thisDirectory As System.IO.DirectoryInfo
                         thisDirectory = New System.IO.DirectoryInfo(sparapath)
-                        Dim clMail As New cl_skapa.EmailSender
+                        Dim clMail As New cl_skapa.Class1
                         sparapath = thisDirectory.Parent.FullName
                         versaldat = 1
                         'Kolla om datumet ska vara med i titeln, med är default (ställd)

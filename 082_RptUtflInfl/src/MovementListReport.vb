@@ -413,7 +413,7 @@ Public Class MovementListReport
                     pdf.Export(rapp.Document, appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf")
                     ' nu skapas och sparas rapporten där rapparna normalt lagras. Nu måste vi bara maila dokumentet
                     Dim res As String = ""
-                    Dim cl As New cl_skapa.SelectionLoader
+                    Dim cl As New cl_skapa.Class1
                     cl.Conn = conn
                     cl.progsetting = progsettings
                     res = cl.SendEmailDirect(appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf", Rs2.Fields("Rapport").Value, Rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & Rs2.Fields("Rapport").Value, False, -1)
@@ -426,7 +426,7 @@ Public Class MovementListReport
                     Dim appdir As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim parentdir As New System.IO.DirectoryInfo(appdir)
                     Dim tempstr As String = ""
-                    Dim cl As New cl_skapa.SelectionLoader
+                    Dim cl As New cl_skapa.Class1
                     appdir = parentdir.Parent.FullName
 
                     If Rs2.Fields("ersätt").Value = 0 Then

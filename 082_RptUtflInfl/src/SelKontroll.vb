@@ -42,7 +42,7 @@ Public Class SelKontroll
 
         Dim selfast As cl_skapa.Fastighet
         Dim selägare As cl_skapa.Fastägare
-        Dim p As cl_skapa.SelectionLoader = New cl_skapa.SelectionLoader
+        Dim p As cl_skapa.Class1 = New cl_skapa.Class1
         Dim ID1 As Long = -2
         Dim ID2 As Long = -2
         Dim ID3 As Long = -2
