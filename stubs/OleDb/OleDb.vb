@@ -1,0 +1,130 @@
+' Stand-in for System.Data.OleDb (which throws NotImplementedException under Mono): the members the
+' program calls, handing on to the same SQLite database the ADODB stand-in opens for the connection
+' string (ADODB.SqliteMapping). Linked into each part that uses OleDb; a type defined in the
+' compilation is taken over the one in System.Data.dll, so the calls reach this file unchanged.
+Imports System.Collections.Generic
+Imports System.Data
+Imports System.Data.Common
+
+Namespace Global.System.Data.OleDb
+
+    Public Class OleDbConnection
+
+        Private ReadOnly _connectionString As String
+        Private _db As DbConnection
+
+        Public Sub New(ByVal connectionString As String)
+            _connectionString = connectionString
+        End Sub
+
+        Friend ReadOnly Property IsOpen As Boolean
+            Get
+                Return _db IsNot Nothing
+            End Get
+        End Property
+
+        Friend Sub Open()
+            _db = Global.ADODB.SqliteMapping.OpenDatabase(_connectionString)
+        End Sub
+
+        Friend Sub Close()
+            If _db IsNot Nothing Then _db.Dispose()
+            _db = Nothing
+        End Sub
+
+        Friend ReadOnly Property Database As DbConnection
+            Get
+                Return _db
+            End Get
+        End Property
+    End Class
+
+    Public Class OleDbDataAdapter
+
+        Private ReadOnly _sql As String
+        Private ReadOnly _connection As OleDbConnection
+
+        Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
+            _sql = selectCommandText
+            _connection = selectConnection
+        End Sub
+
+        ''' <summary>Fills (or adds to) the table "Table" of the DataSet; returns the rows added.</summary>
+        Public Function Fill(ByVal dataSet As DataSet) As Integer
+            Dim table As DataTable = dataSet.Tables("Table")
+            If table Is Nothing Then table = dataSet.Tables.Add("Table")
+            Return Fill(table)
+        End Function
+
+        ''' <summary>Adds the rows of the query to the table, with a column per result column.
+        ''' The connection is opened for the fill and closed again if it was closed.</summary>
+        Public Function Fill(ByVal dataTable As DataTable) As Integer
+            Dim opened As Boolean = Not _connection.IsOpen
+            If opened Then _connection.Open()
+            Try
+                Dim names As New List(Of String), types As New List(Of String), rows As New List(Of Object())
+                Dim affected As Integer
+                Using cmd As DbCommand = Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql)
+                    Global.ADODB.SqliteMapping.ReadAll(cmd, names, types, rows, affected)
+                End Using
+                Dim ordinals(names.Count - 1) As Integer
+                For c As Integer = 0 To names.Count - 1
+                    Dim name As String = names(c)
+                    If dataTable.Columns.Contains(name) AndAlso Array.IndexOf(ordinals, dataTable.Columns(name).Ordinal, 0, c) >= 0 Then
+                        ' a second result column of the same name, named as ADO.NET does: name1, name2 ...
+                        Dim n As Integer = 1
+                        While dataTable.Columns.Contains(name & n)
+                            n += 1
+                        End While
+                        name = name & n
+                    End If
+                    If Not dataTable.Columns.Contains(name) Then dataTable.Columns.Add(name, ColumnType(rows, c, types(c)))
+                    ordinals(c) = dataTable.Columns(name).Ordinal
+                Next
+                dataTable.BeginLoadData()
+                For Each values As Object() In rows
+                    Dim row As DataRow = dataTable.NewRow()
+                    For c As Integer = 0 To values.Length - 1
+                        Dim col As DataColumn = dataTable.Columns(ordinals(c))
+                        Dim v As Object = values(c)
+                        If v IsNot DBNull.Value AndAlso col.DataType IsNot GetType(Object) AndAlso v.GetType() IsNot col.DataType Then
+                            v = Convert.ChangeType(v, col.DataType)
+                        End If
+                        row(col) = v
+                    Next
+                    dataTable.Rows.Add(row)
+                Next
+                dataTable.EndLoadData()
+                dataTable.AcceptChanges()
+                Return rows.Count
+            Finally
+                If opened Then _connection.Close()
+            End Try
+        End Function
+
+        ' The column's type: as its declared type says; for expressions the one type its values
+        ' have, Double when they mix whole and decimal numbers, else String.
+        Private Shared Function ColumnType(ByVal rows As List(Of Object()), ByVal c As Integer, ByVal declaredType As String) As Type
+            Dim found As Type = Global.ADODB.SqliteMapping.ClrType(declaredType)
+            If found IsNot Nothing Then Return found
+            For Each values As Object() In rows
+                Dim v As Object = values(c)
+                If v Is DBNull.Value Then Continue For
+                Dim t As Type = v.GetType()
+                If found Is Nothing OrElse found Is t Then
+                    found = t
+                ElseIf IsNumber(found) AndAlso IsNumber(t) Then
+                    found = GetType(Double)
+                Else
+                    Return GetType(String)
+                End If
+            Next
+            Return If(found, GetType(String))
+        End Function
+
+        Private Shared Function IsNumber(ByVal t As Type) As Boolean
+            Return t Is GetType(Integer) OrElse t Is GetType(Short) OrElse t Is GetType(Long) OrElse t Is GetType(Double)
+        End Function
+    End Class
+
+End Namespace
