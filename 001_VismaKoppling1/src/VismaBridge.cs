@@ -1367,7 +1367,7 @@ namespace VismaKoppling1
 
                         else
                         {
-                            CmdOlikaVerif = new OleDbCommand("SELECT SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, Count(SIE.[SIE-ID]) AS [AntalförSIE-ID], SIE.Överförd FROM SIE GROUP BY SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, SIE.Överförd HAVING (((SIE.[Fastighetsägare-ID])=" + fastID.ToString() + " ) AND ((SIE.Datum)=?)AND ((SIE.Överförd)=0));", conn);
+                            CmdOlikaVerif = new OleDbCommand("SELECT SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, Count(SIE.[SIE-ID]) AS [AntalförSIE-ID], SIE.Överförd FROM SIE GROUP BY SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, SIE.Överförd HAVING (((SIE.[Fastighetsägare-ID])=" + fastighetsagarID.ToString() + " ) AND ((SIE.Datum)=?)AND ((SIE.Överförd)=0));", conn);
                             CmdOlikaVerif.Parameters.AddWithValue("@p1", datum);
 
                         }

@@ -1469,7 +1469,7 @@ Public Class frmBackaFleraAvier
     ''' Any error while opening help is shown in a message box instead of being thrown.
     ''' </summary>
     Private Sub ButtonX1_Click(sender As Object, e As EventArgs) Handles ButtonX1.Click
-        Dim cl As New cl_Help.HelpLauncher
+        Dim cl As New cl_skapa.Class1
         Try
             cl.ShowHelp("Hjälp\Backa avi.rtf")
         Catch ex As Exception

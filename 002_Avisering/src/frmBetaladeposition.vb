@@ -145,7 +145,7 @@ Public Class frmBetaladeposition
     End Sub
 
     Private Sub ButtonX5_Click(sender As Object, e As EventArgs) Handles ButtonX5.Click
-        Dim h As New cl_Help.HelpLauncher
+        Dim h As New cl_skapa.Class1
         Try
             h.ShowHelp("Hjälp\Deposition.rtf")
         Catch ex As Exception

@@ -111,7 +111,7 @@ Public Class frmÅngrabetalning
     End Sub
 
     Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX1.Click
-        Dim myhelp As New cl_Help.HelpLauncher
+        Dim myhelp As New cl_skapa.Class1
         Try
             ' Errors from the help launcher are shown to the user instead of propagating out of
             ' the click handler.

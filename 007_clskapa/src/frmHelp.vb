@@ -16,7 +16,11 @@ Public Class frmHelp
     End Sub
 
     Private Sub frmHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        RichTextBox1.LoadFile(Me.filename)
+        If System.IO.File.Exists(Me.filename) Then
+            RichTextBox1.LoadFile(Me.filename)
+        Else
+            RichTextBox1.Text = "Hjälpfilen " & Me.filename & " finns inte."
+        End If
     End Sub
 
     Private Sub frmHelp_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize

@@ -428,7 +428,7 @@ Public Class hyresobjekt
     Public Function Save(ByVal conn As ADODB.Connection, Optional ByVal logg As Boolean = False, Optional ByVal user As user = Nothing) As Boolean
         Dim strsql As String = ""
         Dim rs As ADODB.Recordset
-        Dim myLogg As New cl_Help.Class1
+        Dim myLogg As New Class1
         myLogg.Conn = conn
         Try
 

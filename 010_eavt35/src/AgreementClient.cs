@@ -104,6 +104,12 @@ public class AvtalmedFil
 /// </summary>
 public class AgreementClient
     {
+    // Base address of the e-signing API: the setting eavtal_url (environment variable EAVTAL_URL or app
+    // setting eavtal_url); without one, the stand-in server on this machine (stubs/WebApiStandIn).
+    public static string BaseUrl
+    {
+        get { return (Environment.GetEnvironmentVariable("EAVTAL_URL") ?? System.Configuration.ConfigurationManager.AppSettings["eavtal_url"] ?? "http://127.0.0.1:8780").TrimEnd('/'); }
+    }
 
 
 
@@ -151,8 +157,8 @@ public class AgreementClient
                    var response = "";
                    // UploadString throws WebException for an error status, so a rejected agreement
                    // is handled in the catch below.
-                   var requeststring = client.UploadString(new Uri("https://test-api.agreegram.net/v2/agreements.json"), "POST", json);
-                   return response;
+                   var requeststring = client.UploadString(new Uri(BaseUrl + "/v2/agreements.json"), "POST", json);
+                   return requeststring;
                 
             }
             catch (WebException we)
@@ -186,6 +192,7 @@ public class AgreementClient
                         if (str.Length > 0)
                         {
                             str = str.Remove(str.Length - 1);
+                            resp = str;
                         }
                         
                        
@@ -218,7 +225,7 @@ public class AgreementClient
             try
             {         
                 // test
-                   var str = client.DownloadString("https://test-api.agreegram.net/v2/agreements.json"); 
+                   var str = client.DownloadString(BaseUrl + "/v2/agreements.json"); 
                    
                     return str;
 
@@ -252,7 +259,7 @@ public class AgreementClient
             try
             {         
                 // test
-                   var str = client.DownloadString("https://test-api.agreegram.net/v2/agreements/" + avt.referenceNumber + ".xml");
+                   var str = client.DownloadString(BaseUrl + "/v2/agreements/" + avt.referenceNumber + ".xml");
                    
                     return str;
 
@@ -274,7 +281,7 @@ public class AgreementClient
 
     
      // skicka e-avtal med attachment
-    public string SkickaEavtalStorFil(List<Attachment> bilagor, Parties partieslista, Inställningar inst)
+    public string SkickaEavtalStorFil(List<Attachment> bilagor, Parties partieslista, Inställningar inst, string filepath)
     {
             WebClient client = new WebClient();
             WebHeaderCollection header = new WebHeaderCollection();
@@ -288,16 +295,16 @@ public class AgreementClient
            
             
             // add the big file
-                var filepath = "c:\\test\\test.pdf";
 	
                 // This upload sits outside any try block, so a failed upload throws to the caller
                 // instead of returning error text like the other calls.
-                var response = client.UploadFile("https://test-api.agreegram.net/v2/files/attachment/agreement", "POST", filepath);
+                var response = client.UploadFile(BaseUrl + "/v2/files/attachment/agreement", "POST", filepath);
                 // The reply bytes are decoded with the client's UTF-8 encoding.
                 var replystring = client.Encoding.GetString(response);
                 
                // The upload reply is read into the Attachment shape.
                Attachment att = JsonConvert.DeserializeObject<Attachment>(replystring); 
+               if (att != null) bilagor.Add(att);
               
 
                // Send the agreement
@@ -322,7 +329,7 @@ public class AgreementClient
                       
                    
                         // This post goes to the XML endpoint, so the reply is XML text.
-                        var postresponse = client.UploadString(new Uri("https://test-api.agreegram.net/v2/agreements.xml"), "POST", json);
+                        var postresponse = client.UploadString(new Uri(BaseUrl + "/v2/agreements.xml"), "POST", json);
 
                         return postresponse;
                         

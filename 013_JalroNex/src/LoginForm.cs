@@ -32,13 +32,14 @@ namespace JalroNex
 
         public LoginForm(string server, string apikey) {
             this.elbevio = true;
+            this.server = server;
+            this.apikey = apikey;
             InitializeComponent();
             return;
         }
 
         public bool Login()
         {
-            this.apikey = "YOUR_API_KEY";
             // The server value is the base address that "/authenticate" is appended to.
             this.url = server;
         

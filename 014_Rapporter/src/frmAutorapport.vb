@@ -633,7 +633,7 @@ Public Class frmautoRapport
     ''' pages is showing.
     ''' </summary>
     Private Sub ButtonX5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX5.Click
-        Dim z As New cl_Help.Class1
+        Dim z As New cl_skapa.Class1
         Try
             ButtonX5.Visible = False
             If Panel_2.Visible Then

@@ -11,6 +11,12 @@ namespace HomeQ5
 {
     public class HomeQClient
     {
+        // Base address of HomeQ: the setting homeq_url (environment variable HOMEQ_URL or app setting
+        // homeq_url); without one, the stand-in server on this machine (stubs/WebApiStandIn).
+        public static string BaseUrl
+        {
+            get { return (Environment.GetEnvironmentVariable("HOMEQ_URL") ?? System.Configuration.ConfigurationManager.AppSettings["homeq_url"] ?? "http://127.0.0.1:8780").TrimEnd('/'); }
+        }
         //-------------------------
         /// <summary>
         /// Skapar en annons för tillgängliga objekt vilka kan visas på hemsidan.
@@ -68,8 +74,8 @@ namespace HomeQ5
             CurrentUser cu = getToken(aut);
 
 
-            // The hqfast argument is not passed on, so any link to an estate must already be set
-            // inside objekt.
+            // The apartment belongs to the estate hqfast.
+            if (hqfast > 0) objekt.estate = hqfast;
             Svar s = CreateApartment(cu.token, objekt);
 
 
@@ -131,12 +137,12 @@ namespace HomeQ5
             // The prefix is added once here; getToken returns the bare token, and every request
             // method adds "Bearer " itself.
             cu.token = "Bearer " + cu.token;
-            var client = new RestClient("https://demo.homeq.se/api/v3/agreements");
+            var client = new RestClient(BaseUrl + "/api/v3/agreements");
             // "0" is the marker for "no date filter"; any other value is appended unescaped as
             // signed_after, so it must already be in a form the query string accepts.
             if (datum != "0")
             {
-                client = new RestClient("https://demo.homeq.se/api/v3/agreements/?signed_after=" + datum);
+                client = new RestClient(BaseUrl + "/api/v3/agreements/?signed_after=" + datum);
             }
             // A timeout of -1 lets the request wait with no time limit, so a hanging server blocks
             // the caller indefinitely.
@@ -185,7 +191,7 @@ namespace HomeQ5
             if (i == 0)
             {
                 //Skall skapas
-                var client = new RestClient("https://demo.homeq.se/api/v4/estate");
+                var client = new RestClient(BaseUrl + "/api/v4/estate");
 
                 client.Timeout = -1;
                 var request = new RestRequest(Method.POST);
@@ -227,7 +233,7 @@ namespace HomeQ5
                                     new JsonSerializerSettings { NullValueHandling = NullValueHandling.Ignore});
 
             
-                var client = new RestClient("https://demo.homeq.se/api/v3/ad");
+                var client = new RestClient(BaseUrl + "/api/v3/ad");
 
                 client.Timeout = -1;
                 var request = new RestRequest(Method.POST);
@@ -265,7 +271,7 @@ namespace HomeQ5
             CurrentUser cu = getToken(aut);
 
             string token = "Bearer " + cu.token;
-            var client = new RestClient("https://demo.homeq.se/api/v2/requirements");
+            var client = new RestClient(BaseUrl + "/api/v2/requirements");
             client.Timeout = -1;
             var request = new RestRequest(Method.GET);
             request.AddHeader("Authorization", token);
@@ -287,7 +293,7 @@ namespace HomeQ5
 
 
 
-            var client = new RestClient("https://demo.homeq.se/api/v4/apartment");
+            var client = new RestClient(BaseUrl + "/api/v4/apartment");
 
             client.Timeout = -1;
             var request = new RestRequest(Method.POST);
@@ -316,7 +322,7 @@ namespace HomeQ5
 
             // The apartment id goes in the path; the body holds only the fields to change, because
             // null properties are left out of the JSON.
-            var client = new RestClient("https://demo.homeq.se/api/v3/apartment/"+hoID.ToString());
+            var client = new RestClient(BaseUrl + "/api/v3/apartment/"+hoID.ToString());
 
             client.Timeout = -1;
             var request = new RestRequest(Method.PATCH);
@@ -339,7 +345,7 @@ namespace HomeQ5
         private ApartmentList GetApartments(string token)
         {
             token = "Bearer " + token;
-            var client = new RestClient("https://demo.homeq.se/api/v4/apartment");
+            var client = new RestClient(BaseUrl + "/api/v4/apartment");
             client.Timeout = -1;
             var request = new RestRequest(Method.GET);
             request.AddHeader("Authorization", token);
@@ -358,7 +364,7 @@ namespace HomeQ5
         {
             // The token arrives already prefixed with "Bearer " from CreateEstate, so no prefix is
             // added here; passing a bare token would send an invalid Authorization header.
-            var client = new RestClient("https://demo.homeq.se/api/v4/estate");
+            var client = new RestClient(BaseUrl + "/api/v4/estate");
             client.Timeout = -1;
             var request = new RestRequest(Method.GET);
             request.AddHeader("Authorization", token);
@@ -399,7 +405,7 @@ namespace HomeQ5
         {
 
 
-            var client = new RestClient("https://demo.homeq.se/api/v1/token");
+            var client = new RestClient(BaseUrl + "/api/v1/token");
             client.Timeout = -1;
             var request = new RestRequest(Method.POST);
             request.AddHeader("Content-Type", "application/json");

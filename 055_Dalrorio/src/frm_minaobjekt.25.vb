@@ -119,7 +119,7 @@ Partial Public Class frm_minaobjekt
     End Sub
 
     Private Sub ButtonX7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim vis_hjälp As New cl_Help.Class1
+        Dim vis_hjälp As New cl_skapa.Class1
         Try
             vis_hjälp.ShowHelp("Hjälp\avtal.rtf")
         Catch ex As Exception
@@ -129,7 +129,7 @@ Partial Public Class frm_minaobjekt
     End Sub
 
     Private Sub ButtonX5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim vis_hjälp As New cl_Help.Class1
+        Dim vis_hjälp As New cl_skapa.Class1
         Try
             vis_hjälp.ShowHelp("Hjälp\avierreskontra.rtf")
         Catch ex As Exception
