@@ -64,11 +64,11 @@ Module API
     End Function
 
 
-    Function API_Hyresobjekt_GetObjektFromID(ByVal id As Long) As cl_skapa.RentalObject
+    Function API_Hyresobjekt_GetObjektFromID(ByVal id As Long) As cl_skapa.hyresobjekt
         Dim sql As String = ""
         Dim rs As ADODB.Recordset
         Dim rs2 As ADODB.Recordset
-        Dim ho As cl_skapa.RentalObject = Nothing
+        Dim ho As cl_skapa.hyresobjekt = Nothing
 
         ' Inner joins on property, owner, category, unit type and address, so a unit missing any
         ' of these rows is returned as Nothing.
@@ -82,7 +82,7 @@ Module API
         ' The ID filter gives at most one row. If more came back, the object from the last row
         ' would be the one returned.
         While rs.EOF = False
-            ho = New cl_skapa.RentalObject(rs.Fields("Namn").Value)
+            ho = New cl_skapa.hyresobjekt(rs.Fields("Namn").Value)
             ho.HyresobjektID = rs.Fields("Hyresobjekt-ID").Value
             ho.Fastighet = New cl_skapa.Fastighet(rs.Fields("Fastighetsnummer").Value, rs.Fields("Fastighetsnamn").Value, New cl_skapa.Fastägare(rs.Fields("Fastighetsägare-ID").Value, rs.Fields("Ägnamn").Value))
             ho.Fastighet.ID = rs.Fields("Fastighets-ID").Value

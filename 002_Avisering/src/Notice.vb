@@ -8,7 +8,7 @@ Imports ADODB
 Public Class Notice
     Private myavirader As aviradColl
     Private myhyresgäst As cl_skapa.hyresgäst
-    Private myhyresobjekt As cl_skapa.RentalObject
+    Private myhyresobjekt As cl_skapa.hyresobjekt
     Private myperiod As String = "" : Private myavtal As cl_skapa.avtal
     Private myffdatum As String = ""
     Private myavimeddelande As String
@@ -93,11 +93,11 @@ Public Class Notice
             myavtal = Value
         End Set
     End Property
-    Public Property hyresobjekt() As cl_skapa.RentalObject
+    Public Property hyresobjekt() As cl_skapa.hyresobjekt
         Get
             hyresobjekt = myhyresobjekt
         End Get
-        Set(ByVal Value As cl_skapa.RentalObject)
+        Set(ByVal Value As cl_skapa.hyresobjekt)
             myhyresobjekt = Value
         End Set
     End Property

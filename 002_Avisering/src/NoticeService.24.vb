@@ -16,7 +16,7 @@ Partial Public Class NoticeService
 
         Dim ijkonto As String = ""
         Dim summanoll, myinrefond As Double
-        Dim myackobjekt As RentalObject
+        Dim myackobjekt As hyresobjekt
 
 
         Dim myack As avirad = Nothing

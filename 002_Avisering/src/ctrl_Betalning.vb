@@ -7,7 +7,7 @@ Public Class ctrl_Betalning
     Private mybetalt As Double
     Private myindex As Integer
     Private myhg As cl_skapa.hyresgäst
-    Private myho As cl_skapa.RentalObject
+    Private myho As cl_skapa.hyresobjekt
     Private myavirest As Double
     Private myavi As Notice
     Private myanteckning As String = ""
@@ -217,11 +217,11 @@ Public Class ctrl_Betalning
             End If
         End Set
     End Property
-    Public Property hob() As cl_skapa.RentalObject
+    Public Property hob() As cl_skapa.hyresobjekt
         Get
             Return myho
         End Get
-        Set(ByVal Value As cl_skapa.RentalObject)
+        Set(ByVal Value As cl_skapa.hyresobjekt)
             myho = Value
             If Not (myho Is Nothing) Then
                 HO.Text = myho.Namn

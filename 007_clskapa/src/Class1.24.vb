@@ -2,9 +2,8 @@ Imports ADODB
 Imports System.Data.SqlClient
 Imports adint
 Partial Public Class Class1
-    Public Property Conn As ADODB.Connection
-    Public Property progsetting As progsettings
-    Public Property stegversion As Integer
+    ' Conn, progsetting and stegversion are built once, as the full properties in filen.vb,
+    ' Class1.17.vb and Class1.22.vb (backing fields connobj, myprogsettings, myver).
 
     ''' <summary>
     ''' Returns True only after the owner is saved. Returning Nothing from this Boolean function

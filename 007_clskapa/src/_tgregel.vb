@@ -7,16 +7,35 @@ Public Class åtgregel
     Private myaktion As Long
     Private myskapadnär As String = ""
     Private mylåstav As Long
-    Public rumsdel As rumsdel = Nothing
+    ' rumsdel and utrustning are cl_teknik types, which cl_skapa cannot reach (this class moved here
+    ' from 008 because cl_skapa.planåtgkod holds it); callers use the ids below.
+    Public rumsdel As Object = Nothing
     Private myutrid As Long
-    Public utrustnign As utrustning = Nothing
-    Public skapadav As cl_skapa.user = Nothing
+    Private myrumsdelid As Long
+    Public utrustnign As Object = Nothing
+    Public skapadav As user = Nothing
     Public Property id() As Long
         Get
             id = myid
         End Get
         Set(ByVal Value As Long)
             myid = Value
+        End Set
+    End Property
+    Public Property utrustningid() As Long
+        Get
+            utrustningid = myutrid
+        End Get
+        Set(ByVal Value As Long)
+            myutrid = Value
+        End Set
+    End Property
+    Public Property rumsdelid() As Long
+        Get
+            rumsdelid = myrumsdelid
+        End Get
+        Set(ByVal Value As Long)
+            myrumsdelid = Value
         End Set
     End Property
     Public Property aktion() As Long

@@ -7,7 +7,7 @@ Partial Public Class Class1
     ''' <summary>
     ''' Shows the key search dialog with the key columns. The result of the dialog is not used.
     ''' </summary>
-    Public Sub Visanycklar(ByVal nycoll As cl_skapa.NyckelCollection)
+    Public Sub Visanycklar(ByVal nycoll As NyckelCollection)
         Dim frm As New Sök
         Dim hgcoll As New cl_skapa.HGCollection
 
@@ -52,7 +52,7 @@ Partial Public Class Class1
     ''' Opens the key dialog for one rental unit, with the buttons coloured from the program
     ''' settings.
     ''' </summary>
-    Public Sub VisaNycklarförHO(ByVal ho As cl_skapa.hyresobjekt, ByVal nyt As cl_skapa.nyckeltypCollection, ByVal extcoll As cl_skapa.extkontaktColl)
+    Public Sub VisaNycklarförHO(ByVal ho As cl_skapa.hyresobjekt, ByVal nyt As nyckeltypCollection, ByVal extcoll As cl_skapa.extkontaktColl)
         Dim frm As New frmNycklar
 
         frm.BackColor = progsetting.col1
@@ -139,7 +139,7 @@ Partial Public Class Class1
     ''' copied. One that already exists only has its header fields updated. One already taken up on
     ''' a mobile device is refused.
     ''' </summary>
-    Public Function PubliceraBesiktningOnline(ByVal bes As cl_skapa.besiktning) As Boolean
+    Public Function PubliceraBesiktningOnline(ByVal bes As besiktning) As Boolean
         Dim uttryck As String = ""
         Dim expfinns As Boolean = False
         Dim BesID, KundID As Long

@@ -8,7 +8,7 @@ Public Class SelKontroll
     Dim myrepdat As Rapportdatum
     Dim äg As Fastägare
     Dim fast As Fastighet
-    Dim ho As RentalObject
+    Dim ho As hyresobjekt
     Dim sq As String = ""
     Dim rst As ADODB.Recordset
     Dim myprog As progsettings
@@ -82,7 +82,7 @@ Public Class SelKontroll
         rst.Open(sq, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         While Not rst.EOF
             ' The display text is "Namn, TypNamn".
-            ho = New RentalObject(rst.Fields("Namn").Value & ", " & rst.Fields("TypNamn").Value)
+            ho = New hyresobjekt(rst.Fields("Namn").Value & ", " & rst.Fields("TypNamn").Value)
             ho.HyresobjektID = rst.Fields("HyresObjekt-ID").Value
             ComboBox3.Items.Add(ho)
             rst.MoveNext()

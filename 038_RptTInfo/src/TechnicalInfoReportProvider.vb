@@ -16,7 +16,7 @@ Public Class TechnicalInfoReportProvider
     Dim mytf As Boolean
     Dim mynyckel As String = ""
     'skriver ut tech info för en hyresgäst
-    Public Function Print_HTinfo(ByVal fast As cl_skapa.Fastighet, ByVal ho As cl_skapa.RentalObject, ByVal ävenåtg As Boolean, ByVal historik As Boolean) As GrapeCity.ActiveReports.SectionReport
+    Public Function Print_HTinfo(ByVal fast As cl_skapa.Fastighet, ByVal ho As cl_skapa.hyresobjekt, ByVal ävenåtg As Boolean, ByVal historik As Boolean) As GrapeCity.ActiveReports.SectionReport
         Dim rapp As New rpt_htinfo
         Dim sqlexp As String = ""
         Dim kollrs As ADODB.Recordset
@@ -259,7 +259,7 @@ Public Class TechnicalInfoReportProvider
         Dim rapp As New rpt_htinfo
         Dim lineBreak As String
         lineBreak = vbNewLine
-        Dim ho As cl_skapa.RentalObject = Nothing
+        Dim ho As cl_skapa.hyresobjekt = Nothing
         Dim fast As cl_skapa.Fastighet = Nothing
         Dim sqlstring As String = ""
         Dim kollrs2 As ADODB.Recordset 'används för att kolla om rapport ska skrivas

@@ -12,7 +12,7 @@ Public Class rpt_htinfo
 
 	Inherits SectionReport
     Dim connobj As Connection
-    Dim myho As RentalObject
+    Dim myho As hyresobjekt
     Dim myavt As AvtalCollection
     Dim nl As String = vbNewLine
     Dim myversion As String = ""
@@ -62,11 +62,11 @@ Public Class rpt_htinfo
     ''' Setting a rental object switches the layout back to object mode and shows the tenant row
     ''' again. Setting Nothing leaves the layout as it was.
     ''' </summary>
-    Public Property ho() As RentalObject
+    Public Property ho() As hyresobjekt
         Get
             ho = Me.myho
         End Get
-        Set(ByVal Value As RentalObject)
+        Set(ByVal Value As hyresobjekt)
             Me.myho = Value
             If Not Me.myho Is Nothing Then
                 ' Detail_Format compares against this exact title to pick the object branch. The

@@ -1263,7 +1263,7 @@ Public Class DebitListReport
     ''' single row. from and tom must be yyyy-MM-dd text.
     ''' </summary>
     Public Function Aviseratom(ByVal avt As cl_skapa.avtal, ByVal from As String, ByVal tom As String, ByVal para As Integer) As Avisering.aviradColl
-        Dim myhyresobjekt As cl_skapa.RentalObject
+        Dim myhyresobjekt As cl_skapa.hyresobjekt
         Dim dina As String = ""
         Dim conno As ADODB.Connection
         Dim MyRec As ADODB.Recordset

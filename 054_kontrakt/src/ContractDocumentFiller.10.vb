@@ -64,7 +64,7 @@ Partial Public Class ContractDocumentFiller
         Dim fastägare As cl_skapa.Fastägare
         Dim avt As cl_skapa.avtal = Nothing
         Dim hg As cl_skapa.hyresgäst = Nothing
-        Dim ho As cl_skapa.RentalUnit = Nothing
+        Dim ho As cl_skapa.hyresobjekt = Nothing
         Dim lk As cl_skapa.extkontakt = Nothing
 
         ' A failure while opening the template is only shown. Execution continues, and the later

@@ -24,7 +24,7 @@ Partial Public Class ContractDocumentFiller
     ''' Returns txt with the known _Name_ placeholders replaced from whichever arguments are set.
     ''' Placeholders whose source argument is Nothing stay in the text.
     ''' </summary>
-    Public Function ReplaceTextStycke(ByVal txt As String, avt As cl_skapa.avtal, hg As cl_skapa.hyresgäst, ho As RentalUnit, fa As cl_skapa.Fastighet, äg As cl_skapa.Fastägare) As String
+    Public Function ReplaceTextStycke(ByVal txt As String, avt As cl_skapa.avtal, hg As cl_skapa.hyresgäst, ho As hyresobjekt, fa As cl_skapa.Fastighet, äg As cl_skapa.Fastägare) As String
         Try
             If hg IsNot Nothing Then
                 ' String.Replace treats a Nothing value as empty, so a missing tenant value
@@ -249,7 +249,7 @@ Partial Public Class ContractDocumentFiller
             Return False
         End Try
     End Function
-    Public Function InsertHOInGarageKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As cl_skapa.avtal) As Boolean
+    Public Function InsertHOInGarageKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As cl_skapa.avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         ' With no unit given, the contract's unit is used. With neither, the first field access
         ' throws and the method returns False.
@@ -333,7 +333,7 @@ Partial Public Class ContractDocumentFiller
     ''' Same steps as InsertHOInGarageKon, writing the unit to the Bilplats fields instead of the
     ''' Garage fields.
     ''' </summary>
-    Public Function InsertHOInPPlatsKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As cl_skapa.avtal) As Boolean
+    Public Function InsertHOInPPlatsKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As cl_skapa.avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt IsNot Nothing Then
             ho = avt.Hyresobjekt
@@ -429,7 +429,7 @@ Partial Public Class ContractDocumentFiller
     ''' Fills owner, premises and guarantor fields. Unlike the garage and parking contracts, no rent
     ''' and no owner address are written here.
     ''' </summary>
-    Public Function InsertHOInBorgenLokalKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As cl_skapa.avtal) As Boolean
+    Public Function InsertHOInBorgenLokalKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As cl_skapa.avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt IsNot Nothing Then
             ho = avt.Hyresobjekt

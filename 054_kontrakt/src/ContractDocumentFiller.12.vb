@@ -12,7 +12,7 @@ Partial Public Class ContractDocumentFiller
 
 #Region "Zenlarel"
 
-    Public Function InsertHOInBorgenBostadKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal) As Boolean
+    Public Function InsertHOInBorgenBostadKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         ' Comparisons bind tighter than And, so the unit is taken from the agreement only when no
         ' unit is passed and an agreement is. If both are Nothing, the first field access throws
@@ -62,7 +62,7 @@ Partial Public Class ContractDocumentFiller
             Return False
         End Try
     End Function
-    Public Function InsertHOInLokalKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal) As Boolean
+    Public Function InsertHOInLokalKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt
@@ -138,7 +138,7 @@ Partial Public Class ContractDocumentFiller
         End Try
     End Function
 
-    Public Function InsertHOInIndexKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal) As Boolean
+    Public Function InsertHOInIndexKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt
@@ -200,7 +200,7 @@ Partial Public Class ContractDocumentFiller
     ''' Fills the residential contract and builds an attachment listing the agreement's unit and its
     ''' jointly billed units, with total area and current annual rent.
     ''' </summary>
-    Public Function InsertHOSHISHyreskontraktKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal, ByRef report As GrapeCity.ActiveReports.SectionReport) As Boolean
+    Public Function InsertHOSHISHyreskontraktKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal, ByRef report As GrapeCity.ActiveReports.SectionReport) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
 
         Dim mySQL As String = ""
@@ -325,7 +325,7 @@ Partial Public Class ContractDocumentFiller
             Return False
         End Try
     End Function
-    Public Function InsertHOIn13538Kon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal) As Boolean
+    Public Function InsertHOIn13538Kon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt
@@ -351,7 +351,7 @@ Partial Public Class ContractDocumentFiller
 #Region "Zenlarel"
 
 
-    Public Function InsertHOInLokal2handKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As avtal) As Boolean
+    Public Function InsertHOInLokal2handKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As avtal) As Boolean
         Dim builder As New Aspose.Words.DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt

@@ -13,7 +13,7 @@ Partial Public Class ContractDocumentFiller
     ''' each other. Returns True whenever it gets to the end. Errors inside the Try blocks are
     ''' swallowed, and the others reach the caller as exceptions.
     ''' </summary>
-    Function SearchAndReplace(document As String, avt As cl_skapa.avtal, hg As cl_skapa.hyresgäst, ho As cl_skapa.RentalUnit, fa As cl_skapa.Fastighet, äg As cl_skapa.Fastägare, Optional öppna As Boolean = True) As Boolean
+    Function SearchAndReplace(document As String, avt As cl_skapa.avtal, hg As cl_skapa.hyresgäst, ho As cl_skapa.hyresobjekt, fa As cl_skapa.Fastighet, äg As cl_skapa.Fastägare, Optional öppna As Boolean = True) As Boolean
 
         'Om inget avtal är angivet så ska ett flertal info tas in direkt.
 

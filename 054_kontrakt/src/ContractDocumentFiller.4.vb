@@ -142,7 +142,7 @@ Partial Public Class ContractDocumentFiller
 		
 	End Function
 	
-	Public Function SkrivZENLARELLokalExcelFörslag(ByVal ho As cl_skapa.RentalUnit, ByVal hg As cl_skapa.hyresgäst, ByVal mall As String, ByVal skrivut As Boolean) As Boolean
+	Public Function SkrivZENLARELLokalExcelFörslag(ByVal ho As cl_skapa.hyresobjekt, ByVal hg As cl_skapa.hyresgäst, ByVal mall As String, ByVal skrivut As Boolean) As Boolean
 		Dim kat As String = ""
 		Dim radb As String = ControlChars.NewLine
 		If progsetting.SQL Then

@@ -160,7 +160,7 @@ Partial Public Class ContractDocumentFiller
     ''' tenant, each recorded in Dokument. Returns True only when a single tenant's proposal is
     ''' opened. Cancelling the dialog and every other path return False.
     ''' </summary>
-    Public Function SkrivKontraktförslag(pt As String, mpt As String, ho As cl_skapa.RentalUnit, hg As cl_skapa.HGCollection, allhg As cl_skapa.HGCollection, wrd As Aspose.Words.Document) As Boolean
+    Public Function SkrivKontraktförslag(pt As String, mpt As String, ho As cl_skapa.hyresobjekt, hg As cl_skapa.HGCollection, allhg As cl_skapa.HGCollection, wrd As Aspose.Words.Document) As Boolean
         Dim frm As New frmVäljKontrakt
         Dim kon1 As kontrakt
         Dim kater As String() 'mallkatalogerna
@@ -412,7 +412,7 @@ Partial Public Class ContractDocumentFiller
     ''' the message on a database error, and "" when ps is absent or ReplaceBRFText fails. The copy
     ''' is left on disk in every case.
     ''' </summary>
-    Public Function WriteLetter(ByVal mall As String, besk As String, ho As cl_skapa.RentalUnit, avt As cl_skapa.avtal, fråga As Boolean, Optional ps As cl_skapa.pantskuld = Nothing) As String
+    Public Function WriteLetter(ByVal mall As String, besk As String, ho As cl_skapa.hyresobjekt, avt As cl_skapa.avtal, fråga As Boolean, Optional ps As cl_skapa.pantskuld = Nothing) As String
         Dim strFilename As String = ""
         Dim resp As Integer = 1
         Dim Tz() As String = mall.Split(".")

@@ -207,7 +207,7 @@ Partial Public Class ContractDocumentFiller
     ''' avt. Returns False, after showing a message, when there is no document or no object, or
     ''' when a field write fails.
     ''' </summary>
-    Public Function InsertHOInLghKon(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As cl_skapa.avtal) As Boolean
+    Public Function InsertHOInLghKon(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As cl_skapa.avtal) As Boolean
         Dim builder As New DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt
@@ -297,7 +297,7 @@ Partial Public Class ContractDocumentFiller
     ''' case-insensitive and not whole-word. Any exception, including an empty tenant list or no
     ''' rows, shows a message and returns False.
     ''' </summary>
-    Public Function Replace_BRINOREL_Text(ByVal doc As Aspose.Words.Document, ByVal ho As RentalUnit, ByVal avt As cl_skapa.avtal) As Boolean
+    Public Function Replace_BRINOREL_Text(ByVal doc As Aspose.Words.Document, ByVal ho As hyresobjekt, ByVal avt As cl_skapa.avtal) As Boolean
         Dim builder As New DocumentBuilder(doc)
         If ho Is Nothing And avt Is Nothing = False Then
             ho = avt.Hyresobjekt

@@ -24,7 +24,7 @@ Partial Public Class ContractDocumentFiller
     ''' offers to open it. Any of the entity arguments may be Nothing; missing ones are taken from
     ''' the contract where possible.
     ''' </summary>
-    Function ReplaceText(ByVal filnm As String, ByVal avt As avtal, ByVal hg As hyresgäst, ByVal ho As RentalUnit, ByVal fa As Fastighet, ByVal äg As Fastägare, Optional ByVal öppna As Boolean = True) As Boolean
+    Function ReplaceText(ByVal filnm As String, ByVal avt As avtal, ByVal hg As hyresgäst, ByVal ho As hyresobjekt, ByVal fa As Fastighet, ByVal äg As Fastägare, Optional ByVal öppna As Boolean = True) As Boolean
         Dim License As Aspose.Words.License = New Aspose.Words.License
         Dim strMsg As String = ""
         Dim doc As Aspose.Words.Document = Nothing

@@ -7,7 +7,7 @@ Public Class kontrakt
     ''' </summary>
     Private myhg As cl_skapa.hyresgäst
     Private myfil As String = ""
-    Private myho As cl_skapa.RentalUnit
+    Private myho As cl_skapa.hyresobjekt
     Private myavt As cl_skapa.avtal
     ''' <summary>
     ''' Lists and combo boxes show a contract by this text, so a contract with no name shows as an
@@ -22,11 +22,11 @@ Public Class kontrakt
     ''' </summary>
     Dim mylogga As String
 
-    Public Property RentalObject() As cl_skapa.RentalUnit
+    Public Property RentalObject() As cl_skapa.hyresobjekt
         Get
             Return myho
         End Get
-        Set(ByVal value As cl_skapa.RentalUnit)
+        Set(ByVal value As cl_skapa.hyresobjekt)
             myho = value
         End Set
     End Property

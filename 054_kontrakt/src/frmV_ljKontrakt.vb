@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class frmVäljKontrakt
     Inherits System.Windows.Forms.Form
-    Private myho As RentalUnit
+    Private myho As hyresobjekt
     Private myhg As cl_skapa.hyresgäst
     Public prog As cl_skapa.progsettings
     Private myallhg As cl_skapa.HGCollection
@@ -50,11 +50,11 @@ Public Class frmVäljKontrakt
             VisaHG(sök)
         End If
     End Sub
-    Public Property RentalObject() As RentalUnit
+    Public Property RentalObject() As hyresobjekt
         Get
             Return myho
         End Get
-        Set(ByVal Value As RentalUnit)
+        Set(ByVal Value As hyresobjekt)
             myho = Value
         End Set
     End Property

@@ -16,7 +16,7 @@ Public Class ApartmentListReport
     ''' ägcoll takes priority over ho. An empty ägcoll, or neither given, shows a message and
     ''' returns Nothing.
     ''' </summary>
-    Public Function Print_Lghför(ByVal ägcoll As cl_skapa.ÄGCollection, ByVal ho As cl_skapa.RentalObject, ByVal avtalcol As cl_skapa.AvtalCollection, ByVal datum As Date, ByVal avnot As Boolean) As GrapeCity.ActiveReports.SectionReport
+    Public Function Print_Lghför(ByVal ägcoll As cl_skapa.ÄGCollection, ByVal ho As cl_skapa.hyresobjekt, ByVal avtalcol As cl_skapa.AvtalCollection, ByVal datum As Date, ByVal avnot As Boolean) As GrapeCity.ActiveReports.SectionReport
 
         Dim SQLstring As String = ""
         Dim Reader As adodb.Recordset
@@ -186,7 +186,7 @@ Public Class ApartmentListReport
                 If myselektering.RadioButton1.Checked = True Then
                     Return Print_Lghför(myselektering.ägcoll, Nothing, Avtcol, myselektering.DateTimePicker1.Value, myselektering.CheckBox1.Checked)
                 ElseIf myselektering.RadioButton2.Checked = True Then
-                    Return Print_Lghför(Nothing, CType(myselektering.ComboBox3.SelectedItem, cl_skapa.RentalObject), Avtcol, myselektering.DateTimePicker1.Value, myselektering.CheckBox1.Checked)
+                    Return Print_Lghför(Nothing, CType(myselektering.ComboBox3.SelectedItem, cl_skapa.hyresobjekt), Avtcol, myselektering.DateTimePicker1.Value, myselektering.CheckBox1.Checked)
                 Else
                     Return Nothing
                 End If
@@ -242,7 +242,7 @@ Public Class ApartmentListReport
             mybrf = Value
         End Set
     End Property
-    Public ho As cl_skapa.RentalObject = Nothing
+    Public ho As cl_skapa.hyresobjekt = Nothing
 
     Public Function GetRapportSelektering(ByVal connection As ADODB.Connection, Optional ByVal selektion As String = "") As System.Windows.Forms.Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
         Me.Conn = connection

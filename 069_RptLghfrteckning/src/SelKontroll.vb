@@ -95,7 +95,7 @@ Public Class SelKontroll
         rst = New ADODB.Recordset
         rst.Open(sq, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         While Not rst.EOF
-            Dim ho As New cl_skapa.RentalObject(rst.Fields.Item("Namn").Value & ", " & rst.Fields.Item("TypNamn").Value)
+            Dim ho As New cl_skapa.hyresobjekt(rst.Fields.Item("Namn").Value & ", " & rst.Fields.Item("TypNamn").Value)
             ho.HyresobjektID = rst.Fields.Item("HyresObjekt-ID").Value
             ComboBox3.Items.Add(ho)
             rst.MoveNext()
@@ -114,7 +114,7 @@ Public Class SelKontroll
                 End If
             Next
         ElseIf UppsagningID > -2 Then
-            For Each ho As cl_skapa.RentalObject In ComboBox3.Items
+            For Each ho As cl_skapa.hyresobjekt In ComboBox3.Items
                 If ho.HyresobjektID = HyresobjektID Then
                     ComboBox3.SelectedItem = ho
                     Exit For

@@ -34,7 +34,7 @@ Public Class ApplicantReport
         Dim rpt As New rpt_sokande
         Dim crlf As String = vbNewLine
         Dim omr As cl_skapa.område
-        Dim typ As cl_skapa.ItemType
+        Dim typ As cl_skapa.Typ
         Dim ds As New DataSet
         Dim aravgift As New ArrayList
         Try
