@@ -16,7 +16,7 @@ internal class GcBitmapCanvas : PageImageWriter, System.IDisposable
     public static PageImageWriter Create(PageRenderOptions gi)
     {
         // The bitmap is opaque unless the background is transparent.
-        var bitmap = new GrapeCity.Documents.Imaging.GcBitmap(gi.PageSize.Width, gi.PageSize.Height, !gi.BackgroundColor.IsTransparent(), gi.DpiX, gi.DpiY);
+        var bitmap = new GrapeCity.Documents.Imaging.GcBitmap(gi.PixelSize.Width, gi.PixelSize.Height, !gi.BackgroundColor.IsTransparent(), gi.HorizontalDpi, gi.VerticalDpi);
         bitmap.ApplyLicenseKey(ImageGenerator.LicenseKey);
         GrapeCity.Documents.Imaging.GcBitmapGraphics gr = bitmap.CreateGraphics(gi.BackgroundColor);
         // Aliased rendering is turned on for every page.
@@ -59,7 +59,7 @@ internal class GcBitmapCanvas : PageImageWriter, System.IDisposable
                 break;
             case ImageFormats.Jpeg:
                 // Quality comes from the validated 0 to 100 setting.
-                _bitmap.SaveAsJpeg(stream, null, _info.Quality);
+                _bitmap.SaveAsJpeg(stream, null, _info.JpegQuality);
                 break;
             case ImageFormats.Bmp:
                 _bitmap.SaveAsBmp(stream);

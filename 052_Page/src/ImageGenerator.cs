@@ -28,7 +28,7 @@ internal class ImageGenerator: IGenerator, IDisposable
         if(!GcWicBitmap.IsSupported)
             return new ImageGenerator(streamProvider, rendererFactory, GcBitmapCanvas.Create, GcBitmapCanvas.LoadImage, fonts, converterService);
         else
-            return new ImageGenerator(streamProvider, rendererFactory, WicBitmapCanvas.Create, WicBitmapCanvas.LoadImage, fonts, converterService);
+            return new ImageGenerator(streamProvider, rendererFactory, WicImage.Create, WicImage.LoadBitmap, fonts, converterService);
     }
 
     #endregion
@@ -83,10 +83,10 @@ internal class ImageGenerator: IGenerator, IDisposable
         PageImageWriter gr = _renderer(new PageRenderOptions
         {
             BackgroundColor = BackgroundColor,
-            PageSize = new Size((int)((sizeTwips.Width * DpiX) / 1440), (int)((sizeTwips.Height * DpiY) / 1440)),
-            DpiX = DpiX,
-            DpiY = DpiY,
-            Quality = JpegQuality
+            PixelSize = new Size((int)((sizeTwips.Width * DpiX) / 1440), (int)((sizeTwips.Height * DpiY) / 1440)),
+            HorizontalDpi = DpiX,
+            VerticalDpi = DpiY,
+            JpegQuality = JpegQuality
         });
         // Saving is deferred until the canvas is disposed, so each page is written only after all
         // of its drawing is finished.

@@ -62,22 +62,22 @@ namespace GrapeCity.ActiveReports.Export.Image.Page
             // TIFF uses the WIC-based generator when WIC is available and falls back to the other
             // TIFF generator otherwise; both receive the same settings.
             if (settings.OutputFormat == ImageFormats.Tiff && GcWicBitmap.IsSupported)
-                return new TiffGenerator(streamProvider, _factory, _fonts, _converterService)
+                return new WicTiffGenerator(streamProvider, _factory, _fonts, _converterService)
                 {
-                    OutputSettings = settings.BackgroundColor, 
-                    DpiX = settings.DpiX,
-                    DpiY = settings.DpiY,
+                    BackgroundColor = settings.BackgroundColor, 
+                    HorizontalDpi = settings.DpiX,
+                    VerticalDpi = settings.DpiY,
                     Compression = settings.TiffCompression,
-                    Dithering = settings.TiffDithering
+                    UseDithering = settings.TiffDithering
                 };
             if(settings.OutputFormat == ImageFormats.Tiff)
-                return new WintertreeTiffGenerator(streamProvider, _factory, _fonts, _converterService)
+                return new TiffGenerator(streamProvider, _factory, _fonts, _converterService)
                 {
-                    OutputSettings = settings.BackgroundColor,
-                    DpiX = settings.DpiX,
-                    DpiY = settings.DpiY,
+                    BackgroundColor = settings.BackgroundColor,
+                    HorizontalDpi = settings.DpiX,
+                    VerticalDpi = settings.DpiY,
                     Compression = settings.TiffCompression,
-                    Dithering = settings.TiffDithering
+                    UseDithering = settings.TiffDithering
                 };
             // Every other format goes through the shared generator; the TIFF compression and
             // dithering settings are not passed to it.
