@@ -25,7 +25,7 @@ Public Class frmChÄgare
     End Sub
 
     Private Sub TextBoxX1_ButtonCustomClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX1.ButtonCustomClick
-        Dim clfunc As New Class1
+        Dim clfunc As New cl_skapa.Class1
         Dim lhg As HGCollection = Nothing
 
         clfunc.Conn = conn

@@ -3,7 +3,7 @@ Imports ADODB
 ''' Holds the shared connection and the cases built by the last export. prog and ägcoll must be set
 ''' before Visaavier runs, because it reads colours, the company name and owners from them.
 ''' </summary>
-Public Class CollectionExporter
+Public Class Class1
     Public conn As ADODB.Connection
     Public Results As ADODB.Recordset
     Public SqlText As String = ""
@@ -66,7 +66,7 @@ Public Class CollectionExporter
             ärendestartposter = New Collection
             ' The XML path reads all checked invoices in one query. The semicolon path below reads
             ' each invoice separately by ID.
-            If avf.ComboBox1.SelectedItem = "Resultat Finans" Or avf.ComboBox1.SelectedItem = "Colligent" Then
+            If avf.ComboBox2.SelectedItem = "Resultat Finans" Or avf.ComboBox2.SelectedItem = "Colligent" Then
                 Dim avlistitem As ListViewItem
                 avinr = "("
                 For Each avlistitem In avf.ListView1.CheckedItems()
@@ -238,7 +238,7 @@ Public Class CollectionExporter
                 Results = Nothing
                 ärendestartposter.Add(ik)
                 ' Chooses the XML writer from the same selected text that chose this branch.
-                If avf.ComboBox1.SelectedItem = "Resultat Finans" Then
+                If avf.ComboBox2.SelectedItem = "Resultat Finans" Then
                     SkrivXMLFil(avf.TextBox1.Text, ärendestartposter)
                 Else
                     SkrivXMLColligentFil(avf.TextBox1.Text, ärendestartposter)
@@ -254,9 +254,9 @@ Public Class CollectionExporter
                 Next
                 SkrivDFfil(avf.TextBox1.Text, alacoll, okcoll, errcoll)
                 Dim cl As Long
-                ' Items written without an exception are unchecked here. The marking loop further
-                ' down visits only items that are still checked.
-                For Each cl In okcoll
+                ' Items that failed are unchecked here, so the marking loop further down marks
+                ' only the notices that went into the file.
+                For Each cl In errcoll
                     For Each avlistitem In avf.ListView1.CheckedItems()
                         If CLng(avlistitem.Tag) = cl Then
                             avlistitem.Checked = False

@@ -12,7 +12,7 @@ Public Class Class1
 
         Dim dr As New TellatoService.DocumentRequest
         Dim dresp As New TellatoService.CreateDocumentResponse
-        Dim dserv As New TellatoService.DocumentSoapClient
+        Dim dserv As New TellatoService.DocumentSoapClient(New BasicHttpBinding(If(Tellatoadress.StartsWith("https"), BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None)), New EndpointAddress(Tellatoadress))
         Dim sData As String = ""
 
         ' The sign-in values travel inside each DocumentRequest, so every call must set them
@@ -41,6 +41,15 @@ Public Class Class1
         Return True
 
     End Function
+    ''' <summary>
+    ''' The document service's address: TELLATO_URL, else the tellato_url app setting, else this
+    ''' machine.
+    ''' </summary>
+    Private ReadOnly Property Tellatoadress As String
+        Get
+            Return If(Environment.GetEnvironmentVariable("TELLATO_URL"), If(System.Configuration.ConfigurationManager.AppSettings("tellato_url"), "http://127.0.0.1:8780/tellato"))
+        End Get
+    End Property
     ''' <summary>
     ''' Returns the template XML as one string, or "" if building it throws. The XML is joined by
     ''' hand, so any text later put into a Value must have quotes, ampersands and angle brackets

@@ -322,8 +322,6 @@ Partial Public Class Class1
         End If
 
 
-        ägaradd.ShowDialog()
-
         ' The new owner is written only on OK. Cancel closes the form and returns Nothing.
         If ägaradd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Opens the whole owner table so that AddNew can append to it through the
@@ -341,7 +339,7 @@ Partial Public Class Class1
             rs.Fields("Ort").Value = ägaradd.Ort.Text
             rs.Fields("Telefon").Value = ägaradd.Telefon.Text
             rs.Fields("Telefax").Value = ägaradd.Telefax.Text
-            rs.Fields("email").Value = ägaradd.Epost.Text
+            rs.Fields("epost").Value = ägaradd.Epost.Text
 
             rs.Update()
             ' Reads the generated Fastighetsägare-ID after Update. This relies on the cursor

@@ -298,14 +298,14 @@ Partial Public Class Class1
                                             And rs.Fields("Fromdatum").Value < datum) _
                                             And (rs.Fields("Tomdatum").Value > datum Or rs.Fields("Tomdatum").Value = "____-__-__")) Then
                         'Giltighetstiden för tillägget börjar inom aktuell månad och avtalstillägget har fortsatt giltighet efter slutdatum för rapportmånaden
-                        mymonth = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, datum) + 1
+                        mymonth = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(datum)) + 1
                         mybelopp = (rs.Fields("Belopp").Value / rs.Fields("period").Value) * (mymonth / Val(datum.ToString.Substring(8, 2)))
                     ElseIf ((rs.Fields("Tomdatum").Value > idag _
                                             And rs.Fields("Tomdatum").Value < datum _
                                             And rs.Fields("Tomdatum").Value <> "____-__-__") _
                                             And rs.Fields("Fromdatum").Value <= idag) Then
                         'Giltighetstiden för tillägget började före aktuell månad och avtalstillägget slutar inom rapportmånaden
-                        mymonth = DateDiff(DateInterval.Day, idag, rs.Fields("Tomdatum").Value) + 1
+                        mymonth = DateDiff(DateInterval.Day, CDate(idag), CDate(rs.Fields("Tomdatum").Value)) + 1
                         mybelopp = (rs.Fields("Belopp").Value / rs.Fields("period").Value) * (mymonth / Val(datum.ToString.Substring(8, 2)))
                     ElseIf ((rs.Fields("Tomdatum").Value >= datum Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= idag) Then
                         'Giltighetstiden för avtalstillägget började före rapportmånaden och har fortsatt avtalsgiltighet efter denna

@@ -62,10 +62,10 @@ Partial Public Class Class1
                         period = DateDiff(DateInterval.Day, Rs.Fields("Fromdatum").Value, Rs.Fields("Tomdatum").Value) + 1
                         ts = Rs.Fields("Belopp").Value / Rs.Fields("period").Value * (period / Val(slut.ToString.Substring(8, 2)))
                     ElseIf (Rs.Fields("Fromdatum").Value > start And Rs.Fields("Fromdatum").Value < slut) And (Rs.Fields("Tomdatum").Value > slut Or Rs.Fields("Tomdatum").Value = "____-__-__") Then
-                        period = DateDiff(DateInterval.Day, Rs.Fields("Fromdatum").Value, slut) + 1
+                        period = DateDiff(DateInterval.Day, CDate(Rs.Fields("Fromdatum").Value), CDate(slut)) + 1
                         ts = Rs.Fields("Belopp").Value / Rs.Fields("period").Value * (period / Val(slut.ToString.Substring(8, 2)))
                     ElseIf (Rs.Fields("Tomdatum").Value > start And Rs.Fields("Tomdatum").Value < slut) And (Rs.Fields("Tomdatum").Value <> "____-__-__") And Rs.Fields("Fromdatum").Value <= start Then
-                        period = DateDiff(DateInterval.Day, start, Rs.Fields("Tomdatum").Value) + 1
+                        period = DateDiff(DateInterval.Day, CDate(start), CDate(Rs.Fields("Tomdatum").Value)) + 1
                         ts = Rs.Fields("Belopp").Value / Rs.Fields("period").Value * (period / Val(slut.ToString.Substring(8, 2)))
                     ElseIf (Rs.Fields("Tomdatum").Value >= slut Or Rs.Fields("Tomdatum").Value = "____-__-__") And Rs.Fields("Fromdatum").Value <= start Then
                         ts = Rs.Fields("Belopp").Value / Rs.Fields("period").Value

@@ -346,7 +346,7 @@ Partial Public Class frmBRF
 
         Do While rs.EOF = False
             'Sätt in person i listbox
-            lvi = New ListViewItem(rs.Fields("Namn").Value)
+            lvi = New ListViewItem(CStr(rs.Fields("Namn").Value))
             ' The Tag holds Medlem-ID, which the reselect loop below compares against medlemid.
             lvi.Tag = rs.Fields("Medlem-ID").Value
             ' Members without a linked unit show "Nej".
@@ -430,7 +430,7 @@ Partial Public Class frmBRF
 
             End If
             fastighetid = rs.Fields("Fastighets-ID").Value
-            lvi = New ListViewItem(rs.Fields("Namn").Value)
+            lvi = New ListViewItem(CStr(rs.Fields("Namn").Value))
             lvi.SubItems.Add(rs.Fields("Storlek").Value)
 
             ' totarsum sums Storlek over every listed unit. For example, units of 60 and 80 give

@@ -38,6 +38,7 @@ Partial Class frmIndex
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -64,6 +65,7 @@ Partial Class frmIndex
         Me.TextBox2 = New System.Windows.Forms.TextBox()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
+        Me.Label10 = New System.Windows.Forms.Label()
         Me.CheckBox2 = New System.Windows.Forms.CheckBox()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.CheckBox3 = New System.Windows.Forms.CheckBox()
@@ -286,6 +288,15 @@ Partial Class frmIndex
         Me.Controls.Add(Me.CheckBox2)
         Me.Controls.Add(Me.ComboBox3)
         Me.Controls.Add(Me.Label9)
+        '
+        'Label10
+        '
+        Me.Label10.AutoSize = True
+        Me.Label10.Location = New System.Drawing.Point(96, 8)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Text = "Indexet kan inte ändras."
+        Me.Label10.Visible = False
+        Me.Controls.Add(Me.Label10)
         Me.Controls.Add(Me.TextBox2)
         Me.Controls.Add(Me.TextBox1)
         Me.Controls.Add(Me.Label8)

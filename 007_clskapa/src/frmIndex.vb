@@ -12,6 +12,20 @@ Public Class frmIndex
         End Set
     End Property
    
+    Public prog As progsettings
+    ''' <summary>
+    ''' False locks the index base and period, for contracts whose index clause may not be changed.
+    ''' </summary>
+    Public Property kanändra() As Boolean
+        Get
+            Return ComboBox1.Enabled
+        End Get
+        Set(ByVal Value As Boolean)
+            ComboBox1.Enabled = Value
+            ComboBox3.Enabled = Value
+        End Set
+    End Property
+
     Public Property kpcoll() As kpicoll
         Get
             Return mykpicoll

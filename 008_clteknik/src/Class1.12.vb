@@ -294,7 +294,7 @@ Partial Public Class Class1
                     sqlstr = "SELECT * FROM Besbilder;"
                     Dim rs As New Recordset
                     rs.Open(sqlstr, connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-                    For Each bild As cl_skapa.bild In bes.bilder
+                    For Each bild As bild In bes.bilder
                         rs.AddNew()
                         rs.Fields("Bes-ID").Value = bes.id
                         If bild.id = 0 Then

@@ -228,7 +228,7 @@ Partial Public Class Class1
             rs2 = New ADODB.Recordset
             rs2.Open(StrSQL, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             Do While rs2.EOF = False
-                bild = New cl_skapa.OBJECTS.bild
+                bild = New bild
                 bild.namn = rs2("Namn").Value
                 bild.id = rs2("Bild-ID").Value
                 ' Every image gets the same folder, Bilder under the database path. Only the file

@@ -160,7 +160,7 @@ Partial Public Class Class1
 
         'Kontrollera om kund-ID:et finns någonstans
         testconn = New SqlConnection
-        testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<användare>;pwd=<lösenord>;database=Besiktning"
+        testconn.ConnectionString = "server=" & Besiktningsserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<användare>;pwd=<lösenord>;database=Besiktning"
 
         Try
             testconn.Open()

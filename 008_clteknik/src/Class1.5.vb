@@ -32,7 +32,7 @@ Partial Public Class Class1
         End If
 
         testconn = New SqlClient.SqlConnection
-        testconn.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=DB_PASSWORD;User ID=DB_USER;Initial Catalog=garlalio"
+        testconn.ConnectionString = "server=" & Mobilserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=DB_PASSWORD;User ID=DB_USER;Initial Catalog=garlalio"
         Try
             testconn.Open()
         Catch ex As Exception
@@ -255,7 +255,7 @@ klar:
         End If
 
         testconn = New SqlClient.SqlConnection
-        testconn.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=DB_PASSWORD;User ID=DB_USER;Initial Catalog=garlalio"
+        testconn.ConnectionString = "server=" & Mobilserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=DB_PASSWORD;User ID=DB_USER;Initial Catalog=garlalio"
         Try
             testconn.Open()
         Catch ex As Exception
@@ -454,7 +454,7 @@ klar:
 
         Dim fileInfo As New System.IO.FileInfo(path)
 
-        ftp = "ftp://mobildata.example/Mobilinfo/Bilder/" & progsetting.mobilinfo_kundid & "/" & bild.bildnamn
+        ftp = "ftp://" & Mobilftp() & "/Mobilinfo/Bilder/" & progsetting.mobilinfo_kundid & "/" & bild.bildnamn
 
         ' Create the FTP Request object and specify its method of data transfer 
         ' and using which URI object it would be performed.

@@ -22,7 +22,7 @@ Partial Public Class Class1
         Dim rsOnlineÅtgKod As SqlDataReader = Nothing
         If progsetting.mobilinfo_kundid = 0 Then Exit Function
 
-        Dim connstr As String = "server=mobildata.garlalioer.se;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<PASSWORD>;User ID=garlalio;Initial Catalog=garlalio"
+        Dim connstr As String = "server=" & Mobilserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<PASSWORD>;User ID=garlalio;Initial Catalog=garlalio"
         testconn = New SqlClient.SqlConnection
         testconn.ConnectionString = connstr
         Try

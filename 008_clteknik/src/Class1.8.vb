@@ -119,7 +119,7 @@ Partial Public Class Class1
             ' testconn is a class field. Each delete method replaces it, and the later queries in
             ' the same call read through it.
             testconn = New SqlClient.SqlConnection()
-            testconn.ConnectionString = "Data Source=mobildata.example;MultipleActiveResultSets=True;Password=<DB_PASSWORD>;User ID=<DB_USER>;Initial Catalog=mobilinfodb"
+            testconn.ConnectionString = "Data Source=" & Mobilserver() & ";MultipleActiveResultSets=True;Password=<DB_PASSWORD>;User ID=<DB_USER>;Initial Catalog=mobilinfodb"
             testconn.Open()
             sqlstring = "SELECT * FROM Mobilinfo_Kunder WHERE KundID = " & progsetting.mobilinfo_kundid & ";"
             rs = ÖppnaSQLTabell(testconn, sqlstring)
@@ -154,7 +154,7 @@ Partial Public Class Class1
             Do While rs.Read()
                 ' A failed FTP delete is swallowed so the remaining files are still tried.
                 Try
-                    Dim ftpRequest As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create(("ftp://mobildata.example/Mobilinfo/Bilder/" & rs("sökväg"))), System.Net.FtpWebRequest)
+                    Dim ftpRequest As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create(("ftp://" & Mobilftp() & "/Mobilinfo/Bilder/" & rs("sökväg"))), System.Net.FtpWebRequest)
                     ftpRequest.Credentials = New System.Net.NetworkCredential("<FTP_USER>", "<FTP_PASSWORD>")
                     ftpRequest.Method = System.Net.WebRequestMethods.Ftp.DeleteFile
                     Dim ftpResponse As System.Net.FtpWebResponse = DirectCast(ftpRequest.GetResponse(), System.Net.FtpWebResponse)
@@ -187,7 +187,7 @@ Partial Public Class Class1
         Dim åtgid As Long
         Try
             testconn = New SqlClient.SqlConnection()
-            testconn.ConnectionString = "Data Source=mobildata.example;MultipleActiveResultSets=True;Password=<DB_PASSWORD>;User ID=<DB_USER>;Initial Catalog=mobilinfodb"
+            testconn.ConnectionString = "Data Source=" & Mobilserver() & ";MultipleActiveResultSets=True;Password=<DB_PASSWORD>;User ID=<DB_USER>;Initial Catalog=mobilinfodb"
             testconn.Open()
             sqlstring = "SELECT * FROM Mobilinfo_Kunder WHERE KundID = " & progsetting.mobilinfo_kundid & ";"
             rs = ÖppnaSQLTabell(testconn, sqlstring)
@@ -222,7 +222,7 @@ Partial Public Class Class1
                 rs = ÖppnaSQLTabell(testconn, sqlstring)
                 Do While rs.Read()
                     Try
-                        Dim ftpRequest As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create(("ftp://mobildata.example/Mobilinfo/Bilder/" & rs("bildnamn"))), System.Net.FtpWebRequest)
+                        Dim ftpRequest As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create(("ftp://" & Mobilftp() & "/Mobilinfo/Bilder/" & rs("bildnamn"))), System.Net.FtpWebRequest)
                         ftpRequest.Credentials = New System.Net.NetworkCredential("<FTP_USER>", "<FTP_PASSWORD>")
                         ftpRequest.Method = System.Net.WebRequestMethods.Ftp.DeleteFile
                         Dim ftpResponse As System.Net.FtpWebResponse = DirectCast(ftpRequest.GetResponse(), System.Net.FtpWebResponse)

@@ -102,7 +102,8 @@ Partial Public Class Class1
             ' Both are checked because a report can be tied either way.
             sql = "SELECT Felanmälningar.Löpnr, Fastigheter.[Fastighetsägare-ID]"
             sql = sql & " FROM Felanmälningar INNER JOIN Fastigheter ON Felanmälningar.[Fastighets-ID] = Fastigheter.[Fastighets-ID]"
-            sql = sql & " WHERE (((Fastigheter.[Fastighetsägare-ID])=" & ägid & ")) ORDER BY Felanmälningar.Löpnr DESC;"
+            ' Ordered as a number like the queries above, so "10" sorts above "9".
+            sql = sql & " WHERE (((Fastigheter.[Fastighetsägare-ID])=" & ägid & ")) ORDER BY " & If(progsetting.SQL, "Felanmälningar.Löpnr * 1", "IIf(Felanmälningar.Löpnr Is Null, 0, Val(Felanmälningar.Löpnr))") & " DESC;"
 
             rs = New ADODB.Recordset
             rs.Open(sql, Conn, 2, 3)

@@ -39,6 +39,8 @@ Partial Class frmÅtgregel
         'ComboBox1
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        ' The two rule kinds (index 0 equipment, 1 room part), as lbl_åtgrule and Button1_Click read them.
+        Me.ComboBox1.Items.AddRange(New Object() {"Utrustning installeras/byts", "Rumsdel får nytt utförande"})
         Me.ComboBox1.Location = New System.Drawing.Point(8, 48)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(304, 21)

@@ -2,7 +2,7 @@ Imports ADODB
 Public Class RentIndexCalculator
     Private myconn As ADODB.Connection
     Private myprogsettings As cl_skapa.progsettings
-    Public Property Connection() As ADODB.Connection
+    Public Property conn() As ADODB.Connection
         Get
             Return myconn
         End Get
@@ -32,7 +32,7 @@ Public Class RentIndexCalculator
     Public Sub VisaOmsättning(ByVal avt As cl_skapa.avtal, Optional ByVal kanändraindex As Boolean = True)
         Dim frm As New frmVisaOmsättning
         frm.progsettings = progsettings
-        frm.conn = Connection
+        frm.conn = conn
         frm.avt = avt
         frm.kanändra = kanändraindex
         frm.Panel1.BackColor = progsettings.col2
@@ -867,3 +867,6 @@ Public Class RentIndexCalculator
     End Function
 
 End Class
+' Callers name this class cyvovel.Class1 and cyvovel.IndexCalculator.
+Public Class Class1 : Inherits RentIndexCalculator : End Class
+Public Class IndexCalculator : Inherits RentIndexCalculator : End Class

@@ -90,6 +90,13 @@ Namespace ADODB
         ' and LIKE '%…%' are read by SQLite as they stand.
         ' ---------------------------------------------------------------------------------------
         Public Shared Function TranslateSql(ByVal sql As String, Optional ByVal cn As DbConnection = Nothing) As String
+            ' SQL Server's CREATE DATABASE (sent to master) makes <name>.db in the data folder.
+            Dim cd As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(sql, "^\s*CREATE\s+DATABASE\s+\[?([^\]\s;]+)\]?\s*;?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            If cd.Success Then
+                If File.Exists(Path.Combine(DataFolder(), cd.Groups(1).Value & ".db")) Then Throw New InvalidOperationException("Database '" & cd.Groups(1).Value & "' already exists.")
+                OpenDatabase("Provider=SQLOLEDB;Initial Catalog=" & cd.Groups(1).Value).Dispose()
+                Return "SELECT 0 WHERE 0"
+            End If
             Dim toks As List(Of String) = Tokenize(sql)
             Dim isDdl As Boolean = False
             Dim first As String = FirstWord(toks)

@@ -1,0 +1,91 @@
+' Designer part of Postit: creates the controls its callers and code use, in a plain layout.
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Postit
+    Inherits System.Windows.Forms.Form
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.MaxBox1 = New MaxTextBox.MaxBox()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Button2 = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        'Label1
+        Me.Label1.Name = "Label1"
+        Me.Label1.Location = New System.Drawing.Point(12, 12)
+        Me.Label1.AutoSize = True
+        Me.Label1.Text = "Text:"
+        Me.Controls.Add(Me.Label1)
+        'MaxBox1
+        Me.MaxBox1.Name = "MaxBox1"
+        Me.MaxBox1.Location = New System.Drawing.Point(12, 30)
+        Me.MaxBox1.Size = New System.Drawing.Size(296, 100)
+        Me.MaxBox1.TabIndex = 0
+        Me.MaxBox1.Multiline = True
+        Me.Controls.Add(Me.MaxBox1)
+        'CheckBox1
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Location = New System.Drawing.Point(12, 142)
+        Me.CheckBox1.AutoSize = True
+        Me.CheckBox1.Text = "Datum:"
+        Me.CheckBox1.TabIndex = 1
+        Me.CheckBox1.Checked = True
+        Me.Controls.Add(Me.CheckBox1)
+        'DateTimePicker1
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Location = New System.Drawing.Point(100, 140)
+        Me.DateTimePicker1.Size = New System.Drawing.Size(120, 20)
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.DateTimePicker1.TabIndex = 2
+        Me.Controls.Add(Me.DateTimePicker1)
+        'Button1
+        Me.Button1.Name = "Button1"
+        Me.Button1.Location = New System.Drawing.Point(124, 180)
+        Me.Button1.Size = New System.Drawing.Size(88, 28)
+        Me.Button1.Text = "OK"
+        Me.Button1.TabIndex = 3
+        Me.Button1.UseVisualStyleBackColor = True
+        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Controls.Add(Me.Button1)
+        'Button2
+        Me.Button2.Name = "Button2"
+        Me.Button2.Location = New System.Drawing.Point(220, 180)
+        Me.Button2.Size = New System.Drawing.Size(88, 28)
+        Me.Button2.Text = "Avbryt"
+        Me.Button2.TabIndex = 4
+        Me.Button2.UseVisualStyleBackColor = True
+        Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Controls.Add(Me.Button2)
+        Me.CancelButton = Me.Button2
+        Me.ClientSize = New System.Drawing.Size(320, 220)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Name = "Postit"
+        Me.Text = "Kom ihåg"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents MaxBox1 As MaxTextBox.MaxBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+End Class
