@@ -22,6 +22,7 @@ Public Class RapportData
         Property brf() As Boolean
         Property nyckel() As String
         Property rapportinfo() As cl_skapa.reportdata
+        Property Conn As ADODB.Connection
     End Interface
 
 End Class

@@ -586,8 +586,10 @@ Public Class frmautoRapport
     End Sub
 
     ''' <summary>
-    ''' The three recipient handlers share the same enable block. Each radio switch fires two of
-    ''' them, so the last handler to run decides whether Next is enabled.
+    ''' The three recipient handlers share the same block; each enables Next when its own choice
+    ''' has what it needs (e-mail: a checked recipient, print: a printer name, portal: a checked
+    ''' owner). Each radio switch fires two of them, so the last handler to run decides whether
+    ''' Next is enabled.
     ''' </summary>
     Private Sub CheckBoxX11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxX11.CheckedChanged
         ButtonX2.Enabled = CheckBoxX11.Checked 'E-postknapp
@@ -596,7 +598,7 @@ Public Class frmautoRapport
         ListViewEx1.Enabled = CheckBoxX10.Checked 'Byggnadslista
         ListViewEx2.Enabled = CheckBoxX11.Checked 'epostlista
         ComboBoxEx3.Enabled = CheckBoxX10.Checked 'Typ av handling. byggnad
-        If TextBoxX1.Text <> "" Then
+        If ListViewEx2.CheckedItems.Count > 0 Then
             Button_Nästa.Enabled = True
         End If
     End Sub
@@ -623,7 +625,7 @@ Public Class frmautoRapport
         ListViewEx1.Enabled = CheckBoxX10.Checked 'Byggnadslista
         ListViewEx2.Enabled = CheckBoxX11.Checked 'epostlista
         ComboBoxEx3.Enabled = CheckBoxX10.Checked 'Typ av handling. byggnad
-        If ListViewEx2.CheckedItems.Count > 0 Then
+        If TextBoxX1.Text <> "" Then
             Button_Nästa.Enabled = True
         End If
     End Sub

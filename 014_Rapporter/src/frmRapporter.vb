@@ -631,7 +631,7 @@ Public Class frmRapporter
         flookup.Button2.BackColor = progsettings.col2
         Dim rupdate As ADODB.Recordset
         If flookup.ShowDialog = Windows.Forms.DialogResult.OK Then
-            If progsettings.egnarapporter.IndexOf(flookup.MaxBox1.Text.Trim) < 0 Then
+            If progsettings.egnarapporter.ToUpper.IndexOf(flookup.MaxBox1.Text.Trim.ToUpper) < 0 Then
                 ' egnarapporter is a comma-terminated list of keys. The new key is stored
                 ' upper-cased and followed by ",", so "ABC" appended to "XYZ," gives "XYZ,ABC,".
                 progsettings.egnarapporter = progsettings.egnarapporter & flookup.MaxBox1.Text.Trim.ToUpper & ","

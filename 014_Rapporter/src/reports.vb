@@ -309,9 +309,9 @@ Public Class reports
                                             Return ri
                                         End If
                                     ElseIf otest.nyckel <> "" Then
-                                        ' The key is upper-cased before the lookup, so entries in
-                                        ' egnarapporter must be upper case to match.
-                                        If (progsettings.egnarapporter.IndexOf(otest.nyckel.ToUpper) > -1) Then
+                                        ' Key and list are both upper-cased, as in
+                                        ' frmRapporter.RegisterApplicationModule.
+                                        If (progsettings.egnarapporter.ToUpper.IndexOf(otest.nyckel.ToUpper) > -1) Then
                                             Dim ri As New RapportItem(rType)
                                             Return ri
                                         End If
