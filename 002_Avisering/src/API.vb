@@ -1,4 +1,4 @@
-Module API
+Public Module API
     ''' <summary>
     ''' Must be opened before any function here is called. Every lookup runs its queries on this
     ''' connection, and nested lookups reuse it while an outer recordset is still open.
@@ -386,7 +386,7 @@ Module API
                 Dim sn As New cl_skapa.stödnivå
                 sn.from = rs2.Fields("Fromdatum").Value
                 sn.tom = rs2.Fields("Tomdatum").Value
-                sn.stödnivå = rs2.Fields("Stödnivå").Value
+                sn.b = rs2.Fields("Stödnivå").Value
                 sn.stödbelopp = rs2.Fields("Stödbelopp").Value
                 sn.Stadsdelid = rs2.Fields("Stadsdel-ID").Value
                 hg.stödnivå = sn

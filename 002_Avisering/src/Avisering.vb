@@ -781,3 +781,59 @@ End Class
 Public Class newtransradcollection
 
 End Class
+
+''' <summary>
+''' One row of the SIE table as a voucher row: account, cost centre (and its name FN), date and the
+''' debit and credit amounts as text ("0" when none).
+''' </summary>
+Public Class siepost
+    Public datum As String = ""
+    Public konto As String = ""
+    Public kst As String = ""
+    Public FN As String = ""
+    Public debet As String = "0"
+    Public kredit As String = "0"
+    Public notering As String = ""
+End Class
+
+Public Class siepostCollection
+    Inherits Collection(Of siepost)
+End Class
+
+''' <summary>A notice whose PDF file is to be sent by e-mail.</summary>
+Public Class Epostavier
+    Public avi As Notice
+    Public fil As String = ""
+End Class
+
+''' <summary>The part of one payment that goes to a notice billed together with the paid one.</summary>
+Public Class sambetalning
+    Public avi As Notice
+    Public belopp As Double
+End Class
+
+''' <summary>
+''' One record of an autogiro file from Bankgirot (mandates, cancellations, changed payments), as the
+''' payment import reads it: the fields as the file's text, and the tenant it concerns.
+''' </summary>
+Public Class agmedg
+    Public hg As hyresgäst
+    Public konto As String = ""
+    Public medd As String = ""
+    Public persnr As String = ""
+    Public betnr As String = ""
+    Public adress As String = ""
+    Public postadress As String = ""
+    Public postnr As String = ""
+    Public bankgironr As String = ""
+    Public clearingnr As String = ""
+    Public meddelandetyp As String = ""
+    Public information As String = ""
+    Public transkod As String = ""
+    Public betalningsdag As String = ""
+    Public NYbetalningsdag As String = ""
+    Public belopp As String = ""
+    Public periodkod As String = ""
+    Public betalningskod As String = ""
+    Public kommentarskod As String = ""
+End Class

@@ -4,8 +4,10 @@ Imports ADODB
 ''' <summary>
 ''' A rent notice with its rows, tenant, contract and address. This class writes only inkasso,
 ''' inkassonär and anståndsdatum back to the database; every other member is held in memory only.
+''' Callers name it Avisering.avi; this part's own code keeps the name Notice (an import alias in the
+''' vbproj).
 ''' </summary>
-Public Class Notice
+Public Class avi
     Private myavirader As aviradColl
     Private myhyresgäst As cl_skapa.hyresgäst
     Private myhyresobjekt As cl_skapa.hyresobjekt

@@ -313,7 +313,7 @@ Partial Public Class NoticeService
 
         Dim fi As New System.IO.FileInfo(fil)
 
-        Dim ftp As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create("ftp://upload.portal.example/Boendeportal/" & kundid & "/" & katalog & "/" & valda_filer(valda_filer.Length - 1)), System.Net.FtpWebRequest)
+        Dim ftp As System.Net.FtpWebRequest = DirectCast(System.Net.FtpWebRequest.Create("ftp://" & Portalvärd("PORTAL_FTP_HOST", "portal_ftp_host") & "/Boendeportal/" & kundid & "/" & katalog & "/" & valda_filer(valda_filer.Length - 1)), System.Net.FtpWebRequest)
         ftp.Credentials = New System.Net.NetworkCredential("<ftp-user>", "<ftp-password>")
         ftp.Method = System.Net.WebRequestMethods.Ftp.UploadFile
 

@@ -11,13 +11,21 @@ Partial Public Class NoticeService
 #Region "Avier"
 
 
+    ''' <summary>
+    ''' The resident portal's host (its SQL Server, its FTP upload): the environment variable, else the
+    ''' app setting, else this machine.
+    ''' </summary>
+    Friend Shared Function Portalvärd(miljö As String, inställning As String) As String
+        Return If(Environment.GetEnvironmentVariable(miljö), If(System.Configuration.ConfigurationManager.AppSettings(inställning), "127.0.0.1"))
+    End Function
+
     Public Sub KopieraBoendeportalavier(avicoll As AviCollection)
         Dim rs As SqlClient.SqlDataReader
         Dim cmd As SqlClient.SqlCommand
         Dim strSQL As String = ""
         Dim objRst As ADODB.Recordset = Nothing
         API_testconn = New SqlClient.SqlConnection()
-        API_testconn.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=YOUR_PASSWORD;User ID=YOUR_USER;Initial Catalog=portaldata2"
+        API_testconn.ConnectionString = "server=" & Portalvärd("PORTAL_SQL_SERVER", "portal_sql_server") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=YOUR_PASSWORD;User ID=YOUR_USER;Initial Catalog=portaldata2"
         API_testconn.Open()
         strSQL = "SELECT * FROM Boendeportal_Kunder WHERE [Kund-ID] = @kundid;"
         cmd = New SqlClient.SqlCommand(strSQL, API_testconn)

@@ -210,11 +210,11 @@ Public Class TransactionAmountDetails
     End Property
     
     ''' <summary>
-    ''' The element name is TxAmt. The property name matches its type name, which VB allows
-    ''' because the two are resolved in different contexts.
+    ''' The element name is TxAmt, and so is the property's, as the payment import reads it
+    ''' (TxAmt.Amt.Value).
     ''' </summary>
     <XmlElementAttribute("TxAmt")>  _
-    Public Property TransactionAmount() As TransactionAmount
+    Public Property TxAmt() As TransactionAmount
         Get
             Return Me.txAmtField
         End Get
@@ -301,7 +301,7 @@ Public Class TransactionAmount
     Private ccyXchgField As TransactionCurrencyExchange
     
     <XmlElementAttribute("Amt")>  _
-    Public Property Amount() As TransactionAmountValue
+    Public Property Amt() As TransactionAmountValue
         Get
             Return Me.amtField
         End Get

@@ -8,6 +8,11 @@ Partial Public Class Class1
         MånadochÅr = 1
         Årochmånad = 2
         Baramånad = 3
+        ÅÅÅÅMM = 4
+        ÅrMånad = 5
+        ÅÅÅÅMMDD = 6
+        ÅrMånadsdatum = 7
+        interntdatum = 8
 
     End Enum
 

@@ -7,7 +7,7 @@ Imports GrapeCity.ActiveReports.Document
 Namespace GrapeCity.ActiveReports
     Public Module PrintExtension
         <Extension>
-        Public Function Print(document As SectionDocument, showPrintDialog As Boolean, showPrintProgressDialog As Boolean) As Boolean
+        Public Function Print(document As SectionDocument, Optional showPrintDialog As Boolean = True, Optional showPrintProgressDialog As Boolean = True) As Boolean
             Return Print(document, showPrintDialog, showPrintProgressDialog, False)
         End Function
 
