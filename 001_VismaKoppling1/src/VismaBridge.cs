@@ -1,9 +1,10 @@
+extern alias oledb;
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using System.Data.OleDb;
+using oledb::System.Data.OleDb;
 using System.IO;
 using System.Text.RegularExpressions;
 using Microsoft.Win32;

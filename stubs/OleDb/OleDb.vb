@@ -1,7 +1,8 @@
 ' Stand-in for System.Data.OleDb (which throws NotImplementedException under Mono): the members the
 ' program calls, handing on to the same SQLite database the ADODB stand-in opens for the connection
-' string (ADODB.SqliteMapping). Linked into each part that uses OleDb; a type defined in the
+' string (ADODB.SqliteMapping). Linked into each VB part that uses OleDb; a type defined in the
 ' compilation is taken over the one in System.Data.dll, so the calls reach this file unchanged.
+' The C# parts reach it through OleDb.vbproj beside it, referenced under the alias "oledb".
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.Common
@@ -9,13 +10,26 @@ Imports System.Data.Common
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
+        Implements IDisposable
 
-        Private ReadOnly _connectionString As String
+        Private _connectionString As String
         Private _db As DbConnection
+
+        Public Sub New()
+        End Sub
 
         Public Sub New(ByVal connectionString As String)
             _connectionString = connectionString
         End Sub
+
+        Public Property ConnectionString As String
+            Get
+                Return _connectionString
+            End Get
+            Set(ByVal value As String)
+                _connectionString = value
+            End Set
+        End Property
 
         Friend ReadOnly Property IsOpen As Boolean
             Get
@@ -23,13 +37,18 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Friend Sub Open()
-            _db = Global.ADODB.SqliteMapping.OpenDatabase(_connectionString)
+        ''' <summary>Opens the database; opening an open connection keeps it as it is.</summary>
+        Public Sub Open()
+            If _db Is Nothing Then _db = Global.ADODB.SqliteMapping.OpenDatabase(_connectionString)
         End Sub
 
-        Friend Sub Close()
+        Public Sub Close()
             If _db IsNot Nothing Then _db.Dispose()
             _db = Nothing
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
 
         Friend ReadOnly Property Database As DbConnection
@@ -37,6 +56,99 @@ Namespace Global.System.Data.OleDb
                 Return _db
             End Get
         End Property
+    End Class
+
+    Public Class OleDbParameterCollection
+        Friend ReadOnly Values As New List(Of Object)
+
+        ''' <summary>OleDb binds parameters by position ("?"), whatever their names.</summary>
+        Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As Object
+            Values.Add(value)
+            Return value
+        End Function
+    End Class
+
+    Public Class OleDbCommand
+        Implements IDisposable
+
+        Private ReadOnly _sql As String
+        Private ReadOnly _connection As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection
+
+        Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection)
+            _sql = cmdText
+            _connection = connection
+        End Sub
+
+        Private Function Command() As DbCommand
+            If Not _connection.IsOpen Then Throw New InvalidOperationException("The connection is not open.")
+            Return Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql, Parameters.Values)
+        End Function
+
+        Public Function ExecuteNonQuery() As Integer
+            Using cmd As DbCommand = Command()
+                Return cmd.ExecuteNonQuery()
+            End Using
+        End Function
+
+        ''' <summary>Reads the whole result at once, so other commands may run on the connection while it is read.</summary>
+        Public Function ExecuteReader() As OleDbDataReader
+            Dim names As New List(Of String), types As New List(Of String), rows As New List(Of Object())
+            Dim affected As Integer
+            Using cmd As DbCommand = Command()
+                Global.ADODB.SqliteMapping.ReadAll(cmd, names, types, rows, affected)
+            End Using
+            Return New OleDbDataReader(names, rows)
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    Public Class OleDbDataReader
+        Implements IDisposable
+
+        Private ReadOnly _names As List(Of String)
+        Private ReadOnly _rows As List(Of Object())
+        Private _row As Integer = -1
+
+        Friend Sub New(ByVal names As List(Of String), ByVal rows As List(Of Object()))
+            _names = names
+            _rows = rows
+        End Sub
+
+        Public ReadOnly Property HasRows As Boolean
+            Get
+                Return _rows.Count > 0
+            End Get
+        End Property
+
+        Public Function Read() As Boolean
+            _row += 1
+            Return _row < _rows.Count
+        End Function
+
+        Default Public ReadOnly Property Item(ByVal name As String) As Object
+            Get
+                Dim i As Integer = _names.FindIndex(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
+                If i < 0 Then Throw New IndexOutOfRangeException(name)
+                Return _rows(_row)(i)
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
+            Get
+                Return _rows(_row)(ordinal)
+            End Get
+        End Property
+
+        Public Sub Close()
+            _row = _rows.Count
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
