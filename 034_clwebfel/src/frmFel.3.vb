@@ -386,7 +386,7 @@ Partial Public Class frmFel
     End Sub
 
     Private Sub ButtonX2_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX2.Click
-        Dim skapteknik As New cl_teknik.Class1, ansvarig As cl_teknik.ansvarig, item2 As ListViewItem, fel As cl_teknik.fel = Nothing
+        Dim skapteknik As New cl_teknik.Class1, ansvarig As cl_skapa.ansvarig, item2 As ListViewItem, fel As cl_teknik.fel = Nothing
         skapteknik.progsetting = progsetting
         skapteknik.Conn = conn
         ' When no responsible person is returned, no report is changed.

@@ -679,10 +679,10 @@ Partial Public Class Skapa
                     Me.Height = Me.Height + 26
                     Button3.Top = Button3.Top + 26
                     Label16.Top = Label16.Top + 26
-                    Dim ansvar As cl_teknik.ansvarig
+                    Dim ansvar As cl_skapa.ansvarig
 
                     ansvar = Nothing
-                    ansvar = New cl_teknik.ansvarig
+                    ansvar = New cl_skapa.ansvarig
                     ansvar.användare = Nothing
                     ansvar.extern = Nothing
                     ' Item order is "[INGEN]" first, then the "[Användare]" header followed by
@@ -693,13 +693,13 @@ Partial Public Class Skapa
 
                     If Not DalrorioMDI.Database_Usercol Is Nothing Then
                         If DalrorioMDI.Database_Usercol.Count > 0 Then
-                            ansvar = New cl_teknik.ansvarig
+                            ansvar = New cl_skapa.ansvarig
                             ansvar.användare = Nothing
                             ansvar.extern = Nothing
                             ansvar.namn = "[Användare]"
                             ComboBox11.Items.Add(ansvar)
                             For Each usr As cl_skapa.user In DalrorioMDI.Database_Usercol
-                                ansvar = New cl_teknik.ansvarig
+                                ansvar = New cl_skapa.ansvarig
                                 ansvar.användare = usr
                                 ComboBox11.Items.Add(ansvar)
                             Next
@@ -708,13 +708,13 @@ Partial Public Class Skapa
                     End If
                     If Not DalrorioMDI.Database_extkontcoll Is Nothing Then
                         If DalrorioMDI.Database_extkontcoll.Count > 0 Then
-                            ansvar = New cl_teknik.ansvarig
+                            ansvar = New cl_skapa.ansvarig
                             ansvar.användare = Nothing
                             ansvar.extern = Nothing
                             ansvar.namn = "[Externa kontakter]"
                             ComboBox11.Items.Add(ansvar)
                             For Each Extk As cl_skapa.extkontakt In DalrorioMDI.Database_extkontcoll
-                                ansvar = New cl_teknik.ansvarig
+                                ansvar = New cl_skapa.ansvarig
                                 ansvar.extern = Extk
                                 ComboBox11.Items.Add(ansvar)
                             Next
