@@ -172,7 +172,7 @@ Partial Public Class Avisera
         Dim newFileName As String = ""
         Dim lvIt As ListViewItem
         Dim minavtal As avtal
-        Dim ClsDate As New kontrakt.Class1
+        Dim ClsDate As New kontrakt.ContractDocumentFiller
         Dim exists As Boolean
         Dim myi As Integer = 0
         Dim myseltag As Long = 0

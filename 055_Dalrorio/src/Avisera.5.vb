@@ -1198,7 +1198,7 @@ Partial Public Class Avisera
                             Me.Cursor = Cursors.WaitCursor
 
                             Dim aviavta As New cl_skapa.AvtalCollection
-                            Dim agi As New cl_bgc.Class1
+                            Dim agi As New BgcInvoice.InvoiceExporter
                             Dim antalel As Integer = 0
                             Dim pogvismeddelande As Boolean = False          '2010-08-30
                             Dim aviob As New Avisering.Avibatch

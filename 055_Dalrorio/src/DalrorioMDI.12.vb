@@ -267,7 +267,7 @@ Partial Public Class DalrorioMDI
                         progsetting.checkfornew_fel = Inställningar.SwitchButton3.Value
                         Settings.Fields("checkfornew_nyheter").Value = progsetting.checkfornew_nyheter
                         Settings.Fields("checkfornew_intresse").Value = progsetting.checkfornew_intresse
-                        Settings.Fields("kpiurl").Value = progsetting.checkfornew_fel
+                        Settings.Fields("checkfornew_fel").Value = progsetting.checkfornew_fel
                     ElseIf item.Namn = "Förvaltarinställningar" Then
                         ' This tests progsetting.egenkontoplan before 256 updates it. The deposit
                         ' block therefore follows the chart setting in force before this save.

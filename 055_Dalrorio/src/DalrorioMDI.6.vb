@@ -138,7 +138,7 @@ Partial Public Class DalrorioMDI
                                 Dim objCommand2 As System.Data.SqlClient.SqlCommand
                                 Dim sqlread As Data.SqlClient.SqlDataReader
                                 If progsetting.company = "Stiftelsen Hotellhem i Stockholm" Then
-                                    sqlread = ÖppnaSQLTabell(sqlconnobj, "")
+                                    sqlread = ÖppnaSQLTabell(sqlconnobj, "SELECT [Fastighets-ID] FROM Fastigheter;")
                                     Do
                                         Do While sqlread.Read()
                                             Dim sqllistbox As Data.SqlClient.SqlDataReader
@@ -162,7 +162,7 @@ Partial Public Class DalrorioMDI
 
 
                                 Else
-                                    sqlread = ÖppnaSQLTabell(sqlconnobj, "")
+                                    sqlread = ÖppnaSQLTabell(sqlconnobj, "SELECT [Fastighetsägare-ID] FROM Fastighetsägare;")
                                     Do
                                         Do While sqlread.Read()
                                             Dim sqllistbox As Data.SqlClient.SqlDataReader
@@ -222,7 +222,7 @@ Partial Public Class DalrorioMDI
                                 For Each anv As cl_skapa.user In Database_Usercol
                                     If anv.ID <> inloggänvvar.ID Then
                                         If progsetting.company = "Stiftelsen Hotellhem i Stockholm" Then
-                                            sqlread = ÖppnaSQLTabell(sqlconnobj, "")
+                                            sqlread = ÖppnaSQLTabell(sqlconnobj, "SELECT [Fastighets-ID] FROM Fastigheter;")
                                             Do
                                                 Do While sqlread.Read()
                                                     Dim sqllistbox As Data.SqlClient.SqlDataReader
@@ -244,7 +244,7 @@ Partial Public Class DalrorioMDI
                                             Loop While sqlread.NextResult()
                                             sqlread.Close()
                                         Else
-                                            sqlread = ÖppnaSQLTabell(sqlconnobj, "")
+                                            sqlread = ÖppnaSQLTabell(sqlconnobj, "SELECT [Fastighetsägare-ID] FROM Fastighetsägare;")
                                             Do
                                                 Do While sqlread.Read()
                                                     Dim sqllistbox As Data.SqlClient.SqlDataReader
@@ -507,7 +507,7 @@ Partial Public Class DalrorioMDI
                             If Not sqlconnobj Is Nothing Then
                                 Dim objCommand2 As System.Data.SqlClient.SqlCommand
                                 Dim sqlread As Data.SqlClient.SqlDataReader
-                                sqlread = ÖppnaSQLTabell(sqlconnobj, "")
+                                sqlread = ÖppnaSQLTabell(sqlconnobj, "SELECT [Fastighetsägare-ID] FROM Fastighetsägare;")
                                 Do
                                     Do While sqlread.Read()
                                         Dim sqllistbox As Data.SqlClient.SqlDataReader

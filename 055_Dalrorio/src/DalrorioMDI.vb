@@ -91,7 +91,7 @@ Partial Public Class DalrorioMDI
     ''' </summary>
     Private Shared MyfrmMinaBet As frmBetalningar
     Private mina_bet As frmBetalningar
-    Private mina_tf As frmTF
+    Private mina_tf As Form ' frmTF is in no part of the repo; the field is never used
     ''' <summary>
     ''' Point is a value type that defaults to (0, 0). Assigning it copies the coordinates rather
     ''' than sharing them.

@@ -216,7 +216,7 @@ Partial Public Class frmGlömej
 
                                                 If fraga_mallar.ShowDialog = Windows.Forms.DialogResult.OK Then
                                                     'kontraktförslag fixar koll på avtal, mallar och textersättningar
-                                                    Dim kontraktsgrejer As New kontrakt.Class1
+                                                    Dim kontraktsgrejer As New kontrakt.ContractDocumentFiller
                                                     Dim räknare As Integer = 0
                                                     ' Finds a free file name:
                                                     ' Depositionsutbetalning.doc, then
@@ -913,7 +913,7 @@ Partial Public Class frmGlömej
                                     End If
                                 End If
 
-                                Dim kc As New kontrakt.Class1
+                                Dim kc As New kontrakt.ContractDocumentFiller
                                 kc.Conn = DalrorioMDI.connobj
                                 kc.progsetting = DalrorioMDI.progsetting
                                 Dim dok As cl_skapa.dokument
@@ -1180,7 +1180,7 @@ Partial Public Class frmGlömej
                         Dim bgctext As String = ""
                         Dim bgctext1 As String = ""
                         'deklarationerna upp ovan...
-                        Dim h As New cl_bgc.Class1
+                        Dim h As New BgcInvoice.InvoiceExporter
 
                         frm.BackColor = DalrorioMDI.progsetting.col2
                         frm.Panel1.BackColor = DalrorioMDI.progsetting.col2
@@ -1351,7 +1351,7 @@ Partial Public Class frmGlömej
                             OpenFileDialog1.InitialDirectory = br & "Mallar"
                             If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 '_____"instanserar" alla grejer
-                                Dim ktr As New kontrakt.Class1
+                                Dim ktr As New kontrakt.ContractDocumentFiller
                                 Dim slutmeddelande As String = ""
                                 Dim errcount As Integer = 0
                                 Dim errinfoall As Object = ""

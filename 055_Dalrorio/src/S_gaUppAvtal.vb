@@ -491,7 +491,7 @@ Partial Public Class frmUppsägning
 
             If Me.Label16.Text <> "" Then
                 Dim path As String = ""
-                Dim wrd As New kontrakt.Class1
+                Dim wrd As New kontrakt.ContractDocumentFiller
                 Dim i As Integer = 0
                 path = DalrorioMDI.progsetting.databaspath + "Dokument\Uppsbrev.doc"
                 ' Picks the first free name: Uppsbrev.doc, then Uppsbrev1.doc, Uppsbrev2.doc and

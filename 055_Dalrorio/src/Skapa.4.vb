@@ -122,7 +122,7 @@ Partial Public Class Skapa
         ElseIf CurrentPanel Is Panel_Brev1 Then
             Dim okmail As Integer = 0
             Dim felmail As Integer = 0
-            Dim kontrakt As New kontrakt.Class1
+            Dim kontrakt As New kontrakt.ContractDocumentFiller
             Dim txt As String = RichTextBox1.Text
             kontrakt.progsetting = progsetting
             kontrakt.Conn = connobj

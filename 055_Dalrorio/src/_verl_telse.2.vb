@@ -1,7 +1,6 @@
 Partial Public Class frmÖverlåtelse
     Inherits System.Windows.Forms.Form
 
-    Public conn As ADODB.Connection
 
     Sub Skapabokfunderlag_yf()
         Dim Rs As ADODB.Recordset

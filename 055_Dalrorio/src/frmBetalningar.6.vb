@@ -390,7 +390,7 @@ Partial Public Class frmBetalningar
                                     .visamallar("")
                                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
                                         docfil = ""
-                                        Dim minkontrakt As New kontrakt.Class1
+                                        Dim minkontrakt As New kontrakt.ContractDocumentFiller
                                         Dim Kod As Integer = 0
                                         docfil = progsetting.databaspath & "Dokument\Depositionskvitto.doc"
                                         ' Tries Depositionskvitto.doc, then
@@ -443,7 +443,7 @@ Partial Public Class frmBetalningar
                                 End With
                             ElseIf utskriftocsäkerhet And sökväg <> "" Then
                                 Dim docfil As String = ""
-                                Dim minkontrakt As New kontrakt.Class1
+                                Dim minkontrakt As New kontrakt.ContractDocumentFiller
                                 Dim Kod As Integer = 0
                                 docfil = progsetting.databaspath & "Dokument\Depositionskvitto.doc"
                                 Do Until Not System.IO.File.Exists(docfil)

@@ -289,7 +289,7 @@ Public Class frmForDep
                                 myForm3.visamallcol()
                                 myForm3.visamallar("")
                                 If myForm3.ShowDialog = DialogResult.OK Then
-                                    Dim myKontrakt As New kontrakt.Class1
+                                    Dim myKontrakt As New kontrakt.ContractDocumentFiller
                                     Dim xx As Integer = 0
 
                                     ' Picks the first free file name. If

@@ -280,7 +280,7 @@ Partial Public Class frmPåminnelse
             End If
             ' Här skapas soc.medd och uppsägningar
             If CheckBox2.Checked = True Then
-                Dim kpclass As New kontrakt.Class1
+                Dim kpclass As New kontrakt.ContractDocumentFiller
                 kpclass.progsetting = DalrorioMDI.progsetting
                 kpclass.Conn = DalrorioMDI.connobj
 

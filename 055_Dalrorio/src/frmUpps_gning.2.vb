@@ -2,8 +2,6 @@ Imports cl_skapa
 Partial Public Class frmUppsägning
     Inherits System.Windows.Forms.Form
 
-    Property Sammanslagningsobjekt As cl_skapa.hyresobjekt
-    Public Property Lokaluppdhocoll As cl_skapa.HOCollection
 
     Sub VisaFastigheter(Optional ByVal fast As Fastighet = Nothing)
         Dim strsql As String = ""

@@ -3,9 +3,7 @@ Imports ADODB
 Partial Public Class frmUppsägning
     Inherits System.Windows.Forms.Form
 
-    Public Property AktivtAvtal As cl_skapa.avtal
 
-    Public Property StartPanel As System.Windows.Forms.Panel
 
     Public Property LokalSammanslagningsobjekt As cl_skapa.HOCollection
     Public Property Lokaluppdhocoll As cl_skapa.HOCollection

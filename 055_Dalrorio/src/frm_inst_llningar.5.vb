@@ -8,7 +8,6 @@ Imports Adint
 Partial Public Class frm_inställningar
     Inherits System.Windows.Forms.Form
 
-    Public Property conn As ADODB.Connection
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Dim cl As New cl_skapa.Class1

@@ -1,7 +1,6 @@
 Partial Public Class frm_inställningar
     Inherits System.Windows.Forms.Form
 
-    Public Property conn As ADODB.Connection
 
     ''' <summary>
     ''' Saves the owner's direct-debit settings and lists that owner's pending mandates. For the

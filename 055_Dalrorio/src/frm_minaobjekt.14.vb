@@ -3,7 +3,14 @@ Imports cl_skapa
 Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
-    Public Property Markerathyresobjekt As hyresobjekt
+    Public Property Markerathyresobjekt() As hyresobjekt
+        Get
+            Return myMarkerathyresobjekt
+        End Get
+        Set(ByVal value As hyresobjekt)
+            myMarkerathyresobjekt = value
+        End Set
+    End Property
 
     ''' <summary>
     ''' Saves an edit to the owner, property or rental unit shown in row 0, 1 or 2 of ListView7,

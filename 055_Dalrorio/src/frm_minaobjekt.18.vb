@@ -1,7 +1,6 @@
 Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
-    Public Property Markerathyresobjekt As cl_skapa.hyresobjekt
 #Region "lägg till rum och utrustning"
 
     ''' <summary>

@@ -410,16 +410,4 @@ Partial Public Class frm_minaobjekt
             End If
         End If
     End Sub
-
-    ''' <summary>
-    ''' Set by the form when a rental object is selected. Nothing means the grid changes are
-    ''' ignored.
-    ''' </summary>
-    Public Property Markerathyresobjekt As cl_skapa.hyresobjekt
-
-    ''' <summary>
-    ''' The id of the lease that grid edits apply to. It must be positive for a change to take
-    ''' effect.
-    ''' </summary>
-    Public Property CurrentAVTID As Long
 End Class

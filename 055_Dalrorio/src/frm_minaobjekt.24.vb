@@ -3,11 +3,6 @@ Imports ADODB
 Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
-    Public Property Markerathyresobjekt As cl_skapa.hyresobjekt
-    ''' <summary>
-    ''' CurrentAVTID selects the agreement passed to Change_Fel when a fault report is edited.
-    ''' </summary>
-    Public Property CurrentAVTID As Long
 
     Private Sub Button7_Click(sender As Object, e As EventArgs)
         Dim newåtg As cl_teknik.Åtg

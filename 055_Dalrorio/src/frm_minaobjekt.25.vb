@@ -15,7 +15,6 @@ Partial Public Class frm_minaobjekt
         Public hoid As Long = 0
         Public avtid As Long = 0
     End Class
-    Public Markerathyresobjekt As cl_skapa.hyresobjekt
     ''' <summary>
     ''' Checking unit search unchecks tenant search. Unchecking it does not turn tenant search back
     ''' on.

@@ -1,11 +1,6 @@
 Partial Public Class frmÖverlåtelse
     Inherits System.Windows.Forms.Form
 
-    Public Property AktivtAvtal As cl_skapa.avtal
-    Public Property AktivtObjekt As cl_skapa.hyresobjekt
-    Public Property conn As ADODB.Connection
-    Public Property CurrentPanel As Panel
-    Public Property StartPanel As Panel
 
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
         Dim clhg As New cl_skapa.Class1

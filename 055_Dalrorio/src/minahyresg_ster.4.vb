@@ -12,16 +12,11 @@ Partial Public Class minahyresgäster
     ''' the pledge.
     ''' </summary>
     Public avtalsid As Long
-    Public Property progsettings As cl_skapa.progsettings
     ''' <summary>
     ''' Nothing means the shared registers. When set, categories, accounts and extra charge codes go
     ''' into this owner's own lists instead.
     ''' </summary>
     Private curräg As cl_skapa.Fastägare
-    ''' <summary>
-    ''' Read only by the Område branch, to choose a parent area.
-    ''' </summary>
-    Public Property selnod As System.Windows.Forms.TreeNode
     ''' <summary>
     ''' Handles the Add button for every register this form can show. The form's caption alone picks
     ''' the branch, so a caption that matches none of the strings below does nothing, and renaming a

@@ -537,7 +537,6 @@ Partial Public Class minahyresgäster
         End Set
 
     End Property
-    Public Property progsettings() As cl_skapa.progsettings
 
     Private Sub TreeView1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' The buttons are disabled and selnod is cleared first. A click on empty space, or one
