@@ -34,10 +34,10 @@ Public Class InvoiceExporter
         Dim frs As ADODB.Recordset = Nothing
         Dim antal As Integer = 0
         Dim cr As String = vbCr
-        Dim avi As Avisering.Notice = Nothing
+        Dim avi As Avisering.avi = Nothing
         Dim invoices As String = ""
         Dim och As String = """"
-        Dim avica As Avisering.Notice = Nothing
+        Dim avica As Avisering.avi = Nothing
         Dim bgnr As String = ""
         Dim type As String = ""
         Dim sammansattkoll As Avisering.AviCollection = New Avisering.AviCollection
@@ -165,7 +165,7 @@ Public Class InvoiceExporter
                     ' flagga avierna så att de inte skapas igen
                     For Each avi In avicoll2
                         boo = False
-                        For Each avii As Avisering.Notice In felavicoll
+                        For Each avii As Avisering.avi In felavicoll
                             If avii.id = avi.id Then
                                 boo = True
                                 Exit For
@@ -206,7 +206,7 @@ Public Class InvoiceExporter
         Dim och As String = """"
         Dim skid As String = Now.ToShortDateString & Now.ToShortTimeString
         Dim invoices As String = ""
-        Dim avi As Avisering.Notice = Nothing
+        Dim avi As Avisering.avi = Nothing
         Dim antal As Integer = 0
         Dim cr As String = vbCr
         Try
@@ -308,7 +308,7 @@ Public Class InvoiceExporter
         End Try
     End Function
 
-    Public Function CreateAvi(ByVal avi As Avisering.Notice, ByVal typ As String) As String
+    Public Function CreateAvi(ByVal avi As Avisering.avi, ByVal typ As String) As String
         Dim invoice As String = ""
         Dim och As String = """"
         Dim nettobelopp As Double = 0

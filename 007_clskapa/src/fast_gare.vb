@@ -11,6 +11,8 @@ Imports ADODB
 ''' properties.
 ''' </summary>
 Public Class Fastägare
+    ' Column pernvikkatalog of Fastighetsägare, read and set by DalrorioMDI's owner loaders.
+    Public Property pernvikkatalog As String = ""
     Dim MyID As Long
     Dim MyNamn As String = ""
     Dim MyOrgnummer As String = ""

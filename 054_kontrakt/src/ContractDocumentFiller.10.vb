@@ -3,15 +3,6 @@ Imports System.Text.RegularExpressions
 Imports Aspose.Words
 
 Partial Public Class ContractDocumentFiller
-    ''' <summary>
-    ''' Used only for the deposition query of the contract.
-    ''' </summary>
-    Public Property Conn As ADODB.Connection
-    ''' <summary>
-    ''' Its brf flag is required, together with the owner's flag, before cooperative placeholders
-    ''' are filled.
-    ''' </summary>
-    Public Property progsetting As cl_skapa.progsettings
 
     ''' <summary>
     ''' The search text is used as a regex pattern, while IndexOf checks it literally. Characters

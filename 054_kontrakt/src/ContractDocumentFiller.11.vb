@@ -8,19 +8,6 @@ Imports GrapeCity.ActiveReports.Data
 Partial Public Class ContractDocumentFiller
 
     ''' <summary>
-    ''' Settings read when housing-cooperative placeholders are filled. They must be set before
-    ''' ReplaceTextStycke is called with an owner.
-    ''' </summary>
-    Private _progsetting As cl_skapa.progsettings
-    Public Property progsetting() As cl_skapa.progsettings
-        Get
-            Return _progsetting
-        End Get
-        Set(ByVal value As cl_skapa.progsettings)
-            _progsetting = value
-        End Set
-    End Property
-    ''' <summary>
     ''' Returns txt with the known _Name_ placeholders replaced from whichever arguments are set.
     ''' Placeholders whose source argument is Nothing stay in the text.
     ''' </summary>

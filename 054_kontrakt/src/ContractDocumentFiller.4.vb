@@ -4,7 +4,6 @@ Imports ADODB
 Imports cl_skapa
 Partial Public Class ContractDocumentFiller
 	
-	Public Property progsetting As progsettings
 	
 	Public Function SkrivZENLARELLokalExcel(ByVal avt As cl_skapa.avtal, ByVal mall As String, ByVal skrivut As Boolean) As Boolean
 		Dim kat As String = ""

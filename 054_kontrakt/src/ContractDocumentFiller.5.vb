@@ -11,14 +11,13 @@ Imports GrapeCity.ActiveReports.Export.Pdf
 
 Partial Public Class ContractDocumentFiller
 
-    Public Property progsetting As cl_skapa.progsettings
 
     ''' <summary>
     ''' Fills the social services notice for the first tenant only and saves it as a new brev file.
     ''' It prints if skrivut is set and then adds a Dokument row. Returns False on any error after
     ''' the template is open.
     ''' </summary>
-    Public Function SkrivAldatroValdExcel(avt As cl_skapa.avtal, avi As Avisering.Notice, skrivut As Boolean) As Boolean
+    Public Function SkrivAldatroValdExcel(avt As cl_skapa.avtal, avi As Avisering.avi, skrivut As Boolean) As Boolean
         Dim exStr As String = ""
         ' In SQL mode templates and letters live under huvudkatalog, otherwise under databaspath.
         ' The path is joined with no separator, so the setting must end in a backslash.
@@ -114,7 +113,7 @@ Partial Public Class ContractDocumentFiller
     ''' Same as SkrivAldatroValdExcel, with the same cells and brev name series, but from the
     ''' Västervik template.
     ''' </summary>
-    Public Function SkrivAldatroVästExcel(avt As cl_skapa.avtal, avi As Avisering.Notice, skrivut As Boolean) As Boolean
+    Public Function SkrivAldatroVästExcel(avt As cl_skapa.avtal, avi As Avisering.avi, skrivut As Boolean) As Boolean
         Dim exStr As String = ""
         If progsetting.SQL = True Then
             exStr = progsetting.huvudkatalog
@@ -197,7 +196,7 @@ Partial Public Class ContractDocumentFiller
     ''' It prints if skrivut is set, then records it as a Dokument row with the same type ID 1 as
     ''' the notices.
     ''' </summary>
-    Public Function SkrivCyvevexExcel(avt As cl_skapa.avtal, avi As Avisering.Notice, skrivut As Boolean) As Boolean
+    Public Function SkrivCyvevexExcel(avt As cl_skapa.avtal, avi As Avisering.avi, skrivut As Boolean) As Boolean
         Dim exStr As String = ""
         If progsetting.SQL = True Then
             exStr = progsetting.huvudkatalog

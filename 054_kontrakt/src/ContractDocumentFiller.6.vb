@@ -7,8 +7,6 @@ Imports GrapeCity.ActiveReports
 Imports GrapeCity.ActiveReports.Export.Pdf
 Partial Public Class ContractDocumentFiller
 
-    Public Property Conn As ADODB.Connection
-    Public Property progsetting As cl_skapa.progsettings
 
     Public Function WriteHsbLetter() As Boolean
         Dim villkorsdatum As String = ""
@@ -183,8 +181,10 @@ Partial Public Class ContractDocumentFiller
             frm.prog = progsetting
             frm.allhg = allhg
             frm.RentalObject = ho
+            ' pt: the folder of the contract plug-ins (IKontraktData DLLs, Fastighetsägarna's forms); they are listed first.
+            If pt <> "" Then frm.ReadAllReports(pt)
             ' Every file in mpt is offered, whatever its extension.
-            kater = Directory.GetFiles(mpt, "*.*")
+            kater = If(mpt = "", New String() {}, Directory.GetFiles(mpt, "*.*"))
 
             For Each filePath In kater
                 FilInfo = New FileInfo(filePath)

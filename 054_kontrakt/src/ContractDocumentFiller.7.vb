@@ -41,8 +41,10 @@ Partial Public Class ContractDocumentFiller
             frm.prog = Me.progsetting
             frm.avtal = avt
             frm.RentalObject = avt.Hyresobjekt
+            ' pt: the folder of the contract plug-ins (IKontraktData DLLs, Fastighetsägarna's forms); they are listed first.
+            If pt <> "" Then frm.ReadAllReports(pt)
             ' Every file in the folder is offered as a template, whatever its type.
-            dbasefiles = Directory.GetFiles(mpt, "*.*")
+            dbasefiles = If(mpt = "", New String() {}, Directory.GetFiles(mpt, "*.*"))
             For Each dbfile As String In dbasefiles
                 fi = New System.IO.FileInfo(dbfile)
                 kon = New kontrakt

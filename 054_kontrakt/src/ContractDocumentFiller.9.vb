@@ -16,8 +16,6 @@ Imports GrapeCity.ActiveReports
 
 Partial Public Class ContractDocumentFiller
 
-    Public Property Conn As ADODB.Connection
-    Public Property progsetting As progsettings
 
     ''' <summary>
     ''' Fills the placeholders in the template at filnm, saves it over the same file and optionally

@@ -1,6 +1,7 @@
 Public Class KontraktItem
     Public Class ContractListItem
-        Inherits ListViewItem
+        ' A kontrakt (was ListViewItem): frmVäljKontrakt and SkrivKontrakt read the list's entries as kontrakt.
+        Inherits kontrakt
         ''' <summary>
         ''' The list shows the template's name instead of the default item text.
         ''' </summary>
@@ -17,6 +18,11 @@ Public Class KontraktItem
             ' The type must implement IKontraktData and have a public parameterless constructor,
             ' or creating the item throws.
             iMyKontraktdata = System.Activator.CreateInstance(atype)
+            ' The plug-in's document is written to a file the contract is made from, as a template file of the folder is.
+            namn = iMyKontraktdata.Kontraktnamn
+            beskrivning = iMyKontraktdata.KontraktBeskrivning
+            fil = System.IO.Path.Combine(System.IO.Path.GetTempPath(), namn)
+            iMyKontraktdata.GetKontrakt().Save(fil)
         End Sub
     End Class
 End Class

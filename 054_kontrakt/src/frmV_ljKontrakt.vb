@@ -176,7 +176,7 @@ Public Class frmVäljKontrakt
                             ' it throws, the remaining types in that assembly are skipped.
                             Dim inst As KontraktData.IKontraktData = _
                                 CType(Activator.CreateInstance(t), KontraktData.IKontraktData)
-                            ListBox1.Items.Add(New ContractListItem(t))
+                            ListBox1.Items.Add(New KontraktItem.ContractListItem(t) With {.avtal = myavt, .RentalObject = myho})
                         End If
                     End If
                 Next t

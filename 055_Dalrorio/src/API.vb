@@ -1,6 +1,8 @@
 Imports ADODB
 
 Partial Module API
+    ''' <summary>The line break the program's messages and slip texts join lines with.</summary>
+    Public Const API_NL As String = vbCrLf
 
 
 #Region "Klasser och deklarationer"

@@ -888,7 +888,7 @@ Partial Public Class Avisera
                                         ' inside one year uses month-and-year names, while one
                                         ' crossing a year boundary uses year-month dates.
                                         If avi.from.Substring(0, 4) = avi.tom.Substring(0, 4) Then
-                                            avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.Månads_och_år_namn) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.Månads_och_år_namn)
+                                            avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.MånadochÅr) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.MånadochÅr)
                                         Else
                                             avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         End If
@@ -913,7 +913,7 @@ Partial Public Class Avisera
                                             avi.tom = avtcol.Tom
                                         End If
                                         If avi.from.Substring(0, 4) = avi.tom.Substring(0, 4) Then
-                                            avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.Månads_och_år_namn) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.Månads_och_år_namn)
+                                            avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.MånadochÅr) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.MånadochÅr)
                                         Else
                                             avi.period = d2.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & d2.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         End If

@@ -49,17 +49,17 @@ Partial Public Class Avisera
                 If rs.Fields("Fromdatum").Value > fromStr And rs.Fields("Fromdatum").Value < tomStr And rs.Fields("Tomdatum").Value > fromStr And rs.Fields("Tomdatum").Value < tomStr And rs.Fields("Tomdatum").Value <> "____-__-__" Then
                     ' The +1 makes the day count inclusive, so a row from the 10th to the 19th
                     ' counts 10 days.
-                    dagarinom = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1
                     ' The monthly share is Belopp / månader, scaled by the covered days over the
                     ' day number of tom. For example, 30000 over 3 months for 10 of 30 days gives
                     ' 10000 * 10 / 30 = 3333.33. The divisor equals the days in the month only
                     ' when tom is the month's last day.
                     belopp = (rs.Fields("Belopp").Value / avt.månader) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf rs.Fields("Fromdatum").Value > fromStr And rs.Fields("Fromdatum").Value < tomStr And (rs.Fields("Tomdatum").Value > tomStr Or rs.Fields("Tomdatum").Value = "____-__-__") Then
-                    dagarinom = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, tomStr) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(tomStr)) + 1
                     belopp = (rs.Fields("Belopp").Value / avt.månader) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf rs.Fields("Tomdatum").Value > fromStr And rs.Fields("Tomdatum").Value < tomStr And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= fromStr Then
-                    dagarinom = DateDiff(DateInterval.Day, fromStr, rs.Fields("Tomdatum").Value) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(fromStr), CDate(rs.Fields("Tomdatum").Value)) + 1
                     belopp = (rs.Fields("Belopp").Value / avt.månader) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf (rs.Fields("Tomdatum").Value >= tomStr Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= fromStr Then
                     ' The row covers the whole period, so the full monthly share is added without
@@ -91,17 +91,17 @@ Partial Public Class Avisera
 
             'hyresmånaden i sin helhet
             If avt.index.from > fromStr.ToString And avt.index.from < tomStr.ToString And avt.index.tom > fromStr.ToString And avt.index.tom < tomStr.ToString And avt.index.tom <> "____-__-__" Then
-                dagarinom = DateDiff(DateInterval.Day, avt.index.from, avt.index.tom) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                 'första månaden
             ElseIf avt.index.from > fromStr.ToString And avt.index.from < tomStr.ToString And (avt.index.tom > tomStr.ToString Or avt.index.tom = "____-__-__") Then
-                dagarinom = DateDiff(DateInterval.Day, avt.index.from, tomStr) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(tomStr)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                 'sista månaden
             ElseIf avt.index.tom > fromStr.ToString And avt.index.tom < tomStr.ToString And avt.index.tom <> "____-__-__" And avt.index.from <= fromStr.ToString Then
-                dagarinom = DateDiff(DateInterval.Day, fromStr, avt.index.tom) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(fromStr), CDate(avt.index.tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
             ElseIf (avt.index.tom >= tomStr.ToString Or avt.index.tom = "____-__-__") And avt.index.from <= fromStr.ToString Then
@@ -114,17 +114,17 @@ Partial Public Class Avisera
                 If Not avt.kommandeindex Is Nothing Then
                     index_utfall = [class].Räknauttillägg(avt.kommandeindex, "")
                     If (avt.kommandeindex.from > fromStr.ToString And avt.kommandeindex.from < tomStr.ToString And avt.kommandeindex.tom > fromStr.ToString And avt.kommandeindex.tom < tomStr.ToString And avt.kommandeindex.tom <> "____-__-__") Then
-                        dagarinom = DateDiff(DateInterval.Day, avt.kommandeindex.from, avt.kommandeindex.tom) + 1
+                        dagarinom = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                         'första månaden
                     ElseIf avt.kommandeindex.from > fromStr.ToString And avt.kommandeindex.from < tomStr.ToString And (avt.kommandeindex.tom > tomStr.ToString Or avt.kommandeindex.tom = "____-__-__") Then
-                        dagarinom = DateDiff(DateInterval.Day, avt.kommandeindex.from, tomStr) + 1
+                        dagarinom = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(tomStr)) + 1
                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                         'sista månaden
                     ElseIf avt.kommandeindex.tom > fromStr.ToString And avt.kommandeindex.tom < tomStr.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= fromStr.ToString Then
-                        dagarinom = DateDiff(DateInterval.Day, fromStr, avt.kommandeindex.tom) + 1
+                        dagarinom = DateDiff(DateInterval.Day, CDate(fromStr), CDate(avt.kommandeindex.tom)) + 1
                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                     ElseIf ((avt.kommandeindex.tom >= tomStr.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= fromStr.ToString) Then
@@ -153,17 +153,17 @@ Partial Public Class Avisera
 
             'hyresmånaden i sin helhet
             If avt.From > fromStr.ToString And avt.From < tomStr.ToString And avt.Tom > fromStr.ToString And avt.Tom < tomStr.ToString And avt.Tom <> "____-__-__" Then
-                dagarinom = DateDiff(DateInterval.Day, avt.From, avt.Tom) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                 'första månaden
             ElseIf avt.From > fromStr.ToString And avt.From < tomStr.ToString And (avt.Tom > tomStr.ToString Or avt.Tom = "____-__-__") Then
-                dagarinom = DateDiff(DateInterval.Day, avt.From, tomStr) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(avt.From), CDate(tomStr)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                 'sista månaden
             ElseIf avt.Tom > fromStr.ToString And avt.Tom < tomStr.ToString And avt.Tom <> "____-__-__" And avt.From <= fromStr.ToString Then
-                dagarinom = DateDiff(DateInterval.Day, fromStr, avt.Tom) + 1
+                dagarinom = DateDiff(DateInterval.Day, CDate(fromStr), CDate(avt.Tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
             ElseIf (avt.Tom >= tomStr.ToString Or avt.Tom = "____-__-__") And avt.From <= fromStr.ToString Then
@@ -195,15 +195,15 @@ Partial Public Class Avisera
                 dbelopp = 0
                 fårbrytas = False
                 If rsT.Fields("TillFrom").Value > fromStr And rsT.Fields("TillFrom").Value < tomStr And rsT.Fields("TillTom").Value > fromStr And rsT.Fields("TillTom").Value < tomStr And rsT.Fields("TillTom").Value <> "____-__-__" Then
-                    dagarinom = DateDiff(DateInterval.Day, rsT.Fields("TillFrom").Value, rsT.Fields("TillTom").Value) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(rsT.Fields("TillFrom").Value), CDate(rsT.Fields("TillTom").Value)) + 1
                     ' Supplements are divided by their own period field rather than the contract's
                     ' månader. A period of 0 or null in the row would fail here.
                     dbelopp = (rsT.Fields("TillBelopp").Value / rsT.Fields("period").Value) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf rsT.Fields("TillFrom").Value > fromStr And rsT.Fields("TillFrom").Value < tomStr And (rsT.Fields("TillTom").Value > tomStr Or rsT.Fields("TillTom").Value = "____-__-__") Then
-                    dagarinom = DateDiff(DateInterval.Day, rsT.Fields("TillFrom").Value, tomStr) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(rsT.Fields("TillFrom").Value), CDate(tomStr)) + 1
                     dbelopp = (rsT.Fields("TillBelopp").Value / rsT.Fields("period").Value) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf rsT.Fields("TillTom").Value > fromStr And rsT.Fields("TillTom").Value < tomStr And rsT.Fields("TillTom").Value <> "____-__-__" And rsT.Fields("TillFrom").Value <= fromStr Then
-                    dagarinom = DateDiff(DateInterval.Day, fromStr, rsT.Fields("TillTom").Value) + 1
+                    dagarinom = DateDiff(DateInterval.Day, CDate(fromStr), CDate(rsT.Fields("TillTom").Value)) + 1
                     dbelopp = (rsT.Fields("TillBelopp").Value / rsT.Fields("period").Value) * (dagarinom / Val(tomStr.Substring(8, 2)))
                 ElseIf (rsT.Fields("TillTom").Value >= tomStr Or rsT.Fields("TillTom").Value = "____-__-__") And rsT.Fields("TillFrom").Value <= fromStr Then
                     dbelopp = rsT.Fields("TillBelopp").Value / rsT.Fields("period").Value
@@ -289,19 +289,19 @@ Partial Public Class Avisera
                             index_utfall = clindex.Räknauttillägg(t.index, tom)
                             'hyresmånaden i sin helhet
                             If t.index.from > fromStr.ToString And t.index.from < tomStr.ToString And t.index.tom > fromStr.ToString And t.index.tom < tomStr.ToString And t.index.tom <> "____-__-__" Then
-                                dagarinom = DateDiff(DateInterval.Day, t.index.from, t.index.tom) + 1
+                                dagarinom = DateDiff(DateInterval.Day, CDate(t.index.from), CDate(t.index.tom)) + 1
                                 ' The supplement's index increase is divided by the contract's
                                 ' månader, not by the supplement's period.
                                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                                 'första månaden
                             ElseIf t.index.from > fromStr.ToString And t.index.from < tomStr.ToString And (t.index.tom > tomStr.ToString Or t.index.tom = "____-__-__") Then
-                                dagarinom = DateDiff(DateInterval.Day, t.index.from, tom) + 1
+                                dagarinom = DateDiff(DateInterval.Day, CDate(t.index.from), CDate(tom)) + 1
                                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                                 'sista månaden
                             ElseIf t.index.tom > fromStr.ToString And t.index.tom < tomStr.ToString And t.index.tom <> "____-__-__" And t.index.from <= fromStr.ToString Then
-                                dagarinom = DateDiff(DateInterval.Day, from, t.index.tom) + 1
+                                dagarinom = DateDiff(DateInterval.Day, CDate(from), CDate(t.index.tom)) + 1
                                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                             ElseIf (t.index.tom >= tomStr.ToString Or t.index.tom = "____-__-__") And t.index.from <= fromStr.ToString Then
@@ -311,17 +311,17 @@ Partial Public Class Avisera
                                 If Not t.kommandeindex Is Nothing Then
                                     index_utfall = clindex.Räknauttillägg(t.kommandeindex, tom)
                                     If (t.kommandeindex.from > fromStr.ToString And t.kommandeindex.from < tomStr.ToString And t.kommandeindex.tom > fromStr.ToString And t.kommandeindex.tom < tomStr.ToString And t.kommandeindex.tom <> "____-__-__") Then
-                                        dagarinom = DateDiff(DateInterval.Day, t.kommandeindex.from, t.kommandeindex.tom) + 1
+                                        dagarinom = DateDiff(DateInterval.Day, CDate(t.kommandeindex.from), CDate(t.kommandeindex.tom)) + 1
                                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                                         'första månaden
                                     ElseIf t.kommandeindex.from > fromStr.ToString And t.kommandeindex.from < tomStr.ToString And (t.kommandeindex.tom > tomStr.ToString Or t.kommandeindex.tom = "____-__-__") Then
-                                        dagarinom = DateDiff(DateInterval.Day, t.kommandeindex.from, tom) + 1
+                                        dagarinom = DateDiff(DateInterval.Day, CDate(t.kommandeindex.from), CDate(tom)) + 1
                                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                                         'sista månaden
                                     ElseIf t.kommandeindex.tom > fromStr.ToString And t.kommandeindex.tom < tomStr.ToString And t.kommandeindex.tom <> "____-__-__" And t.kommandeindex.from <= fromStr.ToString Then
-                                        dagarinom = DateDiff(DateInterval.Day, from, t.kommandeindex.tom) + 1
+                                        dagarinom = DateDiff(DateInterval.Day, CDate(from), CDate(t.kommandeindex.tom)) + 1
                                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
                                     ElseIf ((t.kommandeindex.tom >= tomStr.ToString Or t.kommandeindex.tom = "____-__-__") And t.kommandeindex.from <= fromStr.ToString) Then

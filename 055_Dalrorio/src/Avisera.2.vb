@@ -53,7 +53,7 @@ Partial Public Class Avisera
             ' month whatever its length.
             pp.tom = dat1.AddMonths(1).AddDays(-1).ToShortDateString.ToString
             ' The visible period text is the start date in the åååå_MM_dd format.
-            pp.period = cl.GörOmDatum(dat1.ToShortDateString.ToString, cl_skapa.Class1.Datumformat.åååå_MM_dd)
+            pp.period = cl.GörOmDatum(dat1.ToShortDateString.ToString, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
             ComboBox3.Items.Add(pp)
             dat1 = dat1.AddMonths(1)
         Next
@@ -99,7 +99,7 @@ Partial Public Class Avisera
         rs = Nothing
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         If TreeView1.Visible = True Then
             If CheckBox1.Checked = False Then
                 ' Only the top-level nodes are set here.
@@ -270,7 +270,7 @@ Partial Public Class Avisera
                                 ' A null or non-date Tom is shown the same as having no invoice at
                                 ' all.
                                 If IsDate(rs.Fields("MaxförFrom").Value) Then
-                                    vyItem.SubItems.Add(cl.GörOmDatum(CStr(rs.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.åååå_MM_dd))
+                                    vyItem.SubItems.Add(cl.GörOmDatum(CStr(rs.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.ÅrMånadsdatum))
                                 Else
                                     vyItem.SubItems.Add("Ej aviserad tidigare")
                                 End If
@@ -380,7 +380,7 @@ Partial Public Class Avisera
                                                 If Not rs2.EOF = True Then
                                                     If Not rs2.Fields("MaxförFrom").Value Is System.DBNull.Value Then
                                                         If IsDate(rs2.Fields("MaxförFrom").Value) Then
-                                                            bottennod.Text = bottennod.Text & " " & cl.GörOmDatum(CStr(rs2.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.åååå_MM_dd)
+                                                            bottennod.Text = bottennod.Text & " " & cl.GörOmDatum(CStr(rs2.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                                         Else
                                                             bottennod.Text = bottennod.Text & " Ej aviserad tidigare"
                                                         End If
@@ -437,7 +437,7 @@ Partial Public Class Avisera
                                                         If Not rs1.EOF = True Then
                                                             If Not rs1.Fields("MaxförFrom").Value Is System.DBNull.Value Then
                                                                 If IsDate(rs1.Fields("MaxförFrom").Value) Then
-                                                                    samnod.Text = samnod.Text & " " & cl.GörOmDatum(CStr(rs1.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.åååå_MM_dd)
+                                                                    samnod.Text = samnod.Text & " " & cl.GörOmDatum(CStr(rs1.Fields("MaxförFrom").Value), cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                                                 Else
                                                                     samnod.Text = samnod.Text & " Ej aviserad tidigare"
                                                                 End If

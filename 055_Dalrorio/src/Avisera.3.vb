@@ -448,7 +448,7 @@ Partial Public Class Avisera
                                     If Not rs.EOF Then
                                         If Not rs.Fields("MaxförFrom").Value Is System.DBNull.Value Then
                                             If IsDate(rs.Fields("MaxförFrom").Value) Then
-                                                myhotree3.Text = myhotree3.Text & " " & Class1.GörOmDatum(rs.Fields("MaxförFrom").Value, cl_skapa.Class1.Datumformat.Datum)
+                                                myhotree3.Text = myhotree3.Text & " " & Class1.GörOmDatum(rs.Fields("MaxförFrom").Value, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                             Else
                                                 myhotree3.Text = myhotree3.Text & " " & "Ej aviserad tidigare"
                                             End If

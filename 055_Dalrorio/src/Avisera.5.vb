@@ -187,7 +187,7 @@ Partial Public Class Avisera
             Dim Str As String = ""
             Dim NyttJournalNr As String = ""
             Dim JI As Avisering.Class1
-            Dim ajic As Dalrorio.Avisering.ctrl_Betalning
+            Dim ajic As Avisering.ctrl_Betalning
             Dim aic As New ArrayList
             JI = New Avisering.Class1
 
@@ -256,11 +256,11 @@ Partial Public Class Avisera
             rs2.Open(Str, connobj, 2, LockTypeEnum.adLockOptimistic)
 
             Do While rs2.EOF = False
-                Dim tavi As Dalrorio.Avisering.avi = API.API_Avier_GetObjektFromID(rs2.Fields("Avi-ID").Value, True)
+                Dim tavi As Avisering.avi = API.API_Avier_GetObjektFromID(rs2.Fields("Avi-ID").Value, True)
 
                 Try
                     Try
-                        ajic = New Dalrorio.Avisering.ctrl_Betalning
+                        ajic = New Avisering.ctrl_Betalning
                         ajic.interim = False
                         ajic.nocalcinterim = True
                         Dim MyKonton As cl_skapa.BokfKto
@@ -419,7 +419,7 @@ Partial Public Class Avisera
             ' Each booked row is matched back to Avirader by Avi-ID, date and amount, not by
             ' Avirad-ID. Every row that matches gets this kontorad's journal number and journal
             ' file.
-            For Each akort As Dalrorio.Avisering.kontorad In kor
+            For Each akort As Avisering.kontorad In kor
                 Try
                     If akort.ångrad Then
 
@@ -524,7 +524,7 @@ Partial Public Class Avisera
             Dim dat2 As String
             dat1 = CType(ComboBoxEx2.SelectedItem, datitem).datum.ToShortDateString
             dat2 = CType(ComboBoxEx3.SelectedItem, datitem).datum.ToShortDateString
-            Dim AviakI As New Dalrorio.Avisering.Class1
+            Dim AviakI As New Avisering.Class1
             AviakI.progsetting = progsetting
             AviakI.conn = connobj
             AviakI.mykoder = Database_koder
@@ -577,7 +577,7 @@ Partial Public Class Avisera
             Else
                 ListView5.Items.Clear()
                 For Each li As ListViewItem In ListView4.CheckedItems
-                    Dim avi As Dalrorio.Avisering.avi = CType(li.Tag, Dalrorio.Avisering.avi)
+                    Dim avi As Avisering.avi = CType(li.Tag, Avisering.avi)
                     Dim ni As ListViewItem = ListView5.Items.Add(avi.nr)
                     ni.SubItems.Add(avi.period)                '2017-01-18
                     ni.SubItems.Add(avi.ffdatum)
@@ -850,7 +850,7 @@ Partial Public Class Avisera
             ' the text is not blank. All other months are reset to "". visaregkod needs CheckBox14
             ' to be both checked and visible.
             Dim räknare As Integer = 0
-            For Each am As Dalrorio.Avisering.avimånad In MyAviBatch.månader
+            For Each am As Avisering.avimånad In MyAviBatch.månader
                 räknare += 1
                 am.avitext = ""
                 am.visaregkod = False        '2008-02-02
@@ -896,7 +896,7 @@ Partial Public Class Avisera
 
             If kanskapashöavi Then
 
-                Dim slutprogressar As New frmSparaavier
+                Dim slutprogressar As New Avisering.frmSparaavier
                 Dim formdialogr As DialogResult = System.Windows.Forms.DialogResult.OK
 
                 ' Without visakontrollfråga the result stays OK, and saving goes ahead without
@@ -924,7 +924,7 @@ Partial Public Class Avisera
                     ' so a failed file is skipped without a message and does not stop the rest.
                     ProgressBar1.Maximum = AVIBGReportsList.Count + AVIPGReportsList.Count + AVIBGOCRReportsList.Count + AVIPGOCRReportsList.Count
 
-                    For Each tr As Dalrorio.Avisering.AVIReport In AVIBGReportsList
+                    For Each tr As Avisering.AVIReport In AVIBGReportsList
                         antalgjorda += 1
                         ProgressBar1.Value = antalgjorda
                         af = New PdfExport
@@ -936,7 +936,7 @@ Partial Public Class Avisera
 
                     Next
 
-                    For Each tr As Dalrorio.Avisering.AVIReport In AVIBGOCRReportsList
+                    For Each tr As Avisering.AVIReport In AVIBGOCRReportsList
                         antalgjorda += 1
                         ProgressBar1.Value = antalgjorda
                         af = New PdfExport
@@ -947,7 +947,7 @@ Partial Public Class Avisera
                         End Try
                     Next
 
-                    For Each tr As Dalrorio.Avisering.AVIReport In AVIPGReportsList
+                    For Each tr As Avisering.AVIReport In AVIPGReportsList
                         antalgjorda += 1
                         ProgressBar1.Value = antalgjorda
                         afpg = New PdfExport
@@ -958,7 +958,7 @@ Partial Public Class Avisera
                         End Try
                     Next
 
-                    For Each tr As Dalrorio.Avisering.AVIReport In AVIPGOCRReportsList
+                    For Each tr As Avisering.AVIReport In AVIPGOCRReportsList
                         antalgjorda += 1
                         ProgressBar1.Value = antalgjorda
                         afpg = New PdfExport
@@ -990,7 +990,7 @@ Partial Public Class Avisera
 
                     ' Only avier with belopp >= 0 decide whether the Autogiro and e-invoice steps
                     ' run. Negative avier never trigger them.
-                    For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                    For Each tavi As Avisering.avi In MyAviBatch.avier
                         If tavi.belopp >= 0 Then
                             If tavi.Betsätt = "ag" Or tavi.Betsätt = "Autogiro" Then
                                 vismajournal = True
@@ -1004,7 +1004,7 @@ Partial Public Class Avisera
                         End If
                     Next
 
-                    If ai.SkapaAvisering(MyAviBatch, bokfkonton) Then
+                    If ai.SkapaAvisering(MyAviBatch, Database_bokfkonton) Then
                         ' For one company value, the batch's avier are also passed to
                         ' KopieraCalberioAvi.
                         If progsetting.company = "PellaTro AB" Then
@@ -1037,7 +1037,7 @@ Partial Public Class Avisera
                             'bokför Autogiroavierna        '2019-02-12
                             Me.Cursor = Cursors.WaitCursor
                             Dim aviavta As New cl_skapa.AvtalCollection
-                            For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                            For Each tavi As Avisering.avi In MyAviBatch.avier
                                 If aviavta.IndexOf(tavi.avtal) = -1 Then
                                     aviavta.Add(tavi.avtal)
                                 End If
@@ -1206,11 +1206,11 @@ Partial Public Class Avisera
                             aviob.avier = New Avisering.AviCollection
 
 
-                            For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                            For Each tavi As Avisering.avi In MyAviBatch.avier
                                 aviob.avier.Add(tavi)
                             Next
 
-                            For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                            For Each tavi As Avisering.avi In MyAviBatch.avier
                                 If aviavta.IndexOf(tavi.avtal) = -1 Then
                                     aviavta.Add(tavi.avtal)
                                 End If
@@ -1388,7 +1388,7 @@ Partial Public Class Avisera
                             If klar_att_bokföra = False Then
 
                                 Dim aviavta As New cl_skapa.AvtalCollection
-                                For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                                For Each tavi As Avisering.avi In MyAviBatch.avier
                                     If aviavta.IndexOf(tavi.avtal) = -1 Then
                                         aviavta.Add(tavi.avtal)
                                     End If
@@ -1441,7 +1441,7 @@ Partial Public Class Avisera
                         End If
                         '-----------------------------------------------------------------------------------
                         Dim nyfors As Boolean = False
-                        For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                        For Each tavi As Avisering.avi In MyAviBatch.avier
                             If Not tavi.avtal.forskott Is Nothing Then
                                 nyfors = True
                                 Exit For
@@ -1476,7 +1476,7 @@ Partial Public Class Avisera
                             ' and so on. The sibling then gets "\" appended to period and from, so
                             ' it is not taken as a primary later and is found by the removal loop
                             ' below.
-                            For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier      '2019-05-16
+                            For Each tavi As Avisering.avi In MyAviBatch.avier      '2019-05-16
                                 If tavi.from.IndexOf("\") = -1 Then     '2019-05-16
                                     ' Numbering restarts at 1 for each primary avi and runs on
                                     ' across all of its siblings.
@@ -1486,7 +1486,7 @@ Partial Public Class Avisera
                                         If tavi.avtal.samaviseradeavtal.Count > 0 Then
                                             For Each asamavtal As cl_skapa.avtal In tavi.avtal.samaviseradeavtal
                                                 If Not asamavtal.aviserings_avier Is Nothing Then
-                                                    For Each atavi As Dalrorio.Avisering.avi In asamavtal.aviserings_avier
+                                                    For Each atavi As Avisering.avi In asamavtal.aviserings_avier
                                                         If tavi.id <> atavi.id Then
                                                             If atavi.period = tavi.period And atavi.from = tavi.from Then
                                                                 For Each adr As Avisering.avirad In atavi.avirader
@@ -1502,7 +1502,7 @@ Partial Public Class Avisera
 
                                                                 ' The batch's copy of the sibling is pointed at its
                                                                 ' primary.
-                                                                For Each ci As Dalrorio.Avisering.avi In MyAviBatch.avier
+                                                                For Each ci As Avisering.avi In MyAviBatch.avier
                                                                     If ci.id = atavi.id Then
                                                                         ci.samaviseradmedavi = tavi
                                                                         Exit For
@@ -1530,7 +1530,7 @@ Partial Public Class Avisera
                             Do
                                 byttgrön = True
 
-                                For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier      '2019-05-16
+                                For Each tavi As Avisering.avi In MyAviBatch.avier      '2019-05-16
                                     If tavi.period.IndexOf("\") > 0 Then        '2019-05-16
                                         tavi.period = tavi.period.Substring(0, tavi.period.Length - 1)
                                         tavi.from = tavi.from.Substring(0, tavi.from.Length - 1)        '2019-05-16
@@ -1543,7 +1543,7 @@ Partial Public Class Avisera
                             Loop Until byttgrön = True
 
                             ' Only avier whose property owner has a portal user name are sent.
-                            For Each tavi As Dalrorio.Avisering.avi In MyAviBatch.avier
+                            For Each tavi As Avisering.avi In MyAviBatch.avier
                                 If tavi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
                                     API.UppdaterAviboendeportal(tavi.id, tavi)      '2019-05-13
 

@@ -66,7 +66,7 @@ Partial Public Class Avisera
     ''' step back to Panel_Jou1, and Brev3 skips Brev2 and returns to Brev1. A page not listed
     ''' here leaves CurrentPanel unchanged.
     ''' </summary>
-    Private Sub Button_Tillbaka_Click(sender As Object, e As EventArgs)
+    Private Sub Button_Tillbaka_Click(sender As Object, e As EventArgs) Handles Button_Tillbaka.Click
         If CurrentPanel Is Panel_Jou2 Then : CurrentPanel = Panel_Jou1
         ElseIf CurrentPanel Is Panel_Out1 Then : CurrentPanel = Panel_Jou1
         ElseIf CurrentPanel Is Panel_Out2 Then : CurrentPanel = Panel_Out1
@@ -104,7 +104,7 @@ Partial Public Class Avisera
         If CurrentPanel Is StartPanel Then Button_Tillbaka.Enabled = False
     End Sub
 
-    Private Sub Button_Stäng_Click(sender As Object, e As EventArgs)
+    Private Sub Button_Stäng_Click(sender As Object, e As EventArgs) Handles Button_Stäng.Click
         Me.Close()
     End Sub
 
@@ -113,7 +113,7 @@ Partial Public Class Avisera
     ''' e.NewValue and the changing item is skipped in the loop. Next stays enabled only while
     ''' at least one item will be checked after this change, and only on Panel_Avi1.
     ''' </summary>
-    Private Sub ListView2_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub ListView2_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView2.ItemCheck
         If CurrentPanel Is Panel_Avi1 Then
             If e.NewValue = CheckState.Checked Then
                 Button_Nästa.Enabled = True
@@ -233,7 +233,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub M1_Click(sender As Object, e As EventArgs)
+    Private Sub M1_Click(sender As Object, e As EventArgs) Handles M1.Click
         Kollamånader(M1)
     End Sub
 
@@ -242,7 +242,7 @@ Partial Public Class Avisera
     ''' quarter. Setting Checked in code does not raise the month Click handlers, so validation
     ''' runs once, here. Unchecking a quarter leaves the months as they are.
     ''' </summary>
-    Private Sub Q1_Click(sender As Object, e As EventArgs)
+    Private Sub Q1_Click(sender As Object, e As EventArgs) Handles Q1.Click
         If Q1.Checked = True Then
             M4.Checked = False
             M5.Checked = False
@@ -263,7 +263,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub Q2_Click(sender As Object, e As System.EventArgs)
+    Private Sub Q2_Click(sender As Object, e As System.EventArgs) Handles Q2.Click
         If Q2.Checked = True Then
             M1.Checked = False
             M2.Checked = False
@@ -284,7 +284,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub Q3_Click(sender As Object, e As EventArgs)
+    Private Sub Q3_Click(sender As Object, e As EventArgs) Handles Q3.Click
         If Q3.Checked = True Then
             M1.Checked = False
             M2.Checked = False
@@ -306,7 +306,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub Q4_Click(sender As Object, e As EventArgs)
+    Private Sub Q4_Click(sender As Object, e As EventArgs) Handles Q4.Click
         If Q4.Checked = True Then
             M1.Checked = False
             M2.Checked = False
@@ -327,51 +327,51 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub M10_Click(sender As Object, e As EventArgs)
+    Private Sub M10_Click(sender As Object, e As EventArgs) Handles M10.Click
         Kollamånader(M10)
     End Sub
 
-    Private Sub M11_Click(sender As Object, e As EventArgs)
+    Private Sub M11_Click(sender As Object, e As EventArgs) Handles M11.Click
         Kollamånader(M11)
     End Sub
 
-    Private Sub M12_Click(sender As Object, e As EventArgs)
+    Private Sub M12_Click(sender As Object, e As EventArgs) Handles M12.Click
         Kollamånader(M12)
     End Sub
 
-    Private Sub M2_Click(sender As Object, e As EventArgs)
+    Private Sub M2_Click(sender As Object, e As EventArgs) Handles M2.Click
         Kollamånader(M2)
     End Sub
 
-    Private Sub M3_Click(sender As Object, e As EventArgs)
+    Private Sub M3_Click(sender As Object, e As EventArgs) Handles M3.Click
         Kollamånader(M3)
     End Sub
 
-    Private Sub M4_Click(sender As Object, e As EventArgs)
+    Private Sub M4_Click(sender As Object, e As EventArgs) Handles M4.Click
         Kollamånader(M4)
     End Sub
 
-    Private Sub M5_Click(sender As Object, e As EventArgs)
+    Private Sub M5_Click(sender As Object, e As EventArgs) Handles M5.Click
         Kollamånader(M5)
     End Sub
 
-    Private Sub M6_Click(sender As Object, e As EventArgs)
+    Private Sub M6_Click(sender As Object, e As EventArgs) Handles M6.Click
         Kollamånader(M6)
     End Sub
 
-    Private Sub M7_Click(sender As Object, e As EventArgs)
+    Private Sub M7_Click(sender As Object, e As EventArgs) Handles M7.Click
         Kollamånader(M7)
     End Sub
 
-    Private Sub M8_Click(sender As Object, e As EventArgs)
+    Private Sub M8_Click(sender As Object, e As EventArgs) Handles M8.Click
         Kollamånader(M8)
     End Sub
 
-    Private Sub M9_Click(sender As Object, e As EventArgs)
+    Private Sub M9_Click(sender As Object, e As EventArgs) Handles M9.Click
         Kollamånader(M9)
     End Sub
 
-    Private Sub AviÅr_Click(sender As Object, e As EventArgs)
+    Private Sub AviÅr_Click(sender As Object, e As EventArgs) Handles AviÅr.Click
     End Sub
 
     ''' <summary>
@@ -379,7 +379,7 @@ Partial Public Class Avisera
     ''' quarter boxes. Returning early when the text is unchanged keeps the picks on
     ''' re-selection.
     ''' </summary>
-    Private Sub AviÅr_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub AviÅr_SelectedIndexChanged(sender As Object, e As EventArgs) Handles AviÅr.SelectedIndexChanged
         If AviÅr.Text = myÅrAttAvisera Then Exit Sub
         myÅrAttAvisera = AviÅr.Text
         M1.Checked = False
@@ -404,7 +404,7 @@ Partial Public Class Avisera
     ''' The extra text box and its add button for each of the three months are usable only while
     ''' that month is ticked.
     ''' </summary>
-    Private Sub Månad1_Click(sender As Object, e As EventArgs)
+    Private Sub Månad1_Click(sender As Object, e As EventArgs) Handles Månad1.Click
         If Månad1.Checked = True Then
             Avitext1.Enabled = True
             AddText1.Enabled = True
@@ -414,7 +414,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub Månad2_Click(sender As Object, e As EventArgs)
+    Private Sub Månad2_Click(sender As Object, e As EventArgs) Handles Månad2.Click
         If Månad2.Checked = True Then
             Avitext2.Enabled = True
             AddText2.Enabled = True
@@ -424,7 +424,7 @@ Partial Public Class Avisera
         End If
     End Sub
 
-    Private Sub Månad3_Click(sender As Object, e As EventArgs)
+    Private Sub Månad3_Click(sender As Object, e As EventArgs) Handles Månad3.Click
         If Månad3.Checked = True Then
             Avitext3.Enabled = True
             AddText3.Enabled = True
@@ -445,7 +445,7 @@ Partial Public Class Avisera
     ''' interval is not started again. stegversion 1 selects the per-object calculation; any
     ''' other value selects the contract-based one.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
         If DalrorioMDI.progsetting.stegversion = 1 Then BeräknaAvier() Else BeräknaAvtalsAvier()
     End Sub
@@ -642,7 +642,7 @@ Partial Public Class Avisera
                 ' it is not invoiced again. This happens only after the invoice is fully
                 ' built, so a failure before this point leaves the deposit unmarked.
                 rs1.Fields("Avi-ID").Value = -1
-                rs1.Update(, )
+                rs1.Update()
             End If
             rs1.Close()
             rs1 = Nothing

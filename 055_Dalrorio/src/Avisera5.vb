@@ -43,19 +43,19 @@ Partial Public Class Avisera
         If avt.From >= from Or (avt.Tom <= tom And avt.Tom <> "____-__-__") Then
             If avt.From > from And (avt.Tom > tom Or avt.Tom = "____-__-__") Then
                 If avt.From.Substring(0, 4) = tom.Substring(0, 4) Then
-                    avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                    avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                 Else
                     avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ååååmmdd)
                 End If
             ElseIf avt.From >= from And (avt.Tom <= tom And avt.Tom <> "____-__-__") Then
                 If avt.From.Substring(0, 4) = avt.Tom.Substring(0, 4) Then
-                    avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                    avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                 Else
                     avtalsperiod = cl.GörOmDatum(avt.From, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ååååmmdd)
                 End If
             ElseIf avt.From <= from And (avt.Tom <= tom And avt.Tom <> "____-__-__") Then
                 If from.Substring(0, 4) = avt.Tom.Substring(0, 4) Then
-                    avtalsperiod = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                    avtalsperiod = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                 Else
                     avtalsperiod = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avt.Tom, cl_skapa.Class1.Datumformat.ååååmmdd)
                 End If
@@ -283,7 +283,7 @@ Partial Public Class Avisera
                             ' Within one year the row shows from..tom. Across years, the end is
                             ' cut to the row's own end when that comes first.
                             If CDate(from).Year = CDate(tom).Year Then
-                                avirad.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                avirad.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                             Else
                                 If avirad.tom < tom Then
                                     avirad.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avirad.tom, cl_skapa.Class1.Datumformat.ååååmmdd)
@@ -428,7 +428,7 @@ Partial Public Class Avisera
                                 avi.from = avt.From
                                 avi.tom = avt.index.tom
                                 If CDate(from).Year = CDate(tom).Year Then
-                                    avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                    avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                 Else
                                     If avi.tom < tom Then
                                         avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ååååmmdd)
@@ -492,7 +492,7 @@ Partial Public Class Avisera
                                 avi.tom = avt.Tom
 
                                 If CDate(from).Year = CDate(tom).Year Then
-                                    avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                    avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                 Else
                                     If avi.tom < tom Then
                                         avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ååååmmdd)
@@ -543,7 +543,7 @@ Partial Public Class Avisera
                             avi.from = ffrom.ToString
                             avi.tom = ftom.ToString
                             If CDate(from).Year = CDate(tom).Year Then
-                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                             Else
                                 If avi.tom < tom Then
                                     avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ååååmmdd) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ååååmmdd)
@@ -774,15 +774,15 @@ Partial Public Class Avisera
                                 If CDate(from).Year = CDate(tom).Year Then
                                     If avi.tom > tom Then
                                         If avi.from <= from Then
-                                            avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                            avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         Else
-                                            avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                            avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         End If
                                     Else
                                         If avi.from <= from Then
-                                            avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                            avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         Else
-                                            avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                            avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                         End If
                                     End If
                                 Else
@@ -832,15 +832,15 @@ Partial Public Class Avisera
                                     If CDate(from).Year = CDate(tom).Year Then
                                         If avi.tom > tom Then
                                             If avi.from <= from Then
-                                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                             Else
-                                                avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                                avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                             End If
                                         Else
                                             If avi.from <= from Then
-                                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                                avi.månad = cl.GörOmDatum(from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                             Else
-                                                avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ddspacerdmmspacerååääå)
+                                                avi.månad = cl.GörOmDatum(avi.from, cl_skapa.Class1.Datumformat.ÅrMånadsdatum) & " - " & cl.GörOmDatum(avi.tom, cl_skapa.Class1.Datumformat.ÅrMånadsdatum)
                                             End If
                                         End If
                                     Else

@@ -88,11 +88,11 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Private Sub ButtonItem15_Click(sender As Object, e As EventArgs) Handles Button_Skapahyresobjekt.Click
-
+        VisaSkapa(2)
     End Sub
 
     Private Sub ButtonItem17_Click(sender As Object, e As EventArgs) Handles Button_Skapaavtal.Click
-
+        VisaSkapa(4)
     End Sub
 
     Private Sub ButtonItem20_Click(sender As Object, e As EventArgs) Handles ButtonItem20.Click

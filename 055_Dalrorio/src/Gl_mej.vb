@@ -15,7 +15,7 @@ Partial Public Class frmGlömej
     ''' The first matching branch wins, and the tests are case-sensitive except for the e-invoice
     ''' one.
     ''' </summary>
-    Private Sub TreeView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TreeView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TreeView1.DoubleClick
         Dim retur As String
         Dim rad As String
         rad = vbNewLine
@@ -1412,7 +1412,7 @@ Partial Public Class frmGlömej
                                     MsgBox("Det fanns inga pantbrev på några av dessa objekt." & rad & rad & "Inga brev kunde därför skapas.", MsgBoxStyle.Exclamation, "Skriv brev")
                                 End If
                                 For Each pk As cl_skapa.pantskuld In pantcoll
-                                    retur = ktr.Skrivbrev(OpenFileDialog1.FileName, "Brev till panthavare", pk.ho, pk.avt, False, pk)
+                                    retur = ktr.WriteLetter(OpenFileDialog1.FileName, "Brev till panthavare", pk.ho, pk.avt, False, pk)
                                     ' Skrivbrev returns "FEL-" plus a message on failure, and the
                                     ' four prefix characters are cut off here. On success it
                                     ' returns a file path, and otherwise an empty string.

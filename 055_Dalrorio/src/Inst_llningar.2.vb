@@ -473,6 +473,10 @@ Partial Public Class frm_inställningar
         item = New Institem(Rapporter, "Rapporter")
         item.visad = False
         ListBox1.Items.Add(item)
+        ' Pages that Visainställningar saves: e-signing, Mark's portal time and the Internet checks.
+        For Each sida As Institem In New Institem() {New Institem(esignering, "E-signering"), New Institem(Mark, "Mark´s portal"), New Institem(Internet, "Internet")}
+            ListBox1.Items.Add(sida)
+        Next
         If progsetting.harhomeq Then
             item = New Institem(homeq, "HomeQ")
             item.visad = False

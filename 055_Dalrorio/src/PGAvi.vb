@@ -21,7 +21,7 @@ Partial Public Class PGAvi
     ''' </summary>
     Dim bel As Double
     Dim moms As Double
-    Dim currkrav As krav
+    Dim currkrav As Avisering.krav
     Dim myprog As cl_skapa.progsettings
     ''' <summary>
     ''' Declared WithEvents, unlike most of the other controls. Only WithEvents fields can have

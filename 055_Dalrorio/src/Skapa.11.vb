@@ -9,7 +9,15 @@ Partial Public Class Skapa
     Inherits System.Windows.Forms.Form
 
 
-    Public Property CurrentPanel As Panel 'används i Timer1_tick
+    Public Property CurrentPanel() As Panel 'används i Timer1_tick
+        Get
+            Return currpanel
+        End Get
+        Set(ByVal value As Panel)
+            currpanel = value
+            If value IsNot Nothing Then LoadPanelProperties(value)
+        End Set
+    End Property
     Public Property AktivtHyresgäst As hyresgäst
     Public Property AktivFastighet As Fastighet
     Public Property AktivÄgare As Fastägare
@@ -291,7 +299,7 @@ Partial Public Class Skapa
     ''' <summary>
     ''' Focus is set from the timer instead of at once, so it lands after the panel has been shown.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         'se till att fokus hamnar på första kontroll när panelen visas
 
         Timer1.Enabled = False

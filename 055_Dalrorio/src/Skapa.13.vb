@@ -13,7 +13,7 @@ Partial Public Class Skapa
         Return CInt(BitConverter.ToUInt32(buf, 0) Mod 8889UI) + 1111
     End Function
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim sqlstr As String = ""
         Dim rs As Recordset
         Dim rs2 As Recordset
@@ -433,7 +433,7 @@ Partial Public Class Skapa
     ''' Tenants already in ListView3, matched by HyresgästID, are skipped with one message each.
     ''' Next is enabled only while at least one tenant is listed.
     ''' </summary>
-    Private Sub AddAvtHG_Click(sender As Object, e As EventArgs)
+    Private Sub AddAvtHG_Click(sender As Object, e As EventArgs) Handles AddAvtHG.Click
         Dim auto As New cl_skapa.Class1
         auto.Conn = connobj
         auto.progsetting = progsetting
@@ -468,7 +468,7 @@ Partial Public Class Skapa
         End If
         Me.BringToFront()
     End Sub
-    Private Sub DelAvtHG_Click(sender As Object, e As EventArgs)
+    Private Sub DelAvtHG_Click(sender As Object, e As EventArgs) Handles DelAvtHG.Click
         If MsgBox("Ta bort hyresgästen från avtalet?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Ta bort hyresgästen") = MsgBoxResult.Yes Then
             ' Next is disabled first and re-enabled only if tenants remain after the removal.
             Button_Nästa.Enabled = False

@@ -12,7 +12,7 @@ Partial Public Class Skapa
     ''' Validates the input, enforces the licence limit, rejects a duplicate name, saves the unit,
     ''' loads share-ratio history, files the unit under its property, then asks what to do next.
     ''' </summary>
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim sql As String = ""
         Dim rst As Recordset
         Dim conn As Connection
@@ -282,7 +282,7 @@ Partial Public Class Skapa
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         Sök_Objekt.Tag = TextBox1.Text
 
     End Sub
@@ -396,7 +396,7 @@ Partial Public Class Skapa
 
     End Function
 
-    Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs) Handles TextBox5.TextChanged
         'hyra
         Månadshyra.Text = "0,00 kr/månad"
 

@@ -33,7 +33,7 @@ Imports GrapeCity.Framework.Communications.Utilities
 Partial Public Class Skapa
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button_Nästa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Nästa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Nästa.Click
         If CurrentPanel Is Panel_Exp0 Then
             VisaObjektträd()
             CurrentPanel = Panel_Exp1

@@ -524,7 +524,7 @@ Partial Public Class Skapa
                 rs2.Open(strSQL, connobj, 2, 3)
 
                 While Not rs2.EOF
-                    strDatumnu = reals.GörOmDatum(rs2.Fields("From").Value, cl_skapa.Class1.Datumformat.Bokstäver)
+                    strDatumnu = reals.GörOmDatum(rs2.Fields("From").Value, cl_skapa.Class1.Datumformat.MånadochÅr)
                     i = i + 1
                     UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Obetalda avier', " & i & ", '" & strDatumnu & "', '" & Format(rs2.Fields("Rest").Value, "") & "', " & -1 & ")")
 

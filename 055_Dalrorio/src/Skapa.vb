@@ -108,7 +108,7 @@ Partial Public Class Skapa
     ''' fields can also be used by other code in the same assembly.
     ''' </summary>
     Private WithEvents Button28 As System.Windows.Forms.Button
-    Private WithEvents Panel_mob As System.Windows.Forms.Panel
+    Friend WithEvents Panel_mob As System.Windows.Forms.Panel
     Private WithEvents Label39 As System.Windows.Forms.Label
     Private WithEvents Label159 As System.Windows.Forms.Label
     Private WithEvents Label160 As System.Windows.Forms.Label
@@ -128,7 +128,7 @@ Partial Public Class Skapa
     Private WithEvents ColumnHeader54 As System.Windows.Forms.ColumnHeader
     Private WithEvents Button35 As System.Windows.Forms.Button
     Private WithEvents Label175 As System.Windows.Forms.Label
-    Private WithEvents Panel_tf As System.Windows.Forms.Panel
+    Friend WithEvents Panel_tf As System.Windows.Forms.Panel
     Private WithEvents Label176 As System.Windows.Forms.Label
     Private WithEvents PictureBox14 As System.Windows.Forms.PictureBox
     Private WithEvents Label178 As System.Windows.Forms.Label
@@ -139,7 +139,7 @@ Partial Public Class Skapa
     Private WithEvents Label182 As System.Windows.Forms.Label
     Private WithEvents Label183 As System.Windows.Forms.Label
     Private WithEvents Label184 As System.Windows.Forms.Label
-    Private WithEvents Panel_tf1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel_tf1 As System.Windows.Forms.Panel
     Private WithEvents Label177 As System.Windows.Forms.Label
     Private WithEvents Label181 As System.Windows.Forms.Label
     Private WithEvents Button37 As System.Windows.Forms.Button

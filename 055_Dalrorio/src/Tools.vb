@@ -13,12 +13,15 @@ Public Class Tools
     End Property
 
     Private Sub Skapa_Fastighet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Skapa_Fastighet.Click
+        DalrorioMDI.VisaSkapa(1)
     End Sub
 
     Private Sub Skapa_Hyresobjekt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Skapa_Hyresobjekt.Click
+        DalrorioMDI.VisaSkapa(2)
     End Sub
 
     Private Sub Skapa_Ägare_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Skapa_Ägare.Click
+        DalrorioMDI.VisaSkapa(0)
     End Sub
 
     Private Sub Tools_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -44,21 +47,27 @@ Public Class Tools
     End Sub
 
     Private Sub Skapa_Hyresgäst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Skapa_Hyresgäst.Click
+        DalrorioMDI.VisaSkapa(3)
     End Sub
 
     Private Sub Skapa_Avtal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Skapa_Avtal.Click
+        DalrorioMDI.VisaSkapa(4)
     End Sub
 
     Private Sub Utföra_Avisering_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Utföra_Avisering.Click
+        DalrorioMDI.VisaAvisering()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        DalrorioMDI.VisaHyresförändring()
     End Sub
 
     Private Sub Utför_Uppsägning_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Utför_Uppsägning.Click
+        DalrorioMDI.VisaUppsägning()
     End Sub
 
     Private Sub Utför_Påminnelse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Utför_Påminnelse.Click
+        DalrorioMDI.VisaPåminnelse()
     End Sub
 
 End Class

@@ -312,7 +312,7 @@ Partial Public Class frmForvaltarportalen
         frm = Nothing
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Dim frm As New frmAddForvKund
         Dim still_new As Boolean = False
         Dim newfolder As Boolean = False
@@ -402,7 +402,7 @@ Partial Public Class frmForvaltarportalen
         frm = Nothing
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs)
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         If MsgBox("Vill Ni verkligen ta bort användaren som kund till portalen?", 36, "Ta bort") = MsgBoxResult.Yes Then
             Dim fråga As String = ""
             Dim rs As ADODB.Recordset = Nothing

@@ -8,7 +8,7 @@ Partial Public Class frmGlömej
     Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents Button3 As System.Windows.Forms.Button
 
-    Private Sub frmGlömej_Resize(sender As Object, e As System.EventArgs)
+    Private Sub frmGlömej_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         ' Centres Button1 on the form's outer width; the Double result is rounded when assigned to
         ' Left.
         Button1.Left = (Me.Width / 2) - ((Button1.Width) / 2)
@@ -20,7 +20,7 @@ Partial Public Class frmGlömej
         Button2.Left = Panel1.Width - 192
     End Sub
 
-    Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim fm As New cl_skapa.Class1
         fm.Conn = DalrorioMDI.connobj
         fm.progsetting = DalrorioMDI.progsetting
@@ -30,7 +30,7 @@ Partial Public Class frmGlömej
         End If
     End Sub
 
-    Private Sub CheckBox1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CheckBox1_Click(sender As System.Object, e As System.EventArgs) Handles CheckBox1.Click
         Visa()
     End Sub
 

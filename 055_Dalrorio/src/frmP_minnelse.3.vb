@@ -294,7 +294,7 @@ Partial Public Class frmPåminnelse
                         GrapeCity.ActiveReports.PrintExtension.Print(fognyc.Document, True, False)
 
                         For Each krav In kraviavr
-                            kpclass.SkrivFogelvikValdExcel(krav.kravavi.avtal, krav.kravavi, True)
+                            kpclass.SkrivAldatroValdExcel(krav.kravavi.avtal, krav.kravavi, True)
                         Next
                     ElseIf Item.Text.IndexOf("Medd till soc Västervik.xls") > 0 Then
                         Dim fognyc As New kontrakt.rpt_fogelvikVäst
@@ -303,12 +303,12 @@ Partial Public Class frmPåminnelse
                         GrapeCity.ActiveReports.PrintExtension.Print(fognyc.Document, True, False)
 
                         For Each krav In kraviavr
-                            kpclass.SkrivFogelvikVästExcel(krav.kravavi.avtal, krav.kravavi, True)
+                            kpclass.SkrivAldatroVästExcel(krav.kravavi.avtal, krav.kravavi, True)
                         Next
                     ElseIf Item.Text.ToUpper.IndexOf("UPPSÄGNING PGA OBETALD HYRA.XLS") > 0 And DalrorioMDI.progsetting.company = "Fastighets AB Lyran" Then
 
                         For Each krav In kraviavr
-                            kpclass.SkrivMalmbergExcel(krav.kravavi.avtal, krav.kravavi, True)
+                            kpclass.SkrivCyvevexExcel(krav.kravavi.avtal, krav.kravavi, True)
                         Next
                     Else
                         For Each krav In kraviavr

@@ -61,11 +61,11 @@ Partial Public Class frmPåminnelse
                 ' The amount comes from the total already shown in the list and is not
                 ' recalculated here.
                 påmin.totalbelopp = DirectCast(lvitem.Tag, MittObjekt).totalrest
-                påmin.avgift = MaxBox1.Text.Trim
+                påmin.Fee = MaxBox1.Text.Trim
                 påmin.text = MaxBox2.Text.Trim
                 ' The selected code supplies KodID when the reminder is saved. With no selection,
                 ' each save fails into the per-reminder error message.
-                påmin.kod = ComboBox1.SelectedItem
+                påmin.Code = ComboBox1.SelectedItem
                 påmin.påmav = påmavi
                 samletavipåmin.Add(påmin)
             End If
@@ -95,7 +95,7 @@ Partial Public Class frmPåminnelse
                         iterator += 1
                     Loop
 
-                    påmin.fil = filnamn
+                    påmin.File = filnamn
 
                     Dim sectiondoc As New GrapeCity.ActiveReports.Document.SectionDocument()
                     ' Only the first page of the rendered form is used.
@@ -135,7 +135,7 @@ Partial Public Class frmPåminnelse
                         iterator += 1
                     Loop
 
-                    påmin.fil = filnamn
+                    påmin.File = filnamn
 
                     Dim sectiondoc As New GrapeCity.ActiveReports.Document.SectionDocument()
                     sectiondoc.Pages.Add(bandococr.Document.Pages(0))
@@ -170,7 +170,7 @@ Partial Public Class frmPåminnelse
                         iterator += 1
                     Loop
 
-                    påmin.fil = filnamn
+                    påmin.File = filnamn
 
                     Dim sectiondoc As New GrapeCity.ActiveReports.Document.SectionDocument()
                     sectiondoc.Pages.Add(pgdoc.Document.Pages(0))
@@ -206,7 +206,7 @@ Partial Public Class frmPåminnelse
                         iterator += 1
                     Loop
 
-                    påmin.fil = filnamn
+                    påmin.File = filnamn
 
                     Dim sectiondoc As New GrapeCity.ActiveReports.Document.SectionDocument()
                     sectiondoc.Pages.Add(pgdococr.Document.Pages(0))
@@ -270,10 +270,10 @@ Partial Public Class frmPåminnelse
             Try
                 adorst.AddNew()
                 adorst.Fields("Avi-ID").Value = påmin.påmav.id
-                adorst.Fields("Kod-ID").Value = påmin.kod.KodID
+                adorst.Fields("Kod-ID").Value = påmin.Code.KodID
                 adorst.Fields("Text").Value = påmin.text
-                adorst.Fields("Avgift").Value = påmin.avgift
-                adorst.Fields("fil").Value = påmin.fil
+                adorst.Fields("Avgift").Value = påmin.Fee
+                adorst.Fields("fil").Value = påmin.File
                 ' SkapadNär is text in the machine's short date and time format. SkapadAv stays 0
                 ' when no user is logged in.
                 adorst.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
@@ -286,7 +286,7 @@ Partial Public Class frmPåminnelse
                 ' Marks the lease as having a reminder, whether or not a fee follows.
                 påmin.påmav.avtal.harpåm = True
 
-                If påmin.avgift > 0 Then
+                If påmin.Fee > 0 Then
                     Dim tillcoll As New TilläggCollection
                     If DalrorioMDI.progsetting.stegversion > 1 And DalrorioMDI.progsetting.company = "AAA" Then
                         svarfr = MsgBox("Vill Ni lägga påminnelseavgiften på nästa avi?" & kr & _
@@ -310,7 +310,7 @@ Partial Public Class frmPåminnelse
 
                         ' The fee period runs one month less a day. Starting on 1 April it ends on
                         ' 30 April.
-                        tottilläggsar = New cl_skapa.tillägg(påmin.kod, senesttomdatum, CDate(senesttomdatum).AddMonths(1).AddDays(-1).ToShortDateString.ToString, påmin.avgift, 0, "")
+                        tottilläggsar = New cl_skapa.tillägg(påmin.Code, senesttomdatum, CDate(senesttomdatum).AddMonths(1).AddDays(-1).ToShortDateString.ToString, påmin.Fee, 0, "")
                         Dim ordnr As Integer = 0
                         ' Ordningstal continues from the highest on the lease. It is 0 when the
                         ' lease has none, so the first charge gets 1.
@@ -334,11 +334,11 @@ Partial Public Class frmPåminnelse
                             ' text runs over 60 characters, the fixed word Påminnelseavgift
                             ' replaces the code name. If building the text throws, Textpåavi is
                             ' left unset and the row is still saved.
-                            If (tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)).Length > 60 Then
-                                myrs.Fields("Textpåavi").Value = "Påminnelseavgift, avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)
+                            If (tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)).Length > 60 Then
+                                myrs.Fields("Textpåavi").Value = "Påminnelseavgift, avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)
                             Else
 
-                                myrs.Fields("Textpåavi").Value = tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)
+                                myrs.Fields("Textpåavi").Value = tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)
                             End If
                         Catch ex As Exception
 
@@ -367,7 +367,7 @@ Partial Public Class frmPåminnelse
                     Else
                         ' With No, the fee period is the overdue notice's own month: from its
                         ' from-date to one month later less a day.
-                        tottilläggsar = New cl_skapa.tillägg(påmin.kod, påmin.påmav.from, CDate(påmin.påmav.from).AddMonths(1).AddDays(-1).ToShortDateString.ToString, påmin.avgift, 0, "")
+                        tottilläggsar = New cl_skapa.tillägg(påmin.Code, påmin.påmav.from, CDate(påmin.påmav.from).AddMonths(1).AddDays(-1).ToShortDateString.ToString, påmin.Fee, 0, "")
                         tottilläggsar.engång = True
                         tillcoll.Add(tottilläggsar)
                         ' tillcoll always holds the single fee added above, so this check always
@@ -398,11 +398,11 @@ Partial Public Class frmPåminnelse
 
                                     myrs.Fields("Text").Value = ittitill.Kod.Namn
                                     Try
-                                        If (tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)).Length > 60 Then
-                                            myrs.Fields("Textpåavi").Value = "Påminnelseavgift, avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)
+                                        If (tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)).Length > 60 Then
+                                            myrs.Fields("Textpåavi").Value = "Påminnelseavgift, avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)
                                         Else
 
-                                            myrs.Fields("Textpåavi").Value = tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.aktuell_månad_År)
+                                            myrs.Fields("Textpåavi").Value = tottilläggsar.Kod.Namn & ", avser " & cl.GörOmDatum(påmin.påmav.from, cl_skapa.Class1.Datumformat.MånadochÅr)
 
                                         End If
                                     Catch ex As Exception

@@ -5,7 +5,7 @@ Partial Public Class frm_inställningar
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         Dim skapa As New cl_skapa.Class1
-        skapa.progsetting = progsetting
+        skapa.progsetting = DalrorioMDI.progsetting
         Dim objAdr As cl_skapa.user = skapa.AddUser
         If objAdr Is Nothing Then Exit Sub
         Dim flyttning As Boolean = False
@@ -126,7 +126,7 @@ Partial Public Class frm_inställningar
         connobj.Execute("INSERT INTO MOFält ([Användar-ID], [Visa], [Namn], [Beskrivning], [Sortering], [Typ], [Summera]) " & _
                      "VALUES (" & objAdr.ID & ", 0, 'Komm. inflyttning', 'Inflyttningsdatum för kommande hyresgäst.', 36, 'Text', 0)")
 
-        If progsetting.company = "ObriMex" Then
+        If DalrorioMDI.progsetting.company = "ObriMex" Then
             connobj.Execute("INSERT INTO MOFält ([Användar-ID], [Visa], [Namn], [Beskrivning], [Sortering], [Typ], [Summera]) " & _
                             "VALUES (" & objAdr.ID & ", 0, 'Verksamhetsinriktning', 'Verksamhetsinriktning', 32, 'Text', 0)")
             connobj.Execute("INSERT INTO MOFält ([Användar-ID], [Visa], [Namn], [Beskrivning], [Sortering], [Typ], [Summera]) " & _
@@ -136,9 +136,9 @@ Partial Public Class frm_inställningar
         End If
 
         If Database_Usercol.Count = 0 Then
-            progsetting.CurrentUser = objAdr
+            DalrorioMDI.progsetting.CurrentUser = objAdr
             If Not frmMinaObjekt Is Nothing Then
-                frmMinaObjekt.Label4.Text = "Ni är inloggad som " & progsetting.CurrentUser.Namn
+                frmMinaObjekt.Label4.Text = "Ni är inloggad som " & DalrorioMDI.progsetting.CurrentUser.Namn
                 frmMinaObjekt.Label4.Visible = True
                 frmMinaObjekt.Label4.Left = frmMinaObjekt.Width - frmMinaObjekt.Label4.Width - 10
             End If

@@ -337,7 +337,7 @@ Partial Public Class frm_minaobjekt
                 End If
                 ' Order matters: save, reload the lease from the database, show it, then refresh
                 ' the unit's row in the list.
-                SparaAvtal(avtal)
+                avtal.Save(DalrorioMDI.connobj)
                 DalrorioMDI.LäsAvtal(avtal.ID)
                 VisaAvtal(avtal.ID)
                 If UppdateraObjektRad(avtal.Hyresobjekt, Nothing) = False Then

@@ -63,6 +63,10 @@ Namespace DevComponents.DotNetBar
 
     Public Class RoundRectangleShapeDescriptor
         Inherits ShapeDescriptor
+        Public Sub New()
+        End Sub
+        Public Sub New(cornerSize As Integer)
+        End Sub
     End Class
 
     ' Sets the colour style of the suite's controls; kept, not applied.

@@ -1,0 +1,2 @@
+' 050_MGet's Friend fields (the server boxes) are set by Dalrorio's Hjälp > Support menu.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Dalrorio")>

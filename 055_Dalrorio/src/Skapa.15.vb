@@ -1,0 +1,669 @@
+Imports System.IO
+Imports ADODB
+Imports cl_skapa
+
+''' <summary>
+''' The members of the Skapa wizard that its steps call and no piece declared: the state the callers
+''' set (StartPanel, oldpanel, AktivtAvtal …), the list builders of the steps, the step checks, the
+''' owner and property saves, Back and Close.
+''' </summary>
+Partial Public Class Skapa
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>The vacant objects of one category, for the mobile owner summary.</summary>
+    Class vakans
+        Public fastid As Long = 0
+        Public katnamn As String = ""
+        Public summastorlek As Double = 0
+        Public antal As Integer = 0
+    End Class
+
+#Region "Tillstånd"
+    Public Property StartPanel() As Panel
+        Get
+            Return MyStartPanel
+        End Get
+        Set(ByVal value As Panel)
+            MyStartPanel = value
+        End Set
+    End Property
+
+    Public Property oldpanel() As Panel
+        Get
+            Return myoldpanel
+        End Get
+        Set(ByVal value As Panel)
+            myoldpanel = value
+        End Set
+    End Property
+
+    Public Property AktivtAvtal() As avtal
+        Get
+            Return MyCurrAvtal
+        End Get
+        Set(ByVal value As avtal)
+            MyCurrAvtal = value
+        End Set
+    End Property
+
+    Public Property AktivtObjekt() As hyresobjekt
+        Get
+            Return MyCurrObj
+        End Get
+        Set(ByVal value As hyresobjekt)
+            MyCurrObj = value
+        End Set
+    End Property
+
+    Public Property kontraktförslag() As dokument
+        Get
+            Return mykontraktförslag
+        End Get
+        Set(ByVal value As dokument)
+            mykontraktförslag = value
+        End Set
+    End Property
+
+    ''' <summary>The applicant chosen in the queue; its tenant becomes the one whose wishes are shown.</summary>
+    Public Property sökho() As cl_skapa.sökande
+        Get
+            Return mysökande
+        End Get
+        Set(ByVal value As cl_skapa.sökande)
+            mysökande = value
+            If value IsNot Nothing Then myönskemålhg = value.hyresgäst
+        End Set
+    End Property
+
+    Public Property önskemålhg() As hyresgäst
+        Get
+            Return myönskemålhg
+        End Get
+        Set(ByVal value As hyresgäst)
+            myönskemålhg = value
+        End Set
+    End Property
+
+    Public Property FirstCreation() As Boolean
+        Get
+            Return MyFirstCreation
+        End Get
+        Set(ByVal value As Boolean)
+            MyFirstCreation = value
+        End Set
+    End Property
+
+    Public Property LokalUppdelning() As Boolean
+        Get
+            Return mylokalupp
+        End Get
+        Set(ByVal value As Boolean)
+            mylokalupp = value
+        End Set
+    End Property
+
+    ''' <summary>What the session created: ",1" per rental object, ",2" per contract.</summary>
+    Public Property aktion() As String
+        Get
+            Return myaktion
+        End Get
+        Set(ByVal value As String)
+            myaktion = value
+        End Set
+    End Property
+
+    Public ReadOnly Property SkapadHyresgäst() As hyresgäst
+        Get
+            Return skapadhg
+        End Get
+    End Property
+#End Region
+
+    Private Function Ärnumerisk(ByVal txt As String) As Boolean
+        Return New cl_skapa.Class1().Ärnumerisk(txt)
+    End Function
+
+    Private Shared Sub Kolumner(ByVal lv As ListView, ByVal ParamArray namn() As String)
+        For i As Integer = lv.Columns.Count To namn.Length - 1
+            lv.Columns.Add(namn(i), 120)
+        Next
+    End Sub
+
+#Region "Listor"
+    ''' <summary>The applicants of the queue (ListView sökande), those whose tenant's name holds söktext.</summary>
+    Public Sub VisaSökande(ByVal sel As cl_skapa.sökande, ByVal söktext As String)
+        Kolumner(sökande, "Namn", "Personnummer", "Inlagd", "Kategori")
+        sökande.Items.Clear()
+        If Database_Sökandecoll Is Nothing Then LäsSökande()
+        For Each s As cl_skapa.sökande In Database_Sökandecoll
+            If s.hyresgäst Is Nothing Then Continue For
+            If söktext <> "" AndAlso s.hyresgäst.Namn.ToUpper.IndexOf(söktext.ToUpper) < 0 Then Continue For
+            Dim lvi As ListViewItem = sökande.Items.Add(s.hyresgäst.Namn)
+            lvi.SubItems.Add(s.hyresgäst.Personnummer)
+            lvi.SubItems.Add(s.inlagd)
+            lvi.SubItems.Add(If(s.kategori Is Nothing, "", s.kategori.ToString))
+            lvi.Tag = s
+            If sel IsNot Nothing AndAlso sel.id = s.id Then lvi.Selected = True
+        Next
+    End Sub
+
+    Public Sub VisaSökKategorier(ByVal sel As Kategori, ByVal id As Long)
+        VisaSökande(Nothing, MaxBox3.Text.Trim)
+    End Sub
+
+    ''' <summary>The wishes (applications) of one tenant in ListView6.</summary>
+    Public Sub Visaönskemål(ByVal hg As hyresgäst, ByVal aktion As String)
+        Kolumner(ListView6, "Inlagd", "Kategori", "Maxhyra", "Minstorlek")
+        ListView6.Items.Clear()
+        If hg Is Nothing Or Database_Sökandecoll Is Nothing Then Exit Sub
+        For Each s As cl_skapa.sökande In Database_Sökandecoll
+            If s.hyresgäst Is Nothing OrElse s.hyresgäst.HyresgästID <> hg.HyresgästID Then Continue For
+            Dim lvi As ListViewItem = ListView6.Items.Add(s.inlagd)
+            lvi.SubItems.Add(If(s.kategori Is Nothing, "", s.kategori.ToString))
+            lvi.SubItems.Add(CStr(s.maxhyra))
+            lvi.SubItems.Add(CStr(s.minstorlek))
+            lvi.Tag = s
+        Next
+        Button_Nästa.Enabled = ListView6.Items.Count > 0
+    End Sub
+
+    ''' <summary>The applicants whose wishes fit the vacant object loho, in ListView9 to be checked.</summary>
+    Public Sub VisaLOsökande()
+        Kolumner(ListView9, "Namn", "Personnummer", "Inlagd")
+        ListView9.Items.Clear()
+        If Database_Sökandecoll Is Nothing Then LäsSökande()
+        For Each s As cl_skapa.sökande In Database_Sökandecoll
+            If s.hyresgäst Is Nothing Then Continue For
+            If s.kategori IsNot Nothing AndAlso loho.Kategori IsNot Nothing AndAlso s.kategori.KategoriID <> loho.Kategori.KategoriID Then Continue For
+            If s.maxhyra > 0 And loho.Hyra > s.maxhyra * 12 Then Continue For
+            If s.minstorlek > 0 And loho.Storlek < s.minstorlek Then Continue For
+            Dim lvi As ListViewItem = ListView9.Items.Add(s.hyresgäst.Namn)
+            lvi.SubItems.Add(s.hyresgäst.Personnummer)
+            lvi.SubItems.Add(s.inlagd)
+            lvi.Tag = s.hyresgäst
+        Next
+    End Sub
+
+    ''' <summary>The owners in ComboBox2 (the property step), sel chosen.</summary>
+    Public Sub VisaÄgare(ByVal sel As Fastägare)
+        ComboBox2.Items.Clear()
+        For Each ä As Fastägare In Database_ägarecoll
+            ComboBox2.Items.Add(ä)
+            If sel IsNot Nothing AndAlso sel.ID = ä.ID Then ComboBox2.SelectedItem = ä
+        Next
+        If ComboBox2.SelectedItem Is Nothing And ComboBox2.Items.Count = 1 Then ComboBox2.SelectedIndex = 0
+    End Sub
+
+    Public Sub visaområden1(ByVal sel As område)
+        VisaOmråden(ComboTree1, sel)
+    End Sub
+
+    Public Sub visaområden2(ByVal sel As område)
+        VisaOmråden(ComboTree2, sel)
+    End Sub
+
+    Private Sub VisaOmråden(ByVal ct As DevComponents.DotNetBar.Controls.ComboTree, ByVal sel As område)
+        ct.Nodes.Clear()
+        If Database_Områdescoll Is Nothing Then Exit Sub
+        For Each o As område In Database_Områdescoll
+            Dim n As New DevComponents.AdvTree.Node(o.ToString)
+            n.Tag = o
+            ct.Nodes.Add(n)
+            If sel IsNot Nothing AndAlso sel.Id = o.Id Then ct.SelectedNode = n
+        Next
+    End Sub
+
+    ''' <summary>The property's addresses in ListView1 (the property step).</summary>
+    Public Sub VisaFastighetsAdresser(ByVal fast As Fastighet)
+        Kolumner(ListView1, "Adress", "Postnr", "Ort")
+        ListView1.Items.Clear()
+        If fast Is Nothing OrElse fast.adresser Is Nothing Then Exit Sub
+        For Each a As Fastighetsadress In fast.adresser
+            Dim lvi As ListViewItem = ListView1.Items.Add(a.Adress)
+            lvi.SubItems.Add(a.Postnr)
+            lvi.SubItems.Add(a.Ort)
+            lvi.Tag = a
+        Next
+    End Sub
+
+    ''' <summary>The addresses a new rental object may have (Combo_Adress): the property's, or every property's.</summary>
+    Public Sub VisaAdresser(ByVal fast As Fastighet)
+        Combo_Adress.Items.Clear()
+        For Each f As Fastighet In Database_fastcoll
+            If fast IsNot Nothing AndAlso f.ID <> fast.ID Then Continue For
+            If f.adresser Is Nothing Then Continue For
+            For Each a As Fastighetsadress In f.adresser
+                If a.Fastighet Is Nothing Then a.Fastighet = f
+                Combo_Adress.Items.Add(a)
+            Next
+        Next
+        If Combo_Adress.Items.Count > 0 Then Combo_Adress.SelectedIndex = 0
+        Combo_Kategori.Items.Clear()
+        For Each k As Kategori In Database_kategorier
+            Combo_Kategori.Items.Add(k)
+        Next
+        Combo_Typ.Items.Clear()
+        For Each t As Typ In Database_typer
+            Combo_Typ.Items.Add(t)
+        Next
+    End Sub
+
+    ''' <summary>The objects a contract may be made for (ListView2): ComboBox9 0 = vacant ones, 1 = all.</summary>
+    Public Sub VisaAvtalsObjekt(ByVal sel As hyresobjekt)
+        Kolumner(ListView2, "Hyresobjekt", "Typ", "Fastighet", "Nuv. hyresgäst")
+        ListView2.Items.Clear()
+        For Each ho As hyresobjekt In Database_hocoll
+            If ComboBox9.SelectedIndex <= 0 And ho.nuvarandeavtal IsNot Nothing Then Continue For
+            Dim lvi As ListViewItem = ListView2.Items.Add(ho.Namn)
+            lvi.SubItems.Add(If(ho.Typ Is Nothing, "", ho.Typ.ToString))
+            lvi.SubItems.Add(If(ho.Fastighet Is Nothing, "", ho.Fastighet.Namn))
+            Dim nu As String = ""
+            If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster.Count > 0 Then nu = ho.nuvarandeavtal.Hyresgäster(0).Namn
+            lvi.SubItems.Add(nu)
+            lvi.Tag = ho
+            If sel IsNot Nothing AndAlso sel.HyresobjektID = ho.HyresobjektID Then lvi.Selected = True
+        Next
+    End Sub
+
+    ''' <summary>The contract's supplements/charges (avt_till) in ListView4.</summary>
+    Public Sub VisaTillägg()
+        Kolumner(ListView4, "Kod", "Belopp", "Från", "Till")
+        ListView4.Items.Clear()
+        If avt_till Is Nothing Then Exit Sub
+        For Each t As tillägg In avt_till
+            Dim lvi As ListViewItem = ListView4.Items.Add(If(t.Kod Is Nothing, "", t.Kod.ToString))
+            lvi.SubItems.Add(CStr(t.Belopp))
+            lvi.SubItems.Add(t.From)
+            lvi.SubItems.Add(t.Tom)
+            lvi.Tag = t
+        Next
+    End Sub
+
+    ''' <summary>The buyers of a BRF share (brfköpare) in ListView10.</summary>
+    Public Sub Visaköpare(ByVal sel As cl_brf.köpare)
+        Kolumner(ListView10, "Namn", "Andel %", "Pris")
+        ListView10.Items.Clear()
+        If brfköpare Is Nothing Then Exit Sub
+        For Each k As cl_brf.köpare In brfköpare
+            Dim lvi As ListViewItem = ListView10.Items.Add(k.hg.Namn)
+            lvi.SubItems.Add(CStr(k.köperandel))
+            lvi.SubItems.Add(CStr(k.köppris))
+            lvi.Tag = k
+        Next
+    End Sub
+
+    ''' <summary>The owners beside the Visma companies (Visma administration step).</summary>
+    Public Sub VisaFöretag()
+        Kolumner(ListViewEx1, "Fastighetsägare", "Orgnummer")
+        ListViewEx1.Items.Clear()
+        For Each ä As Fastägare In Database_ägarecoll
+            Dim lvi As ListViewItem = ListViewEx1.Items.Add(ä.Namn)
+            lvi.SubItems.Add(ä.Orgnummer)
+            lvi.Tag = ä
+        Next
+    End Sub
+
+    Public Sub VisaVismaFöretag()
+        Kolumner(ListViewEx2, "Visma-företag")
+        ListViewEx2.Items.Clear()
+        If vismaföretag Is Nothing Then Exit Sub
+        For Each f As Object In vismaföretag
+            ListViewEx2.Items.Add(CStr(f.ToString)).Tag = f
+        Next
+    End Sub
+
+    ''' <summary>The ways of joining unlinked equipment (step Panel_tf1).</summary>
+    Private Sub FyllSelekteringsBox()
+        ComboBox10.Items.Clear()
+        ComboBox10.Items.Add("Koppla okopplad utrustning i alla objekt till ett visst rum")
+        ComboBox10.Items.Add("Koppla utrustning i ett objekt i taget")
+    End Sub
+#End Region
+
+#Region "Kontroller"
+    ''' <summary>The owner step: a name is required; with spara a new owner is saved and becomes AktivÄgare.</summary>
+    Private Function KollaOwner(ByVal spara As Boolean) As Boolean
+        If Owner_Namn.Text.Trim = "" Then
+            Owner_Namn.Focus()
+            Return False
+        End If
+        If Not spara Or AktivÄgare IsNot Nothing Then Return True
+        Dim ä As New Fastägare(0, Owner_Namn.Text.Trim)
+        ä.Orgnummer = Owner_Orgnummer.Text.Trim
+        ä.Adress = Owner_Adress.Text.Trim
+        ä.Postnr = Owner_Postnr.Text.Trim
+        ä.Ort = Owner_Ort.Text.Trim
+        ä.Telefon = Owner_Telefon.Text.Trim
+        ä.Telefax = Owner_Telefax.Text.Trim
+        ä.Mobil = Owner_Mobil.Text.Trim
+        ä.Epost = Owner_epost.Text.Trim
+        ä.Plusgiro = Owner_Plusgiro.Text.Trim
+        ä.Bankgiro = Owner_Bankgiro.Text.Trim
+        ä.Momsreg = Owner_Momsreg.Text.Trim
+        ä.www = Owner_www.Text.Trim
+        ä.brf = CheckBox8.Checked
+        If Not ä.Save(connobj, progsetting.loggfunktion, progsetting.CurrentUser) Then Return False
+        Database_ägarecoll.Add(ä)
+        AktivÄgare = ä
+        Return True
+    End Function
+
+    ''' <summary>The contract step: a numeric rent, a notice and a payment way are required.</summary>
+    Private Function KollaAvtUppg() As Boolean
+        If Not IsNumeric(Avt_Hyra.Text) Then
+            Avt_Hyra.Focus()
+            Return False
+        End If
+        If Avt_Avisätt.SelectedItem Is Nothing Then
+            Avt_Avisätt.Focus()
+            Return False
+        End If
+        If Avt_Betsätt.SelectedItem Is Nothing Then
+            Avt_Betsätt.Focus()
+            Return False
+        End If
+        If CheckBox3.Checked And Not IsNumeric(Procent.Text) Then
+            Procent.Focus()
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>A BRF grant needs buyers whose shares add up to 100 %.</summary>
+    Private Function KollaUpplåtelse() As Boolean
+        If brfköpare Is Nothing OrElse brfköpare.Count = 0 Then Return False
+        Dim summa As Double = 0
+        For Each k As cl_brf.köpare In brfköpare
+            summa += k.köperandel
+        Next
+        Return Math.Abs(summa - 100) < 0.01
+    End Function
+
+    ''' <summary>Next on Panel_tf2 needs checked equipment and a room.</summary>
+    Private Sub kollatf()
+        Button_Nästa.Enabled = ListView14.CheckedItems.Count > 0 And ListView15.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>The grant of a BRF share: the buyers become the contract's owners (BRFÄgare) with their shares.</summary>
+    Private Function Sparaupplåtelse() As Boolean
+        If KollaUpplåtelse() = False Then
+            MsgBox("Andelarna måste tillsammans bli 100 %.", MsgBoxStyle.Exclamation, "Upplåtelse")
+            Return False
+        End If
+        For Each k As cl_brf.köpare In brfköpare
+            Dim cmd As New ADODB.Command
+            cmd.ActiveConnection = connobj
+            cmd.CommandText = "INSERT INTO BRFÄgare ([Hyresobjekt-ID], [Hyresgäst-ID], Andel, [From], Tom, SkapadNär) VALUES (?, ?, ?, ?, ?, ?)"
+            cmd.Parameters.Append(cmd.CreateParameter("ho", DataTypeEnum.adInteger, , , avt_ho.HyresobjektID))
+            cmd.Parameters.Append(cmd.CreateParameter("hg", DataTypeEnum.adInteger, , , k.hg.HyresgästID))
+            cmd.Parameters.Append(cmd.CreateParameter("andel", DataTypeEnum.adVarWChar, , 20, k.köperandel.ToString(Globalization.CultureInfo.InvariantCulture)))
+            cmd.Parameters.Append(cmd.CreateParameter("from", DataTypeEnum.adVarWChar, , 10, AktivtAvtal.From))
+            cmd.Parameters.Append(cmd.CreateParameter("tom", DataTypeEnum.adVarWChar, , 10, "____-__-__"))
+            cmd.Parameters.Append(cmd.CreateParameter("när", DataTypeEnum.adVarWChar, , 25, Now.ToShortDateString & " " & Now.ToShortTimeString))
+            cmd.Execute()
+        Next
+        Return True
+    End Function
+
+    ''' <summary>A tenant just created from the contract's tenant step is put in its list (ListView3).</summary>
+    Private Sub SparanyHG(ByVal hg As hyresgäst)
+        Dim lvi As ListViewItem = ListView3.Items.Add(hg.Namn)
+        lvi.SubItems.Add(hg.Personnummer)
+        lvi.SubItems.Add("")
+        lvi.Tag = hg
+        CurrentPanel = Panel_Avt2
+        Button_Nästa.Enabled = True
+    End Sub
+#End Region
+
+    ''' <summary>The next free object name after the last one saved: its trailing number plus one.</summary>
+    Private Function HittaNästaHONamn() As String
+        If AktivtObjekt Is Nothing Then Return ""
+        Dim namn As String = AktivtObjekt.Namn
+        Dim i As Integer = namn.Length
+        While i > 0 AndAlso Char.IsDigit(namn(i - 1))
+            i -= 1
+        End While
+        If i = namn.Length Then Return ""
+        Dim stam As String = namn.Substring(0, i)
+        Dim nr As Long = CLng(namn.Substring(i))
+        Do
+            nr += 1
+            Dim förslag As String = stam & nr.ToString.PadLeft(namn.Length - i, "0"c)
+            Dim finns As Boolean = False
+            For Each ho As hyresobjekt In Database_hocoll
+                If ho.Namn = förslag Then finns = True : Exit For
+            Next
+            If Not finns Then Return förslag
+        Loop
+    End Function
+
+    ''' <summary>A contract's state for the mobile export: Uppsagt, Kommande or Gällande.</summary>
+    Private Function GetAvtalsStatus(ByVal avtid As Long) As String
+        Dim a As avtal = Database_avtalcoll.GetObjektFromID(avtid)
+        If a Is Nothing Then Return ""
+        If a.Uppsagt Then Return "Uppsagt"
+        If a.From > Now.ToShortDateString Then Return "Kommande"
+        Return "Gällande"
+    End Function
+
+    ''' <summary>
+    ''' Fetches one picture of a mobile action/fault report from the owner's mobile service into the
+    ''' pictures folder (the service address is the setting mobilinfo_bildadress).
+    ''' </summary>
+    Private Function Getfile(ByVal ägare As Fastägare, ByVal b As cl_teknik.bild, ByVal visafel As Boolean) As Boolean
+        Try
+            Dim mål As String = progsetting.databaspath & "Bilder\" & b.bildnamn_frånmobil
+            Directory.CreateDirectory(Path.GetDirectoryName(mål))
+            Using w As New System.Net.WebClient
+                w.DownloadFile(GetSetting("Dalrorio", "Mobil", "Bildadress", "http://127.0.0.1:8099/bilder/") & ägare.mobilinfo_kundid & "/" & b.bildnamn_frånmobil, mål)
+            End Using
+            Return True
+        Catch ex As Exception
+            If visafel Then MsgBox("Bilden " & b.bildnamn_frånmobil & " kunde inte hämtas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Hämta bild")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A letter to an applicant about the offered object: the template is filled through kontrakt's
+    ''' document filler and saved in Dokument; the path goes to brevcoll.
+    ''' </summary>
+    Private Function Skapabrev(ByVal fi As FileInfo, ByVal h As hyresgäst, ByVal ho As hyresobjekt) As Boolean
+        Try
+            Dim filler As New kontrakt.ContractDocumentFiller
+            filler.progsetting = progsetting
+            filler.Conn = connobj
+            Dim doc As New Aspose.Words.Document(fi.FullName)
+            filler.InsertHGInLghKon(doc, h)
+            filler.InsertHOInLghKon(doc, ho, Nothing)
+            Dim mål As String = progsetting.databaspath & "Dokument\" & Path.GetFileNameWithoutExtension(fi.Name) & "_" & h.HyresgästID & fi.Extension
+            doc.Save(mål)
+            If brevcoll Is Nothing Then brevcoll = New Collection
+            brevcoll.Add(mål)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+#Region "Händelser"
+    Private Sub Button_Stäng_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Stäng.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>One step back along the wizard's order.</summary>
+    Private Sub Button_Tillbaka_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Tillbaka.Click
+        Dim p As Panel = CurrentPanel
+        Dim bak As Panel = Nothing
+        If p Is Panel_Fast Then
+            bak = Panel_Owner
+        ElseIf p Is Panel_HO Then
+            bak = Panel_Fast
+        ElseIf p Is Panel_HG Then
+            bak = If(oldpanel IsNot Nothing AndAlso oldpanel IsNot Panel_HG, oldpanel, Panel_HO)
+        ElseIf p Is Panel_Avt1 Then
+            bak = Panel_Avt
+        ElseIf p Is Panel_Avt2 Then
+            bak = Panel_Avt1
+        ElseIf p Is Panel_Avt3 Then
+            bak = Panel_Avt2
+        ElseIf p Is Panel_Avi2 Or p Is Panel_Avt4 Then
+            bak = Panel_Avt3
+        ElseIf p Is Panel_Avt5 Then
+            bak = Panel_Avt4
+        ElseIf p Is Panel_KÖ1 Or p Is Panel_KÖ2 Then
+            bak = Panel_KÖ
+        ElseIf p Is Panel_KÖ3 Then
+            bak = Panel_KÖ2
+        ElseIf p Is Panel_LO1 Then
+            bak = Panel_LO
+        ElseIf p Is Panel_LO2 Then
+            bak = Panel_LO1
+        ElseIf p Is Panel_Exp1 Then
+            bak = Panel_Exp0
+        ElseIf p Is Panel_Exp2 Then
+            bak = Panel_Exp1
+        ElseIf p Is Panel_tf1 Then
+            bak = Panel_tf
+        ElseIf p Is Panel_tf2 Or p Is Panel_tf3 Then
+            bak = Panel_tf1
+        ElseIf p Is Panel_mob2 Or p Is Panel_mob3 Or p Is Panel_mob4 Then
+            bak = Panel_mob
+        ElseIf p Is Panel_Vismaadm1 Then
+            bak = Panel_VismaAdm
+        ElseIf p Is Panel_Brev Or p Is Panel_Brev1 Then
+            bak = If(lohg IsNot Nothing And frånkö, Panel_KÖ3, Panel_LO2)
+        End If
+        If bak IsNot Nothing Then CurrentPanel = bak
+    End Sub
+
+    ''' <summary>Sparar ägaren (the owner step's save button).</summary>
+    Private Sub Button6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button6.Click
+        If KollaOwner(True) Then
+            Button6.Enabled = False
+            Button_Nästa.Enabled = True
+        End If
+    End Sub
+
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        If ComboBox2.SelectedItem IsNot Nothing Then AktivÄgare = ComboBox2.SelectedItem
+    End Sub
+
+    ''' <summary>Adds an address to the new property (ListView1) through cl_skapa's address dialog.</summary>
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+        Dim c As New cl_skapa.Class1
+        c.progsetting = progsetting
+        c.Conn = connobj
+        Dim a As Fastighetsadress = c.Add_Fastighetsadress(AktivFastighet)
+        If a Is Nothing Then Exit Sub
+        Kolumner(ListView1, "Adress", "Postnr", "Ort")
+        Dim lvi As ListViewItem = ListView1.Items.Add(a.Adress)
+        lvi.SubItems.Add(a.Postnr)
+        lvi.SubItems.Add(a.Ort)
+        lvi.Tag = a
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button5.Click
+        For Each lvi As ListViewItem In ListView1.SelectedItems
+            If CType(lvi.Tag, Fastighetsadress).AdressID <= 0 Then lvi.Remove()
+        Next
+    End Sub
+
+    ''' <summary>Saves the property with the addresses in ListView1 (the property step's save button).</summary>
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
+        If SparaFastighet() = False Then Exit Sub
+        Dim f As New Fastighet(MaxBox1.Text.Trim, MaxBox2.Text.Trim, CType(ComboBox2.SelectedItem, Fastägare))
+        f.Kst = Kst.Text.Trim
+        f.bankgiro = MaxBox4.Text.Trim
+        f.plusgiro = MaxBox5.Text.Trim
+        f.anteckning = ""
+        f.SkapadNär = Now.ToShortDateString & " " & Now.ToShortTimeString
+        If progsetting.CurrentUser IsNot Nothing Then f.SkapadAv = progsetting.CurrentUser.ID
+        If ComboTree1.SelectedNode IsNot Nothing Then f.område = ComboTree1.SelectedNode.Tag
+        f.adresser = New FastAdrCollection
+        f.hocoll = New HOCollection
+        If Not f.Save(connobj, progsetting.loggfunktion, progsetting.CurrentUser) Then Exit Sub
+        For Each lvi As ListViewItem In ListView1.Items
+            Dim a As Fastighetsadress = lvi.Tag
+            a.Fastighet = f
+            a.AdressID = 0
+            a.Save(connobj)
+            f.adresser.Add(a)
+            Database_fastadrcoll.Add(a)
+        Next
+        Database_fastcoll.Add(f)
+        AktivFastighet = f
+        ListView1.Items.Clear()
+        Button3.Enabled = False
+        Button_Nästa.Enabled = True
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button8.Click
+        oldpanel = CurrentPanel
+        Button1.Visible = True
+        CurrentPanel = Panel_HG
+    End Sub
+
+    Private Sub ListView2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView2.SelectedIndexChanged
+        If ListView2.SelectedItems.Count = 0 Then Exit Sub
+        avt_ho = ListView2.SelectedItems(0).Tag
+        Button_Nästa.Enabled = True
+    End Sub
+
+    Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox9.SelectedIndexChanged
+        VisaAvtalsObjekt(avt_ho)
+    End Sub
+
+    ''' <summary>A supplement or charge for the new contract through cl_skapa's supplement dialog.</summary>
+    Private Sub AddAvtTill_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddAvtTill.Click
+        Dim c As New cl_skapa.Class1
+        c.progsetting = progsetting
+        c.Conn = connobj
+        Dim d As New Avtalsdatum
+        d.AvtalFrom = AktivtAvtal.From
+        d.AvtalTom = AktivtAvtal.Tom
+        d.AviFrom = ""
+        Dim t As tillägg = c.Add_Tillägg(AktivtAvtal.From, d, 0, False, "", "", avt_ho.Fastighet.Ägare)
+        If t Is Nothing Then Exit Sub
+        If avt_till Is Nothing Then avt_till = New TilläggCollection
+        avt_till.Add(t)
+        VisaTillägg()
+    End Sub
+
+    Private Sub DelAvtTill_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DelAvtTill.Click
+        For Each lvi As ListViewItem In ListView4.SelectedItems
+            avt_till.Remove(lvi.Tag)
+        Next
+        VisaTillägg()
+    End Sub
+
+    Private Sub sökande_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles sökande.SelectedIndexChanged
+        Button19.Enabled = sökande.SelectedItems.Count > 0
+        Button25.Enabled = sökande.SelectedItems.Count > 0
+        Button_Nästa.Enabled = sökande.SelectedItems.Count > 0
+    End Sub
+
+    Private Sub ListView7_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView7.SelectedIndexChanged
+        Button_Nästa.Enabled = ListView7.SelectedItems.Count > 0
+    End Sub
+
+    Private Sub ListView8_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView8.SelectedIndexChanged
+        If ListView8.SelectedItems.Count = 0 Then Exit Sub
+        loho = ListView8.SelectedItems(0).Tag
+        Button_Nästa.Enabled = True
+    End Sub
+
+    Private Sub MaxBox3_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MaxBox3.TextChanged
+        VisaSökande(Nothing, MaxBox3.Text.Trim)
+    End Sub
+
+    Private Sub ListView14_ItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs) Handles ListView14.ItemChecked
+        kollatf()
+    End Sub
+
+    Private Sub ListView15_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView15.SelectedIndexChanged
+        kollatf()
+    End Sub
+#End Region
+End Class
