@@ -1,5 +1,8 @@
 Imports System.IO
 
+' The tests drive WinForms dialogs, local servers and one registry: they run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Shared helpers for the tests: a fresh temporary folder per test.</summary>
 Public Module TestHelpers
     Public Function NewTempFolder() As String
