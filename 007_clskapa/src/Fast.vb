@@ -167,6 +167,9 @@ Public Class Fastighet
     Public taxvärde_lokaler As Double = 0
     Public taxvärde_övrigt As Double = 0
 
+    Public Sub New()
+    End Sub
+
     Public Sub New(aNr As String, aNamn As String, aÄgare As Fastägare)
         Nr = aNr
         Namn = aNamn

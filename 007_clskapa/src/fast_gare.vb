@@ -74,6 +74,9 @@ Public Class Fastägare
     ''' </summary>
     Dim myvisaIFtext As String = "Behållning i inre fond vid aviseringstillfälle"
 
+    Public Sub New()
+    End Sub
+
     ''' <summary>
     ''' Only ID and name are set; an ID of 0 or below makes Save insert a new row.
     ''' </summary>

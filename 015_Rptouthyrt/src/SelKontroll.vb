@@ -39,7 +39,7 @@ Public Class SelKontroll
         Dim kundid As Long = -2
 
         ett.GetValues(selektion, frånägid, tillägid, frånfastid, tillfastid, _
-                      datum, frånnamn, tillnamn, utdatatyp, 0, kundid)
+                      datum, frånnamn, tillnamn, utdatatyp, 0, kundid, Nothing, Nothing, False, False)
 
 
         ' These stay empty until a list's popup closes, even when a node is checked from the

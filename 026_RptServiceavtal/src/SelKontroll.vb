@@ -36,7 +36,7 @@ Public Class SelKontroll
         Dim myenhet As Integer = 0
         Dim myagar As Long = 0
         klass1.GetValues(selektion, avt_id, _
-        fast_id, sat_id, bilst_id, mydate, myagarnamn, mynummer, myenhet, , myagar)
+        fast_id, sat_id, bilst_id, mydate, myagarnamn, mynummer, myenhet, 0, myagar, Nothing, Nothing, False, False)
         ' Both collections are replaced on every call. fastcoll stays empty until the tree popup
         ' has been closed once, even when a node is preselected below.
         fastcoll = New cl_skapa.FastCollection

@@ -445,7 +445,7 @@ Public Class ServiceAgreementReport
         End Get
     End Property
 
-    Public Property Avtcol As AvtalCollection
+    Public Property Avtcol As AvtalCollection Implements Rapporter.RapportData.IRapportData.Avtcol
         Get
             Return myavtcol
         End Get

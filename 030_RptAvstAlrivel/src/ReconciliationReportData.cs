@@ -1,5 +1,6 @@
+extern alias oledb;
 using System;
-using System.Data.OleDb;
+using oledb::System.Data.OleDb;
 using System.Windows.Forms;
 using ADODB;
 using cl_skapa;
@@ -7,7 +8,7 @@ using GrapeCity.ActiveReports;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using Rapporter;
-using Rapporter.RapportData;
+using static Rapporter.RapportData;
 using Rpt_AvstAlrivel;
 
 namespace Rpt_AvstAlrivel
@@ -89,7 +90,8 @@ namespace Rpt_AvstAlrivel
                     var adap = new OleDbDataAdapter(sql, conn2);
                     adap.Fill(ds);
                     rpt.Conn = Conn;
-                    rpt.Avtcol = Avtcol;
+                    rpt.avtcoll = Avtcol;
+                    rpt.progsettings = progsettings;
                     rpt.datum = repdat;
                     rpt.progversion = myver;
                     rpt.DataSource = ds;

@@ -83,7 +83,7 @@ Public Class EquipmentWarrantyReport
                 If tamedff Then
                     selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "') AND " & where & ")"
                 Else
-                    selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "') And (Hyresobjektsutrustning.Garantiförfaller)>='" & Now.ToShortDateString & "') AND " & where & ")"
+                    selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "' And (Hyresobjektsutrustning.Garantiförfaller)>='" & Now.ToShortDateString & "') AND " & where & ")"
                 End If
 
                 ' Sort 0 orders by expiry date and 1 by rental object name then date. Any other
@@ -106,7 +106,7 @@ Public Class EquipmentWarrantyReport
                     If tamedff Then
                         selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "') AND " & where & ")"
                     Else
-                        selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "') And (Hyresobjektsutrustning.Garantiförfaller)>='" & Now.ToShortDateString & "') AND " & where & ")"
+                        selsatts = selsatts & " WHERE (((Hyresobjektsutrustning.Garantiförfaller) Is Not Null And (Hyresobjektsutrustning.Garantiförfaller)<>'' And (Hyresobjektsutrustning.Garantiförfaller)<>'____-__-__' And (Hyresobjektsutrustning.Garantiförfaller)<='" & mystr & "' And (Hyresobjektsutrustning.Garantiförfaller)>='" & Now.ToShortDateString & "') AND " & where & ")"
                     End If
                     If sort = 0 Then
                         selsatts = selsatts & " ORDER BY Hyresobjektsutrustning.Garantiförfaller;"

@@ -733,7 +733,7 @@ Public Class MomsReportProvider
     ''' portal according to media, then advances Datum. The return is the Prefix, "0:" with a
     ''' message on failure, or Nothing when no schedule row exists.
     ''' </summary>
-    Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat1 As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String
+    Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat1 As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
         ' sqlexp carries the Auto-ID. CLng runs before the Try, so a non-numeric value throws
         ' to the caller instead of returning "0:".
         Dim autoid As Long = CLng(sqlexp)
@@ -1213,7 +1213,7 @@ Public Class MomsReportProvider
                     End If
                     pdfe.Export(rap.Document, apppath & "\" & rs2("Rapport").Value & ".pdf")
                     Dim mittmeddel As String = ""
-                    Dim cc As New ReportMailer
+                    Dim cc As New cl_skapa.Class1
                     cc.Conn = conn
                     cc.progsetting = progsettings
                     ' Sends to the addresses in mottagare, with the portal manager name and
@@ -1228,7 +1228,7 @@ Public Class MomsReportProvider
                     Dim apppath = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim d = New IO.DirectoryInfo(apppath)
                     Dim filename As String = ""
-                    Dim cc As New ReportMailer
+                    Dim cc As New cl_skapa.Class1
                     apppath = d.Parent.FullName
                     If rs2("ersätt").Value = 0 Then
                         ' When ersätt is 0, the name gets the date and an unpadded time so

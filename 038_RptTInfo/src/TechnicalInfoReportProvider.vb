@@ -246,6 +246,13 @@ Public Class TechnicalInfoReportProvider
             mybrf = value
         End Set
     End Property
+    Public Property rapportinfo() As cl_skapa.reportdata Implements Rapporter.RapportData.IRapportData.rapportinfo
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As cl_skapa.reportdata)
+        End Set
+    End Property
     ''' <summary>
     ''' Runs one AutoGenRapporter row: rebuilds its SQL, makes the report, delivers it by email,
     ''' printer or portal, then moves Datum to the next run.

@@ -276,6 +276,13 @@ Partial Public Class VacantObjectsReport
             mybrf = Value
         End Set
     End Property
+    Public Property rapportinfo() As cl_skapa.reportdata Implements Rapporter.RapportData.IRapportData.rapportinfo
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As cl_skapa.reportdata)
+        End Set
+    End Property
     ''' <summary>
     ''' Runs one saved scheduled report, delivers it, and moves its next run date forward. The
     ''' result is "code:text". It is "-1:" after a run with rows, "1:" when the query returned none,
