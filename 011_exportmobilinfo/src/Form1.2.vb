@@ -45,6 +45,8 @@ Partial Public Class Form1
             ListView1.Refresh()
 
             ÖppnaDatabas()
+            ' No connection: the licence check failed or the database could not be read (both logged).
+            If conn Is Nothing Then Exit Sub
             Läsdbs()
 
             ' Export runs only when Kollaåtgärder returns True. It opens and closes its own SQL
@@ -206,7 +208,7 @@ Partial Public Class Form1
             testconn = Nothing
 
             testconn = New SqlConnection
-            testconn.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=garlalio"
+            testconn.ConnectionString = "server=" & Mobilserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=garlalio"
 
             testconn.Open()
 

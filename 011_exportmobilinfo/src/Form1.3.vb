@@ -48,7 +48,7 @@ Partial Public Class Form1
             testconn = Nothing
             testconn = New SqlClient.SqlConnection
 
-            testconn.ConnectionString = "server=mobildata.draleto.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=garlalio;Initial Catalog=garlalio"
+            testconn.ConnectionString = "server=" & Mobilserver() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=garlalio;Initial Catalog=garlalio"
 
             testconn.Open()
             SQLuttryck = "SELECT * FROM Mobilinfo_Kunder WHERE KundID = " & kundid & ";"
@@ -880,8 +880,4 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function SqlText(ByVal värde As Object) As String
-        Dim text As String = "" & värde
-        Return text.Replace("'", "''")
-    End Function
 End Class

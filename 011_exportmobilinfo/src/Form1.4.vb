@@ -708,7 +708,7 @@ Partial Public Class Form1
                 RS3.Open(SQL, conn, 2, 3)
 
                 Do While Not RS3.EOF
-                    senastebetlutiddat = c1.GörOmDatum(RS3.Fields("From").Value, Class1.Datumformat.YYYY_MM_DD)
+                    senastebetlutiddat = c1.GörOmDatum(RS3.Fields("From").Value, Class1.Datumformat.ÅrMånadsdatum)
                     txtrad = txtrad + 1
                     ' Inkasso 0 gives the plain label. Any other value adds the (Inkasso) note.
                     If RS3.Fields("Inkasso").Value = 0 Then

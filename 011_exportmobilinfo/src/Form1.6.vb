@@ -15,15 +15,6 @@ Partial Public Class Form1
 #Region "Ägare"
 
     ''' <summary>
-    ''' Returns "" for Nothing or DBNull and doubles single quotes, so the value can sit inside a
-    ''' quoted SQL literal.
-    ''' </summary>
-    Private Function SqlText(value As Object) As String
-        If value Is Nothing OrElse value Is DBNull.Value Then Return ""
-        Return CStr(value).Replace("'", "''")
-    End Function
-
-    ''' <summary>
     ''' Writes the summary rows for owner fastid into Mobilinfo_Ägarinfo and returns False if any
     ''' step throws. The parameter kundid shadows the form field, so the inserts use the value
     ''' passed in. The counter i runs across all sections, so Rad keeps the sections in the order

@@ -124,7 +124,18 @@ Partial Public Class Form1
         Me.Name = GetSetting("Dalrorio", "Användarinformation", "username", "")
         comp = GetSetting("Dalrorio", "Användarinformation", "company", "")
         lic = GetSetting("Dalrorio", "Användarinformation", "productid", "")
-        Kontrollera()
+        ' A key that fails the check stops the export (Kontrollera cannot read a key shorter than its "99-").
+        If lic.Length < 3 OrElse Not Kontrollera() Then
+            Dim rad As ListViewItem = ListView1.Items.Insert(0, Now.ToShortDateString & " " & Now.ToShortTimeString)
+            rad.SubItems.Add("Produktid stämmer inte med Namn och företag. Ingen export görs.")
+            logg.Add(Now.ToShortDateString & " " & Now.ToShortTimeString & " - Produktid stämmer inte med Namn och företag. Ingen export görs.")
+            Savelogg()
+            conn = Nothing
+            Timer1.Enabled = False
+            Me.Visible = True
+            Me.WindowState = FormWindowState.Normal
+            Exit Sub
+        End If
         conn = New ADODB.Connection
         ' When progsetting.SQL is false, the saved path is wrapped in a Jet 4.0 connection string.
         If Not progsetting.SQL Then connstr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";"

@@ -97,7 +97,7 @@ Partial Public Class Form1
                 If uppdelad.Length = 4 Then
                     'Brf-versioner
                     'Hyresgästversioner
-                    ens = uppdelad(3).Substring(0, uppdelad(2).Length - 1)
+                    ens = uppdelad(3).Substring(0, uppdelad(3).Length - 1)
                     enm = uppdelad(2).Substring(0, uppdelad(2).Length - 1)
                     ens = ens - enm - kontrolltal - 1966
 
@@ -151,6 +151,8 @@ Partial Public Class Form1
                             ElseIf ens >= 128 Then
                                 progsetting.hartf = True
                                 ens -= 128
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -192,6 +194,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -233,6 +237,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -275,6 +281,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -316,6 +324,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -357,6 +367,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -398,6 +410,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -439,6 +453,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -481,6 +497,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -533,6 +551,8 @@ Partial Public Class Form1
                             ElseIf ens >= 16 Then
                                 progsetting.harocr = True
                                 ens -= 16
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -574,6 +594,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -615,6 +637,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -656,6 +680,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -697,6 +723,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -738,6 +766,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -779,6 +809,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -818,6 +850,8 @@ Partial Public Class Form1
                                 progsetting.hartf = True
                                 ens -= 128
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -859,6 +893,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -900,6 +936,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -941,6 +979,8 @@ Partial Public Class Form1
                                 ens -= 128
 
 
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True
@@ -988,6 +1028,8 @@ Partial Public Class Form1
                             ElseIf ens >= 16 Then
                                 progsetting.harocr = True
                                 ens -= 16
+                            Else
+                                Exit Do
                             End If
                         Loop
                         Return True

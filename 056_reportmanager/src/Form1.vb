@@ -162,7 +162,7 @@ Partial Public Class Form1
     ''' Hides the window without closing it. The process and Timer1 keep running, and the tray icon
     ''' becomes the only way back.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Me.Visible = False 'döljer formuläret
         NotifyIcon1.Visible = True
         ' The balloon is meant to show for 1500 ms. Windows may still keep it on screen for a time
@@ -174,7 +174,7 @@ Partial Public Class Form1
     ''' Restores a window hidden to the tray. Visible must be set before WindowState, or a minimized
     ''' window comes back as a taskbar button only.
     ''' </summary>
-    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
 
         Me.Visible = True
 
@@ -192,7 +192,7 @@ Partial Public Class Form1
     ''' Shown only on Yes. End stops the process at once, so FormClosing handlers and Dispose calls
     ''' do not run and no further reports are produced.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         'helt stänger ner applicationen om man tycker det
         If MsgBox("Om Ni stänger 'Rapport Manager' så kommer inte rapporterna genereras." & nl & nl & "Avsluta ändå?", vbQuestion Or vbYesNo, "Avsluta") = vbYes Then
             End

@@ -265,6 +265,8 @@ Public Class ActionReportData
         End Set
     End Property
 
+    Property rapportinfo As cl_skapa.reportdata Implements IRapportData.rapportinfo
+
     Property nyckel As String Implements IRapportData.nyckel
         Get
             Return mynyckel

@@ -71,7 +71,7 @@ Public Class AgreementReportProvider
                 mottagare = mottagare.Substring(0, mottagare.Length - 4)
                 mottagare &= ")"
 
-                sqlstr = "SELECT Fastigheter.[Fastighets-ID], Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn AS HONamn, Hyresobjekt.Storlek, HyresobjektTyper.TypNamn"
+                sqlstr = "SELECT Fastigheter.[Fastighets-ID], Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn AS HONamn, Hyresobjekt.Storlek, HyresobjektTyper.TypNamn"
                 sqlstr &= " FROM ((Fastigheter INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN HyresobjektTyper ON Hyresobjekt.[HyresobjektTyp-ID] = HyresobjektTyper.[HyresobjektTyp-ID]"
                 sqlstr &= " WHERE (" & mottagare & ") AND (Hyresobjekt.Tom >= '" & Now.ToShortDateString & "' OR Hyresobjekt.Tom = '____-__-__')"
                 sqlstr &= " ORDER BY Fastighetsägare.Namn, Fastigheter.[Fastighetsägare-ID], Fastigheter.Fastighetsnummer, Fastigheter.[Fastighets-ID], Hyresobjekt.Namn;"

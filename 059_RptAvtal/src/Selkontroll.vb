@@ -45,7 +45,7 @@ Public Class Selkontroll
         Dim max As Integer = 0
         Dim Räknare As Long = 0
         klass.GetValues(selektion, ÄGID, fastid, avtalid, Hyresgästid, shedate, "", selstring, max, _
-        0, Räknare)
+        0, Räknare, Nothing, Nothing, False, False)
         mydate = DateTimePicker1.Value.ToShortDateString().ToString
         myfrom = Now.ToShortDateString
         mytom = Now.ToShortDateString

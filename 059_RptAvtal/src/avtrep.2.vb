@@ -44,7 +44,6 @@ Partial Public Class avtrep
     Private WithEvents Detail As GrapeCity.ActiveReports.SectionReportModel.Detail
     Private WithEvents GroupFooter1 As GrapeCity.ActiveReports.SectionReportModel.GroupFooter
     Private WithEvents PageFooter As GrapeCity.ActiveReports.SectionReportModel.PageFooter
-    Private Property Line As GrapeCity.ActiveReports.SectionReportModel.Line
 
     ''' <summary>
     ''' InitializeComponent creates the sections and controls, so it must run before any of them is

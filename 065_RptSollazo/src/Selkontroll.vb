@@ -34,7 +34,7 @@ Public Class Selkontroll
         Dim SenaDatum As Integer = 0
         Dim Budget As Long = 0
 
-        km.GetValues(selektion, FastId, ÄgId, LagfartsdatumFrån, LagfartsDatumTill, Senastdatum, Uttagskriterier, KategoriSträng, SenaDatum, , Budget)
+        km.GetValues(selektion, FastId, ÄgId, LagfartsdatumFrån, LagfartsDatumTill, Senastdatum, Uttagskriterier, KategoriSträng, SenaDatum, 0, Budget, Nothing, Nothing, False, False)
 
 
         Me.conn = conn

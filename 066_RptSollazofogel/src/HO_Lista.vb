@@ -105,11 +105,8 @@ Partial Public Class HO_Lista
             ' Every category field is blanked before the query, so a category the property lacks
             ' prints empty and is left out of the totals below, which only add non-empty fields.
             TextBox8.Text = ""
-
-            If TextBox20.Text <> "" Then
-                sum_antlok = sum_antlok + CDbl(TextBox20.Text)
-            End If
-
+            HO.Text = ""
+            TextBox20.Text = ""
             TextBox21.Text = ""
             Kat.Text = ""
             TextBox10.Text = ""
@@ -205,7 +202,9 @@ Partial Public Class HO_Lista
 
             ' The group totals are read back from the printed text boxes, so they must hold plain
             ' numbers that convert in the current culture.
-            sum_antlgh = sum_antlgh + CDbl(HO.Text)
+            If HO.Text <> "" Then
+                sum_antlgh = sum_antlgh + CDbl(HO.Text)
+            End If
 
             If TextBox8.Text <> "" Then
                 sum_antlokmoms = sum_antlokmoms + TextBox8.Text
@@ -227,12 +226,12 @@ Partial Public Class HO_Lista
                 sum_kvmlgh = sum_kvmlgh + TextBox10.Text
             End If
 
-            If TextBox19.Text <> "" Then
-                sum_kvmlokmoms = sum_kvmlokmoms + TextBox19.Text
+            If TextBox1.Text <> "" Then
+                sum_kvmlokmoms = sum_kvmlokmoms + TextBox1.Text
             End If
 
-            If TextBox1.Text <> "" Then
-                sum_kvmlok = sum_kvmlok + TextBox1.Text
+            If TextBox19.Text <> "" Then
+                sum_kvmlok = sum_kvmlok + TextBox19.Text
             End If
 
             If TextBox2.Text <> "" Then
@@ -243,12 +242,12 @@ Partial Public Class HO_Lista
                 sum_hyralgh = sum_hyralgh + TextBox13.Text
             End If
 
-            If TextBox18.Text <> "" Then
-                sum_hyralokmoms = sum_hyralokmoms + TextBox18.Text
+            If TextBox5.Text <> "" Then
+                sum_hyralokmoms = sum_hyralokmoms + TextBox5.Text
             End If
 
-            If TextBox5.Text <> "" Then
-                sum_hyralok = sum_hyralok + TextBox5.Text
+            If TextBox18.Text <> "" Then
+                sum_hyralok = sum_hyralok + TextBox18.Text
             End If
 
             If TextBox6.Text <> "" Then

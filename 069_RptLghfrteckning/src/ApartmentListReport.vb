@@ -38,8 +38,6 @@ Public Class ApartmentListReport
             Dim villkor As String = "("
 
             If ägcoll Is Nothing = False Then
-                progsettings.genereraautorapport_mottagare = villkor
-
                 For Each ägare In ägcoll
                     villkor = villkor & "((Fastighetsägare.[Fastighetsägare-ID])=" & ägare.ID & ") OR "
                 Next
@@ -47,6 +45,7 @@ Public Class ApartmentListReport
                 ' For IDs 3 and 7 this gives "(((...)=3) OR ((...)=7))".
                 villkor = villkor.Substring(0, villkor.Length - 4)
                 villkor = villkor & ")"
+                progsettings.genereraautorapport_mottagare = villkor
                 SQLstring = "SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn AS HONamn, Hyresobjekt.Lghnr, Hyresobjekt.Lghnr, Hyresobjekt.altan, Hyresobjekt.balkong, Hyresobjekt.Våning, Fråga10.Värde AS Andelstal, Föreningsuppgifter.ekonomiskplan, Hyresobjekt.Storlek, Hyresobjekt.insats, HyresobjektTyper.TypNamn, FastighetsAdresser.Gata, FastighetsAdresser.Postnr, FastighetsAdresser.Ort"
                 ' The LEFT JOIN keeps units that have no share valid on the date; their Andelstal
                 ' is null.

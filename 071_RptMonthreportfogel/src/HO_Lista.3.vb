@@ -16,7 +16,6 @@ Partial Public Class HO_Lista
             connobj = value
         End Set
     End Property
-    Public Property progversion As String
 
     Private Sub PageFooter_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageFooter.Format
 

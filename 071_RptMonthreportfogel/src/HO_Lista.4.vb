@@ -428,7 +428,7 @@ Partial Public Class HO_Lista
                     tempvarde += CType(rs.Fields("AntalförSkapadNär").Value, Double)
                     rs.MoveNext()
                 Loop
-                TextBox12.Text = tempvarde
+                TextBox9.Text = tempvarde
                 rs.Close()
                 rs = Nothing
 

@@ -5,18 +5,6 @@ Imports GrapeCity.ActiveReports.SectionReportModel
 Partial Public Class HO_Lista
     Inherits GrapeCity.ActiveReports.SectionReport
 
-    Private Property TextBox7 As TextBox
-    Private Property TextBox14 As TextBox
-    Private Property TextBox15 As TextBox
-    Private Property TextBox16 As TextBox
-    Private Property TextBox17 As TextBox
-    Private Property TextBox23 As TextBox
-    Private Property TextBox24 As TextBox
-    Private Property TextBox25 As TextBox
-    Private Property TextBox26 As TextBox
-    Private Property TextBox27 As TextBox
-    Private Property TextBox28 As TextBox
-    Private Property TextBox29 As TextBox
 
     Public Property progversion() As String
         Get

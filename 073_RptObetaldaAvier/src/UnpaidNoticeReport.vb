@@ -229,7 +229,7 @@ Public Class UnpaidNoticeReport
         End Get
     End Property
 
-    Public Property Avtcol() As cl_skapa.AvtalCollection
+    Public Property Avtcol() As cl_skapa.AvtalCollection Implements Rapporter.RapportData.IRapportData.Avtcol
         Get
             Return myavtcol
         End Get

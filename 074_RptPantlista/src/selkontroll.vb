@@ -35,7 +35,7 @@ Public Class Selkontroll
         Dim debID As Long = -2
         Dim rek, injust, psk As Boolean
 
-        c.GetValues(selektion, lghetsID, innehID, fastID, ändrID, fromdatum, infotext, tilldatum, period, , debID,,, rek, injust, psk)
+        c.GetValues(selektion, lghetsID, innehID, fastID, ändrID, fromdatum, infotext, tilldatum, period, 0, debID, Nothing, Nothing, rek, injust)
 
         ' Assumes the first eight characters are year, month and separators (yyyy-MM-dd), so
         ' appending "01" gives the first day of that month; a shorter string throws.

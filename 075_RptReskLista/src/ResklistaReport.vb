@@ -134,7 +134,7 @@ Public Class ResklistaReport
 
 
     End Function
-    Public Property Conn() As ADODB.Connection
+    Public Property Conn() As ADODB.Connection Implements Rapporter.RapportData.IRapportData.Conn
         Get
             Return connobj
         End Get
@@ -150,7 +150,7 @@ Public Class ResklistaReport
             myhg = Value
         End Set
     End Property
-    Public Function GetRapportSelektering(ByVal connection As ADODB.Connection, Optional ByVal selektion As String = "") As System.Windows.Forms.Control
+    Public Function GetRapportSelektering(ByVal connection As ADODB.Connection, Optional ByVal selektion As String = "") As System.Windows.Forms.Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
 
         Conn = connection
         If myselektering Is Nothing Then
@@ -181,7 +181,7 @@ Public Class ResklistaReport
             myavtcol = Value
         End Set
     End Property
-    Public Function GetRapport(ByVal connection As ADODB.Connection, Optional ByVal showmess As Boolean = True) As GrapeCity.ActiveReports.SectionReport
+    Public Function GetRapport(ByVal connection As ADODB.Connection, Optional ByVal showmess As Boolean = True) As GrapeCity.ActiveReports.SectionReport Implements Rapporter.RapportData.IRapportData.GetRapport
 
         Conn = connection
         If Not myselektering Is Nothing Then

@@ -82,8 +82,8 @@ Public Class SelKontroll
         ' gathered on PopupClose.
         ComboTree1.SelectionClosesPopup = False
         ComboTree2.SelectionClosesPopup = False
-        Dim myomr As cl_skapa.Fastighetsområde
-        Dim myno As cl_skapa.RpgFastighetsområdeNod
+        Dim myomr As cl_skapa.område
+        Dim myno As DevComponents.AdvTree.Node
 
 
         Dim myNode As DevComponents.AdvTree.Node

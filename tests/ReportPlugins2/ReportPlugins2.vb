@@ -1,0 +1,1 @@
+' ReportPlugins2 has no code of its own; see ReportPlugins2.vbproj.
