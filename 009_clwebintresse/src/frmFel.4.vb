@@ -135,7 +135,7 @@ Partial Public Class frmFel
         Dim sitem As ListViewItem = Nothing
         Dim sfält As intressefält = Nothing
 
-        Dim clFunk As cl_skapa.Class1 = New Class1
+        Dim clFunk As cl_skapa.Class1 = New cl_skapa.Class1
         Dim sorterafält As intressefält = Nothing
         Dim antalgrupper As Integer = 0
         Dim grupp As Integer = 0

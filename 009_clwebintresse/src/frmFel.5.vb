@@ -667,6 +667,7 @@ Partial Public Class frmFel
                         End If
                     Next
 
+                    importerade += lyckades
                     If lyckades > 0 Then
                         MsgBox(lyckades & " intresseanmälningar sparades.", MsgBoxStyle.Information, "Klart")
                     End If

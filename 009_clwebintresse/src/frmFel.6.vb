@@ -137,7 +137,7 @@ Partial Public Class frmFel
                 ' becomes "Namn:Anna;Tel:123". If fältarr is empty, str is "" and this throws, so
                 ' every row is reported as bad.
                 intresse.value = str.Substring(0, str.Length - 1)
-                For Each val In vals
+                For Each val As String In vals
                     item.SubItems.Add(val)
                 Next
                 nya = nya + 1
@@ -298,7 +298,7 @@ Partial Public Class frmFel
         Dim hittad As Boolean = False
         Dim hittadfält As intressefält = Nothing
         Dim hittadplats As Integer = 0
-        Dim gr As New Class1
+        Dim gr As New cl_skapa.Class1
         Dim selectedrubrik As intressefält = Nothing
         Dim fältplats As Integer = 0
         Dim rubriker As Integer = 0

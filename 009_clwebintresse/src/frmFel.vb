@@ -40,6 +40,8 @@ Partial Class frmFel
     Public progsetting As cl_skapa.progsettings
     Public hgcoll As cl_skapa.HGCollection
     Public sökande As cl_skapa.sökandecoll
+    ''' <summary>Applications saved by the import step (Class1.VisaFel tells its caller).</summary>
+    Public importerade As Integer = 0
 
     ''' <summary>
     ''' Dispose below does not close conn, mysqlconn or sqlconn, so they stay open after the form is

@@ -54,7 +54,7 @@ Public Class SelKontroll
         End While
         fastrs.Close()
         fastrs = Nothing
-        If ComboBox2.Items.Count > 1 Then
+        If ComboBox2.Items.Count > 0 Then
             ComboBox2.SelectedIndex = 0
         End If
         If Not progsettings.egenkontoplan Then

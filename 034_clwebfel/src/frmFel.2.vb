@@ -35,12 +35,12 @@ Partial Public Class frmFel
                 If CheckUser(TextBoxX1.Text.Trim, TextBoxX2.Text.Trim) Then
                     'Uppdatera bara om det faktiskt existerar en användare som vi är inloggade med
                     If CheckBoxX3.Checked Then
-                        UtförSQLUttryck("UPDATE garlalio.Fel_Kunder SET [Epostutskick] = -1 WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@KundID", TextBoxX1.Text.Trim))
+                        UtförSQLUttryck("UPDATE dinafastighet.Fel_Kunder SET [Epostutskick] = -1 WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@KundID", TextBoxX1.Text.Trim))
                     End If
                     If Not CheckBoxX3.Checked Then
-                        UtförSQLUttryck("UPDATE garlalio.Fel_Kunder SET [Epostutskick] = 0 WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@KundID", TextBoxX1.Text.Trim))
+                        UtförSQLUttryck("UPDATE dinafastighet.Fel_Kunder SET [Epostutskick] = 0 WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@KundID", TextBoxX1.Text.Trim))
                     End If
-                    UtförSQLUttryck("UPDATE garlalio.Fel_Kunder SET [Epost] = @Epost WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@Epost", TextBoxX6.Text.Trim), New SqlParameter("@KundID", TextBoxX1.Text.Trim))
+                    UtförSQLUttryck("UPDATE dinafastighet.Fel_Kunder SET [Epost] = @Epost WHERE (KundID = @KundID)", sqlconn, New SqlParameter("@Epost", TextBoxX6.Text.Trim), New SqlParameter("@KundID", TextBoxX1.Text.Trim))
                 End If
             End If
 
@@ -58,7 +58,7 @@ Partial Public Class frmFel
         Dim lvw As ListViewItem
 
         Me.Cursor = Cursors.WaitCursor
-        SqlString = "SELECT * FROM garlalio.Fel_Objekt WHERE KundID = @KundID ORDER BY Hyresobjektsnr;"
+        SqlString = "SELECT * FROM dinafastighet.Fel_Objekt WHERE KundID = @KundID ORDER BY Hyresobjektsnr;"
 
         Dim kmdr As New SqlCommand(SqlString, sqlconn)
         kmdr.Parameters.AddWithValue("@KundID", TextBoxX1.Text.Trim)
@@ -281,7 +281,7 @@ Partial Public Class frmFel
         Dim sqldtr As SqlDataReader = Nothing
         Dim sqlstring As String = ""
 
-        sqlstring = "SELECT * FROM garlalio.Fel_Kunder WHERE KundID = @KundID AND Lösenord = @Losenord;"
+        sqlstring = "SELECT * FROM dinafastighet.Fel_Kunder WHERE KundID = @KundID AND Lösenord = @Losenord;"
 
         Try
             Dim kmdr As New SqlCommand(sqlstring, sqlconn)

@@ -28,7 +28,7 @@ Public Class InternalCustomerReport
         End Set
     End Property
 
-    Public Function GetRapport(conn As ADODB.Connection, Optional showmess As Boolean = True) As DataDynamics.ActiveReports.ActiveReport3 Implements Rapporter.RapportData.IRapportData.GetRapport
+    Public Function GetRapport(conn As ADODB.Connection, Optional showmess As Boolean = True) As GrapeCity.ActiveReports.SectionReport Implements Rapporter.RapportData.IRapportData.GetRapport
         Dim vett As New Form1
         ' ShowDialog is modal, so GetRapport does not return until staff close the customer
         ' dialog.
@@ -39,7 +39,7 @@ Public Class InternalCustomerReport
     End Function
 
 
-    Public Function GetRapportSelektering(conn As ADODB.Connection, Optional ägid As Long = 0, Optional fastid As Long = 0, Optional hoid As Long = 0, Optional hgid As Long = 0, Optional dat As Rapporter.Rapportdatum = Nothing) As System.Windows.Forms.Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
+    Public Function GetRapportSelektering(conn As ADODB.Connection, Optional selektion As String = "") As System.Windows.Forms.Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
         ' Returning Nothing means this entry offers no selection panel.
         Return Nothing
     End Function
@@ -103,6 +103,13 @@ Public Class InternalCustomerReport
 
         End Set
     End Property
+
+    ' The host's interface (014 RapportData.IRapportData) also asks for these; this entry prints no report.
+    Public Property Conn As ADODB.Connection Implements Rapporter.RapportData.IRapportData.Conn
+    Public Property rapportinfo As cl_skapa.reportdata Implements Rapporter.RapportData.IRapportData.rapportinfo
+    Public Function PrintRapport(conn As ADODB.Connection, sqlexp As String, dat As String, from As String, tom As String, selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
+        Return ""
+    End Function
 
 #End Region
 End Class

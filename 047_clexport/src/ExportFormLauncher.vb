@@ -8,7 +8,7 @@ Imports System.collections.generic
 ''' <summary>
 ''' Set every public field before calling VisaFel or VisaMark; each call assigns them to a new form.
 ''' </summary>
-Public Class ExportFormLauncher
+Public Class Class1 ' joined: Dalrorio calls this launcher cl_export.Class1 (formerly ExportFormLauncher)
     Public progsettings As cl_skapa.progsettings
     Public conn As ADODB.Connection
     Public ägcoll As cl_skapa.ÄGCollection

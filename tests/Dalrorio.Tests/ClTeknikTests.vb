@@ -24,7 +24,6 @@ Public Class ClTeknikTests
         conn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "teknik.mdb") & ";")
         Dim creator As New cl_sql.DatabaseCreator
         creator.Skapatabeller(conn)
-        TabellerSomSchematSaknar()
         prog.databaspath = mapp & Path.DirectorySeparatorChar
         teknik.Conn = conn
         teknik.progsetting = prog
@@ -49,40 +48,6 @@ Public Class ClTeknikTests
             Directory.Delete(mapp, True)
         Catch ex As IOException
         End Try
-    End Sub
-
-    ' The tables and columns that 008's code reads and writes and that Skapatabeller (022) does
-    ' not make yet, as the code writes them: new tables, new columns, and Åtgärdskoder /
-    ' Åtgärdsregler whose key column the code has as Kod-ID / Regel-ID.
-    Private Sub TabellerSomSchematSaknar()
-        For Each kolumn As String In New String() {
-                "Felanmälningar ADD [Löpnr] nvarchar(10)", "Felanmälningar ADD [Adress-ID] int DEFAULT 0",
-                "Felanmälningar ADD [Ansvarig_Extern] int DEFAULT 0", "Felanmälningar ADD [Ansvarig_Användare] int DEFAULT 0",
-                "Felanmälningar ADD [extracheckbox] smallint DEFAULT 0", "Felanmälningar ADD [extracheckboxtext] ntext",
-                "Felanmälningar ADD [villhaepost] smallint DEFAULT 0", "Felbilder ADD [visaimobil] smallint DEFAULT 0",
-                "Besiktning ADD [hg1epost] nvarchar(50)", "Besiktning ADD [hg2epost] nvarchar(50)",
-                "Besiktning ADD [ansvarig_extern] int DEFAULT 0", "Besiktning ADD [ansvarig_användare] int DEFAULT 0",
-                "Åtgärder ADD [Rumsdel-ID] int DEFAULT 0", "Åtgärder ADD [Utrustning-ID] int DEFAULT 0",
-                "Åtgärder ADD [Ansvarig_Användare] int DEFAULT 0", "Åtgärder ADD [Ansvarig_Extern] int DEFAULT 0",
-                "Hyresobjektsutrustning ADD [From] nvarchar(10)", "Hyresobjektsutrustning ADD [SkapadNär] nvarchar(25)",
-                "Hyresobjektsutrustning ADD [SkapadAv] int DEFAULT 0",
-                "Nycklar ADD [antal] int DEFAULT 0", "Nycklar ADD [utlämnadavextid] int DEFAULT 0"}
-            conn.Execute("ALTER TABLE " & kolumn)
-        Next
-        conn.Execute("DROP TABLE Åtgärdskoder")
-        conn.Execute("DROP TABLE Åtgärdsregler")
-        For Each tabell As String In New String() {
-                "Åtgärdskoder ([Kod-ID] int IDENTITY(1, 1), [Namn] nvarchar(100), [Beskrivning] nvarchar(255), [Regel-ID] int DEFAULT 0, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0, [Låstav] int DEFAULT 0)",
-                "Åtgärdsregler ([Regel-ID] int IDENTITY(1, 1), [Aktion] int DEFAULT 0, [Utrustning-ID] int DEFAULT 0, [Rumsdel-ID] int DEFAULT 0, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)",
-                "Besiktningsrumsdelar ([Besrumsdel-ID] int IDENTITY(1, 1), [Bes-ID] int DEFAULT 0, [Rum-ID] int DEFAULT 0, [Rumsdel-ID] int DEFAULT 0, [utlåtande] smallint DEFAULT 0, [notering] nvarchar(255), [SistaBesrumsdel-ID] int DEFAULT 0)",
-                "Besiktningsutrustning ([Besutr-ID] int IDENTITY(1, 1), [Bes-ID] int DEFAULT 0, [Rum-ID] int DEFAULT 0, [Utrustning-ID] int DEFAULT 0, [utlåtande] smallint DEFAULT 0, [notering] nvarchar(255), [SistaBesutr-ID] int DEFAULT 0)",
-                "Rondhändelsetyper ([Rondhändelsetyp-ID] int IDENTITY(1, 1), [Namn] nvarchar(50), [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)",
-                "Rondering ([Rondering-ID] int IDENTITY(1, 1), [Rondhändelsetyp-ID] int DEFAULT 0, [Datum] nvarchar(25), [Beskrivning] nvarchar(255), [Fastighets-ID] int DEFAULT 0, [Intervall] int DEFAULT 0, [Intervalltyp] int DEFAULT 0, [Visaunderkomihåg] smallint DEFAULT 0, [Visanär] int DEFAULT 0, [Användar-ID] int DEFAULT 0, [Kontakt-ID] int DEFAULT 0, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)",
-                "Ronderingshändelse ([Rondhändelse-ID] int IDENTITY(1, 1), [Rondering-ID] int DEFAULT 0, [Datum] nvarchar(25), [Planerad] nvarchar(25), [utförd] smallint DEFAULT 0, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)",
-                "Ronderingsnoteringar ([Rondering-ID] int DEFAULT 0, [Rondhändelse-ID] int DEFAULT 0, [Datum] nvarchar(25), [Notering] ntext, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)",
-                "Ronderingsdokument ([Rondering-ID] int DEFAULT 0, [Rondhändelse-ID] int DEFAULT 0, [Datum] nvarchar(25), [Dokument-ID] int DEFAULT 0, [SkapadNär] nvarchar(25), [SkapadAv] int DEFAULT 0)"}
-            conn.Execute("CREATE TABLE " & tabell)
-        Next
     End Sub
 
     ' Adds one row (column, value pairs) and returns the value of the key column.

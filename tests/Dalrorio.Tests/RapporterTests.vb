@@ -21,9 +21,6 @@ Public Class RapporterTests
     Public Sub New()
         conn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(dir, "rapporter.mdb") & ";")
         Call New cl_sql.DatabaseCreator().Skapatabeller(conn)
-        ' Skapatabeller has no AutoGenRapporter yet: the columns frmautoRapport writes (and the plug-ins' PrintRapport
-        ' reads) are made here until the schema holds them.
-        conn.Execute("CREATE TABLE AutoGenRapporter ([Auto-ID] int IDENTITY(1, 1), [Rapport] nvarchar(255), [ersätt] smallint DEFAULT 0, [visningsnamn] nvarchar(255), [Datum] nvarchar(10), [Tid] nvarchar(10), [intervall] nvarchar(50), [parametrar] ntext, [rappdatum] nvarchar(10), [rappfrom] nvarchar(10), [rapptom] nvarchar(10), [rappsql] ntext, [dagar] int DEFAULT 0, [månader] int DEFAULT 0, [SkapadAv] int DEFAULT 0, [Media] nvarchar(10), [mottagare] nvarchar(255), [mapp] nvarchar(255))")
         conn.Execute("INSERT INTO Settings (egnarapporter, epostval, smtp, smtp_default, smtp_port, smtp_useaut, smtp_user, smtp_passw, SSL) VALUES ('', 0, '127.0.0.1', 0, 0, 0, '', '', 0)")
         conn.Execute("INSERT INTO Fastighetsägare (Namn) VALUES ('Brf Testgården')")
         prog.stegversion = 2
@@ -178,7 +175,7 @@ Public Class RapporterTests
         Dim oldNamn As String = GetSetting("Dalrorio", "Minaobjekt", "epostnamn", "")
         Dim oldDir As String = Environment.CurrentDirectory
         Try
-            Threading.Thread.Sleep(1500)
+            WaitForPort(port)
             conn.Execute("UPDATE Settings SET smtp_port = " & port)
             SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
             SaveSetting("Dalrorio", "Minaobjekt", "epostnamn", "Förvaltaren")
@@ -195,7 +192,7 @@ Public Class RapporterTests
                     frm.Close()
                 End Try
             End Using
-            Dim until As Date = Now.AddSeconds(10)
+            Dim until As Date = Now.AddSeconds(30)
             While Not Inkommet(received).Contains("styrelsen@test.local") AndAlso Now < until
                 Threading.Thread.Sleep(100)
             End While
