@@ -180,6 +180,7 @@ Public Class RapporterTests
             SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
             SaveSetting("Dalrorio", "Minaobjekt", "epostnamn", "Förvaltaren")
             SaveSetting("Dalrorio", "Minaobjekt", "epostmottagare", "styrelsen@test.local")
+            Dim sparad As String = ""
             Using answer As New DialogAnswerer
                 answer.CheckAllRecipients = True
                 Dim frm As Rapporter.frmRapporter = ÖppnaRapporter()
@@ -188,6 +189,7 @@ Public Class RapporterTests
                     ' The file dialog starts in the current folder.
                     Environment.CurrentDirectory = dir
                     CType(Friendly(frm, "Button7"), Button).PerformClick()
+                    sparad = CType(Friendly(frm, "SaveFileDialog1"), SaveFileDialog).FileName
                 Finally
                     frm.Close()
                 End Try
@@ -199,7 +201,8 @@ Public Class RapporterTests
             Assert.Contains("styrelsen@test.local", Inkommet(received))
             ' The report goes as the PDF the user saved (the dialog offers the report's name).
             Assert.Contains("application/pdf", Inkommet(received))
-            Assert.True(File.Exists(Path.Combine(dir, TestÄgarRapport.Namn & ".pdf")))
+            Assert.Equal(TestÄgarRapport.Namn & ".pdf", Path.GetFileName(sparad))
+            Assert.True(File.Exists(sparad))
         Finally
             SaveSetting("Dalrorio", "Minaobjekt", "epost", oldFrom)
             SaveSetting("Dalrorio", "Minaobjekt", "epostnamn", oldNamn)
