@@ -28,11 +28,12 @@ Partial Public Class Class1
             utdatum = "Error"
         Else
             år = dat.Substring(0, 4)
-            ' Period forms: yyyyMM for ÅÅÅÅMM and ÅrMånad, yyyyMMdd, and the program's own yyyy-MM-dd.
+            ' Period forms: yyyyMM for ÅÅÅÅMM and ÅrMånad, yyyy-MM, yyyyMMdd, and the program's own yyyy-MM-dd.
             Select Case typformat
                 Case Datumformat.ÅÅÅÅMM, Datumformat.ÅrMånad : Return CDate(dat).ToString("yyyyMM")
+                Case Datumformat.Månad : Return CDate(dat).ToString("yyyy-MM")
                 Case Datumformat.ÅÅÅÅMMDD : Return CDate(dat).ToString("yyyyMMdd")
-                Case Datumformat.ÅrMånadsdatum, Datumformat.interntdatum : Return CDate(dat).ToString("yyyy-MM-dd")
+                Case Datumformat.ÅrMånadsdatum, Datumformat.interntdatum, Datumformat.année_månad_datum : Return CDate(dat).ToString("yyyy-MM-dd")
             End Select
 
             ' If typformat matches none of the three formats, or the month is not 01–12, utdatum

@@ -13,6 +13,10 @@ Partial Public Class Class1
         ÅÅÅÅMMDD = 6
         ÅrMånadsdatum = 7
         interntdatum = 8
+        Månad = 9
+        année_månad_datum = 10
+        ' The year-month period of a deposit notice (055 frmBetalningar), the same form as ÅÅÅÅMM.
+        åållmm = ÅÅÅÅMM
 
     End Enum
 

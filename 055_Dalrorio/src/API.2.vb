@@ -173,11 +173,11 @@ Partial Module API
                                     fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
                                 ElseIf rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > sen Or rs.Fields("Tomdatum").Value = "____-__-__") Then
-                                    löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, sen) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(sen)) + 1
                                     fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
                                 ElseIf rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= psok Then ' tomdatum
-                                    löpdagar = DateDiff(DateInterval.Day, psok, rs.Fields("Tomdatum").Value) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("Tomdatum").Value)) + 1
                                     fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
                                 ElseIf (rs.Fields("Tomdatum").Value >= sen Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= psok Then ' tomdatum
@@ -254,11 +254,11 @@ Partial Module API
                                 mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
                             ElseIf rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > sen Or rs.Fields("Tomdatum").Value = "____-__-__") Then
-                                löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, sen) + 1
+                                löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(sen)) + 1
                                 mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
                             ElseIf rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= psok Then
-                                löpdagar = DateDiff(DateInterval.Day, psok, rs.Fields("Tomdatum").Value) + 1
+                                löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("Tomdatum").Value)) + 1
                                 mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
                             ElseIf (rs.Fields("Tomdatum").Value >= sen Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= psok Then
@@ -308,13 +308,13 @@ Partial Module API
 
                         'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                         If avt.index.from > psok.ToString And avt.index.from < sen.ToString And avt.index.tom > psok.ToString And avt.index.tom < sen.ToString And avt.index.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
-                            löpdagar = DateDiff(DateInterval.Day, avt.index.from, avt.index.tom) + 1
+                            löpdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf avt.index.from > psok.ToString And avt.index.from < sen.ToString And (avt.index.tom > sen.ToString Or avt.index.tom = "____-__-__") Then ' eller slutar aldrig?
-                            löpdagar = DateDiff(DateInterval.Day, avt.index.from, sen) + 1
+                            löpdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(sen)) + 1
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf avt.index.tom > psok.ToString And avt.index.tom < sen.ToString And avt.index.tom <> "____-__-__" And avt.index.from <= psok.ToString Then
-                            löpdagar = DateDiff(DateInterval.Day, psok, avt.index.tom) + 1 ' slutar sista dagarna av denna månad?
+                            löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.index.tom)) + 1 ' slutar sista dagarna av denna månad?
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf (avt.index.tom >= sen.ToString Or avt.index.tom = "____-__-__") And avt.index.from <= psok.ToString Then ' slutar aldrig?
                             mo = (fm / avt.månader)
@@ -327,13 +327,13 @@ Partial Module API
 
                                 'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                                 If avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom < sen.ToString And avt.kommandeindex.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
-                                    löpdagar = DateDiff(DateInterval.Day, avt.kommandeindex.from, avt.kommandeindex.tom) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                                     mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ElseIf avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And (avt.kommandeindex.tom > sen.ToString Or avt.kommandeindex.tom = "____-__-__") Then ' eller slutar aldrig?
-                                    löpdagar = DateDiff(DateInterval.Day, avt.kommandeindex.from, sen) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(sen)) + 1
                                     mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ElseIf avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom < sen.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= psok.ToString Then
-                                    löpdagar = DateDiff(DateInterval.Day, psok, avt.kommandeindex.tom) + 1 ' slutar sista dagarna av denna månad?
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.kommandeindex.tom)) + 1 ' slutar sista dagarna av denna månad?
                                     mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ElseIf (avt.kommandeindex.tom >= sen.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= psok.ToString Then ' slutar aldrig?
                                     mo = (fm / avt.månader)
@@ -405,13 +405,13 @@ Partial Module API
 
                         'börjar perioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                         If avt.From > psok.ToString And avt.From < sen.ToString And avt.Tom > psok.ToString And avt.Tom < sen.ToString And avt.Tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
-                            löpdagar = DateDiff(DateInterval.Day, avt.From, avt.Tom) + 1
+                            löpdagar = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf avt.From > psok.ToString And avt.From < sen.ToString And (avt.Tom > sen.ToString Or avt.Tom = "____-__-__") Then ' eller slutar aldrig?
-                            löpdagar = DateDiff(DateInterval.Day, avt.From, sen) + 1
+                            löpdagar = DateDiff(DateInterval.Day, CDate(avt.From), CDate(sen)) + 1
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf avt.Tom > psok.ToString And avt.Tom < sen.ToString And avt.Tom <> "____-__-__" And avt.From <= psok.ToString Then
-                            löpdagar = DateDiff(DateInterval.Day, psok, avt.Tom) + 1 ' slutar sista dagarna av denna månad?
+                            löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.Tom)) + 1 ' slutar sista dagarna av denna månad?
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf (avt.Tom >= sen.ToString Or avt.Tom = "____-__-__") And avt.From <= psok.ToString Then ' slutar aldrig?
                             mo = (fm / avt.månader)
@@ -548,11 +548,11 @@ Partial Module API
                                     fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
                                 ElseIf rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > sen Or rs.Fields("TillTom").Value = "____-__-__") Then
-                                    löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, sen) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(sen)) + 1
                                     fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
                                 ElseIf rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__" And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
-                                    löpdagar = DateDiff(DateInterval.Day, psok, rs.Fields("TillTom").Value) + 1
+                                    löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("TillTom").Value)) + 1
                                     fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                     ts1 = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
                                 ElseIf (rs.Fields("TillTom").Value >= sen Or rs.Fields("TillTom").Value = "____-__-__") And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
@@ -599,14 +599,14 @@ Partial Module API
                                 aviges.radfrom = rs.Fields("TillFrom").Value
                                 aviges.radtom = rs.Fields("TillTom").Value
                             ElseIf rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > sen Or rs.Fields("TillTom").Value = "____-__-__") Then
-                                löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, sen) + 1
+                                löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(sen)) + 1
                                 fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
                                 aviges.radfrom = rs.Fields("TillFrom").Value
                                 aviges.radtom = rs.Fields("TillTom").Value
 
                             ElseIf rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__" And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
-                                löpdagar = DateDiff(DateInterval.Day, psok, rs.Fields("TillTom").Value) + 1
+                                löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("TillTom").Value)) + 1
                                 fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
                                 aviges.radfrom = rs.Fields("TillFrom").Value

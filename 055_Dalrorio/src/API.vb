@@ -3,6 +3,10 @@ Imports ADODB
 Partial Module API
     ''' <summary>The line break the program's messages and slip texts join lines with.</summary>
     Public Const API_NL As String = vbCrLf
+    ''' <summary>The notice batch the joint-notice functions build (API_Avier).</summary>
+    Friend MyAviBatch As Avisering.Avibatch
+    ''' <summary>user32's DrawText, which GetTextWidth measures text with.</summary>
+    Private Declare Auto Function DrawText Lib "user32" (ByVal hDC As IntPtr, ByVal lpStr As String, ByVal nCount As Integer, ByRef lpRect As RECT, ByVal wFormat As Integer) As Integer
 
 
 #Region "Klasser och deklarationer"
