@@ -84,6 +84,8 @@ Namespace ADODB
         '     added below for Jet's ISNULL(x) (-1/0) and SQL Server's ISNULL(x, y) (x, or y for Null).
         '  7. A plain name after "Table." is put in brackets ("BRFÄgare.From" → "BRFÄgare.[From]"), as
         '     Jet reads any word there as a column name and SQLite does not take keywords there.
+        '  8. In "UPDATE T SET T.col = …" the "T." before the columns set is dropped (Jet takes it,
+        '     SQLite takes a plain column name there).
         ' Other functions SQLite lacks are added to it instead of rewritten (classes below):
         '  VAL(text) (Jet), LEN(text).
         ' "ALTER TABLE t ADD [COLUMN] c", "[bracketed names]", IIF, "Is Null", nested Jet joins
@@ -104,8 +106,19 @@ Namespace ADODB
             Dim sb As New StringBuilder(sql.Length + 32)
             Dim i As Integer = 0
             Dim prevWord As String = ""
+            Dim updTable As String = Nothing, inSet As Boolean = False
             While i < toks.Count
                 Dim t As String = toks(i)
+                If String.Equals(first, "UPDATE", StringComparison.OrdinalIgnoreCase) Then
+                    ' 8. the updated table's name before a column of its SET clause
+                    If updTable Is Nothing AndAlso IsName(t) AndAlso Not String.Equals(t, "UPDATE", StringComparison.OrdinalIgnoreCase) Then updTable = t.Trim("["c, "]"c)
+                    If String.Equals(t, "SET", StringComparison.OrdinalIgnoreCase) Then inSet = True
+                    If String.Equals(t, "WHERE", StringComparison.OrdinalIgnoreCase) Then inSet = False
+                    If inSet AndAlso i + 1 < toks.Count AndAlso toks(i + 1) = "." AndAlso String.Equals(t.Trim("["c, "]"c), updTable, StringComparison.OrdinalIgnoreCase) Then
+                        i += 2
+                        Continue While
+                    End If
+                End If
                 ' 1. [dbo]. / dbo.
                 If (String.Equals(t, "dbo", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(t, "[dbo]", StringComparison.OrdinalIgnoreCase)) AndAlso i + 1 < toks.Count AndAlso toks(i + 1) = "." Then
                     i += 2
