@@ -11,6 +11,9 @@ Public Class avtal
     Public Property Nr As String = ""
     Public Property From As String = ""
     Public Property Tom As String = "____-__-__"
+    ' The limits a new contract's dates must keep (Skapa's contract step): empty means no limit.
+    Public Property EarlyFrom As String = ""
+    Public Property LatestTom As String = ""
     Public Property månader As Integer = 12
     Public Property Hyra As Double
     Public Property Procent As Double

@@ -201,6 +201,18 @@ Partial Public Class frmÖverlåtelse
         Next
     End Sub
 
+    ' "..." beside the code list: a new surcharge code (cl_skapa's dialog), offered in both lists and chosen.
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim sekol As New cl_skapa.Class1
+        sekol.Conn = conn
+        sekol.progsetting = progsettings
+        Dim kod As cl_skapa.Koder = sekol.Add_Kod()
+        If kod Is Nothing Then Exit Sub
+        ComboBox1.Items.Add(kod)
+        ComboBox2.Items.Add(kod)
+        ComboBox1.SelectedItem = kod
+    End Sub
+
     ' Panel_inl3: Nästa waits for a code and an amount when a fixed cost is added.
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged, ComboBox2.SelectedIndexChanged, TextBox1.TextChanged
         If CurrentPanel Is Panel_inl3 Then LoadPanelProperties(Panel_inl3)

@@ -1025,6 +1025,7 @@ Partial Class Avisera
         Me.Label1.Location = New System.Drawing.Point(8, 6)
         Me.Label1.Size = New System.Drawing.Size(600, 22)
         Me.Label1.Font = New System.Drawing.Font(Me.Font, System.Drawing.FontStyle.Bold)
+        Me.Label1.Text = "Avisering"
         Me.Label33.Location = New System.Drawing.Point(8, 30)
         Me.Label33.Size = New System.Drawing.Size(600, 20)
         Me.Controls.Add(Me.Label1)
@@ -1056,6 +1057,7 @@ Partial Class Avisera
         Next
         Me.ListView2.CheckBoxes = True
         Me.ListView4.CheckBoxes = True
+        Me.ListView3.CheckBoxes = True
         Me.ListView8.CheckBoxes = True
         Me.ListView10.CheckBoxes = True
         Me.TreeView1.CheckBoxes = True

@@ -89,9 +89,9 @@ Partial Public Class Avisera
         Loop
         rs.Close()
         rs = New Recordset
-        rs.Open("SELECT Avirader.[Avi-ID], Avirader.Belopp FROM Avirader WHERE Avirader.Journal = 0 AND Avirader.Aviseringsrad = 0;", connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        rs.Open("SELECT [Avi-ID], Belopp1 FROM Avirader WHERE Journal = 0 AND (betalning = 1 OR kreditering = 1 OR ångrad = 1 OR återbetald = 1);", connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Do While Not rs.EOF
-            ListView12.Items.Add(CStr(rs.Fields("Avi-ID").Value)).SubItems.Add(CStr(rs.Fields("Belopp").Value & ""))
+            ListView12.Items.Add(CStr(rs.Fields("Avi-ID").Value)).SubItems.Add(CStr(rs.Fields("Belopp1").Value & ""))
             rs.MoveNext()
         Loop
         rs.Close()

@@ -559,6 +559,7 @@ Partial Public Class Avisera
             Button_Nästa.Enabled = True
         ElseIf pan Is Panel_Dröj1 Then
             Panel_Dröj1.Visible = True
+            If ListView3.Items.Count = 0 Then VisaDröjsmålsdebitering()
             PictureBox1.Visible = False
             Label1.Text = "Dröjsmålsdebitering"
             Label33.Text = "Granska och godkänn utfallet."

@@ -402,12 +402,12 @@ Partial Public Class DalrorioMDI
             mymotpartcollection = value
         End Set
     End Property
-    Public Shared Property Database_rondhändelsecoll() As cl_teknik.rondhändelsetypcollection
+    Public Shared Property Database_rondhändelsecoll() As cl_teknik.rondhändelsecollection
         Get
-            Return Myrondhändelsetypcollection
+            Return Myronderinghändelsecollection
         End Get
-        Set(ByVal value As cl_teknik.rondhändelsetypcollection)
-            Myrondhändelsetypcollection = value
+        Set(ByVal value As cl_teknik.rondhändelsecollection)
+            Myronderinghändelsecollection = value
         End Set
     End Property
     Public Shared Property Database_ronderingcoll() As cl_teknik.ronderingcollection
@@ -1194,9 +1194,10 @@ Partial Public Class DalrorioMDI
             Loop
             rs.Close()
         End If
-        Database_rondhändelsecoll = rc
+        Myrondhändelsetypcollection = rc
     End Sub
 
+    ''' <summary>The rounds, with their property and event type, and their events (Database_rondhändelsecoll).</summary>
     Public Shared Sub Läsrondering()
         Dim rc As New cl_teknik.ronderingcollection
         Dim rs As ADODB.Recordset = Läs("SELECT * FROM Rondering;")
@@ -1204,12 +1205,34 @@ Partial Public Class DalrorioMDI
             Do Until rs.EOF
                 Dim r As New cl_teknik.rondering
                 r.id = Värde(rs, "Rondering-ID", 0)
+                r.datum = Värde(rs, "Datum", "")
+                r.beskrivning = Värde(rs, "Beskrivning", "")
+                r.intervall = Värde(rs, "Intervall", 0)
+                r.intervalltyp = Värde(rs, "Intervalltyp", -1)
+                If Database_fastcoll IsNot Nothing Then r.fastighet = Database_fastcoll.GetObjektFromID(Värde(rs, "Fastighets-ID", 0))
+                If Myrondhändelsetypcollection IsNot Nothing Then r.händelse = Myrondhändelsetypcollection.GetObjektFromID(Värde(rs, "Rondhändelsetyp-ID", 0))
                 rc.Add(r)
                 rs.MoveNext()
             Loop
             rs.Close()
         End If
         Database_ronderingcoll = rc
+        Dim hc As New cl_teknik.rondhändelsecollection
+        rs = Läs("SELECT * FROM Ronderingshändelse;")
+        If rs IsNot Nothing Then
+            Do Until rs.EOF
+                Dim h As New cl_teknik.rondhändelse
+                h.id = Värde(rs, "Rondhändelse-ID", 0)
+                h.rondering = rc.GetObjektFromID(Värde(rs, "Rondering-ID", 0))
+                h.datum = Värde(rs, "Datum", "")
+                h.planerad = Värde(rs, "Planerad", "")
+                h.utförd = CInt(Värde(rs, "utförd", 0)) <> 0
+                hc.Add(h)
+                rs.MoveNext()
+            Loop
+            rs.Close()
+        End If
+        Database_rondhändelsecoll = hc
     End Sub
 
     ''' <summary>A rental object's share values (Andelstal) for a property's objects.</summary>

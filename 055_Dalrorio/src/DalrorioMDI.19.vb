@@ -299,7 +299,7 @@ Partial Public Class DalrorioMDI
         If sender Is TF_Rum Then tek.Visarum(Database_rumstyper) : Läsrumstyper()
         If sender Is TF_Rumsdelar Then tek.Visarumsdelar(Database_rumsdelar)
         If sender Is TF_Utrustning Then tek.VisaUtrustning(Database_Utrustning) : Läsutrustning()
-        If sender Is TF_Händelsetyper Then tek.VisaRondHändelser(Database_rondhändelsecoll) : Läsrondhändelsetyper()
+        If sender Is TF_Händelsetyper Then tek.VisaRondHändelser(Myrondhändelsetypcollection) : Läsrondhändelsetyper()
         If sender Is TF_Koder Then tek.Visaåtgärdskoder(Database_planåtgkodcoll) : LäsÅtgärdskoder()
         If sender Is MenuNycklar Then tek.Visanycklar(Database_nyckelcoll) : LäsNycklar()
     End Sub

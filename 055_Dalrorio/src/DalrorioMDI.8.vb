@@ -552,6 +552,8 @@ Partial Public Class DalrorioMDI
             ho.Fastighet = fastcoll.GetObjektFromID(rs.Fields("Fastighets-ID").Value)
             ho.Kategori = Database_kategorier.GetObjektFromID(rs.Fields("Kategori-ID").Value, 0)
             ho.Hyra = rs.Fields("hyra").Value
+            ho.From = rs.Fields("From").Value & ""
+            ho.tom = rs.Fields("Tom").Value & ""
             ' The distribution share number and amount default to 0 when their columns are null.
             Dim Förd As New fördobj
             Förd.hyresobjekt = ho

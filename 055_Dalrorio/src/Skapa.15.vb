@@ -123,11 +123,121 @@ Partial Public Class Skapa
         Return New cl_skapa.Class1().Ärnumerisk(txt)
     End Function
 
+    ''' <summary>Gives a list its column headings (the layout's columns are renamed, missing ones added).</summary>
     Private Shared Sub Kolumner(ByVal lv As ListView, ByVal ParamArray namn() As String)
-        For i As Integer = lv.Columns.Count To namn.Length - 1
-            lv.Columns.Add(namn(i), 120)
+        For i As Integer = 0 To namn.Length - 1
+            If i < lv.Columns.Count Then lv.Columns(i).Text = namn(i) Else lv.Columns.Add(namn(i), 120)
         Next
     End Sub
+
+#Region "Layout"
+    ''' <summary>
+    ''' Places a step's controls one after another in rows (lists across the step), names each
+    ''' control after its field and gives the ones that show a caption their name until the code
+    ''' sets their text.
+    ''' </summary>
+    Private Sub Lägg(ByVal pan As Panel, ByVal objekt() As Object)
+        Dim x As Integer = 8, y As Integer = 8, radhöjd As Integer = 0
+        For Each o As Object In objekt
+            Dim c As Control = TryCast(o, Control)
+            If c Is Nothing Then Continue For
+            If TypeOf c Is ListView Or TypeOf c Is TreeView Or TypeOf c Is RichTextBox Then
+                c.Size = New Size(640, 130)
+                If TypeOf c Is ListView Then
+                    With CType(c, ListView)
+                        .View = View.Details
+                        .FullRowSelect = True
+                        .HideSelection = False
+                    End With
+                End If
+            ElseIf TypeOf c Is ListBox Then
+                c.Size = New Size(200, 70)
+            ElseIf TypeOf c Is GroupBox Then
+                c.Size = New Size(200, 24)
+            ElseIf TypeOf c Is ToolBar Then
+                CType(c, ToolBar).Dock = DockStyle.None
+                c.Size = New Size(300, 28)
+            ElseIf TypeOf c Is PictureBox Then
+                c.Size = New Size(20, 20)
+            ElseIf TypeOf c Is Label Or TypeOf c Is CheckBox Or TypeOf c Is RadioButton Then
+                c.AutoSize = True
+            ElseIf TypeOf c Is ButtonBase Or TypeOf c Is DevExpress.XtraEditors.SimpleButton Then
+                c.Size = New Size(100, 24)
+            Else
+                c.Size = New Size(170, 22)
+            End If
+            If c.Text = "" And (TypeOf c Is Label Or TypeOf c Is ButtonBase Or TypeOf c Is GroupBox Or TypeOf c Is DevComponents.DotNetBar.LabelX) Then c.Text = c.Name
+            Dim w As Integer = If(c.AutoSize, c.PreferredSize.Width, c.Width)
+            If x + w > 660 And x > 8 Then
+                x = 8
+                y += radhöjd + 6
+                radhöjd = 0
+            End If
+            c.Location = New Point(x, y)
+            pan.Controls.Add(c)
+            x += w + 8
+            radhöjd = Math.Max(radhöjd, If(c.AutoSize, c.PreferredSize.Height, c.Height))
+        Next
+    End Sub
+
+    ''' <summary>Each control is named after its field (the WithEvents field's backing field is "_" and the name).</summary>
+    Private Sub Namnge()
+        For Each f As Reflection.FieldInfo In GetType(Skapa).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim c As Control = TryCast(f.GetValue(Me), Control)
+            If c IsNot Nothing AndAlso f.Name.StartsWith("_") Then c.Name = f.Name.Substring(1)
+        Next
+    End Sub
+
+    ''' <summary>The frame: the steps fill the form between the heading (Panel1) and the buttons (Panel2), one shown at a time.</summary>
+    Private Sub Sidor(ByVal steg() As Panel)
+        For Each p As Panel In steg
+            p.Dock = DockStyle.Fill
+            p.AutoScroll = True
+            p.Visible = False
+            Controls.Add(p)
+        Next
+        Panel1.Dock = DockStyle.Top
+        Panel1.Height = 56
+        PictureBox1.SetBounds(8, 8, 40, 40)
+        Label1.SetBounds(56, 6, 600, 22)
+        Label33.SetBounds(56, 30, 600, 20)
+        Panel1.Controls.AddRange(New Control() {PictureBox1, Label1, Label33})
+        Panel2.Dock = DockStyle.Bottom
+        Panel2.Height = 40
+        Button_Tillbaka.Text = "< Tillbaka"
+        Button_Nästa.Text = "Nästa >"
+        Button_Stäng.Text = "Stäng"
+        Button1.Text = "Spara och återgå"
+        ButtonX5.Text = "Hjälp"
+        Button1.Visible = False
+        Dim x As Integer = 8
+        For Each b As Control In New Control() {ButtonX5, Button1, Button_Tillbaka, Button_Nästa, Button_Stäng}
+            b.SetBounds(x, 8, If(b Is Button1, 130, 100), 25)
+            x += b.Width + 8
+        Next
+        Panel2.Controls.AddRange(New Control() {ButtonX5, Button1, Button_Tillbaka, Button_Nästa, Button_Stäng})
+        Controls.Add(Panel1)
+        Controls.Add(Panel2)
+        For Each il As ImageList In New ImageList() {ImageList1, ImageList2, ImageList3, ImageList5}
+            For i As Integer = 1 To 10
+                il.Images.Add(New Bitmap(16, 16))
+            Next
+        Next
+        Button_Nästa.ImageList = ImageList1
+        ComboBox9.Items.AddRange(New Object() {"Lediga hyresobjekt", "Alla hyresobjekt"})
+        ComboBox8.Items.AddRange(New Object() {"Ingen uppräkning", "Indexuppräkning", "Procentuppräkning"})
+        ComboBox14.Items.AddRange(New Object() {"Papper", "E-faktura"})
+        For i As Integer = 0 To 12
+            ComboBox6.Items.Add(CStr(12 - i) & " månader")
+        Next
+        Avt_From.Format = DateTimePickerFormat.Short
+        Avt_Tom.Format = DateTimePickerFormat.Short
+        Text = "Skapa"
+        ClientSize = New Size(700, 560)
+        StartPosition = FormStartPosition.CenterParent
+        Name = "Skapa"
+    End Sub
+#End Region
 
 #Region "Listor"
     ''' <summary>The applicants of the queue (ListView sökande), those whose tenant's name holds söktext.</summary>
@@ -279,13 +389,13 @@ Partial Public Class Skapa
         Next
     End Sub
 
-    ''' <summary>The buyers of a BRF share (brfköpare) in ListView10.</summary>
+    ''' <summary>The buyers of a BRF share (brfköpare) in ListView13.</summary>
     Public Sub Visaköpare(ByVal sel As cl_brf.köpare)
-        Kolumner(ListView10, "Namn", "Andel %", "Pris")
-        ListView10.Items.Clear()
+        Kolumner(ListView13, "Namn", "Andel %", "Pris")
+        ListView13.Items.Clear()
         If brfköpare Is Nothing Then Exit Sub
         For Each k As cl_brf.köpare In brfköpare
-            Dim lvi As ListViewItem = ListView10.Items.Add(k.hg.Namn)
+            Dim lvi As ListViewItem = ListView13.Items.Add(k.hg.Namn)
             lvi.SubItems.Add(CStr(k.köperandel))
             lvi.SubItems.Add(CStr(k.köppris))
             lvi.Tag = k
@@ -348,26 +458,27 @@ Partial Public Class Skapa
         Return True
     End Function
 
-    ''' <summary>The contract step: a numeric rent, a notice and a payment way are required.</summary>
+    ''' <summary>The contract step: a numeric rent, a notice and a payment way are required; Next follows the result.</summary>
     Private Function KollaAvtUppg() As Boolean
+        Dim fel As Control = Nothing
         If Not IsNumeric(Avt_Hyra.Text) Then
-            Avt_Hyra.Focus()
-            Return False
+            fel = Avt_Hyra
+        ElseIf Avt_Avisätt.SelectedItem Is Nothing Then
+            fel = Avt_Avisätt
+        ElseIf Avt_Betsätt.SelectedItem Is Nothing Then
+            fel = Avt_Betsätt
+        ElseIf CheckBox3.Checked And Not IsNumeric(Procent.Text) Then
+            fel = Procent
         End If
-        If Avt_Avisätt.SelectedItem Is Nothing Then
-            Avt_Avisätt.Focus()
-            Return False
-        End If
-        If Avt_Betsätt.SelectedItem Is Nothing Then
-            Avt_Betsätt.Focus()
-            Return False
-        End If
-        If CheckBox3.Checked And Not IsNumeric(Procent.Text) Then
-            Procent.Focus()
-            Return False
-        End If
-        Return True
+        Button_Nästa.Enabled = fel Is Nothing
+        If fel Is Nothing Then Return True
+        fel.Focus()
+        Return False
     End Function
+
+    Private Sub Avt_Hyra_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Avt_Hyra.TextChanged, Procent.TextChanged, Avt_Avisätt.SelectedIndexChanged, Avt_Betsätt.SelectedIndexChanged
+        If CurrentPanel Is Panel_Avt3 Then KollaAvtUppg()
+    End Sub
 
     ''' <summary>A BRF grant needs buyers whose shares add up to 100 %.</summary>
     Private Function KollaUpplåtelse() As Boolean
@@ -624,6 +735,7 @@ Partial Public Class Skapa
         d.AvtalFrom = AktivtAvtal.From
         d.AvtalTom = AktivtAvtal.Tom
         d.AviFrom = ""
+        d.avtal = AktivtAvtal
         Dim t As tillägg = c.Add_Tillägg(AktivtAvtal.From, d, 0, False, "", "", avt_ho.Fastighet.Ägare)
         If t Is Nothing Then Exit Sub
         If avt_till Is Nothing Then avt_till = New TilläggCollection
@@ -656,6 +768,19 @@ Partial Public Class Skapa
 
     Private Sub MaxBox3_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MaxBox3.TextChanged
         VisaSökande(Nothing, MaxBox3.Text.Trim)
+    End Sub
+
+    ''' <summary>The contract's deposit (saved with the contract) through the notice engine's deposit dialog.</summary>
+    Private Sub ButtonX2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonX2.Click
+        Dim ns As New Avisering.Class1
+        ns.conn = connobj
+        ns.progsetting = progsetting
+        Dim avi As Boolean = False
+        Dim d As cl_skapa.deposition = ns.Skapadeposition(0, avi)
+        If d Is Nothing Then Exit Sub
+        d.skapaavidirekt = avi
+        mydep = d
+        ButtonX2.Text = "Deposition: " & Format(d.belopp, "##,##0") & " kr"
     End Sub
 
     Private Sub ListView14_ItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs) Handles ListView14.ItemChecked

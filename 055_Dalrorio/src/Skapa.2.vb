@@ -1553,6 +1553,7 @@ Partial Public Class Skapa
             If DalrorioMDI.progsetting.stegversion > 1 Then
                 If DalrorioMDI.progsetting.egenkontoplan Then
                     If AktivtAvtal.Hyresobjekt.Fastighet.Ägare.använddeposition = True Then
+                        ButtonX2.Visible = True
                     End If
                 End If
             End If

@@ -406,15 +406,15 @@ Partial Public Class Skapa
 
     End Sub
 
-    Private Sub Combo_Adress_Click(sender As Object, e As EventArgs)
+    Private Sub Combo_Adress_Click(sender As Object, e As EventArgs) Handles Combo_Adress.Click
 
     End Sub
 
-    Private Sub Combo_Kategori_Click(sender As Object, e As EventArgs)
+    Private Sub Combo_Kategori_Click(sender As Object, e As EventArgs) Handles Combo_Kategori.Click
 
     End Sub
 
-    Private Sub Combo_Typ_Click(sender As Object, e As EventArgs)
+    Private Sub Combo_Typ_Click(sender As Object, e As EventArgs) Handles Combo_Typ.Click
 
     End Sub
 End Class

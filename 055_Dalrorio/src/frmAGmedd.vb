@@ -6,9 +6,8 @@ Public Class frmAGmedd
 
 	Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 		Dim strAssemblyPath As String = System.Reflection.Assembly.GetExecutingAssembly().Location
-		' Drops the last 11 characters, which leaves the program's folder with its trailing
-		' backslash only when the file name is exactly 11 characters long.
-		strAssemblyPath = strAssemblyPath.Substring(0, strAssemblyPath.Length - 11)
+		' The program's folder with its trailing separator, whatever the length of the file name.
+		strAssemblyPath = System.IO.Path.GetDirectoryName(strAssemblyPath) & System.IO.Path.DirectorySeparatorChar
         If System.IO.File.Exists(strAssemblyPath & "agmeddelande.txt") Then
             System.IO.File.Delete(strAssemblyPath & "agmeddelande.txt")
         End If

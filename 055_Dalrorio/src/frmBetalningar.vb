@@ -134,7 +134,7 @@ Partial Public Class frmBetalningar
                                         ' Betalningsavsändare
                                         '
                                         objbetalning.betalningsavsändare = New bgmaxavsändare
-                                        objbetalning.betalningsavsändare.Meddelande = txdetails.RmtInf.Ustrd
+                                        objbetalning.betalningsavsändare.Meddelande = Join(txdetails.RmtInf.Ustrd, " ")
                                         Try
                                             ' Each debtor field has its own Try, so a missing part
                                             ' leaves only that field unset.
@@ -154,7 +154,7 @@ Partial Public Class frmBetalningar
                                         ' Filled with the tenant's Personnummer only when an
                                         ' invoice is matched.
                                         objbetalning.betalningsavsändare.Orgnummer = ""
-                                        objbetalning.betalningsavsändare.Meddelande = txdetails.RmtInf.Ustrd
+                                        objbetalning.betalningsavsändare.Meddelande = Join(txdetails.RmtInf.Ustrd, " ")
                                         '
                                         ' slut betalningsavsändare
                                         '

@@ -36,10 +36,9 @@ Public Class frmForDep
 
 
         If s <> "" Then
-            ' Compares as many leading characters of Avilåst as the current user ID has digits.
-            ' With ID 42 and a value starting "42", 42 = 42, so the lock is this user's own and
-            ' does not block.
-            If CDbl(s.Substring(0, DalrorioMDI.progsetting.CurrentUser.ID.ToString.Length)) = DalrorioMDI.progsetting.CurrentUser.ID Then
+            ' The first ID of the comma-separated queue owns the lock: it is this user's own when
+            ' that ID is the current user's (user 4 does not own "42,…").
+            If s.Split(","c)(0).Trim = CStr(DalrorioMDI.progsetting.CurrentUser.ID) Then
                 'Avilåset är aktiverat av dig.
                 Return False
             Else

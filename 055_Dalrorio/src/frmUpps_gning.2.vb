@@ -155,6 +155,7 @@ Partial Public Class frmUppsägning
             Return currpanel
         End Get
         Set(ByVal value As Panel)
+            If currpanel IsNot Nothing AndAlso currpanel IsNot value AndAlso Not tillbaka Then stegen.Add(currpanel)
             currpanel = value
             ' Assigning a panel always reloads its properties, so change panels through this
             ' property, not the field.

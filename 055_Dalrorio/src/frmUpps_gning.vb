@@ -9,7 +9,7 @@ Partial Public Class frmUppsägning
     Dim avt_till As New cl_skapa.TilläggCollection
     Dim uppdelning As Boolean = False
     Dim myombyggnadsåtgärder As New cl_teknik.ÅtgColl
-    Dim oldtom As String = ""
+    Friend oldtom As String = ""
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is used; until then every WithEvents

@@ -21,7 +21,7 @@ Partial Public Class frm_minaobjekt
     ''' "d" means a rent row and "t" an added charge, with the rest of the tag as the ID. An empty
     ''' tag does nothing.
     ''' </summary>
-    Private Sub Tabort_Rad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Tabort_Rad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tabort_Rad.Click
         Dim strSQL As String = ""
         Dim strTag As String = ""
         Dim Testrs As ADODB.Recordset

@@ -15,7 +15,7 @@ Partial Public Class frm_minaobjekt
     ''' Rebuilds the info panel from the selected row. The row's position decides how its Tag is
     ''' cast: 0 is the owner, 1 the property, 2 the rental unit.
     ''' </summary>
-    Private Sub ListView7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView7.SelectedIndexChanged
         'Denna rutin används bara för att uppdatera fliken Objektinfo
         Dim markfont As Font
         ' Keeps the list's normal font so the bold header rows below can be derived from it.

@@ -17,7 +17,7 @@ Partial Public Class frm_minaobjekt
     ''' then refreshes the details list. Button10.Tag must hold the object for the selected row, and
     ''' one row must be selected.
     ''' </summary>
-    Private Sub Button10_Click(sender As Object, e As EventArgs)
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Dim sql As String = ""
         Dim rs As ADODB.Recordset
         Dim valtans As Boolean = False

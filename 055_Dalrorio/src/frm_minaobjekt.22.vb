@@ -5,7 +5,7 @@ Imports cl_teknik
 Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
         Dim rpt As New rpt_besiktning
         Dim sqlexpr As String = ""
         Dim rs, rsBild As Recordset

@@ -10,7 +10,7 @@ Imports Adint
 Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button22_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button22_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button22.Click
         ' Each recipient is wrapped in a styrelsemedlem that carries only a name and an e-mail
         ' address. Entries with an empty address are never added.
         Dim mycontactlist As New System.Collections.ArrayList
@@ -360,7 +360,7 @@ Partial Public Class frm_minaobjekt
     ''' <summary>
     ''' Handles a drop-down choice in the grid. Only column 5, the business type, is acted on.
     ''' </summary>
-    Private Sub Grid1_ComboClick(ByVal Sender As Object, ByVal e As FlexCell.Grid.ComboClickEventArgs)
+    Private Sub Grid1_ComboClick(ByVal Sender As Object, ByVal e As FlexCell.Grid.ComboClickEventArgs) Handles Grid1.ComboClick
         If e.Index = 5 Then
             If Not Markerathyresobjekt Is Nothing Then
                 ' A lease id of 0 or less means no lease is current, so nothing is changed.

@@ -4,7 +4,7 @@ Partial Public Class frm_minaobjekt
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Dim newåtg As cl_teknik.Åtg
         Dim chk As New cl_skapa.Class1
         Dim ch As New cl_teknik.Class1
@@ -213,14 +213,14 @@ Partial Public Class frm_minaobjekt
 
     End Sub
 
-    Private Sub Panel5_Resize(sender As Object, e As EventArgs)
+    Private Sub Panel5_Resize(sender As Object, e As EventArgs) Handles Panel5.Resize
         ' The tree fills its tab less fixed margins. Height comes from the Åtg tab page and width
         ' from Panel5, so a 460-pixel tab gives a 400-pixel tree.
         AdvTree1.Height = Åtg.Height - 60
         AdvTree1.Width = Panel5.Width - 14
     End Sub
 
-    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox4.CheckedChanged
         ' Button5 and Button7 stay disabled until a node is clicked. Button6 needs a unit or a
         ' property. When both are set, both are shown, with the property last.
         If DalrorioMDI.progsetting.harwebfelanmälan Or DalrorioMDI.progsetting.harmobilaenheter Then
@@ -261,7 +261,7 @@ Partial Public Class frm_minaobjekt
     ''' enabled only when the clicked node carries a fault report, an action, or a wrapper holding
     ''' either. A click on empty space leaves all three buttons disabled.
     ''' </summary>
-    Private Sub AdvTree1_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub AdvTree1_MouseDown(sender As Object, e As MouseEventArgs) Handles AdvTree1.MouseDown
         Button7.Enabled = False
         Button5.Enabled = False
         Button23.Enabled = False
@@ -309,7 +309,7 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub ButtonX2_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX2_Click(sender As Object, e As EventArgs) Handles ButtonX2.Click
         Dim bi As New frmSortKolumner
         bi.BackColor = DalrorioMDI.progsetting.col2
         bi.ButtonX2.BackColor = DalrorioMDI.progsetting.col1
@@ -348,7 +348,7 @@ Partial Public Class frm_minaobjekt
         bi = Nothing
     End Sub
 
-    Private Sub Button23_Click(sender As Object, e As EventArgs)
+    Private Sub Button23_Click(sender As Object, e As EventArgs) Handles Button23.Click
         Dim rfelåtg As New cl_teknik.rpt_fel
         Dim fel1 As cl_teknik.webfelåtg = Nothing
         Dim åtg As cl_teknik.Åtg = Nothing
@@ -477,7 +477,7 @@ Partial Public Class frm_minaobjekt
     ''' <summary>
     ''' Button45.Tag must already hold the property whose service agreements are listed.
     ''' </summary>
-    Private Sub Button45_Click1(sender As Object, e As EventArgs)
+    Private Sub Button45_Click1(sender As Object, e As EventArgs) Handles Button45.Click
         Dim mykund As New minahyresgäster
         Dim fa As cl_skapa.Fastighet = Button45.Tag
         mykund.Text = "Serviceavtal"

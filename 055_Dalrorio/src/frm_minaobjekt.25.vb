@@ -19,13 +19,13 @@ Partial Public Class frm_minaobjekt
     ''' Checking unit search unchecks tenant search. Unchecking it does not turn tenant search back
     ''' on.
     ''' </summary>
-    Private Sub Sökbarapåhyresobjekt_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs)
+    Private Sub Sökbarapåhyresobjekt_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs) Handles Sökbarapåhyresobjekt.CheckedChanged
         If Sökbarapåhyresobjekt.Checked = True Then
             Sökbarapåhyresgäst.Checked = False
         End If
     End Sub
 
-    Private Sub Visauthyrda_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs)
+    Private Sub Visauthyrda_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs) Handles Visauthyrda.CheckedChanged
         Dim objektsökord As String
         ' Only one of the three status filters stays checked. When this one is unchecked, the list
         ' goes back to the search box or the selected combo item.
@@ -54,10 +54,10 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub Visauthyrda_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Visauthyrda_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Visauthyrda.Click
     End Sub
 
-    Private Sub Visaouthyrda_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs)
+    Private Sub Visaouthyrda_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs) Handles Visaouthyrda.CheckedChanged
         Dim objektsökord As String
         If Visaouthyrda.Checked = True Then
             objektsökord = "outhyrt"
@@ -85,7 +85,7 @@ Partial Public Class frm_minaobjekt
     ''' Searching does not apply to inactive units, so both search inputs are disabled until this
     ''' filter is unchecked.
     ''' </summary>
-    Private Sub Visainaktuella_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs)
+    Private Sub Visainaktuella_CheckedChanged(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.CheckBoxChangeEventArgs) Handles Visainaktuella.CheckedChanged
         Dim objektsökord As String
         If Visainaktuella.Checked = True Then
             objektsökord = "INAKTUELLA"
@@ -112,12 +112,12 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub ButtonX4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonX4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX4.Click
         Call VisaObjekt(Nothing)
 
     End Sub
 
-    Private Sub ButtonX7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonX7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX7.Click
         Dim vis_hjälp As New cl_skapa.Class1
         Try
             vis_hjälp.ShowHelp("Hjälp\avtal.rtf")
@@ -127,7 +127,7 @@ Partial Public Class frm_minaobjekt
         vis_hjälp = Nothing
     End Sub
 
-    Private Sub ButtonX5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonX5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX5.Click
         Dim vis_hjälp As New cl_skapa.Class1
         Try
             vis_hjälp.ShowHelp("Hjälp\avierreskontra.rtf")
@@ -137,7 +137,7 @@ Partial Public Class frm_minaobjekt
         vis_hjälp = Nothing
     End Sub
 
-    Private Sub TextBoxX1_ButtonCustom2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX1_ButtonCustom2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX1.ButtonCustom2Click
         TextBoxX1.Text = ""
 
         ' The owner is saved at once, so clearing the manager takes effect without a separate
@@ -148,7 +148,7 @@ Partial Public Class frm_minaobjekt
 
     End Sub
 
-    Private Sub TextBoxX1_ButtonCustomClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX1_ButtonCustomClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX1.ButtonCustomClick
         Dim kt As cl_skapa.extkontakt
         kt = HämtaExternkontakt()
         ' A cancelled pick returns Nothing and leaves the current manager unchanged.
@@ -161,18 +161,18 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub TextBoxX1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX1.TextChanged
 
     End Sub
 
-    Private Sub TextBoxX2_ButtonCustom2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX2_ButtonCustom2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX2.ButtonCustom2Click
         TextBoxX2.Text = ""
 
         Markerathyresobjekt.Fastighet.Ägare.tekförvaltare = Nothing
         Markerathyresobjekt.Fastighet.Ägare.Savebrf(connobj)
     End Sub
 
-    Private Sub TextBoxX2_ButtonCustomClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX2_ButtonCustomClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX2.ButtonCustomClick
         Dim kt As cl_skapa.extkontakt
         kt = HämtaExternkontakt()
         If kt Is Nothing = False Then
@@ -184,7 +184,7 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         Dim dok As cl_skapa.dokument
         Dim ci As New cl_skapa.Class1
         Dim ägare As cl_skapa.Fastägare = Nothing
@@ -343,7 +343,7 @@ Partial Public Class frm_minaobjekt
 
     End Sub
 
-    Private Sub CheckBox8_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox8_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox8.CheckedChanged
         ' CheckBox8 excludes CheckBox2 and CheckBox3 when it is checked.
         If CheckBox8.Checked = True Then
             CheckBox2.Checked = False
@@ -351,12 +351,12 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
-    Private Sub AdvTree1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AdvTree1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvTree1.Click
 
 
     End Sub
 
-    Private Sub Panel5_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel5_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel5.Paint
 
     End Sub
     Public Property CurrentAVTID As Long

@@ -74,15 +74,32 @@ Partial Public Class frm_minaobjekt
                 antal = visaALLAobjekt(antal, searchstr, f)
             End If
         Next
-        If ho IsNot Nothing Then
-            For r As Integer = 2 To Grid1.Rows - 1
-                If ("," & Grid1.Cell(r, 1).Tag & ",").IndexOf(",H" & ho.HyresobjektID & ",") >= 0 Then
-                    Grid1.CurrentCell = Grid1.Rows(r).Cells(1)
-                    VisaValtObjekt(ho)
-                    Exit For
-                End If
+        If ho IsNot Nothing Then Visaangivetobjekt(ho)
+    End Sub
+
+    ''' <summary>Selects and shows ho's row; False when the list doesn't hold it.</summary>
+    Public Function Visaangivetobjekt(ByVal ho As hyresobjekt) As Boolean
+        For r As Integer = 2 To Grid1.Rows - 1
+            If ("," & Grid1.Cell(r, 1).Tag & ",").IndexOf(",H" & ho.HyresobjektID & ",") >= 0 Then
+                CType(Grid1, DataGridView).CurrentCell = CType(Grid1, DataGridView).Rows(r).Cells(1)
+                VisaValtObjekt(ho)
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>The program's colours: the form in col2, its buttons in col1.</summary>
+    Public Sub Sättfärg()
+        BackColor = progsetting.col2
+        Dim kö As New Queue(Of Control)
+        kö.Enqueue(Me)
+        While kö.Count > 0
+            For Each c As Control In kö.Dequeue.Controls
+                If TypeOf c Is Button Then c.BackColor = progsetting.col1
+                kö.Enqueue(c)
             Next
-        End If
+        End While
     End Sub
 
     ''' <summary>The object of a grid row, from the "H&lt;id&gt;" in its first cell's tag.</summary>
@@ -221,7 +238,7 @@ Partial Public Class frm_minaobjekt
         c.Conn = connobj
         c.progsetting = progsetting
         Dim kt As extkontakt = c.SkapaExternkontakt()
-        If kt IsNot Nothing Then LäsExterna()
+        If kt IsNot Nothing And Database_extkontcoll IsNot Nothing Then Database_extkontcoll.Add(kt)
         Return kt
     End Function
 

@@ -59,7 +59,7 @@ Partial Public Class frmÖverlåtelse
 
     End Sub
 
-    Private Sub Button_Nästa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Nästa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Nästa.Click
         Dim StrSQL As String = ""
         Dim rs As ADODB.Recordset = Nothing
         Dim mellandepå As Boolean = False

@@ -26,7 +26,7 @@ Partial Public Class frmÖverlåtelse
 
                 sql = "SELECT * FROM Avtal WHERE [Avtals-ID]=" & nuvförsäljning.avt.ID & ";"
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If recset.EOF = False Then
                     recset.Fields("Uppsagt").Value = -1
                     recset.Fields("Uppsagtdatum").Value = Now.ToShortDateString.ToString
@@ -46,7 +46,7 @@ Partial Public Class frmÖverlåtelse
 
                 sql = "SELECT * FROM Avtalsrader WHERE [Avtals-ID]=" & nuvförsäljning.avt.ID & " AND Tomdatum = '____-__-__';"
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 While recset.EOF = False
                     ' Rows that begin after the transfer date are deleted, because closing them
                     ' the day before would give an end before their start. The others end the day
@@ -69,7 +69,7 @@ Partial Public Class frmÖverlåtelse
                 ' open-end test alone would miss.
                 sql = "SELECT * FROM Tillägg WHERE [Avtals-ID]=" & nuvförsäljning.avt.ID & " AND (Tomdatum = '____-__-__' or Tomdatum > '" & DateTimePicker2.Value.ToShortDateString.ToString & "');"
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 While recset.EOF = False
                     If recset.Fields("Fromdatum").Value > DateTimePicker2.Value.ToShortDateString.ToString Then
                         recset.Delete(ADODB.AffectEnum.adAffectCurrent)
@@ -85,7 +85,7 @@ Partial Public Class frmÖverlåtelse
 
                 sql = "SELECT * FROM Samaviserat WHERE [Avtals-ID1] = " & nuvförsäljning.avt.ID & " OR [Avtals-ID2] = " & nuvförsäljning.avt.ID & ";"
                 recset = New ADODB.Recordset
-                recset.Open(sql, myconn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, myconn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If recset.EOF = False Then
                     While recset.EOF = False
                         recset.Delete(ADODB.AffectEnum.adAffectCurrent)
@@ -100,7 +100,7 @@ Partial Public Class frmÖverlåtelse
                 Dim avtalsnr As String
                 sql = "SELECT * FROM Avtal ORDER BY Avtalsnr DESC;"
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If recset.EOF = False Then
                     avtalsnr = recset.Fields("Avtalsnr").Value
                 Else
@@ -112,7 +112,7 @@ Partial Public Class frmÖverlåtelse
                 avtalsnr = CLng(avtalsnr) + 1
                 sql = "SELECT * FROM Avtal;"
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 recset.AddNew()
                 recset.Fields("Avtalsnr").Value = avtalsnr
                 recset.Fields("Hyresobjekt-ID").Value = nuvförsäljning.avt.Hyresobjekt.HyresobjektID
@@ -201,7 +201,7 @@ Partial Public Class frmÖverlåtelse
                 '_________________Hyresgäst och medboende lägga till
                 sql = "SELECT * FROM Medboende;"
                 recset2 = New ADODB.Recordset
-                recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
 
                 For Each köpare As cl_brf.köpare In nuvförsäljning.köpare
@@ -226,7 +226,7 @@ Partial Public Class frmÖverlåtelse
                 sql = "SELECT * FROM Avtalsrader;"
 
                 recset = New ADODB.Recordset
-                recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
 
                 recset.AddNew()
@@ -248,7 +248,7 @@ Partial Public Class frmÖverlåtelse
                     sql = "SELECT * FROM Tillägg;"
 
                     recset = New ADODB.Recordset
-                    recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                    recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     For Each nyttill As cl_skapa.tillägg In nuvförsäljning.avt.Tillägg
                         ' Dates are yyyy-MM-dd strings compared as text. The open-end marker
@@ -299,7 +299,7 @@ Partial Public Class frmÖverlåtelse
             'Nuvarande säljarens hyresandel stängs
             sql = "SELECT * FROM BRFTransaktioner;"
             recset = New ADODB.Recordset
-            recset.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+            recset.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             For Each säljare As cl_brf.ägare In nuvförsäljning.ho.ägare
 
@@ -347,7 +347,7 @@ Partial Public Class frmÖverlåtelse
                         'Säljarens hyrsandel stängs och ev restandel skrivs till nuvarande datum,
                         sql = "SELECT * FROM BRFÄgare WHERE [Hyresobjekt-ID]=" & nuvförsäljning.ho.HyresobjektID & " AND [Hyresgäst-ID]=" & säljare.hg.HyresgästID & " AND [Tom]='____-__-__';"
                         recset2 = New ADODB.Recordset
-                        recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                        recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If recset2.EOF = False Then
                             ' Closes the seller's open share on the day before DateTimePicker1.
                             recset2.Fields("Tom").Value = DateTimePicker1.Value.AddDays(-1).ToShortDateString.ToString
@@ -361,7 +361,7 @@ Partial Public Class frmÖverlåtelse
                         If säljare.säljandel < säljare.andel Then
                             sql = "SELECT * FROM BRFÄgare;"
                             recset2 = New ADODB.Recordset
-                            recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                            recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                             recset2.AddNew()
                             recset2.Fields("Hyresobjekt-ID").Value = nuvförsäljning.ho.HyresobjektID
@@ -387,7 +387,7 @@ Partial Public Class frmÖverlåtelse
                         ' unchanged from the transfer date. That way every current owner row
                         ' starts on that date, which the buyer lookup below depends on.
                         recset2 = New ADODB.Recordset
-                        recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                        recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If recset2.EOF = False Then
                             recset2.Fields("Tom").Value = DateTimePicker1.Value.AddDays(-1).ToShortDateString.ToString
                             recset2.Update()
@@ -398,7 +398,7 @@ Partial Public Class frmÖverlåtelse
 
                         sql = "SELECT * FROM BRFÄgare;"
                         recset2 = New ADODB.Recordset
-                        recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                        recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                         recset2.AddNew()
                         recset2.Fields("Hyresobjekt-ID").Value = nuvförsäljning.ho.HyresobjektID
@@ -425,7 +425,7 @@ Partial Public Class frmÖverlåtelse
 
             sql = "SELECT * FROM BRFÄgare;"
             recset2 = New ADODB.Recordset
-            recset2.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+            recset2.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             For Each köp In nuvförsäljning.köpare
                 If köp.köperandel > 0 Then
@@ -436,7 +436,7 @@ Partial Public Class frmÖverlåtelse
                     ' one row of 100.
                     sql = "SELECT * FROM BRFÄgare WHERE [Hyresobjekt-ID]=" & nuvförsäljning.ho.HyresobjektID & " AND [Hyresgäst-ID]=" & köp.hg.HyresgästID & " AND [From] = '" & DateTimePicker1.Value.ToShortDateString.ToString & "';"
                     recs3 = New ADODB.Recordset
-                    recs3.Open(sql, conn, adOpenDynamic, adLockOptimistic)
+                    recs3.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     If recs3.EOF = False Then
                         andel = recs3.Fields("Andel").Value
                         recs3.Fields("Andel").Value = recs3.Fields("Andel").Value + köp.köperandel
@@ -507,7 +507,7 @@ Partial Public Class frmÖverlåtelse
                 sql = sql & " FROM Avier GROUP BY Avier.[Avtals-ID], Avier.Backad"
                 sql = sql & " HAVING (((Avier.[Avtals-ID])=" & nuvförsäljning.avt.ID & ") AND ((Avier.Backad)=0));"
                 recset2 = New ADODB.Recordset
-                recset2.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                recset2.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If recset2.EOF = False Then
                     If recset2.Fields("MaxförFrom").Value IsNot DBNull.Value Then
                         If IsDate(recset2.Fields("MaxförFrom").Value) = True Then
@@ -593,7 +593,7 @@ Partial Public Class frmÖverlåtelse
                     ' no charges.
                     sql = "SELECT * FROM Tillägg WHERE [Avtals-ID] = " & aktavt.ID & " ORDER BY Ordningstal DESC;"
                     recset = New ADODB.Recordset
-                    recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                    recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     If recset.EOF = False Then
                         ordningstal = recset.Fields("Ordningstal").Value
                     End If
@@ -603,7 +603,7 @@ Partial Public Class frmÖverlåtelse
 
                     sql = "SELECT * FROM Tillägg;"
                     recset = New ADODB.Recordset
-                    recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                    recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     recset.AddNew()
                     recset.Fields("Avtals-ID").Value = aktavt.ID
                     recset.Fields("Text").Value = tillägg.Text
@@ -659,7 +659,7 @@ Partial Public Class frmÖverlåtelse
                 End If
                 sql = "SELECT * FROM Avier WHERE [Avtals-ID] = " & nuvförsäljning.avt.ID & " AND Backad = 0 ORDER BY Avier.[From];"
                 recset = New ADODB.Recordset
-                recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If recset.EOF = False Then
                     avierfinns = True
                 End If
@@ -717,7 +717,7 @@ Partial Public Class frmÖverlåtelse
 
                         sql = "SELECT * FROM Tillägg WHERE [Avtals-ID] = " & aktavt.ID & " ORDER BY Ordningstal DESC;"
                         recset = New ADODB.Recordset
-                        recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                        recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If recset.EOF = False Then
                             ordningstal = recset.Fields("Ordningstal").Value
                         End If
@@ -727,7 +727,7 @@ Partial Public Class frmÖverlåtelse
 
                         sql = "SELECT * FROM Tillägg;"
                         recset = New ADODB.Recordset
-                        recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                        recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         recset.AddNew()
                         recset.Fields("Avtals-ID").Value = aktavt.ID
                         recset.Fields("Text").Value = tillägg.Text
@@ -787,7 +787,7 @@ Partial Public Class frmÖverlåtelse
 
                         sql = "SELECT * FROM Avier WHERE [Avtals-ID] = " & aktavt.ID & " AND Backad = 0 ORDER BY Avier.[From];"
                         recset = New ADODB.Recordset
-                        recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                        recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If recset.EOF = False Then
                             avierfinns = True
                             avdat.AvtalFrom = ""
@@ -869,7 +869,7 @@ Partial Public Class frmÖverlåtelse
 
                                 sql = "SELECT * FROM Tillägg WHERE [Avtals-ID] = " & aktavt.ID & " ORDER BY Ordningstal DESC;"
                                 recset = New ADODB.Recordset
-                                recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                                recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                                 If recset.EOF = False Then
                                     ordningstal = recset.Fields("Ordningstal").Value
                                 End If
@@ -879,7 +879,7 @@ Partial Public Class frmÖverlåtelse
 
                                 sql = "SELECT * FROM Tillägg;"
                                 recset = New ADODB.Recordset
-                                recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                                recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                                 For Each till As cl_skapa.tillägg In tilläggscoll
                                     recset.AddNew()
                                     recset.Fields("Avtals-ID").Value = aktavt.ID
@@ -923,7 +923,7 @@ Partial Public Class frmÖverlåtelse
                                     ' runs whether or not an invoice was created.
                                     sql = "SELECT Avilåst FROM Settings;"
                                     recset = New ADODB.Recordset
-                                    recset.Open(sql, connobj, adOpenDynamic, adLockOptimistic)
+                                    recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                                     tst = CStr(recset.Fields("Avilåst").Value)
                                     If tst.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") >= 0 Then
                                         tst = tst.Remove(tst.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)

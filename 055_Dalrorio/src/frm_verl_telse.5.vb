@@ -249,7 +249,7 @@ Partial Public Class frmÖverlåtelse
         Visaköpare()
     End Sub
 
-    Private Sub ListView7_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ListView7_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView7.SelectedIndexChanged
         Button_Nästa.Enabled = False
         If ListView7.SelectedItems.Count > 0 Then
             If ListView7.SelectedItems(0).Tag Is Nothing = False Then
@@ -260,7 +260,7 @@ Partial Public Class frmÖverlåtelse
             End If
         End If
     End Sub
-    Private Sub ListView8_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ListView8_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView8.SelectedIndexChanged
         Dim äg As cl_brf.ägare
         valdägare = Nothing
         TextBox3.Enabled = False
@@ -288,7 +288,7 @@ Partial Public Class frmÖverlåtelse
         End If
 
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim ä1 As cl_brf.ägare
         Dim ä2 As cl_brf.ägare
         Dim samsäl As Double = 0
@@ -357,7 +357,7 @@ Partial Public Class frmÖverlåtelse
         Button2.Enabled = True
     End Sub
 
-    Private Sub CheckBox5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox5.CheckedChanged
         ' This sets or clears säljandel on every owner row of the flat, not only the current
         ' period.
         If CheckBox5.Checked = True Then
@@ -375,7 +375,7 @@ Partial Public Class frmÖverlåtelse
         Visaägare()
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         Button1.Enabled = False
         Button_Nästa.Enabled = False
 
@@ -416,14 +416,14 @@ Partial Public Class frmÖverlåtelse
         Visaköpare()
     End Sub
 
-    Private Sub ListView2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView2.SelectedIndexChanged
         Button4.Enabled = False
         If ListView2.SelectedItems.Count > 0 Then
             Button4.Enabled = True
         End If
     End Sub
 
-    Private Sub frmÖverlåtelse_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmÖverlåtelse_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Panel_infj.BackColor = progsetting.col2
         Panel_infj1.BackColor = progsetting.col2
         Panel_infj2.BackColor = progsetting.col2
@@ -460,15 +460,15 @@ Partial Public Class frmÖverlåtelse
 
     End Sub
 
-    Private Sub Button_Stäng_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Stäng_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Stäng.Click
         Me.Close()
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Visaägareochbelopp()
     End Sub
-    Private Sub Button_Tillbaka_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Tillbaka_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Tillbaka.Click
         ' Each step goes back one panel in its own chain; the first panel of a chain has no
         ' predecessor and stays put.
         If CurrentPanel Is Panel_brf1 Then
@@ -498,7 +498,7 @@ Partial Public Class frmÖverlåtelse
 
 
     End Sub
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
     End Sub
     Public Sub Visaif(ByVal äg As cl_skapa.Fastägare)
         Dim lvi As ListViewItem

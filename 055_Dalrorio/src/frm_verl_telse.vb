@@ -10,6 +10,10 @@ Partial Public Class frmÖverlåtelse
     ''' open until Close is called or the COM object is released.
     ''' </summary>
     Private myconn As ADODB.Connection
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
     ''' <summary>
     ''' A Dim at class level is Private in Visual Basic. These fields, like myconn, can only be
     ''' reached from this class, including its other partial files.

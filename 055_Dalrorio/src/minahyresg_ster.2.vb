@@ -9,7 +9,7 @@ Partial Public Class minahyresgäster
     ''' The action depends on the form caption. Most branches read ListView1.SelectedItems(0), so a
     ''' selected row is required; with none, the index throws.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' One helper object is set up for all branches, and some branches add extra collections to
         ' it before their call.
         Dim ch As New cl_skapa.Class1

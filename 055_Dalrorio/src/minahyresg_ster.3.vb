@@ -9,7 +9,7 @@ Partial Public Class minahyresgäster
     ''' nothing. Each branch opens the matching edit dialog. When the dialog reports a saved change,
     ''' the branch updates the row, the cached collections, or reloads the list.
     ''' </summary>
-    Private Sub ListView1_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
         ' The edit helper gets the shared settings, connection and caches before any branch runs.
         ' Some branches add further collections.
         Dim cl_CLASS As New cl_skapa.Class1
@@ -461,7 +461,7 @@ Partial Public Class minahyresgäster
                     visafastäg()
 
                 End If
-                progsetting.refresh(connobj)
+                DalrorioMDI.Läsinställningar()
                 If Not hglist Is Nothing And progsetting.brf Then
                     Dim sklapp As New Avisera
                     sklapp.brevhgcoll = hglist

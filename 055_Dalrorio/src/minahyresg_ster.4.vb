@@ -22,7 +22,7 @@ Partial Public Class minahyresgäster
     ''' the branch, so a caption that matches none of the strings below does nothing, and renaming a
     ''' caption here or where it is set cuts off that register.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim skap As New cl_skapa.Class1
         Dim strsql As String = ""
         skap.Conn = DalrorioMDI.connobj

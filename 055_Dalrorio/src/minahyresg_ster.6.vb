@@ -322,7 +322,7 @@ Partial Public Class minahyresgäster
     ''' Fetches two index series from the statistics service, 1980 and 2000 based, and saves them by
     ''' year.
     ''' </summary>
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim ksci As New scb35b.GetKPI
         Dim uppg As String = ""
         Dim nl As String = ""
@@ -538,7 +538,7 @@ Partial Public Class minahyresgäster
 
     End Property
 
-    Private Sub TreeView1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TreeView1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
         ' The buttons are disabled and selnod is cleared first. A click on empty space, or one
         ' refused by the rights check, therefore leaves nothing selected.
         Button3.Enabled = False
@@ -623,11 +623,11 @@ Partial Public Class minahyresgäster
         End If
 
     End Sub
-    Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         Exit Sub
 
     End Sub
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim h As hyresgäst = Nothing
         Try
 
@@ -668,7 +668,7 @@ Partial Public Class minahyresgäster
 
 
     End Sub
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim fa As Fastägare = Me.ComboBox1.SelectedItem
         ' curräg follows the combo box selection, including Nothing.
         curräg = fa
@@ -697,7 +697,7 @@ Partial Public Class minahyresgäster
         End If
 
     End Sub
-    Private Sub AdvTree1_NodeMouseDown(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs)
+    Private Sub AdvTree1_NodeMouseDown(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs) Handles AdvTree1.NodeMouseDown
         Dim anod As DevComponents.AdvTree.Node = Nothing
         Button3.Enabled = False
         Button4.Enabled = False

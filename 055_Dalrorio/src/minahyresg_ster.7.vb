@@ -15,7 +15,7 @@ Partial Public Class minahyresgäster
 
     Public Property progsettings As cl_skapa.progsettings
     Public Property ShowButtons As Boolean
-    Private Sub AdvTree2_NodeMouseDown(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs)
+    Private Sub AdvTree2_NodeMouseDown(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs) Handles AdvTree2.NodeMouseDown
         Dim AT2CN As DevComponents.AdvTree.Node = Nothing
         ' Buttons are reset first so a node without a property parent never keeps the state of an
         ' earlier click.
@@ -59,15 +59,15 @@ Partial Public Class minahyresgäster
         End If
     End Sub
 
-    Private Sub AdvTree2_Click(sender As Object, e As EventArgs)
+    Private Sub AdvTree2_Click(sender As Object, e As EventArgs) Handles AdvTree2.Click
 
     End Sub
 
-    Private Sub AdvTree1_Click(sender As Object, e As EventArgs)
+    Private Sub AdvTree1_Click(sender As Object, e As EventArgs) Handles AdvTree1.Click
 
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs)
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Dim avt As New VismaKoppling1.Class1
         Dim knto As VismaKoppling1.Konto
         Dim fid As Long = 0
@@ -151,7 +151,7 @@ Partial Public Class minahyresgäster
 
     End Sub
 
-    Private Sub CheckBoxX1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX1.CheckedChanged
         Me.Cursor = Cursors.WaitCursor
         For Each lvi As ListViewItem In Me.ListView1.Items
             lvi.Checked = Me.CheckBoxX1.Checked
@@ -159,7 +159,7 @@ Partial Public Class minahyresgäster
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub DataGridViewX1_SelectionChanged(sender As Object, e As EventArgs)
+    Private Sub DataGridViewX1_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridViewX1.SelectionChanged
         ' All buttons start disabled so none stays on when no row is selected.
         Me.Button3.Enabled = False
         Me.Button4.Enabled = False

@@ -419,7 +419,7 @@ Partial Public Class minahyresgäster
     End Sub
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Closing reports Cancel to a caller that opened the form with ShowDialog.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()

@@ -16,7 +16,7 @@ Partial Public Class minahyresgäster
     ''' Button5 is enabled only while at least one row is checked. SelectedIndexChanged also sets
     ''' Button5, so whichever event ran last decides its state.
     ''' </summary>
-    Private Sub ListView1_ItemChecked(sender As Object, e As System.Windows.Forms.ItemCheckedEventArgs)
+    Private Sub ListView1_ItemChecked(sender As Object, e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
         Button5.Enabled = False
         If ListView1.CheckedItems.Count > 0 Then
             Button5.Enabled = True
@@ -27,7 +27,7 @@ Partial Public Class minahyresgäster
     ''' Enables the row buttons by which register the window shows, matched on the exact window
     ''' title. A title not listed here leaves all four buttons disabled.
     ''' </summary>
-    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         ' All four buttons start disabled, so an empty selection, an unknown title or an early
         ' Exit Sub leaves them off. Button2 is not reset here; it is only ever turned off, for
         ' Fastigheter.
@@ -260,7 +260,7 @@ Partial Public Class minahyresgäster
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
         Me.Close()
     End Sub
 

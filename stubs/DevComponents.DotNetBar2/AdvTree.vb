@@ -497,6 +497,8 @@ Namespace DevComponents.AdvTree
         Public Event AfterCheck As EventHandler(Of AdvTreeCellEventArgs)
         Friend Event AfterNodeSelect As EventHandler(Of AdvTreeNodeEventArgs)
         Public Event NodeDoubleClick As EventHandler(Of TreeNodeMouseEventArgs)
+        ' A click on a node (the view's NodeMouseClick) is the node's mouse-down here.
+        Public Event NodeMouseDown As EventHandler(Of TreeNodeMouseEventArgs)
 
         Public Sub New()
             _nodes = New NodeCollection(Me)
@@ -653,7 +655,7 @@ Namespace DevComponents.AdvTree
             Dim n As Node = TryCast(e.Node.Tag, Node)
             If n Is Nothing Then Return
             Dim a As New TreeNodeMouseEventArgs(n, e.Button, e.Clicks, e.X, e.Y)
-            If dbl Then RaiseEvent NodeDoubleClick(Me, a)
+            If dbl Then RaiseEvent NodeDoubleClick(Me, a) Else RaiseEvent NodeMouseDown(Me, a)
         End Sub
 
         ' The header row: one label per column, as wide as the column.

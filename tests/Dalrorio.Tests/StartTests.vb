@@ -100,7 +100,7 @@ Public Class StartTests
                 Return False
             End Function
         mdi = StartHelper.NyMDI()
-        Using svar As New Dialogsvar(Dialogsvar.Meddelande("Ny databas", "Yes"), guiden)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ny databas", "Yes"), guiden)
             Assert.False(StartHelper.Starta(mdi))
             Assert.Equal(0, svar.Kvar)
         End Using
@@ -122,7 +122,7 @@ Public Class StartTests
     Public Sub Befintlig_databas_läses_in_och_MDI_visas_med_menyerna_på()
         Bestånd()
         mdi = StartHelper.NyMDI()
-        Using svar As New Dialogsvar()
+        Using svar As New StartDialogsvar()
             Assert.True(StartHelper.Starta(mdi))
         End Using
         Assert.True(mdi.Visible)
@@ -152,7 +152,7 @@ Public Class StartTests
         DalrorioMDI.connobj.Close()
         StartHelper.GiltigLicens(2)
         mdi = StartHelper.NyMDI()
-        Using svar As New Dialogsvar(Dialogsvar.Logga("anna", "fel"), Dialogsvar.Meddelande("Inloggning", "OK"), Dialogsvar.Logga("anna", "hemligt"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("anna", "fel"), StartDialogsvar.Meddelande("Inloggning", "OK"), StartDialogsvar.Logga("anna", "hemligt"))
             Assert.True(StartHelper.Starta(mdi))
             Assert.Equal(0, svar.Kvar)
         End Using
@@ -167,7 +167,7 @@ Public Class StartTests
     Public Sub Backup_kopierar_databasen_till_Backup()
         Bestånd()
         mdi = StartHelper.NyMDI()
-        Using svar As New Dialogsvar()
+        Using svar As New StartDialogsvar()
             Assert.True(StartHelper.Starta(mdi))
         End Using
         Assert.True(DalrorioMDI.Tabackup())

@@ -130,7 +130,7 @@ End Class
 ''' thread. A step returns True when it has dealt with the form on top. Forms no step expects are
 ''' noted and closed, so a test never hangs on one.
 ''' </summary>
-Public Class Dialogsvar
+Public Class StartDialogsvar
     Implements IDisposable
 
     Private ReadOnly steg As New Queue(Of Func(Of Form, Boolean))

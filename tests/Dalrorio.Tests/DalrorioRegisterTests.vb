@@ -1,0 +1,335 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' The register screens behind the licence check (issues 17, 18): the Skapa wizard creates an
+''' owner, property, rental object, tenant and contract; Mina objekt lists and changes them; the
+''' register lists show, add, change and delete entries.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class DalrorioRegisterTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private ReadOnly mdi As DalrorioMDI
+
+    ''' <summary>A database with one owner, property (address), a let object with its tenant and contract, and a vacant object; the program started on it.</summary>
+    Public Sub New()
+        StartHelper.GiltigLicens(1)
+        Dim sökväg As String = StartHelper.NyDatabas(mapp)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
+        Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
+        Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
+        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
+        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
+        NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
+        Dim sökare As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Sven Sökande", "Personnummer", "19800101-0000")
+        NyRad("Sökande", "", "Sökande-ID", 1, "Hyresgäst-ID", sökare, "Inlagd", "2021-01-01", "Tom", "____-__-__", "Kategori-ID", 1, "Typer", "3")
+        DalrorioMDI.connobj.Close()
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        SaveSetting("Dalrorio", "Avtal", "Visa", "False")
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
+
+    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+        Dim typer As New Dictionary(Of String, String)
+        Dim info As New ADODB.Recordset
+        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until info.EOF
+            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
+            info.MoveNext()
+        Loop
+        info.Close()
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew()
+        For Each kv In typer
+            ' Text columns get "0": the loaders read some of them as numbers or flags.
+            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj("0"), CObj(0))
+        Next
+        For i As Integer = 0 To värden.Length - 1 Step 2
+            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
+        Next
+        rs.Update()
+        Dim id As Long = If(idfält = "", 0, CLng(rs.Fields(idfält).Value))
+        rs.Close()
+        Return id
+    End Function
+
+    Private Shared Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+        Return v
+    End Function
+
+    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
+        Return CType(StartHelper.Medlem(f, namn), T)
+    End Function
+
+    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+        Return CType(f.Controls.Find(namn, True)(0), T)
+    End Function
+
+    Private Shared Sub Klick(ByVal f As Control, ByVal namn As String)
+        CType(f.Controls.Find(namn, True)(0), Button).PerformClick()
+    End Sub
+
+    ''' <summary>A step for a modal form of the type: fill runs, then the named button is pressed.</summary>
+    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not TypeOf f Is T Then Return False
+                   fyll(f)
+                   Klick(f, knapp)
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function NySkapa(ByVal sida As String) As Skapa
+        Dim f As New Skapa
+        Dim p As Panel = CType(StartHelper.Medlem(f, sida), Panel)
+        f.StartPanel = p
+        f.CurrentPanel = p
+        f.Show()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Skapa_gör_ägare_fastighet_med_adress_och_hyresobjekt()
+        Dim f As Skapa = NySkapa("Panel_Owner")
+        M(Of Control)(f, "Owner_Namn").Text = "Nya Ägaren AB"
+        Klick(f, "Button6")
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_Fast").Visible)
+        K(Of Control)(f, "MaxBox1").Text = "Åkern 3"
+        K(Of Control)(f, "MaxBox2").Text = "Åkern"
+        K(Of Control)(f, "MaxBox4").Text = "222-2222"
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.FA_Adress)(Sub(d)
+                                                                       K(Of Control)(d, "Adress").Text = "Åkervägen 5"
+                                                                       K(Of Control)(d, "Postnr").Text = "222 33"
+                                                                       K(Of Control)(d, "Ort").Text = "Byn"
+                                                                   End Sub, "Button1"))
+            Klick(f, "Button2")
+        End Using
+        Klick(f, "Button3")
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_HO").Visible)
+        M(Of Control)(f, "TextBox1").Text = "Lgh 3001"
+        M(Of Control)(f, "TextBox5").Text = "72000"
+        M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
+        M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Hyresobjekt sparat", "Cancel"))
+            Klick(f, "Button4")
+        End Using
+        Dim fid As Object = Värde("SELECT Fastigheter.[Fastighets-ID] FROM Fastigheter INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID] WHERE Fastighetsägare.Namn = 'Nya Ägaren AB' AND Fastighetsnamn = 'Åkern'")
+        Assert.NotNull(fid)
+        Assert.Equal("Åkervägen 5", CStr(Värde("SELECT Gata FROM FastighetsAdresser WHERE [Fastighets-ID] = " & fid)))
+        Assert.Equal(CLng(fid), CLng(Värde("SELECT [Fastighets-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 3001'")))
+        Assert.Equal(3, DalrorioMDI.Database_hocoll.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Skapa_nekar_gå_vidare_när_objektets_namn_saknas()
+        Dim f As Skapa = NySkapa("Panel_HO")
+        M(Of Control)(f, "TextBox1").Text = ""
+        M(Of Control)(f, "TextBox5").Text = "50000"
+        M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
+        M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
+        Klick(f, "Button4")
+        Assert.True(M(Of Control)(f, "Panel_HO").Visible)
+        Assert.False(M(Of Control)(f, "Button_Nästa").Enabled)
+        Assert.Equal(2L, CLng(Värde("SELECT COUNT(*) FROM Hyresobjekt")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Skapa_gör_hyresgäst_och_avtal_med_rad_tillägg_och_deposition()
+        Dim f As Skapa = NySkapa("Panel_Avt")
+        Klick(f, "Button_Nästa")
+        Dim objekt As ListView = K(Of ListView)(f, "ListView2")
+        Dim lgh As ListViewItem = objekt.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002")
+        lgh.Selected = True
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
+        Klick(f, "Button8")
+        Assert.True(M(Of Control)(f, "Panel_HG").Visible)
+        K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
+        K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
+        Klick(f, "Button7")
+        Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_Avt3").Visible)
+        Assert.Equal("80000", M(Of Control)(f, "Avt_Hyra").Text)
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_Avt4").Visible)
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                        K(Of ComboBox)(d, "Kod").SelectedIndex = 0
+                                                                        K(Of Control)(d, "Belopp").Text = "250"
+                                                                    End Sub, "Button1"))
+            Klick(f, "AddAvtTill")
+        End Using
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_Avt5").Visible)
+        K(Of Control)(f, "ButtonX2").Visible = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetaladeposition)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "5000", "Button1"))
+            Klick(f, "ButtonX2")
+        End Using
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
+            Klick(f, "Button_Nästa")
+        End Using
+        Dim hgid As Object = Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = 'Olle Ny'")
+        Dim avtid As Object = Värde("SELECT Avtal.[Avtals-ID] FROM Avtal INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID] WHERE Hyresobjekt.Namn = 'Lgh 1002'")
+        Assert.NotNull(hgid)
+        Assert.NotNull(avtid)
+        Assert.Equal(CLng(hgid), CLng(Värde("SELECT [Hyresgäst-ID] FROM Medboende WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal(80000.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal(250.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Deposition WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    <Fact>
+    Public Sub Kön_erbjuder_sökande_ett_ledigt_objekt()
+        Dim f As Skapa = NySkapa("Panel_KÖ")
+        f.VisaSökande(Nothing, "")
+        Dim sök As ListView = K(Of ListView)(f, "sökande")
+        Assert.Equal("Sven Sökande", sök.Items(0).Text)
+        sök.Items(0).Selected = True
+        Klick(f, "Button_Nästa")
+        Dim resultat As ListView = K(Of ListView)(f, "ListView7")
+        Dim namn As List(Of String) = resultat.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
+        Assert.Contains("Lgh 1002", namn)
+        Assert.DoesNotContain("Lgh 1001", namn)
+        resultat.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+        Klick(f, "Button_Nästa")
+        Assert.True(M(Of Control)(f, "Panel_KÖ3").Visible)
+        Assert.StartsWith("Lgh 1002", K(Of Label)(f, "Label121").Text)
+        f.Close()
+    End Sub
+
+    Private Function MinaObjekt() As frm_minaobjekt
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Return DalrorioMDI.frmMinaObjekt
+    End Function
+
+    Private Shared Function Rader(ByVal mo As frm_minaobjekt) As List(Of String)
+        Dim l As New List(Of String)
+        For r As Integer = 2 To M(Of FlexCell.Grid)(mo, "Grid1").Rows - 1
+            l.Add(M(Of FlexCell.Grid)(mo, "Grid1").Cell(r, 1).Text)
+        Next
+        Return l
+    End Function
+
+    <Fact>
+    Public Sub Mina_objekt_listar_filtrerar_och_visar_det_valda_objektet()
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        Assert.Equal(New List(Of String) From {"Lgh 1001", "Lgh 1002"}, Rader(mo))
+        M(Of DevComponents.DotNetBar.CheckBoxItem)(mo, "Visaouthyrda").Checked = True
+        Assert.Equal(New List(Of String) From {"Lgh 1002"}, Rader(mo))
+        M(Of DevComponents.DotNetBar.CheckBoxItem)(mo, "Visaouthyrda").Checked = False
+        M(Of DevComponents.DotNetBar.CheckBoxItem)(mo, "Visainaktuella").Checked = True
+        Assert.Empty(Rader(mo))
+        M(Of DevComponents.DotNetBar.CheckBoxItem)(mo, "Visainaktuella").Checked = False
+        mo.VisaObjekt(Nothing, "EVA")
+        Assert.Equal(New List(Of String) From {"Lgh 1001"}, Rader(mo))
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        Assert.Equal("Bostads AB Test", M(Of ListView)(mo, "ListView7").Items(0).SubItems(1).Text)
+        Assert.Equal("Kvarnen 1, Kvarnen", M(Of ListView)(mo, "ListView7").Items(1).SubItems(1).Text)
+        Assert.Equal("Lgh 1001", M(Of ListView)(mo, "ListView7").Items(2).SubItems(1).Text)
+        Assert.Contains("Eva Hyresgäst", M(Of ListView)(mo, "ListView4").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Assert.True(mo.CurrentAVTID > 0)
+    End Sub
+
+    <Fact>
+    Public Sub Mina_objekt_sparar_en_ändring_av_objektet()
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1002"))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, "HOInfo")
+        Application.DoEvents()
+        M(Of ListView)(mo, "ListView7").Items(2).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.HOinfo)(Sub(d) K(Of Control)(d, "MaxBox3").Text = "55", "Button1"))
+            M(Of Button)(mo, "Button10").PerformClick()
+        End Using
+        Assert.Equal(55.0, CDbl(Värde("SELECT Storlek FROM Hyresobjekt WHERE Namn = 'Lgh 1002'")))
+    End Sub
+
+    ''' <summary>A register list opened as the Register menu opens it; test runs inside it while it is shown.</summary>
+    Private Shared Sub IRegister(ByVal rubrik As String, ByVal test As Action(Of minahyresgäster))
+        Dim klar As Boolean = False
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                         If Not TypeOf f Is minahyresgäster Then Return False
+                                         test(CType(f, minahyresgäster))
+                                         f.Close()
+                                         klar = True
+                                         Return True
+                                     End Function)
+            DalrorioMDI.VisaRegister(rubrik)
+        End Using
+        Assert.True(klar)
+    End Sub
+
+    <Fact>
+    Public Sub Registret_typer_visar_lägger_till_ändrar_och_tar_bort()
+        IRegister("Typer", Sub(f)
+                               Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                               Assert.Equal(DalrorioMDI.Database_typer.Count, lista.Items.Count)
+                               Using svar As New StartDialogsvar(Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Förråd XL", "Button1"))
+                                   Klick(f, "Button2")
+                               End Using
+                               Dim ny As ListViewItem = lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Förråd XL")
+                               ny.Selected = True
+                               Using svar As New StartDialogsvar(Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Förråd XXL", "Button1"))
+                                   Klick(f, "Button3")
+                               End Using
+                               Assert.Equal("Förråd XXL", CStr(Värde("SELECT Typnamn FROM HyresobjektTyper WHERE Typnamn LIKE 'Förråd XX%'")))
+                               lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Förråd XXL").Selected = True
+                               Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"))
+                                   Klick(f, "Button4")
+                               End Using
+                               Assert.Null(Värde("SELECT Typnamn FROM HyresobjektTyper WHERE Typnamn = 'Förråd XXL'"))
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Registret_kpi_visar_lägger_till_och_tar_bort_ett_år()
+        IRegister("Konsumentprisindex", Sub(f)
+                                            Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                            Dim före As Integer = lista.Items.Count
+                                            Using svar As New StartDialogsvar(Dialog(Of Form)(Sub(d)
+                                                                                             K(Of Control)(d, "basår").Text = "2031"
+                                                                                             K(Of Control)(d, "TextBox1").Text = "400"
+                                                                                         End Sub, "Button1"))
+                                                Klick(f, "Button2")
+                                            End Using
+                                            Assert.Equal(före + 1, lista.Items.Count)
+                                            lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "2031").Selected = True
+                                            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"))
+                                                Klick(f, "Button4")
+                                            End Using
+                                            Assert.Null(Värde("SELECT År FROM KPI WHERE År = '2031'"))
+                                        End Sub)
+    End Sub
+End Class
