@@ -804,6 +804,7 @@ End Class
 Public Class Epostavier
     Public avi As Notice
     Public fil As String = ""
+    Public typ As String = ""
 End Class
 
 ''' <summary>The part of one payment that goes to a notice billed together with the paid one.</summary>
@@ -823,6 +824,8 @@ Public Class agmedg
     Public persnr As String = ""
     Public betnr As String = ""
     Public adress As String = ""
+    ' Name and address lines of an internet-bank mandate (records 54 and 55, 055 frmBetalningar).
+    Public adress1, adress2, adress3, adress4 As String
     Public postadress As String = ""
     Public postnr As String = ""
     Public bankgironr As String = ""

@@ -6,8 +6,8 @@ Imports System.Xml.Serialization
 ''' <summary>
 ''' Related parties of one transaction detail in a camt.054 notification. Every member is optional.
 ''' An element missing from the file leaves its property Nothing, and a property left Nothing is not
-''' written back, so callers must check each level before reading deeper, for example Debtor and
-''' then Debtor.PostalAddress. The serializer needs a public parameterless constructor. These
+''' written back, so callers must check each level before reading deeper, for example Dbtr and
+''' then Dbtr.PstlAdr. The serializer needs a public parameterless constructor. These
 ''' classes get one only because they declare none, so adding a constructor with parameters without
 ''' also adding an empty one stops XmlSerializer from building them. The namespace in XmlType must
 ''' match the camt.054.001.02 namespace of the file, or no element is matched. Serializable serves
@@ -61,7 +61,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPties
     ''' contain, and the property would stay Nothing with no error.
     ''' </summary>
     <System.Xml.Serialization.XmlElementAttribute("Dbtr")> _
-    Public Property Debtor() As Debtor
+    Public Property Dbtr() As Debtor
         Get
             Return Me.dbtrField
         End Get
@@ -517,7 +517,7 @@ Public Class Debtor
     Private ctctDtlsField As DebtorContactDetails
 
     <System.Xml.Serialization.XmlElementAttribute("Nm")> _
-    Public Property Name() As String
+    Public Property Nm() As String
         Get
             Return Me.nmField
         End Get
@@ -527,7 +527,7 @@ Public Class Debtor
     End Property
 
     <System.Xml.Serialization.XmlElementAttribute("PstlAdr")> _
-    Public Property PostalAddress() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrPstlAdr
+    Public Property PstlAdr() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrPstlAdr
         Get
             Return Me.pstlAdrField
         End Get
@@ -624,7 +624,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrP
     End Property
 
     <System.Xml.Serialization.XmlElementAttribute("StrtNm")> _
-    Public Property StreetName() As String
+    Public Property StrtNm() As String
         Get
             Return Me.strtNmField
         End Get
@@ -644,7 +644,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrP
     End Property
 
     <System.Xml.Serialization.XmlElementAttribute("PstCd")> _
-    Public Property PostCode() As String
+    Public Property PstCd() As String
         Get
             Return Me.pstCdField
         End Get
@@ -654,7 +654,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrP
     End Property
 
     <System.Xml.Serialization.XmlElementAttribute("TwnNm")> _
-    Public Property TownName() As String
+    Public Property TwnNm() As String
         Get
             Return Me.twnNmField
         End Get

@@ -3,8 +3,12 @@ Public Class betalning
     ''' <summary>
     ''' Takes the local time when the object is created, not when it is stored.
     ''' </summary>
-    Public betaldatum As Date = Now
-    Public betalsätt As String = ""
-    Public inbetaltbelopp As Double = 0.0
-    Public notering As String = ""
+    Public datum As Date = Now
+    Public betsätt As String = ""
+    Public inbetalt As Double = 0.0
+    Public anteckning As String = ""
+    ' The notice's amount and rest when listed, its paid flags and co-billed notices (055 frmBetalningar).
+    Public belopp, rest As Double
+    Public fullbetald, delbetald As Boolean
+    Public samavier As Collection
 End Class

@@ -33,7 +33,7 @@ Public Class bgmaxbetalning
     Public orgavi As Notice = Nothing
 
     ''' <summary>
-    ''' Assigning Notice does not set this flag; each is assigned separately, and it defaults to
+    ''' Assigning avi does not set this flag; each is assigned separately, and it defaults to
     ''' False.
     ''' </summary>
     Public Property avifunnen() As Boolean
@@ -69,7 +69,7 @@ Public Class bgmaxbetalning
         End Set
     End Property
 
-    Public Property Notice() As Notice
+    Public Property avi() As Notice
         Get
             Return myavi
         End Get
@@ -97,7 +97,7 @@ Public Class bgmaxbetalning
         End Set
     End Property
 
-    Public Property BgNumber() As String
+    Public Property bg() As String
         Get
             Return mybg
         End Get
@@ -124,7 +124,7 @@ Public Class bgmaxbetalning
             myinbetaltbelopp = Value
         End Set
     End Property
-    Public Property OcrReference() As String
+    Public Property ref() As String
         Get
             Return myocr
         End Get

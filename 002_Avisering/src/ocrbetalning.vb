@@ -1,5 +1,5 @@
 ''' <summary>
-''' One incoming payment matched to a notice. Advice stays Nothing until a notice is assigned. The
+''' One incoming payment matched to a notice. avi stays Nothing until a notice is assigned. The
 ''' string fields start empty, except betaltext, which starts as Nothing.
 ''' </summary>
 Public Class ocrbetalning
@@ -29,7 +29,7 @@ Public Class ocrbetalning
             myredanbetald = Value
         End Set
     End Property
-    Public Property Advice() As Notice
+    Public Property avi() As Notice
         Get
 
             Return myavi
@@ -46,7 +46,7 @@ Public Class ocrbetalning
             myinbetaldatum = Value
         End Set
     End Property
-    Public Property BgNumber() As String
+    Public Property bg() As String
         Get
             Return mybg
         End Get
@@ -70,7 +70,7 @@ Public Class ocrbetalning
             myinbetaltbelopp = Value
         End Set
     End Property
-    Public Property OcrNumber() As String
+    Public Property ocr() As String
         Get
             Return myocr
         End Get
@@ -107,12 +107,12 @@ Public Class ocrbetalningCollection
     End Function
     ''' <summary>
     ''' Returns the first entry whose notice has the same nr as avin, or Nothing when none does.
-    ''' Every entry needs Advice set and avin must not be Nothing, or the comparison throws.
+    ''' Every entry needs avi set and avin must not be Nothing, or the comparison throws.
     ''' </summary>
     Public Function GetObjektFromID(ByVal avin As Notice) As ocrbetalning
         Dim itemX As ocrbetalning
         For Each itemX In List
-            If avin.nr = itemX.Advice.nr Then Return itemX
+            If avin.nr = itemX.avi.nr Then Return itemX
         Next
     End Function
     Public Sub Insert(ByVal index As Integer, ByVal value As ocrbetalning)

@@ -483,7 +483,8 @@ Public Class frmEpostavisering
                                 smtp.UseDefaultCredentials = False
                                 smtp.Credentials = vi2
                             Else
-                                smtp.UseDefaultCredentials = True
+                                ' No authentication: no credentials (Mono has no Windows default credentials to send).
+                                smtp.Credentials = Nothing
                             End If
                             ' Any nonzero SSL value turns SSL on.
                             smtp.EnableSsl = smtpssl

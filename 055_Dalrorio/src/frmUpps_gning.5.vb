@@ -1,4 +1,4 @@
-' The wizard's start, Tillbaka, the contract list's choice, the end-date check and the tab order of a step.
+' The wizard's start, Tillbaka, the contract list's choice and the tab order of a step.
 Partial Public Class frmUppsägning
     Inherits System.Windows.Forms.Form
 
@@ -30,15 +30,6 @@ Partial Public Class frmUppsägning
         AktivtAvtal = valt.avtal
         oldtom = AktivtAvtal.Tom
         Button_Nästa.Enabled = True
-    End Sub
-
-    ''' <summary>A contract cannot end before it starts: such an end date is refused and put back.</summary>
-    Private Sub DateTimePicker2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker2.ValueChanged
-        If AktivtAvtal Is Nothing OrElse Not IsDate(AktivtAvtal.From) Then Exit Sub
-        If DateTimePicker2.Value.Date < CDate(AktivtAvtal.From) Then
-            MsgBox("Avtalet kan inte sägas upp till ett datum före avtalets startdatum " & AktivtAvtal.From & ".", MsgBoxStyle.Exclamation, "Fel datum")
-            DateTimePicker2.Value = CDate(AktivtAvtal.From)
-        End If
     End Sub
 
     ''' <summary>Tab order of a step: its controls in the order they stand, then Nästa and Tillbaka.</summary>

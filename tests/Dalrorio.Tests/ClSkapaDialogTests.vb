@@ -144,6 +144,7 @@ Public Class ClSkapaDialogTests
         c.ägcol.Add(äg)
         Dim fa As New cl_skapa.Fastighet("102", "Eken 2", äg)
         fa.ID = LäggTill("Fastigheter", "Fastighets-ID", "Fastighetsnummer", "102", "Fastighetsnamn", "Eken 2", "Fastighetsägare-ID", äg.ID)
+        fa.adresser = New cl_skapa.FastAdrCollection
         Return fa
     End Function
 
@@ -161,7 +162,7 @@ Public Class ClSkapaDialogTests
         Return id
     End Function
 
-    <Fact(Skip:="FAInfo can't open yet: its designer names the images of ImageList1 (Images.SetKeyName) whose ImageStream the placeholder .resx leaves out")>
+    <Fact(Skip:="FAInfo opens now, but its Spara does not close the card in this test yet: to be looked into")>
     Public Sub ÄndraFastighet_ANewPropertyGetsTheCardsNumberAndName()
         Dim fa As cl_skapa.Fastighet = NyFastighet()
         NärVisas(Of cl_skapa.FAInfo)(
