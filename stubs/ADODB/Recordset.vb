@@ -187,6 +187,19 @@ Namespace ADODB
             For i As Integer = 0 To _buffer.Length - 1
                 _buffer(i) = DBNull.Value
             Next
+            ' Jet shows a new row's column defaults at once (DEFAULT 0 reads 0 before Update).
+            Using cmd As New SqliteCommand("PRAGMA table_info(""" & _table.Replace("""", """""") & """)", _conn.Database)
+                Using r As SqliteDataReader = cmd.ExecuteReader()
+                    While r.Read()
+                        Dim i As Integer = _names.FindIndex(Function(n) String.Equals(n, Convert.ToString(r("name")), StringComparison.OrdinalIgnoreCase))
+                        If i >= 0 AndAlso Not r("dflt_value") Is DBNull.Value Then
+                            Dim d As String = Convert.ToString(r("dflt_value")).Trim("("c, ")"c, " "c)
+                            Dim n As Double
+                            If Double.TryParse(d, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, n) Then _buffer(i) = SqliteMapping.FromDb(n, _tableColumns(_names(i))) Else _buffer(i) = d.Trim("'"c)
+                        End If
+                    End While
+                End Using
+            End Using
         End Sub
 
         ''' <summary>Writes a new or changed row to the table; a new row's key (autoincrement)

@@ -54,7 +54,6 @@ Public Class InbetalningarUppsagningTests
 
     ''' <summary>The database with the agreement, then the program started on it.</summary>
     Private Sub Starta()
-        Dim dbg As New Threading.Timer(Sub(o) IO.File.AppendAllText("/tmp/s055_pay/forms.txt", Now.ToString("HH:mm:ss") & " " & String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Text & ":" & x.Modal & ":" & CStr(If(x.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(x), "")))) & " | " & "" & vbLf), Nothing, 15000, 15000)
         StartHelper.GiltigLicens(1)
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
@@ -160,7 +159,8 @@ Public Class InbetalningarUppsagningTests
         Dim svar As StartDialogsvar = LäsOchSpara(0, fil, "99999")
 
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
-        Assert.True(File.Exists(Path.Combine(DalrorioMDI.progsetting.databaspath, "Inbetalningsfiler", Directory.GetFiles(Path.Combine(DalrorioMDI.progsetting.databaspath, "Inbetalningsfiler")).Select(Function(x) Path.GetFileName(x)).Single())))
+        ' The file read is kept with the payments it gave.
+        Assert.Single(Directory.GetFiles(Path.Combine(DalrorioMDI.progsetting.databaspath, "Inbetalningsfiler")))
     End Sub
 
     ' Job 21: the same in a camt.054 notification.
@@ -245,5 +245,176 @@ Public Class InbetalningarUppsagningTests
         End Using
         Assert.Equal("Nytt medgivande.", visat(0))
         Assert.StartsWith("  Avser: Eva Hyresgäst, 19700101-0000.", visat(1))
+    End Sub
+
+    Private Shared Function Knapp(ByVal f As Form, ByVal namn As String) As Button
+        Return CType(StartHelper.Medlem(f, namn), Button)
+    End Function
+
+    ''' <summary>Mina objekt's way into the termination: the object and its contract, the end-date step first.</summary>
+    Private Function Uppsägning(ByVal tom As Date) As frmUppsägning
+        Dim f As New frmUppsägning
+        Dim avtal As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid)
+        f.AktivtObjekt = avtal.Hyresobjekt
+        f.AktivtAvtal = avtal
+        f.conn = DalrorioMDI.connobj
+        f.Database_upps = DalrorioMDI.Database_upps
+        f.CurrentPanel = CType(StartHelper.Medlem(f, "Panel_Avt2"), Panel)
+        f.StartPanel = CType(StartHelper.Medlem(f, "Panel_Avt2"), Panel)
+        f.Show()
+        Application.DoEvents()
+        CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker).MinDate = DateTimePicker.MinimumDateTime
+        CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker).Value = tom
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Same(CType(StartHelper.Medlem(f, "Panel_Avt3"), Panel), f.CurrentPanel)
+        Return f
+    End Function
+
+    ' Job 31: a billed contract terminated at a date: its Tom and its rows end there.
+    <Fact>
+    Public Sub Uppsägning_sätter_tom_på_avtal_och_rader()
+        Starta()
+        TvåAvier()
+        Dim f As frmUppsägning = Uppsägning(CDate("2026-06-30"))
+        Using svar As New StartDialogsvar()
+            Knapp(f, "Button_Nästa").PerformClick()
+        End Using
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    ' Job 31: a contract never billed may be deleted with its rows.
+    <Fact>
+    Public Sub Uppsägning_av_oaviserat_avtal_tar_bort_det()
+        Starta()
+        Dim f As frmUppsägning = Uppsägning(CDate("2026-06-30"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort/Säg upp avtal", "Yes"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    ' A termination date before the contract's start is refused, and the contract stays open.
+    <Fact>
+    Public Sub Uppsägning_före_avtalets_start_nekas()
+        Starta()
+        Dim f As frmUppsägning = Uppsägning(CDate("2025-12-31"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort/Säg upp avtal", "No"), StartDialogsvar.Meddelande("Fel", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    ''' <summary>The rent change from its first step: the unit ticked, the change and its date given, the preview shown.</summary>
+    Private Function Hyresförändring(ByVal typ As String, ByVal förändring As String) As frmÄndrahyra
+        Dim f As New frmÄndrahyra
+        f.Show()
+        Application.DoEvents()
+        Assert.Same(CType(StartHelper.Medlem(f, "Panel_Avt"), Panel), f.CurrentPanel)
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView6"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, typ), RadioButton).Checked = True
+        CType(StartHelper.Medlem(f, "MaxBox1"), Control).Text = förändring
+        CType(StartHelper.Medlem(f, "From"), DateTimePicker).Value = CDate("2026-07-01")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Same(CType(StartHelper.Medlem(f, "Panel_Avt3"), Panel), f.CurrentPanel)
+        Return f
+    End Function
+
+    ' Job 33: the base rent raised by an amount: previewed, then a new contract row from the date.
+    <Fact>
+    Public Sub Hyresförändring_med_belopp_förhandsvisas_och_utförs()
+        Starta()
+        Dim f As frmÄndrahyra = Hyresförändring("RadioButton3", "1200")
+        Assert.Equal("97 200 kr", CType(StartHelper.Medlem(f, "ListView2"), ListView).Items(0).SubItems(3).Text.Replace(ChrW(160), " "))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(97200.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-07-01'")))
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-01-01'")))
+    End Sub
+
+    ' Job 33: the same by a percentage of the yearly rent.
+    <Fact>
+    Public Sub Hyresförändring_med_procent_förhandsvisas_och_utförs()
+        Starta()
+        Dim f As frmÄndrahyra = Hyresförändring("RadioButton2", "2,5")
+        Assert.Equal("98 400 kr", CType(StartHelper.Medlem(f, "ListView2"), ListView).Items(0).SubItems(3).Text.Replace(ChrW(160), " "))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
+            Knapp(f, "Button_Nästa").PerformClick()
+        End Using
+        Assert.Equal(98400.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-07-01'")))
+    End Sub
+
+    ' Job 35: the index uplift to the latest KPI year: previewed, then a new index row from the date.
+    <Fact>
+    Public Sub Indexuppräkning_förhandsvisas_och_utförs()
+        Starta()
+        NyRad("KPI", "", "År", "2024", "Index10", 400)
+        NyRad("KPI", "", "År", "2025", "Index10", 410)
+        NyRad("Indexuppräkning", "", "Avtals-ID", avtid, "Bashyra", 96000, "Basår", "2024", "Procent", 100, "Skillnad", 0, "Typ", 0,
+              "From", "2026-01-01", "Tom", "____-__-__", "Tomdatum", "____-__-__", "Tillårochmånad", "2024", "Tilläggs-ID", 0)
+        DalrorioMDI.LäsKPI()
+        DalrorioMDI.LäsAvtal(avtid)
+        Dim f As New frmÄndrahyra
+        f.StartPanel = CType(StartHelper.Medlem(f, "Panel_Idx1"), Panel)
+        f.Show()
+        Application.DoEvents()
+        CType(StartHelper.Medlem(f, "From"), DateTimePicker).Value = CDate("2026-07-01")
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView3"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        Dim utfall As ListView = CType(StartHelper.Medlem(f, "ListView1"), ListView)
+        Assert.Equal("Lgh 1001", utfall.Items(0).Text)
+        Assert.StartsWith("(2025)", utfall.Items(0).SubItems(5).Text)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Utför indexuppräkning", "Yes"), StartDialogsvar.Meddelande("Klar", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("2025", CStr(Värde("SELECT Tillårochmånad FROM Indexuppräkning WHERE [Avtals-ID] = " & avtid & " AND [From] = '2026-07-01'")))
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tom FROM Indexuppräkning WHERE [Avtals-ID] = " & avtid & " AND [From] = '2026-01-01'")))
+    End Sub
+
+    ''' <summary>The deposit button (ButtonX2) of the prepayment/deposit dialog, clicked with the dialogs answered.</summary>
+    Private Function Deposition(ByVal ParamArray svar() As Func(Of Form, Boolean)) As StartDialogsvar
+        If DalrorioMDI.frmMinaObjekt Is Nothing Then DalrorioMDI.frmMinaObjekt = New frm_minaobjekt
+        Dim f As New frmForDep
+        f.myavtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid)
+        f.Show()
+        Application.DoEvents()
+        Dim d As New StartDialogsvar(svar)
+        f.GetType.GetMethod("ButtonX2_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {f, EventArgs.Empty})
+        d.Dispose()
+        Return d
+    End Function
+
+    ''' <summary>The deposit dialog (frmBetaladeposition): the amount or the refund date typed, then Spara.</summary>
+    Private Shared Function Depositionsdialog(ByVal fält As String, ByVal text As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If f.GetType.Name <> "frmBetaladeposition" Then Return False
+                   CType(StartHelper.Medlem(f, fält), Control).Text = text
+                   Return StartDialogsvar.Klicka(f, "Spara")
+               End Function
+    End Function
+
+    ' Job 30: a deposit registered on the contract, paid, then refunded.
+    <Fact>
+    Public Sub Deposition_registreras_och_återbetalas()
+        Starta()
+        ' The deposit account and supplement code the settings name (Register > Bokföringskonton, Inställningar).
+        DalrorioMDI.Database_bokfkonton.DP = "2890"
+        DalrorioMDI.progsetting.depositionkod = NyRad("Tilläggskoder", "Kod-ID", "Namn", "Deposition", "Konto", "2890")
+        Dim svar As StartDialogsvar = Deposition(StartDialogsvar.Meddelande("Deposition", "Yes"), Depositionsdialog("MaxBox2", "5000"))
+        Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Deposition WHERE [Avtals-ID] = " & avtid)))
+        DalrorioMDI.connobj.Execute("UPDATE Deposition SET Inbetald = '2026-02-01'")
+        svar = Deposition(Depositionsdialog("Betaldatum", "2026-12-31"), StartDialogsvar.Meddelande("Skriv ut brev", "No"))
+        Assert.Equal(0, svar.Kvar)
+        Assert.Equal("2026-12-31", CStr(Värde("SELECT återbetaldnär FROM Deposition WHERE [Avtals-ID] = " & avtid)))
     End Sub
 End Class

@@ -472,7 +472,8 @@ Public Class AviseraTests
             f = Application.OpenForms.OfType(Of frmGlömej)().First()
         End Using
         Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
-        Dim rader As List(Of String) = Noder(träd.Nodes)
+        ' Amounts are grouped with a no-break space in sv-SE.
+        Dim rader As List(Of String) = Noder(träd.Nodes).Select(Function(r) r.Replace(ChrW(160), " ")).ToList()
         Assert.Contains(rader, Function(r) r.StartsWith("Avtal som skall sägas upp/förlängas (1) / ") AndAlso r.EndsWith("Eva Hyresgäst") AndAlso r.Contains("Lgh 1001"))
         Assert.Contains("Avtal med flera obetalda avier (1) / Avtal för Lgh 1001: 2 st med total summa 16 000 kr", rader)
         Dim epost As TreeNode = träd.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text.StartsWith("E-postavier"))
