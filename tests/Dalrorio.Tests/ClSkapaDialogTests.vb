@@ -144,7 +144,10 @@ Public Class ClSkapaDialogTests
         c.ägcol.Add(äg)
         Dim fa As New cl_skapa.Fastighet("102", "Eken 2", äg)
         fa.ID = LäggTill("Fastigheter", "Fastighets-ID", "Fastighetsnummer", "102", "Fastighetsnamn", "Eken 2", "Fastighetsägare-ID", äg.ID)
+        ' The card saves only a property with an address; the program's loader gives each its rental-object list.
         fa.adresser = New cl_skapa.FastAdrCollection
+        fa.adresser.Add(New cl_skapa.Fastighetsadress("Ekvägen 2", "123 45", "Eksta"))
+        fa.hocoll = New cl_skapa.HOCollection
         Return fa
     End Function
 
@@ -162,7 +165,7 @@ Public Class ClSkapaDialogTests
         Return id
     End Function
 
-    <Fact(Skip:="FAInfo opens now, but its Spara does not close the card in this test yet: to be looked into")>
+    <Fact>
     Public Sub ÄndraFastighet_ANewPropertyGetsTheCardsNumberAndName()
         Dim fa As cl_skapa.Fastighet = NyFastighet()
         NärVisas(Of cl_skapa.FAInfo)(
