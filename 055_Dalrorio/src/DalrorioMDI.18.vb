@@ -1295,9 +1295,12 @@ Partial Public Class DalrorioMDI
     End Function
 
     ''' <summary>Late-payment interest (dröjsmålsdebitering), through the notice window's own routine.</summary>
+    ''' <summary>Opens the late-payment charge step of the notice wizard, with the charges to review.</summary>
     Public Shared Sub VisaDröjsmålsdebitering()
         Dim avisering As New Avisera
-        avisering.VisaDröjsmålsdebitering()
+        avisering.StartPanel = avisering.Panel_Dröj1
+        avisering.CurrentPanel = avisering.Panel_Dröj1
+        avisering.ShowDialog()
     End Sub
 #End Region
 
