@@ -32,4 +32,9 @@ Public Class frmAviWait
             DialogResult = DialogResult.OK
         End If
     End Sub
+
+    ''' <summary>A closed dialog stops reading the queue.</summary>
+    Private Sub frmAviWait_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Timer1.Enabled = False
+    End Sub
 End Class
