@@ -35,6 +35,11 @@ Partial Public Class frmBRF
         Button9.Enabled = CheckBox4.Checked
     End Sub
 
+    ''' <summary>Stäng stays centred in the bottom panel as the card is resized.</summary>
+    Private Sub frmBRF_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+        Button1.Left = CInt((Panel2.Width - Button1.Width) / 2)
+    End Sub
+
     ''' <summary>The co-op picked in the list is the one the card shows; the open tab's list follows it.</summary>
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.SelectedItem Is Nothing Then Return

@@ -702,8 +702,8 @@ Partial Public Class Skapa
         Lägg(Me.Panel_Exp2, New Object() {Me.TextBox8, Me.Label82, Me.TextBox9, Me.Label84, Me.Label83})
         Lägg(Me.Panel_Exp0, New Object() {})
         Lägg(Me.Panel_Imp1, New Object() {Me.TextBox10, Me.Button14, Me.ListView5})
-        Lägg(Me.Panel_KÖ, New Object() {Me.Button18, Me.Button19, Me.sökande, Me.Panel_KÖ_Tabortönskemål, Me.Panel_KÖ_Ändraönskemål, Me.Panel_KÖ_Läggtillönskemål, Me.ComboBox1, Me.GroupBox1, Me.Label98, Me.ComboBox3, Me.Label99, Me.Button16, Me.Label100, Me.Label125, Me.MaxBox3, Me.Label126, Me.Label140, Me.Button25, Me.Button26, Me.ButtonX1, Me.ComboBox5, Me.Label164})
-        Lägg(Me.Panel_KÖ1, New Object() {Me.ListView6, Me.Label91, Me.ListView16})
+        Lägg(Me.Panel_KÖ, New Object() {Me.Button18, Me.Button19, Me.sökande, Me.ComboBox1, Me.GroupBox1, Me.Label98, Me.ComboBox3, Me.Label99, Me.Button16, Me.Label100, Me.Label125, Me.MaxBox3, Me.Label126, Me.Label140, Me.Button25, Me.Button26, Me.ButtonX1, Me.ComboBox5, Me.Label164})
+        Lägg(Me.Panel_KÖ1, New Object() {Me.ListView6, Me.Label91, Me.ListView16, Me.Panel_KÖ_Läggtillönskemål, Me.Panel_KÖ_Ändraönskemål, Me.Panel_KÖ_Tabortönskemål})
         Lägg(Me.Panel_KÖ2, New Object() {Me.Label102, Me.ListView7})
         Lägg(Me.Panel_LO, New Object() {Me.ListView8, Me.Label101})
         Lägg(Me.Panel_LO1, New Object() {Me.ListView9, Me.Label103})
@@ -733,6 +733,13 @@ Partial Public Class Skapa
         Lägg(Me.Panel_Avt4, New Object() {Me.Label85, Me.Button28, Me.Label39, Me.Label159, Me.Label160, Me.ListView4, Me.Label47, Me.DelAvtTill, Me.AddAvtTill})
         Lägg(Me.Panel_Fast, New Object() {Me.ComboBox2, Me.Label11, Me.Label16, Me.Label19, Me.Label26, Me.Label27, Me.Label25, Me.Label23, Me.Label24, Me.Label22, Me.Label21, Me.Label20, Me.MaxBox1, Me.MaxBox2, Me.Label67, Me.Kst, Me.Label71, Me.Label76, Me.Label73, Me.MaxBox4, Me.Label129, Me.MaxBox5, Me.Label130, Me.Label133, Me.Label135, Me.Label136, Me.ListView10, Me.Label137, Me.Label138, Me.ListView11, Me.Add_Dokument, Me.Del_Dokument, Me.Del_Mall, Me.Add_Mall, Me.Label139, Me.Button27, Me.ComboBox11, Me.Label199, Me.ComboTree1, Me.Sök_Fastighet, Me.Button5, Me.Button3, Me.Button2, Me.ListView1, Me.Label14, Me.Label13, Me.Label12})
         Sidor(New Panel() {Me.Panel_Owner, Me.Panel_Avt5, Me.Panel_Exp, Me.Panel_Exp1, Me.Panel_Exp2, Me.Panel_Exp0, Me.Panel_Imp1, Me.Panel_KÖ, Me.Panel_KÖ1, Me.Panel_KÖ2, Me.Panel_LO, Me.Panel_LO1, Me.Panel_LO2, Me.Panel_KÖ3, Me.Panel_Avi2, Me.Panel_Brev, Me.Panel_Brev1, Me.Panel_Brev2, Me.Panel_upplåtelse, Me.Panel_mob, Me.Panel_mob2, Me.Panel_mob3, Me.Panel_tf, Me.Panel_tf1, Me.Panel_tf2, Me.Panel_tf3, Me.Panel_VismaAdm, Me.Panel_Vismaadm1, Me.Panel_mob4, Me.Panel_Avt, Me.Panel_HO, Me.Panel_HG, Me.Panel_Avt1, Me.Panel_Avt2, Me.Panel_Avt3, Me.Panel_Avt4, Me.Panel_Fast})
+        ' The lists and trees whose rows the code reads as checked.
+        For Each lv As ListView In New ListView() {Me.ListView5, Me.ListView9, Me.ListView12, Me.ListView14, Me.ListView18}
+            lv.CheckBoxes = True
+        Next
+        Me.TreeView1.CheckBoxes = True
+        Me.TreeView3.CheckBoxes = True
+        Fältmeny()
         Me.ResumeLayout(False)
     End Sub
 End Class

@@ -525,6 +525,7 @@ Partial Public Class Skapa
                 Label91.Text = "Önskemål:"
                 Visaönskemålen(önskemålhgster, "")
             End If
+            Panel_KÖ_Läggtillönskemål.Enabled = Not önskemålhg Is Nothing
         ElseIf pan Is Panel_KÖ2 Then
 
             Label33.Text = "Resultat av sökning"
@@ -943,6 +944,7 @@ Partial Public Class Skapa
             End If
             Button_Nästa.Enabled = False
             AcceptButton = Button7
+            HG_Namn_TextChanged(HG_Namn, EventArgs.Empty)
             SättTabIndex(pan)
 
             pan.Visible = True

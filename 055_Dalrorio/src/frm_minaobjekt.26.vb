@@ -116,7 +116,7 @@ Partial Public Class frm_minaobjekt
         If ho IsNot Nothing Then VisaValtObjekt(ho)
     End Sub
 
-    ''' <summary>Shows the selected object: owner/property/unit in ListView7, its contracts, notices and documents.</summary>
+    ''' <summary>Shows the selected object: owner/property/unit in ListView7, its contracts, notices and documents; its buttons become usable.</summary>
     Public Sub VisaValtObjekt(ByVal ho As hyresobjekt)
         Markerathyresobjekt = ho
         CurrentHOID = ho.HyresobjektID
@@ -136,6 +136,12 @@ Partial Public Class frm_minaobjekt
             VisaAvtal(ho.kommandeavtal(0).ID)
             Button8.Tag = ho.kommandeavtal(0).ID
         End If
+        For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse}
+            b.Enabled = CurrentAVTID > 0
+        Next
+        For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}
+            b.Enabled = True
+        Next
         VisaAvier(ho.HyresobjektID)
         Visadokument(ho, If(CurrentAVTID > 0, Database_avtalcoll.GetObjektFromID(CurrentAVTID), Nothing), Nothing, Nothing)
     End Sub

@@ -123,7 +123,11 @@ Partial Public Class minahyresgäster
     Public Sub visakat()
         Tom()
         For Each k As Kategori In If(curräg Is Nothing, Database_kategorier, curräg.kategorier)
-            Rad(k, Nothing, k.Namn, k.Konto, If(k.brf, "Ja", "Nej"))
+            ' The columns the edit (Button3) writes back: the interest flag with the interest portal, the vacancy accounts with bokaouthyrt.
+            Dim texter As New List(Of Object) From {k.Namn, k.Konto, If(k.brf, "Ja", "Nej")}
+            If progsetting.intresseportal Then texter.Add(If(k.tamedpåintresseanmälan, "Ja", "Nej"))
+            If progsetting.bokaouthyrt Then texter.AddRange(New Object() {k.outhyrtkonto_debet, k.outhyrtkonto_kredit})
+            Rad(k, Nothing, texter.ToArray)
         Next
     End Sub
 

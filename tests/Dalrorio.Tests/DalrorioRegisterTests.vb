@@ -44,6 +44,8 @@ Public Class DalrorioRegisterTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Mina objekt is held in a Shared field of the MDI: the next test's MDI makes a new one.
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
         mdi.Dispose()
         Try
             DalrorioMDI.connobj.Close()
@@ -101,105 +103,128 @@ Public Class DalrorioRegisterTests
     ''' <summary>A step for a modal form of the type: fill runs, then the named button is pressed.</summary>
     Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
-                   If Not TypeOf f Is T Then Return False
+                   ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
+                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
                    fyll(f)
                    Klick(f, knapp)
                    Return True
                End Function
     End Function
 
-    Private Shared Function NySkapa(ByVal sida As String) As Skapa
-        Dim f As New Skapa
-        Dim p As Panel = CType(StartHelper.Medlem(f, sida), Panel)
-        f.StartPanel = p
-        f.CurrentPanel = p
-        f.Show()
-        Return f
-    End Function
+    ''' <summary>
+    ''' The wizard opened by the MDI's menu item (modal, as the program opens it); steg runs on it
+    ''' while it is shown, then it is closed. A failure in steg is thrown here.
+    ''' </summary>
+    Private Sub IMeny(ByVal meny As String, ByVal steg As Action(Of Skapa))
+        Dim fel As Exception = Nothing
+        Dim klar As Boolean = False
+        Dim svar As StartDialogsvar = Nothing
+        svar = New StartDialogsvar(Function(f As Form)
+                                       If Not TypeOf f Is Skapa Then Return False
+                                       svar.Dispose()
+                                       Try
+                                           steg(CType(f, Skapa))
+                                       Catch ex As Exception
+                                           fel = ex
+                                       End Try
+                                       If f.Visible Then f.Close()
+                                       klar = True
+                                       Return True
+                                   End Function)
+        Using svar
+            CType(StartHelper.Medlem(mdi, meny), MenuItem).PerformClick()
+        End Using
+        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
+        Assert.True(klar)
+    End Sub
 
     <Fact>
     Public Sub Skapa_gör_ägare_fastighet_med_adress_och_hyresobjekt()
-        Dim f As Skapa = NySkapa("Panel_Owner")
-        M(Of Control)(f, "Owner_Namn").Text = "Nya Ägaren AB"
-        Klick(f, "Button6")
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_Fast").Visible)
-        K(Of Control)(f, "MaxBox1").Text = "Åkern 3"
-        K(Of Control)(f, "MaxBox2").Text = "Åkern"
-        K(Of Control)(f, "MaxBox4").Text = "222-2222"
-        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.FA_Adress)(Sub(d)
-                                                                       K(Of Control)(d, "Adress").Text = "Åkervägen 5"
-                                                                       K(Of Control)(d, "Postnr").Text = "222 33"
-                                                                       K(Of Control)(d, "Ort").Text = "Byn"
-                                                                   End Sub, "Button1"))
-            Klick(f, "Button2")
-        End Using
-        Klick(f, "Button3")
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_HO").Visible)
-        M(Of Control)(f, "TextBox1").Text = "Lgh 3001"
-        M(Of Control)(f, "TextBox5").Text = "72000"
-        M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
-        M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
-        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Hyresobjekt sparat", "Cancel"))
-            Klick(f, "Button4")
-        End Using
+        IMeny("Skapa_Ägare", Sub(f As Skapa)
+            M(Of Control)(f, "Owner_Namn").Text = "Nya Ägaren AB"
+            Klick(f, "Button6")
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Fast").Visible)
+            K(Of Control)(f, "MaxBox1").Text = "Åkern 3"
+            K(Of Control)(f, "MaxBox2").Text = "Åkern"
+            K(Of Control)(f, "MaxBox4").Text = "222-2222"
+            Using svar As New StartDialogsvar(Dialog(Of cl_skapa.FA_Adress)(Sub(d)
+                                                                           K(Of Control)(d, "Adress").Text = "Åkervägen 5"
+                                                                           K(Of Control)(d, "Postnr").Text = "222 33"
+                                                                           K(Of Control)(d, "Ort").Text = "Byn"
+                                                                       End Sub, "Button1"))
+                Klick(f, "Button2")
+            End Using
+            Klick(f, "Button3")
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_HO").Visible)
+            M(Of Control)(f, "TextBox1").Text = "Lgh 3001"
+            M(Of Control)(f, "TextBox5").Text = "72000"
+            M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
+            M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Hyresobjekt sparat", "Cancel"))
+                Klick(f, "Button4")
+            End Using
+        End Sub)
         Dim fid As Object = Värde("SELECT Fastigheter.[Fastighets-ID] FROM Fastigheter INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID] WHERE Fastighetsägare.Namn = 'Nya Ägaren AB' AND Fastighetsnamn = 'Åkern'")
         Assert.NotNull(fid)
         Assert.Equal("Åkervägen 5", CStr(Värde("SELECT Gata FROM FastighetsAdresser WHERE [Fastighets-ID] = " & fid)))
         Assert.Equal(CLng(fid), CLng(Värde("SELECT [Fastighets-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 3001'")))
         Assert.Equal(3, DalrorioMDI.Database_hocoll.Count)
+        Assert.Contains("Lgh 3001", Rader(MinaObjekt()))
     End Sub
 
     <Fact>
     Public Sub Skapa_nekar_gå_vidare_när_objektets_namn_saknas()
-        Dim f As Skapa = NySkapa("Panel_HO")
-        M(Of Control)(f, "TextBox1").Text = ""
-        M(Of Control)(f, "TextBox5").Text = "50000"
-        M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
-        M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
-        Klick(f, "Button4")
-        Assert.True(M(Of Control)(f, "Panel_HO").Visible)
-        Assert.False(M(Of Control)(f, "Button_Nästa").Enabled)
+        IMeny("Skapa_Hyresobjekt", Sub(f As Skapa)
+            M(Of Control)(f, "TextBox1").Text = ""
+            M(Of Control)(f, "TextBox5").Text = "50000"
+            M(Of ComboBox)(f, "Combo_Typ").SelectedIndex = 0
+            M(Of ComboBox)(f, "Combo_Kategori").SelectedIndex = 0
+            Klick(f, "Button4")
+            Assert.True(M(Of Control)(f, "Panel_HO").Visible)
+            Assert.False(M(Of Control)(f, "Button_Nästa").Enabled)
+        End Sub)
         Assert.Equal(2L, CLng(Värde("SELECT COUNT(*) FROM Hyresobjekt")))
-        f.Close()
     End Sub
 
     <Fact>
     Public Sub Skapa_gör_hyresgäst_och_avtal_med_rad_tillägg_och_deposition()
-        Dim f As Skapa = NySkapa("Panel_Avt")
-        Klick(f, "Button_Nästa")
-        Dim objekt As ListView = K(Of ListView)(f, "ListView2")
-        Dim lgh As ListViewItem = objekt.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002")
-        lgh.Selected = True
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
-        Klick(f, "Button8")
-        Assert.True(M(Of Control)(f, "Panel_HG").Visible)
-        K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
-        K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
-        Klick(f, "Button7")
-        Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_Avt3").Visible)
-        Assert.Equal("80000", M(Of Control)(f, "Avt_Hyra").Text)
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_Avt4").Visible)
-        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
-                                                                        K(Of ComboBox)(d, "Kod").SelectedIndex = 0
-                                                                        K(Of Control)(d, "Belopp").Text = "250"
-                                                                    End Sub, "Button1"))
-            Klick(f, "AddAvtTill")
-        End Using
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_Avt5").Visible)
-        K(Of Control)(f, "ButtonX2").Visible = True
-        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetaladeposition)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "5000", "Button1"))
-            Klick(f, "ButtonX2")
-        End Using
-        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
+        IMeny("Skapa_Avtal", Sub(f As Skapa)
             Klick(f, "Button_Nästa")
-        End Using
+            Dim objekt As ListView = K(Of ListView)(f, "ListView2")
+            Dim lgh As ListViewItem = objekt.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002")
+            lgh.Selected = True
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
+            Klick(f, "Button8")
+            Assert.True(M(Of Control)(f, "Panel_HG").Visible)
+            K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
+            Assert.False(K(Of Control)(f, "Button7").Enabled)
+            K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
+            Klick(f, "Button7")
+            Assert.True(M(Of Control)(f, "Panel_Avt2").Visible)
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt3").Visible)
+            Assert.Equal("80000", M(Of Control)(f, "Avt_Hyra").Text)
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt4").Visible)
+            Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                            K(Of ComboBox)(d, "Kod").SelectedIndex = 0
+                                                                            K(Of Control)(d, "Belopp").Text = "250"
+                                                                        End Sub, "Button1"))
+                Klick(f, "AddAvtTill")
+            End Using
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt5").Visible)
+            K(Of Control)(f, "ButtonX2").Visible = True
+            Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetaladeposition)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "5000", "Button1"))
+                Klick(f, "ButtonX2")
+            End Using
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
+                Klick(f, "Button_Nästa")
+            End Using
+        End Sub)
         Dim hgid As Object = Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = 'Olle Ny'")
         Dim avtid As Object = Värde("SELECT Avtal.[Avtals-ID] FROM Avtal INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID] WHERE Hyresobjekt.Namn = 'Lgh 1002'")
         Assert.NotNull(hgid)
@@ -208,25 +233,64 @@ Public Class DalrorioRegisterTests
         Assert.Equal(80000.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
         Assert.Equal(250.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid)))
         Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Deposition WHERE [Avtals-ID] = " & avtid)))
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        mo.VisaObjekt(Nothing, "OLLE")
+        Assert.Equal(New List(Of String) From {"Lgh 1002"}, Rader(mo))
     End Sub
 
     <Fact>
     Public Sub Kön_erbjuder_sökande_ett_ledigt_objekt()
-        Dim f As Skapa = NySkapa("Panel_KÖ")
-        f.VisaSökande(Nothing, "")
-        Dim sök As ListView = K(Of ListView)(f, "sökande")
-        Assert.Equal("Sven Sökande", sök.Items(0).Text)
-        sök.Items(0).Selected = True
-        Klick(f, "Button_Nästa")
-        Dim resultat As ListView = K(Of ListView)(f, "ListView7")
-        Dim namn As List(Of String) = resultat.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
-        Assert.Contains("Lgh 1002", namn)
-        Assert.DoesNotContain("Lgh 1001", namn)
-        resultat.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
-        Klick(f, "Button_Nästa")
-        Assert.True(M(Of Control)(f, "Panel_KÖ3").Visible)
-        Assert.StartsWith("Lgh 1002", K(Of Label)(f, "Label121").Text)
-        f.Close()
+        Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
+        Directory.CreateDirectory(Path.Combine(mapp, "Dokument"))
+        File.WriteAllText(Path.Combine(mapp, "Mallar", "Erbjudande.txt"), "Vi erbjuder Er ett ledigt objekt.")
+        IMeny("Visa_KÖ", Sub(f As Skapa)
+            Dim sök As ListView = K(Of ListView)(f, "sökande")
+            Assert.Equal("Sven Sökande", sök.Items(0).Text)
+            sök.Items(0).Selected = True
+            Klick(f, "Button_Nästa")
+            Dim resultat As ListView = K(Of ListView)(f, "ListView7")
+            Dim namn As List(Of String) = resultat.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
+            Assert.Contains("Lgh 1002", namn)
+            Assert.DoesNotContain("Lgh 1001", namn)
+            resultat.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_KÖ3").Visible)
+            Assert.StartsWith("Lgh 1002", K(Of Label)(f, "Label121").Text)
+            ' The offer as a letter from the template, then back to the offer and on to a contract.
+            Klick(f, "Button17")
+            K(Of ListView)(f, "ListView18").Items(0).Checked = True
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Skapa brev", "No"))
+                Klick(f, "Button_Nästa")
+            End Using
+            Assert.Single(Directory.GetFiles(Path.Combine(mapp, "Dokument"), "Erbjudande_*"))
+            Klick(f, "Button_Tillbaka")
+            Assert.True(M(Of Control)(f, "Panel_KÖ3").Visible)
+            Klick(f, "Button21")
+            Assert.Equal("Lgh 1002", K(Of ListView)(f, "ListView2").SelectedItems(0).Text)
+            Klick(f, "Button_Nästa")
+            Assert.Equal("Sven Sökande", K(Of ListView)(f, "ListView3").Items(0).Text)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Kön_tar_emot_en_ny_sökande_med_önskemål()
+        IMeny("Visa_KÖ", Sub(f As Skapa)
+            Klick(f, "Button18")
+            Assert.True(M(Of Control)(f, "Panel_HG").Visible)
+            K(Of Control)(f, "HG_Namn").Text = "Nora Ny"
+            K(Of Control)(f, "HG_Persnr").Text = "19950101-0000"
+            Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmönskemål)(Sub(d)
+                                                                             K(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                             K(Of Control)(d, "MaxBox1").Text = "9000"
+                                                                             K(Of Control)(d, "MaxBox2").Text = "40"
+                                                                         End Sub, "Button1"))
+                Klick(f, "Button7")
+            End Using
+            Assert.True(M(Of Control)(f, "Panel_KÖ1").Visible)
+            Assert.Equal(1, K(Of ListView)(f, "ListView6").Items.Count)
+            Assert.Contains("Nora Ny", K(Of ListView)(f, "sökande").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        End Sub)
+        Assert.Equal(9000L, CLng(Värde("SELECT Maxhyra FROM Sökande INNER JOIN Hyresgäster ON Sökande.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID] WHERE Namn = 'Nora Ny'")))
     End Sub
 
     Private Function MinaObjekt() As frm_minaobjekt
@@ -331,5 +395,99 @@ Public Class DalrorioRegisterTests
                                             End Using
                                             Assert.Null(Värde("SELECT År FROM KPI WHERE År = '2031'"))
                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Registret_kategorier_visar_lägger_till_ändrar_och_tar_bort()
+        IRegister("Kategorier", Sub(f)
+                                    Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                    Assert.Equal(DalrorioMDI.Database_kategorier.Count, lista.Items.Count)
+                                    Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddKategori)(Sub(d)
+                                                                                                     K(Of Control)(d, "TextBoxX2").Text = "3012"
+                                                                                                     K(Of Control)(d, "MaxBox1").Text = "Carport"
+                                                                                                 End Sub, "Button1"))
+                                        Klick(f, "Button2")
+                                    End Using
+                                    lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Carport").Selected = True
+                                    Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddKategori)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Carportplats", "Button1"))
+                                        Klick(f, "Button3")
+                                    End Using
+                                    Assert.Equal("3012", CStr(Värde("SELECT Konto FROM Kategorier WHERE KategoriNamn = 'Carportplats'")))
+                                    Assert.Contains(DalrorioMDI.Database_kategorier.Cast(Of cl_skapa.Kategori), Function(k) k.Namn = "Carportplats")
+                                    lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Carportplats").Selected = True
+                                    Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"))
+                                        Klick(f, "Button4")
+                                    End Using
+                                    Assert.Null(Värde("SELECT KategoriNamn FROM Kategorier WHERE KategoriNamn = 'Carportplats'"))
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Registret_kontoplan_visar_lägger_till_ändrar_och_tar_bort()
+        IRegister("Kontoplan", Sub(f)
+                                   Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                   Assert.Equal(DalrorioMDI.Database_kontoplan.Count, lista.Items.Count)
+                                   Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddKonto)(Sub(d)
+                                                                                                 K(Of Control)(d, "MaxBox2").Text = "3999"
+                                                                                                 K(Of Control)(d, "MaxBox1").Text = "Övriga intäkter"
+                                                                                             End Sub, "Button1"))
+                                       Klick(f, "Button2")
+                                   End Using
+                                   lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "3999").Selected = True
+                                   Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddKonto)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Diverse intäkter", "Button1"))
+                                       Klick(f, "Button3")
+                                   End Using
+                                   Assert.Equal("Diverse intäkter", CStr(Värde("SELECT Text FROM Kontoplan WHERE Konto = '3999'")))
+                                   lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "3999").Selected = True
+                                   Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Klart", "OK"))
+                                       Klick(f, "Button4")
+                                   End Using
+                                   Assert.Null(Värde("SELECT Text FROM Kontoplan WHERE Konto = '3999'"))
+                               End Sub)
+    End Sub
+
+    ''' <summary>Mina objekt on the let object Lgh 1001 (with its contract), at the tab named flik.</summary>
+    Private Function MinaObjektPå(ByVal flik As String) As frm_minaobjekt
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, flik)
+        Application.DoEvents()
+        Return mo
+    End Function
+
+    <Fact>
+    Public Sub Mina_objekt_tar_bort_ett_dokument_från_objektet()
+        DalrorioMDI.connobj.Execute("INSERT INTO Dokument ([Hyresobjekt-ID], [Dokumenttyp-ID], filnamn, filpath, Beskrivning, SkapadNär) SELECT [HyresObjekt-ID], 1, 'hyresavi.pdf', '/tmp/hyresavi.pdf', 'Avi', '2024-01-01' FROM Hyresobjekt WHERE Namn = 'Lgh 1001'")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Dok")
+        Dim lista As ListView = M(Of ListView)(mo, "ListView10")
+        Assert.Equal("hyresavi.pdf", lista.Items(0).Text)
+        lista.Items(0).Selected = True
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort dokument", "No"))
+            M(Of Button)(mo, "Tabort_Dokument").PerformClick()
+        End Using
+        Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Dokument")))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort dokument", "Yes"))
+            M(Of Button)(mo, "Tabort_Dokument").PerformClick()
+        End Using
+        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Dokument")))
+        Assert.Empty(lista.Items)
+        Assert.False(M(Of Button)(mo, "Tabort_Dokument").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Mina_objekt_öppnar_förskott_och_deposition_för_avtalet()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Dim fått As cl_skapa.avtal = Nothing
+        M(Of Button)(mo, "Btn_forskott").Visible = True
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                         If Not TypeOf f Is frmForDep Then Return False
+                                         fått = CType(f, frmForDep).myavtal
+                                         f.Close()
+                                         Return True
+                                     End Function)
+            M(Of Button)(mo, "Btn_forskott").PerformClick()
+        End Using
+        Assert.NotNull(fått)
+        Assert.Equal(mo.CurrentAVTID, fått.ID)
     End Sub
 End Class
