@@ -760,7 +760,7 @@ Partial Class Avisera
         Me.Button10.Location = New System.Drawing.Point(584, 8)
         Me.Button10.Size = New System.Drawing.Size(110, 26)
         Me.Button10.Name = "Button10"
-        Me.Button10.Text = "Button10"
+        Me.Button10.Text = "Ändra mall"
         Me.Panel_Brev1.Controls.Add(Me.Button10)
         Me.PictureBox15.Location = New System.Drawing.Point(8, 40)
         Me.PictureBox15.Size = New System.Drawing.Size(32, 32)

@@ -230,4 +230,31 @@ Partial Public Class Avisera
             Next
         Next
     End Sub
+
+    ''' <summary>The template's field menu: puts the item's field tag (as kontrakt's ReplaceText fills it) at the cursor.</summary>
+    Private Sub Fält_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Ägare_namn.Click, Ägare_orgnummer.Click, Ägare_adress.Click, Ägare_postnr.Click, Ägare_ort.Click, Ägare_telefon.Click, Ägare_telefax.Click, Ägare_Mobil.Click, Ägare_epost.Click, Ägare_Www.Click, Ägare_Pg.Click, Ägare_Bg.Click, Fast_nr.Click, Fast_beteckning.Click, Fast_Kst.Click, Fast_Bg.Click, Fast_Pg.Click, Fast_Anteckning.Click, HO_namn.Click, HO_Lghnr.Click, HO_Gata.Click, HO_Postnr.Click, HO_Ort.Click, HO_storlek.Click, HO_kategori.Click, HO_typ.Click, HO_våning.Click, HO_Anteckning.Click, Avt_from.Click, Avt_tom.Click, Avt_upps.Click, Avt_förl.Click, Avt_Uppsagt.Click, Avt_hyresgäst.Click, Avt_avisätt.Click, Avt_betsätt.Click, Avt_Aviadress1.Click, Avt_Aviadress2.Click, Avt_Aviadress3.Click, Avt_Aviadress4.Click, Avt_Aviadress5.Click
+        Dim fält As New Dictionary(Of MenuItem, String) From {{Ägare_namn, "_ÄGNamn_"}, {Ägare_orgnummer, "_ÄGOrgnr_"}, {Ägare_adress, "_ÄGAdress_"}, {Ägare_postnr, "_ÄGPostnr_"},
+            {Ägare_ort, "_ÄGOrt_"}, {Ägare_telefon, "_ÄGTelefon_"}, {Ägare_telefax, "_ÄGTelefax_"}, {Ägare_Mobil, "_ÄGMobil_"}, {Ägare_epost, "_ÄGEpost_"}, {Ägare_Www, "_ÄGWww_"},
+            {Ägare_Pg, "_ÄGPg_"}, {Ägare_Bg, "_ÄGBg_"}, {Fast_nr, "_FastNr_"}, {Fast_beteckning, "_FastNamn_"}, {Fast_Kst, "_FastKst_"}, {Fast_Bg, "_FastBg_"}, {Fast_Pg, "_FastPg_"},
+            {Fast_Anteckning, "_FastAnteckning_"}, {HO_namn, "_HONamn_"}, {HO_Lghnr, "_HOLghnr_"}, {HO_Gata, "_HOGata_"}, {HO_Postnr, "_HOPostnr_"}, {HO_Ort, "_HOOrt_"},
+            {HO_storlek, "_HOArea_"}, {HO_kategori, "_HOKategori_"}, {HO_typ, "_HOTyp_"}, {HO_våning, "_HOVåning_"}, {HO_Anteckning, "_HOAnteckning_"}, {Avt_from, "_AvtFrom_"},
+            {Avt_tom, "_AvtTom_"}, {Avt_upps, "_AvtUppstid_"}, {Avt_förl, "_AvtFörltid_"}, {Avt_Uppsagt, "_Avt_Uppsagt_"}, {Avt_hyresgäst, "_AvtHGnamn_"}, {Avt_avisätt, "_AvtAvisätt_"},
+            {Avt_betsätt, "_AvtBetsätt_"}, {Avt_Aviadress1, "_AvtAviadress1_"}, {Avt_Aviadress2, "_AvtAviadress2_"}, {Avt_Aviadress3, "_AvtAviadress3_"}, {Avt_Aviadress4, "_AvtAviadress4_"},
+            {Avt_Aviadress5, "_AvtAviadress5_"}}
+        RichTextBox1.SelectedText = fält(CType(sender, MenuItem))
+    End Sub
+
+    ''' <summary>Ändra mall: the chosen template in the editor step (Panel_Brev2, whose Next saves it).</summary>
+    Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click
+        valdmall = ListView6.SelectedItems(0).Tag
+        RichTextBox1.LoadFile(valdmall.path)
+        CurrentPanel = Panel_Brev2
+    End Sub
+
+    ''' <summary>Ticking an owner or a property ticks (or clears) everything under it.</summary>
+    Private Sub TreeView2_AfterCheck(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView2.AfterCheck
+        For Each nod As TreeNode In e.Node.Nodes
+            nod.Checked = e.Node.Checked
+        Next
+    End Sub
 End Class

@@ -1259,7 +1259,7 @@ Partial Public Class DalrorioMDI
         Next
     End Sub
 
-    ''' <summary>The owners (BRFÄgare) of a rental object in a housing cooperative, as tenants.</summary>
+    ''' <summary>The owners (BRFÄgare) of a rental object in a housing cooperative: tenant, share and period.</summary>
     Public Shared Sub Läsbrfägare(ByVal hoid As Long)
         If Database_hocoll Is Nothing Then Exit Sub
         Dim ho As hyresobjekt = Database_hocoll.GetObjektFromID(hoid)
@@ -1273,7 +1273,7 @@ Partial Public Class DalrorioMDI
         ho.ägare = New ArrayList
         Do Until rs.EOF
             Dim hg As hyresgäst = Database_hgcoll.GetObjektFromID(Värde(rs, "Hyresgäst-ID", 0))
-            If hg IsNot Nothing Then ho.ägare.Add(hg)
+            If hg IsNot Nothing Then ho.ägare.Add(New cl_brf.ägare With {.hg = hg, .andel = CDbl(Värde(rs, "Andel", 0)), .from = CStr(Värde(rs, "From", "")), .tom = CStr(Värde(rs, "Tom", ""))})
             rs.MoveNext()
         Loop
         rs.Close()

@@ -915,6 +915,10 @@ Partial Public Class DalrorioMDI
                 rs2.Open(sSQL, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do Until rs2.EOF
                     tilläggobj = New tillägg(New Koder(rs2.Fields("Namn").Value, rs2.Fields("Konto").Value), rs2.Fields("Fromdatum").Value, rs2.Fields("Tomdatum").Value, rs2.Fields("Belopp").Value, rs2.Fields("Momssats").Value, "")
+                    ' The row's own IDs, by which the screens find it again (e.g. a supplement changed in Mina objekt or the rent change).
+                    tilläggobj.TillID = rs2.Fields("Tilläggs-ID").Value
+                    tilläggobj.AvtalsID = avt.ID
+                    tilläggobj.Kod.KodID = rs2.Fields("Kod-ID").Value
                     ' Only the stored value -1, which is True in VB and Access, marks a one-off
                     ' charge. A null or any other value leaves it off.
                     tilläggobj.engång = 0

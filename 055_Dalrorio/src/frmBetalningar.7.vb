@@ -108,10 +108,34 @@ Partial Public Class frmBetalningar
                 Format(bet.belopp, "##,##0.00"), Format(bet.rest, "##,##0.00"), Format(bet.inbetalt, "##,##0.00"), If(bet.inbetalt <> 0, CStr(bet.datum), "")}
             For c As Integer = 1 To värden.Length
                 Grid1.Cell(r, c).Text = värden(c - 1)
+                Grid1.Cell(r, c).Locked = c < 6
             Next
             summainbetalt += bet.inbetalt
         Next
         Grid1.AutoRedraw = True
+        visade = rader
         Label1.Text = rader.Count & " avier, inbetalt " & Format(summainbetalt, "##,##0.00") & " kr"
+    End Sub
+
+    ''' <summary>The payments shown in Grid1, row 1 first.</summary>
+    Private visade As New List(Of betalning)
+
+    ''' <summary>
+    ''' An amount typed in a notice's row (Inbetalt) or its date (Datum) goes to its payment in
+    ''' mybetcoll, which SparaInb saves; the row and the paid sum are shown anew.
+    ''' </summary>
+    Private Sub Grid1_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid1.CellEndEdit
+        If e.RowIndex < 1 OrElse e.RowIndex > visade.Count Then Exit Sub
+        Dim bet As betalning = visade(e.RowIndex - 1)
+        Dim text As String = Grid1.Cell(e.RowIndex, e.ColumnIndex).Text.Replace(" ", "").Replace(ChrW(160), "")
+        If e.ColumnIndex = 6 Then
+            bet.inbetalt = If(IsNumeric(text), CDbl(text), 0)
+        ElseIf e.ColumnIndex = 7 AndAlso IsDate(text) Then
+            bet.datum = CDate(text)
+        End If
+        Grid1.Cell(e.RowIndex, 6).Text = Format(bet.inbetalt, "##,##0.00")
+        Grid1.Cell(e.RowIndex, 7).Text = If(bet.inbetalt <> 0, CStr(bet.datum), "")
+        summainbetalt = visade.Sum(Function(b) b.inbetalt)
+        Label1.Text = visade.Count & " avier, inbetalt " & Format(summainbetalt, "##,##0.00") & " kr"
     End Sub
 End Class

@@ -226,4 +226,142 @@ Partial Public Class frmForvaltarportalen
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs)
 
     End Sub
+
+    ''' <summary>The start page's buttons: each opens its page, the start page (Panel2) is hidden meanwhile.</summary>
+    Private Sub Meny_Click(sender As Object, e As EventArgs) Handles Button2.Click, Button3.Click, Button4.Click, Button5.Click, Button13.Click
+        Panel2.Visible = False
+        If sender Is Button2 Then panel_kundinfo.Visible = True
+        If sender Is Button3 Then
+            Visa()
+            panel_addkund.Visible = True
+        End If
+        If sender Is Button4 Then Panel_Add.Visible = True
+        If sender Is Button5 Then Panel_texter.Visible = True
+        If sender Is Button13 Then
+            ComboBox1.Items.Clear()
+            For Each äg As cl_skapa.Fastägare In Database_ägarecoll
+                ComboBox1.Items.Add(äg)
+            Next
+            Panel_rapporter.Visible = True
+        End If
+    End Sub
+
+    ''' <summary>Tillbaka: to the start page; from the news or links page back to the news/links page.</summary>
+    Private Sub Tillbaka_Click(sender As Object, e As EventArgs) Handles Button6.Click, Button10.Click, Button11.Click, Button14.Click, Button15.Click, Button18.Click, Button21.Click
+        For Each p As Panel In New Panel() {panel_kundinfo, panel_addkund, panel_addnews, Panel_texter, Panel_rapporter, Panel_Add, Panel_addlink}
+            p.Visible = False
+        Next
+        If sender Is Button14 Or sender Is Button21 Then Panel_Add.Visible = True Else Panel2.Visible = True
+    End Sub
+
+    ''' <summary>Lägg till nyhet/meddelande: the published news, as Länkar (Button19) shows the links.</summary>
+    Private Sub Button20_Click(sender As Object, e As EventArgs) Handles Button20.Click
+        Visanyheter()
+        panel_addnews.Visible = True
+        Panel_Add.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' The reports exported to the portal for the chosen owner (GenRapporter): those sent (Status -1) in ListView1,
+    ''' the failed ones with their error text in ListView4. The list item's Tag is the report's name.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
+        ListView1.Items.Clear()
+        ListView4.Items.Clear()
+        Button17.Enabled = False
+        If ComboBox1.SelectedItem Is Nothing Then Exit Sub
+        Dim comm As New ADODB.Command
+        comm.ActiveConnection = connobj
+        comm.CommandText = "SELECT * FROM GenRapporter WHERE [Fastighetsägare-ID] = ? ORDER BY Datum DESC, Tid DESC;"
+        comm.Parameters.Append(comm.CreateParameter("äg", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , CType(ComboBox1.SelectedItem, cl_skapa.Fastägare).ID))
+        Dim rs As ADODB.Recordset = comm.Execute()
+        Do While Not rs.EOF
+            Dim lvi As ListViewItem = If(rs.Fields("Status").Value = 0, ListView4, ListView1).Items.Add(CStr(rs.Fields("Rapport").Value & ""))
+            lvi.Tag = CStr(rs.Fields("Rapport").Value & "")
+            lvi.SubItems.Add(rs.Fields("Datum").Value & " " & rs.Fields("Tid").Value)
+            lvi.SubItems.Add(CStr(If(rs.Fields("Status").Value = 0, rs.Fields("Statustext").Value, rs.Fields("SkapadAv").Value) & ""))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+    End Sub
+
+    ''' <summary>Ta bort: the chosen exported report off the portal (its Portal_Filer row, as an upload that replaces it deletes it) and out of the list.</summary>
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
+        Dim äg As cl_skapa.Fastägare = ComboBox1.SelectedItem
+        Dim rapport As String = ListView1.SelectedItems(0).Tag
+        If MsgBox("Vill Ni verkligen ta bort markerad rapport från portalen?", MsgBoxStyle.Question + vbYesNo, "Ta bort") <> MsgBoxResult.Yes Then Exit Sub
+        Try
+            If testconn Is Nothing Then
+                testconn = New SqlClient.SqlConnection
+                testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
+                testconn.Open()
+            End If
+        Catch ex As Exception
+            MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
+            Exit Sub
+        End Try
+        If Not UtförSQLUttryck("DELETE FROM Portal_Filer WHERE KundID = @p0 AND UserID = @p1 AND Filnamn = @p2", testconn, progsetting.portalkundkatalog, CStr(äg.ID), rapport) Then
+            MsgBox("Kunde inte radera rapporten från Er portal.", MsgBoxStyle.Critical, "Fel")
+            Exit Sub
+        End If
+        Dim comm As New ADODB.Command
+        comm.ActiveConnection = connobj
+        comm.CommandText = "DELETE FROM GenRapporter WHERE [Fastighetsägare-ID] = ? AND Rapport = ?;"
+        comm.Parameters.Append(comm.CreateParameter("äg", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , äg.ID))
+        comm.Parameters.Append(comm.CreateParameter("rapport", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, rapport))
+        comm.Execute()
+        ComboBox1_SelectedIndexChanged(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>Lägg till: a new link on the portal (Portal_Filer, Typ Länk), for all customers (UserID 0) or each ticked owner.</summary>
+    Private Sub Button24_Click(sender As Object, e As EventArgs) Handles Button24.Click
+        Dim Add_Edit As New frmAddportalNews
+        Dim userlist As String = ","
+        Add_Edit.Text = "Lägg till länk"
+        Add_Edit.Label1.Text = "Rubrik: (Visas på portalen)"
+        Add_Edit.Label2.Text = "URL: (Komplett adress t.ex http://www.foretaget.example)"
+        Add_Edit.Button1.Enabled = False
+        For Each portalkund As cl_skapa.portalkund In Database_Portalkunder
+            If userlist.IndexOf("," & portalkund.fastighetsägare.ID & ",") < 0 Then
+                Add_Edit.ListView1.Items.Add(portalkund.fastighetsägare.Namn).Tag = portalkund
+                userlist = userlist & portalkund.fastighetsägare.ID & ","
+            End If
+        Next
+        If Add_Edit.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Try
+            If testconn Is Nothing Then
+                testconn = New SqlClient.SqlConnection
+                testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
+                testconn.Open()
+            End If
+        Catch ex As Exception
+            MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
+            Exit Sub
+        End Try
+        Dim mottagare As New List(Of Long)
+        If Add_Edit.CheckBox1.Checked Then mottagare.Add(0)
+        For Each lvItem As ListViewItem In Add_Edit.ListView1.CheckedItems
+            If Not Add_Edit.CheckBox1.Checked Then mottagare.Add(CType(lvItem.Tag, cl_skapa.portalkund).fastighetsägare.ID)
+        Next
+        For Each id As Long In mottagare
+            If Not UtförSQLUttryck("INSERT INTO Portal_Filer (KundID, UserID, Uppladdad, Filnamn, Sökväg, Typ) VALUES (@p0, @p1, @p2, @p3, @p4, 'Länk')", testconn, progsetting.portalkundnummer, id, Now.ToShortDateString & " " & Now.ToShortTimeString, Add_Edit.TextBox1.Text.Trim, Add_Edit.TextBox2.Text.Trim) Then
+                MsgBox("Kunde inte spara länken på Er portal.", MsgBoxStyle.Critical, "Fel")
+            End If
+        Next
+        Visalänkar()
+    End Sub
+
+    ''' <summary>
+    ''' A row chosen in the tree is the portal user (currpk) that Ändra and Ta bort act on; an owner's row is a new user
+    ''' of that owner, for Ändra to add.
+    ''' </summary>
+    Private Sub AdvTree1_NodeMouseDown(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs) Handles AdvTree1.NodeMouseDown
+        If TypeOf e.Node.Tag Is cl_skapa.Fastägare Then
+            currpk = New cl_skapa.portalkund With {.fastighetsägare = e.Node.Tag}
+        Else
+            currpk = TryCast(e.Node.Tag, cl_skapa.portalkund)
+        End If
+        Button7.Enabled = currpk IsNot Nothing
+        Button8.Enabled = currpk IsNot Nothing AndAlso currpk.id > 0
+    End Sub
 End Class

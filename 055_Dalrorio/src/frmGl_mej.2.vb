@@ -45,6 +45,8 @@ Partial Public Class frmGlömej
         'Nyheter
         Dim testnode As TreeNode
         Dim antnyheter, antolästa As Integer
+        ' The web news check (setting "check for news") stores new items in Nyheter first.
+        If progsetting.checkfornew_nyheter Then Checkfornyheter()
         ' News shows when visanyheter is on, or for one configured company. With a signed-in
         ' user, only that user's unread news is read.
         If progsetting.visanyheter = True Or progsetting.company = "Företaget ABB" Then

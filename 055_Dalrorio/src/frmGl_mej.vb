@@ -59,6 +59,9 @@ Partial Public Class frmGlömej
 
     End Function
 
+    ' Checkfornyheter stands twice. Only the Sub below is built: Visa's call Checkfornyheter() binds to it, and it stores
+    ' the news ID and url that the seen-check and the news view read. This Function copy is left out of the build.
+#If False Then
     ''' <summary>
     ''' Copies web news that fits this installation's modules into the local Nyheter table. Errors
     ''' are swallowed, so the caller gets no message.
@@ -178,6 +181,7 @@ Partial Public Class frmGlömej
         Catch ex As Exception
         End Try
     End Function
+#End If
 
     ''' <summary>
     ''' Copies tenant contact changes made in the resident portal into the local Hyresgäster table.

@@ -75,6 +75,10 @@ Partial Public Class frmPåminnelse
             ComboBox3.Items.Add(New cb_item(Nothing, äg))
         Next
         ComboBox3.SelectedIndex = 0
+        If Database_påmtexter Is Nothing Then Läspåmtexter()
+        For Each p As påmtext In Database_påmtexter
+            ComboBox2.Items.Add(p)
+        Next
         If MaxBox1.Text.Trim = "" Then MaxBox1.Text = "0"
         If MaxBox4.Text.Trim = "" Then MaxBox4.Text = "0"
         If StartPanel Is Nothing Then StartPanel = Panel_PK
@@ -113,9 +117,14 @@ Partial Public Class frmPåminnelse
         Next
     End Sub
 
-    Private Sub Avgift_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MaxBox1.TextChanged, MaxBox2.TextChanged, MaxBox4.TextChanged
-        If CurrentPanel Is Panel_Avt2 Then Button_Nästa.Enabled = IsNumeric(MaxBox1.Text)
+    Private Sub Avgift_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MaxBox1.TextChanged, MaxBox2.TextChanged, MaxBox4.TextChanged, ComboBox1.SelectedIndexChanged
+        If CurrentPanel Is Panel_Avt2 Then Button_Nästa.Enabled = IsNumeric(MaxBox1.Text) And ComboBox1.SelectedItem IsNot Nothing
         If CurrentPanel Is Panel_Kra2 Then Button_Nästa.Enabled = IsNumeric(MaxBox4.Text)
+    End Sub
+
+    ''' <summary>A chosen reminder text (Påminnelsetexter) becomes the demand's message.</summary>
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        If ComboBox2.SelectedItem IsNot Nothing Then MaxBox3.Text = CType(ComboBox2.SelectedItem, påmtext).text
     End Sub
 
     Private Sub Button_Nästa_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Nästa.Click

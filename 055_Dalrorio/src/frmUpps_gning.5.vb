@@ -42,4 +42,60 @@ Partial Public Class frmUppsägning
         Button_Nästa.TabIndex = i
         Button_Tillbaka.TabIndex = i + 1
     End Sub
+
+    ''' <summary>Dela upp ett objekt i flera andra (Button3) or slå samman flera objekt till ett (Button4): the rebuild step next.</summary>
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click, Button4.Click
+        uppdelning = sender Is Button3
+        CurrentPanel = Panel_Lok11
+    End Sub
+
+    ''' <summary>
+    ''' A new notice date moves the suggested end: the month end that many notice months after the
+    ''' notice date's month, not before the picker's lower limit.
+    ''' </summary>
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
+        If AktivtAvtal Is Nothing OrElse AktivtAvtal.Upps Is Nothing Then Exit Sub
+        Dim tidigast As Date = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, 1).AddMonths(AktivtAvtal.Upps.Månader + 1).AddDays(-1)
+        If tidigast >= DateTimePicker2.MinDate Then DateTimePicker2.Value = tidigast
+    End Sub
+
+    ''' <summary>Se avier: the contract's notices, where later ones can be reversed to free the object earlier; the step is then worked out again.</summary>
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim avisering As New Avisering.Class1
+        avisering.conn = myconn
+        avisering.progsetting = DalrorioMDI.progsetting
+        avisering.BackaFleraAvier(AktivtAvtal, DalrorioMDI.Database_bokfkonton, DalrorioMDI.Database_kontoplan)
+        CurrentPanel = Panel_Avt2
+    End Sub
+
+    ''' <summary>The letter is to be printed: its template can then be chosen.</summary>
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
+        Button1.Enabled = CheckBox1.Checked
+    End Sub
+
+    ''' <summary>Välj brevmall: the Word template (from the database's Mallar folder) the termination letter is made from.</summary>
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        OpenFileDialog1.InitialDirectory = DalrorioMDI.progsetting.databaspath & "Mallar\"
+        OpenFileDialog1.Filter = "Word-dokument (*.doc;*.docx)|*.doc;*.docx"
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then Label16.Text = OpenFileDialog1.FileName
+    End Sub
+
+    ''' <summary>Återbetala: the contract's deposit dialog, where the deposit is paid back; the summary is then shown again.</summary>
+    Private Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button7.Click
+        Dim frm As New frmForDep
+        frm.myavtal = AktivtAvtal
+        frm.ShowDialog()
+        frm.Dispose()
+        CurrentPanel = Panel_Avt3
+    End Sub
+
+    ''' <summary>Nyckelhantering: the keys register (as the menu opens it), so the keys can be marked returned; the summary is then shown again.</summary>
+    Private Sub Button8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button8.Click
+        Dim tek As New cl_teknik.Class1
+        tek.Conn = DalrorioMDI.connobj
+        tek.progsetting = DalrorioMDI.progsetting
+        tek.Visanycklar(DalrorioMDI.Database_nyckelcoll)
+        DalrorioMDI.LäsNycklar()
+        CurrentPanel = Panel_Avt3
+    End Sub
 End Class

@@ -74,6 +74,7 @@ Partial Public Class frmÖverlåtelse
             ' A row must be selected in ListView7, because SelectedItems(0) throws when nothing is
             ' selected.
             nuvförsäljning.ho = CType(ListView7.SelectedItems(0).Tag, MittObjekt).HoID
+            If nuvförsäljning.ho.ägare Is Nothing Then Läsbrfägare(nuvförsäljning.ho.HyresobjektID)
             nuvförsäljning.avt = Database_avtalcoll.GetObjektFromID(CType(ListView7.SelectedItems(0).Tag, MittObjekt).AvtID)
             nuvförsäljning.datum = Now.ToShortDateString
             If nuvförsäljning.köpare Is Nothing Then

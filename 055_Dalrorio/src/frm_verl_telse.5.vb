@@ -543,4 +543,120 @@ Partial Public Class frmÖverlåtelse
             Button_Nästa.Enabled = True
         End If
     End Sub
+
+    ''' <summary>Ett av objekten i konverteringen: the shown object's insats, fee, date and owners are kept, then the next (Button6) or previous (Button7) one is shown.</summary>
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click, Button7.Click
+        Dim k As cl_brf.konvuppl = uppcoll.Item(aktivtid - 1)
+        k.mybelopp = CDbl(TextBox4.Text)
+        k.upplavg = CDbl(TextBox15.Text)
+        k.mydatum = DateTimePicker3.Value
+        k.myägare = New ArrayList
+        For Each li As ListViewItem In ListView11.Items
+            k.myägare.Add(li.Tag)
+        Next
+        aktivtid += If(sender Is Button6, 1, -1)
+        Visaaktivtobjekt(aktivtid)
+    End Sub
+
+    ''' <summary>The shown object's owners share it equally (as the conversion first splits it), from its purchase date.</summary>
+    Private Sub Fördelaägare()
+        For Each li As ListViewItem In ListView11.Items
+            CType(li.Tag, cl_brf.ägare).andel = 100 / ListView11.Items.Count
+            CType(li.Tag, cl_brf.ägare).from = DateTimePicker3.Value.ToShortDateString
+            li.SubItems(1).Text = CType(li.Tag, cl_brf.ägare).andel
+        Next
+    End Sub
+
+    ''' <summary>Lägg till ägare: persons from the register become owners of the shown object; the shares are split anew.</summary>
+    Private Sub Btn_läggtillägare_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_läggtillägare.Click
+        Dim clhg As New cl_skapa.Class1
+        clhg.Conn = connobj
+        clhg.progsetting = progsetting
+        Dim hgc As cl_skapa.HGCollection = clhg.HämtaHyresgäst(Database_hgcoll)
+        If hgc Is Nothing Then Exit Sub
+        For Each hg As cl_skapa.hyresgäst In hgc
+            Dim lvitem As ListViewItem = ListView11.Items.Add(hg.Namn)
+            lvitem.Tag = New cl_brf.ägare With {.hg = hg}
+            lvitem.SubItems.Add("")
+        Next
+        Fördelaägare()
+    End Sub
+
+    ''' <summary>Ta bort ägare: the marked owner goes, and the others share the object equally.</summary>
+    Private Sub Btn_tabortägare_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_tabortägare.Click
+        If ListView11.SelectedItems.Count = 0 Then Exit Sub
+        ListView11.SelectedItems(0).Remove()
+        Fördelaägare()
+    End Sub
+
+    ''' <summary>Ändra andel: the marked owner's share in percent.</summary>
+    Private Sub Btn_ändraandel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_ändraandel.Click
+        If ListView11.SelectedItems.Count = 0 Then Exit Sub
+        Dim äg As cl_brf.ägare = ListView11.SelectedItems(0).Tag
+        Dim svar As String = InputBox("Andel i %:", "Ändra andel", äg.andel).Trim
+        If Not IsNumeric(svar) OrElse CDbl(svar) <= 0 OrElse CDbl(svar) > 100 Then Exit Sub
+        äg.andel = CDbl(svar)
+        ListView11.SelectedItems(0).SubItems(1).Text = äg.andel
+    End Sub
+
+    Private Sub ListView11_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView11.SelectedIndexChanged
+        Btn_ändraandel.Enabled = ListView11.SelectedItems.Count > 0
+        Btn_tabortägare.Enabled = ListView11.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>Nästa is open once a category to replace and the cooperative category are chosen.</summary>
+    Private Sub ListView9_ItemChecked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView9.ItemChecked, ListView10.SelectedIndexChanged
+        If CurrentPanel Is Panel_nybrf1 Then Button_Nästa.Enabled = ListView9.CheckedItems.Count > 0 And ListView10.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>Markera/Avmarkera alla objects of the tree.</summary>
+    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
+        For Each tnode As TreeNode In TreeView1.Nodes
+            tnode.Checked = CheckBox2.Checked
+        Next
+    End Sub
+
+    ''' <summary>A property checked or unchecked takes its objects with it.</summary>
+    Private Sub TreeView1_AfterCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterCheck
+        For Each hynode As TreeNode In e.Node.Nodes
+            hynode.Checked = e.Node.Checked
+        Next
+    End Sub
+
+    ''' <summary>The chosen association's inner-fund postings not yet in a journal (Visaif).</summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        Button_Nästa.Enabled = False
+        Visaif(ComboBox1.SelectedItem)
+    End Sub
+
+    ''' <summary>The chosen association's outer-fund postings not yet in a journal, with their sum; Nästa opens when there are any.</summary>
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
+        Dim äg As cl_skapa.Fastägare = ComboBox2.SelectedItem
+        Dim summa As Double = 0
+        Dim lvi As ListViewItem
+        ListView5.Items.Clear()
+        Button_Nästa.Enabled = False
+        If äg Is Nothing Then Exit Sub
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "SELECT Fastighetsägare.Bolag, Yttrefond.Datum, Yttrefond.Belopp, Yttrefond.Beskrivning FROM Yttrefond INNER JOIN Fastighetsägare ON Yttrefond.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID] WHERE Yttrefond.Journal = 0 AND (? = -1 OR Yttrefond.[Fastighetsägare-ID] = ?) ORDER BY Fastighetsägare.Bolag, Yttrefond.Datum"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , äg.ID))
+        cmd.Parameters.Append(cmd.CreateParameter("id2", ADODB.DataTypeEnum.adInteger, , , äg.ID))
+        Dim att As New ADODB.Recordset
+        att.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        While att.EOF = False
+            lvi = ListView5.Items.Add(CStr(att.Fields("Bolag").Value))
+            lvi.SubItems.Add(CStr(att.Fields("Datum").Value))
+            lvi.SubItems.Add(Format(att.Fields("Belopp").Value, "##,##0"))
+            summa += att.Fields("Belopp").Value
+            lvi.SubItems.Add(If(IsDBNull(att.Fields("Beskrivning").Value), "", CStr(att.Fields("Beskrivning").Value)))
+            att.MoveNext()
+            Button_Nästa.Enabled = True
+        End While
+        att.Close()
+        ListView5.Items.Add("")
+        lvi = ListView5.Items.Add("")
+        lvi.SubItems.Add("Summa:")
+        lvi.SubItems.Add(Format(summa, "##,##0"))
+    End Sub
 End Class

@@ -306,6 +306,36 @@ Public Class AviseraTests
         End Using
     End Sub
 
+    ' Job 16, the template edited in the wizard: a field put in from the template's field menu (Avt > from) is filled
+    ' with the agreement's value; ticking the owner in the recipient tree ticks its agreement.
+    <Fact>
+    Public Sub Brevmall_fält_från_menyn_fylls_med_avtalets_värde()
+        Starta()
+        Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
+        Directory.CreateDirectory(Path.Combine(mapp, "Dokument"))
+        File.WriteAllText(Path.Combine(mapp, "Mallar", "brevmall1.doc"), "{\rtf1\ansi Avtalet startar \par}")
+        NyRad("Brevmallar", "Mall-ID", "Beskrivning", "Informationsbrev", "filnamn", "brevmall1.doc")
+        Dim f As New Avisera
+        f.StartPanel = CType(StartHelper.Medlem(f, "Panel_Brev"), Panel)
+        f.CurrentPanel = f.StartPanel
+        Using svar As New StartDialogsvar()
+            f.Show()
+            Knapp(f, "Button_Nästa").PerformClick()
+            CType(StartHelper.Medlem(f, "ListView6"), ListView).Items(0).Selected = True
+            Knapp(f, "Button10").PerformClick()
+            Dim mall As RichTextBox = CType(StartHelper.Medlem(f, "RichTextBox1"), RichTextBox)
+            mall.Select(mall.TextLength, 0)
+            CType(StartHelper.Medlem(f, "Avt_from"), MenuItem).PerformClick()
+            Knapp(f, "Button_Nästa").PerformClick()
+            CType(StartHelper.Medlem(f, "TreeView2"), TreeView).Nodes(0).Checked = True
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.True(CType(StartHelper.Medlem(f, "ListView7"), ListView).Items.Count = 1, String.Join("; ", svar.Visade))
+        End Using
+        Using doc As WordprocessingDocument = WordprocessingDocument.Open(Path.Combine(mapp, "Dokument", "Brev.doc"), False)
+            Assert.Equal("Avtalet startar 2026-01-01", doc.MainDocumentPart.Document.Body.InnerText.Trim)
+        End Using
+    End Sub
+
     ''' <summary>The notice made by the wizard, then made overdue (due and deferral date last month).</summary>
     Private Function FörfallenAvi() As Long
         SkapaAvier()

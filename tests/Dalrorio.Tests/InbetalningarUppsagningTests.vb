@@ -16,7 +16,7 @@ Public Class InbetalningarUppsagningTests
     Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
     Private ReadOnly mapp As String = NewTempFolder()
     Private mdi As DalrorioMDI
-    Private avtid, hoid As Long
+    Private avtid, hoid, köpare As Long
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -52,8 +52,12 @@ Public Class InbetalningarUppsagningTests
         Return v
     End Function
 
-    ''' <summary>The database with the agreement, then the program started on it.</summary>
-    Private Sub Starta()
+    ''' <summary>
+    ''' The database with the agreement, then the program started on it. With brf the object is a
+    ''' cooperative flat (category Bostadsrätt) that the tenant owns whole, and a second person is
+    ''' on the register.
+    ''' </summary>
+    Private Sub Starta(Optional ByVal brf As Boolean = False)
         StartHelper.GiltigLicens(1)
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
@@ -61,10 +65,14 @@ Public Class InbetalningarUppsagningTests
         Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
         Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
-        hoid = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Storlek", 80, "Hyra", 96000)
+        hoid = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", If(brf, 6, 1), "HyresobjektTyp-ID", 3, "Storlek", 80, "Hyra", 96000)
         Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
-        avtid = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", hoid, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        avtid = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", hoid, "Hyresgäst-ID", hg, "Avtalsnr", If(brf, "1041", "A-1"), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avtid, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra", "Momssats", 0, "Moms", 0)
+        If brf Then
+            NyRad("BRFÄgare", "", "Hyresobjekt-ID", hoid, "Hyresgäst-ID", hg, "Andel", 100, "From", "2026-01-01", "Tom", "____-__-__")
+            köpare = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Karl Köpare", "Personnummer", "19800101-0000")
+        End If
         DalrorioMDI.connobj.Close()
         DalrorioMDI.connobj = Nothing
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
@@ -141,19 +149,25 @@ Public Class InbetalningarUppsagningTests
         Return s.PadRight(80)
     End Function
 
-    ' Job 20: a BgMax file, two payments by OCR and one matching none.
-    <Fact>
-    Public Sub BgMax_två_betalningar_mot_avier_och_en_omatchad()
-        Starta()
-        Dim ocr() As String = TvåAvier()
+    ''' <summary>A BgMax file of payments (reference, amount in öre) to bankgiro 5050-1055 on 2026-02-04.</summary>
+    Private Function BgMaxFil(ByVal ParamArray betalningar()() As String) As String
         Dim fil As String = Path.Combine(mapp, "bgmax.txt")
         Dim rader As New List(Of String) From {Rad80("01BGMAX".PadRight(22) & "01" & "20260204060000000000" & "P"), Rad80("050050501055".PadRight(22) & "SEK")}
-        For Each p As String() In {New String() {ocr(0), "800000"}, New String() {ocr(1), "800000"}, New String() {"99999", "50000"}}
+        For Each p As String() In betalningar
             rader.Add(Rad80("20" & "0000000000" & p(0).PadRight(25) & p(1).PadLeft(18, "0"c) & "2" & "1"))
         Next
         rader.Add(Rad80("15" & "".PadRight(35) & "20260204"))
         rader.Add(Rad80("7000000003"))
         File.WriteAllLines(fil, rader)
+        Return fil
+    End Function
+
+    ' Job 20: a BgMax file, two payments by OCR and one matching none.
+    <Fact>
+    Public Sub BgMax_två_betalningar_mot_avier_och_en_omatchad()
+        Starta()
+        Dim ocr() As String = TvåAvier()
+        Dim fil As String = BgMaxFil({ocr(0), "800000"}, {ocr(1), "800000"}, {"99999", "50000"})
         Assert.Equal({8000.0, 8000.0}, Rester())
 
         Dim svar As StartDialogsvar = LäsOchSpara(0, fil, "99999")
@@ -161,6 +175,58 @@ Public Class InbetalningarUppsagningTests
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
         ' The file read is kept with the payments it gave.
         Assert.Single(Directory.GetFiles(Path.Combine(DalrorioMDI.progsetting.databaspath, "Inbetalningsfiler")))
+    End Sub
+
+    ' Job 27: February's notice paid while January's is unpaid: the review offers the older notice, and a ticked row pays it instead.
+    <Fact>
+    Public Sub BgMax_betalning_flyttas_till_äldre_obetald_avi()
+        Starta()
+        Dim ocr() As String = TvåAvier()
+        DalrorioMDI.progsetting.KollaOCR = True
+        Dim äldre As Func(Of Form, Boolean) = Function(f As Form)
+                                                 If Not TypeOf f Is frmOldOcrAvi Then Return False
+                                                 Dim lista As ListView = CType(StartHelper.Medlem(f, "ListView1"), ListView)
+                                                 Assert.Equal({"102", "101"}, {lista.Items(0).Text, lista.Items(0).SubItems(4).Text})
+                                                 lista.Items(0).Checked = True
+                                                 Return StartDialogsvar.Klicka(f, "OK")
+                                             End Function
+        Dim svar As New StartDialogsvar(äldre, Function(f As Form) TypeOf f Is frmBGMAX AndAlso StartDialogsvar.Klicka(f, "Betala"), StartDialogsvar.Meddelande("Inbetalningar", "Yes"))
+        Dim b As New frmBetalningar
+        b.Show()
+        Application.DoEvents()
+        b.LäsInFil(0, BgMaxFil({ocr(1), "800000"}))
+        b.SparaInb()
+        svar.Dispose()
+        Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        Assert.Equal({0.0, 8000.0}, Rester())
+    End Sub
+
+    ' Job 27: the review prints its import report (Button4), then Avbryt leaves the notices unpaid.
+    <Fact>
+    Public Sub BgMax_inläsningsrapport_visas_och_avbryt_betalar_inget()
+        Starta()
+        Dim ocr() As String = TvåAvier()
+        Dim visad As String = ""
+        Dim svar As New StartDialogsvar(Function(f As Form)
+                                            If Not TypeOf f Is frmBGMAX Then Return False
+                                            f.BeginInvoke(New MethodInvoker(Sub() CType(StartHelper.Medlem(f, "Button4"), Button).PerformClick()))
+                                            Return True
+                                        End Function,
+                                        Function(f As Form)
+                                            If Not TypeOf f Is cl_skapa.Repviewer Then Return False
+                                            visad = f.Text & ":" & CType(f, cl_skapa.Repviewer).arvMain.Document.Pages.Count
+                                            f.Close()
+                                            Return True
+                                        End Function,
+                                        Function(f As Form) TypeOf f Is frmBGMAX AndAlso StartDialogsvar.Klicka(f, "Avbryt"))
+        Dim b As New frmBetalningar
+        b.Show()
+        Application.DoEvents()
+        b.LäsInFil(0, BgMaxFil({ocr(0), "800000"}))
+        svar.Dispose()
+        Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        Assert.Equal("BGMAX-inläsning:1", visad)
+        Assert.Equal({8000.0, 8000.0}, Rester())
     End Sub
 
     ' Job 21: the same in a camt.054 notification.
@@ -203,6 +269,27 @@ Public Class InbetalningarUppsagningTests
         Dim svar As StartDialogsvar = LäsOchSpara(2, fil, "55555")
 
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
+    End Sub
+
+    ' Job 25: Visa > Inbetalningar, an amount typed in a notice's row of the grid, then Spara.
+    <Fact>
+    Public Sub Inbetalning_skriven_i_listan_sparas()
+        Starta()
+        TvåAvier()
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_INB"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim grid As FlexCell.Grid = CType(StartHelper.Medlem(DalrorioMDI.frmMinaBet, "Grid1"), FlexCell.Grid)
+        Dim rad As Integer = Enumerable.Range(1, grid.Rows - 1).Single(Function(r) grid.Cell(r, 1).Text = "101")
+        grid.CurrentCell = CType(grid, DataGridView).Rows(rad).Cells(6)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "5000"
+        grid.EndEdit()
+        Assert.Equal(CStr(Now.AddDays(-1).Date), grid.Cell(rad, 7).Text)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Inbetalningar", "Yes"))
+            CType(StartHelper.Medlem(DalrorioMDI.frmMinaBet, "Button2"), Button).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal({3000.0, 8000.0}, Rester())
     End Sub
 
     ' A file of the wrong kind is refused with a message, and nothing is paid.
@@ -308,11 +395,111 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
     End Sub
 
-    ''' <summary>The rent change from its first step: the unit ticked, the change and its date given, the preview shown.</summary>
-    Private Function Hyresförändring(ByVal typ As String, ByVal förändring As String) As frmÄndrahyra
+    ''' <summary>
+    ''' Mina objekt's way into a transfer (Överlåtelse): the object and its contract, the step that
+    ''' picks the flat first when the guide is on, else the intro step.
+    ''' </summary>
+    Private Function Överlåtelse() As frmÖverlåtelse
+        Dim f As New frmÖverlåtelse
+        Dim avtal As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid)
+        f.AktivtObjekt = avtal.Hyresobjekt
+        f.AktivtAvtal = avtal
+        f.conn = DalrorioMDI.connobj
+        Dim start As Panel = CType(StartHelper.Medlem(f, If(DalrorioMDI.progsetting.visaguide, "Panel_brf1", "Panel_brf")), Panel)
+        f.CurrentPanel = start
+        f.StartPanel = start
+        f.Show()
+        Application.DoEvents()
+        If start.Name = "Panel_brf" Then Knapp(f, "Button_Nästa").PerformClick()
+        Return f
+    End Function
+
+    ' Job 39: the whole share of a cooperative flat sold to a new owner: the seller's contract ends
+    ' the day before the move-in date, the buyer's starts on it, and the buyer owns the flat.
+    <Fact>
+    Public Sub Överlåtelse_stänger_säljarens_avtal_och_skapar_köparens()
+        Starta(brf:=True)
+        Dim f As frmÖverlåtelse = Överlåtelse()
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "CheckBox5"), CheckBox).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "DateTimePicker1"), DateTimePicker).Value = CDate("2026-07-01")
+        CType(StartHelper.Medlem(f, "TextBox1"), TextBox).Text = "1500000"
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(Function(d As Form)
+                                         If Not TypeOf d Is cl_skapa.Sök Then Return False
+                                         CType(StartHelper.Medlem(d, "ListView1"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Karl Köpare").Selected = True
+                                         Return StartDialogsvar.Klicka(d, "OK")
+                                     End Function,
+                                     Function(d As Form) TypeOf d Is cl_brf.frmAngeköpare AndAlso StartDialogsvar.Klicka(d, "OK"))
+            Knapp(f, "Button5").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Klart", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
+        Dim nytt As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal WHERE [Hyresgäst-ID] = " & köpare & " AND Fromdatum = '2026-07-01'"))
+        Assert.Equal("1042", CStr(Värde("SELECT Avtalsnr FROM Avtal WHERE [Avtals-ID] = " & nytt)))
+        Assert.Equal(96000.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & nytt & " AND Tomdatum = '____-__-__'")))
+        Assert.Equal(100.0, CDbl(Värde("SELECT Andel FROM BRFÄgare WHERE [Hyresgäst-ID] = " & köpare & " AND Tom = '____-__-__'")))
+    End Sub
+
+
+    ' Job 40: a rental owner turned cooperative: its flats of the chosen category become cooperative
+    ' flats, owned by the contract's tenant and a co-owner added on the way, half each.
+    <Fact>
+    Public Sub Konvertering_till_bostadsrätt_med_tillagd_ägare()
+        Starta()
+        NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Karl Köpare", "Personnummer", "19800101-0000")
+        DalrorioMDI.LäsHyresgäster()
+        ' As Mina objekt opens it when an owner is changed to a housing cooperative.
+        Dim f As New frmÖverlåtelse
+        f.currägare = DalrorioMDI.Database_ägarecoll(0)
+        Dim start As Panel = CType(StartHelper.Medlem(f, If(DalrorioMDI.progsetting.visaguide, "Panel_nybrf1", "Panel_nybrf")), Panel)
+        f.CurrentPanel = start
+        f.StartPanel = start
+        f.Show()
+        Application.DoEvents()
+        If start.Name = "Panel_nybrf" Then Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView9"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Bostad").Checked = True
+        CType(StartHelper.Medlem(f, "ListView10"), ListView).Items(0).Selected = True
+        Assert.True(Knapp(f, "Button_Nästa").Enabled)
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "CheckBox2"), CheckBox).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(Function(d As Form)
+                                         If Not TypeOf d Is cl_skapa.Sök Then Return False
+                                         CType(StartHelper.Medlem(d, "ListView1"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Karl Köpare").Selected = True
+                                         Return StartDialogsvar.Klicka(d, "OK")
+                                     End Function)
+            Knapp(f, "Btn_läggtillägare").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        CType(StartHelper.Medlem(f, "TextBox4"), TextBox).Text = "500000"
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Klar", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(6, CInt(Värde("SELECT [Kategori-ID] FROM Hyresobjekt WHERE [HyresObjekt-ID] = " & hoid)))
+        Assert.Equal(2, CInt(Värde("SELECT Count(*) FROM BRFÄgare WHERE [Hyresobjekt-ID] = " & hoid & " AND Andel = 50")))
+    End Sub
+
+    ''' <summary>The rent change as the toolbar opens it, on its choice of change; the chosen change's first step.</summary>
+    Private Function Hyresförändringsval(ByVal val As String) As frmÄndrahyra
         Dim f As New frmÄndrahyra
         f.Show()
         Application.DoEvents()
+        Assert.Same(CType(StartHelper.Medlem(f, "Panel_Idx"), Panel), f.CurrentPanel)
+        Knapp(f, val).PerformClick()
+        Return f
+    End Function
+
+    ''' <summary>The rent change from its first step: the unit ticked, the change and its date given, the preview shown.</summary>
+    Private Function Hyresförändring(ByVal typ As String, ByVal förändring As String) As frmÄndrahyra
+        Dim f As frmÄndrahyra = Hyresförändringsval("Button1")
         Assert.Same(CType(StartHelper.Medlem(f, "Panel_Avt"), Panel), f.CurrentPanel)
         Knapp(f, "Button_Nästa").PerformClick()
         CType(StartHelper.Medlem(f, "ListView6"), ListView).Items(0).Checked = True
@@ -380,6 +567,118 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tom FROM Indexuppräkning WHERE [Avtals-ID] = " & avtid & " AND [From] = '2026-01-01'")))
     End Sub
 
+    ' Job 36: a supplement made once and added to the chosen contracts, from the date it is given.
+    <Fact>
+    Public Sub Tillägg_läggs_på_valda_avtal()
+        Starta()
+        NyRad("Tilläggskoder", "", "Namn", "Parkering", "Konto", "3015")
+        DalrorioMDI.Läskoder()
+        Dim f As frmÄndrahyra = Hyresförändringsval("Button5")
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView8"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(Function(d As Form)
+                                         If Not TypeOf d Is cl_skapa.AddTillägg Then Return False
+                                         CType(StartHelper.Medlem(d, "Kod"), ComboBox).SelectedIndex = 0
+                                         CType(StartHelper.Medlem(d, "Belopp"), TextBox).Text = "500"
+                                         CType(StartHelper.Medlem(d, "ComboBox2"), ComboBox).SelectedIndex = 1
+                                         CType(StartHelper.Medlem(d, "From"), DateTimePicker).Value = CDate("2026-08-01")
+                                         Return StartDialogsvar.Klicka(d, "OK")
+                                     End Function)
+            Knapp(f, "AddAvtTill").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Equal("2026-08-01", CType(StartHelper.Medlem(f, "ListView10"), ListView).Items(0).SubItems(5).Text)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Skapa tillägg/avdrag", "Yes"), StartDialogsvar.Meddelande("Skapa tillägg/avdrag", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(6000.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Text = 'Parkering' AND Fromdatum = '2026-08-01'")))
+    End Sub
+
+    ' Job 36: a supplement of one code raised by a percentage on the chosen contracts: the old row
+    ' ends the day before and a new row with the new amount follows.
+    <Fact>
+    Public Sub Tillägg_av_en_kod_höjs_med_procent()
+        Starta()
+        Dim kod As Long = NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3015")
+        NyRad("Tillägg", "", "Avtals-ID", avtid, "Kod-ID", kod, "Text", "Parkering", "Konto", "3015", "Belopp", 6000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Ordningstal", 1)
+        DalrorioMDI.Läskoder()
+        DalrorioMDI.LäsAvtal(avtid)
+        Dim f As frmÄndrahyra = Hyresförändringsval("Button15")
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView20"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "MaxBox7"), Control).Text = "10"
+        Dim koder As ComboBox = CType(StartHelper.Medlem(f, "ComboBox3"), ComboBox)
+        koder.SelectedItem = koder.Items.Cast(Of cl_skapa.Koder).Single(Function(k) k.Namn = "Parkering")
+        CType(StartHelper.Medlem(f, "DateTimePicker4"), DateTimePicker).Value = CDate("2026-07-01")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ändra tillägg/avdrag", "Yes"), StartDialogsvar.Meddelande("Ändra tillägg/avdrag", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(6600.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-07-01'")))
+        Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-01-01'")))
+    End Sub
+
+    ' Job 37: a retroactive change: the new rent from the date it goes on the contract, and the
+    ' difference since the earlier date it holds from charged as a supplement.
+    <Fact>
+    Public Sub Retroaktiv_hyresförändring_ger_ny_rad_och_tillägg()
+        Starta()
+        NyRad("Tilläggskoder", "", "Namn", "Retroaktiv hyra", "Konto", "3011")
+        DalrorioMDI.Läskoder()
+        Dim f As frmÄndrahyra = Hyresförändringsval("Button7")
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView13"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "RadioButton6"), RadioButton).PerformClick()
+        CType(StartHelper.Medlem(f, "MaxBox2"), Control).Text = "1200"
+        CType(StartHelper.Medlem(f, "DateTimePicker1"), DateTimePicker).Value = CDate("2026-03-01")
+        CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker).Value = CDate("2026-07-01")
+        CType(StartHelper.Medlem(f, "MaxBox3"), Control).Text = "1"
+        Dim koder As ComboBox = CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox)
+        koder.SelectedItem = koder.Items.Cast(Of cl_skapa.Koder).Single(Function(k) k.Namn = "Retroaktiv hyra")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Same(CType(StartHelper.Medlem(f, "Panel_Ret3"), Panel), f.CurrentPanel)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(97200.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-07-01'")))
+        ' March to June, 100 kr a month more, charged in one month (kept as a yearly amount).
+        Assert.Equal("2026-07-01/2026-07-31", CStr(Värde("SELECT Fromdatum || '/' || Tomdatum FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Text = 'Retroaktiv hyra'")))
+        Assert.Equal(4800.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Text = 'Retroaktiv hyra'")))
+    End Sub
+
+
+    ' Job 38: an amount spread over the chosen objects by area and charged once on their contracts.
+    <Fact>
+    Public Sub Fördelning_läggs_som_engångstillägg()
+        Starta()
+        NyRad("Tilläggskoder", "", "Namn", "Energi", "Konto", "3019")
+        DalrorioMDI.Läskoder()
+        Dim f As frmÄndrahyra = Hyresförändringsval("Button9")
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "ListView16"), ListView).Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "MaxBox4"), Control).Text = "1500"
+        Knapp(f, "Button12").PerformClick()
+        Dim koder As ComboBox = CType(StartHelper.Medlem(f, "ComboBox2"), ComboBox)
+        koder.SelectedItem = koder.Items.Cast(Of cl_skapa.Koder).Single(Function(k) k.Namn = "Energi")
+        CType(StartHelper.Medlem(f, "DateTimePicker3"), DateTimePicker).Value = CDate("2026-09-01")
+        CType(StartHelper.Medlem(f, "CheckBox12"), CheckBox).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Utför fördelning", "Yes"), StartDialogsvar.Meddelande("Klar", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(1500.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Text = 'Energi' AND Fromdatum = '2026-09-01' AND Engångsbelopp <> 0")))
+    End Sub
+
+
     ''' <summary>The deposit button (ButtonX2) of the prepayment/deposit dialog, clicked with the dialogs answered.</summary>
     Private Function Deposition(ByVal ParamArray svar() As Func(Of Form, Boolean)) As StartDialogsvar
         If DalrorioMDI.frmMinaObjekt Is Nothing Then DalrorioMDI.frmMinaObjekt = New frm_minaobjekt
@@ -416,5 +715,21 @@ Public Class InbetalningarUppsagningTests
         svar = Deposition(Depositionsdialog("Betaldatum", "2026-12-31"), StartDialogsvar.Meddelande("Skriv ut brev", "No"))
         Assert.Equal(0, svar.Kvar)
         Assert.Equal("2026-12-31", CStr(Värde("SELECT återbetaldnär FROM Deposition WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    ' The notice lock in the deposit dialog: a queue headed by user 42 is another user's lock, also for user 4.
+    <Fact>
+    Public Sub Deposition_nekas_när_annan_användare_har_avilåset()
+        Starta()
+        Dim jag As Long = NyRad("Användare", "Användar-ID", "Namn", "Bo", "User", "bo")
+        DalrorioMDI.LäsUsers()
+        DalrorioMDI.progsetting.antalanvändare = 2
+        DalrorioMDI.progsetting.CurrentUser = DalrorioMDI.Database_Usercol.GetObjektFromID(jag)
+        If CInt(Värde("SELECT COUNT(*) FROM Settings")) = 0 Then NyRad("Settings", "", "avilåst", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET Avilåst = '" & jag & "2," & jag & ",'")
+        Assert.Equal(0, Deposition(StartDialogsvar.Meddelande("Avisering pågår", "OK")).Kvar)
+        ' The user's own lock lets the dialog go on to its next check (no deposit account yet).
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET Avilåst = '" & jag & ",'")
+        Assert.Equal(0, Deposition(StartDialogsvar.Meddelande("Konto saknas", "OK")).Kvar)
     End Sub
 End Class
