@@ -413,12 +413,14 @@ Partial Public Class Skapa
         Next
     End Sub
 
+    ''' <summary>The companies of Visma Administration, as its bridge (VismaKoppling1) finds them in its company folder.</summary>
     Public Sub VisaVismaFöretag()
         Kolumner(ListViewEx2, "Visma-företag")
         ListViewEx2.Items.Clear()
-        If vismaföretag Is Nothing Then Exit Sub
-        For Each f As Object In vismaföretag
-            ListViewEx2.Items.Add(CStr(f.ToString)).Tag = f
+        vismaföretag = New Collection
+        For Each f As VismaKoppling1.Foretag In New VismaKoppling1.Class1().hittaFöretagsnamn()
+            vismaföretag.Add(f)
+            ListViewEx2.Items.Add(f.Namn).Tag = f
         Next
     End Sub
 

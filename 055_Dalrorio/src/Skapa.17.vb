@@ -425,5 +425,24 @@ Partial Public Class Skapa
         LäsFARumUtr(tfho.Fastighet)
         tk.VisaRumOchUtr(tfho, Nothing, Database_rumstyper, Database_Utrustning, Database_rumsdelar, "H")
     End Sub
+
+    ''' <summary>The two ways of linking (Panel_tf1, whose Next does nothing): all objects to one room (Panel_tf2), one object at a time (Panel_tf3).</summary>
+    Private Sub Button36_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button36.Click, Button37.Click
+        CurrentPanel = If(sender Is Button36, Panel_tf2, Panel_tf3)
+    End Sub
+#End Region
+
+#Region "Visma Administration"
+    ''' <summary>Links the chosen owner (ListViewEx1) to the chosen Visma company (ListViewEx2): the owner's VismaadministrationFöretag.</summary>
+    Private Sub ButtonX3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonX3.Click
+        If ListViewEx1.SelectedItems.Count = 0 Or ListViewEx2.SelectedItems.Count = 0 Then Exit Sub
+        Dim ä As Fastägare = ListViewEx1.SelectedItems(0).Tag
+        ä.VismaadministrationFöretag = CType(ListViewEx2.SelectedItems(0).Tag, VismaKoppling1.Foretag).Namn
+        ä.Save(connobj, progsetting.loggfunktion, progsetting.CurrentUser)
+    End Sub
+
+    Private Sub ListViewEx1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListViewEx1.SelectedIndexChanged, ListViewEx2.SelectedIndexChanged
+        ButtonX3.Enabled = ListViewEx1.SelectedItems.Count > 0 And ListViewEx2.SelectedItems.Count > 0
+    End Sub
 #End Region
 End Class

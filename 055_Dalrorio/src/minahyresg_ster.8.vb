@@ -65,6 +65,7 @@ Partial Public Class minahyresgäster
         Select Case Me.Text
             Case "Fastighetsägare" : Kol("Namn", "Org.nr", "Adress", "Postnr", "Ort", "Telefon") : visafastäg()
             Case "Fastigheter" : Kol("Nr", "Beteckning", "Ägare", "Kst") : visafast()
+            Case "Lägenhetsregister" : Kol("Lghnr", "Hyresobjekt", "Typ", "Fastighet", "Adress", "Våning", "Storlek") : visalgh()
             Case "Hyresgäster" : visahg(Nothing)
             Case "Kategorier" : Kol("Namn", "Konto", "BRF") : visakat()
             Case "Typer" : Kol("Namn") : visatyper()
@@ -426,6 +427,14 @@ Partial Public Class minahyresgäster
         Tom()
         For Each f As Fastighet In Database_fastcoll
             Rad(f, Nothing, f.Nr, f.Namn, f.Ägare.Namn, f.Kst)
+        Next
+    End Sub
+
+    ''' <summary>The apartment register: every rental object with its apartment number (Lghnr), as the apartment list report shows them.</summary>
+    Public Sub visalgh()
+        Tom()
+        For Each ho As hyresobjekt In Database_hocoll
+            Rad(ho, Nothing, ho.Lghnr, ho.Namn, If(ho.Typ Is Nothing, "", ho.Typ.Namn), If(ho.Fastighet Is Nothing, "", ho.Fastighet.Namn), If(ho.Adress Is Nothing, "", ho.Adress.Adress), ho.Våning, ho.Storlek)
         Next
     End Sub
 

@@ -25,8 +25,8 @@ Public Class DalrorioRegisterTests
         Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
-        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
-        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
+        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1102", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
         Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
         Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
@@ -375,6 +375,53 @@ Public Class DalrorioRegisterTests
                                End Using
                                Assert.Null(Värde("SELECT Typnamn FROM HyresobjektTyper WHERE Typnamn = 'Förråd XXL'"))
                            End Sub)
+    End Sub
+
+    ''' <summary>Kom ihåg's node for unlinked equipment opens the linking steps; Panel_tf1's two buttons choose the way.</summary>
+    <Fact>
+    Public Sub Koppla_utrustning_väljer_alla_objekt_till_ett_rum_eller_ett_objekt_i_taget()
+        DalrorioMDI.progsetting.hartf = True
+        Dim utr As Long = NyRad("Utrustning", "Utrustning-ID", "Namn", "Diskmaskin")
+        NyRad("Hyresobjektsutrustning", "", "Hyresobjekt-ID", Värde("SELECT [HyresObjekt-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 1001'"), "Utrustning-ID", utr, "Rum-ID", 0)
+        DalrorioMDI.Läsutrustning()
+        Dim glömej As frmGlömej
+        Using svar As New StartDialogsvar()
+            CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+            glömej = Application.OpenForms.OfType(Of frmGlömej)().First()
+        End Using
+        Dim träd As TreeView = CType(StartHelper.Medlem(glömej, "TreeView1"), TreeView)
+        träd.SelectedNode = träd.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text.StartsWith("Det finns OKOPPLAD"))
+        Dim alla As String() = Nothing, ett As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Skapa OrElse Not f.Visible Then Return False
+                                              Klick(f, "Button_Nästa")
+                                              Klick(f, "Button36")
+                                              alla = K(Of ListView)(f, "ListView14").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+                                              Klick(f, "Button_Tillbaka")
+                                              Klick(f, "Button37")
+                                              ett = K(Of ListView)(f, "ListView17").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            glömej.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(glömej, New Object() {träd, EventArgs.Empty})
+        End Using
+        glömej.Close()
+        Assert.Equal(New String() {"Diskmaskin"}, alla)
+        Assert.Equal(New String() {"Lgh 1001"}, ett)
+    End Sub
+
+    <Fact>
+    Public Sub Lägenhetsregistret_från_verktygsmenyn_listar_objektens_lägenhetsnummer()
+        Dim rader As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is minahyresgäster Then Return False
+                                              rader = K(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(3).Text).ToArray
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Menu_Lghregister"), MenuItem).PerformClick()
+        End Using
+        Assert.Equal(New String() {"1101 Lgh 1001 Kvarnen", "1102 Lgh 1002 Kvarnen"}, rader.OrderBy(Function(r) r).ToArray)
     End Sub
 
     <Fact>
