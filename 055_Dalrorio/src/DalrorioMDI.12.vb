@@ -258,6 +258,7 @@ Partial Public Class DalrorioMDI
                         progsetting.koppling_vismabyråstödgemensampath = Inställningar.TextBoxX3.Text
                         Settings.Fields("koppling_vismabyråstödgemensampath").Value = Inställningar.TextBoxX3.Text
                     ElseIf item.Namn = "Kopiera avier..." Then
+                        Inställningar.Sparasida(item.Namn, Settings)
                     ElseIf item.Namn = "Mark´s portal" Then
                         ' Kept only in memory; this page writes nothing to the Settings row.
                         progsetting.marktid = Inställningar.DateTimeInput1.Value.ToShortTimeString
@@ -680,7 +681,9 @@ Partial Public Class DalrorioMDI
                         ' Saving this page always resets mobilkundnummer to 0.
                         Settings.Fields("mobilkundnummer").Value = 0
                         återställtab = True
-
+                    Else
+                        ' Kontrakt, Inkasso, Bostadsrätt, Fortnox, Mobil besiktning (frm_inställningar.Sparasida).
+                        Inställningar.Sparasida(item.Namn, Settings)
                     End If
 
                     ' Commits this page's edits to the current row before the next page opens a

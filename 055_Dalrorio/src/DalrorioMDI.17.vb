@@ -12,6 +12,7 @@ Partial Public Class DalrorioMDI
         progsetting.col1 = Registerfärg("col1", "194,184,124")
         progsetting.col2 = Registerfärg("col2", "224,221,188")
         progsetting.col3 = Registerfärg("col3", "221,182,81")
+        progsetting.färg_linjer = Registerfärg("linjer", "192,192,192")
         myver = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString()
         Timer1.Enabled = True
     End Sub

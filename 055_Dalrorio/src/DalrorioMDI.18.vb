@@ -500,6 +500,7 @@ Partial Public Class DalrorioMDI
         LäsDokumenttyper()
         LäsIntervall()
         Läspåmtexter()
+        LäsAviinställningar()
         LäsÅtgärdskoder()
         Läsnyckeltyper()
         Läsutrustning()
@@ -684,6 +685,13 @@ Partial Public Class DalrorioMDI
             rs.Close()
         End If
         Database_koder = kc
+        ' The global late-payment settings (owner 0) that the settings dialog's Dröjsmålsdebitering saves.
+        rs = Läs("SELECT * FROM Dröjsmålsinställningar WHERE [Fastighetsägare-ID]=0;")
+        If rs IsNot Nothing Then
+            If Not rs.EOF Then progsetting.dröj = New dmr With {.använd = CBool(Värde(rs, "Använd", 0)), .ränta = Värde(rs, "Ränta", 0), .minbelopp = Värde(rs, "Minbelopp", 0),
+                .karensdagar = Värde(rs, "Karens", 0), .visatext = CBool(Värde(rs, "visatext", 0)), .kod = kc.GetObjektFromID(Värde(rs, "Kod-ID", 0))}
+            rs.Close()
+        End If
     End Sub
 
     Private Shared Sub LäsKategorier()
@@ -843,6 +851,43 @@ Partial Public Class DalrorioMDI
             rs.Close()
         End If
         Database_påmtexter = pc
+    End Sub
+
+    ''' <summary>The OCR line's margins of the notice slips (Aviinställningar, a row per Typ) that aviinst adjusts.</summary>
+    Public Shared Sub LäsAviinställningar()
+        Dim marg As New Dictionary(Of String, Avisering.avimarginaler)
+        For Each typ As String In New String() {"bgocr1", "pgocr1", "bgocr3", "pgocr3"}
+            marg(typ) = New Avisering.avimarginaler With {.bgpg = typ}
+        Next
+        Dim rs As ADODB.Recordset = Läs("SELECT * FROM Aviinställningar;")
+        If rs IsNot Nothing Then
+            Do Until rs.EOF
+                Dim m As Avisering.avimarginaler = Nothing
+                If marg.TryGetValue(CStr(Värde(rs, "Typ", "")), m) Then
+                    m.avix1 = Värde(rs, "x1", 0) : m.aviy1 = Värde(rs, "y1", 0)
+                    m.avix2 = Värde(rs, "x2", 0) : m.aviy2 = Värde(rs, "y2", 0)
+                    m.avix3 = Värde(rs, "x3", 0) : m.aviy3 = Värde(rs, "y3", 0)
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+        End If
+        avimargbgocr1 = marg("bgocr1") : avimargpgocr1 = marg("pgocr1")
+        avimargbgocr3 = marg("bgocr3") : avimargpgocr3 = marg("pgocr3")
+    End Sub
+
+    ''' <summary>Writes the four margins that aviinst changed back to their Aviinställningar rows.</summary>
+    Public Shared Sub SparaAviinställningar()
+        For Each m As Avisering.avimarginaler In New Avisering.avimarginaler() {avimargbgocr1, avimargpgocr1, avimargbgocr3, avimargpgocr3}
+            Dim cmd As New ADODB.Command
+            cmd.ActiveConnection = connobj
+            cmd.CommandText = "UPDATE Aviinställningar SET x1 = ?, y1 = ?, x2 = ?, y2 = ?, x3 = ?, y3 = ? WHERE Typ = ?"
+            For Each v As Double In New Double() {m.avix1, m.aviy1, m.avix2, m.aviy2, m.avix3, m.aviy3}
+                cmd.Parameters.Append(cmd.CreateParameter("v", ADODB.DataTypeEnum.adDouble, , , v))
+            Next
+            cmd.Parameters.Append(cmd.CreateParameter("typ", ADODB.DataTypeEnum.adVarWChar, , 6, m.bgpg))
+            cmd.Execute()
+        Next
     End Sub
 
     ''' <summary>The action codes (Åtgärdskoder) that planned and done actions refer to.</summary>

@@ -173,7 +173,7 @@ Partial Public Class frm_inställningar
         Try
             If KundCn Is Nothing Then
                 KundCn = New SqlClient.SqlConnection
-                KundCn.ConnectionString = "server=data.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<användare>;pwd=<lösenord>;database=Boendeportal"
+                KundCn.ConnectionString = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "") ' the residents' portal (Boendeportal database)
                 KundCn.Open()
             End If
         Catch ex As Exception

@@ -150,6 +150,7 @@ Partial Class aviinst
         'ComboBox1
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Items.AddRange(New Object() {"Bankgiro OCR", "Plusgiro OCR"})
         Me.ComboBox1.Location = New System.Drawing.Point(8, 24)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(168, 21)
@@ -250,6 +251,7 @@ Partial Class aviinst
         'ComboBox2
         '
         Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox2.Items.AddRange(New Object() {"Bankgiro OCR", "Plusgiro OCR"})
         Me.ComboBox2.Location = New System.Drawing.Point(8, 24)
         Me.ComboBox2.Name = "ComboBox2"
         Me.ComboBox2.Size = New System.Drawing.Size(168, 21)

@@ -116,6 +116,7 @@ Partial Public Class frm_inställningar
                 RadioButton9.Checked = (p.header = 2)
                 ComboBox1.SelectedIndex = Math.Min(Math.Max(p.avimall, 0), ComboBox1.Items.Count - 1)
                 TextBox3.Text = p.AntalPåminnelserInnanKrav
+                PictureBox2.BackColor = p.färg_linjer
             Case "Ekonomi inställningar"
                 ComboBox14.Items.Clear()
                 ComboBox14.Items.AddRange(New Object() {"Månad", "Kvartal", "År"})
@@ -135,12 +136,15 @@ Partial Public Class frm_inställningar
                 CheckBox7.Checked = p.visainteAGkonto
                 CheckBox6.Checked = p.visaAGmedd
                 CheckBox5.Checked = p.skrivejutAG
+                VisaÄgare(ComboBox7)
             Case "Användare"
                 CheckBox36.Checked = p.visakomihågperanvändare
                 Visaanvändare()
             Case "Teknisk förvaltning"
                 TextBox22.Text = p.felanmälanrubrik
                 CheckBox29.Checked = p.användrumsdelar
+            Case Else
+                Visadata2(item.Namn)
         End Select
     End Sub
 

@@ -23,7 +23,7 @@ Partial Public Class frm_inställningar
         Try
             If gensql Is Nothing Then
                 gensql = New SqlConnection
-                gensql.ConnectionString = "server=data.portal.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=YOUR_USER;pwd=YOUR_PASSWORD;database=Boendeportal"
+                gensql.ConnectionString = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "") ' the residents' portal (Boendeportal database)
                 gensql.Open()
             End If
         Catch ex As Exception

@@ -456,10 +456,15 @@ Partial Public Class frm_inställningar
         Me.Label38 = New System.Windows.Forms.Label
         Me.ListView1.View = View.Details : Me.ListView1.FullRowSelect = True
         Me.ListView1.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4})
-        Me.ColumnHeader1.Text = "Namn" : Me.ColumnHeader2.Text = "Användarnamn" : Me.ColumnHeader3.Text = "Behörighet" : Me.ColumnHeader4.Text = "Inloggad"
+        Me.ColumnHeader1.Text = "Namn" : Me.ColumnHeader2.Text = "Inloggad" : Me.ColumnHeader3.Text = "Utloggning" : Me.ColumnHeader4.Text = "E-post"
         Me.ListView2.View = View.Details : Me.ListView2.FullRowSelect = True
         Me.ListView2.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader5, Me.ColumnHeader6, Me.ColumnHeader7})
-        Me.ListView3.View = View.Details : Me.ListView3.FullRowSelect = True
+        Me.ColumnHeader5.Text = "Fastighetsägare" : Me.ColumnHeader6.Text = "API-nyckel" : Me.ColumnHeader7.Text = ""
+        Me.ToolStripMenuItem1.Text = "Visa felanmälan" : Me.IntegerInput1.MinValue = 1 : Me.IntegerInput1.MaxValue = 100
+        Me.ComboBox20.Name = "ComboBox20" : Me.ComboBox21.Name = "ComboBox21" : Me.CheckBox50.Name = "CheckBox50" : Me.MaxBox15.Name = "MaxBox15"
+        Me.CheckBox11.Name = "CheckBox11" : Me.CheckBox12.Name = "CheckBox12" : Me.TextBox4.Name = "TextBox4" : Me.TextBox1.Width = 300 : Me.TextBox18.Width = 300
+        Me.Label101.Text = "Kundnummer:" : Me.Label102.Text = "Lösenord:" : Me.Label69.Text = "Fastighetsägare:"
+        Me.ListView3.View = View.Details : Me.ListView3.FullRowSelect = True : Me.ListView3.CheckBoxes = True
         Me.ListView3.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader8, Me.ColumnHeader9, Me.ColumnHeader10, Me.ColumnHeader14, Me.ColumnHeader15, Me.ColumnHeader16, Me.ColumnHeader17, Me.ColumnHeader18, Me.ColumnHeader19})
         Me.ColumnHeader8.Text = "Namn" : Me.ColumnHeader9.Text = "Boendeportal" : Me.ColumnHeader10.Text = "Felanmälan" : Me.ColumnHeader14.Text = "Admin" : Me.ColumnHeader15.Text = "Boende" : Me.ColumnHeader16.Text = "Användarnamn" : Me.ColumnHeader17.Text = "www" : Me.ColumnHeader18.Text = "E-post" : Me.ColumnHeader19.Text = "Telefon"
         Me.ListView4.View = View.Details : Me.ListView4.FullRowSelect = True
@@ -475,11 +480,11 @@ Partial Public Class frm_inställningar
         Me.ListView2.Size = New Size(560, 200)
         Me.ListView3.Size = New Size(560, 200)
         Me.ListView4.Size = New Size(560, 200)
-        Me.Button73.Text = "Button73"
-        Me.Button74.Text = "Button74"
-        Me.Button75.Text = "Button75"
+        Me.Button73.Text = "Lägg till användare..."
+        Me.Button74.Text = "Ta bort användare"
+        Me.Button75.Text = "Hämta besiktningar"
         Me.CheckBox43.Text = "CheckBox43"
-        Me.Button77.Text = "Button77"
+        Me.Button77.Text = "Ändra användare..."
         Me.Button76.Text = "Button76"
         Me.Button79.Text = "Button79"
         Me.Button78.Text = "Button78"
@@ -537,8 +542,8 @@ Partial Public Class frm_inställningar
         Me.CheckBox5.Text = "skrivejutAG"
         Me.CheckBox6.Text = "visaAGmedd"
         Me.CheckBox7.Text = "visainteAGkonto"
-        Me.Button7.Text = "Ändra..."
-        Me.Button8.Text = "Ändra lösenord..."
+        Me.Button7.Text = "Ta bort"
+        Me.Button8.Text = "Ändra..."
         Me.Button9.Text = "Lägg till..."
         Me.Button11.Text = "Rumstyper..."
         Me.Button12.Text = "Button12"
@@ -549,7 +554,7 @@ Partial Public Class frm_inställningar
         Me.RadioButton2.Text = "RadioButton2"
         Me.Button15.Text = "Kunduppgifter på webben..."
         Me.Button17.Text = "Välj annan databas..."
-        Me.Button16.Text = "Button16"
+        Me.Button16.Text = "Bläddra..."
         Me.Button3.Text = "Button3"
         Me.Button18.Text = "Button18"
         Me.Button19.Text = "Journalval"
@@ -561,7 +566,7 @@ Partial Public Class frm_inställningar
         Me.CheckBox32.Text = "tabortångradebetalningar"
         Me.Button45.Text = "Avancerat..."
         Me.Button48.Text = "Tillbaka"
-        Me.Button46.Text = "Button46"
+        Me.Button46.Text = "OCR-marginaler..."
         Me.CheckBox34.Text = "egenkontoplan"
         Me.CheckBox36.Text = "visakomihågperanvändare"
         Me.CheckBox33.Text = "bokaouthyrt"
@@ -614,10 +619,10 @@ Partial Public Class frm_inställningar
         Me.Button66.Text = "Button66"
         Me.CheckBox46.Text = "CheckBox46"
         Me.Button65.Text = "Button65"
-        Me.Button67.Text = "Button67"
-        Me.Button70.Text = "Button70"
-        Me.Button72.Text = "Button72"
-        Me.Button71.Text = "Button71"
+        Me.Button67.Text = "Ändra API-nyckel..."
+        Me.Button70.Text = "Exportera till boendeportalen"
+        Me.Button72.Text = "Markera alla"
+        Me.Button71.Text = "Uppdatera"
         Me.GroupBox5.Text = "GroupBox5"
         Me.RadioButton5.Text = "RadioButton5"
         Me.RadioButton6.Text = "RadioButton6"
@@ -724,12 +729,12 @@ Partial Public Class frm_inställningar
         Placera(Me.minaobjekt, Me.CheckBox24, Me.Label4, Me.ComboBox2, Me.GroupBox3, Me.Label93, Me.IntegerInput1)
         Placera(Me.TF, Me.CheckBox29, Me.Button11, Me.Button12, Me.Label18, Me.Label19, Me.Label20, Me.Button13, Me.Label21, Me.Button14, Me.Label22, Me.TextBox22)
         Placera(Me.Utseende, Me.GroupBox2, Me.Button4)
-        Placera(Me.Autogiro, Me.Label8, Me.Label9, Me.MaxBox1, Me.CheckBox5, Me.CheckBox6, Me.CheckBox7, Me.MaxBox5, Me.CheckBox44, Me.Button5)
+        Placera(Me.Autogiro, Me.Label69, Me.ComboBox7, Me.Label8, Me.Label9, Me.MaxBox1, Me.CheckBox5, Me.CheckBox6, Me.CheckBox7, Me.MaxBox5, Me.CheckBox44, Me.Button5)
         Placera(Me.Användare, Me.Label10, Me.Button7, Me.Button8, Me.Button9, Me.ListView1, Me.CheckBox36, Me.Button50, Me.Button20, Me.Button21)
         Placera(Me.Kontrakt, Me.Button16, Me.TextBox1, Me.Label24, Me.Button3, Me.Label25, Me.Label26, Me.Label27, Me.Label28, Me.Button18)
         Placera(Me.Avier2, Me.Label58, Me.Label59, Me.Button40, Me.Button41, Me.GroupBox14, Me.Button48, Me.Button46)
-        Placera(Me.Förvaltare, Me.CheckBox34, Me.Label66, Me.PictureBox9, Me.Label65, Me.PictureBox8, Me.Label64, Me.PictureBox7, Me.Label29, Me.PictureBox6, Me.Label67, Me.CheckBox35, Me.Label69)
-        Placera(Me.Förvaltare, Me.ComboBox7, Me.Button52)
+        Placera(Me.Förvaltare, Me.CheckBox34, Me.Label66, Me.PictureBox9, Me.Label65, Me.PictureBox8, Me.Label64, Me.PictureBox7, Me.Label29, Me.PictureBox6, Me.Label67, Me.CheckBox35)
+        Placera(Me.Förvaltare, Me.Button52)
         Placera(Me.Generella1, Me.Button54, Me.Button51, Me.Label23, Me.Label72)
         Placera(Me.Internet, Me.LabelX1, Me.SwitchButton1, Me.LabelX4, Me.SwitchButton3, Me.LabelX3, Me.SwitchButton2, Me.LabelX2, Me.Label74, Me.Label73, Me.TextBox17, Me.Button55, Me.Button56)
         Placera(Me.Internet, Me.GroupBox15)

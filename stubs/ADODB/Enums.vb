@@ -23,6 +23,7 @@ Namespace ADODB
 
     Public Enum DataTypeEnum
         adInteger = 3
+        adDouble = 5
         adVarWChar = 202
     End Enum
 

@@ -1,0 +1,330 @@
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' Issue 16, behind the licence check, from the MDI's Inställningar: each page's changed setting is
+''' there after a restart of the program; users are added, changed and deleted on the Users page; the
+''' rights set in frmUserRights (opened from the Users page) are saved.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class InstallningarTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Registret As String()() = {New String() {"Databas", "databassökväg"}, New String() {"Kontrakt", "mallpath"}, New String() {"färger", "col1"},
+        New String() {"färger", "col2"}, New String() {"färger", "col3"}, New String() {"Inkasso", "ComboBox20"}, New String() {"Inkasso", "ComboBox21"},
+        New String() {"Inkasso", "CheckBox50"}, New String() {"Inkasso", "MaxBox15"}, New String() {"Bostadsrätt", "CheckBox11"}, New String() {"Bostadsrätt", "CheckBox12"},
+        New String() {"Bostadsrätt", "TextBox4"}}
+    Private ReadOnly sparade As New List(Of String)
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private sökväg As String
+    Private mdi As DalrorioMDI
+
+    Public Sub New()
+        For Each k In Registret
+            sparade.Add(GetSetting("Dalrorio", k(0), k(1), ""))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Stäng()
+        For i As Integer = 0 To Registret.Length - 1
+            SaveSetting("Dalrorio", Registret(i)(0), Registret(i)(1), sparade(i))
+        Next
+    End Sub
+
+    Private Sub Stäng()
+        If mdi IsNot Nothing Then mdi.Dispose()
+        mdi = Nothing
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+    End Sub
+
+    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+        Dim typer As New Dictionary(Of String, String)
+        Dim info As New ADODB.Recordset
+        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until info.EOF
+            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
+            info.MoveNext()
+        Loop
+        info.Close()
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew()
+        For Each kv In typer
+            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(""), CObj(0))
+        Next
+        For i As Integer = 0 To värden.Length - 1 Step 2
+            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
+        Next
+        rs.Update()
+        Dim id As Long = CLng(rs.Fields(idfält).Value)
+        rs.Close()
+        Return id
+    End Function
+
+    ''' <summary>The licence of a customer with every module the settings pages depend on, three users.</summary>
+    Private Shared Sub Licens()
+        StartHelper.GiltigLicens(3)
+        With DalrorioMDI.progsetting
+            .brf = True : .hartf = True : .harmobilbesiktning = True : .koppling_fortnox = True : .boendeportal = True
+            .harhomeq = True : .efaktura = True : .harförvaltarportal = True
+        End With
+    End Sub
+
+    ''' <summary>The program started (behind the licence check) on the test database, admin logged in.</summary>
+    Private Sub Starta()
+        Licens()
+        If sökväg Is Nothing Then
+            sökväg = StartHelper.NyDatabas(mapp)
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
+            NyRad("Användare", "Användar-ID", "Namn", "Admin", "User", "admin", "Password", "pw", "Admin", -1)
+            NyRad("Tilläggskoder", "Kod-ID", "Namn", "Dröjsmålsränta", "Konto", "3590")
+            DalrorioMDI.connobj.Execute("UPDATE Bokföringskonton SET DP = '2890'")
+            ' A database in use has its Settings row (the dialog's first save on an empty table turns the portal and HomeQ pages off).
+            DalrorioMDI.connobj.Execute("INSERT INTO Settings (glömejdgr) VALUES (30)")
+            DalrorioMDI.connobj.Close()
+        End If
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("admin", "pw"))
+            Assert.True(StartHelper.Starta(mdi), String.Join("|", svar.Visade))
+        End Using
+        ' The start opens Mina objekt after the load (Timer1_Tick).
+        CType(M(mdi, "But_Minaobjekt"), ToolStripItem).PerformClick()
+    End Sub
+
+    ''' <summary>What a step's action threw (the dialog is closed then, so nothing is saved).</summary>
+    Private Shared ReadOnly Kastat As New List(Of String)
+
+    Private Shared Function M(ByVal f As Object, ByVal namn As String) As Object
+        Return StartHelper.Medlem(f, namn)
+    End Function
+
+    Private Shared Sub Sida(ByVal f As Form, ByVal namn As String)
+        Dim lista As ListBox = CType(M(f, "ListBox1"), ListBox)
+        For Each it As Institem In lista.Items
+            If it.Namn = namn Then lista.SelectedItem = it : Exit Sub
+        Next
+        Throw New Exception("Sidan " & namn & " visas inte")
+    End Sub
+
+    ''' <summary>A step: the form of this type is on top; act runs on it later (so its own dialogs can open).</summary>
+    Private Shared Function Steg(ByVal typnamn As String, ByVal act As Action(Of Form)) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If f.GetType.Name <> typnamn Then Return False
+                   f.BeginInvoke(Sub()
+                                     Try
+                                         act(f)
+                                     Catch ex As Exception
+                                         Kastat.Add(ex.ToString)
+                                         f.Close()
+                                     End Try
+                                 End Sub)
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Page, control and the value it is given (Boolean for check boxes, Integer for a list's index).</summary>
+    Private Shared ReadOnly Ändringar As Object()() = {
+        New Object() {"Generella inställningar", "Glömejdagar", "45"}, New Object() {"Förvaltarportal", "TextBox19", "2121"},
+        New Object() {"Boendeportal", "TextBox25", "portalkund"}, New Object() {"E-faktura", "MaxBox6", "efaktura"},
+        New Object() {"Förvaltarinställningar", "CheckBox37", True}, New Object() {"Mina objekt", "CheckBox24", True},
+        New Object() {"Inbetalningar", "CheckBox9", False}, New Object() {"Avisering/Avier", "CheckBox26", True},
+        New Object() {"Dröjsmålsdebitering", "MaxBox2", "8"}, New Object() {"Inkasso", "MaxBox15", "30"},
+        New Object() {"Integration Fortnox", "ListView2", "nyckel-1"}, New Object() {"Autogiro", "MaxBox1", "123456"},
+        New Object() {"Kontrakt", "TextBox1", "mallar"}, New Object() {"Bostadsrätt", "ComboBox5", 2},
+        New Object() {"Ekonomi inställningar", "CheckBox33", True}, New Object() {"Teknisk förvaltning", "TextBox22", "Fel i lägenheten"},
+        New Object() {"Mobil besiktning", "TextBox5", "4711"}, New Object() {"Databashantering", "CheckBox2", True},
+        New Object() {"Användare", "CheckBox36", True}, New Object() {"Program utseende", "färg1", "194,184,124"},
+        New Object() {"Rapporter", "CheckBox25", True}, New Object() {"E-signering", "MaxBox9", "konto-1"},
+        New Object() {"Internet", "SwitchButton1", True}, New Object() {"HomeQ", "MaxBox13", "homeq-1"}}
+
+    Private Shared Sub Ändra(ByVal f As Form, ByVal ctl As Object, ByVal värde As Object)
+        If TypeOf ctl Is CheckBox Then
+            CType(ctl, CheckBox).Checked = CBool(värde)
+        ElseIf TypeOf ctl Is DevComponents.DotNetBar.Controls.SwitchButton Then
+            CType(ctl, DevComponents.DotNetBar.Controls.SwitchButton).Value = CBool(värde)
+        ElseIf TypeOf ctl Is ListView Then
+            CType(ctl, ListView).Items(0).SubItems(1).Text = CStr(värde)
+        ElseIf TypeOf ctl Is PictureBox Then
+            CType(M(f, "Button4"), Button).PerformClick()
+        ElseIf TypeOf värde Is Integer Then
+            CType(ctl, ComboBox).SelectedIndex = CInt(värde)
+        Else
+            CType(ctl, Control).Text = CStr(värde)
+        End If
+    End Sub
+
+    Private Shared Function Läs(ByVal ctl As Object, ByVal värde As Object) As String
+        If TypeOf värde Is Integer Then Return CStr(CType(ctl, ComboBox).SelectedIndex)
+        If TypeOf ctl Is CheckBox Then Return CStr(CType(ctl, CheckBox).Checked)
+        If TypeOf ctl Is DevComponents.DotNetBar.Controls.SwitchButton Then Return CStr(CType(ctl, DevComponents.DotNetBar.Controls.SwitchButton).Value)
+        If TypeOf ctl Is ListView Then Return CType(ctl, ListView).Items(0).SubItems(1).Text
+        If TypeOf ctl Is PictureBox Then
+            Dim c As Drawing.Color = CType(ctl, PictureBox).BackColor
+            Return c.R & "," & c.G & "," & c.B
+        End If
+        Return CType(ctl, Control).Text
+    End Function
+
+    <Fact>
+    Public Sub Varje_sidas_ändring_finns_kvar_efter_omstart()
+        Starta()
+        SaveSetting("Dalrorio", "färger", "col1", "1,2,3")
+        Dim kontrakt As String = IO.Path.Combine(mapp, "mallar")
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              For Each ä In Ändringar
+                                                  Sida(f, CStr(ä(0)))
+                                                  If CStr(ä(0)) = "Dröjsmålsdebitering" Then
+                                                      CType(M(f, "CheckBox8"), CheckBox).Checked = True
+                                                      CType(M(f, "MaxBox3"), Control).Text = "100"
+                                                      CType(M(f, "MaxBox4"), Control).Text = "5"
+                                                  End If
+                                                  Ändra(f, M(f, CStr(ä(1))), If(CStr(ä(0)) = "Kontrakt", kontrakt, ä(2)))
+                                              Next
+                                              CType(M(f, "Button1"), Button).PerformClick()
+                                          End Sub))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        ' Leaving the program logs the user out.
+        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        Stäng()
+
+        ' The program started again on the same database shows every changed value.
+        Starta()
+        Dim fel As New List(Of String)
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              For Each ä In Ändringar
+                                                  Sida(f, CStr(ä(0)))
+                                                  Dim väntat As String = If(CStr(ä(0)) = "Kontrakt", kontrakt, CStr(ä(2)))
+                                                  Dim fick As String = Läs(M(f, CStr(ä(1))), ä(2))
+                                                  If fick <> väntat Then fel.Add(CStr(ä(0)) & ": " & fick)
+                                              Next
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Empty(fel)
+    End Sub
+
+    ''' <summary>A step for the user dialog (frmAddUser): name, user name and password typed, OK.</summary>
+    Private Shared Function Användardialog(ByVal namn As String, ByVal användarnamn As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If f.GetType.Name <> "frmAddUser" Then Return False
+                   f.Controls.Find("MaxBox1", True)(0).Text = namn
+                   f.Controls.Find("MaxBox2", True)(0).Text = användarnamn
+                   f.Controls.Find("MaxBox3", True)(0).Text = "pw2"
+                   Return StartDialogsvar.Klicka(f, "OK")
+               End Function
+    End Function
+
+    Private Shared Function Användarrad(ByVal användarnamn As String) As String
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Namn FROM Användare WHERE [User] = '" & användarnamn & "'", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Användarrad = If(rs.EOF, "", CStr(rs.Fields("Namn").Value))
+        rs.Close()
+    End Function
+
+    Private Shared Sub Välj(ByVal f As Form, ByVal användarnamn As String)
+        For Each rad As ListViewItem In CType(M(f, "ListView1"), ListView).Items
+            rad.Selected = (CType(rad.Tag, cl_skapa.user).Usernamn = användarnamn)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Användare_läggs_till_ändras_och_tas_bort()
+        Starta()
+        Dim efter As New List(Of String)
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Användare")
+                                              CType(M(f, "Button9"), Button).PerformClick()
+                                              efter.Add(Användarrad("olle"))
+                                              Välj(f, "olle")
+                                              CType(M(f, "Button8"), Button).PerformClick()
+                                              efter.Add(Användarrad("olle"))
+                                              Välj(f, "olle")
+                                              CType(M(f, "Button7"), Button).PerformClick()
+                                              efter.Add(Användarrad("olle"))
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Användardialog("Olle", "olle"), Användardialog("Olle Olsson", "olle"),
+                StartDialogsvar.Meddelande("Ta bort", "Yes"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Assert.Equal(New String() {"Olle", "Olle Olsson", ""}, efter.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub Rättigheter_från_användarsidan_sparas()
+        Starta()
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Användare")
+                                              CType(M(f, "Button9"), Button).PerformClick()
+                                              Välj(f, "olle")
+                                              CType(M(f, "Button20"), Button).PerformClick()
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Användardialog("Olle", "olle"),
+                Steg("frmUserRights", Sub(f)
+                                          CType(M(f, "ListView1"), ListView).Items(0).Checked = True
+                                          CType(M(f, "Button2"), Button).PerformClick()
+                                          CType(M(f, "Button1"), Button).PerformClick()
+                                      End Sub),
+                StartDialogsvar.Meddelande("Klart", "OK"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT AnvÅtkomst.Åtkomst FROM AnvÅtkomst INNER JOIN Användare ON AnvÅtkomst.[Användar-ID] = Användare.[Användar-ID] WHERE Användare.[User] = 'olle'",
+                DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.False(rs.EOF)
+        Assert.Equal(-1, CInt(rs.Fields("Åtkomst").Value))
+        rs.Close()
+    End Sub
+    <Fact>
+    Public Sub OCR_marginaler_sparas_och_läses_vid_nästa_start()
+        Starta()
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Avisering/Avier")
+                                              CType(M(f, "Button45"), Button).PerformClick()
+                                              CType(M(f, "Button46"), Button).PerformClick()
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Steg("aviinst", Sub(f)
+                                    CType(M(f, "ComboBox1"), ComboBox).SelectedIndex = 0
+                                    CType(M(f, "avi1x1"), Control).Text = "2,5"
+                                    CType(M(f, "avi1y1"), Control).Text = "-1"
+                                    CType(M(f, "Button1"), Button).PerformClick()
+                                    CType(M(f, "Button2"), Button).PerformClick()
+                                End Sub))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        Stäng()
+        Starta()
+        Assert.Equal(2.5, DalrorioMDI.avimargbgocr1.avix1)
+        Assert.Equal(-1.0, DalrorioMDI.avimargbgocr1.aviy1)
+        Assert.Equal(0.0, DalrorioMDI.avimargpgocr1.avix1)
+    End Sub
+
+End Class
