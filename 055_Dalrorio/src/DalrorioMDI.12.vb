@@ -791,7 +791,7 @@ Partial Public Class DalrorioMDI
                     End If
                 End If
 
-                If frmMinaBet IsNot Nothing Then frmMinaBet.Grid1.GridColor = progsetting.färg_linjer
+                If frmMinaBet IsNot Nothing AndAlso Not progsetting.färg_linjer.IsEmpty Then frmMinaBet.Grid1.GridColor = progsetting.färg_linjer
 
                 ' The room parts menu item follows the reloaded setting.
                 My.Forms.DalrorioMDI.TF_Rumsdelar.Enabled = progsetting.användrumsdelar

@@ -505,6 +505,7 @@ Partial Public Class DalrorioMDI
         Läsnyckeltyper()
         Läsutrustning()
         Läsrumstyper()
+        Läsrondhändelsetyper()
         Läsbilder()
         LäsVerksamheter()
         LäsBestånd()

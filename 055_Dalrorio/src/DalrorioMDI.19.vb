@@ -127,6 +127,11 @@ Partial Public Class DalrorioMDI
         Dim meny As ContextMenu = IIf(knapp Is But_Visa, ContextMenu2, ContextMenu3)
         meny.Show(ToolStrip1, New Point(knapp.Bounds.Left, knapp.Bounds.Bottom))
     End Sub
+    ''' <summary>The bar's third filter beside Uthyrda/Outhyrda objekt: the three exclude each other; Mina objekt is listed again.</summary>
+    Private Sub CheckBoxItem12_CheckedChanged(sender As Object, e As DevComponents.DotNetBar.CheckBoxChangeEventArgs) Handles CheckBoxItem12.CheckedChanged
+        If CheckBoxItem12.Checked Then CheckBoxItem10.Checked = False : CheckBoxItem11.Checked = False
+        frmMinaObjekt.VisaObjekt(Nothing, IIf(ComboBoxItem5.Visible, ComboBoxItem5.Text.Trim, TextBoxItem4.Text.Trim), ComboBoxItem5.SelectedItem)
+    End Sub
 #End Region
 
 #Region "Hjälp"
@@ -149,9 +154,11 @@ Partial Public Class DalrorioMDI
         Dim sökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
         If sökväg = "" OrElse progsetting.SQL Then Exit Sub
         If MsgBox("Den nuvarande databasen ersätts med" & vbCrLf & fil & vbCrLf & vbCrLf & "Fortsätt?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Återställ backup") <> MsgBoxResult.Yes Then Exit Sub
+        ' Read first: the safety copy taken in the same second has the chosen copy's name.
+        Dim kopia() As Byte = File.ReadAllBytes(fil)
         Tabackup()
         connobj.Close()
-        File.Copy(fil, sökväg, True)
+        File.WriteAllBytes(sökväg, kopia)
         ÖppnaDatabas()
         If dbsopen Then LäsAllt()
         MsgBox("Backup-kopian är återställd.", MsgBoxStyle.Information, "Återställ backup")
@@ -364,7 +371,7 @@ Partial Public Class DalrorioMDI
 
     ''' <summary>
     ''' The external programs (history log 031, consumption import 012, automatic reports 056) installed
-    ''' beside the program: their window is made by name and given the database and settings.
+    ''' beside the program (Dalrorio.exe's folder): their window is made by name and given the database and settings.
     ''' </summary>
     Private Sub Menu_Historik_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Menu_Historik.Click, HistorikToolStripMenuItem.Click, menu_inläsning.Click, menu_autorapporter.Click
         If sender Is menu_inläsning Then
@@ -377,7 +384,7 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Public Shared Function VisaExterntProgram(ByVal fil As String, ByVal typnamn As String) As Form
-        Dim sökväg As String = Path.Combine(Application.StartupPath, fil)
+        Dim sökväg As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, fil)
         If Not File.Exists(sökväg) Then
             MsgBox("Programmet " & fil & " finns inte installerat.", MsgBoxStyle.Information, "Externa program")
             Return Nothing

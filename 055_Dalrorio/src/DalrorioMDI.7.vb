@@ -755,6 +755,12 @@ Partial Public Class DalrorioMDI
                     ' Minaobjekt is reused only as the sender for the click handler.
                     But_Komihåg_Click(Minaobjekt, New System.EventArgs)
                 End If
+                ' The Skapa/Utföra window, when its "Visa alltid detta fönster vid start" is ticked.
+                If CBool(GetSetting("Dalrorio", "Tools", "Visa", "False")) Then
+                    toolwindow = New Tools
+                    toolwindow.mainfrm = Me
+                    toolwindow.Show()
+                End If
 
                 If NewKPICalc Then
                     If MsgBox("I denna version av dinafastigheter är tabellen för KPI-tal förändrad." & NL & "KPI-talen används för uträkning av index och måste uppdateras." & NL & NL & "Vill Ni gör detta nu?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Uppdatera KPI-tal") = MsgBoxResult.Yes Then

@@ -28,8 +28,13 @@ Public Class InstallningarTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Stäng()
+        ' A key that was not there is taken away again (an empty colour would break the dialogs of later tests).
         For i As Integer = 0 To Registret.Length - 1
-            SaveSetting("Dalrorio", Registret(i)(0), Registret(i)(1), sparade(i))
+            If sparade(i) <> "" Then
+                SaveSetting("Dalrorio", Registret(i)(0), Registret(i)(1), sparade(i))
+            ElseIf GetSetting("Dalrorio", Registret(i)(0), Registret(i)(1), "") <> "" Then
+                DeleteSetting("Dalrorio", Registret(i)(0), Registret(i)(1))
+            End If
         Next
     End Sub
 

@@ -5,8 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Issues 15, 16 and 26 (Support menu), behind the licence check: the MDI's menus and toolbar open their
-''' screens, the settings dialog saves what the loader reads back, a user added with limited rights gets
-''' limited menus, the Tools window's buttons open their screens.
+''' screens, backup and restore, the settings dialog saves what the loader reads back, a user made read-only
+''' in frmUserRights gets closed menus at the next login, the Tools window's buttons open their screens.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class MenyerInstallningarTests
@@ -117,62 +117,96 @@ Public Class MenyerInstallningarTests
     Public Sub Varje_meny_öppnar_sin_skärm()
         Starta(1)
         SaveSetting("Dalrorio", "Support", "server", "127.0.0.1")
+        ' Arkiv/Visa/Skapa/Hjälp, Register (ContextMenu2), Verktyg (ContextMenu3), the hidden Verktyg dropdown,
+        ' the toolbar, the window's context menu (ContextMenu1) and the DotNetBar items. The web tools (their
+        ' hosts are remote) are left out.
         Dim väntat As New Dictionary(Of String, String) From {
-            {"Visa_Fastighetsägare", "minahyresgäster"}, {"Visa_Hyresgäster", "minahyresgäster"}, {"MenuItem27", "minahyresgäster"},
-            {"Visa_Kategorier", "minahyresgäster"}, {"Visa_KPI", "minahyresgäster"}, {"VisaAjournaler", "minahyresgäster"},
-            {"Visa_KÖ", "Skapa"}, {"Visa_LO", "Skapa"}, {"Visa_Inställningar", "frm_inställningar"}, {"TF_Rum", "minahyresgäster"},
-            {"Menu_Indexräknare", "frmIndex"}, {"MenuItem22", "frmSIEÖverföring"}, {"BRF_Historik", "frmBRFHistorik"},
-            {"menu_forvaltarportalen", "frmForvaltarportalen"}, {"MenuItem20", "Skapa"}, {"Menu_dfmobil", "Skapa"}, {"Uppdelningytor", "Skapa"},
-            {"Menu_Visa_INB", "frmBetalningar"}, {"Skapa_Ägare", "Skapa"}, {"Skapa_Avtal", "Skapa"}, {"Senddatabase", "frmMain"},
-            {"Getdatabase", "frmMain"}, {"Beställ_Aviblanketter", "frmBeställavier"}, {"Userinfo", "Anvinfo"}, {"Statistik", "MessageBoxForm"},
-            {"OM", "MessageBoxForm"}}
+            {"Menu_Visa_MO", "frm_minaobjekt"}, {"Menu_Visa_INB", "frmBetalningar"},
+            {"Skapa_Ägare", "Skapa"}, {"Skapa_fastighet", "Skapa"}, {"Skapa_Hyresobjekt", "Skapa"}, {"Skapa_Hyresgäst", "Skapa"}, {"Skapa_Avtal", "Skapa"},
+            {"Senddatabase", "frmMain"}, {"Getdatabase", "frmMain"}, {"Fjarrsupport", "MessageBoxForm"}, {"Beställ_Aviblanketter", "frmBeställavier"},
+            {"HJÄLP", "MessageBoxForm"}, {"Hjälp_Index", "MessageBoxForm"}, {"Userinfo", "Anvinfo"}, {"Refresh_dbs", ""},
+            {"Statistik", "MessageBoxForm"}, {"OM", "MessageBoxForm"},
+            {"Visa_Fastighetsägare", "minahyresgäster"}, {"Menu_Stadsdel", "minahyresgäster"}, {"Menu_Verksamhet", "minahyresgäster"},
+            {"Visa_Fastigheter", "minahyresgäster"}, {"Visa_Område", "minahyresgäster"}, {"Visa_Hyresgäster", "minahyresgäster"},
+            {"Visa_externa", "minahyresgäster"}, {"MenuItem27", "minahyresgäster"}, {"Visa_KÖ", "Skapa"}, {"Visa_LO", "Skapa"},
+            {"Visa_Kategorier", "minahyresgäster"}, {"Visa_Typer", "minahyresgäster"}, {"Visa_Koder", "minahyresgäster"},
+            {"Menu_Vind", "minahyresgäster"}, {"Visa_AviPåmtexter", "minahyresgäster"}, {"TF_Koder", "minahyresgäster"},
+            {"Visa_motpart", "minahyresgäster"}, {"Menu_prioritering", "minahyresgäster"}, {"Visa_KPI", "minahyresgäster"},
+            {"Menu_serviceavtal", "minahyresgäster"}, {"MenuNycklar", "Sök"}, {"Visa_Nyckeltyper", "minahyresgäster"},
+            {"Visa_Kontoplan", "minahyresgäster"}, {"Visa_Bokföringskonton", "minahyresgäster"},
+            {"VisaAjournaler", "minahyresgäster"}, {"VisaIjournaler", "minahyresgäster"}, {"VIsaINFjournaler", "minahyresgäster"},
+            {"VIsaYTFjournaler", "minahyresgäster"}, {"VisaDepJournaler", "minahyresgäster"}, {"Visa_Outhyrt", "minahyresgäster"},
+            {"Visa_Uppsägningstider", "minahyresgäster"}, {"Visa_Förlängningstider", "minahyresgäster"}, {"Visa_Dokumenttyper", "minahyresgäster"},
+            {"TF_Rum", "minahyresgäster"}, {"TF_Rumsdelar", "minahyresgäster"}, {"TF_Utrustning", "minahyresgäster"},
+            {"TF_Händelsetyper", "minahyresgäster"}, {"Visa_Inställningar", "frm_inställningar"},
+            {"Menu_Indexräknare", "frmIndex"}, {"MenuItem22", "frmSIEÖverföring"}, {"Menu_dfmobil", "Skapa"}, {"Menu_Lghregister", "minahyresgäster"},
+            {"Uppdelningytor", "Skapa"}, {"Menu_Historik", "frmlogg"}, {"BRF_Historik", "frmBRFHistorik"}, {"MenuItem20", "Skapa"},
+            {"menu_inläsning", "frmÖverlåtelse"}, {"menu_exporttillexcel", "FaultReportExportForm"}, {"menu_forvaltarportalen", "frmForvaltarportalen"},
+            {"menu_autorapporter", "Form1"},
+            {"IndexräknareToolStripMenuItem", "frmIndex"}, {"SIEÖverföringToolStripMenuItem", "frmSIEÖverföring"},
+            {"LägenhetsregisterToolStripMenuItem", "minahyresgäster"}, {"UppdelningSammanslagningAvLokalytorToolStripMenuItem", "Skapa"},
+            {"HistorikToolStripMenuItem", "frmlogg"}, {"SkapaBrevToolStripMenuItem", "Skapa"}, {"FörvaltarportalenToolStripMenuItem", "frmForvaltarportalen"},
+            {"DinafastigheterMobilToolStripMenuItem", "Skapa"},
+            {"But_Minaobjekt", "frm_minaobjekt"}, {"But_Inbetalningar", "frmBetalningar"}, {"But_Rapporter", "frmRapporter"},
+            {"But_SkapaÄgare", "Skapa"}, {"But_SkapaFastighet", "Skapa"}, {"But_SkapaHyresobjekt", "Skapa"}, {"But_SkapaHyresgäst", "Skapa"},
+            {"But_SkapaAvtal", "Skapa"}, {"But_Komihåg", "frmGlömej"}, {"But_Avisering", "Avisera"}, {"But_Hyresförändring", "frmÄndrahyra"},
+            {"But_Påminnelse", "frmPåminnelse"},
+            {"MenuItem12", "Skapa"}, {"MenuItem13", "Skapa"}, {"MenuItem14", "Skapa"}, {"MenuItem16", "Skapa"}, {"MenuItem17", "Avisera"},
+            {"ButtonItem4", "Skapa"}, {"ButtonItem5", "Skapa"}, {"ButtonItem8", "Skapa"}, {"ButtonItem9", "Skapa"}, {"ButtonItem10", "Skapa"},
+            {"ButtonItem11", "Avisera"}, {"ButtonItem12", "frmÄndrahyra"}, {"ButtonItem13", "frmPåminnelse"},
+            {"Button_Skapaägare", "Skapa"}, {"Button_Skapafastighet", "Skapa"}, {"Button_Skapahyresobjekt", "Skapa"},
+            {"Button_Skapahyresgäst", "Skapa"}, {"Button_Skapaavtal", "Skapa"}, {"ButtonItem6", "frmSortKolumner"}, {"ButtonItem20", "MessageBoxForm"}}
         Dim fel As New List(Of String)
         For Each kv In väntat
-            Dim item As MenuItem = CType(M(mdi, kv.Key), MenuItem)
-            Dim fick As String = Öppnar(Sub() item.PerformClick())
+            Dim item As Object = M(mdi, kv.Key)
+            Dim fick As String = Öppnar(Sub()
+                                          If TypeOf item Is MenuItem Then
+                                              CType(item, MenuItem).PerformClick()
+                                          ElseIf TypeOf item Is ToolStripItem Then
+                                              CType(item, ToolStripItem).PerformClick()
+                                          Else
+                                              CType(item, DevComponents.DotNetBar.BaseItem).RaiseClick()
+                                          End If
+                                      End Sub)
             If fick <> kv.Value Then fel.Add(kv.Key & ": " & fick)
         Next
-        Dim knappar As New Dictionary(Of String, String) From {
-            {"But_Rapporter", "frmRapporter"}, {"But_Avisering", "Avisera"}, {"But_Hyresförändring", "frmÄndrahyra"},
-            {"But_Påminnelse", "frmPåminnelse"}, {"But_SkapaHyresgäst", "Skapa"}, {"But_Komihåg", "frmGlömej"}, {"But_Minaobjekt", "frm_minaobjekt"}}
-        For Each kv In knappar
-            Dim knapp As ToolStripItem = CType(M(mdi, kv.Key), ToolStripItem)
-            Dim fick As String = Öppnar(Sub() knapp.PerformClick())
-            If fick <> kv.Value Then fel.Add(kv.Key & ": " & fick)
-        Next
-        Assert.Empty(fel)
+        Assert.True(fel.Count = 0, String.Join("; ", fel))
+        CType(M(mdi, "Avsluta"), MenuItem).PerformClick()
+        Assert.True(mdi.IsDisposed)
     End Sub
 
     <Fact>
-    Public Sub Ändrad_inställning_sparas_och_läses_in_igen()
+    Public Sub Backup_sparar_kopian_och_återställning_tar_tillbaka_den()
         Starta(1)
-        Dim sida As Action(Of Form, String) = Sub(f, namn)
-                                                  Dim lista As ListBox = CType(M(f, "ListBox1"), ListBox)
-                                                  For Each it As Institem In lista.Items
-                                                      If it.Namn = namn Then lista.SelectedItem = it
-                                                  Next
-                                              End Sub
-        Using svar As New StartDialogsvar(Steg("frm_inställningar", Sub(f)
-                                                                    sida(f, "Generella inställningar")
-                                                                    CType(M(f, "Glömejdagar"), Control).Text = "45"
-                                                                    sida(f, "Autogiro")
-                                                                    CType(M(f, "MaxBox1"), Control).Text = "123456"
-                                                                    sida(f, "Rapporter")
-                                                                    CType(M(f, "CheckBox25"), CheckBox).Checked = True
-                                                                    sida(f, "Internet")
-                                                                    CType(M(f, "SwitchButton1"), DevComponents.DotNetBar.Controls.SwitchButton).Value = True
-                                                                    Klicka(f, "Button1")
-                                                                End Sub))
-            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Backup", "OK"))
+            CType(M(mdi, "Taenbackup"), MenuItem).PerformClick()
             Assert.Equal(0, svar.Kvar)
         End Using
-        ' A restart reads the Settings row again.
-        DalrorioMDI.progsetting = New cl_skapa.progsettings
-        DalrorioMDI.Läsinställningar()
-        Assert.Equal(45, DalrorioMDI.progsetting.glömejdagar)
-        Assert.Equal("123456", DalrorioMDI.progsetting.AG_kundnummer)
-        Assert.True(DalrorioMDI.progsetting.visapersonnummerpårapporter)
-        Assert.True(DalrorioMDI.progsetting.checkfornew_nyheter)
+        Dim kopior() As String = Directory.GetFiles(Path.Combine(mapp, "Backup"), "df_db_*.mdb")
+        Assert.Single(kopior)
+        ' A second owner after the backup; restoring the copy takes the database back to one owner.
+        NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Efter backup AB")
+        Dim dialog As OpenFileDialog = CType(M(mdi, "OpenFileDialog1"), OpenFileDialog)
+        Dim fält As Func(Of String, Object) = Function(namn) GetType(FileDialog).GetField(namn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+        Using svar As New StartDialogsvar(
+                Function(f As Form)
+                    If Not StartDialogsvar.Alla(f).Contains(CType(fält("openSaveButton"), Control)) Then Return False
+                    CType(fält("fileNameComboBox"), ComboBox).Text = kopior(0)
+                    f.BeginInvoke(Sub() CType(fält("openSaveButton"), Button).PerformClick())
+                    Return True
+                End Function,
+                StartDialogsvar.Meddelande("Återställ backup", "Yes"),
+                StartDialogsvar.Meddelande("Återställ backup", "OK"))
+            CType(M(mdi, "Återställenbackup"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Namn FROM Fastighetsägare", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("Bostads AB Test", CStr(rs.Fields("Namn").Value))
+        rs.MoveNext()
+        Assert.True(rs.EOF)
+        rs.Close()
+        Assert.Equal(1, DalrorioMDI.Database_ägarecoll.Count)
     End Sub
 
     <Fact>
@@ -187,10 +221,8 @@ Public Class MenyerInstallningarTests
                 f.Controls.Find("MaxBox3", True)(0).Text = "pw2"
                 Return StartDialogsvar.Klicka(f, "OK")
             End Function
-        Dim inst As Form = Nothing
         Using svar As New StartDialogsvar(
                 Steg("frm_inställningar", Sub(f)
-                                              inst = f
                                               Dim lista As ListBox = CType(M(f, "ListBox1"), ListBox)
                                               For Each it As Institem In lista.Items
                                                   If it.Namn = "Användare" Then lista.SelectedItem = it
@@ -204,6 +236,7 @@ Public Class MenyerInstallningarTests
                                           End Sub),
                 nyanvändare,
                 Steg("frmUserRights", Sub(f)
+                                          CType(M(f, "TabControl1"), TabControl).SelectedTab = CType(M(f, "TabPage2"), TabPage)
                                           CType(M(f, "CheckBox1"), CheckBox).Checked = True
                                           Klicka(f, "Button3")
                                       End Sub),
@@ -212,14 +245,16 @@ Public Class MenyerInstallningarTests
                 Steg("frm_inställningar", Sub(f) Klicka(f, "Button1")))
             CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
         End Using
-        DalrorioMDI.LäsUsers()
-        Dim olle As cl_skapa.user = Nothing
-        For Each u As cl_skapa.user In DalrorioMDI.Database_Usercol
-            If u.Usernamn = "olle" Then olle = u
-        Next
-        Assert.True(olle.baraläs)
-        ' The next login of the user applies the rights.
-        StartHelper.Anropa(mdi, "Sätträttigheter", olle)
+        ' The next start, logged in as the user, applies the rights.
+        mdi.Dispose()
+        DalrorioMDI.connobj.Close()
+        StartHelper.GiltigLicens(3)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("olle", "pw2"))
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        Assert.Equal("olle", DalrorioMDI.progsetting.CurrentUser.Usernamn)
+        Assert.True(DalrorioMDI.progsetting.CurrentUser.baraläs)
         Assert.False(CType(M(mdi, "But_SkapaÄgare"), ToolStripItem).Enabled)
         Assert.False(CType(M(mdi, "But_Avisering"), ToolStripItem).Enabled)
     End Sub
@@ -230,7 +265,8 @@ Public Class MenyerInstallningarTests
         Dim fönster As New Tools
         fönster.Show()
         Dim väntat As New Dictionary(Of String, String) From {
-            {"Skapa_Ägare", "Skapa"}, {"Skapa_Avtal", "Skapa"}, {"Utföra_Avisering", "Avisera"}, {"Button1", "frmÄndrahyra"},
+            {"Skapa_Ägare", "Skapa"}, {"Skapa_Fastighet", "Skapa"}, {"Skapa_Hyresobjekt", "Skapa"}, {"Skapa_Hyresgäst", "Skapa"},
+            {"Skapa_Avtal", "Skapa"}, {"Utföra_Avisering", "Avisera"}, {"Button1", "frmÄndrahyra"},
             {"Utför_Uppsägning", "frmUppsägning"}, {"Utför_Påminnelse", "frmPåminnelse"}}
         Dim fel As New List(Of String)
         For Each kv In väntat
