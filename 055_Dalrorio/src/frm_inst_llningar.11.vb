@@ -177,6 +177,15 @@ Partial Public Class frm_inställningar
         CheckBox5.Checked = äg.skrivejutAG <> 0
     End Sub
 
+    ' Ekonomi: one journal series for all owners (Journalval 1) or one journal per owner (2, numbered from
+    ' Fastighetsägare.AJ); the save writes Button19.Tag.
+    Private Sub Button19_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button19.Click
+        Select Case MsgBox("Vill Ni ha en journal per fastighetsägare?" & vbCrLf & "Nej ger en gemensam journal för alla fastighetsägare.", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Journalval")
+            Case MsgBoxResult.Yes : Button19.Tag = 2
+            Case MsgBoxResult.No : Button19.Tag = 1
+        End Select
+    End Sub
+
     ' Kontrakt: the folder of the contract templates.
     Private Sub Button16_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button16.Click
         FolderBrowserDialog1.SelectedPath = TextBox1.Text

@@ -557,7 +557,7 @@ Partial Public Class frm_inställningar
         Me.Button16.Text = "Bläddra..."
         Me.Button3.Text = "Button3"
         Me.Button18.Text = "Button18"
-        Me.Button19.Text = "Journalval"
+        Me.Button19.Text = "Journalval..."
         Me.Button40.Text = "Button40"
         Me.Button41.Text = "Button41"
         Me.CheckBox31.Text = "CheckBox31"

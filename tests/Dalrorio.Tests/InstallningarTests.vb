@@ -332,4 +332,99 @@ Public Class InstallningarTests
         Assert.Equal(0.0, DalrorioMDI.avimargpgocr1.avix1)
     End Sub
 
+    Private Shared Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Värde = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+
+    <Fact>
+    Public Sub Journalval_en_journal_per_fastighetsägare_sparas()
+        Starta()
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Ekonomi inställningar")
+                                              CType(M(f, "Button19"), Button).PerformClick()
+                                              CType(M(f, "Button1"), Button).PerformClick()
+                                          End Sub),
+                StartDialogsvar.Meddelande("Journalval", "Yes"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Assert.Equal(2, CInt(Värde("SELECT Journalval FROM Settings")))
+        Assert.Equal(2, DalrorioMDI.progsetting.AJIJval)
+    End Sub
+
+    <Fact>
+    Public Sub Dröjsmålsränta_noll_nekas_och_inget_sparas()
+        Starta()
+        Dim öppen As Boolean = False
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Dröjsmålsdebitering")
+                                              CType(M(f, "CheckBox8"), CheckBox).Checked = True
+                                              CType(M(f, "MaxBox2"), Control).Text = "0"
+                                              CType(M(f, "MaxBox3"), Control).Text = "100"
+                                              CType(M(f, "MaxBox4"), Control).Text = "5"
+                                              CType(M(f, "Button1"), Button).PerformClick()
+                                              öppen = f.Visible
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                StartDialogsvar.Meddelande("Fel", "OK"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Assert.True(öppen)
+        Assert.Null(Värde("SELECT Ränta FROM Dröjsmålsinställningar"))
+    End Sub
+
+    <Fact>
+    Public Sub Autogiro_makulering_skrivs_till_medgivandefilen()
+        Starta()
+        Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
+        Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
+        Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "700101-1234")
+        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg & ", '1001', '8327', '1234567', '', '2026-01-01', '____-__-__')")
+        DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (3, " & avt & ", " & hg & ", '')")
+        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        Stäng()
+        Starta()
+        Dim fil As String = IO.Path.Combine(mapp, "medgivande.txt")
+        Dim dialog As SaveFileDialog = Nothing
+        Dim fält As Func(Of String, Object) = Function(namn) GetType(FileDialog).GetField(namn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              dialog = CType(M(f, "SaveFileDialog1"), SaveFileDialog)
+                                              Sida(f, "Autogiro")
+                                              CType(M(f, "MaxBox1"), Control).Text = "4711"
+                                              CType(M(f, "Button5"), Button).PerformClick()
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Function(f As Form) f.GetType.Name = "frmAGMedg" AndAlso StartDialogsvar.Klicka(f, "OK"),
+                Function(f As Form)
+                    If dialog Is Nothing OrElse Not StartDialogsvar.Alla(f).Contains(CType(fält("openSaveButton"), Control)) Then Return False
+                    CType(fält("fileNameComboBox"), ComboBox).Text = fil
+                    f.BeginInvoke(Sub() CType(fält("openSaveButton"), Button).PerformClick())
+                    Return True
+                End Function,
+                StartDialogsvar.Meddelande("Medgivandefil", "Yes"),
+                StartDialogsvar.Meddelande("Medgivandefil", "OK"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Dim rader() As String = IO.File.ReadAllLines(fil)
+        Assert.Equal("01" & Date.Today.ToString("yyyyMMdd") & "AUTOGIRO" & Space(44) & "004711" & "0050501055", rader(0).TrimEnd)
+        ' A cancellation: payer number, clearing, account and personal number of the tenant's mandate, then the row is gone.
+        Assert.Equal("03" & "0050501055" & "0000000000001001" & "8327" & "000001234567" & "197001011234", rader(1).TrimEnd)
+        Assert.Null(Värde("SELECT betnr FROM Autogiro"))
+        Assert.Null(Värde("SELECT Aktion FROM Medgivande"))
+    End Sub
+
 End Class
