@@ -1340,7 +1340,6 @@ Partial Public Class DalrorioMDI
         End Try
     End Function
 
-    ''' <summary>Late-payment interest (dröjsmålsdebitering), through the notice window's own routine.</summary>
     ''' <summary>Opens the late-payment charge step of the notice wizard, with the charges to review.</summary>
     Public Shared Sub VisaDröjsmålsdebitering()
         Dim avisering As New Avisera

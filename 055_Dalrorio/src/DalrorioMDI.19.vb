@@ -22,6 +22,19 @@ Partial Public Class DalrorioMDI
         Me.Close()
     End Sub
 
+    ''' <summary>Leaving the program logs the user out, after the backup that the setting "taenbackupvidutloggning" asks for.</summary>
+    Private Sub DalrorioMDI_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim us As cl_skapa.user = progsetting.CurrentUser
+        If us Is Nothing OrElse connobj Is Nothing Then Exit Sub
+        If progsetting.taenbackupvidutloggning Then Tabackup()
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "UPDATE Användare SET inloggad = 0 WHERE [Användar-ID] = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , us.ID))
+        cmd.Execute()
+        us.inloggad = False
+    End Sub
+
     ''' <summary>Visa > Inbetalningar (toolbar, F5): the payments window as an MDI child, one at a time.</summary>
     Private Sub But_Inbetalningar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles But_Inbetalningar.Click, Menu_Visa_INB.Click
         If frmMinaBet Is Nothing OrElse frmMinaBet.IsDisposed Then

@@ -201,8 +201,8 @@ Public Class InstallningarTests
             Assert.Equal(0, svar.Kvar)
         End Using
         Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
-        ' Leaving the program logs the user out.
-        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        ' Leaving the program (Arkiv > Avsluta) logs the user out.
+        CType(M(mdi, "Avsluta"), MenuItem).PerformClick()
         Stäng()
 
         ' The program started again on the same database shows every changed value.
@@ -324,7 +324,7 @@ Public Class InstallningarTests
             Assert.Equal(0, svar.Kvar)
         End Using
         Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
-        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        CType(M(mdi, "Avsluta"), MenuItem).PerformClick()
         Stäng()
         Starta()
         Assert.Equal(2.5, DalrorioMDI.avimargbgocr1.avix1)
@@ -382,7 +382,7 @@ Public Class InstallningarTests
     End Sub
 
     <Fact>
-    Public Sub Autogiro_makulering_skrivs_till_medgivandefilen()
+    Public Sub Autogiro_medgivande_och_makulering_skrivs_till_medgivandefilen()
         Starta()
         Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
@@ -392,7 +392,13 @@ Public Class InstallningarTests
         Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg & ", '1001', '8327', '1234567', '', '2026-01-01', '____-__-__')")
         DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (3, " & avt & ", " & hg & ", '')")
-        DalrorioMDI.connobj.Execute("UPDATE Användare SET inloggad = 0")
+        ' A second tenant's new mandate: its account is read from the tenant's Autogiro row at start.
+        Dim ho2 As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+        Dim hg2 As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Per Hyresgäst", "Personnummer", "800202-5678")
+        Dim avt2 As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg2 & ", '1002', '6000', '7654321', '', '____-__-__', '____-__-__')")
+        DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (4, " & avt2 & ", " & hg2 & ", '')")
+        CType(M(mdi, "Avsluta"), MenuItem).PerformClick()
         Stäng()
         Starta()
         Dim fil As String = IO.Path.Combine(mapp, "medgivande.txt")
@@ -421,9 +427,11 @@ Public Class InstallningarTests
         Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
         Dim rader() As String = IO.File.ReadAllLines(fil)
         Assert.Equal("01" & Date.Today.ToString("yyyyMMdd") & "AUTOGIRO" & Space(44) & "004711" & "0050501055", rader(0).TrimEnd)
-        ' A cancellation: payer number, clearing, account and personal number of the tenant's mandate, then the row is gone.
+        ' A cancellation: payer number, clearing, account and personal number of the tenant's mandate, marked as sent.
         Assert.Equal("03" & "0050501055" & "0000000000001001" & "8327" & "000001234567" & "197001011234", rader(1).TrimEnd)
-        Assert.Null(Värde("SELECT betnr FROM Autogiro"))
+        Assert.Equal("04" & "0050501055" & "0000000000001002" & "6000" & "000007654321" & "198002025678", rader(2).TrimEnd)
+        Assert.Equal(Date.Now.ToShortDateString, CStr(Värde("SELECT Makuleringskickat FROM Autogiro WHERE [Hyresgäst-ID] = " & hg)))
+        Assert.Equal(Date.Now.ToShortDateString, CStr(Värde("SELECT Medgivandeskickat FROM Autogiro WHERE [Hyresgäst-ID] = " & hg2)))
         Assert.Null(Värde("SELECT Aktion FROM Medgivande"))
     End Sub
 
