@@ -49,9 +49,18 @@ Partial Public Class frm_inställningar
         Next
     End Sub
 
+    ''' <summary>The owner's row in Fastighetsägare.</summary>
+    Private Function Ägarrad(ByVal ägid As Long) As ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "SELECT * FROM Fastighetsägare WHERE [Fastighetsägare-ID] = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ägid))
+        Ägarrad = New ADODB.Recordset
+        Ägarrad.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+    End Function
+
     Private Sub Ägarfält(ByVal ägid As Long, ByVal fält As String, ByVal värde As Object)
-        Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM Fastighetsägare WHERE [Fastighetsägare-ID] = " & ägid & ";", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim rs As ADODB.Recordset = Ägarrad(ägid)
         If Not rs.EOF Then
             rs.Fields(fält).Value = värde
             rs.Update()
@@ -60,9 +69,8 @@ Partial Public Class frm_inställningar
     End Sub
 
     Private Function Ägarvärde(ByVal ägid As Long, ByVal fält As String) As String
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset = Ägarrad(ägid)
         Ägarvärde = ""
-        rs.Open("SELECT * FROM Fastighetsägare WHERE [Fastighetsägare-ID] = " & ägid & ";", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF AndAlso Not IsDBNull(rs.Fields(fält).Value) Then Ägarvärde = CStr(rs.Fields(fält).Value)
         rs.Close()
     End Function
@@ -298,8 +306,12 @@ Partial Public Class frm_inställningar
         If namn = "" Then Exit Sub
         Dim anv As String = InputBox("Användarnamn:", "Besiktningsanvändare", If(rad Is Nothing, "", rad.SubItems(1).Text))
         Dim lösen As String = InputBox("Lösenord:", "Besiktningsanvändare", If(rad Is Nothing, "", rad.SubItems(2).Text))
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "SELECT * FROM Besiktningsanvändare WHERE [Besiktningsanvändare-ID] = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , If(rad Is Nothing, 0, CLng(rad.Tag))))
         Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM Besiktningsanvändare WHERE [Besiktningsanvändare-ID] = " & If(rad Is Nothing, 0, CLng(rad.Tag)) & ";", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rad Is Nothing Then rs.AddNew()
         rs.Fields("Fastighetsägare-ID").Value = CType(ComboBox18.SelectedItem, cl_skapa.Fastägare).ID
         rs.Fields("Namn").Value = namn
@@ -313,7 +325,11 @@ Partial Public Class frm_inställningar
     Private Sub Button74_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button74.Click
         If ListView4.SelectedItems.Count = 0 Then Exit Sub
         If MsgBox("Vill Ni verkligen ta bort användaren?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Ta bort") <> MsgBoxResult.Yes Then Exit Sub
-        connobj.Execute("DELETE FROM Besiktningsanvändare WHERE [Besiktningsanvändare-ID] = " & CLng(ListView4.SelectedItems(0).Tag))
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "DELETE FROM Besiktningsanvändare WHERE [Besiktningsanvändare-ID] = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , CLng(ListView4.SelectedItems(0).Tag)))
+        cmd.Execute()
         Visamobilbesiktningsanvändare(CType(ComboBox18.SelectedItem, cl_skapa.Fastägare).ID)
     End Sub
 
