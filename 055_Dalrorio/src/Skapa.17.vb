@@ -100,7 +100,7 @@ Partial Public Class Skapa
 
     Private Sub ListView6_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView6.SelectedIndexChanged, ListView16.SelectedIndexChanged
         Dim lv As ListView = CType(sender, ListView)
-        Panel_KÖ_Ändraönskemål.Enabled = lv.SelectedItems.Count > 0 And lv Is ListView16
+        Panel_KÖ_Ändraönskemål.Enabled = lv.SelectedItems.Count > 0
         Panel_KÖ_Tabortönskemål.Enabled = lv.SelectedItems.Count > 0
     End Sub
 
@@ -128,15 +128,18 @@ Partial Public Class Skapa
         Button_Nästa.Enabled = True
     End Sub
 
-    ''' <summary>Changes the chosen web wish (the only wish cl_skapa has a change dialog for).</summary>
+    ''' <summary>Changes the chosen wish through cl_skapa's wish dialog (its web-wish dialog where the interest portal is used).</summary>
     Private Sub Panel_KÖ_Ändraönskemål_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Panel_KÖ_Ändraönskemål.Click
-        If ListView16.SelectedItems.Count = 0 Then Exit Sub
+        Dim lv As ListView = If(ListView16.Visible, ListView16, ListView6)
+        If lv.SelectedItems.Count = 0 Then Exit Sub
         Dim t As New cl_skapa.Class1
         t.progsetting = progsetting
         t.Conn = connobj
         t.typcoll = Database_typer
         t.omrcoll = Database_Områdescoll
-        If t.ÄndraWebÖnskemål(ListView16.SelectedItems(0).Tag) IsNot Nothing Then Visaönskemålen(önskemålhgster, "")
+        Dim s As cl_skapa.sökande
+        If lv Is ListView16 Then s = t.ÄndraWebÖnskemål(lv.SelectedItems(0).Tag) Else s = t.ÄndraÖnskemål(lv.SelectedItems(0).Tag, Database_typer, Database_kategorier, Database_Områdescoll)
+        If s IsNot Nothing Then Visaönskemålen(önskemålhgster, "")
         Panel_KÖ_Läggtillönskemål.Enabled = True
     End Sub
 
@@ -232,9 +235,9 @@ Partial Public Class Skapa
     End Sub
 
     ''' <summary>
-    ''' The contract's increase through cl_skapa's dialogs: the index dialog (new or change), or the
-    ''' yearly percentage from the annual rent and start date; Button10 holds it, as the step reads it,
-    ''' and the contract takes it. Button28 (supplement step) changes the index.
+    ''' The contract's increase: cl_skapa's index dialog (new or change), or cyvovel's percentage
+    ''' dialog (AngeProcent); Button10 holds it, as the step reads it, and the contract takes it.
+    ''' Button28 (supplement step) changes the index.
     ''' </summary>
     Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click, Button28.Click
         Dim c As New cl_skapa.Class1
@@ -251,14 +254,12 @@ Partial Public Class Skapa
             Button10.Tag = i
             ComboBox8.SelectedIndex = 1
         ElseIf ComboBox8.SelectedIndex = 2 Then
-            Dim p As Double = c.Angeandelstal(-1, "Procentuppräkning", "Procent per år:")
-            If p <= 0 Then Exit Sub
-            Dim pu As New procuppräkning
+            Dim idx As New cyvovel.Class1
+            idx.conn = connobj
+            idx.progsettings = progsetting
+            Dim pu As procuppräkning = idx.AngeProcent(AktivtAvtal)
+            If pu Is Nothing Then Exit Sub
             pu.avtal = AktivtAvtal
-            pu.procent = p
-            pu.bashyra = hyra
-            pu.basdatum = Avt_From.Text
-            pu.höjdatum = Avt_From.Value.AddYears(1).ToShortDateString
             AktivtAvtal.procuppr = pu
             AktivtAvtal.index = Nothing
             Button10.Tag = pu

@@ -4,18 +4,17 @@ Partial Public Class frm_inställningar
     ''' <summary>
     ''' Saves the pages DalrorioMDI.Visainställningar has no block of its own for (called there for each
     ''' shown page). Kontrakt keeps its template folder in the registry (Dalrorio\Kontrakt\mallpath, read at
-    ''' the start); Inkasso and the Bostadsrätt check boxes have no Settings column and are kept under
-    ''' Dalrorio\Inkasso and Dalrorio\Bostadsrätt; the per-owner pages write Fastighetsägare.
+    ''' the start); Inkasso and Bostadsrätt have no Settings column and are kept under Dalrorio\Inkasso and
+    ''' Dalrorio\Bostadsrätt; the per-owner pages write Fastighetsägare.
     ''' </summary>
     Public Sub Sparasida(ByVal namn As String, ByVal Settings As ADODB.Recordset)
         Select Case namn
             Case "Kontrakt"
                 SaveSetting("Dalrorio", "Kontrakt", "mallpath", TextBox1.Text.Trim)
-                progsetting.kontraktslösning.mallpath = TextBox1.Text.Trim
+                If progsetting.kontraktslösning IsNot Nothing Then progsetting.kontraktslösning.mallpath = TextBox1.Text.Trim
             Case "Inkasso"
                 Registersida("Inkasso", True, ComboBox20, ComboBox21, CheckBox50, MaxBox15)
             Case "Bostadsrätt"
-                Settings.Fields("BrfJournalval").Value = ComboBox5.SelectedIndex
                 Registersida("Bostadsrätt", True, CheckBox11, CheckBox12, TextBox4)
             Case "Integration Fortnox"
                 For Each rad As ListViewItem In ListView2.Items
@@ -92,12 +91,6 @@ Partial Public Class frm_inställningar
             Case "Inkasso"
                 Registersida("Inkasso", False, ComboBox20, ComboBox21, CheckBox50, MaxBox15)
             Case "Bostadsrätt"
-                ComboBox5.Items.Clear()
-                ComboBox5.Items.AddRange(New Object() {"Ingen journal", "Journal per fond", "Gemensam journal"})
-                Dim rs As New ADODB.Recordset
-                rs.Open("SELECT BrfJournalval FROM Settings;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-                If Not rs.EOF Then ComboBox5.SelectedIndex = Math.Min(Math.Max(CInt(rs.Fields("BrfJournalval").Value), 0), 2)
-                rs.Close()
                 Registersida("Bostadsrätt", False, CheckBox11, CheckBox12, TextBox4)
             Case "Integration Fortnox"
                 ListView2.Items.Clear()
@@ -185,13 +178,14 @@ Partial Public Class frm_inställningar
         CheckBox5.Checked = äg.skrivejutAG <> 0
     End Sub
 
-    ' Ekonomi: one journal series for all owners (Journalval 1) or one journal per owner (2, numbered from
-    ' Fastighetsägare.AJ); the save writes Button19.Tag.
+    ' Ekonomi: one journal series for all owners (Journalval 1) or one journal per owner (2), through the
+    ' notice engine's journal dialog (ShowJournalMode, 0 on cancel); the save writes Button19.Tag.
     Private Sub Button19_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button19.Click
-        Select Case MsgBox("Vill Ni ha en journal per fastighetsägare?" & vbCrLf & "Nej ger en gemensam journal för alla fastighetsägare.", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Journalval")
-            Case MsgBoxResult.Yes : Button19.Tag = 2
-            Case MsgBoxResult.No : Button19.Tag = 1
-        End Select
+        Dim av As New Avisering.Class1
+        av.conn = connobj
+        av.progsetting = progsetting
+        Dim val As Integer = av.ShowJournalMode()
+        If val > 0 Then Button19.Tag = val
     End Sub
 
     ' Kontrakt: the folder of the contract templates.

@@ -430,7 +430,7 @@ Partial Public Class minahyresgäster
         Next
     End Sub
 
-    ''' <summary>The apartment register: every rental object with its apartment number (Lghnr), as the apartment list report shows them.</summary>
+    ''' <summary>The apartment register: every rental object with its apartment number (Lghnr).</summary>
     Public Sub visalgh()
         Tom()
         For Each ho As hyresobjekt In Database_hocoll

@@ -239,6 +239,30 @@ Public Class DalrorioRegisterTests
     End Sub
 
     <Fact>
+    Public Sub Skapa_avtal_får_procentuppräkning_från_procentdialogen()
+        DalrorioMDI.progsetting.harindex = True
+        IMeny("Skapa_Avtal", Sub(f As Skapa)
+            Klick(f, "Button_Nästa")
+            K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button8")
+            K(Of Control)(f, "HG_Namn").Text = "Pia Procent"
+            K(Of Control)(f, "HG_Persnr").Text = "19910101-1234"
+            Klick(f, "Button7")
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt3").Visible)
+            M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 2
+            Using svar As New StartDialogsvar(Dialog(Of cyvovel.frmAngeprocent)(Sub(d) K(Of Control)(d, "TextBox2").Text = "3", "Button1"))
+                Klick(f, "Button10")
+                Assert.Equal(0, svar.Kvar)
+            End Using
+            Dim pu As cl_skapa.procuppräkning = CType(M(Of Button)(f, "Button10").Tag, cl_skapa.procuppräkning)
+            Assert.Equal(3.0, pu.procent)
+            Assert.Equal(CStr(Today.Year), pu.basdatum)
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Kön_erbjuder_sökande_ett_ledigt_objekt()
         Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
         Directory.CreateDirectory(Path.Combine(mapp, "Dokument"))
@@ -291,6 +315,21 @@ Public Class DalrorioRegisterTests
             Assert.Contains("Nora Ny", K(Of ListView)(f, "sökande").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         End Sub)
         Assert.Equal(9000L, CLng(Värde("SELECT Maxhyra FROM Sökande INNER JOIN Hyresgäster ON Sökande.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID] WHERE Namn = 'Nora Ny'")))
+    End Sub
+
+    <Fact>
+    Public Sub Kön_ändrar_den_valda_sökandens_önskemål()
+        IMeny("Visa_KÖ", Sub(f As Skapa)
+            K(Of ListView)(f, "sökande").Items(0).Selected = True
+            Klick(f, "Button25")
+            Assert.True(M(Of Control)(f, "Panel_KÖ1").Visible)
+            K(Of ListView)(f, "ListView6").Items(0).Selected = True
+            Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmönskemål)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "7777", "Button1"))
+                Klick(f, "Panel_KÖ_Ändraönskemål")
+                Assert.Equal(0, svar.Kvar)
+            End Using
+        End Sub)
+        Assert.Equal(7777L, CLng(Värde("SELECT Maxhyra FROM Sökande INNER JOIN Hyresgäster ON Sökande.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID] WHERE Namn = 'Sven Sökande'")))
     End Sub
 
     Private Function MinaObjekt() As frm_minaobjekt

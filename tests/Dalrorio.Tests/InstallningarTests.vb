@@ -144,7 +144,7 @@ Public Class InstallningarTests
         New Object() {"Inbetalningar", "CheckBox9", False}, New Object() {"Avisering/Avier", "CheckBox26", True},
         New Object() {"Dröjsmålsdebitering", "MaxBox2", "8"}, New Object() {"Inkasso", "MaxBox15", "30"},
         New Object() {"Integration Fortnox", "ListView2", "nyckel-1"}, New Object() {"Autogiro", "MaxBox1", "123456"},
-        New Object() {"Kontrakt", "TextBox1", "mallar"}, New Object() {"Bostadsrätt", "ComboBox5", 2},
+        New Object() {"Kontrakt", "TextBox1", "mallar"}, New Object() {"Bostadsrätt", "CheckBox11", True},
         New Object() {"Ekonomi inställningar", "CheckBox33", True}, New Object() {"Teknisk förvaltning", "TextBox22", "Fel i lägenheten"},
         New Object() {"Mobil besiktning", "TextBox5", "4711"}, New Object() {"Databashantering", "CheckBox2", True},
         New Object() {"Användare", "CheckBox36", True}, New Object() {"Program utseende", "färg1", "194,184,124"},
@@ -348,7 +348,11 @@ Public Class InstallningarTests
                                               CType(M(f, "Button19"), Button).PerformClick()
                                               CType(M(f, "Button1"), Button).PerformClick()
                                           End Sub),
-                StartDialogsvar.Meddelande("Journalval", "Yes"))
+                Function(f As Form)
+                    If f.GetType.Name <> "frmjournalinst" Then Return False
+                    CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+                    Return StartDialogsvar.Klicka(f, "OK")
+                End Function)
             CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
             Assert.Equal(0, svar.Kvar)
         End Using
