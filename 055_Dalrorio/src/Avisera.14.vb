@@ -246,6 +246,7 @@ Partial Public Class Avisera
 
     ''' <summary>Ändra mall: the chosen template in the editor step (Panel_Brev2, whose Next saves it).</summary>
     Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click
+        If ListView6.SelectedItems.Count = 0 Then Exit Sub
         valdmall = ListView6.SelectedItems(0).Tag
         RichTextBox1.LoadFile(valdmall.path)
         CurrentPanel = Panel_Brev2

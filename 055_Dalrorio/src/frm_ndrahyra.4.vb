@@ -306,7 +306,7 @@ Partial Public Class frmÄndrahyra
 
     ''' <summary>Markera/Avmarkera alla of a step's list of objects or contracts.</summary>
     Private Sub Markeraalla_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox4.CheckedChanged, CheckBox5.CheckedChanged, CheckBox6.CheckedChanged, CheckBox13.CheckedChanged
-        Dim lista As ListView = New Dictionary(Of Object, ListView) From {{CheckBox4, ListView8}, {CheckBox5, ListView13}, {CheckBox6, ListView16}, {CheckBox13, ListView3}}(sender)
+        Dim lista As ListView = New Dictionary(Of Object, ListView) From {{CheckBox4, ListView8}, {CheckBox5, ListView13}, {CheckBox6, ListView16}, {CheckBox13, ListView7}}(sender)
         For Each lvi As ListViewItem In lista.Items
             lvi.Checked = CType(sender, CheckBox).Checked
         Next

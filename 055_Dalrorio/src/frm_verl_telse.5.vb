@@ -594,7 +594,7 @@ Partial Public Class frmÖverlåtelse
         If ListView11.SelectedItems.Count = 0 Then Exit Sub
         Dim äg As cl_brf.ägare = ListView11.SelectedItems(0).Tag
         Dim svar As String = InputBox("Andel i %:", "Ändra andel", äg.andel).Trim
-        If Not IsNumeric(svar) OrElse CDbl(svar) <= 0 OrElse CDbl(svar) > 100 Then Exit Sub
+        If Not IsNumeric(svar) Then Exit Sub
         äg.andel = CDbl(svar)
         ListView11.SelectedItems(0).SubItems(1).Text = äg.andel
     End Sub
