@@ -854,6 +854,14 @@ Partial Public Class DalrorioMDI
         Database_påmtexter = pc
     End Sub
 
+    ''' <summary>cl_skapa's functions and dialogs on the program's database and settings.</summary>
+    Public Shared Function Klass() As cl_skapa.Class1
+        Dim c As New cl_skapa.Class1
+        c.Conn = connobj
+        c.progsetting = progsetting
+        Return c
+    End Function
+
     ''' <summary>The OCR line's margins of the notice slips (Aviinställningar, a row per Typ) that aviinst adjusts.</summary>
     Public Shared Sub LäsAviinställningar()
         Dim marg As New Dictionary(Of String, Avisering.avimarginaler)

@@ -364,6 +364,11 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Private Sub BRF_Historik_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BRF_Historik.Click
+        VisaBRFHistorik()
+    End Sub
+
+    ''' <summary>The associations' owner history (cl_brf's history dialog): Verktyg > Historik Bostadsrätter and Mina objekt's Ägarfördelning.</summary>
+    Public Shared Sub VisaBRFHistorik()
         Dim frm As New cl_brf.frmBRFHistorik
         frm.conn = connobj
         frm.prog = progsetting

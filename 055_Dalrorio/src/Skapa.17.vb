@@ -106,9 +106,7 @@ Partial Public Class Skapa
 
     ''' <summary>A further wish for the applicant through cl_skapa's wish dialog (the web form where the interest portal is used).</summary>
     Private Sub Panel_KÖ_Läggtillönskemål_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Panel_KÖ_Läggtillönskemål.Click
-        Dim t As New cl_skapa.Class1
-        t.progsetting = progsetting
-        t.Conn = connobj
+        Dim t As cl_skapa.Class1 = Klass()
         t.typcoll = Database_typer
         t.omrcoll = Database_Områdescoll
         Dim s As cl_skapa.sökande
@@ -132,9 +130,7 @@ Partial Public Class Skapa
     Private Sub Panel_KÖ_Ändraönskemål_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Panel_KÖ_Ändraönskemål.Click
         Dim lv As ListView = If(ListView16.Visible, ListView16, ListView6)
         If lv.SelectedItems.Count = 0 Then Exit Sub
-        Dim t As New cl_skapa.Class1
-        t.progsetting = progsetting
-        t.Conn = connobj
+        Dim t As cl_skapa.Class1 = Klass()
         t.typcoll = Database_typer
         t.omrcoll = Database_Områdescoll
         Dim s As cl_skapa.sökande
@@ -184,9 +180,7 @@ Partial Public Class Skapa
 #Region "Ägare, hyresgäst, avtal"
     ''' <summary>Finds an existing owner by the name typed; the chosen owner goes on to the property step.</summary>
     Private Sub Sök_Ägare_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Sök_Ägare.Click
-        Dim c As New cl_skapa.Class1
-        c.Conn = connobj
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         Dim ä As Fastägare = c.SökÄgare(Owner_Namn.Text.Trim)
         If ä Is Nothing Then Exit Sub
         VisaFastighetsÄgare(ä)
@@ -220,9 +214,7 @@ Partial Public Class Skapa
     ''' Button7 links to the tenant it creates by clearing and account number; Button11 keeps it.
     ''' </summary>
     Private Sub Button11_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button11.Click
-        Dim c As New cl_skapa.Class1
-        c.Conn = connobj
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         Dim hg As New hyresgäst(HG_Namn.Text.Trim)
         hg.Företag = If(HG_Företag.Checked, 1, 0)
         hg.autogiro = Button11.Tag
@@ -240,9 +232,7 @@ Partial Public Class Skapa
     ''' Button28 (supplement step) changes the index.
     ''' </summary>
     Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click, Button28.Click
-        Dim c As New cl_skapa.Class1
-        c.Conn = connobj
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         Dim hyra As Double = If(IsNumeric(Avt_Hyra.Text), CDbl(Avt_Hyra.Text), 0), skillnad As Double = 0, proc As Double = 0
         If sender Is Button28 Or ComboBox8.SelectedIndex = 1 Then
             Dim i As indexuppräkning
@@ -281,9 +271,7 @@ Partial Public Class Skapa
 #Region "Upplåtelse"
     ''' <summary>Buyers of the BRF share: fetch existing tenants (Button30), remove (Button31), change share (Button32), create new (Button33).</summary>
     Private Sub Button30_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button30.Click
-        Dim c As New cl_skapa.Class1
-        c.Conn = connobj
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         Dim hgc As HGCollection = c.HämtaHyresgäst(Database_hgcoll, True)
         If hgc Is Nothing Then Exit Sub
         For Each hg As hyresgäst In hgc
@@ -304,8 +292,7 @@ Partial Public Class Skapa
     Private Sub Button32_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button32.Click
         If ListView13.SelectedItems.Count = 0 Then Exit Sub
         Dim k As cl_brf.köpare = ListView13.SelectedItems(0).Tag
-        Dim c As New cl_skapa.Class1
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         k.köperandel = c.Angeandelstal(100, "Ange andel", "Andel %:", k.köperandel)
         Köparebyte()
     End Sub
@@ -377,9 +364,7 @@ Partial Public Class Skapa
 
     ''' <summary>A manager's mobile customer number and password per owner, through cl_skapa's dialog.</summary>
     Private Sub Button42_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button42.Click
-        Dim c As New cl_skapa.Class1
-        c.Conn = connobj
-        c.progsetting = progsetting
+        Dim c As cl_skapa.Class1 = Klass()
         Dim ä As Fastägare = c.SökÄgare("")
         If ä Is Nothing Then Exit Sub
         c.AngeMobinfouppgifter(ä)

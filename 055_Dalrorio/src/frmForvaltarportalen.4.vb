@@ -285,21 +285,27 @@ Partial Public Class frmForvaltarportalen
         rs.Close()
     End Sub
 
-    ''' <summary>Ta bort: the chosen exported report off the portal (its Portal_Filer row, as an upload that replaces it deletes it) and out of the list.</summary>
-    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
-        Dim äg As cl_skapa.Fastägare = ComboBox1.SelectedItem
-        Dim rapport As String = ListView1.SelectedItems(0).Tag
-        If MsgBox("Vill Ni verkligen ta bort markerad rapport från portalen?", MsgBoxStyle.Question + vbYesNo, "Ta bort") <> MsgBoxResult.Yes Then Exit Sub
+    ''' <summary>Opens the portal connection (testconn) when it isn't open; False, after the message, when it can't be reached.</summary>
+    Private Function Portalansluten() As Boolean
         Try
             If testconn Is Nothing Then
                 testconn = New SqlClient.SqlConnection
                 testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
                 testconn.Open()
             End If
+            Return True
         Catch ex As Exception
             MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
-            Exit Sub
+            Return False
         End Try
+    End Function
+
+    ''' <summary>Ta bort: the chosen exported report off the portal (its Portal_Filer row, as an upload that replaces it deletes it) and out of the list.</summary>
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
+        Dim äg As cl_skapa.Fastägare = ComboBox1.SelectedItem
+        Dim rapport As String = ListView1.SelectedItems(0).Tag
+        If MsgBox("Vill Ni verkligen ta bort markerad rapport från portalen?", MsgBoxStyle.Question + vbYesNo, "Ta bort") <> MsgBoxResult.Yes Then Exit Sub
+        If Not Portalansluten() Then Exit Sub
         If Not UtförSQLUttryck("DELETE FROM Portal_Filer WHERE KundID = @p0 AND UserID = @p1 AND Filnamn = @p2", testconn, progsetting.portalkundkatalog, CStr(äg.ID), rapport) Then
             MsgBox("Kunde inte radera rapporten från Er portal.", MsgBoxStyle.Critical, "Fel")
             Exit Sub
@@ -328,16 +334,7 @@ Partial Public Class frmForvaltarportalen
             End If
         Next
         If Add_Edit.ShowDialog() <> DialogResult.OK Then Exit Sub
-        Try
-            If testconn Is Nothing Then
-                testconn = New SqlClient.SqlConnection
-                testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
-                testconn.Open()
-            End If
-        Catch ex As Exception
-            MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
-            Exit Sub
-        End Try
+        If Not Portalansluten() Then Exit Sub
         Dim mottagare As New List(Of Long)
         If Add_Edit.CheckBox1.Checked Then mottagare.Add(0)
         For Each lvItem As ListViewItem In Add_Edit.ListView1.CheckedItems

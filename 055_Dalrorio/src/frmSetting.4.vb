@@ -59,13 +59,6 @@ Partial Public Class frmSetting
         End Set
     End Property
 
-    Private Function Klass() As cl_skapa.Class1
-        Dim c As New cl_skapa.Class1
-        c.Conn = DalrorioMDI.connobj
-        c.progsetting = DalrorioMDI.progsetting
-        Return c
-    End Function
-
 #Region "Listor"
     Public Sub VisaKategorier(ByVal markerad As Kategori)
         ListView3.Items.Clear()

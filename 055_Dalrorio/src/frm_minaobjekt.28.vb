@@ -107,9 +107,7 @@ Partial Public Class frm_minaobjekt
         ad.AvtalFrom = avt.From
         ad.AvtalTom = If(avt.Tom = "____-__-__", "9998-12-31", avt.Tom)
         ad.AviFrom = avt.From
-        Dim cl As New cl_skapa.Class1
-        cl.Conn = connobj
-        cl.progsetting = progsetting
+        Dim cl As cl_skapa.Class1 = Klass()
         cl.kodercoll = Database_koder
         cl.bokf = Database_bokfkonton
         Dim t As tillägg = cl.Add_Tillägg(Today.ToShortDateString, ad, 0, True, "", "", avt.Hyresobjekt.Fastighet.Ägare)
@@ -154,9 +152,7 @@ Partial Public Class frm_minaobjekt
 
     ''' <summary>Ta bort: the owner, property or object selected in ListView7 (Button12.Tag), through cl_skapa's delete.</summary>
     Private Sub Button12_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button12.Click
-        Dim cl As New cl_skapa.Class1
-        cl.Conn = connobj
-        cl.progsetting = progsetting
+        Dim cl As cl_skapa.Class1 = Klass()
         Dim borta As Boolean = False
         If TypeOf Button12.Tag Is Fastägare Then
             borta = cl.TabortÄG(CType(Button12.Tag, Fastägare))
@@ -175,9 +171,7 @@ Partial Public Class frm_minaobjekt
     Private Sub Button13_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button13.Click
         Dim avt As avtal = Database_avtalcoll.GetObjektFromID(CurrentAVTID)
         If avt Is Nothing Then Exit Sub
-        Dim cl As New cl_skapa.Class1
-        cl.Conn = connobj
-        cl.progsetting = progsetting
+        Dim cl As cl_skapa.Class1 = Klass()
         cl.AngeAviseringsadress(avt)
     End Sub
 
@@ -204,9 +198,7 @@ Partial Public Class frm_minaobjekt
     ''' <summary>The owner's association dialog (cl_skapa's frmBRF) at the page named flik.</summary>
     Private Sub VisaFörening(ByVal flik As Integer)
         If Markerathyresobjekt Is Nothing Then Exit Sub
-        Dim cl As New cl_skapa.Class1
-        cl.Conn = connobj
-        cl.progsetting = progsetting
+        Dim cl As cl_skapa.Class1 = Klass()
         cl.kodercoll = Database_koder
         cl.ägcol = Database_ägarecoll
         Dim äg As Fastägare = Markerathyresobjekt.Fastighet.Ägare
@@ -252,12 +244,7 @@ Partial Public Class frm_minaobjekt
 
     ''' <summary>Ägarfördelning: the owners' history of the association (cl_brf's history dialog); the current shares in ListView11.</summary>
     Private Sub Btn_Ägarfördelning_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_Ägarfördelning.Click
-        Dim frm As New cl_brf.frmBRFHistorik
-        frm.conn = connobj
-        frm.prog = progsetting
-        frm.hgcoll = Database_hgcoll
-        frm.Visa()
-        frm.ShowDialog()
+        VisaBRFHistorik()
         If CurrentHOID > 0 Then VisaÄgarfördelning(CurrentHOID)
     End Sub
 
