@@ -48,30 +48,6 @@ Public Class InstallningarTests
         DalrorioMDI.connobj = Nothing
     End Sub
 
-    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
-        Dim typer As New Dictionary(Of String, String)
-        Dim info As New ADODB.Recordset
-        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Do Until info.EOF
-            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
-            info.MoveNext()
-        Loop
-        info.Close()
-        Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        rs.AddNew()
-        For Each kv In typer
-            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(""), CObj(0))
-        Next
-        For i As Integer = 0 To värden.Length - 1 Step 2
-            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
-        Next
-        rs.Update()
-        Dim id As Long = CLng(rs.Fields(idfält).Value)
-        rs.Close()
-        Return id
-    End Function
-
     ''' <summary>The licence of a customer with every module the settings pages depend on, three users.</summary>
     Private Shared Sub Licens()
         StartHelper.GiltigLicens(3)
@@ -88,9 +64,9 @@ Public Class InstallningarTests
             sökväg = StartHelper.NyDatabas(mapp)
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-            NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
-            NyRad("Användare", "Användar-ID", "Namn", "Admin", "User", "admin", "Password", "pw", "Admin", -1)
-            NyRad("Tilläggskoder", "Kod-ID", "Namn", "Dröjsmålsränta", "Konto", "3590")
+            StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
+            StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Admin", "User", "admin", "Password", "pw", "Admin", -1)
+            StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Dröjsmålsränta", "Konto", "3590")
             DalrorioMDI.connobj.Execute("UPDATE Bokföringskonton SET DP = '2890'")
             ' A database in use has its Settings row (the dialog's first save on an empty table turns the portal and HomeQ pages off).
             DalrorioMDI.connobj.Execute("INSERT INTO Settings (glömejdgr) VALUES (30)")
@@ -389,17 +365,17 @@ Public Class InstallningarTests
     Public Sub Autogiro_medgivande_och_makulering_skrivs_till_medgivandefilen()
         Starta()
         Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
-        Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
-        Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
-        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
-        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "700101-1234")
-        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
+        Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "700101-1234")
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg & ", '1001', '8327', '1234567', '', '2026-01-01', '____-__-__')")
         DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (3, " & avt & ", " & hg & ", '')")
         ' A second tenant's new mandate: its account is read from the tenant's Autogiro row at start.
-        Dim ho2 As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
-        Dim hg2 As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Per Hyresgäst", "Personnummer", "800202-5678")
-        Dim avt2 As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        Dim ho2 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+        Dim hg2 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Per Hyresgäst", "Personnummer", "800202-5678")
+        Dim avt2 As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg2 & ", '1002', '6000', '7654321', '', '____-__-__', '____-__-__')")
         DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (4, " & avt2 & ", " & hg2 & ", '')")
         CType(M(mdi, "Avsluta"), MenuItem).PerformClick()

@@ -28,39 +28,14 @@ Public Class MenyerInstallningarTests
         SaveSetting("Dalrorio", "Support", "server", gammalServer)
     End Sub
 
-    ''' <summary>A new row with the given values and '' or 0 (by column type) in the rest.</summary>
-    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
-        Dim typer As New Dictionary(Of String, String)
-        Dim info As New ADODB.Recordset
-        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Do Until info.EOF
-            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
-            info.MoveNext()
-        Loop
-        info.Close()
-        Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        rs.AddNew()
-        For Each kv In typer
-            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(""), CObj(0))
-        Next
-        For i As Integer = 0 To värden.Length - 1 Step 2
-            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
-        Next
-        rs.Update()
-        Dim id As Long = CLng(rs.Fields(idfält).Value)
-        rs.Close()
-        Return id
-    End Function
-
     ''' <summary>A database with one owner (and with several users an admin, admin/pw), started behind the licence check.</summary>
     Private Sub Starta(ByVal antalanvändare As Integer)
         StartHelper.GiltigLicens(antalanvändare)
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
         DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-        NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
-        If antalanvändare > 1 Then NyRad("Användare", "Användar-ID", "Namn", "Admin", "User", "admin", "Password", "pw", "Admin", -1)
+        StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
+        If antalanvändare > 1 Then StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Admin", "User", "admin", "Password", "pw", "Admin", -1)
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         mdi = StartHelper.NyMDI()
@@ -185,7 +160,7 @@ Public Class MenyerInstallningarTests
         Dim kopior() As String = Directory.GetFiles(Path.Combine(mapp, "Backup"), "df_db_*.mdb")
         Assert.Single(kopior)
         ' A second owner after the backup; restoring the copy takes the database back to one owner.
-        NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Efter backup AB")
+        StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Efter backup AB")
         Dim dialog As OpenFileDialog = CType(M(mdi, "OpenFileDialog1"), OpenFileDialog)
         Dim fält As Func(Of String, Object) = Function(namn) GetType(FileDialog).GetField(namn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
         Using svar As New StartDialogsvar(

@@ -111,6 +111,31 @@ Public Class StartHelper
         Return False
     End Function
 
+    ''' <summary>Fills a new row: the given values, '' or 0 (by the column's type) for the rest.</summary>
+    Public Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+        Dim typer As New Dictionary(Of String, String)
+        Dim info As New ADODB.Recordset
+        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until info.EOF
+            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
+            info.MoveNext()
+        Loop
+        info.Close()
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew()
+        For Each kv In typer
+            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(""), CObj(0))
+        Next
+        For i As Integer = 0 To värden.Length - 1 Step 2
+            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
+        Next
+        rs.Update()
+        Dim id As Long = If(idfält = "", 0, CLng(rs.Fields(idfält).Value))
+        rs.Close()
+        Return id
+    End Function
+
     ''' <summary>Runs a fresh database through the program's own first-run path (cl_sql) into folder.</summary>
     Public Shared Function NyDatabas(ByVal folder As String) As String
         Dim sökväg As String = Path.Combine(folder, "df_db.mdb")
