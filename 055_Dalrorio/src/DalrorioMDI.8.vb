@@ -645,21 +645,21 @@ Partial Public Class DalrorioMDI
             If rs.Fields("Anteckningar").Value IsNot System.DBNull.Value Then
                 hg.anteckning = rs.Fields("Anteckningar").Value
             End If
-            ' The tenant's autogiro mandate (its first Autogiro row), which the mandate file and the notices read.
-            Dim agcmd As New ADODB.Command
-            agcmd.ActiveConnection = connobj
-            agcmd.CommandText = "SELECT * FROM Autogiro WHERE [Hyresgäst-ID] = ?"
-            agcmd.Parameters.Append(agcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , hg.HyresgästID))
-            rs2 = New ADODB.Recordset
-            rs2.Open(agcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            If Not rs2.EOF Then
-                Dim agf As Func(Of String, Object) = Function(n) If(rs2.Fields(n).Value Is System.DBNull.Value, Nothing, rs2.Fields(n).Value)
+            hgcoll.Add(hg)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        ' Each tenant's autogiro mandate (its first Autogiro row), which the mandate file and the notices read.
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Autogiro;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            hg = hgcoll.GetObjektFromID(rs.Fields("Hyresgäst-ID").Value)
+            If hg IsNot Nothing AndAlso hg.autogiro Is Nothing Then
+                Dim agf As Func(Of String, Object) = Function(n) If(rs.Fields(n).Value Is System.DBNull.Value, Nothing, rs.Fields(n).Value)
                 hg.autogiro = New cl_skapa.ag With {.clearingnr = agf("clearing"), .konto = agf("konto"), .betnr = hg.HyresgästID, .sekel = agf("Sekel"),
                     .medgivandeskickat = agf("Medgivandeskickat"), .makuleringskickad = agf("Makuleringskickat"), .hyresgäst = hg, .betdag = agf("Betaldag"), .nästamånad = agf("nästamånad")}
                 If CStr(agf("betnr")) <> "" Then hg.autogiro.betnr = agf("betnr")
             End If
-            rs2.Close()
-            hgcoll.Add(hg)
             rs.MoveNext()
         Loop
         rs.Close()
