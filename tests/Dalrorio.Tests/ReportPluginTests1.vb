@@ -239,7 +239,9 @@ Public Class ReportPluginTests1
         CType(Del(sel, "CheckBox1"), CheckBox).Checked = True         ' Inkludera åtgärder
         Dim text = PdfText(Kör(rd))
         Assert.Contains("Lgh 1001", text)
-        Assert.Matches("Spis\s+Spisbolaget\s+S-200\s+2023-05-01\s+2028-05-01", text)
+        ' The row's values, not where the heading "Garanti t.o.m." happens to wrap with the machine's font.
+        Assert.Matches("Spis\s+Spisbolaget\s+S-200\s+2023-05-01\s", text)
+        Assert.Matches("2028-05-01\s+2023-05-01", text)
         Assert.Matches("2024-02-01\s+Bytt spisplatta\s+Ja\s+800,00\s+1[  ]200,00", text)
     End Sub
 
