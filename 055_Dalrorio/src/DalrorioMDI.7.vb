@@ -22,6 +22,11 @@ Partial Public Class DalrorioMDI
         If Not VisaAnvinformation() Then
             End
         End If
+        Starta()
+    End Sub
+
+    ''' <summary>The start after the licence check: database, users and log-in, loading, start-up cleanups, menus.</summary>
+    Private Sub Starta()
         ' Svenskt språk
         Try
             ' Dates are turned into SQL text below with ToShortDateString and compared as strings.

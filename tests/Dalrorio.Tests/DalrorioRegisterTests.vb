@@ -333,6 +333,8 @@ Public Class DalrorioRegisterTests
     End Sub
 
     Private Function MinaObjekt() As frm_minaobjekt
+        ' The start opened Mina objekt with the objects of that moment: closed and opened again, as a user would.
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing AndAlso Not DalrorioMDI.frmMinaObjekt.IsDisposed Then DalrorioMDI.frmMinaObjekt.Close()
         CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
         Application.DoEvents()
         Return DalrorioMDI.frmMinaObjekt

@@ -91,6 +91,7 @@ Public Class MenyerInstallningarTests
     <Fact>
     Public Sub Varje_meny_öppnar_sin_skärm()
         Starta(1)
+        DalrorioMDI.frmMinaObjekt.Close()     ' opened by the start; each item below opens its own screen
         SaveSetting("Dalrorio", "Support", "server", "127.0.0.1")
         ' Arkiv/Visa/Skapa/Hjälp, Register (ContextMenu2), Verktyg (ContextMenu3), the hidden Verktyg dropdown,
         ' the toolbar, the window's context menu (ContextMenu1) and the DotNetBar items. The web tools (their

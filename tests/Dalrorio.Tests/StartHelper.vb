@@ -6,8 +6,8 @@ Imports Dalrorio
 ''' <summary>
 ''' Test helper: starts DalrorioMDI the way Timer1_Tick goes on after VisaAnvinformation (the licence
 ''' check stays in the program; the test begins behind it). The licence-derived settings are set here
-''' as a valid key would set them, then the same calls run in the same order: open the database, the
-''' multi-user upgrade, log in, load (or the first-run wizard), rights and menus.
+''' as a valid key would set them, then the MDI's own start runs (Starta): open the database, the
+''' multi-user upgrade, log in, load (or the first-run wizard), start-up cleanups, rights and menus.
 ''' </summary>
 Public Class StartHelper
 
@@ -55,60 +55,11 @@ Public Class StartHelper
         Return mdi
     End Function
 
-    ''' <summary>The start after VisaAnvinformation. True when the program went on to its main window.</summary>
+    ''' <summary>The start after VisaAnvinformation: the MDI's own Starta, as Timer1_Tick calls it once the
+    ''' licence check has passed. True when the program went on to its main window (the menus are turned on).</summary>
     Public Shared Function Starta(ByVal mdi As DalrorioMDI) As Boolean
-        Dim prog As cl_skapa.progsettings = DalrorioMDI.progsetting
-        If prog.SQL = False Then
-            Anropa(mdi, "ÖppnaDatabas")
-        Else
-            Anropa(mdi, "ÖppnaSQLDatabas")
-            Anropa(mdi, "ÖppnaDatabas")
-        End If
-        If Not CBool(Medlem(mdi, "dbsopen")) Then Return False
-        CType(Medlem(mdi, "Menu_Visa"), MenuItem).Enabled = False
-        CType(Medlem(mdi, "ToolStrip1"), ToolStrip).Visible = False
-        DalrorioMDI.Stegversion = prog.stegversion
-        If prog.antalanvändare > 1 Then
-            ' The same Användare/AnvÅtkomst/AnvRights upgrade as the start's file-database branch.
-            For Each sql As String In New String() {"ALTER TABLE Användare ADD epost nvarchar(100)", "UPDATE Användare SET epost = '' WHERE (epost IS NULL)",
-                    "ALTER TABLE Användare ADD utloggningstid smallint DEFAULT 0", "UPDATE Användare SET utloggningstid = 0 WHERE (utloggningstid IS NULL)",
-                    "ALTER TABLE Användare ADD Meddelande ntext", "UPDATE Användare SET Meddelande = '' WHERE (Meddelande IS NULL)",
-                    "ALTER TABLE Användare ADD Meddelandefrån int DEFAULT 0", "UPDATE Användare SET Meddelandefrån = 0 WHERE (Meddelandefrån IS NULL)",
-                    "ALTER TABLE Användare ADD COLUMN baraläs smallint DEFAULT 0", "UPDATE Användare SET baraläs = 0 WHERE (baraläs IS NULL)"}
-                Try
-                    DalrorioMDI.connobj.Execute(sql)
-                Catch ex As Exception
-                End Try
-            Next
-            DalrorioMDI.LäsUsers()
-            If DalrorioMDI.Database_Usercol.Count > 0 Then
-                prog.CurrentUser = CType(Anropa(mdi, "loggain"), cl_skapa.user)
-                If prog.CurrentUser Is Nothing Then Return False
-            End If
-        End If
-        If CBool(Anropa(mdi, "LäsInDatabas")) Then
-            Anropa(mdi, "KollaAvtal")
-            Anropa(mdi, "KollaServiceAvtal")
-            Anropa(mdi, "Sätträttigheter", prog.CurrentUser)
-            CType(Medlem(mdi, "Menu_Visa"), MenuItem).Enabled = True
-            CType(Medlem(mdi, "ToolStrip1"), ToolStrip).Visible = True
-            Return True
-        End If
-        ' No owners yet: the first-run wizard, filled as the start fills it.
-        Dim aform As New frmSetting
-        aform.Database_kategorier = DalrorioMDI.Database_kategorier
-        aform.Database_typer = DalrorioMDI.Database_typer
-        aform.Database_upps = DalrorioMDI.Database_upps
-        aform.Database_förl = DalrorioMDI.Database_förl
-        If DalrorioMDI.Database_bokfkonton Is Nothing Then DalrorioMDI.Database_bokfkonton = New cl_skapa.BokfKto("", "", "", "", "", "", "")
-        aform.Database_bokfkonton = DalrorioMDI.Database_bokfkonton
-        aform.VisaKategorier(Nothing)
-        aform.VisaTyper(Nothing)
-        aform.VisaFörl(Nothing)
-        aform.VisaUpps(Nothing)
-        aform.ShowDialog()
-        aform.Dispose()
-        Return False
+        Anropa(mdi, "Starta")
+        Return CBool(Medlem(mdi, "dbsopen")) AndAlso CType(Medlem(mdi, "Menu_Visa"), MenuItem).Enabled
     End Function
 
     ''' <summary>Fills a new row: the given values, '' or 0 (by the column's type) for the rest.</summary>
