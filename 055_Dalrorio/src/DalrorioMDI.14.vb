@@ -115,6 +115,8 @@ Partial Public Class DalrorioMDI
                 If rs3.EOF = False Then
                     rs3.Fields("inloggad").Value = 0
                     progsetting.CurrentUser.inloggad = False
+                    ' The user list may have been read again since the log-in (Inställningar > Användare): its copy too.
+                    If Database_Usercol.GetObjektFromID(uid) IsNot Nothing Then Database_Usercol.GetObjektFromID(uid).inloggad = False
                     rs3.Update()
                 End If
                 rs3.Close()

@@ -226,11 +226,8 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Private Sub HJÄLP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HJÄLP.Click, Hjälp_Index.Click
-        If HelpFileName = "" OrElse Not File.Exists(HelpFileName) Then
-            MsgBox("Hjälpfilen saknas.", MsgBoxStyle.Information, "Hjälp")
-        Else
-            Help.ShowHelp(Me, HelpFileName, IIf(sender Is Hjälp_Index, HelpNavigator.Index, HelpNavigator.TableOfContents))
-        End If
+        ' The program's own help: an RTF file of its Hjälp folder, shown by cl_skapa.
+        Klass().ShowHelp("Hjälp\Innehåll.rtf")
     End Sub
 
     ''' <summary>Hjälp > Användarinformation: the registration dialog with the stored details; OK saves them when they pass its check.</summary>

@@ -284,6 +284,11 @@ Partial Public Class DalrorioMDI
 
                                 mydat = mynydat
                             Loop Until CDate(mynydat) > Date.Now.AddMonths(Database_upps.GetObjektFromID(SerieRS.Fields("UppsägningsTid-ID").Value).Månader)
+                            ' A contract the loader filed as ended runs again: it is the object's current contract.
+                            If avtal.Hyresobjekt.tidigareavtal.Contains(avtal) Then
+                                avtal.Hyresobjekt.tidigareavtal.Remove(avtal)
+                                avtal.Hyresobjekt.nuvarandeavtal = avtal
+                            End If
 
                         Catch ex As Exception
 

@@ -91,6 +91,7 @@ Partial Public Class DalrorioMDI
                             Exit Do
                         End If
                         inloggänvvar.inloggad = True
+                        If NyLicens Then inloggänvvar.admin = True ' the first to log in becomes admin, as written to the row below
                         Dim strsql As String = ""
                         Dim rs As ADODB.Recordset
                         If Not sqlconnobj Is Nothing Then

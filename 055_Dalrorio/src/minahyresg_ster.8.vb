@@ -63,7 +63,7 @@ Partial Public Class minahyresgäster
     Private Sub minahyresgäster_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         If ListView1.Columns.Count > 0 Or TabControl1.Visible Then Exit Sub
         Select Case Me.Text
-            Case "Fastighetsägare" : Kol("Namn", "Org.nr", "Adress", "Postnr", "Ort", "Telefon") : visafastäg()
+            Case "Fastighetsägare" : Kol("Namn", "Org.nr", "Momsreg.nr", "Adress", "Postnr", "Ort", "Telefon", "Telefax", "E-post", "Hemsida", "Bankgiro", "Plusgiro", "BGC-avtal") : visafastäg()
             Case "Fastigheter" : Kol("Nr", "Beteckning", "Ägare", "Kst") : visafast()
             Case "Lägenhetsregister" : Kol("Lghnr", "Hyresobjekt", "Typ", "Fastighet", "Adress", "Våning", "Storlek") : visalgh()
             Case "Hyresgäster" : visahg(Nothing)

@@ -77,8 +77,6 @@ Public Class InstallningarTests
         Using svar As New StartDialogsvar(StartDialogsvar.Logga("admin", "pw"))
             Assert.True(StartHelper.Starta(mdi), String.Join("|", svar.Visade))
         End Using
-        ' The start opens Mina objekt after the load (Timer1_Tick).
-        CType(M(mdi, "But_Minaobjekt"), ToolStripItem).PerformClick()
     End Sub
 
     ''' <summary>What a step's action threw (the dialog is closed then, so nothing is saved).</summary>

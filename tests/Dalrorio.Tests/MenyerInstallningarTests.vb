@@ -100,7 +100,7 @@ Public Class MenyerInstallningarTests
             {"Menu_Visa_MO", "frm_minaobjekt"}, {"Menu_Visa_INB", "frmBetalningar"},
             {"Skapa_Ägare", "Skapa"}, {"Skapa_fastighet", "Skapa"}, {"Skapa_Hyresobjekt", "Skapa"}, {"Skapa_Hyresgäst", "Skapa"}, {"Skapa_Avtal", "Skapa"},
             {"Senddatabase", "frmMain"}, {"Getdatabase", "frmMain"}, {"Fjarrsupport", "MessageBoxForm"}, {"Beställ_Aviblanketter", "frmBeställavier"},
-            {"HJÄLP", "MessageBoxForm"}, {"Hjälp_Index", "MessageBoxForm"}, {"Userinfo", "Anvinfo"}, {"Refresh_dbs", ""},
+            {"HJÄLP", "frmHelp"}, {"Hjälp_Index", "frmHelp"}, {"Userinfo", "Anvinfo"}, {"Refresh_dbs", ""},
             {"Statistik", "MessageBoxForm"}, {"OM", "MessageBoxForm"},
             {"Visa_Fastighetsägare", "minahyresgäster"}, {"Menu_Stadsdel", "minahyresgäster"}, {"Menu_Verksamhet", "minahyresgäster"},
             {"Visa_Fastigheter", "minahyresgäster"}, {"Visa_Område", "minahyresgäster"}, {"Visa_Hyresgäster", "minahyresgäster"},

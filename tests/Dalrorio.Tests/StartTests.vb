@@ -164,4 +164,127 @@ Public Class StartTests
         Assert.False(dialog.Kontrollera())
         dialog.Dispose()
     End Sub
+    ''' <summary>The grid's texts of Mina objekt, as the start opened it.</summary>
+    Private Shared Function MinaObjektText() As String
+        Dim g As FlexCell.Grid = CType(StartHelper.Medlem(DalrorioMDI.frmMinaObjekt, "Grid1"), FlexCell.Grid)
+        Dim t As New System.Text.StringBuilder
+        For r As Integer = 2 To g.Rows - 1
+            For c As Integer = 1 To g.Cols - 1
+                t.Append(g.Cell(r, c).Text & "|")
+            Next
+        Next
+        Return t.ToString
+    End Function
+
+    <Fact>
+    Public Sub Starten_visar_version_2_s_menyer_och_ett_förlängt_avtal_som_aktuellt()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        ' Ended last year, extended a year at a time (notice period from Uppsägning's first row).
+        DalrorioMDI.connobj.Execute("UPDATE Avtal SET Tomdatum = '2025-12-31', [FörlängningsTid-ID] = (SELECT [Förlängnings-ID] FROM Förlängning WHERE månader = 12)")
+        DalrorioMDI.connobj.Execute("UPDATE Hyresobjekt SET [From] = '1900-01-01', Tom = '____-__-__'")
+        DalrorioMDI.connobj.Close()
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        For Each namn As String In New String() {"MenuNycklar", "Visa_Nyckeltyper", "Menu_serviceavtal", "Visa_KÖ", "Visa_LO", "Uppdelningytor", "MenuItem20", "MenuItem24"}
+            Assert.True(CType(StartHelper.Medlem(mdi, namn), MenuItem).Visible, namn)
+        Next
+        Assert.True(CDate(Värde("SELECT Tomdatum FROM Avtal")) > Now)
+        Dim text As String = MinaObjektText()
+        Assert.Contains("Eva Hyresgäst", text)
+        Assert.DoesNotContain("Outhyrt", text)
+    End Sub
+
+    Private Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim v As Object = rs.Fields(0).Value
+        rs.Close()
+        Return v
+    End Function
+
+    <Fact>
+    Public Sub Första_inloggade_blir_admin_och_kan_låsa_och_logga_in_igen_efter_användarsidan()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Anna", "User", "anna", "Password", "hemligt")
+        StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Olle", "User", "olle", "Password", "pw")
+        DalrorioMDI.connobj.Close()
+        StartHelper.GiltigLicens(2)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("anna", "hemligt"))
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        ' Inställningar > Användare: the admin's buttons are usable (the page reads the users again).
+        Dim adminknapp As Boolean = False
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is frm_inställningar Then Return False
+                                              Dim lista As ListBox = CType(StartHelper.Medlem(f, "ListBox1"), ListBox)
+                                              For Each it As Institem In lista.Items
+                                                  If it.Namn = "Användare" Then lista.SelectedItem = it
+                                              Next
+                                              adminknapp = CType(StartHelper.Medlem(f, "Button20"), Button).Enabled
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+        End Using
+        Assert.True(adminknapp)
+        ' Logga ut/Lås, then the same user back in.
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Logga ut", "Yes"), StartDialogsvar.Logga("anna", "hemligt"))
+            CType(StartHelper.Medlem(mdi, "ButtonItem20"), DevComponents.DotNetBar.BaseItem).RaiseClick()
+            Assert.Equal(0, svar.Kvar)
+            Assert.DoesNotContain(svar.Visade, Function(v) v.StartsWith("oväntad"))
+        End Using
+        Assert.Equal("anna", DalrorioMDI.progsetting.CurrentUser.Usernamn)
+        Assert.Equal(-1, CInt(Värde("SELECT inloggad FROM Användare WHERE [User] = 'anna'")))
+    End Sub
+
+    <Fact>
+    Public Sub Ägarregistret_har_en_rubrik_för_varje_kolumn_och_hjälpen_visas()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET Momsreg = 'SE556000000101', Ort = 'Staden'")
+        DalrorioMDI.connobj.Close()
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        Dim rubriker As New List(Of String)
+        Dim rad As ListViewItem = Nothing
+        Dim hjälp As String = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is minahyresgäster Then Return False
+                                              Dim lista As ListView = CType(StartHelper.Medlem(f, "ListView1"), ListView)
+                                              For Each k As ColumnHeader In lista.Columns
+                                                  rubriker.Add(k.Text)
+                                              Next
+                                              rad = lista.Items(0)
+                                              f.Close()
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If f.GetType.Name <> "frmHelp" Then Return False
+                                              hjälp = CType(StartHelper.Medlem(f, "RichTextBox1"), RichTextBox).Text
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Visa_Fastighetsägare"), MenuItem).PerformClick()
+            ' The help files stand beside the program (the test runner may run a copy of cl_skapa elsewhere).
+            Dim hjälpmapp As String = Path.Combine(Path.GetDirectoryName(GetType(cl_skapa.Class1).Assembly.Location), "Hjälp")
+            Directory.CreateDirectory(hjälpmapp)
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Hjälp", "Innehåll.rtf"), Path.Combine(hjälpmapp, "Innehåll.rtf"), True)
+            CType(StartHelper.Medlem(mdi, "HJÄLP"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(rubriker.Count >= rad.SubItems.Count)
+        Assert.Equal("556000-0001", rad.SubItems(rubriker.IndexOf("Org.nr")).Text)
+        Assert.Equal("Staden", rad.SubItems(rubriker.IndexOf("Ort")).Text)
+        Assert.DoesNotContain("finns inte", hjälp)
+    End Sub
 End Class
