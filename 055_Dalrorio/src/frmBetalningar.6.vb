@@ -870,7 +870,7 @@ Partial Public Class frmBetalningar
             Else
                 LäsAvier()
             End If
-            Grid1.Rows = 2
+            VisaAvier(False, False, False, "", 0, "")
             Grid1.AutoRedraw = True
         Else
             LäsAvier()
