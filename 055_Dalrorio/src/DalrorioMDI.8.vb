@@ -861,6 +861,20 @@ Partial Public Class DalrorioMDI
                     rs2.MoveNext()
                 Loop
                 rs2.Close()
+                ' The contract's percentage increase (its first Procentuppräkning row), as Skapa saves it.
+                avt.procuppr = Nothing
+                Dim pcmd As New ADODB.Command
+                pcmd.ActiveConnection = connobj
+                pcmd.CommandText = "SELECT * FROM Procentuppräkning WHERE [Avtals-ID] = ?"
+                pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
+                rs2 = New ADODB.Recordset
+                rs2.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                If rs2.EOF = False Then
+                    avt.procuppr = New procuppräkning With {.ID = rs2.Fields("Proc-ID").Value, .avtal = avt, .procent = rs2.Fields("Procent").Value,
+                        .basdatum = rs2.Fields("Basår").Value & "", .bashyra = rs2.Fields("Bashyra").Value, .höjdatum = rs2.Fields("Datum").Value & ""}
+                    If rs2.Fields("Tom").Value IsNot System.DBNull.Value Then avt.procuppr.tom = rs2.Fields("Tom").Value
+                End If
+                rs2.Close()
                 avt.ID = rs.Fields("Avtals-ID").Value
                 avt.Nr = rs.Fields("Avtalsnr").Value
 

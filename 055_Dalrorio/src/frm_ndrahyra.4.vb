@@ -327,10 +327,10 @@ Partial Public Class frmÄndrahyra
     End Sub
 
     ''' <summary>A property or category chosen in a step: the objects (or contracts) of it are ticked in the step's list.</summary>
-    Private Sub Urval_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView4.SelectedIndexChanged, ListView5.SelectedIndexChanged, ListView9.SelectedIndexChanged, ListView12.SelectedIndexChanged
+    Private Sub Urval_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView4.SelectedIndexChanged, ListView5.SelectedIndexChanged, ListView9.SelectedIndexChanged, ListView12.SelectedIndexChanged, ListView24.SelectedIndexChanged
         Dim urval As ListView = sender
         If urval.SelectedItems.Count = 0 Then Exit Sub
-        Dim lista As ListView = New Dictionary(Of Object, ListView) From {{ListView4, ListView6}, {ListView5, ListView6}, {ListView9, ListView8}, {ListView12, ListView13}}(sender)
+        Dim lista As ListView = New Dictionary(Of Object, ListView) From {{ListView4, ListView6}, {ListView5, ListView6}, {ListView9, ListView8}, {ListView12, ListView13}, {ListView24, ListView23}}(sender)
         Dim valt As Object = urval.SelectedItems(0).Tag
         For Each lvi As ListViewItem In lista.Items
             Dim ho As cl_skapa.hyresobjekt = If(TypeOf lvi.Tag Is cl_skapa.avtal, CType(lvi.Tag, cl_skapa.avtal).Hyresobjekt, CType(lvi.Tag, cl_skapa.hyresobjekt))
