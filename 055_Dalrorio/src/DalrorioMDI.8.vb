@@ -841,6 +841,10 @@ Partial Public Class DalrorioMDI
                     index.bashyra = rs2.Fields("Bashyra").Value
                     index.basår = rs2.Fields("Basår").Value
                     index.skillnad = rs2.Fields("Skillnad").Value
+                    index.procent = rs2.Fields("Procent").Value
+                    index.Typ = rs2.Fields("Typ").Value
+                    index.avrunda = rs2.Fields("Avrunda").Value
+                    index.fårsänkas = rs2.Fields("fårsänkas").Value
                     index.avtal = avt
                     index.tillår = ""
                     index.from = rs2.Fields("From").Value
