@@ -685,9 +685,14 @@ Partial Public Class DalrorioMDI
         sSQL = sSQL & ";"
         rs = New ADODB.Recordset
         rs.Open(sSQL, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        ' The grouping assumes all rows of one contract arrive one after another. If a contract's
-        ' rows came back split, the contract would be built twice.
+        ' The rows of one contract need not arrive one after another (a row added later comes after
+        ' other contracts' rows): a row of a contract already built goes on with that contract.
+        Dim byggda As New Dictionary(Of Long, avtal)
         Do Until rs.EOF
+            If avtalsnr <> rs.Fields("Avtals-ID").Value AndAlso byggda.ContainsKey(rs.Fields("Avtals-ID").Value) Then
+                avt = byggda(rs.Fields("Avtals-ID").Value)
+                avtalsnr = avt.ID
+            End If
             ' avtalsnr starts at 0, so the first row always starts a new contract. Everything
             ' except the contract rows is loaded only on a contract's first row.
             If avtalsnr <> rs.Fields("Avtals-ID").Value Then
@@ -983,6 +988,7 @@ Partial Public Class DalrorioMDI
                 ' Each contract is added to avtalcoll once, on its first row. Later rows only
                 ' extend avt.Rader.
                 avtalcoll.Add(avt)
+                byggda(avt.ID) = avt
             ElseIf avtalsnr = rs.Fields("Avtals-ID").Value And nysum <> rs.Fields("Avtalsrad-ID").Value Then
 
                 avtalsrad = New avtalsrad
