@@ -181,11 +181,12 @@ Partial Public Class frmÖverlåtelse
             Dim k As cl_brf.konvuppl
             mellandepå = True
             ' aktivtid is 1-based, so aktivtid 1 edits uppcoll item 0. Only this entry takes the
-            ' amount, date and owners from the panel; every other entry keeps what it already
+            ' amount, fee, date and owners from the panel; every other entry keeps what it already
             ' holds.
             k = uppcoll.Item(aktivtid - 1)
             ' CDbl throws on text that is not a number, and the wizard then stays on this panel.
             k.mybelopp = CDbl(TextBox4.Text)
+            k.upplavg = CDbl(TextBox15.Text)
             k.mydatum = DateTimePicker3.Value
 
             k.myägare = New ArrayList
