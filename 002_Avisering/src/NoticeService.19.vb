@@ -111,13 +111,13 @@ Partial Public Class NoticeService
                 ' Everything up to the last path segment is kept, and "Journaler\" is added in its
                 ' place. For example, "C:\Data\db.mdb" splits into 3 parts and becomes
                 ' "C:\Data\Journaler\".
-                alla_bv = korvet_sv.Split("\")
+                alla_bv = korvet_sv.Split("\"c, "/"c)
                 bvint = 0
                 For Each bv As String In alla_bv
                     bvint += 1
-                    s &= bv & "\"
+                    s &= bv & IO.Path.DirectorySeparatorChar
                     If bvint = alla_bv.GetLength(0) - 1 Then
-                        s &= "Journaler\"
+                        s &= "Journaler" & IO.Path.DirectorySeparatorChar
                         If Not System.IO.Directory.Exists(s) Then
                             System.IO.Directory.CreateDirectory(s)
                         End If

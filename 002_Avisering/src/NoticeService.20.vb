@@ -95,12 +95,12 @@ Partial Public Class NoticeService
                 ' Keeps every path segment except the last (the database file name) and adds
                 ' Journaler. For example, "C:\Data\hyra.mdb" splits into 3 parts, and the loop
                 ' stops at i = 2 with bs = "C:\Data\Journaler\".
-                vc = bb.Split("\"c)
+                vc = bb.Split("\"c, "/"c)
                 For Each s In vc
                     i += 1
-                    bs = bs & s & "\"
+                    bs = bs & s & IO.Path.DirectorySeparatorChar
                     If i = vc.GetLength(0) - 1 Then
-                        bs = bs & "Journaler\"
+                        bs = bs & "Journaler" & IO.Path.DirectorySeparatorChar
                         If System.IO.Directory.Exists(bs) = False Then
                             System.IO.Directory.CreateDirectory(bs)
                         End If
