@@ -212,6 +212,7 @@ Partial Public Class frmÖverlåtelse
                     If aktyes = True Then
                         huvudhyresgästid = köpare.hg.HyresgästID
                         recset2.Fields("Huvudperson").Value = 1
+                        recset2.Fields("PåAvi").Value = 1
                         aktyes = False
                     End If
                     recset2.Update()
