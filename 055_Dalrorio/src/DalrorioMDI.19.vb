@@ -296,18 +296,23 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Private Sub Visa_KÖ_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Visa_KÖ.Click, Visa_LO.Click, Menu_dfmobil.Click,
-            DinafastigheterMobilToolStripMenuItem.Click, MenuItem20.Click, SkapaBrevToolStripMenuItem.Click, Uppdelningytor.Click,
-            UppdelningSammanslagningAvLokalytorToolStripMenuItem.Click
+            DinafastigheterMobilToolStripMenuItem.Click, MenuItem20.Click, SkapaBrevToolStripMenuItem.Click
         Dim frm As New Skapa
         Dim sida As Panel = frm.Panel_mob
         If sender Is Visa_KÖ Then sida = frm.Panel_KÖ
         If sender Is Visa_LO Then sida = frm.Panel_LO
         If sender Is MenuItem20 Or sender Is SkapaBrevToolStripMenuItem Then sida = frm.Panel_Brev
-        If sender Is Uppdelningytor Or sender Is UppdelningSammanslagningAvLokalytorToolStripMenuItem Then
-            frm.LokalUppdelning = True
-            sida = frm.Panel_HO
-        End If
         VisaSkapa(frm, sida)
+    End Sub
+
+    ''' <summary>Uppdelning/Sammanslagning av lokalytor: the termination wizard's split or merge of premises, from its Panel_Lok.</summary>
+    Private Sub Uppdelningytor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Uppdelningytor.Click, UppdelningSammanslagningAvLokalytorToolStripMenuItem.Click
+        Dim frm As New frmUppsägning
+        frm.VisaFastigheter()
+        frm.StartPanel = frm.Panel_Lok
+        frm.CurrentPanel = frm.Panel_Lok
+        frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     ''' <summary>Teknisk förvaltning registers and keys, through cl_teknik's dialogs.</summary>

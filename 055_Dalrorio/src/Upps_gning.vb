@@ -37,7 +37,7 @@ Partial Public Class frmUppsägning
     ''' creates no connection object and opens nothing.
     ''' </summary>
     Dim myconn As ADODB.Connection
-    Dim omb As cl_teknik.ombyggnation
+    Dim omb As New cl_teknik.ombyggnation
     ''' <summary>
     ''' A separate HOCollection reference from the one a few lines down. Each starts as Nothing
     ''' independently.

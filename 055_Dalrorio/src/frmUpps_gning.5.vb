@@ -98,4 +98,79 @@ Partial Public Class frmUppsägning
         DalrorioMDI.LäsNycklar()
         CurrentPanel = Panel_Avt3
     End Sub
+    ''' <summary>
+    ''' The chosen property's objects that may be rebuilt (ListView1 for a split, ListView3 for a merge): those
+    ''' still in force with no running contract (vacant, or its contract terminated) and none to come.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged, ComboBox2.SelectedIndexChanged
+        Dim lista As ListView = If(sender Is ComboBox1, ListView1, ListView3)
+        Dim fast As cl_skapa.Fastighet = CType(sender, ComboBox).SelectedItem
+        lista.Items.Clear()
+        Button_Nästa.Enabled = False
+        If fast Is Nothing Then Exit Sub
+        For Each ho As cl_skapa.hyresobjekt In DalrorioMDI.Database_hocoll
+            If ho.Fastighet Is Nothing OrElse ho.Fastighet.ID <> fast.ID OrElse ho.tom <> "____-__-__" Then Continue For
+            If ho.nuvarandeavtal IsNot Nothing AndAlso Not ho.nuvarandeavtal.Uppsagt Then Continue For
+            If ho.kommandeavtal.Cast(Of cl_skapa.avtal).Any(Function(a) Not a.Uppsagt) Then Continue For
+            Dim lvi As ListViewItem = lista.Items.Add(ho.Namn)
+            lvi.SubItems.Add(If(ho.Typ Is Nothing, "", ho.Typ.Namn))
+            lvi.SubItems.Add(If(ho.nuvarandeavtal Is Nothing OrElse ho.nuvarandeavtal.Hyresgäster.Count = 0, "", ho.nuvarandeavtal.Hyresgäster(0).Namn))
+            lvi.Tag = ho
+        Next
+    End Sub
+
+    ''' <summary>The object to split is chosen: Nästa opens.</summary>
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+        Button_Nästa.Enabled = ListView1.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>Two or more objects ticked to merge: Nästa opens.</summary>
+    Private Sub ListView3_ItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs) Handles ListView3.ItemChecked
+        Button_Nästa.Enabled = ListView3.CheckedItems.Count >= 2
+    End Sub
+
+    ''' <summary>A new object made on the property in Skapa's object step (its rebuild mode); Nothing when none was saved.</summary>
+    Private Function SkapaLokalobjekt(ByVal fast As cl_skapa.Fastighet) As cl_skapa.hyresobjekt
+        Dim frm As New Skapa
+        frm.LokalUppdelning = True
+        frm.AktivFastighet = fast
+        frm.StartPanel = frm.Panel_HO
+        frm.CurrentPanel = frm.Panel_HO
+        frm.ShowDialog()
+        Dim ho As cl_skapa.hyresobjekt = frm.AktivtObjekt
+        frm.Dispose()
+        Return ho
+    End Function
+
+    ''' <summary>Skapa nytt objekt (Add_ho): an object to replace the one split, listed in ListView2.</summary>
+    Private Sub Add_ho_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Add_ho.Click
+        Dim ho As cl_skapa.hyresobjekt = SkapaLokalobjekt(Uppdelningsobjekt.Fastighet)
+        If ho Is Nothing Then Exit Sub
+        Lokaluppdhocoll.Add(ho)
+        Dim lvi As ListViewItem = ListView2.Items.Add(ho.Namn)
+        lvi.SubItems.Add(If(ho.Kategori Is Nothing, "", ho.Kategori.Namn))
+        lvi.SubItems.Add(If(ho.Typ Is Nothing, "", ho.Typ.Namn))
+        lvi.SubItems.Add(Format(ho.Storlek, "##,##0") & " m²")
+        lvi.Tag = ho
+        Button_Nästa.Enabled = True
+    End Sub
+
+    ''' <summary>Ta bort objekt (del_ho): the chosen new object is deleted again.</summary>
+    Private Sub del_ho_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles del_ho.Click
+        If ListView2.SelectedItems.Count = 0 Then Exit Sub
+        Dim ho As cl_skapa.hyresobjekt = ListView2.SelectedItems(0).Tag
+        If Not ho.Delete(DalrorioMDI.connobj) Then Exit Sub
+        Lokaluppdhocoll.Remove(ho)
+        ListView2.SelectedItems(0).Remove()
+        Button_Nästa.Enabled = Lokaluppdhocoll.Count > 0
+    End Sub
+
+    ''' <summary>Skapa nytt objekt (Button6): the object the merged ones become; the step is then worked out again.</summary>
+    Private Sub Button6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button6.Click
+        Dim ho As cl_skapa.hyresobjekt = SkapaLokalobjekt(CType(LokalSammanslagningsobjekt(0), cl_skapa.hyresobjekt).Fastighet)
+        If ho Is Nothing Then Exit Sub
+        Sammanslagningsobjekt = ho
+        Label37.Text = ho.Namn
+        CurrentPanel = Panel_Lok4
+    End Sub
 End Class

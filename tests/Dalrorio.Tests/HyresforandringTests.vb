@@ -17,7 +17,7 @@ Public Class HyresforandringTests
     Private ReadOnly mapp As String = NewTempFolder()
     Private mdi As DalrorioMDI
     Private ReadOnly avtid(1), hoid(1) As Long
-    Private äg As Long
+    Private äg, fa, adr As Long
     Private Shared ReadOnly Hyror() As Double = {96000, 120000}
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -56,8 +56,8 @@ Public Class HyresforandringTests
         DalrorioMDI.connobj = New ADODB.Connection
         DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
         äg = Rad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "Brf", If(brf, -1, 0))
-        Dim fa As Long = Rad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
-        Dim adr As Long = Rad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        fa = Rad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
+        adr = Rad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         For i As Integer = 0 To 1
             hoid(i) = Rad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 100" & (i + 1), "Kategori-ID", If(brf, 6, 1), "HyresobjektTyp-ID", 3,
                           "Storlek", 80, "Hyra", Hyror(i), "From", "2025-01-01", "Tom", "____-__-__")
@@ -302,5 +302,78 @@ Public Class HyresforandringTests
         Assert.Equal(1, CInt(Värde("SELECT PåAvi FROM Medboende WHERE [Hyresgäst-ID] = " & köpare & " AND [Avtals-ID] = " & nytt)))
         Dim ns As New Avisering.Class1 With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting}
         Assert.Equal("Karl Köpare", ns.GetAviadress(DalrorioMDI.Database_avtalcoll.GetObjektFromID(nytt)))
+    End Sub
+    ''' <summary>Skapa's object step as the rebuild opens it: a new object of the given name and size saved.</summary>
+    Private Shared Function NyttObjekt(ByVal namn As String, ByVal storlek As String) As Func(Of Form, Boolean)
+        Return Function(d As Form)
+                   If Not TypeOf d Is Skapa Then Return False
+                   CType(StartHelper.Medlem(d, "TextBox1"), Control).Text = namn
+                   CType(StartHelper.Medlem(d, "TextBox2"), Control).Text = storlek
+                   CType(StartHelper.Medlem(d, "TextBox5"), Control).Text = "50000"
+                   CType(StartHelper.Medlem(d, "Combo_Typ"), ComboBox).SelectedIndex = 0
+                   CType(StartHelper.Medlem(d, "Combo_Kategori"), ComboBox).SelectedIndex = 0
+                   Knapp(d, "Button4").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>A step of the rebuild wizard: what it does on the form, then the button that opens the next dialog, clicked once this step has returned.</summary>
+    Private Shared Function Ombyggnad(ByVal steg As Action(Of Form), ByVal därefter As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not TypeOf f Is frmUppsägning Then Return False
+                   steg(f)
+                   f.BeginInvoke(New MethodInvoker(Sub() Knapp(f, därefter).PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    ' 43.5: Verktyg > Uppdelning/Sammanslagning av lokalytor: a vacant object split in two, then two vacant objects merged into one.
+    <Fact>
+    Public Sub Lokalytor_delas_upp_och_slås_samman()
+        Starta(Sub(i)
+                   If i = 0 Then
+                       For Each namn As String In {"Lok 1", "Lok 2", "Lok 3"}
+                           Rad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", namn, "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Storlek", 80, "From", "2025-01-01", "Tom", "____-__-__")
+                       Next
+                   End If
+               End Sub)
+        Using svar As New StartDialogsvar(
+                Ombyggnad(Sub(f)
+                              Knapp(f, "Button3").PerformClick()
+                              Knapp(f, "Button_Nästa").PerformClick()
+                              CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox).SelectedIndex = 0
+                              Assert.Equal({"Lok 1", "Lok 2", "Lok 3"}, Lista(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+                              Lista(f, "ListView1").Items(0).Selected = True
+                              Knapp(f, "Button_Nästa").PerformClick()
+                          End Sub, "Add_ho"),
+                NyttObjekt("Lok 1A", "30"),
+                Ombyggnad(Sub(f) Application.DoEvents(), "Add_ho"),
+                NyttObjekt("Lok 1B", "50"),
+                Ombyggnad(Sub(f)
+                              Assert.Equal(2, Lista(f, "ListView2").Items.Count)
+                              Knapp(f, "Button_Nästa").PerformClick()
+                          End Sub, "Button_Nästa"),
+                StartDialogsvar.Meddelande("Uppdelning", "Yes"))
+            CType(StartHelper.Medlem(mdi, "Uppdelningytor"), MenuItem).PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Using svar As New StartDialogsvar(
+                Ombyggnad(Sub(f)
+                              Knapp(f, "Button4").PerformClick()
+                              Knapp(f, "Button_Nästa").PerformClick()
+                              CType(StartHelper.Medlem(f, "ComboBox2"), ComboBox).SelectedIndex = 0
+                              Lista(f, "ListView3").Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "Lok 2" Or i.Text = "Lok 3").ToList().ForEach(Sub(i) i.Checked = True)
+                              Knapp(f, "Button_Nästa").PerformClick()
+                          End Sub, "Button6"),
+                NyttObjekt("Lok 23", "160"),
+                Ombyggnad(Sub(f) Knapp(f, "Button_Nästa").PerformClick(), "Button_Nästa"),
+                StartDialogsvar.Meddelande("Sammanslagning", "Yes"))
+            CType(StartHelper.Medlem(mdi, "Uppdelningytor"), MenuItem).PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim id As Func(Of String, String) = Function(namn) CStr(Värde("SELECT [HyresObjekt-ID] FROM Hyresobjekt WHERE Namn = '" & namn & "'"))
+        Assert.Equal(id("Lok 1A") & "," & id("Lok 1B"), CStr(Värde("SELECT group_concat([Hyresobjekt-ID1]) FROM Ombyggnationsobjekt WHERE Relation = 'Delas upp i' AND [Hyresobjekt-ID] = " & id("Lok 1"))))
+        Assert.Equal(id("Lok 2") & "," & id("Lok 3"), CStr(Värde("SELECT group_concat([Hyresobjekt-ID]) FROM Ombyggnationsobjekt WHERE Relation = 'Slogs ihop till' AND [Hyresobjekt-ID1] = " & id("Lok 23"))))
+        Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Hyresobjekt WHERE Namn IN ('Lok 1', 'Lok 2', 'Lok 3') AND Tom = '____-__-__'")))
     End Sub
 End Class
