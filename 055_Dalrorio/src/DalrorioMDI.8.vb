@@ -685,9 +685,14 @@ Partial Public Class DalrorioMDI
         sSQL = sSQL & ";"
         rs = New ADODB.Recordset
         rs.Open(sSQL, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        ' The grouping assumes all rows of one contract arrive one after another. If a contract's
-        ' rows came back split, the contract would be built twice.
+        ' The rows of one contract need not arrive one after another (a row added later comes after
+        ' other contracts' rows): a row of a contract already built goes on with that contract.
+        Dim byggda As New Dictionary(Of Long, avtal)
         Do Until rs.EOF
+            If avtalsnr <> rs.Fields("Avtals-ID").Value AndAlso byggda.ContainsKey(rs.Fields("Avtals-ID").Value) Then
+                avt = byggda(rs.Fields("Avtals-ID").Value)
+                avtalsnr = avt.ID
+            End If
             ' avtalsnr starts at 0, so the first row always starts a new contract. Everything
             ' except the contract rows is loaded only on a contract's first row.
             If avtalsnr <> rs.Fields("Avtals-ID").Value Then
@@ -841,6 +846,10 @@ Partial Public Class DalrorioMDI
                     index.bashyra = rs2.Fields("Bashyra").Value
                     index.basår = rs2.Fields("Basår").Value
                     index.skillnad = rs2.Fields("Skillnad").Value
+                    index.procent = rs2.Fields("Procent").Value
+                    index.Typ = rs2.Fields("Typ").Value
+                    index.avrunda = rs2.Fields("Avrunda").Value
+                    index.fårsänkas = rs2.Fields("fårsänkas").Value
                     index.avtal = avt
                     index.tillår = ""
                     index.from = rs2.Fields("From").Value
@@ -860,6 +869,20 @@ Partial Public Class DalrorioMDI
                     End If
                     rs2.MoveNext()
                 Loop
+                rs2.Close()
+                ' The contract's percentage increase (its first Procentuppräkning row), as Skapa saves it.
+                avt.procuppr = Nothing
+                Dim pcmd As New ADODB.Command
+                pcmd.ActiveConnection = connobj
+                pcmd.CommandText = "SELECT * FROM Procentuppräkning WHERE [Avtals-ID] = ?"
+                pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
+                rs2 = New ADODB.Recordset
+                rs2.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                If rs2.EOF = False Then
+                    avt.procuppr = New procuppräkning With {.ID = rs2.Fields("Proc-ID").Value, .avtal = avt, .procent = rs2.Fields("Procent").Value,
+                        .basdatum = rs2.Fields("Basår").Value & "", .bashyra = rs2.Fields("Bashyra").Value, .höjdatum = rs2.Fields("Datum").Value & ""}
+                    If rs2.Fields("Tom").Value IsNot System.DBNull.Value Then avt.procuppr.tom = rs2.Fields("Tom").Value
+                End If
                 rs2.Close()
                 avt.ID = rs.Fields("Avtals-ID").Value
                 avt.Nr = rs.Fields("Avtalsnr").Value
@@ -965,6 +988,7 @@ Partial Public Class DalrorioMDI
                 ' Each contract is added to avtalcoll once, on its first row. Later rows only
                 ' extend avt.Rader.
                 avtalcoll.Add(avt)
+                byggda(avt.ID) = avt
             ElseIf avtalsnr = rs.Fields("Avtals-ID").Value And nysum <> rs.Fields("Avtalsrad-ID").Value Then
 
                 avtalsrad = New avtalsrad
