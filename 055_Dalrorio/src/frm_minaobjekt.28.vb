@@ -173,6 +173,7 @@ Partial Public Class frm_minaobjekt
         If avt Is Nothing Then Exit Sub
         Dim cl As cl_skapa.Class1 = Klass()
         cl.AngeAviseringsadress(avt)
+        avt.Save(connobj)   ' the dialog sets the address on the contract; the notices read it from its row
     End Sub
 
     ''' <summary>Skapa kontraktförslag: a proposal for the object from the contract plug-ins or the Mallar templates; the tenant is picked in the dialog.</summary>

@@ -578,4 +578,13 @@ Public Class DalrorioRegisterTests
         Assert.NotNull(fått)
         Assert.Equal(mo.CurrentAVTID, fått.ID)
     End Sub
+    <Fact>
+    Public Sub Aviseringsadressen_sparas_på_avtalets_rad()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.Angeaviadress)(Sub(d) K(Of Control)(d, "Adress").Text = "Box 12, 111 22 Staden", "Button1"))
+            Klick(mo, "Button13")
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("Box 12, 111 22 Staden", CStr(Värde("SELECT Aviadress FROM Avtal WHERE Avtalsnr = 'A-1'")))
+    End Sub
 End Class
