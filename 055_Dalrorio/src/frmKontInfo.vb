@@ -35,6 +35,8 @@ Public Class frmKontInfo
     Friend WithEvents Button3 As New Button With {.Text = "Aviadress...", .AutoSize = True}
     Friend WithEvents Button1 As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .AutoSize = True}
     Friend WithEvents Button2 As New Button With {.Text = "Avbryt", .DialogResult = DialogResult.Cancel, .AutoSize = True}
+    ' Mina objekt deletes the contract when the dialog returns Ignore.
+    Friend WithEvents Button4 As New Button With {.Text = "Ta bort avtal", .DialogResult = DialogResult.Ignore, .AutoSize = True}
 
     Public Sub New()
         InitializeComponent()
@@ -62,7 +64,8 @@ Public Class frmKontInfo
         Button3.Location = New Point(10, y + 4)
         Button1.Location = New Point(260, y + 4)
         Button2.Location = New Point(345, y + 4)
-        Controls.AddRange(New Control() {Button3, Button1, Button2})
+        Button4.Location = New Point(130, y + 4)
+        Controls.AddRange(New Control() {Button3, Button4, Button1, Button2})
         AcceptButton = Button1
         CancelButton = Button2
         ComboBox8.Items.AddRange(New Object() {"Ingen uppräkning", "Indexuppräkning", "Procentuppräkning"})

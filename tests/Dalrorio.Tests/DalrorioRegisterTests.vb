@@ -587,4 +587,18 @@ Public Class DalrorioRegisterTests
         End Using
         Assert.Equal("Box 12, 111 22 Staden", CStr(Värde("SELECT Aviadress FROM Avtal WHERE Avtalsnr = 'A-1'")))
     End Sub
+    <Fact>
+    Public Sub Avtalet_tas_bort_från_avtalsinformationen()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is frmKontInfo OrElse Not f.Visible Then Return False
+                                              M(Of Button)(f, "Button4").PerformClick()
+                                              Return True
+                                          End Function)
+            Klick(mo, "Button8")
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Null(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
+        Assert.Equal(0, DalrorioMDI.Database_avtalcoll.Count)
+    End Sub
 End Class
