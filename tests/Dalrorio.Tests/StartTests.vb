@@ -287,4 +287,46 @@ Public Class StartTests
         Assert.Equal("Staden", rad.SubItems(rubriker.IndexOf("Ort")).Text)
         Assert.DoesNotContain("finns inte", hjälp)
     End Sub
+    <Fact>
+    Public Sub Med_två_användare_låses_objektet_som_ändras_och_en_låst_post_öppnas_inte()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        Dim anna As Long = StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Anna", "User", "anna", "Password", "hemligt")
+        Dim olle As Long = StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Olle", "User", "olle", "Password", "pw")
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", 1, "Hyresgäst-ID", 1, "Huvudperson", 1, "PåAvi", 1)
+        DalrorioMDI.connobj.Execute("UPDATE Hyresobjekt SET [From] = '1900-01-01', Tom = '____-__-__', LåstAv = " & olle)
+        DalrorioMDI.connobj.Close()
+        StartHelper.GiltigLicens(2)
+        mdi = StartHelper.NyMDI()
+        ' The first to log in gets every right (admin).
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("anna", "hemligt"))
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll(0))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "HOInfo"), TabPage)
+        Application.DoEvents()
+        Dim ändra As Action = Sub()
+                                  Dim lista As ListView = CType(StartHelper.Medlem(mo, "ListView7"), ListView)
+                                  lista.Items(2).Selected = True
+                                  CType(StartHelper.Medlem(mo, "Button10"), Button).PerformClick()
+                              End Sub
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Posten är låst", "OK"))
+            ändra()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        DalrorioMDI.connobj.Execute("UPDATE Hyresobjekt SET LåstAv = 0")
+        Dim låstUnder As Object = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If f.GetType.Name <> "HOinfo" OrElse Not f.Visible Then Return False
+                                              låstUnder = Värde("SELECT LåstAv FROM Hyresobjekt")
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            ändra()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(anna, CLng(låstUnder))
+    End Sub
 End Class
