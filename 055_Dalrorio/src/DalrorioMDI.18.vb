@@ -152,6 +152,8 @@ Partial Public Class DalrorioMDI
         End Get
         Set(ByVal value As ÄGCollection)
             myägarecoll = value
+            ' The report plug-ins' selections list the owners of progsetting.ägcoll.
+            If progsetting IsNot Nothing Then progsetting.ägcoll = value
         End Set
     End Property
     Public Shared Property Database_avtalcoll() As AvtalCollection
@@ -208,6 +210,7 @@ Partial Public Class DalrorioMDI
         End Get
         Set(ByVal value As FastCollection)
             myfastcoll = value
+            If progsetting IsNot Nothing Then progsetting.fastcoll = value
         End Set
     End Property
     Public Shared Property Database_fastadrcoll() As FastAdrCollection

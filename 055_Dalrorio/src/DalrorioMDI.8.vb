@@ -729,9 +729,8 @@ Partial Public Class DalrorioMDI
                 ' An SOLRANIA of zero or null means no such tenant is linked.
                 If rs.Fields("SOLRANIA").Value Is System.DBNull.Value = False Then
                     If rs.Fields("SOLRANIA").Value <> 0 Then
-                        ' This looks up the shared Database_hgcoll, not the local hgcoll built
-                        ' above. The shared collection is replaced only at the end of this method.
-                        avt.solrania = Database_hgcoll.GetObjektFromID(rs.Fields("SOLRANIA").Value)
+                        ' The tenants are the ones read above (Database_hgcoll is published only at the end).
+                        avt.solrania = hgcoll.GetObjektFromID(rs.Fields("SOLRANIA").Value)
                     End If
                 End If
                 ' '____-__-__' is the empty-date marker. The date comparisons in this method treat

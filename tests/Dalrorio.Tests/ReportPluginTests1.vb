@@ -38,10 +38,8 @@ Public Class ReportPluginTests1
         eken = New cl_skapa.Fastighet("0001", "Eken", ägare)
         eken.ID = 1
         prog.stegversion = 2
-        prog.ägcoll = New cl_skapa.ÄGCollection
-        prog.ägcoll.Add(ägare)
-        prog.fastcoll = New cl_skapa.FastCollection
-        prog.fastcoll.Add(eken)
+        ' The owner and property lists as the program's start fills them.
+        RapporterMdiTests.LäsSomStarten(prog, conn)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -288,8 +288,8 @@ Public Class ReportDb
             Fastighet.hocoll.Add(ho)
         Next
         Prog.stegversion = 2
-        Prog.ägcoll = New cl_skapa.ÄGCollection From {Ägare}
-        Prog.fastcoll = New cl_skapa.FastCollection From {Fastighet}
+        ' The owner and property lists as the program's start fills them.
+        RapporterMdiTests.LäsSomStarten(Prog, Conn)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
