@@ -1,4 +1,7 @@
 ' Stand-in for GrapeCity ActiveReports (section reports): printing a run document through System.Drawing.Printing.
+' As the Office stand-ins do (stubs/OfficeShared/PlainPrint.vb): when the setting DALRORIO_PRINTDIR (environment
+' variable) names a folder, or when no printer is installed, the pages are written as a PDF print file into that
+' folder (default <temp>/dalrorio_print).
 Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Runtime.CompilerServices
@@ -12,7 +15,7 @@ Namespace GrapeCity.ActiveReports
         End Function
 
         ''' <summary>Hands the pages to the printer the document names (or the default one); with a dialog the user may choose
-        ''' another or cancel (then False). False too when no printer is installed.</summary>
+        ''' another or cancel (then False). Where no printer is set up, the pages go to a PDF print file (PrintFile).</summary>
         <Extension>
         Public Function Print(document As SectionDocument, showPrintDialog As Boolean, showPrintProgressDialog As Boolean, usePrintingThread As Boolean) As Boolean
             If document Is Nothing OrElse document.Pages.Count = 0 Then Return False
@@ -30,11 +33,14 @@ Namespace GrapeCity.ActiveReports
                         If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return False
                     End Using
                 End If
-                If Not pd.PrinterSettings.IsValid Then Return False
                 Dim first = 0, last = document.Pages.Count - 1
                 If pd.PrinterSettings.PrintRange = PrintRange.SomePages Then
                     first = Math.Max(0, pd.PrinterSettings.FromPage - 1)
                     last = Math.Min(last, pd.PrinterSettings.ToPage - 1)
+                End If
+                If TillFil() OrElse Not pd.PrinterSettings.IsValid Then
+                    PrintFile(document, pd.DocumentName, first, last)
+                    Return True
                 End If
                 Dim i = first
                 AddHandler pd.QueryPageSettings, Sub(s, e)
@@ -55,6 +61,34 @@ Namespace GrapeCity.ActiveReports
                 End Try
             End Using
             Return True
+        End Function
+
+        ''' <summary>True when prints go to files: DALRORIO_PRINTDIR is set, or no printer is installed.</summary>
+        Private Function TillFil() As Boolean
+            If Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")) Then Return True
+            Try
+                Return PrinterSettings.InstalledPrinters.Count = 0
+            Catch ex As Exception
+                Return True
+            End Try
+        End Function
+
+        ''' <summary>Pages first..last as a PDF print file in DALRORIO_PRINTDIR (default &lt;temp&gt;/dalrorio_print); returns its path.</summary>
+        Public Function PrintFile(document As SectionDocument, title As String, first As Integer, last As Integer) As String
+            Dim dir As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
+            If String.IsNullOrEmpty(dir) Then dir = IO.Path.Combine(IO.Path.GetTempPath(), "dalrorio_print")
+            IO.Directory.CreateDirectory(dir)
+            Dim name As String = title
+            For Each bad As Char In IO.Path.GetInvalidFileNameChars().Concat({"\"c, "/"c, ":"c})
+                name = name.Replace(bad, "_"c)
+            Next
+            Dim utdrag As New SectionDocument With {.Name = document.Name}
+            For i As Integer = first To last
+                utdrag.Pages.Add(document.Pages(i))
+            Next
+            Dim file As String = IO.Path.Combine(dir, name & "_" & DateTime.Now.ToString("yyyyMMdd_HHmmss_fff") & ".pdf")
+            Call New Export.Pdf.Section.PdfExport().Export(utdrag, file)
+            Return file
         End Function
     End Module
 End Namespace

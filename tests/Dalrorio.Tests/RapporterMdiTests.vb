@@ -183,4 +183,30 @@ Public Class RapporterMdiTests
         Assert.Contains("Lgh 1002", text)
         Assert.Matches("180[  ]000,00", text)   ' rent 96000 + 84000
     End Sub
+
+    ' ---- 38.3: Print with no printer set up leaves a print file ----
+
+    <Fact>
+    Public Sub Rapporter_Print_WritesThePrintFile_WhereNoPrinterIsSetUp()
+        Dim utskrifter As String = Path.Combine(mapp, "print")
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
+        Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", utskrifter)
+        Try
+            Dim frm As Rapporter.frmRapporter = Rapporter()
+            Dim sel As Control = Välj(frm, "Hyresobjektlista")
+            CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+            Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+            ' The print dialog is answered with OK.
+            Dim svar As New StartDialogsvar()
+            Del(Of Button)(frm, "Button2").PerformClick()
+            svar.Dispose()
+            Dim filer As String() = If(Directory.Exists(utskrifter), Directory.GetFiles(utskrifter, "*.pdf"), New String() {})
+            Assert.True(filer.Length = 1, "Sett: " & String.Join(" / ", svar.Visade))
+            Dim text As String = PdfText(filer(0))
+            Assert.Contains("Lgh 1001", text)
+            Assert.Matches("180[  ]000,00", text)
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
+        End Try
+    End Sub
 End Class
