@@ -40,8 +40,8 @@ Public Class InternalCustomerReport
 
 
     Public Function GetRapportSelektering(conn As ADODB.Connection, Optional selektion As String = "") As System.Windows.Forms.Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
-        ' Returning Nothing means this entry offers no selection panel.
-        Return Nothing
+        ' An empty panel: this entry offers no selection (its work is in GetRapport's dialog).
+        Return New System.Windows.Forms.Panel
     End Function
 
     Public Property nyckel() As String Implements Rapporter.RapportData.IRapportData.nyckel

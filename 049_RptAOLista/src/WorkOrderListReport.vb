@@ -235,7 +235,7 @@ Public Class WorkOrderListReport
                     rst.Close()
                     rst = Nothing
 
-                    ' Second pass for fault reports tied to the property through
+                    ' Second pass for fault reports tied to the property only (no object) through
                     ' Felanmälningar.[Fastighets-ID], without the rental-object joins. These rows
                     ' have no address, and avser becomes "Fastighet <name>".
                     sqlstring = "SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.[Fastighets-ID], " _
@@ -246,7 +246,7 @@ Public Class WorkOrderListReport
                     sqlstring &= " FROM (Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID]" _
                     & " = Fastigheter.[Fastighetsägare-ID]) INNER JOIN" _
                     & " ((Felanmälningar LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN" _
-                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID]"
+                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID] AND (Felanmälningar.[Hyresobjekt-ID] IS NULL OR Felanmälningar.[Hyresobjekt-ID] = 0)"
                     If nokk <> "" Then
                         sqlstring &= " WHERE (" & fnokk & " AND " & nokk & " AND ((Felanmälningar.Utförd)='' Or (Felanmälningar.Utförd) Is Null))"
                     Else
@@ -848,7 +848,7 @@ Public Class WorkOrderListReport
                     sqlstring &= " FROM (Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID]" _
                     & " = Fastigheter.[Fastighetsägare-ID]) INNER JOIN" _
                     & " ((Felanmälningar LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN" _
-                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID]"
+                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID] AND (Felanmälningar.[Hyresobjekt-ID] IS NULL OR Felanmälningar.[Hyresobjekt-ID] = 0)"
                     If nokk <> "" Then
                         sqlstring &= " WHERE (" & fastnokk & " AND " & nokk & " AND ((Felanmälningar.Utförd)='' Or (Felanmälningar.Utförd) Is Null))"
                     Else
@@ -1425,7 +1425,7 @@ Public Class WorkOrderListReport
                     sqlstring &= " FROM (Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID]" _
                     & " = Fastigheter.[Fastighetsägare-ID]) INNER JOIN" _
                     & " ((Felanmälningar LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN" _
-                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID]"
+                    & " Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]) ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID] AND (Felanmälningar.[Hyresobjekt-ID] IS NULL OR Felanmälningar.[Hyresobjekt-ID] = 0)"
                     ' Direct-property fault reports for the chosen responsibles, across all
                     ' properties.
                     sqlstring &= " WHERE (" & nokk1 & " AND ((Felanmälningar.Utförd)='' Or (Felanmälningar.Utförd) Is Null))"

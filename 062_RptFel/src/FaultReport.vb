@@ -97,13 +97,13 @@ Public Class FaultReport
 
                 End If
                 strsql &= ")"
-                ' The second half covers faults filed directly on a property. Fastighets-ID and
+                ' The second half covers faults filed directly on a property (no object). Fastighets-ID and
                 ' Fastighetsnummer fill the unit ID and unit name columns, so both halves keep the
                 ' same column count and order. UNION also drops rows that are identical in both
                 ' halves.
                 strsql &= " UNION SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.[Fastighets-ID], Felanmälningar.[Fastighets-ID] AS FelFastID, Felanmälningar.[HyresObjekt-ID] AS FelHOID, Felanmälningar.[Fel-ID], Felanmälningar.Skapad, Fastigheter.Fastighetsnummer AS HONamn, Felanmälningar.Beskrivning, Felanmälningar.Namn AS Anmäldav, Felanmälningar.Telefon, Felanmälningar.Mobil, Felanmälningar.epost, Felanmälningar.Utförd, Felanmälningar.Löpnr, Användare.Namn AS User_Namn, Externakontakter.Namn AS Ext_Namn"
                 strsql &= " FROM (((Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID] = Fastigheter.[Fastighetsägare-ID]) INNER JOIN Felanmälningar ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID]) LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]"
-                strsql &= " WHERE (" & mottagare & " AND ((Felanmälningar.Skapad)>='" & repdat.From & "' And (Felanmälningar.Skapad)<='" & repdat.Tom & "')"
+                strsql &= " WHERE (" & mottagare & " AND ((Felanmälningar.Skapad)>='" & repdat.From & "' And (Felanmälningar.Skapad)<='" & repdat.Tom & "') AND (Felanmälningar.[Hyresobjekt-ID] IS NULL OR Felanmälningar.[Hyresobjekt-ID] = 0)"
                 If status = 1 Then
                     strsql &= " AND (Felanmälningar.Utförd IS Null OR Felanmälningar.Utförd = '')"
                 ElseIf status = 2 Then
@@ -147,7 +147,7 @@ Public Class FaultReport
 
                 strsql &= " UNION SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.[Fastighets-ID], Felanmälningar.[Fastighets-ID] AS FelFastID, Felanmälningar.[HyresObjekt-ID] AS FelHOID, Felanmälningar.[Fel-ID], Felanmälningar.Skapad, Fastigheter.Fastighetsnummer AS HONamn, Felanmälningar.Beskrivning, Felanmälningar.Namn AS Anmäldav, Felanmälningar.Telefon, Felanmälningar.Mobil, Felanmälningar.epost, Felanmälningar.Utförd, Felanmälningar.Löpnr, Användare.Namn AS User_Namn, Externakontakter.Namn AS Ext_Namn"
                 strsql &= " FROM (((Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID] = Fastigheter.[Fastighetsägare-ID]) INNER JOIN Felanmälningar ON Fastigheter.[Fastighets-ID] = Felanmälningar.[Fastighets-ID]) LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]"
-                strsql &= " WHERE (" & mottagare & " AND ((Felanmälningar.Skapad)>='" & repdat.From & "' And (Felanmälningar.Skapad)<='" & repdat.Tom & "')"
+                strsql &= " WHERE (" & mottagare & " AND ((Felanmälningar.Skapad)>='" & repdat.From & "' And (Felanmälningar.Skapad)<='" & repdat.Tom & "') AND (Felanmälningar.[Hyresobjekt-ID] IS NULL OR Felanmälningar.[Hyresobjekt-ID] = 0)"
                 If status = 1 Then
                     strsql &= " AND (Felanmälningar.Utförd IS Null OR Felanmälningar.Utförd = '')"
                 ElseIf status = 2 Then

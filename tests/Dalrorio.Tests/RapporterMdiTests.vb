@@ -22,6 +22,7 @@ Public Class RapporterMdiTests
 
     Public Sub New()
         StartHelper.GiltigLicens(1)
+        DalrorioMDI.progsetting.hartf = True   ' a key with technical management (the TF reports)
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
         DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
@@ -208,5 +209,28 @@ Public Class RapporterMdiTests
         Finally
             Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
         End Try
+    End Sub
+
+    ' ---- 38.2, 38.4: a plug-in without a selection; a fault on an object printed once ----
+
+    <Fact>
+    Public Sub Rapporter_InternaKunder_OpensWithAnEmptySelection()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Interna kunder")
+        Assert.Empty(sel.Controls)
+        Assert.True(Del(Of Button)(frm, "Button3").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Rapporter_Felanmalningar_PrintsAFaultOnAnObjectOnce()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Felanmälningar")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        CType(sel.Controls.Find("from", True)(0), DateTimePicker).Value = #11/1/2026#
+        CType(sel.Controls.Find("tom", True)(0), DateTimePicker).Value = #11/30/2026#
+        Dim text As String = Spara(frm)
+        Assert.Single(System.Text.RegularExpressions.Regex.Matches(text, "Droppande kran").Cast(Of Object)())
+        Assert.Contains("Lgh 1001", text)
     End Sub
 End Class
