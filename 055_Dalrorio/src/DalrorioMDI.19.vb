@@ -301,7 +301,10 @@ Partial Public Class DalrorioMDI
         Dim frm As New Skapa
         Dim sida As Panel = frm.Panel_mob
         If sender Is Visa_KÖ Then sida = frm.Panel_KÖ
-        If sender Is Visa_LO Then sida = frm.Panel_LO
+        If sender Is Visa_LO Then
+            sida = frm.Panel_LO
+            frm.VisaLO()
+        End If
         If sender Is MenuItem20 Or sender Is SkapaBrevToolStripMenuItem Then sida = frm.Panel_Brev
         If sender Is Uppdelningytor Or sender Is UppdelningSammanslagningAvLokalytorToolStripMenuItem Then
             frm.LokalUppdelning = True

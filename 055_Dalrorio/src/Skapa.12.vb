@@ -341,6 +341,7 @@ Partial Public Class Skapa
         Dim t As New Class1
         Dim item As ListViewItem
 
+        Kolumner(ListView8, "Hyresobjekt", "Typ", "Ledigt", "Hyresgäst")
         ListView8.Items.Clear()
 
         For Each loho As hyresobjekt In Database_hocoll

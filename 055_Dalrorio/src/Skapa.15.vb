@@ -589,7 +589,7 @@ Partial Public Class Skapa
             filler.Conn = connobj
             Dim doc As New Aspose.Words.Document(fi.FullName)
             filler.InsertHGInLghKon(doc, h)
-            filler.InsertHOInLghKon(doc, ho, Nothing)
+            If ho IsNot Nothing Then filler.InsertHOInLghKon(doc, ho, Nothing)
             Dim mål As String = progsetting.databaspath & "Dokument\" & Path.GetFileNameWithoutExtension(fi.Name) & "_" & h.HyresgästID & fi.Extension
             doc.Save(mål)
             If brevcoll Is Nothing Then brevcoll = New Collection

@@ -82,6 +82,7 @@ Partial Public Class Skapa
             pan.Visible = True
         ElseIf pan Is Panel_Brev Then
             Button_Nästa.ImageIndex = 2
+            If StartPanel Is pan Then Button_Tillbaka.Enabled = False
             ' Templates are read from disk only while the list is empty, so later visits reuse the
             ' first listing.
             If ListView18.Items.Count = 0 Then

@@ -61,6 +61,9 @@ Partial Public Class Skapa
             CurrentPanel = Panel_Vismaadm1
         ElseIf CurrentPanel Is Panel_Brev Then
             If ListView18.CheckedItems.Count > 0 Then
+                ' Opened from the register menu no applicant is chosen: the letters go to the tenants picked here.
+                If lohg Is Nothing Then lohg = Klass().HämtaHyresgäst(Database_hgcoll, True)
+                If lohg Is Nothing Then Exit Sub
                 Dim fel As Integer = 0
                 Dim ok As Integer = 0
                 ' Each checked template is made for each tenant, so 3 tenants and 2 templates give

@@ -92,16 +92,16 @@ Public Class DalrorioRegisterTests
         Return CType(StartHelper.Medlem(f, namn), T)
     End Function
 
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+    Friend Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
         Return CType(f.Controls.Find(namn, True)(0), T)
     End Function
 
-    Private Shared Sub Klick(ByVal f As Control, ByVal namn As String)
+    Friend Shared Sub Klick(ByVal f As Control, ByVal namn As String)
         CType(f.Controls.Find(namn, True)(0), Button).PerformClick()
     End Sub
 
     ''' <summary>A step for a modal form of the type: fill runs, then the named button is pressed.</summary>
-    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
+    Friend Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
                    If Not TypeOf f Is T OrElse Not f.Visible Then Return False
@@ -116,6 +116,10 @@ Public Class DalrorioRegisterTests
     ''' while it is shown, then it is closed. A failure in steg is thrown here.
     ''' </summary>
     Private Sub IMeny(ByVal meny As String, ByVal steg As Action(Of Skapa))
+        IMeny(mdi, meny, steg)
+    End Sub
+
+    Friend Shared Sub IMeny(ByVal mdi As DalrorioMDI, ByVal meny As String, ByVal steg As Action(Of Skapa))
         Dim fel As Exception = Nothing
         Dim klar As Boolean = False
         Dim svar As StartDialogsvar = Nothing
