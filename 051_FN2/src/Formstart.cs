@@ -1,9 +1,10 @@
+extern alias oledb;
 using System;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using System.Data.OleDb;
+using oledb::System.Data.OleDb;
 using Microsoft.Win32;
 
 namespace FN2

@@ -1,7 +1,8 @@
+extern alias oledb;
 using System;
 using System.Collections.Generic;
 using System.Configuration;
-using System.Data.OleDb;
+using oledb::System.Data.OleDb;
 using System.IO;
 using System.Net;
 using System.Text;

@@ -1,6 +1,9 @@
 #!/usr/bin/env python3
-# Stand-in for the remote web services the C# bridges call: the HomeQ rental portal (053_HomeQ5)
-# and the e-signing API (010_eavt35). Only the endpoints the clients call; every answer is made
+# Stand-in for the remote web services the C# bridges call: the HomeQ rental portal (053_HomeQ5),
+# the e-signing API (010_eavt35), Fortnox (051_FN2: /token, /3/...) and the statistics service's
+# consumer price index (055 Hämta KPI: POST /kpi; figures posted as {"data": [{"key": ["1980M01"],
+# "values": ["100.00"]}, ...]} are kept, and a query for a base year answers them rebased so that
+# the base year's mean is 100). Only the endpoints the clients call; every answer is made
 # from what was sent (objects are kept in memory and get the next id). GET /_requests lists the
 # requests received, so a test can read back what a client sent.
 # Start: python3 server.py [port]   (default 8780, bound to 127.0.0.1)
@@ -10,7 +13,7 @@ from xml.sax.saxutils import escape
 
 lock = threading.Lock()
 state = {"requests": [], "tokens": {}, "estate": [], "apartment": [], "ad": [], "hq_agreements": [], "requirements": [],
-         "agreements": [], "files": []}
+         "agreements": [], "files": [], "fortnox_tokens": {}, "vouchers": [], "kpi": {}}
 
 
 def next_id(kind):
@@ -153,6 +156,62 @@ class Handler(BaseHTTPRequestHandler):
         state["agreements"].append(agreement)
         return self.reply(201, out(agreement), ctype)
 
+    # --- Fortnox ---------------------------------------------------------------------------
+    def fortnox(self, raw):
+        path = self.path.split("?")[0].rstrip("/")
+        body = self.json_body(raw) or {}
+        if path == "/token" and self.command == "POST":
+            if not body.get("code"):
+                return self.reply(400, {"ErrorInformation": {"message": "code is required"}})
+            token = base64.urlsafe_b64encode(("%s:%d" % (body["code"], len(state["fortnox_tokens"]) + 1)).encode()).decode()
+            state["fortnox_tokens"][token] = body["code"]
+            return self.reply(200, {"token": token})
+        if not re.match(r"Bearer \S+", self.headers.get("Authorization") or ""):
+            return self.reply(401, {"ErrorInformation": {"message": "missing access token"}})
+        rows = [r for v in state["vouchers"] for r in v["VoucherRows"]]
+        if path == "/3/accounts" and self.command == "GET":
+            numbers = sorted({str(r.get("Account")) for r in rows})
+            return self.reply(200, {"Accounts": [{"Number": n} for n in numbers]})
+        if path == "/3/voucherseries" and self.command == "GET":
+            series = sorted({v["VoucherSeries"] for v in state["vouchers"]})
+            return self.reply(200, {"VoucherSeriesCollection": [{"Code": c} for c in series]})
+        if path == "/3/vouchers" and self.command == "GET":
+            return self.reply(200, {"Vouchers": state["vouchers"]})
+        if path == "/3/vouchers" and self.command == "POST":
+            v = body.get("Voucher") if isinstance(body.get("Voucher"), dict) else None
+            if not v or not v.get("VoucherRows") or not v.get("VoucherSeries") or not v.get("TransactionDate"):
+                return self.reply(400, {"ErrorInformation": {"message": "VoucherSeries, TransactionDate and VoucherRows are required"}})
+            debit = sum(float(r.get("Debit") or 0) for r in v["VoucherRows"])
+            credit = sum(float(r.get("Credit") or 0) for r in v["VoucherRows"])
+            if abs(debit - credit) > 0.005:
+                return self.reply(400, {"ErrorInformation": {"message": "the voucher is not balanced"}})
+            v = dict(v)
+            v["VoucherNumber"] = 1 + sum(1 for o in state["vouchers"] if o["VoucherSeries"] == v["VoucherSeries"])
+            state["vouchers"].append(v)
+            return self.reply(201, {"Voucher": v})
+        return self.reply(404, {"ErrorInformation": {"message": path}})
+
+    # --- KPI -------------------------------------------------------------------------------
+    def kpi(self, raw):
+        body = self.json_body(raw) or {}
+        if isinstance(body.get("data"), list):
+            for row in body["data"]:
+                state["kpi"][row["key"][0]] = float(row["values"][0])
+            return self.reply(200, {"count": len(state["kpi"])})
+        try:
+            year = [q for q in body["query"] if q["code"] == "Basår"][0]["selection"]["values"][0]
+        except (KeyError, IndexError, TypeError):
+            return self.reply(400, {"error": "a query with a Basår selection is required"})
+        base = [v for m, v in state["kpi"].items() if m.startswith(year + "M")]
+        if len(base) != 12:
+            return self.reply(404, {"error": "no figures for every month of %s" % year})
+        mean = sum(base) / 12
+        data = [{"key": [m], "values": ["%.2f" % (v * 100 / mean)]} for m, v in sorted(state["kpi"].items())]
+        return self.reply(200, json.dumps({"columns": [{"code": "Tid", "text": "månad", "type": "t"},
+                                                       {"code": "ContentsCode", "text": "KPI, Basår=" + year, "type": "c"}],
+                                           "comments": [], "data": data, "metadata": [{"label": "KPI", "source": "stand-in"}]},
+                                          ensure_ascii=False, separators=(",", ":")))
+
     def handle_any(self):
         raw = self.read_body()
         with lock:
@@ -162,6 +221,10 @@ class Handler(BaseHTTPRequestHandler):
                 return self.homeq(raw)
             if self.path.startswith("/v2/"):
                 return self.esign(raw)
+            if self.path.split("?")[0] == "/kpi" and self.command == "POST":
+                return self.kpi(raw)
+            if self.path.startswith("/3/") or self.path.split("?")[0] == "/token":
+                return self.fortnox(raw)
             return self.reply(404, {"error": "not_found", "description": self.path})
 
     do_GET = do_POST = do_PATCH = do_PUT = handle_any

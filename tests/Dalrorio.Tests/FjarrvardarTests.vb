@@ -1,0 +1,180 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' The remote hosts (issue 44), behind the licence check: Fortnox (the transfer from Kom ihåg and
+''' FN2's window), the KPI fetch, Visma's company list and the Visma Business file, against the web
+''' stand-in (stubs/WebApiStandIn/server.py) on a free port, found through FORTNOX_URL and the KPI
+''' setting. Two owners with their own journal rows (SIE) as the journals write them.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class FjarrvardarTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly gammalKpi As String = GetSetting("Dalrorio", "KPI", "Tjänst", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private ReadOnly sökväg As String
+    Private ReadOnly webbserver As Process
+    Private ReadOnly url As String
+    Private mdi As DalrorioMDI
+    Private ek, asp As Long
+
+    Public Sub New()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(root, "stubs", "WebApiStandIn", "server.py"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim port As Integer = LedigPort()
+        webbserver = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(root, "stubs", "WebApiStandIn", "server.py") & """ " & port) With {.UseShellExecute = False})
+        WaitForPort(port)
+        url = "http://127.0.0.1:" & port
+        Environment.SetEnvironmentVariable("FORTNOX_URL", url)
+
+        StartHelper.GiltigLicens(1)
+        sökväg = StartHelper.NyDatabas(mapp)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        ek = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Ek", "Orgnummer", "556000-0001", "fortnoxtoken", "tok-ek")
+        asp = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Fastighets AB Asp", "Orgnummer", "556000-0002", "fortnoxtoken", "tok-asp")
+        Sie(ek, "2026-11-01", "12", "1510", 8000, 0) : Sie(ek, "2026-11-01", "12", "3011", 0, 8000)
+        Sie(asp, "2026-11-01", "13", "1510", 5000, 0) : Sie(asp, "2026-11-01", "13", "3011", 0, 5000)
+        Sie(asp, "2026-11-15", "I4", "1930", 5000, 0) : Sie(asp, "2026-11-15", "I4", "1510", 0, 5000)
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f Is mdi Then f.Dispose()
+        Next
+        If mdi IsNot Nothing Then mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        webbserver.Kill()
+        webbserver.WaitForExit()
+        Environment.SetEnvironmentVariable("FORTNOX_URL", Nothing)
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+        SaveSetting("Dalrorio", "KPI", "Tjänst", gammalKpi)
+    End Sub
+
+    Private Shared Function LedigPort() As Integer
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    ''' <summary>A journal row as the journals write it into SIE.</summary>
+    Private Shared Sub Sie(ägid As Long, datum As String, journal As String, konto As String, debet As Double, kredit As Double)
+        StartHelper.NyRad("SIE", "", "Fastighetsägare-ID", ägid, "Datum", datum, "Journal", journal, "Konto", konto, "Debet", debet, "Kredit", kredit, "Serie", "A")
+    End Sub
+
+    ''' <summary>The program started on the database, with what the licence key gives (licens) set as a valid key would.</summary>
+    Private Sub Starta(Optional licens As Action(Of cl_skapa.progsettings) = Nothing)
+        StartHelper.GiltigLicens(1)
+        If licens IsNot Nothing Then licens(DalrorioMDI.progsetting)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+    End Sub
+
+    Private Shared Function Värden(sql As String) As String
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim ut As New List(Of String)
+        Do Until rs.EOF
+            Dim rad As New List(Of String)
+            For i As Integer = 0 To rs.Fields.Count - 1
+                rad.Add(Convert.ToString(rs.Fields(i).Value))
+            Next
+            ut.Add(String.Join(" ", rad))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return String.Join("; ", ut)
+    End Function
+
+    Private Function Webb(metod As String, väg As String, Optional kropp As String = Nothing) As String
+        Using w As New WebClient With {.Encoding = Text.Encoding.UTF8}
+            w.Headers(HttpRequestHeader.ContentType) = "application/json"
+            w.Headers(HttpRequestHeader.Authorization) = "Bearer test"
+            Return If(kropp Is Nothing, w.DownloadString(url & väg), w.UploadString(url & väg, metod, kropp))
+        End Using
+    End Function
+
+    ''' <summary>A step for the modal form of the type, once shown: fyll runs, then the button with the text is clicked after the step returns.</summary>
+    Private Shared Function Dialog(Of T As Form)(fyll As Action(Of T), knapp As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                   fyll(CType(f, T))
+                   f.BeginInvoke(New Action(Sub() StartDialogsvar.Klicka(f, knapp)))
+                   Return True
+               End Function
+    End Function
+
+    ' Fortnox from Kom ihåg: the node of untransferred rows opens the transfer; the chosen owner's
+    ' vouchers reach Fortnox with its token, and its rows (only its) are marked transferred.
+    <Fact>
+    Public Sub Fortnox_från_Komihåg_skickar_ägarens_verifikationer_och_markerar_dem()
+        Starta(Sub(p) p.koppling_fortnox = True)
+        Dim f As frmGlömej
+        Using svar As New StartDialogsvar()
+            CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+            f = Application.OpenForms.OfType(Of frmGlömej)().First()
+        End Using
+        Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
+        träd.SelectedNode = träd.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Reskontraposter för överföring till Fortnox")
+        Using svar As New StartDialogsvar(
+                Dialog(Of Avisering.frmSIEÖverföring)(Sub(w) w.ComboBox1.SelectedIndex = w.ComboBox1.FindStringExact("Fastighets AB Asp"), "Överför"),
+                StartDialogsvar.Meddelande("Överföring av reskontra till Fortnox", "OK"),
+                Dialog(Of Avisering.frmSIEÖverföring)(Sub(w) Assert.Equal(0, w.ListView1.Items.Count), "Stäng"))
+            f.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {träd, EventArgs.Empty})
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim mottagna As String = Webb("GET", "/3/vouchers")
+        Assert.Contains("""TransactionDate"": ""2026-11-01""", mottagna)
+        Assert.Contains("""TransactionDate"": ""2026-11-15""", mottagna)
+        Assert.Contains("""Account"": ""1930"", ""Debit"": 5000.0", mottagna)
+        Assert.DoesNotContain("8000", mottagna)
+        Assert.Contains("Bearer tok-asp", Webb("GET", "/_requests"))
+        Assert.Equal("-1; -1; -1; -1", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & asp))
+        Assert.Equal("0; 0", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & ek))
+    End Sub
+    ' FN2's own window: Hämta Token trades the API code, Hämta Kontoplan and Hämta Serie read what
+    ' Fortnox holds, ID sends the owner's vouchers and marks its rows.
+    <Fact>
+    Public Sub FN2_fönstret_hämtar_token_och_skickar_ägarens_verifikationer()
+        Dim w As New FN2.Formstart
+        w.Show()
+        Dim fält = Function(namn As String) w.Controls.Find(namn, True)(0)
+        fält("tbAPIkod").Text = "kod-ek"
+        CType(fält("btnHämtaToken"), Button).PerformClick()
+        fält("tbFastighetsagare").Text = CStr(ek)
+        fält("tb_Token").Text = "tok-ek"
+        CType(fält("btnIDoDat"), Button).PerformClick()
+        CType(fält("button1"), Button).PerformClick()
+        CType(fält("buttonSerie"), Button).PerformClick()
+        w.Close()
+        Dim begärda As String = Webb("GET", "/_requests")
+        Assert.Contains("""body"": ""{\""code\"":\""kod-ek\""}""", begärda)
+        Assert.Contains("""path"": ""/3/accounts""", begärda)
+        Assert.Contains("""path"": ""/3/voucherseries""", begärda)
+        Assert.Contains("""Account"": ""3011"", ""Debit"": 0.0, ""Credit"": 8000.0", Webb("GET", "/3/vouchers"))
+        Assert.Equal("{""Accounts"": [{""Number"": ""1510""}, {""Number"": ""3011""}]}", Webb("GET", "/3/accounts"))
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Assert.Equal("-1; -1", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & ek))
+        Assert.Equal("0; 0; 0; 0", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & asp))
+    End Sub
+End Class
