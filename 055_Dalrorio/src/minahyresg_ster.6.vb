@@ -422,6 +422,7 @@ Partial Public Class minahyresgäster
                     tmp = s1.Substring(ty.IndexOf("[") + 2, 4)
                     tmp1 = s1.Substring(ty.IndexOf("[") + 7, 2)
                     ty = ty.Substring(ty.IndexOf("values"), ty.Length - ty.IndexOf("values"))
+                    tmp3 = ty.IndexOf("[")
                     tmp4 = ty.IndexOf(".")
                     tmp2 = ty.Substring(tmp3 + 2, tmp4 + 2 - (tmp3 + 2))
                     tmp2 = tmp2.Replace(".", ",")

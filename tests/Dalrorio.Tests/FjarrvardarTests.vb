@@ -177,4 +177,29 @@ Public Class FjarrvardarTests
         Assert.Equal("-1; -1", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & ek))
         Assert.Equal("0; 0; 0; 0", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & asp))
     End Sub
+    ' Register > Konsumentprisindex > Hämta KPI: the service's figures for the base years 1980 and
+    ' 2000 land in the KPI table by year (the 2000-based series, read last, is what stays).
+    <Fact>
+    Public Sub Hämta_KPI_sparar_tjänstens_tal_per_år()
+        Dim tal As New List(Of String)
+        For m As Integer = 1 To 12
+            tal.Add("{""key"":[""1980M" & m.ToString("00") & """],""values"":[""100.00""]}")
+            tal.Add("{""key"":[""2000M" & m.ToString("00") & """],""values"":[""250.00""]}")
+        Next
+        tal.AddRange({"{""key"":[""2026M01""],""values"":[""400.00""]}", "{""key"":[""2026M02""],""values"":[""402.50""]}", "{""key"":[""2026M03""],""values"":[""405.00""]}"})
+        Webb("POST", "/kpi", "{""data"":[" & String.Join(",", tal) & "]}")
+        SaveSetting("Dalrorio", "KPI", "Tjänst", url & "/kpi")
+        Starta()
+        Using svar As New StartDialogsvar(Dialog(Of minahyresgäster)(Sub(w) Assert.Equal("Konsumentprisindex", w.Text), "Hämta KPI"),
+                                          Function(w As Form) TypeOf w Is minahyresgäster AndAlso Stäng(w))
+            CType(StartHelper.Medlem(mdi, "Visa_KPI"), MenuItem).PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("1980 40 40 40 40; 2000 100 100 100 100; 2026 160 161 162 0", Värden("SELECT År, Index1, Index2, Index3, Index4 FROM KPI ORDER BY År"))
+    End Sub
+
+    Private Shared Function Stäng(w As Form) As Boolean
+        w.Close()
+        Return True
+    End Function
 End Class
