@@ -357,8 +357,9 @@ namespace VismaKoppling1
                     }    
                 
                     // An exact, case-sensitive match on name. Companies with other names are
-                    // skipped without being opened.
-                    if( företag.Equals(kokomo))
+                    // skipped without being opened; with no company chosen yet (the company
+                    // lists), every company is listed.
+                    if( företag == null || företag.Equals(kokomo))
                 {
                     int major, minor;
 

@@ -202,4 +202,37 @@ Public Class FjarrvardarTests
         w.Close()
         Return True
     End Function
+    ' VismaKoppling1's window, Sök Företag: every company in the accounting program's company
+    ' folder (the ADK stand-in's) is listed, with no company chosen beforehand.
+    <Fact>
+    Public Sub Visma_Sök_företag_listar_företagsmappens_företag()
+        Dim företag As String = Path.Combine(mapp, "Företag")
+        For Each namn As String In {"Björken", "Eken"}
+            Directory.CreateDirectory(Path.Combine(företag, namn))
+            File.WriteAllText(Path.Combine(företag, namn, "ftg.ini"), "ADK_COMPANY_NAME=Fastighets AB " & namn & vbLf)
+        Next
+        Dim nycklar As String() = {"Software\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\SpcsAdm.Exe",
+                                   "Software\Microsoft\Windows\CurrentVersion\App Paths\SpcsAdm.Exe"}
+        Dim gammalt As String = GetSetting("Dalrorio", "Användarinformation", "company", "")
+        SaveSetting("Dalrorio", "Användarinformation", "company", "Förvaltning AB")
+        Try
+            For Each nyckel As String In nycklar
+                Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(nyckel)
+                    k.SetValue("AdkDll", mapp & "/") : k.SetValue("Path", mapp & "/")
+                    k.SetValue("DefaultCompanyPath", företag) : k.SetValue("CommonFiles", företag)
+                End Using
+            Next
+            Dim w As New VismaKoppling1.Formstart
+            w.Show()
+            CType(w.Controls.Find("btnSokForetag", True)(0), Button).PerformClick()
+            Dim lista = CType(w.GetType.GetField("ftg", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(w), ObjectModel.Collection(Of VismaKoppling1.Foretag))
+            w.Close()
+            Assert.Equal({"Fastighets AB Björken", "Fastighets AB Eken"}, lista.Select(Function(f) f.Namn).OrderBy(Function(n) n).ToArray())
+        Finally
+            For Each nyckel As String In nycklar
+                Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(nyckel, False)
+            Next
+            SaveSetting("Dalrorio", "Användarinformation", "company", gammalt)
+        End Try
+    End Sub
 End Class
