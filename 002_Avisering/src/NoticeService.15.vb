@@ -59,9 +59,10 @@ Partial Public Class NoticeService
             rs.Close()
             rs = Nothing
 
-            ' Rows with owner ID -1 match as well. Only the HF value of the first returned row is
-            ' used.
-            sql = "SELECT * FROM Bokföringskonton WHERE ([Fastighetsägare-ID] = " & äg.ID & " OR [Fastighetsägare-ID] = -1);"
+            ' The owner's own row comes first; the common row (owner ID 0, as the first-run
+            ' settings save it, or -1) serves an owner without one. Only the HF value of the first
+            ' returned row is used.
+            sql = "SELECT * FROM Bokföringskonton WHERE ([Fastighetsägare-ID] = " & äg.ID & " OR [Fastighetsägare-ID] = -1 OR [Fastighetsägare-ID] = 0) ORDER BY [Fastighetsägare-ID] DESC;"
             rs = New ADODB.Recordset
             rs.Open(sql, DbConnection, 2, 3)
             If rs.EOF = False Then

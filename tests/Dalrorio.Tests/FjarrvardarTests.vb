@@ -235,4 +235,30 @@ Public Class FjarrvardarTests
             SaveSetting("Dalrorio", "Användarinformation", "company", gammalt)
         End Try
     End Sub
+    ' The Visma Business file (frmSIEÖverföring, Skapa fil), as the journals open it: with the
+    ' owner's Visma_Business row the owner's vouchers are written to <custno>.txt in its folder, the
+    ' voucher counter goes on and the rows are marked.
+    <Fact>
+    Public Sub Visma_Business_fil_skrivs_med_ägarens_verifikationer()
+        Dim ut As String = Path.Combine(mapp, "visma")
+        Directory.CreateDirectory(ut)
+        Starta(Sub(p) p.koppling_vismabusiness = True)
+        StartHelper.NyRad("Visma_Business", "", "Fastighetsägare-ID", asp, "Sökväg", ut, "custno", "K200", "serieno", "B", "verno", 7)
+        Dim visade As New List(Of String)
+        Using svar As New StartDialogsvar(
+                Dialog(Of Avisering.frmSIEÖverföring)(Sub(w) w.ComboBox1.SelectedIndex = w.ComboBox1.FindStringExact("Fastighets AB Asp"), "Skapa fil"),
+                Dialog(Of Avisering.SieForm)(Sub(w) visade.Add(CStr(w.ListBox1.Items(0))), "OK"),
+                Dialog(Of Avisering.frmSIEÖverföring)(Sub(w) Assert.Equal(0, w.ListView1.Items.Count), "Stäng"))
+            Dim avi As New Avisering.Class1 With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting, .progversion = DalrorioMDI.progversion}
+            avi.VisaVismaData(DalrorioMDI.Database_ägarecoll, DalrorioMDI.Database_kontoplan, 0)
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim fil As String = File.ReadAllText(Path.Combine(ut, "K200.txt"), Text.Encoding.GetEncoding("ISO-8859-15"))
+        Assert.Equal(Path.Combine(ut, "K200.txt"), visade(0).Replace("\", "/"))
+        Assert.Contains("H;" & Today.ToString("yyyyMMdd") & ";B;dinafastigheter;", fil)
+        Assert.Contains("L;7;20261101;;B;;Journal 13;3;1510;;;;;;;;;;;5000;", fil)
+        Assert.Contains("L;8;20261115;;B;;Journal I4;3;1930;;;;;;;;;;;5000;", fil)
+        Assert.Equal("9", Värden("SELECT verno FROM Visma_Business"))
+        Assert.Equal("-1; -1; -1; -1", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & asp))
+    End Sub
 End Class
