@@ -341,6 +341,8 @@ Public Class PlannedCostReport
                     zdat1 = zdat1.AddYears(1)
                     tomzsql = zdat1.AddDays(-1)
                 End If
+                repdat.From = fromzsql
+                repdat.Tom = tomzsql
 
                 rest = New Recordset
                 rest.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -372,8 +374,7 @@ Public Class PlannedCostReport
                     Try
                         rpt.Conn = conn
                         rpt.prog = progsettings
-                        ' The report gets today as both ends of its period; the stored or computed
-                        ' period only decides which years get rows.
+                        ' The report gets the stored or computed period of the job.
                         rpt.datum = repdat
                         rpt.progversion = myver
 

@@ -406,17 +406,19 @@ Public Class MovementListReport
                     Dim appdir As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                     Dim parentdir As New System.IO.DirectoryInfo(appdir)
                     appdir = parentdir.Parent.FullName
+                    ' The report's name holds a "/" (In-/Avflyttningslista), which a file name can't.
+                    Dim fil As String = appdir & "\" & Replace(Rs2.Fields("Rapport").Value, "/", "_") & ".pdf"
                     ' först måste vi testa om det finns en fil med det namnet, och i så fall ta bort den
-                    If System.IO.File.Exists(appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf") = True Then
-                        System.IO.File.Delete(appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf")
+                    If System.IO.File.Exists(fil) = True Then
+                        System.IO.File.Delete(fil)
                     End If
-                    pdf.Export(rapp.Document, appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf")
+                    pdf.Export(rapp.Document, fil)
                     ' nu skapas och sparas rapporten där rapparna normalt lagras. Nu måste vi bara maila dokumentet
                     Dim res As String = ""
                     Dim cl As New cl_skapa.Class1
                     cl.Conn = conn
                     cl.progsetting = progsettings
-                    res = cl.SendEmailDirect(appdir & "\" & Rs2.Fields("Rapport").Value & ".pdf", Rs2.Fields("Rapport").Value, Rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & Rs2.Fields("Rapport").Value, False, -1)
+                    res = cl.SendEmailDirect(fil, Rs2.Fields("Rapport").Value, Rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & Rs2.Fields("Rapport").Value, False, -1)
                 ElseIf Rs2.Fields("media").Value = "skriv" And rapp IsNot Nothing Then
                     ' så här skriver man ut
                     rapp.Document.Printer.PrinterName = Rs2.Fields("mottagare").Value

@@ -26,28 +26,30 @@ Public Class RapporterMdiTests
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
         DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Rapport", "Orgnummer", "556000-0001")
+        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Rapport", "Orgnummer", "556000-0001", "epost", "styrelsen@test.local")
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "2000-01-01", "Tom", "____-__-__")
         StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 84000, "Storlek", 50, "From", "2000-01-01", "Tom", "____-__-__")
         Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000, "Månader", 12)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        ' The plug-ins beside the host, as the build copies them beside the program (Rapporter.Plugins.props).
+        ' The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(rot, "055_Dalrorio"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim plugins As String = Path.Combine(Path.GetDirectoryName(GetType(Rapporter.frmRapporter).Assembly.Location), "Rapporter")
-        Directory.CreateDirectory(plugins)
-        For Each dll As String In Directory.GetFiles(Path.Combine(rot, "055_Dalrorio", "src", "bin", "Debug", "Rapporter"), "*.dll")
-            File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
+        For Each värd As Type In {GetType(Rapporter.frmRapporter), GetType(report_manager.Form1)}
+            Dim plugins As String = Path.Combine(Path.GetDirectoryName(värd.Assembly.Location), "Rapporter")
+            Directory.CreateDirectory(plugins)
+            For Each dll As String In Directory.GetFiles(Path.Combine(rot, "055_Dalrorio", "src", "bin", "Debug", "Rapporter"), "*.dll")
+                File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
+            Next
         Next
         mdi = StartHelper.NyMDI()
         Using svar As New StartDialogsvar()
@@ -233,4 +235,96 @@ Public Class RapporterMdiTests
         Assert.Single(System.Text.RegularExpressions.Regex.Matches(text, "Droppande kran").Cast(Of Object)())
         Assert.Contains("Lgh 1001", text)
     End Sub
+
+    ' ---- 38.5: automatic reports made from Rapporter, run and mailed by the report agent (056) ----
+
+    ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
+    Private Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
+        Using svar As New DialogAnswerer
+            Del(Of Button)(frm, "Button6").PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_MailsTheReportsScheduledFromRapporter_WithTheContractsFigures()
+        ' Skapa automatisk rapport shows only with progsettings.autorapporter, which nothing in the program sets (README).
+        DalrorioMDI.progsetting.autorapporter = True
+        ' A tenant moves into Lgh 1002 this month (the month the schedules report on).
+        Dim inflytt As String = Today.ToString("yyyy-MM-01")
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Inflyttare", "Personnummer", "19900101-0000")
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", 2, "Hyresgäst-ID", hg, "Avtalsnr", "A-2", "Fromdatum", inflytt, "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", inflytt, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 84000, "Månader", 12)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 84000, "Fromdatum", inflytt, "Tomdatum", "____-__-__")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        For Each namn As String In {"Debiteringslista (Specifik)", "In-/Avflyttningslista"}
+            Dim sel As Control = Välj(frm, namn)
+            CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+            Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+            If namn.StartsWith("In-") Then CType(sel.Controls.Find("from", True)(0), DateTimePicker).Value = CDate(inflytt)
+            Schemalägg(frm)
+        Next
+        Dim rader As New List(Of String)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Rapport, mottagare FROM AutoGenRapporter ORDER BY [Auto-ID]", DalrorioMDI.connobj, 2, 3)
+        Do Until rs.EOF
+            rader.Add(rs.Fields("Rapport").Value & ":" & rs.Fields("mottagare").Value)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Assert.Equal({"Debiteringslista (Specifik):styrelsen@test.local", "In-/Avflyttningslista:styrelsen@test.local"}, rader.ToArray())
+        ' Their time comes; the mail server of the settings is a local sink.
+        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
+        Dim port As Integer = New Random().Next(20000, 40000)
+        StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
+        Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim mottaget As New System.Text.StringBuilder
+        Dim läs As DataReceivedEventHandler = Sub(o, e)
+                                                    SyncLock mottaget
+                                                        mottaget.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+        AddHandler sink.OutputDataReceived, läs
+        AddHandler sink.ErrorDataReceived, läs
+        sink.BeginOutputReadLine()
+        sink.BeginErrorReadLine()
+        Dim förraAvs As String = GetSetting("Dalrorio", "Minaobjekt", "epost", "")
+        Try
+            WaitForPort(port)
+            SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
+            ' The agent behind its licence check (the settings a valid key gives), on the program's database.
+            Using agent As New report_manager.Form1
+                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1}
+                agent.GetType().GetField("progsetting", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(agent, prog)
+                agent.GetType().GetMethod("ÖppnaDatabas", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
+                agent.GetType().GetMethod("KörRapporter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
+                Dim logg As List(Of String) = Del(Of ListView)(agent, "ListView2").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
+                Assert.Contains("Debiteringslista (Specifik): rapporten är uttagen.", logg)
+                Assert.Contains("In-/Avflyttningslista: rapporten är uttagen.", logg)
+            End Using
+            Dim until As Date = Now.AddSeconds(20)
+            While System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count < 2 AndAlso Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count)
+            ' Each plug-in writes the mailed PDF beside its own DLL.
+            Dim deb As String = PdfText(Path.Combine(Pluginmapp("RptDeblistaYear"), "Debiteringslista (Specifik).pdf"))
+            Assert.Matches("Lgh 1001\s+Eva Hyresgäst\s+8[  ]000 kr", deb)      ' the month of 96 000 a year
+            Assert.Matches("Lgh 1002\s+Olle Inflyttare\s+7[  ]000 kr", deb)    ' and of 84 000 a year
+            Assert.Matches("Summa fastighet:\s+15[  ]000 kr", deb)
+            Assert.Contains("Olle Inflyttare", PdfText(Path.Combine(Pluginmapp("RptUtflInfl"), "In-_Avflyttningslista.pdf")))
+        Finally
+            SaveSetting("Dalrorio", "Minaobjekt", "epost", förraAvs)
+            If Not sink.HasExited Then sink.Kill()
+        End Try
+    End Sub
+
+    Private Shared Function Pluginmapp(ByVal namn As String) As String
+        Return Path.GetDirectoryName(AppDomain.CurrentDomain.GetAssemblies().First(Function(a) a.GetName().Name = namn).Location)
+    End Function
+
+    Private Shared Function Inkommet(ByVal sb As System.Text.StringBuilder) As String
+        SyncLock sb
+            Return sb.ToString()
+        End SyncLock
+    End Function
 End Class
