@@ -426,6 +426,13 @@ Partial Public Class frmFel
         ' ArgumentOutOfRangeException.
         ComboBoxEx1.SelectedIndex = progsetting.intresseportal_tomgräns
 
+        ' The wizard starts on PanelEx3 (fetch and settings), as the back path leaves it.
+        Panel_Texter.Visible = False
+        Panel_Import.Visible = False
+        Panel_export1.Visible = False
+        PanelEx3.Visible = True
+        currpanel = PanelEx3
+
     End Sub
 
 #Region "Grupper och detaljposter"

@@ -266,7 +266,7 @@ Partial Public Class Form1
         End Try
         'Kontrollera att det inte finns några nya åtgärder eller felanmälningar att hämta i mobil-appen först
         'Åtgärder: -newly created or updated in app, do not import
-        Proc = "SELECT * FROM Mobilinfo_Åtgärder WHERE [Kund-ID] = " & progsetting.mobilinfo_kundid & " AND (SkapadFrånMobil = -1 OR UppdateradIMobil = -1);"
+        Proc = "SELECT * FROM Mobilinfo_Åtgärder WHERE [Kund-ID] = " & kundid & " AND (SkapadFrånMobil = -1 OR UppdateradIMobil = -1);"
         drMob = ÖppnaSQLTabell(testconn, Proc)
 
         If drMob.HasRows Then
@@ -290,7 +290,7 @@ Partial Public Class Form1
         drMob.Dispose()
 
         'Felanmälningar: -newly created or updated in app, do not import
-        Proc = "SELECT * FROM Mobilinfo_Felanmälningar WHERE [Kund-ID] = " & progsetting.mobilinfo_kundid & " AND (SkapadFrånMobilInfo = -1 OR UppdateradIMobil = -1);"
+        Proc = "SELECT * FROM Mobilinfo_Felanmälningar WHERE [Kund-ID] = " & kundid & " AND (SkapadFrånMobilInfo = -1 OR UppdateradIMobil = -1);"
         drMob = ÖppnaSQLTabell(testconn, Proc)
         If drMob.HasRows Then
             Cursor = Cursors.Default

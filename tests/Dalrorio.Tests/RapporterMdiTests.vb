@@ -19,6 +19,7 @@ Public Class RapporterMdiTests
     Private ReadOnly mapp As String = NewTempFolder()
     Private ReadOnly mdi As DalrorioMDI
     Private ReadOnly öppnade As New List(Of Form)
+    Private portalprocess As Process
 
     Public Sub New()
         StartHelper.GiltigLicens(1)
@@ -58,6 +59,7 @@ Public Class RapporterMdiTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If portalprocess IsNot Nothing AndAlso Not portalprocess.HasExited Then portalprocess.Kill()
         For Each f As Form In öppnade
             f.Dispose()
         Next
@@ -274,7 +276,7 @@ Public Class RapporterMdiTests
         Assert.Equal({"Debiteringslista (Specifik):styrelsen@test.local", "In-/Avflyttningslista:styrelsen@test.local"}, rader.ToArray())
         ' Their time comes; the mail server of the settings is a local sink.
         DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
-        Dim port As Integer = New Random().Next(20000, 40000)
+        Dim port As Integer = FriPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
         Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Dim mottaget As New System.Text.StringBuilder
@@ -315,6 +317,120 @@ Public Class RapporterMdiTests
         Finally
             SaveSetting("Dalrorio", "Minaobjekt", "epost", förraAvs)
             If Not sink.HasExited Then sink.Kill()
+        End Try
+    End Sub
+
+    ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
+
+    ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
+    Private Function Portal(ByVal sql As String()) As String
+        Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py"))
+            rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim port As Integer = FriPort()
+        portalprocess = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """") With {.UseShellExecute = False})
+        WaitForPort(port)
+        Using c As New System.Data.SqlClient.SqlConnection("server=127.0.0.1," & port & ";uid=test;pwd=test;database=garlalio")
+            c.Open()
+            For Each q As String In sql
+                Call New System.Data.SqlClient.SqlCommand(q, c).ExecuteNonQuery()
+            Next
+        End Using
+        Return "127.0.0.1," & port
+    End Function
+
+    Private Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
+        Using c As New System.Data.SqlClient.SqlConnection("server=" & server & ";uid=test;pwd=test;database=garlalio")
+            c.Open()
+            Return CInt(New System.Data.SqlClient.SqlCommand(sql, c).ExecuteScalar())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Intresse_FromTheMenu_StartsOnItsFirstStep_AndImportsTheApplications()
+        Dim server As String = Portal({"CREATE TABLE Intresse_Kunder (KundID INTEGER, Password TEXT, AntalKolumner TEXT, visapul INTEGER, pultext TEXT, Rubriker TEXT, Välkomsttxt TEXT, Avsluttxt TEXT)",
+                                       "INSERT INTO Intresse_Kunder (KundID, Password) VALUES (4711, 'hemligt')",
+                                       "CREATE TABLE Intresse_Kö ([KÖ-ID] INTEGER PRIMARY KEY, KundID INTEGER, Datum TEXT, Allt TEXT)",
+                                       "INSERT INTO Intresse_Kö (KundID, Datum, Allt) VALUES (4711, '2026-12-01', 'Cecilia;Ceder;900303-3456;cecilia@example.se;Bostad')"})
+        Dim förra As String = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "")
+        SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & server & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
+        Dim sort As Integer = 0
+        For Each fält As String In {"Sökande förnamn", "Sökande efternamn", "Sökande personnummer", "e-post", "Önskemål"}
+            sort += 1
+            StartHelper.NyRad("Intressefält", "Fält-ID", "Label", fält, "Synlig", -1, "Gruppering", 1, "Sortering", sort, "Typ", "Text")
+        Next
+        ' The customer number and password as the wizard's settings save them.
+        DalrorioMDI.progsetting.intresseportal_kundid = "4711"
+        DalrorioMDI.progsetting.intresseportal_password = "hemligt"
+        DalrorioMDI.progsetting.Save(DalrorioMDI.connobj)
+        Try
+            Dim start As String = ""
+            Using skapa As New FormDriver("Skapa", Nothing)
+                Using guide As New FormDriver("frmFel", Nothing,
+                        Function(f)
+                            start = Del(Of Control)(f, "PanelEx3").Visible & ":" & Del(Of Control)(f, "Panel_Texter").Visible & ":" & (Del(Of Object)(f, "currpanel") Is Del(Of Control)(f, "PanelEx3")) & ":" & Del(Of Control)(f, "ButtonX9").Enabled
+                            Return Klick(f, "ButtonX9")    ' log in and fetch
+                        End Function,
+                        Function(f) Klick(f, "ButtonX8"),
+                        Function(f) Klick(f, "Button_Nästa"))
+                    Del(Of MenuItem)(mdi, "Menu_Webintresse").PerformClick()
+                    Assert.Null(guide.Failure)
+                    ' The wizard opened on its first step, PanelEx3 (log in and fetch), with its log-in button on.
+                    Assert.Equal("True:False:True:True", start)
+                    Assert.Contains("1 intresseanmälningar sparades.", guide.Texts.Concat(skapa.Texts))
+                End Using
+            End Using
+            Dim rs As New ADODB.Recordset
+            rs.Open("SELECT Hyresgäster.Namn FROM Sökande INNER JOIN Hyresgäster ON Sökande.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]", DalrorioMDI.connobj, 2, 3)
+            Assert.Equal("Cecilia Ceder", rs.Fields(0).Value)
+            rs.Close()
+            Assert.Equal(0, Portalrader(server, "SELECT COUNT(*) FROM Intresse_Kö"))
+        Finally
+            SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", förra)
+        End Try
+    End Sub
+
+    Private Shared Function FriPort() As Integer
+        Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    Private Shared Function Klick(ByVal f As Form, ByVal namn As String) As Boolean
+        Del(Of Button)(f, namn).PerformClick()
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub ExportMobilinfo_AnUnfetchedActionInTheApp_StopsTheExport_AndTheRowStays()
+        Dim server As String = Portal({"CREATE TABLE Mobilinfo_Kunder (KundID INTEGER, Användare TEXT, Lösenord TEXT)",
+                                       "INSERT INTO Mobilinfo_Kunder (KundID, Användare, Lösenord) VALUES (77, 'mobil', 'hemligt')",
+                                       "CREATE TABLE Mobilinfo_Åtgärder ([ÖverKund-ID] INTEGER, [Kund-ID] INTEGER, Beskrivning TEXT, SkapadFrånMobil INTEGER, UppdateradIMobil INTEGER)",
+                                       "INSERT INTO Mobilinfo_Åtgärder ([ÖverKund-ID], [Kund-ID], Beskrivning, SkapadFrånMobil, UppdateradIMobil) VALUES (77, 77, 'Bytt lampa i appen', -1, 0)",
+                                       "CREATE TABLE Mobilinfo_Felanmälningar ([ÖverKund-ID] INTEGER, [Kund-ID] INTEGER, SkapadFrånMobilInfo INTEGER, UppdateradIMobil INTEGER)"})
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_MOBILHOST")
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", server)
+        Try
+            Using f As New export_mobilinfo.Form1
+                ' Behind its licence check: the settings a valid key gives, the database, and the customer id, user and
+                ' password that ÖppnaDatabas reads from Settings.
+                Dim sätt = Sub(namn As String, v As Object) f.GetType().GetField(namn, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, v)
+                sätt("progsetting", New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000})
+                sätt("logg", New Collection)
+                sätt("conn", DalrorioMDI.connobj)
+                sätt("kundid", 77L)
+                sätt("user", "mobil")
+                sätt("passw", "hemligt")
+                Assert.False(CBool(f.GetType().GetMethod("Kollaåtgärder", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)))
+                Dim logg As List(Of String) = Del(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
+                Assert.Contains("Det finns nya eller uppdaterade åtgärder som inte är hämtade.", logg)
+            End Using
+            Assert.Equal(1, Portalrader(server, "SELECT COUNT(*) FROM Mobilinfo_Åtgärder"))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", förra)
         End Try
     End Sub
 
