@@ -19,6 +19,7 @@ Public Class RapporterMdiTests
     Private ReadOnly mapp As String = NewTempFolder()
     Private ReadOnly mdi As DalrorioMDI
     Private ReadOnly öppnade As New List(Of Form)
+    Private portalprocess As Process
 
     Public Sub New()
         StartHelper.GiltigLicens(1)
@@ -26,28 +27,30 @@ Public Class RapporterMdiTests
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
         DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Rapport", "Orgnummer", "556000-0001")
+        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Rapport", "Orgnummer", "556000-0001", "epost", "styrelsen@test.local")
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "2000-01-01", "Tom", "____-__-__")
         StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 84000, "Storlek", 50, "From", "2000-01-01", "Tom", "____-__-__")
         Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000, "Månader", 12)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        ' The plug-ins beside the host, as the build copies them beside the program (Rapporter.Plugins.props).
+        ' The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(rot, "055_Dalrorio"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim plugins As String = Path.Combine(Path.GetDirectoryName(GetType(Rapporter.frmRapporter).Assembly.Location), "Rapporter")
-        Directory.CreateDirectory(plugins)
-        For Each dll As String In Directory.GetFiles(Path.Combine(rot, "055_Dalrorio", "src", "bin", "Debug", "Rapporter"), "*.dll")
-            File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
+        For Each värd As Type In {GetType(Rapporter.frmRapporter), GetType(report_manager.Form1)}
+            Dim plugins As String = Path.Combine(Path.GetDirectoryName(värd.Assembly.Location), "Rapporter")
+            Directory.CreateDirectory(plugins)
+            For Each dll As String In Directory.GetFiles(Path.Combine(rot, "055_Dalrorio", "src", "bin", "Debug", "Rapporter"), "*.dll")
+                File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
+            Next
         Next
         mdi = StartHelper.NyMDI()
         Using svar As New StartDialogsvar()
@@ -56,6 +59,7 @@ Public Class RapporterMdiTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If portalprocess IsNot Nothing AndAlso Not portalprocess.HasExited Then portalprocess.Kill()
         For Each f As Form In öppnade
             f.Dispose()
         Next
@@ -233,4 +237,210 @@ Public Class RapporterMdiTests
         Assert.Single(System.Text.RegularExpressions.Regex.Matches(text, "Droppande kran").Cast(Of Object)())
         Assert.Contains("Lgh 1001", text)
     End Sub
+
+    ' ---- 38.5: automatic reports made from Rapporter, run and mailed by the report agent (056) ----
+
+    ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
+    Private Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
+        Using svar As New DialogAnswerer
+            Del(Of Button)(frm, "Button6").PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_MailsTheReportsScheduledFromRapporter_WithTheContractsFigures()
+        ' Skapa automatisk rapport shows only with progsettings.autorapporter, which nothing in the program sets (README).
+        DalrorioMDI.progsetting.autorapporter = True
+        ' A tenant moves into Lgh 1002 this month (the month the schedules report on).
+        Dim inflytt As String = Today.ToString("yyyy-MM-01")
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Inflyttare", "Personnummer", "19900101-0000")
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", 2, "Hyresgäst-ID", hg, "Avtalsnr", "A-2", "Fromdatum", inflytt, "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", inflytt, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 84000, "Månader", 12)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 84000, "Fromdatum", inflytt, "Tomdatum", "____-__-__")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        For Each namn As String In {"Debiteringslista (Specifik)", "In-/Avflyttningslista"}
+            Dim sel As Control = Välj(frm, namn)
+            CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+            Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+            If namn.StartsWith("In-") Then CType(sel.Controls.Find("from", True)(0), DateTimePicker).Value = CDate(inflytt)
+            Schemalägg(frm)
+        Next
+        Dim rader As New List(Of String)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Rapport, mottagare FROM AutoGenRapporter ORDER BY [Auto-ID]", DalrorioMDI.connobj, 2, 3)
+        Do Until rs.EOF
+            rader.Add(rs.Fields("Rapport").Value & ":" & rs.Fields("mottagare").Value)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Assert.Equal({"Debiteringslista (Specifik):styrelsen@test.local", "In-/Avflyttningslista:styrelsen@test.local"}, rader.ToArray())
+        ' Their time comes; the mail server of the settings is a local sink.
+        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
+        Dim port As Integer = FriPort()
+        StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
+        Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim mottaget As New System.Text.StringBuilder
+        Dim läs As DataReceivedEventHandler = Sub(o, e)
+                                                    SyncLock mottaget
+                                                        mottaget.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+        AddHandler sink.OutputDataReceived, läs
+        AddHandler sink.ErrorDataReceived, läs
+        sink.BeginOutputReadLine()
+        sink.BeginErrorReadLine()
+        Dim förraAvs As String = GetSetting("Dalrorio", "Minaobjekt", "epost", "")
+        Try
+            WaitForPort(port)
+            SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
+            ' The agent behind its licence check (the settings a valid key gives), on the program's database.
+            Using agent As New report_manager.Form1
+                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1}
+                agent.GetType().GetField("progsetting", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(agent, prog)
+                agent.GetType().GetMethod("ÖppnaDatabas", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
+                agent.GetType().GetMethod("KörRapporter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
+                Dim logg As List(Of String) = Del(Of ListView)(agent, "ListView2").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
+                Assert.Contains("Debiteringslista (Specifik): rapporten är uttagen.", logg)
+                Assert.Contains("In-/Avflyttningslista: rapporten är uttagen.", logg)
+            End Using
+            Dim until As Date = Now.AddSeconds(20)
+            While System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count < 2 AndAlso Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count)
+            ' Each plug-in writes the mailed PDF beside its own DLL.
+            Dim deb As String = PdfText(Path.Combine(Pluginmapp("RptDeblistaYear"), "Debiteringslista (Specifik).pdf"))
+            Assert.Matches("Lgh 1001\s+Eva Hyresgäst\s+8[  ]000 kr", deb)      ' the month of 96 000 a year
+            Assert.Matches("Lgh 1002\s+Olle Inflyttare\s+7[  ]000 kr", deb)    ' and of 84 000 a year
+            Assert.Matches("Summa fastighet:\s+15[  ]000 kr", deb)
+            Assert.Contains("Olle Inflyttare", PdfText(Path.Combine(Pluginmapp("RptUtflInfl"), "In-_Avflyttningslista.pdf")))
+        Finally
+            SaveSetting("Dalrorio", "Minaobjekt", "epost", förraAvs)
+            If Not sink.HasExited Then sink.Kill()
+        End Try
+    End Sub
+
+    ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
+
+    ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
+    Private Function Portal(ByVal sql As String()) As String
+        Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py"))
+            rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim port As Integer = FriPort()
+        portalprocess = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """") With {.UseShellExecute = False})
+        WaitForPort(port)
+        Using c As New System.Data.SqlClient.SqlConnection("server=127.0.0.1," & port & ";uid=test;pwd=test;database=garlalio")
+            c.Open()
+            For Each q As String In sql
+                Call New System.Data.SqlClient.SqlCommand(q, c).ExecuteNonQuery()
+            Next
+        End Using
+        Return "127.0.0.1," & port
+    End Function
+
+    Private Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
+        Using c As New System.Data.SqlClient.SqlConnection("server=" & server & ";uid=test;pwd=test;database=garlalio")
+            c.Open()
+            Return CInt(New System.Data.SqlClient.SqlCommand(sql, c).ExecuteScalar())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Intresse_FromTheMenu_StartsOnItsFirstStep_AndImportsTheApplications()
+        Dim server As String = Portal({"CREATE TABLE Intresse_Kunder (KundID INTEGER, Password TEXT, AntalKolumner TEXT, visapul INTEGER, pultext TEXT, Rubriker TEXT, Välkomsttxt TEXT, Avsluttxt TEXT)",
+                                       "INSERT INTO Intresse_Kunder (KundID, Password) VALUES (4711, 'hemligt')",
+                                       "CREATE TABLE Intresse_Kö ([KÖ-ID] INTEGER PRIMARY KEY, KundID INTEGER, Datum TEXT, Allt TEXT)",
+                                       "INSERT INTO Intresse_Kö (KundID, Datum, Allt) VALUES (4711, '2026-12-01', 'Cecilia;Ceder;900303-3456;cecilia@example.se;Bostad')"})
+        Dim förra As String = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "")
+        SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & server & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
+        Dim sort As Integer = 0
+        For Each fält As String In {"Sökande förnamn", "Sökande efternamn", "Sökande personnummer", "e-post", "Önskemål"}
+            sort += 1
+            StartHelper.NyRad("Intressefält", "Fält-ID", "Label", fält, "Synlig", -1, "Gruppering", 1, "Sortering", sort, "Typ", "Text")
+        Next
+        ' The customer number and password as the wizard's settings save them.
+        DalrorioMDI.progsetting.intresseportal_kundid = "4711"
+        DalrorioMDI.progsetting.intresseportal_password = "hemligt"
+        DalrorioMDI.progsetting.Save(DalrorioMDI.connobj)
+        Try
+            Dim start As String = ""
+            Using skapa As New FormDriver("Skapa", Nothing)
+                Using guide As New FormDriver("frmFel", Nothing,
+                        Function(f)
+                            start = Del(Of Control)(f, "PanelEx3").Visible & ":" & Del(Of Control)(f, "Panel_Texter").Visible & ":" & (Del(Of Object)(f, "currpanel") Is Del(Of Control)(f, "PanelEx3")) & ":" & Del(Of Control)(f, "ButtonX9").Enabled
+                            Return Klick(f, "ButtonX9")    ' log in and fetch
+                        End Function,
+                        Function(f) Klick(f, "ButtonX8"),
+                        Function(f) Klick(f, "Button_Nästa"))
+                    Del(Of MenuItem)(mdi, "Menu_Webintresse").PerformClick()
+                    Assert.Null(guide.Failure)
+                    ' The wizard opened on its first step, PanelEx3 (log in and fetch), with its log-in button on.
+                    Assert.Equal("True:False:True:True", start)
+                    Assert.Contains("1 intresseanmälningar sparades.", guide.Texts.Concat(skapa.Texts))
+                End Using
+            End Using
+            Dim rs As New ADODB.Recordset
+            rs.Open("SELECT Hyresgäster.Namn FROM Sökande INNER JOIN Hyresgäster ON Sökande.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]", DalrorioMDI.connobj, 2, 3)
+            Assert.Equal("Cecilia Ceder", rs.Fields(0).Value)
+            rs.Close()
+            Assert.Equal(0, Portalrader(server, "SELECT COUNT(*) FROM Intresse_Kö"))
+        Finally
+            SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", förra)
+        End Try
+    End Sub
+
+    Private Shared Function FriPort() As Integer
+        Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    Private Shared Function Klick(ByVal f As Form, ByVal namn As String) As Boolean
+        Del(Of Button)(f, namn).PerformClick()
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub ExportMobilinfo_AnUnfetchedActionInTheApp_StopsTheExport_AndTheRowStays()
+        Dim server As String = Portal({"CREATE TABLE Mobilinfo_Kunder (KundID INTEGER, Användare TEXT, Lösenord TEXT)",
+                                       "INSERT INTO Mobilinfo_Kunder (KundID, Användare, Lösenord) VALUES (77, 'mobil', 'hemligt')",
+                                       "CREATE TABLE Mobilinfo_Åtgärder ([ÖverKund-ID] INTEGER, [Kund-ID] INTEGER, Beskrivning TEXT, SkapadFrånMobil INTEGER, UppdateradIMobil INTEGER)",
+                                       "INSERT INTO Mobilinfo_Åtgärder ([ÖverKund-ID], [Kund-ID], Beskrivning, SkapadFrånMobil, UppdateradIMobil) VALUES (77, 77, 'Bytt lampa i appen', -1, 0)",
+                                       "CREATE TABLE Mobilinfo_Felanmälningar ([ÖverKund-ID] INTEGER, [Kund-ID] INTEGER, SkapadFrånMobilInfo INTEGER, UppdateradIMobil INTEGER)"})
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_MOBILHOST")
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", server)
+        Try
+            Using f As New export_mobilinfo.Form1
+                ' Behind its licence check: the settings a valid key gives, the database, and the customer id, user and
+                ' password that ÖppnaDatabas reads from Settings.
+                Dim sätt = Sub(namn As String, v As Object) f.GetType().GetField(namn, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, v)
+                sätt("progsetting", New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000})
+                sätt("logg", New Collection)
+                sätt("conn", DalrorioMDI.connobj)
+                sätt("kundid", 77L)
+                sätt("user", "mobil")
+                sätt("passw", "hemligt")
+                Assert.False(CBool(f.GetType().GetMethod("Kollaåtgärder", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)))
+                Dim logg As List(Of String) = Del(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
+                Assert.Contains("Det finns nya eller uppdaterade åtgärder som inte är hämtade.", logg)
+            End Using
+            Assert.Equal(1, Portalrader(server, "SELECT COUNT(*) FROM Mobilinfo_Åtgärder"))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", förra)
+        End Try
+    End Sub
+
+    Private Shared Function Pluginmapp(ByVal namn As String) As String
+        Return Path.GetDirectoryName(AppDomain.CurrentDomain.GetAssemblies().First(Function(a) a.GetName().Name = namn).Location)
+    End Function
+
+    Private Shared Function Inkommet(ByVal sb As System.Text.StringBuilder) As String
+        SyncLock sb
+            Return sb.ToString()
+        End SyncLock
+    End Function
 End Class
