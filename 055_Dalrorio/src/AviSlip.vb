@@ -10,13 +10,15 @@ Module AviSlip
                          ByVal aviadress As TextBox, ByVal datum As Label, ByVal ffdatum As Label, ByVal avinr As Label, ByVal period As Label,
                          ByVal Avitext As TextBox, ByVal Avibelopp As TextBox, ByVal meddelande As TextBox, ByVal betalare As Label,
                          ByVal slipnr As Label, ByVal slipff As Label, ByVal slipbelopp As Label, ByVal objekt As Label, ByVal objektperiod As Label,
-                         ByVal ägarrader As Label()) As Double
+                         ByVal ägarrader As Label(), ByVal hyresgäst As Label) As Double
         Dim nl As String = vbCrLf
         Dim belopp As Double = 0
         Dim dff As New dffuncs
         Dim namn As String = dff.GetAviadress(a.avtal)
         If namn = "" Then namn = a.hyresgäst.Namn
         aviadress.Text = namn & nl & a.Adress.Adress & nl & a.Adress.Postnr & " " & a.Adress.Ort
+        aviadress.Visible = True
+        hyresgäst.Text = a.hyresgäst.Namn
         betalare.Text = aviadress.Text
         datum.Text = Today.ToString("yyyy-MM-dd")
         ffdatum.Text = a.ffdatum

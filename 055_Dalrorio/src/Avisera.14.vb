@@ -224,7 +224,12 @@ Partial Public Class Avisera
                 Dim lvi As ListViewItem = ListView1.Items.Add(If(a.hyresgäst Is Nothing, "", a.hyresgäst.Namn))
                 lvi.SubItems.Add(If(a.hyresobjekt Is Nothing, "", a.hyresobjekt.Namn))
                 lvi.SubItems.Add(a.from & " - " & a.tom)
-                lvi.SubItems.Add(Format(a.belopp, "0.00"))
+                ' The notice's amount as it is saved (its rows with VAT): a.belopp is not set before saving.
+                Dim summa As Double = 0
+                For Each r As avirad In a.avirader
+                    summa += r.belopp + r.moms
+                Next
+                lvi.SubItems.Add(Format(summa, "0.00"))
                 lvi.Tag = a
                 If coll Is nollaavier Then lvi.ForeColor = System.Drawing.Color.Red
             Next

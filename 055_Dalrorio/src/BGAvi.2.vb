@@ -74,6 +74,7 @@ Partial Public Class BGAvi
         Else
 
         End If
+        FyllAvi()
     End Sub
 
 

@@ -33,9 +33,10 @@ Partial Public Class BGAvi
         done = False
     End Sub
 
-    Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
+    ' Called at the end of PageHeader_Format: the header's values are set before it prints, the body's and slip's with them.
+    Private Sub FyllAvi()
         bel = AviSlip.Fyll(curravi, currpåm, currkrav, Label, aviadress, datum, ffdatum, avinr, period, Avitext, Avibelopp, TextBox, Label33,
-                           Label25, Label26, Label27, Label29, Label30, New GrapeCity.ActiveReports.SectionReportModel.Label() {Label4, Label5, Label6, Label8, Label9, Label10, Label11, Label13, Label16, Label17, Label34})
+                           Label25, Label26, Label27, Label29, Label30, New GrapeCity.ActiveReports.SectionReportModel.Label() {Label4, Label5, Label6, Label8, Label9, Label10, Label11, Label13, Label16, Label17, Label34}, Label19)
     End Sub
 
     Private Sub PageFooter_Format(ByVal sender As Object, ByVal e As EventArgs) Handles PageFooter.Format

@@ -43,11 +43,9 @@ Partial Public Class PGAvi
         Label32.Visible = DalrorioMDI.progsetting.header = 1
         Label32.Text = curravi.hyresobjekt.Fastighet.Ägare.Namn
         If rubrik <> "" Then Label.Text = rubrik
-    End Sub
-
-    Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
+        ' The header's values (date, recipient, due date, number) are filled before the header prints.
         bel = AviSlip.Fyll(curravi, currpåm, currkrav, Label, aviadress, datum, ffdatum, avinr, period, Avitext, Avibelopp, TextBox, Label33,
-                           Label25, Label26, Label27, Label29, Label30, New GrapeCity.ActiveReports.SectionReportModel.Label() {Label4, Label5, Label6, Label8, Label9, Label10, Label11, Label13, Label16, Label17, Label34})
+                           Label25, Label26, Label27, Label29, Label30, New GrapeCity.ActiveReports.SectionReportModel.Label() {Label4, Label5, Label6, Label8, Label9, Label10, Label11, Label13, Label16, Label17, Label34}, Label19)
     End Sub
 
     Private Sub PageFooter_Format(ByVal sender As Object, ByVal e As EventArgs) Handles PageFooter.Format

@@ -520,6 +520,8 @@ Partial Public Class PGAvi2
         Else
 
         End If
+        ' The body's formatting also fills the header's values (date, recipient, due date, number): done here before the header prints.
+        Detail_Format(sender, e)
 
     End Sub
 

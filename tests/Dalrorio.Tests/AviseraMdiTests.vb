@@ -1,0 +1,196 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+Imports System.Net
+Imports System.Net.Sockets
+
+''' <summary>
+''' Issue 39, behind the licence check: one owner (Bg and Pg), one property, two rental objects, two tenants (one
+''' taking notices by e-mail), two agreements (bankgiro OCR 96 000 a year, plusgiro OCR 74 400 a year); each job
+''' opened from the MDI's toolbar, menu or Kom ihåg as the user opens it.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class AviseraMdiTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private mdi As DalrorioMDI
+    Private sökväg As String
+    Private avt1, avt2 As Long
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f Is mdi Then f.Dispose()
+        Next
+        If mdi IsNot Nothing Then mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
+
+    Private Shared Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+        Return v
+    End Function
+
+    Private Shared Function Knapp(ByVal f As Form, ByVal namn As String) As Button
+        Return CType(StartHelper.Medlem(f, namn), Button)
+    End Function
+
+    ''' <summary>The database with the two agreements, then the program started on it.</summary>
+    Private Sub Starta(Optional ByVal skapaData As Boolean = True)
+        StartHelper.GiltigLicens(1)
+        If skapaData Then
+            sökväg = StartHelper.NyDatabas(mapp)
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
+            Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
+            Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+            Dim ho1 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+            Dim ho2 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+            ' The e-mail tenant as the tenant dialog saves it ("e-post avisering" ticked).
+            Dim hg1 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000", "epost", "eva@hyresgast.test", "Skickaavipåepost", -1)
+            Dim hg2 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Hyresgäst", "Personnummer", "19800101-0000")
+            avt1 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho1, "Hyresgäst-ID", hg1, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+            StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            avt2 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "pgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+            StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt2, "Belopp", 74400, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            DalrorioMDI.connobj.Close()
+            DalrorioMDI.connobj = Nothing
+        End If
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+    End Sub
+
+    ''' <summary>The program closed and started again on the same database (a restart).</summary>
+    Private Sub Omstart()
+        mdi.Dispose()
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        Starta(False)
+    End Sub
+
+    ''' <summary>
+    ''' Opens a modal window the way the user does (öppna: the toolbar/menu/Kom ihåg click, which blocks in ShowDialog),
+    ''' runs kör on it once it shows, then closes it. Dialogs it opens are answered by the given steps.
+    ''' </summary>
+    Private Shared Function Modal(Of T As Form)(ByVal öppna As Action, ByVal kör As Action(Of T), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Dim fel As Exception = Nothing
+        Dim visade As New List(Of String)
+        Dim tim As New Timer With {.Interval = 100}
+        AddHandler tim.Tick, Sub()
+                               Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                               If f Is Nothing OrElse Not f.Visible Then Exit Sub
+                               tim.Stop()
+                               ' Last step: other windows than f that no step expects are noted and closed, f is left open.
+                               Dim övriga As Func(Of Form, Boolean) = Function(x As Form)
+                                                                          If x IsNot f AndAlso x.GetType.Name <> "MessageBoxForm" Then
+                                                                              visade.Add("oväntad " & x.GetType.Name & ":" & x.Text)
+                                                                              x.DialogResult = DialogResult.Cancel
+                                                                              x.Close()
+                                                                          End If
+                                                                          Return False
+                                                                      End Function
+                               Using svar As New StartDialogsvar(steg.Concat({övriga}).ToArray())
+                                   Try
+                                       kör(f)
+                                   Catch ex As Exception
+                                       fel = ex
+                                   End Try
+                                   visade.AddRange(svar.Visade)
+                               End Using
+                               f.Close()
+                           End Sub
+        tim.Start()
+        öppna()
+        tim.Dispose()
+        If fel IsNot Nothing Then Throw New Exception(fel.Message & " | " & String.Join("; ", visade), fel)
+        Return visade
+    End Function
+
+    ''' <summary>Waits (pumping messages) until the condition holds or 20 s have passed.</summary>
+    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
+        Dim slut As Date = Now.AddSeconds(20)
+        Do Until villkor() OrElse Now > slut
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Shared Function PdfText(ByVal fil As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & fil.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
+        Dim utdata As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
+    End Function
+
+    ''' <summary>Toolbar Avisering: January next year, both agreements, to the review list (Panel_Avi5); then kör.</summary>
+    Private Function Avisering(ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Return Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
+            Sub(f)
+                Knapp(f, "Button_Nästa").PerformClick()
+                CType(StartHelper.Medlem(f, "AviÅr"), ComboBox).SelectedItem = CStr(Today.Year + 1)
+                CType(StartHelper.Medlem(f, "M1"), CheckBox).Checked = True
+                f.GetType.GetMethod("M1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(f, New Object() {StartHelper.Medlem(f, "M1"), EventArgs.Empty})
+                Knapp(f, "Button_Nästa").PerformClick()
+                ' Owner / rental object / agreement: both agreements ticked.
+                For Each ho As DevComponents.AdvTree.Node In CType(StartHelper.Medlem(f, "AdvTree1"), DevComponents.AdvTree.AdvTree).Nodes(0).Nodes
+                    ho.Nodes(0).Checked = True
+                Next
+                Knapp(f, "Button_Nästa").PerformClick()
+                Knapp(f, "Button_Nästa").PerformClick()
+                CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox).SelectedIndex = 0
+                Knapp(f, "Button_Nästa").PerformClick()
+                Dim lista As ListView = CType(StartHelper.Medlem(f, "ListView1"), ListView)
+                Vänta(Function() lista.Items.Count > 0)
+                kör(f)
+            End Sub, steg)
+    End Function
+
+    ''' <summary>The wizard's notices saved (Nästa on the review list).</summary>
+    Private Shared Sub Spara(ByVal f As Avisera)
+        Knapp(f, "Button_Nästa").PerformClick()
+        Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
+    End Sub
+
+    ' 39.1/39.2: the review list shows each notice's amount; the printed slips (BGAvi for bankgiro OCR, PGAvi2 for
+    ' plusgiro OCR) carry the header block's values.
+    <Fact>
+    Public Sub Avisering_visar_belopp_och_skriver_avihuvudet()
+        Starta()
+        DalrorioMDI.progsetting.visakontrollfråga = False
+        Dim belopp As New List(Of String)
+        Dim visade As List(Of String) = Avisering(Sub(f)
+                                                      For Each i As ListViewItem In CType(StartHelper.Medlem(f, "ListView1"), ListView).Items
+                                                          belopp.Add(i.SubItems(3).Text)
+                                                      Next
+                                                      Spara(f)
+                                                  End Sub)
+        belopp.Sort()
+        Assert.True(belopp.SequenceEqual({"6200,00", "8000,00"}), String.Join("/", belopp) & " | " & String.Join("; ", visade))
+        For Each avtid As Long In {avt1, avt2}
+            Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avtid))
+            Dim fil As String = Directory.GetFiles(Path.Combine(mapp, "Avier"), "*" & nr & "*.pdf", SearchOption.AllDirectories).First()
+            ' The header block: the text above the notice's rows.
+            Dim text As String = PdfText(fil)
+            Dim huvud As String = text.Substring(0, text.IndexOf("Belopp:"))
+            Assert.Contains("Datum: " & Today.ToString("yyyy-MM-dd"), huvud)
+            Assert.Contains("Förfallodatum: " & CStr(Värde("SELECT FFDatum FROM Avier WHERE [Avtals-ID] = " & avtid)), huvud)
+            Assert.Contains("Avinummer: " & nr, huvud)
+            Assert.Contains("Avser: Januari", huvud)
+            Assert.Contains(If(avtid = avt1, "Eva Hyresgäst", "Olle Hyresgäst"), huvud)
+        Next
+    End Sub
+End Class
