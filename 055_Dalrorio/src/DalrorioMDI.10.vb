@@ -326,6 +326,9 @@ Partial Public Class DalrorioMDI
                 If Not rs.Fields("pernvikkatalog").Value Is System.DBNull.Value Then
                     ä.pernvikkatalog = rs.Fields("pernvikkatalog").Value
                 End If
+                ' The PellaTro copy folder and the BRF dialog's flag, as the settings dialog and frmBRF save them (Fastägare.Save).
+                ä.calberiokatalog = rs.Fields("calberiokatalog").Value & ""
+                If rs.Fields("oäktaförening").Value IsNot System.DBNull.Value Then ä.oäktaförening = rs.Fields("oäktaförening").Value
 
                 ä.skrivutdepositionskvitto = False
                 If Not rs.Fields("skrivutdepositionskvitto").Value Is System.DBNull.Value Then

@@ -205,6 +205,9 @@ Partial Public Class DalrorioMDI
             If rs.Fields("pernvikkatalog").Value IsNot System.DBNull.Value Then
                 egare.pernvikkatalog = rs.Fields("pernvikkatalog").Value
             End If
+            ' The PellaTro copy folder and the BRF dialog's flag, as the settings dialog and frmBRF save them (Fastägare.Save).
+            egare.calberiokatalog = rs.Fields("calberiokatalog").Value & ""
+            If rs.Fields("oäktaförening").Value IsNot System.DBNull.Value Then egare.oäktaförening = rs.Fields("oäktaförening").Value
             egare.skrivutdepositionskvitto = False
             If rs.Fields("skrivutdepositionskvitto").Value IsNot System.DBNull.Value Then
                 egare.skrivutdepositionskvitto = rs.Fields("skrivutdepositionskvitto").Value
@@ -729,9 +732,7 @@ Partial Public Class DalrorioMDI
                 ' An SOLRANIA of zero or null means no such tenant is linked.
                 If rs.Fields("SOLRANIA").Value Is System.DBNull.Value = False Then
                     If rs.Fields("SOLRANIA").Value <> 0 Then
-                        ' This looks up the shared Database_hgcoll, not the local hgcoll built
-                        ' above. The shared collection is replaced only at the end of this method.
-                        avt.solrania = Database_hgcoll.GetObjektFromID(rs.Fields("SOLRANIA").Value)
+                        avt.solrania = hgcoll.GetObjektFromID(rs.Fields("SOLRANIA").Value)
                     End If
                 End If
                 ' '____-__-__' is the empty-date marker. The date comparisons in this method treat
@@ -747,7 +748,7 @@ Partial Public Class DalrorioMDI
                 ' Only the first Andrahand row for the contract is used.
                 If rs2.EOF = False Then
                     Dim ao As New cl_skapa.Andrahandsuthyrning
-                    ao.andrahandhyresgäst = Database_hgcoll.GetObjektFromID(rs2.Fields("Andrahandshyresgäst-ID").Value)
+                    ao.andrahandhyresgäst = hgcoll.GetObjektFromID(rs2.Fields("Andrahandshyresgäst-ID").Value)
                     ao.anteckning = rs2.Fields("Kommentar").Value
                     ao.from = rs2.Fields("From").Value
                     ao.tom = rs2.Fields("Tom").Value
@@ -921,6 +922,18 @@ Partial Public Class DalrorioMDI
                 If rs.Fields("Aviadress").Value IsNot System.DBNull.Value Then
                     avt.Aviadress = rs.Fields("Aviadress").Value
                 End If
+                ' The columns Mina objekt and Skapa save with the agreement (avtal.Save), read as 002's API_Avtal_GetObjektFromID reads them.
+                avt.betalamedefaktura = If(rs.Fields("betalamedefaktura").Value Is System.DBNull.Value, False, CBool(rs.Fields("betalamedefaktura").Value))
+                avt.avireferens = rs.Fields("Referens").Value & ""
+                avt.föromförhandling = If(rs.Fields("Omförhandling").Value Is System.DBNull.Value, False, CBool(rs.Fields("Omförhandling").Value))
+                avt.anteckningar = rs.Fields("Anteckningar").Value & ""
+                If rs.Fields("EGHG").Value IsNot System.DBNull.Value AndAlso rs.Fields("EGHG").Value <> 0 Then avt.efhg = hgcoll.GetObjektFromID(rs.Fields("EGHG").Value)
+                If rs.Fields("Verksamhet-ID").Value IsNot System.DBNull.Value AndAlso rs.Fields("Verksamhet-ID").Value > 0 AndAlso database_verksamhetcoll IsNot Nothing Then avt.verksamhet = database_verksamhetcoll.GetObjektFromID(rs.Fields("Verksamhet-ID").Value)
+                avt.bgcinvoice_adress_namn = rs.Fields("bgcinvoice_adress_namn").Value & ""
+                avt.bgcinvoice_adress_ref = rs.Fields("bgcinvoice_adress_ref").Value & ""
+                avt.bgcinvoice_adress_gata = rs.Fields("bgcinvoice_adress_gata").Value & ""
+                avt.bgcinvoice_adress_postnr = rs.Fields("bgcinvoice_adress_postnr").Value & ""
+                avt.bgcinvoice_adress_ort = rs.Fields("bgcinvoice_adress_ort").Value & ""
 
                 ' Add-on charges are sorted by Ordningstal, which fixes their order in
                 ' avt.Tillägg.

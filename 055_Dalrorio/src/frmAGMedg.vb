@@ -2,8 +2,9 @@ Imports cl_skapa
 
 ''' <summary>
 ''' Choice of the owners (grouped under their Autogiro customer number in ComboTree1) whose Autogiro
-''' notices go into the payment file. "Lägg till" lists the checked owners in ListView1 (Tag = owner ID);
-''' OK returns the checked rows.
+''' notices go into the payment file. "Lägg till" lists the checked owners' pending notices (AutogiroAvier)
+''' in ListView1 (Tag = Avi-ID, as the callers hand the ticked rows to NoticeService.SkapaAGfil); OK returns
+''' the checked rows.
 ''' </summary>
 Public Class frmAGMedg
     Inherits Form
@@ -32,6 +33,13 @@ Public Class frmAGMedg
         CancelButton = Button2
     End Sub
 
+    ''' <summary>One owner's pending notices (parameter: the owner's ID): Avi-ID, Avinummer, Belopp and the third column, Tredje.</summary>
+    Protected Overridable ReadOnly Property Avifråga As String
+        Get
+            Return "SELECT AutogiroAvier.[Avi-ID], Avier.Avinummer, AutogiroAvier.Belopp, AutogiroAvier.Dag AS Tredje FROM (((AutogiroAvier INNER JOIN Avier ON AutogiroAvier.[Avi-ID] = Avier.[Avi-ID]) INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID] WHERE Fastigheter.[Fastighetsägare-ID] = ? AND AutogiroAvier.Typ <> 'M' ORDER BY AutogiroAvier.Dag"
+        End Get
+    End Property
+
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
         Dim h As New Hashtable
         For Each lvi As ListViewItem In ListView1.Items
@@ -39,12 +47,25 @@ Public Class frmAGMedg
         Next
         For Each grupp As DevComponents.AdvTree.Node In ComboTree1.Nodes
             For Each n As DevComponents.AdvTree.Node In grupp.Nodes
-                If (n.Checked Or grupp.Checked) AndAlso TypeOf n.Tag Is Fastägare AndAlso Not h.ContainsKey(CType(n.Tag, Fastägare).ID) Then
-                    Dim lvi As ListViewItem = ListView1.Items.Add(n.Text)
-                    lvi.Tag = CType(n.Tag, Fastägare).ID
-                    lvi.SubItems.Add("")
-                    lvi.SubItems.Add("")
-                    lvi.Checked = True
+                If (n.Checked Or grupp.Checked) AndAlso TypeOf n.Tag Is Fastägare Then
+                    Dim cmd As New ADODB.Command
+                    cmd.ActiveConnection = DalrorioMDI.connobj
+                    cmd.CommandText = Avifråga
+                    cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , CType(n.Tag, Fastägare).ID))
+                    Dim rs As New ADODB.Recordset
+                    rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    Do Until rs.EOF
+                        If Not h.ContainsKey(CLng(rs.Fields("Avi-ID").Value)) Then
+                            h(CLng(rs.Fields("Avi-ID").Value)) = True
+                            Dim lvi As ListViewItem = ListView1.Items.Add(n.Text & " " & rs.Fields("Avinummer").Value)
+                            lvi.Tag = CLng(rs.Fields("Avi-ID").Value)
+                            lvi.SubItems.Add(Format(CDbl(rs.Fields("Belopp").Value), "0.00"))
+                            lvi.SubItems.Add(rs.Fields("Tredje").Value & "")
+                            lvi.Checked = True
+                        End If
+                        rs.MoveNext()
+                    Loop
+                    rs.Close()
                 End If
             Next
         Next

@@ -2,8 +2,9 @@ Imports cl_skapa
 
 ''' <summary>
 ''' Choice of the owners (under their BGC-Invoice agreement number in ComboTree1) whose notices go into the
-''' e-invoice file, and the kind of file (RadioButton1-3: C, T, P). "Lägg till" lists the checked owners in
-''' ListView1 (Tag = owner ID) with the sum of their notices in avicoll; OK returns the checked rows.
+''' e-invoice file, and the kind of file (RadioButton1-3: C, T, P). "Lägg till" lists the checked owners'
+''' notices not yet written to a file (EfakturaAvier, fil empty) in ListView1 (Tag = Avi-ID, as the callers
+''' hand the ticked rows to InvoiceExporter.SkapaEFfil); OK returns the checked rows.
 ''' </summary>
 Public Class frmEfaktura
     Inherits frmAGMedg
@@ -15,17 +16,14 @@ Public Class frmEfaktura
 
     Public Sub New()
         ComboBoxEx1.Visible = False
+        ListView1.Columns(1).Text = "Belopp"
+        ListView1.Columns(2).Text = "Förfallodatum"
         Panel3.Controls.AddRange(New Control() {RadioButton1, RadioButton2, RadioButton3})
     End Sub
 
-    Private Sub frmEfaktura_Summera(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
-        If avicoll Is Nothing Then Exit Sub
-        For Each lvi As ListViewItem In ListView1.Items
-            Dim sum As Double = 0
-            For Each a As Avisering.avi In avicoll
-                If a.hyresobjekt IsNot Nothing AndAlso a.hyresobjekt.Fastighet.Ägare.ID = CLng(lvi.Tag) Then sum += a.belopp
-            Next
-            lvi.SubItems(1).Text = Format(sum, "0.00")
-        Next
-    End Sub
+    Protected Overrides ReadOnly Property Avifråga As String
+        Get
+            Return "SELECT EfakturaAvier.[Avi-ID], Avier.Avinummer, EfakturaAvier.Belopp, Avier.FFDatum AS Tredje FROM (((EfakturaAvier INNER JOIN Avier ON EfakturaAvier.[Avi-ID] = Avier.[Avi-ID]) INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID] WHERE Fastigheter.[Fastighetsägare-ID] = ? AND (EfakturaAvier.fil = '' OR EfakturaAvier.fil IS NULL) ORDER BY Avier.Avinummer"
+        End Get
+    End Property
 End Class
