@@ -125,6 +125,7 @@ Partial Public Class NoticeService
         If answer = Windows.Forms.DialogResult.OK Or answer = Windows.Forms.DialogResult.Retry Then
             Dim mydep As New deposition
             skapaavi = myfr.CheckBox1.Checked
+            mydep.skapaavidirekt = skapaavi
             mydep.avtalsid = avtid
             mydep.avinummer = ""
             mydep.belopp = CDbl(myfr.MaxBox2.Text.Trim)

@@ -465,6 +465,7 @@ Public Class deposition
                 rs.Fields("OrgBelopp").Value = Me.orgbelopp
                 rs.Fields("Notering").Value = Me.notering
                 rs.Fields("textpåavi").Value = Me.textpåavi
+                rs.Fields("tamedpåavi").Value = Me.skapaavidirekt
                 rs.Fields("Inbetald").Value = Me.inbetald
                 rs.Fields("återbetaldnär").Value = Me.återbetald
                 rs.Fields("avinummer").Value = Me.avinummer

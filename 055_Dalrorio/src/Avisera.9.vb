@@ -567,6 +567,7 @@ Partial Public Class Avisera
                     Avi.ocr = OCRstr
                 End If
                 Avi.Betsätt = Avi.avtal.Betsätt
+                Avi.depositionsavi = True
                 Dim AvirC As aviradColl = New aviradColl
                 ' Only the first tenant on the contract is addressed and recorded on the
                 ' invoice.

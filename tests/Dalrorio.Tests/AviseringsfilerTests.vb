@@ -88,6 +88,7 @@ Public Class AviseringsfilerTests
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", namn, "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
         Dim id As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", nr, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis",
                                            "Aviserafrom", "2026-01-01", "bgpg", bgpg, "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, fält, värde)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", id, "Hyresgäst-ID", hg, "Huvudperson", 1, "Procent", 100, "PåAvi", 1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", id, "Belopp", årshyra, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
         Return id
     End Function
@@ -191,5 +192,58 @@ Public Class AviseringsfilerTests
         Assert.Contains("<bgnr>0050501055</bgnr>", ef)
         Assert.Contains("document id=""" & CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avi-ID] = " & efavi)) & """", ef)
         Assert.Equal(2, Directory.GetFiles(kopior, "Bostads AB Test_*.pdf").Length)
+    End Sub
+
+    ' Job 46.5: Mina objekt > Förskott/deposition > deposition with "Skapa en avi": the deposit, its notice row and its slip.
+    <Fact>
+    Public Sub Deposition_med_avi_ger_avi_och_utskrift()
+        Starta()
+        ' The deposit account (Register > Bokföringskonton) and the deposit code (Inställningar) as the program stores them.
+        Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Deposition", "Konto", "2890")
+        DalrorioMDI.connobj.Execute("UPDATE Bokföringskonton SET DP = '2890'")
+        If CInt(Värde("SELECT COUNT(*) FROM Bokföringskonton")) = 0 Then StartHelper.NyRad("Bokföringskonton", "", "DP", "2890")
+        If CInt(Värde("SELECT COUNT(*) FROM Settings")) = 0 Then StartHelper.NyRad("Settings", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET depositionkod = " & kod & ", använddeposition = -1")
+        DalrorioMDI.Läsinställningar()
+        StartHelper.Anropa(mdi, "LäsBokföringskonton")
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        ' The object listed, then its row clicked.
+        Dim ho As cl_skapa.hyresobjekt = DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1002")
+        mo.VisaObjekt(ho)
+        mo.VisaValtObjekt(ho)
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "Avtal"), TabPage)
+        Application.DoEvents()
+        Dim förskott As Button = CType(StartHelper.Medlem(mo, "Btn_forskott"), Button)
+        förskott.Visible = True
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is frmForDep Then Return False
+                                              f.BeginInvoke(Sub() Knapp(f, "ButtonX2").PerformClick())
+                                              Return True
+                                          End Function,
+                                          StartDialogsvar.Meddelande("Deposition", "Yes"),
+                                          Function(f As Form)
+                                              If f.GetType.Name <> "frmBetaladeposition" Then Return False
+                                              CType(StartHelper.Medlem(f, "MaxBox2"), Control).Text = "5000"
+                                              CType(StartHelper.Medlem(f, "CheckBox1"), CheckBox).Checked = True
+                                              CType(StartHelper.Medlem(f, "MaxBox3"), Control).Text = "Deposition Lgh 1002"
+                                              Return StartDialogsvar.Klicka(f, "Spara")
+                                          End Function,
+                                          Utskrift(), StartDialogsvar.Meddelande("Deposition", "OK"))
+            förskott.PerformClick()
+            Assert.True(svar.Kvar = 0, svar.Kvar & ": " & String.Join("; ", svar.Visade))
+        End Using
+        Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & efavt))
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(-1, CInt(Värde("SELECT depositionsavi FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(aviid, CLng(Värde("SELECT [Avi-ID] FROM Deposition WHERE [Avtals-ID] = " & efavt)))
+        Assert.Equal(CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avi-ID] = " & aviid)), CStr(Värde("SELECT Avinummer FROM Deposition WHERE [Avtals-ID] = " & efavt)))
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & CStr(Värde("SELECT fil FROM Avier WHERE [Avi-ID] = " & aviid)).Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
+        Dim text As String = p.StandardOutput.ReadToEnd().Replace(ChrW(160), " ")
+        p.WaitForExit()
+        Assert.Contains("Deposition", text)
+        Assert.Contains("Per Hyresgäst", text)
+        Assert.Contains("5 000", text)
     End Sub
 End Class
