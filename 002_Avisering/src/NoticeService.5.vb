@@ -182,7 +182,7 @@ Partial Public Class NoticeService
                 ' total of 6250 with VAT 1250 leaves belopp 5000.
                 kred.belopp = kred.belopp - kred.moms
             End If
-            kred.datum = kredfrm.Krediteradatum.Text
+            kred.datum = kredfrm.Krediteradatum.Value.ToShortDateString
             kred.notering = kredfrm.MaxBox3.Text
             kred.konto = kredfrm.MaxBox2.Text
 

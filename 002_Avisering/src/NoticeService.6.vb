@@ -99,7 +99,7 @@ Partial Public Class NoticeService
             kredit.avi = avin
             kredit.belopp = frmKredit.MaxBox1.Text
             kredit.moms = 0
-            kredit.datum = frmKredit.Krediteradatum.Text
+            kredit.datum = frmKredit.Krediteradatum.Value.ToShortDateString
             kredit.notering = frmKredit.MaxBox3.Text
             kredit.konto = frmKredit.MaxBox2.Text
 
@@ -415,7 +415,7 @@ Partial Public Class NoticeService
             avin.Adress = New HG_Adress(avin.hyresobjekt.Adress.Adress, avin.hyresobjekt.Adress.Postnr, avin.hyresobjekt.Adress.Ort, avin.hyresgäst)
             kredit.avi = avin
             kredit.belopp = frmKredit.MaxBox1.Text
-            kredit.datum = frmKredit.Krediteradatum.Text
+            kredit.datum = frmKredit.Krediteradatum.Value.ToShortDateString
             kredit.notering = frmKredit.MaxBox3.Text
             kredit.konto = frmKredit.MaxBox2.Text
 

@@ -16,6 +16,18 @@ Partial Public Class Avisera
     Dim avinr As String
 
     Public aktfors As cl_skapa.forskott
+
+    ''' <summary>Panel_För1: the chosen prepayment (the row's Tag) is the one Nästa settles.</summary>
+    Private Sub ListView9_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView9.SelectedIndexChanged
+        aktfors = Nothing
+        If ListView9.SelectedItems.Count > 0 Then aktfors = CType(ListView9.SelectedItems(0).Tag, cl_skapa.forskott)
+        If CurrentPanel Is Panel_För1 Then Button_Nästa.Enabled = aktfors IsNot Nothing
+    End Sub
+
+    ''' <summary>Panel_För2: Nästa pays once a notice is ticked.</summary>
+    Private Sub ListView10_ItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs) Handles ListView10.ItemChecked
+        If CurrentPanel Is Panel_För2 Then Button_Nästa.Enabled = ListView10.CheckedItems.Count > 0
+    End Sub
    
     ''' <summary>
     ''' Settles the prepayment in aktfors against the invoices checked in ListView10, in list order,

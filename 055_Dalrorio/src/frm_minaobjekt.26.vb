@@ -46,6 +46,12 @@ Partial Public Class frm_minaobjekt
         DalrorioMDI.frmMinaObjekt = Me
         Angekolumner()
         FyllSelekteringsBox(True)
+        ' The notice list's year box (VisaAvier): all years, or one year to keep the list short.
+        ComboBox1.Items.Add("[Alla]")
+        For år As Integer = Today.Year + 1 To Today.Year - 5 Step -1
+            ComboBox1.Items.Add(CStr(år))
+        Next
+        ComboBox1.SelectedIndex = 0
         VisaObjekt(Nothing)
     End Sub
 
