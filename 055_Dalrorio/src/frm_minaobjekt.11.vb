@@ -35,6 +35,10 @@ Partial Public Class frm_minaobjekt
         datumnu = Date.Now.ToShortDateString.ToString
         Avtal_Changed = False
         avtal = database_avtalcoll.GetObjektFromID(avtid)
+        ' The rent-free months (Button20) and the row buttons work on this agreement.
+        Button20.Tag = avtal
+        Tabort_Rad.Enabled = False
+        Tabort_Rad.Tag = ""
 
         'Visa avtalsraderna        
         CurrentAVTID = avtid

@@ -260,20 +260,8 @@ Partial Public Class frm_minaobjekt
             CheckBox5.Checked = False
             CheckBox7.Checked = False
             MaxBox9.Enabled = True
-
-            ' The filter text comes from whichever of the two inputs is visible.
-            If ComboBoxEx1.Visible Then
-                nyckeln = ComboBoxEx1.Text.Trim
-            Else
-                nyckeln = MaxBox9.Text.Trim
-            End If
-            ' A selected item in ComboBoxEx1 takes precedence, and the text filter is then passed
-            ' empty.
-            If ComboBoxEx1.SelectedItem IsNot Nothing Then
-                VisaObjekt(Nothing, "", CType(ComboBoxEx1.SelectedItem, cl_skapa.cb_item))
-            Else
-                VisaObjekt(Nothing, nyckeln, CType(ComboBoxEx1.SelectedItem, cl_skapa.cb_item))
-            End If
+            ' The vacant objects, of the owner or property chosen in ComboBoxEx1 if one is.
+            VisaObjekt(Nothing, "outhyrt", CType(ComboBoxEx1.SelectedItem, cl_skapa.cb_item))
         ElseIf CheckBox7.Checked = False And CheckBox5.Checked = False Then
             If ComboBoxEx1.Visible Then
                 nyckeln = ComboBoxEx1.Text.Trim

@@ -145,6 +145,8 @@ Partial Public Class frm_minaobjekt
         For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse}
             b.Enabled = CurrentAVTID > 0
         Next
+        Skriv_Kontrakt.Enabled = CurrentAVTID > 0
+        Button20.Enabled = CurrentAVTID > 0
         For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}
             b.Enabled = True
         Next

@@ -150,6 +150,25 @@ Partial Public Class frm_minaobjekt
         End If
     End Sub
 
+    ''' <summary>A contract row selected: Ta bort rad works on its Tag ("d"/"t" and the row's ID, "in"/"ik"/"pr" and the agreement's).</summary>
+    Private Sub ListView2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView2.SelectedIndexChanged
+        Dim tagg As String = ""
+        If ListView2.SelectedItems.Count > 0 AndAlso TypeOf ListView2.SelectedItems(0).Tag Is String Then tagg = CStr(ListView2.SelectedItems(0).Tag)
+        Tabort_Rad.Tag = tagg
+        Tabort_Rad.Enabled = System.Text.RegularExpressions.Regex.IsMatch(tagg, "^(in|ik|pr|d|t)\d+$")
+    End Sub
+
+    ''' <summary>Uthyrda objekt: as CheckBox1 (vacant), the let objects.</summary>
+    Private Sub CheckBox7_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBox7.CheckedChanged
+        If CheckBox7.Checked Then
+            CheckBox1.Checked = False
+            CheckBox5.Checked = False
+            VisaObjekt(Nothing, "uthyrt", CType(ComboBoxEx1.SelectedItem, cb_item))
+        ElseIf Not CheckBox1.Checked And Not CheckBox5.Checked Then
+            Button18_Click(sender, e)
+        End If
+    End Sub
+
     ''' <summary>Ta bort: the owner, property or object selected in ListView7 (Button12.Tag), through cl_skapa's delete.</summary>
     Private Sub Button12_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button12.Click
         Dim cl As cl_skapa.Class1 = Klass()
@@ -238,6 +257,7 @@ Partial Public Class frm_minaobjekt
         vind.Text = "Pantsättning"
         vind.progsettings = progsetting
         vind.pantho = Markerathyresobjekt
+        vind.avtalsid = CurrentAVTID
         vind.ShowDialog()
         vind.Dispose()
     End Sub

@@ -40,7 +40,7 @@ Partial Public Class frm_minaobjekt
 		For Each hyresobjekt In fast.hocoll
 			Lana = False
 			If Not hyresobjekt.nuvarandeavtal Is Nothing Then
-				Lana = False
+				Lana = True
 			Else
 				If Not hyresobjekt.kommandeavtal Is Nothing Then
 					If hyresobjekt.kommandeavtal.Count > 0 Then
