@@ -165,7 +165,6 @@ Partial Class AddDokument
         Me.Button2.Text = "OK"
         Me.Button2.TabIndex = 11
         Me.Button2.UseVisualStyleBackColor = True
-        Me.Button2.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Controls.Add(Me.Button2)
         'Button3
         Me.Button3.Name = "Button3"

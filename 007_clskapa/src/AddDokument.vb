@@ -77,7 +77,6 @@ Partial Public Class AddDokument
         End If
         If fel <> "" Then
             MsgBox(fel, MsgBoxStyle.Information, Me.Text)
-            Me.DialogResult = DialogResult.None
             Return
         End If
         If mydok Is Nothing Then mydok = New dokument
@@ -92,5 +91,6 @@ Partial Public Class AddDokument
         mydok.attesterad = CheckBox3.Checked
         mydok.portalmapp = ComboBox3.Text
         mydok.portalnamn = TextBox3.Text.Trim
+        Me.DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -298,9 +298,9 @@ Partial Public Class frm_minaobjekt
             ' any unit found through CurrentHOID.
             valdho = valda.Hyresobjekt
         End If
-        ' A set CurrentFast overrides any selected unit or lease, so the document is attached to
-        ' the property alone. The order of these three checks sets that precedence.
-        If CurrentFast IsNot Nothing Then
+        ' CurrentFast (the property) is used only when no unit or lease is selected; the document
+        ' is then attached to the property alone.
+        If CurrentFast IsNot Nothing And valdho Is Nothing Then
             valdho = Nothing
             valda = Nothing
         End If
