@@ -29,6 +29,9 @@ Partial Public Class frm_minaobjekt
         Button12.Tag = Nothing
         Button31.Enabled = False 'Används i hyresobjecktet
         Button31.Tag = Nothing
+        Button45.Visible = False 'Serviceavtal för markerad fastighet
+        Button45.Enabled = False
+        Button45.Tag = Nothing
         RichTextBox1.Text = ""
         RichTextBox1.Tag = Nothing
         ToolTip1.SetToolTip(Button10, "")
@@ -176,6 +179,10 @@ Partial Public Class frm_minaobjekt
 
                     Button12.Tag = f
                     Button12.Enabled = True
+
+                    Button45.Tag = f
+                    Button45.Visible = True
+                    Button45.Enabled = True
 
                     ToolTip1.SetToolTip(Button10, "Ändra uppgifter för fastigheten")
                     ToolTip1.SetToolTip(Button12, "Ta bort fastigheten")
