@@ -1294,21 +1294,14 @@ Partial Public Class DalrorioMDI
         If Database_hocoll Is Nothing Then Exit Sub
         For Each ho As hyresobjekt In Database_hocoll
             If ho.Fastighet IsNot Nothing AndAlso ho.Fastighet.ID = fastid Then
-                Dim cmd As New ADODB.Command
-                cmd.ActiveConnection = connobj
-                cmd.CommandText = "SELECT * FROM Andelstal WHERE [Hyresobjekt-ID] = ? ORDER BY Fromdatum"
-                cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ho.HyresobjektID))
-                Dim rs As New ADODB.Recordset
-                rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-                ho.andelstalcoll = New ArrayList
-                Do Until rs.EOF
-                    Dim v As Double = Värde(rs, "Värde", 0)
-                    ho.andelstalcoll.Add(v)
-                    Dim tom As String = Värde(rs, "Tomdatum", "")
-                    If tom = "" OrElse tom = "____-__-__" OrElse tom >= Now.ToString("yyyy-MM-dd") Then ho.andelstal = v
-                    rs.MoveNext()
-                Loop
-                rs.Close()
+                ' The object's own reader: brfandelstal rows, newest first, as the edit and info panel read them.
+                ho.läsandelstal(connobj)
+                For Each a As brfandelstal In ho.andelstalcoll
+                    If a.tom = "" OrElse a.tom = "____-__-__" OrElse a.tom >= Now.ToString("yyyy-MM-dd") Then
+                        ho.andelstal = a.tal
+                        Exit For
+                    End If
+                Next
             End If
         Next
     End Sub
@@ -1328,6 +1321,29 @@ Partial Public Class DalrorioMDI
         Do Until rs.EOF
             Dim hg As hyresgäst = Database_hgcoll.GetObjektFromID(Värde(rs, "Hyresgäst-ID", 0))
             If hg IsNot Nothing Then ho.ägare.Add(New cl_brf.ägare With {.hg = hg, .andel = CDbl(Värde(rs, "Andel", 0)), .from = CStr(Värde(rs, "From", "")), .tom = CStr(Värde(rs, "Tom", ""))})
+            rs.MoveNext()
+        Loop
+        rs.Close()
+    End Sub
+
+    ''' <summary>The pledges (Pantbrev) of a rental object, as cl_brf's pantbrev.Save writes them, into ho.pantbrev.</summary>
+    Public Shared Sub LäsPantbrev(ByVal ho As hyresobjekt)
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "SELECT * FROM Pantbrev WHERE [Hyresobjekt-ID] = ? ORDER BY [Pantbrev-ID]"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ho.HyresobjektID))
+        Dim rs As New ADODB.Recordset
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        ho.pantbrev = New ArrayList
+        Do Until rs.EOF
+            Dim p As New cl_brf.pantbrev With {.id = CLng(Värde(rs, "Pantbrev-ID", 0)), .hyresobjekt = ho, .nr = CStr(Värde(rs, "nr", "")),
+                .from = CStr(Värde(rs, "From", "")), .tom = CStr(Värde(rs, "Tom", "____-__-__")), .skapadnär = CStr(Värde(rs, "SkapadNär", "")), .skapadav = CLng(Värde(rs, "SkapadAv", 0))}
+            p.långivare = Database_extkontcoll.GetObjektFromID(CLng(Värde(rs, "Långivare-ID", 0)))
+            p.addavgift = CInt(Värde(rs, "addavgift", 0)) <> 0
+            p.avgift = CDbl(Värde(rs, "avgift", 0))
+            p.avitext = CStr(Värde(rs, "avitext", ""))
+            p.avgiftskod = Database_koder.GetObjektFromID(CLng(Värde(rs, "avgiftkod", 0)))
+            ho.pantbrev.Add(p)
             rs.MoveNext()
         Loop
         rs.Close()

@@ -26,7 +26,7 @@ Partial Public Class minahyresgäster
         Button4 = New Button With {.Text = "Ta bort", .Name = "Button4", .Enabled = False}
         Button5 = New Button With {.Text = "OK", .Name = "Button5", .DialogResult = DialogResult.OK, .Visible = False}
         Button6 = New Button With {.Text = "Hämta KPI", .Name = "Button6", .Visible = False}
-        Button7 = New Button With {.Text = "Öppna", .Name = "Button7", .Visible = False}
+        Button7 = New Button With {.Text = "E-post", .Name = "Button7", .Visible = False}
         Button8 = New Button With {.Text = "Visma", .Name = "Button8", .Visible = False}
         Label1 = New Label With {.Name = "Label1", .AutoSize = True, .Visible = False}
         CheckBoxX1 = New DevComponents.DotNetBar.Controls.CheckBoxX With {.Name = "CheckBoxX1", .Text = "Visa alla", .Visible = False}
@@ -66,7 +66,7 @@ Partial Public Class minahyresgäster
             Case "Fastighetsägare" : Kol("Namn", "Org.nr", "Adress", "Postnr", "Ort", "Telefon") : visafastäg()
             Case "Fastigheter" : Kol("Nr", "Beteckning", "Ägare", "Kst") : visafast()
             Case "Lägenhetsregister" : Kol("Lghnr", "Hyresobjekt", "Typ", "Fastighet", "Adress", "Våning", "Storlek") : visalgh()
-            Case "Hyresgäster" : visahg(Nothing)
+            Case "Hyresgäster" : Button7.Visible = True : visahg(Nothing)
             Case "Kategorier" : Kol("Namn", "Konto", "BRF") : visakat()
             Case "Typer" : Kol("Namn") : visatyper()
             Case "Tilläggskoder" : Kol("Namn", "Konto") : visakoder(Nothing, curräg)
@@ -91,6 +91,9 @@ Partial Public Class minahyresgäster
             Case "Prioriteringstyper" : Kol("Namn", "Prio") : Visaprioritering()
             Case "Kontakter" : VisaExternakontaktercol() : VisaExternakontakter()
             Case "Serviceavtal" : VisaServiceavtalcol() : VisaServiceavtal(Nothing)
+            Case "Pantsättning"
+                If pantho.pantbrev Is Nothing Then LäsPantbrev(pantho)
+                Visapanter(pantho)
             Case "Dokumentmallar" : visamallcol() : visamallar("")
             Case "Avijournaler", "Inbetalningsjournaler", "Inrefond journaler", "Yttrefond journaler", "Depositionsjournaler", "Outhyrt journaler"
                 Kol("Fil", "Ändrad") : Visajournaler()
@@ -349,8 +352,8 @@ Partial Public Class minahyresgäster
         Kol("Pantbrev", "Belopp", "Datum")
         Tom()
         If ho Is Nothing OrElse ho.pantbrev Is Nothing Then Exit Sub
-        For Each p As Object In ho.pantbrev
-            Rad(p, Nothing, p.ToString)
+        For Each p As cl_brf.pantbrev In ho.pantbrev
+            Rad(p, Nothing, p.nr, p.belopp, p.from)
         Next
     End Sub
 
