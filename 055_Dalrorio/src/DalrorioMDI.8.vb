@@ -582,6 +582,8 @@ Partial Public Class DalrorioMDI
             ' The address is resolved from adrcoll, so the address pass must run first.
             ho.Adress = adrcoll.GetObjektFromID(rs.Fields("Adress-ID").Value)
             ho.Typ = Database_typer.GetObjektFromID(rs.Fields("HyresobjektTyp-ID").Value)
+            ' With a BRF licence the object's share values (Andelstal) are read, as its edit and info panel use them.
+            If progsetting.brf Then ho.läsandelstal(connobj)
             hocoll.Add(ho)
 
             ' lastfastighetsnr starts at 0, so the first row always opens a new group. Each later

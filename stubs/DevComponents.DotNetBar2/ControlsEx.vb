@@ -226,6 +226,29 @@ Namespace DevComponents.DotNetBar.Controls
         Public ReadOnly Property BackgroundStyle As New ElementStyle
         Public Property Style As eDotNetBarStyle
         Public Property LabelWidth As Integer
+
+        ' A new range that moves Value raises ValueChanged (TrackBar moves it silently).
+        Public Shadows Property Minimum As Integer
+            Get
+                Return MyBase.Minimum
+            End Get
+            Set(value As Integer)
+                Dim före As Integer = MyBase.Value
+                MyBase.Minimum = value
+                If MyBase.Value <> före Then OnValueChanged(EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Shadows Property Maximum As Integer
+            Get
+                Return MyBase.Maximum
+            End Get
+            Set(value As Integer)
+                Dim före As Integer = MyBase.Value
+                MyBase.Maximum = value
+                If MyBase.Value <> före Then OnValueChanged(EventArgs.Empty)
+            End Set
+        End Property
     End Class
 
     ' An on/off switch (on CheckBox shown as a toggle button); Value is its state.
