@@ -1,0 +1,450 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' Mina objekt from the MDI behind the licence check (issues 41, 49): one owner, a property with three objects,
+''' two of them let (Eva on Lgh 1001 at 8 000 kr a month, Olle on Lgh 1002 at 6 500), one vacant; notices are
+''' made by the toolbar's notice wizard.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class MinaObjektMdiTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private ReadOnly mdi As DalrorioMDI
+    Private ReadOnly avt1, avt2, fa As Long
+
+    Public Sub New()
+        StartHelper.GiltigLicens(1)
+        Dim sökväg As String = StartHelper.NyDatabas(mapp)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
+        fa = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
+        Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim avt As New List(Of Long)
+        For Each o In {New Object() {"Lgh 1001", "Eva Hyresgäst", "19700101-0000", 96000}, New Object() {"Lgh 1002", "Olle Hyresgäst", "19800101-0000", 78000}}
+            Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", o(0), "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", o(3), "From", "1900-01-01", "Tom", "____-__-__")
+            Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", o(1), "Personnummer", o(2), "epost", "hg" & ho & "@test.se")
+            Dim id As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-" & ho, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+            StartHelper.NyRad("Medboende", "", "Avtals-ID", id, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
+            StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", id, "Belopp", o(3), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            avt.Add(id)
+        Next
+        avt1 = avt(0) : avt2 = avt(1)
+        ' A lender and service contractor, a pledge on Lgh 1001 and a service agreement for the property, as the program saves them.
+        Dim bank As Long = StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Banken AB", "långivare", -1, "leverantör", -1)
+        StartHelper.NyRad("Pantbrev", "Pantbrev-ID", "Hyresobjekt-ID", CLng(Värde("SELECT [Hyresobjekt-ID] FROM Avtal WHERE [Avtals-ID] = " & avt1)), "nr", "P-77", "Långivare-ID", bank, "From", "2026-02-01", "Tom", "____-__-__", "avitext", "Pantsättningsavgift", "SkapadNär", "2026-02-01 10:00")
+        StartHelper.NyRad("Serviceavtal", "Savtal-ID", "Avtalstyp", "Städning", "Kontakt-ID", bank, "Fastigheter", CStr(fa), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "UppsägningsTid-ID", 1, "FörlängningsTid-ID", 1, "Belopp", 1200)
+        StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1003", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 60000, "From", "1900-01-01", "Tom", "____-__-__")
+        DalrorioMDI.connobj.Close()
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        DalrorioMDI.progsetting.visakontrollfråga = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f Is mdi Then f.Dispose()
+        Next
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
+        mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
+
+    Private Shared Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+        Return v
+    End Function
+
+    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
+        Return CType(StartHelper.Medlem(f, namn), T)
+    End Function
+
+    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+        Return CType(f.Controls.Find(namn, True)(0), T)
+    End Function
+
+    ''' <summary>A step for a modal form of the type once shown: fill runs, then the named button is pressed.</summary>
+    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                   fyll(f)
+                   M(Of Button)(f, knapp).PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
+        Dim slut As Date = Now.AddSeconds(20)
+        Do Until villkor() OrElse Now > slut
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Function MinaObjekt() As frm_minaobjekt
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Return DalrorioMDI.frmMinaObjekt
+    End Function
+
+    Private Function Objekt(ByVal namn As String) As cl_skapa.hyresobjekt
+        Return DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = namn)
+    End Function
+
+    ''' <summary>Mina objekt on the named object, at the tab named flik.</summary>
+    Private Function MinaObjektPå(ByVal namn As String, ByVal flik As String) As frm_minaobjekt
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        mo.VisaObjekt(Objekt(namn))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, flik)
+        Application.DoEvents()
+        Return mo
+    End Function
+
+    Private Shared Function Rader(ByVal mo As frm_minaobjekt) As List(Of String)
+        Dim l As New List(Of String)
+        For r As Integer = 2 To M(Of FlexCell.Grid)(mo, "Grid1").Rows - 1
+            l.Add(M(Of FlexCell.Grid)(mo, "Grid1").Cell(r, 1).Text)
+        Next
+        Return l
+    End Function
+
+    ''' <summary>
+    ''' A modal form of type T opened by start (as the program opens it); steg runs on it while it is shown,
+    ''' then it is closed. A failure in steg is thrown here.
+    ''' </summary>
+    Private Shared Sub IDialog(Of T As Form)(ByVal start As Action, ByVal steg As Action(Of T))
+        Dim fel As Exception = Nothing
+        Dim klar As Boolean = False
+        Dim svar As StartDialogsvar = Nothing
+        svar = New StartDialogsvar(Function(f As Form)
+                                       If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                                       svar.Dispose()
+                                       Try
+                                           steg(CType(f, T))
+                                       Catch ex As Exception
+                                           fel = ex
+                                       End Try
+                                       If f.Visible Then f.Close()
+                                       klar = True
+                                       Return True
+                                   End Function)
+        Using svar
+            start()
+        End Using
+        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
+        Assert.True(klar)
+    End Sub
+
+    ''' <summary>Notices for the month of next year for both agreements, through the toolbar's notice wizard (its print dialog cancelled).</summary>
+    Private Sub Avisera(ByVal månad As Integer, Optional ByVal antal As Integer = 2, Optional ByVal efter As Func(Of Form, Boolean) = Nothing)
+        Dim period As String = (Today.Year + 1) & "-" & månad.ToString("00")
+        IDialog(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
+            Sub(f)
+                Dim steg As New List(Of Func(Of Form, Boolean)) From {Function(d As Form)
+                                                                   If d.Text <> "Print" OrElse Not d.Visible Then Return False
+                                                                   d.DialogResult = DialogResult.Cancel
+                                                                   Return True
+                                                               End Function}
+        If efter IsNot Nothing Then steg.Add(efter)
+        Using svar As New StartDialogsvar(steg.ToArray)
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    M(Of ComboBox)(f, "AviÅr").SelectedItem = CStr(Today.Year + 1)
+                    Dim mån As CheckBox = M(Of CheckBox)(f, "M" & månad)
+                    mån.Checked = True
+                    f.GetType.GetMethod("M" & månad & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(f, New Object() {mån, EventArgs.Empty})
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    Löv(M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree1").Nodes)
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    M(Of ComboBox)(f, "ComboBox1").SelectedIndex = 0
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    Vänta(Function() M(Of ListView)(f, "ListView1").Items.Count > 0)
+                    M(Of Button)(f, "Button_Nästa").PerformClick()
+                    Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier WHERE [From] LIKE '" & period & "%'")) >= antal)
+                    Assert.True(CInt(Värde("SELECT COUNT(*) FROM Avier WHERE [From] LIKE '" & period & "%'")) = antal, String.Join("; ", svar.Visade) & " / " & CStr(Värde("SELECT group_concat([From]) FROM Avier")) & " / " & M(Of ListView)(f, "ListView1").Items.Count)
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>Ticks the agreements (the leaves) of the wizard's tree.</summary>
+    Private Shared Sub Löv(ByVal noder As DevComponents.AdvTree.NodeCollection)
+        For Each n As DevComponents.AdvTree.Node In noder
+            If n.Nodes.Count = 0 Then n.Checked = True Else Löv(n.Nodes)
+        Next
+    End Sub
+
+    ''' <summary>The notice rows (Tag = Avi-ID) of Mina objekt's Avier tab.</summary>
+    Private Shared Function Avirader(ByVal mo As frm_minaobjekt) As List(Of ListViewItem)
+        Return M(Of ListView)(mo, "ListView3").Items.Cast(Of ListViewItem).Where(Function(i) i.Tag IsNot Nothing).ToList
+    End Function
+
+    ' 41.1: the list filters Outhyrda and Uthyrda objekt.
+    <Fact>
+    Public Sub Filtren_outhyrda_och_uthyrda_objekt()
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        Assert.Equal(3, Rader(mo).Count)
+        M(Of CheckBox)(mo, "CheckBox1").Checked = True
+        Assert.Equal(New List(Of String) From {"Lgh 1003"}, Rader(mo))
+        M(Of CheckBox)(mo, "CheckBox7").Checked = True
+        Assert.False(M(Of CheckBox)(mo, "CheckBox1").Checked)
+        Assert.Equal(New List(Of String) From {"Lgh 1001", "Lgh 1002"}, Rader(mo))
+        M(Of CheckBox)(mo, "CheckBox7").Checked = False
+        Assert.Equal(3, Rader(mo).Count)
+    End Sub
+
+    ' 49.1, 49.2: the Avier tab lists the wizard's notices; one is paid, another credited with the picker's date.
+    <Fact>
+    Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
+        Avisera(1)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Assert.Equal("[Alla]", CStr(M(Of ComboBox)(mo, "ComboBox1").SelectedItem))
+        Dim rader As List(Of ListViewItem) = Avirader(mo)
+        Assert.Single(rader)
+        rader(0).Selected = True
+        Assert.True(M(Of Button)(mo, "BetalaAvi").Enabled)
+        Dim aviid As Long = CLng(rader(0).Tag)
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                              M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                              M(Of Control)(d, "MaxBox2").Text = "3000"
+                                                                          End Sub, "Button1"))
+            M(Of Button)(mo, "BetalaAvi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        ' Credit 2 000 of the rest, dated by the picker.
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmKrediteraavi)(Sub(d)
+                                                                                 M(Of Control)(d, "MaxBox1").Text = "2000"
+                                                                                 If M(Of Control)(d, "MaxBox2").Text = "" Then M(Of Control)(d, "MaxBox2").Text = "3010"
+                                                                                 CType(d, Avisering.frmKrediteraavi).Krediteradatum.Value = CDate("2027-01-15")
+                                                                             End Sub, "Button1"))
+            M(Of Button)(mo, "Button11").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(3000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE [Avi-ID] = " & aviid & " AND Datum = '2027-01-15'")))
+        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE Datum = ''")))
+    End Sub
+
+    ' 41.2: Skriv kontrakt (and Hyresfria mån.) can be pressed for a let object's agreement, not for a vacant object;
+    ' pressing it offers the contract choice (the plug-in folder is the program's own, beside Dalrorio.exe).
+    <Fact>
+    Public Sub Skriv_kontrakt_kan_tryckas_för_ett_avtal()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1003", "Avtal")
+        Assert.False(M(Of Button)(mo, "Skriv_Kontrakt").Enabled)
+        mo.VisaObjekt(Objekt("Lgh 1001"))
+        Assert.True(M(Of Button)(mo, "Skriv_Kontrakt").Enabled)
+        Assert.True(M(Of Button)(mo, "Button20").Enabled)
+        Using svar As New StartDialogsvar(Dialog(Of frmRapVal)(Sub(d) Application.DoEvents(), "ButtonX1"))
+            M(Of Button)(mo, "Skriv_Kontrakt").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+    End Sub
+
+    ' 41.3: a supplement row of the contract list is deleted with Ta bort rad.
+    <Fact>
+    Public Sub Tillägg_tas_bort_från_avtalslistan()
+        Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
+        Dim till As Long = StartHelper.NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt1, "Kod-ID", kod, "Konto", "3011", "Text", "Parkering", "Textpåavi", "Parkering", "Belopp", 6000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Period", 12)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
+        Dim rad As ListViewItem = M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem).Single(Function(i) "t" & till = CStr(i.Tag))
+        Assert.False(M(Of Button)(mo, "Tabort_Rad").Enabled)
+        rad.Selected = True
+        Assert.True(M(Of Button)(mo, "Tabort_Rad").Enabled)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort tillägg", "Yes"))
+            M(Of Button)(mo, "Tabort_Rad").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Null(Värde("SELECT [Tilläggs-ID] FROM Tillägg WHERE [Tilläggs-ID] = " & till))
+    End Sub
+
+    ' 49.3: rent-free months given in Mina objekt are left out of the next notices.
+    <Fact>
+    Public Sub Hyresfria_månader_hoppas_över_av_nästa_avisering()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
+        Assert.True(M(Of Button)(mo, "Button20").Enabled)
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmHyresfri)(Sub(d)
+                                                                             Dim h As Avisering.frmHyresfri = CType(d, Avisering.frmHyresfri)
+                                                                             h.M3.Checked = True
+                                                                             h.RadioButton1.Checked = True
+                                                                         End Sub, "Button1"))
+            M(Of Button)(mo, "Button20").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.NotNull(Värde("SELECT Period FROM Hyresfritt WHERE [Avtals-ID] = " & avt1))
+        Avisera(3, 1)
+        Assert.Null(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] LIKE '" & (Today.Year + 1) & "-03%' AND Belopp > 0"))
+        Assert.Equal(6500.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE [Avtals-ID] = " & avt2)))
+    End Sub
+
+    ' 49.4: a prepayment made in Mina objekt is settled against the next notices in Förskottsbetalningar,
+    ' which the notice wizard opens at its end.
+    <Fact>
+    Public Sub Förskott_kvittas_mot_nästa_avier()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1002", "Avtal")
+        M(Of Button)(mo, "Btn_forskott").Visible = True
+        IDialog(Of frmForDep)(Sub() M(Of Button)(mo, "Btn_forskott").PerformClick(),
+            Sub(f)
+                Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Förskott", "Yes"),
+                                                  Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                                      M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                      M(Of Control)(d, "MaxBox2").Text = "10000"
+                                                                                  End Sub, "Button1"))
+                    f.GetType.GetMethod("ButtonX1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {f, EventArgs.Empty})
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Dim forsid As Long = CLng(Värde("SELECT [Forskott-ID] FROM Förskott WHERE [Avtals-ID] = " & avt2))
+        Dim sett As New List(Of String)
+        Avisera(1, 2, Function(d As Form)
+                          If Not TypeOf d Is Avisera OrElse Not d.Visible OrElse d.Text <> "Förskottsbetalningar" Then Return False
+                          Dim nästa As Button = M(Of Button)(d, "Button_Nästa")
+                          If CType(d, Avisera).CurrentPanel Is M(Of Panel)(d, "Panel_För") Then nästa.PerformClick()
+                          Dim lista As ListView = M(Of ListView)(d, "ListView9")
+                          sett.Add(lista.Items.Count.ToString)
+                          lista.Items(0).Selected = True
+                          nästa.PerformClick()
+                          For Each i As ListViewItem In M(Of ListView)(d, "ListView10").Items
+                              i.Checked = True
+                          Next
+                          Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Klart", "No"))
+                              nästa.PerformClick()
+                              sett.AddRange(svar.Visade)
+                          End Using
+                          d.Close()
+                          Return True
+                      End Function)
+        Assert.True(sett.Count > 1, String.Join("; ", sett))
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt2)))
+        Assert.Equal(3500.0, CDbl(Värde("SELECT Belopp FROM Förskott WHERE [Forskott-ID] = " & forsid)))
+        Assert.NotNull(Värde("SELECT [Avirad-ID] FROM Avirader WHERE Inbfrånförskott = " & forsid))
+    End Sub
+
+    ' 41.4: a document added to the chosen object shows in its list; the dialog stays open after "Välj en fil.".
+    <Fact>
+    Public Sub Tillagt_dokument_visas_för_objektet()
+        Dim fil As String = Path.Combine(mapp, "ritning.pdf")
+        File.WriteAllText(fil, "%PDF-1.4")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1003", "Dok")
+        Dim stodkvar As Boolean = False
+        IDialog(Of cl_skapa.AddDokument)(Sub() M(Of Button)(mo, "Add_Dokument").PerformClick(),
+            Sub(d)
+                Using svar As New StartDialogsvar(Function(f As Form) f.GetType.Name = "MessageBoxForm" AndAlso StartDialogsvar.Klicka(f, "OK"))
+                    M(Of Button)(d, "Button2").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Application.DoEvents()
+                stodkvar = d.Visible
+                Dim filer As New Collection
+                filer.Add(fil)
+                M(Of Control)(d, "TextBox1").Tag = filer
+                M(Of Control)(d, "TextBox1").Text = "ritning.pdf"
+                M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                M(Of Button)(d, "Button2").PerformClick()
+            End Sub)
+        Assert.True(stodkvar)
+        Assert.Equal(Objekt("Lgh 1003").HyresobjektID, CLng(Värde("SELECT [Hyresobjekt-ID] FROM Dokument")))
+        Dim lista As ListView = M(Of ListView)(mo, "ListView10")
+        Assert.Single(lista.Items)
+        lista.Items(0).Selected = True
+        Assert.True(M(Of Button)(mo, "Öppna_Dokument").Enabled)
+        Assert.True(M(Of Button)(mo, "Button29").Enabled)
+    End Sub
+
+    ' 41.6: the service agreements of the property marked in the object panel.
+    <Fact>
+    Public Sub Serviceavtal_för_markerad_fastighet()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "HOInfo")
+        Dim knapp As Button = M(Of Button)(mo, "Button45")
+        M(Of ListView)(mo, "ListView7").Items(1).Selected = True
+        Assert.True(knapp.Visible And knapp.Enabled)
+        Dim rader As String() = Nothing
+        IDialog(Of minahyresgäster)(Sub() knapp.PerformClick(),
+                                    Sub(f) rader = M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree1").Nodes.Cast(Of DevComponents.AdvTree.Node).Select(Function(n) n.Text).ToArray)
+        Assert.Equal(New String() {"Städning"}, rader)
+    End Sub
+
+    ' 41.7: a saved pledge is listed in Pantsättning and can be deleted there.
+    <Fact>
+    Public Sub Pantsättning_listar_och_tar_bort_sparad_pant()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Brf")
+        IDialog(Of minahyresgäster)(Sub() M(Of Button)(mo, "Btn_Pantbrev").PerformClick(),
+            Sub(f)
+                Dim lista As ListView = M(Of ListView)(f, "ListView1")
+                Assert.Equal(New String() {"P-77"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
+                lista.Items(0).Selected = True
+                Assert.True(M(Of Button)(f, "Button3").Enabled)
+                Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Klart", "OK"))
+                    M(Of Button)(f, "Button4").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Pantbrev")))
+    End Sub
+
+    ' 41.8: Register > Hyresgäster mails the chosen tenant.
+    <Fact>
+    Public Sub Hyresgästregistret_skickar_epost_till_vald_hyresgäst()
+        Dim mottagare As String() = Nothing
+        IDialog(Of minahyresgäster)(Sub() DalrorioMDI.VisaRegister("Hyresgäster"),
+            Sub(f)
+                Dim knapp As Button = M(Of Button)(f, "Button7")
+                Assert.True(knapp.Visible)
+                Dim grid As DataGridView = M(Of DataGridView)(f, "DataGridViewX1")
+                grid.ClearSelection()
+                grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "Eva Hyresgäst").Selected = True
+                IDialog(Of cl_skapa.frmSendmail)(Sub() knapp.PerformClick(),
+                    Sub(ms) mottagare = M(Of DevComponents.DotNetBar.Controls.ComboTree)(ms, "ComboTree1").Nodes.Cast(Of DevComponents.AdvTree.Node).Where(Function(n) n.Checked).Select(Function(n) n.Text).ToArray)
+            End Sub)
+        Assert.Single(mottagare)
+        Assert.Contains(CStr(Värde("SELECT epost FROM Hyresgäster WHERE Namn = 'Eva Hyresgäst'")), mottagare(0))
+    End Sub
+
+    ' 41.5: with a BRF licence an object's share is changed from its edit dialog, and BRF history shows the owners of a date.
+    <Fact>
+    Public Sub Brf_andelstal_ändras_och_historiken_visar_ägarna()
+        Dim ho As Long = Objekt("Lgh 1001").HyresobjektID
+        StartHelper.NyRad("Andelstal", "AT-ID", "Hyresobjekt-ID", ho, "Värde", 1.5, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "SkapadNär", "2026-01-01")
+        DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET Brf = -1")
+        DalrorioMDI.connobj.Execute("UPDATE Kategorier SET Brf = -1 WHERE [Kategori-ID] = 1")
+        For Each hg As String In {"Eva Hyresgäst", "Olle Hyresgäst"}
+            StartHelper.NyRad("BRFÄgare", "", "Hyresobjekt-ID", ho, "Hyresgäst-ID", Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = '" & hg & "'"), "Andel", 50, "From", "2026-01-01", "Tom", "____-__-__")
+        Next
+        ' A BRF licence, then the program's load as the start runs it.
+        DalrorioMDI.progsetting.brf = True
+        Assert.True(CBool(StartHelper.Anropa(mdi, "LäsInDatabas")))
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "HOInfo")
+        M(Of ListView)(mo, "ListView7").Items(2).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.HOinfo)(Sub(d) K(Of Control)(d, "MaxBox6").Text = "2,5", "Button1"))
+            M(Of Button)(mo, "Button10").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(2.5, CDbl(Värde("SELECT Värde FROM Andelstal WHERE [Hyresobjekt-ID] = " & ho)))
+        Dim ägare As String() = Nothing
+        IDialog(Of cl_brf.frmBRFHistorik)(Sub() CType(StartHelper.Medlem(mdi, "BRF_Historik"), MenuItem).PerformClick(),
+            Sub(f)
+                Dim äg As ComboBox = M(Of ComboBox)(f, "ComboBoxEx1")
+                äg.SelectedIndex = 0
+                Dim obj As ComboBox = M(Of ComboBox)(f, "ComboBoxEx2")
+                obj.SelectedItem = obj.Items.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.HyresobjektID = ho)
+                ägare = M(Of ListView)(f, "ListViewEx2").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+            End Sub)
+        Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
+    End Sub
+End Class
