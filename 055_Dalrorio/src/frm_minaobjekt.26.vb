@@ -46,6 +46,12 @@ Partial Public Class frm_minaobjekt
         DalrorioMDI.frmMinaObjekt = Me
         Angekolumner()
         FyllSelekteringsBox(True)
+        ' The notice list's year box (VisaAvier): all years, or one year to keep the list short.
+        ComboBox1.Items.Add("[Alla]")
+        For år As Integer = Today.Year + 1 To Today.Year - 5 Step -1
+            ComboBox1.Items.Add(CStr(år))
+        Next
+        ComboBox1.SelectedIndex = 0
         VisaObjekt(Nothing)
     End Sub
 
@@ -139,6 +145,8 @@ Partial Public Class frm_minaobjekt
         For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse}
             b.Enabled = CurrentAVTID > 0
         Next
+        Skriv_Kontrakt.Enabled = CurrentAVTID > 0
+        Button20.Enabled = CurrentAVTID > 0
         For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}
             b.Enabled = True
         Next
