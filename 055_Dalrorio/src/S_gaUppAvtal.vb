@@ -1,4 +1,4 @@
-Imports ADODB
+﻿Imports ADODB
 Imports Dalrorio.DalrorioMDI
 Imports GrapeCity.ActiveReports
 Imports GrapeCity.ActiveReports.Export.Pdf
@@ -466,11 +466,8 @@ Partial Public Class frmUppsägning
                         ' addinglght makes sure the user is told about it.
                         If Me.AktivtAvtal.Hyresobjekt.Lghnr = "" Then
                             tmplghnr = "1234"
-                        ElseIf Me.AktivtAvtal.Hyresobjekt.Lghnr.Length < 4 Then
-                            For i As Integer = Me.AktivtAvtal.Hyresobjekt.Lghnr.Length To 4
-                                tmplghnr += "0"
-                            Next
                         Else
+                            tmplghnr = Me.AktivtAvtal.Hyresobjekt.Lghnr.PadLeft(4, "0"c)
                             addinglght = False
                         End If
 

@@ -261,4 +261,49 @@ Public Class FjarrvardarTests
         Assert.Equal("9", Värden("SELECT verno FROM Visma_Business"))
         Assert.Equal("-1; -1; -1; -1", Värden("SELECT Överförd FROM SIE WHERE [Fastighetsägare-ID] = " & asp))
     End Sub
+    ' A termination with "publish to HomeQ": the estate and the apartment reach HomeQ, the
+    ' apartment number "01" padded to four characters ("0001"), with no word of a missing number.
+    <Fact>
+    Public Sub Uppsägning_publicerar_på_HomeQ_med_utfyllt_lägenhetsnummer()
+        Environment.SetEnvironmentVariable("HOMEQ_URL", url)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ek, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1")
+        Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 12", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1", "Lghnr", "01", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Storlek", 60, "Hyra", 96000)
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
+        Dim avtid As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avtid, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+        ' The settings row with the HomeQ account, as the settings dialog saves it.
+        StartHelper.NyRad("Settings", "", "homeq_user", "hyresvärd", "homeq_password", "hemligt")
+        DalrorioMDI.connobj.Close()
+        Try
+            Starta(Sub(p) p.harhomeq = True)
+            DalrorioMDI.progsetting.visakontrollfråga = False
+            Dim f As New frmUppsägning
+            Dim avtal As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid)
+            f.AktivtObjekt = avtal.Hyresobjekt
+            f.AktivtAvtal = avtal
+            f.conn = DalrorioMDI.connobj
+            f.Database_upps = DalrorioMDI.Database_upps
+            f.CurrentPanel = CType(StartHelper.Medlem(f, "Panel_Avt2"), Panel)
+            f.StartPanel = f.CurrentPanel
+            f.Show()
+            Application.DoEvents()
+            Dim datum As DateTimePicker = CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker)
+            datum.MinDate = DateTimePicker.MinimumDateTime
+            datum.Value = CDate("2026-06-30")
+            CType(StartHelper.Medlem(f, "Button_Nästa"), Button).PerformClick()
+            CType(StartHelper.Medlem(f, "CheckBox6"), CheckBox).Checked = True
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort/Säg upp avtal", "No"), StartDialogsvar.Meddelande("Klart", "OK"), StartDialogsvar.Meddelande("Klart", "OK"))
+                CType(StartHelper.Medlem(f, "Button_Nästa"), Button).PerformClick()
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Dim begärda As String = Webb("GET", "/_requests")
+            Assert.Contains("apartment_number\"": \""0001\""", begärda)
+            Assert.Contains("""path"": ""/api/v4/estate""", begärda)
+        Finally
+            Environment.SetEnvironmentVariable("HOMEQ_URL", Nothing)
+        End Try
+    End Sub
 End Class
