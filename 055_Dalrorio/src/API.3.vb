@@ -54,7 +54,7 @@ Partial Module API
         ' Only the part after the last backslash is used, so the file always lands directly in the
         ' Logos folder under its own name.
         Dim filepasarr() As String = filpath.Split("\")
-        Dim request As FtpWebRequest = WebRequest.Create("ftp://files.example/Portal/Logos/" & filepasarr(filepasarr.Length - 1))
+        Dim request As FtpWebRequest = WebRequest.Create("ftp://" & Värd("DALRORIO_FILESFTP", Värd("DALRORIO_FILESHOST")) & "/Portal/Logos/" & filepasarr(filepasarr.Length - 1))
         request.Credentials = New NetworkCredential("<ftp-user>", "<ftp-password>")
 
         request.Method = WebRequestMethods.Ftp.UploadFile
@@ -75,9 +75,9 @@ Partial Module API
         Return True
     End Function
     Public Function DoesDirectoryExist(ByVal directoryUrl As String) As Boolean
-        ' Paths without the host get the host prefixed, so both "/dir" and a full URL work.
-        If Not directoryUrl.StartsWith("ftp://mobile.example") Then
-            directoryUrl = "ftp://mobile.example" & directoryUrl
+        ' Paths without the host get the mobile FTP host prefixed, so both "/dir" and a full URL work.
+        If Not directoryUrl.StartsWith("ftp://") Then
+            directoryUrl = "ftp://" & Mobilftp() & directoryUrl
         End If
         Dim request As FtpWebRequest = WebRequest.Create(directoryUrl)
         request.Credentials = New NetworkCredential("<ftp-user>", "<ftp-password>")
@@ -200,7 +200,7 @@ Partial Module API
             Try
                 If sqlconn Is Nothing Then
                     sqlconn = New SqlConnection
-                    sqlconn.ConnectionString = "server=files.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<db-user>;pwd=<db-password>;database=Boendeportal"
+                    sqlconn.ConnectionString = "server=" & Värd("DALRORIO_FILESHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<db-user>;pwd=<db-password>;database=Boendeportal"
                     sqlconn.Open()
                 End If
 

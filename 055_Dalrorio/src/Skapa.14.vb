@@ -44,7 +44,7 @@ Partial Public Class Skapa
             ' opened on this same connection while rs2 is still being read. Without it, opening
             ' the second reader would throw.
             testconn = New SqlConnection
-            testconn.ConnectionString = "Data Source=mobildata.example;MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=mobildata"
+            testconn.ConnectionString = "Data Source=" & Mobilvärd() & ";MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=mobildata"
             testconn.Open()
 
             sql = "SELECT * FROM Mobilinfo_Kunder WHERE KundID = " & progsetting.mobilinfo_kundid & ";"

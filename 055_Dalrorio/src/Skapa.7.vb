@@ -35,7 +35,7 @@ Partial Public Class Skapa
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            testconn.connectionstring = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=<database>"
+            testconn.connectionstring = "server=" & Mobilvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=<database>"
             testconn.Open()
 
             ' The first check only confirms that the customer id exists. The id is concatenated

@@ -161,7 +161,7 @@ Partial Public Class frmForvaltarportalen
             ' Öppna SQL-databas 
             If testconn Is Nothing Then
                 testconn = New System.Data.SqlClient.SqlConnection()
-                testconn.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<DB_USER>;pwd=<DB_PASSWORD>;database=portaldata"
+                testconn.ConnectionString = "server=" & Mobilvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<DB_USER>;pwd=<DB_PASSWORD>;database=portaldata"
                 testconn.Open()
 
             End If

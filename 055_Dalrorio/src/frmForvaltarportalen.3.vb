@@ -46,7 +46,7 @@ Partial Public Class frmForvaltarportalen
         Try
             If testconn Is Nothing Then
                 testconn = New SqlClient.SqlConnection
-                testconn.ConnectionString = "server=portal.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
+                testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
                 testconn.Open()
             End If
         Catch ex As Exception
@@ -230,8 +230,8 @@ Partial Public Class frmForvaltarportalen
                 Dim fråga As String = ""
                 Dim rs As ADODB.Recordset = Nothing
                 Try
-                    If DoesDirectoryExist("ftp://portal.example/Portal/" & progsetting.portalkundkatalog & "/" & pk.katalog & "/") = False Then
-                        If FtpFolderCreate("ftp://portal.example/Portal/" & progsetting.portalkundkatalog & "/" & pk.katalog & "/") = False Then
+                    If DoesDirectoryExist("ftp://" & Portalftp() & "/Portal/" & progsetting.portalkundkatalog & "/" & pk.katalog & "/") = False Then
+                        If FtpFolderCreate("ftp://" & Portalftp() & "/Portal/" & progsetting.portalkundkatalog & "/" & pk.katalog & "/") = False Then
                             MsgBox("Kunde inte skapa katalogen på ftp´n.", 16, "Fel")
                             Exit Sub
                         End If
@@ -244,7 +244,7 @@ Partial Public Class frmForvaltarportalen
                 Try
                     If testconn Is Nothing Then
                         testconn = New SqlClient.SqlConnection
-                        testconn.ConnectionString = "server=portal.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
+                        testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
                         testconn.Open()
                     End If
                 Catch ex As Exception
@@ -317,11 +317,16 @@ Partial Public Class frmForvaltarportalen
         Dim still_new As Boolean = False
         Dim newfolder As Boolean = False
         Dim fråga As String = ""
-        If testconn Is Nothing Then
-            testconn = New SqlClient.SqlConnection
-            testconn.ConnectionString = "server=portal.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
-            testconn.Open()
-        End If
+        Try
+            If testconn Is Nothing Then
+                testconn = New SqlClient.SqlConnection
+                testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
+                testconn.Open()
+            End If
+        Catch ex As Exception
+            MsgBox("Kommunikationen fungerade inte.", 64, "Fel")
+            Exit Sub
+        End Try
         If currpk.id > 0 Then
             still_new = True
         End If
@@ -379,11 +384,11 @@ Partial Public Class frmForvaltarportalen
                     Try
                         Cursor = Cursors.WaitCursor
                         Dim exists As Boolean = False
-                        If DoesDirectoryExist("ftp://portal.example/Portal/" & progsetting.portalkundkatalog & "/" & tmppk.katalog & "/") = True Then
+                        If DoesDirectoryExist("ftp://" & Portalftp() & "/Portal/" & progsetting.portalkundkatalog & "/" & tmppk.katalog & "/") = True Then
                             exists = True
                         End If
                         If exists = False Then
-                            If FtpFolderCreate("ftp://portal.example/Portal/" & progsetting.portalkundkatalog & "/" & tmppk.katalog & "/") = False Then
+                            If FtpFolderCreate("ftp://" & Portalftp() & "/Portal/" & progsetting.portalkundkatalog & "/" & tmppk.katalog & "/") = False Then
                                 MsgBox("Kunde inte skapa katalogen på ftp´n.", 16, "Fel")
                                 Exit Sub
                             End If
@@ -415,7 +420,7 @@ Partial Public Class frmForvaltarportalen
             Try
                 If testconn Is Nothing Then
                     testconn = New SqlClient.SqlConnection
-                    testconn.ConnectionString = "server=portal.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
+                    testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
                     testconn.Open()
                 End If
             Catch ex As Exception

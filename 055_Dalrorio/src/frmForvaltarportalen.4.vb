@@ -28,7 +28,7 @@ Partial Public Class frmForvaltarportalen
         Try
             If testconn Is Nothing Then
                 testconn = New SqlClient.SqlConnection
-                testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
+                testconn.ConnectionString = "server=" & Värd("DALRORIO_PORTALSQL", Portalvärd()) & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
                 testconn.Open()
             End If
 
@@ -132,7 +132,7 @@ Partial Public Class frmForvaltarportalen
                 Try
                     If testconn Is Nothing Then
                         testconn = New SqlClient.SqlConnection
-                        testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
+                        testconn.ConnectionString = "server=" & Värd("DALRORIO_PORTALSQL", Portalvärd()) & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
                         testconn.Open()
                     End If
                 Catch ex As Exception
@@ -290,7 +290,7 @@ Partial Public Class frmForvaltarportalen
         Try
             If testconn Is Nothing Then
                 testconn = New SqlClient.SqlConnection
-                testconn.ConnectionString = "server=sqlserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
+                testconn.ConnectionString = "server=" & Värd("DALRORIO_PORTALSQL", Portalvärd()) & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=DB_USER;pwd=DB_PASSWORD;database=portaldb"
                 testconn.Open()
             End If
             Return True

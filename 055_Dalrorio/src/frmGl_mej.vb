@@ -16,7 +16,7 @@ Partial Public Class frmGlömej
         ' the first call or after a failed attempt.
         If sqlconn Is Nothing Then
 
-            SQL = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
+            SQL = "server=" & Mobilvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
                         "uid=webbuser;pwd=<PASSWORD>;database=garlalio"
             sqlconn = New SqlClient.SqlConnection
             sqlconn.ConnectionString = SQL
@@ -76,7 +76,7 @@ Partial Public Class frmGlömej
         If SQLMC Is Nothing Then
 
             ' produktionsserver 2015
-            SQL = "server=data.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
+            SQL = "server=" & Värd("DALRORIO_DATAHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
                               "uid=nyhetsuser;pwd=<NEWS_PASSWORD>;database=garlalio"
             SQLMC = New SqlClient.SqlConnection
             SQLMC.ConnectionString = SQL
@@ -200,7 +200,7 @@ Partial Public Class frmGlömej
             SQLMCHY = New SqlClient.SqlConnection
             ' MultipleActiveResultSets lets the flag-clearing UPDATE run on this connection while
             ' the tenant reader is still open.
-            SQLMCHY.ConnectionString = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
+            SQLMCHY.ConnectionString = "server=" & Mobilvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
             "Password=<PASSWORD>;" & _
             "User ID=webbuser;" & _
             "Initial Catalog=garlalio2"
@@ -328,7 +328,7 @@ Partial Public Class frmGlömej
         ' returns.
         If sqlconn Is Nothing Then
 
-            SQL = "server=mobildata.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
+            SQL = "server=" & Mobilvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;" & _
                         "uid=webbuser;pwd=<PASSWORD>;database=garlalio"
             sqlconn = New SqlClient.SqlConnection
             sqlconn.ConnectionString = SQL

@@ -23,7 +23,7 @@ Public Class frmVäljBoendeportaladmin
         Try
             If cnsql Is Nothing Then
                 cnsql = New SqlConnection
-                cnsql.ConnectionString = "server=data.example;" _
+                cnsql.ConnectionString = "server=" & Värd("DALRORIO_DATAHOST") & ";" _
                   & "PersistSecurityInfo=True;MultipleActiveResultSets=True;" _
                   & "uid=DB_USER;pwd=DB_PASSWORD;database=Boendeportal"
                 cnsql.Open()

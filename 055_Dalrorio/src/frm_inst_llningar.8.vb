@@ -44,7 +44,7 @@ Partial Public Class frm_inställningar
 
             If kon Is Nothing Then
                 kon = New SqlConnection()
-                kon.ConnectionString = "server=data.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=YOUR_USER;pwd=YOUR_PASSWORD;database=Besiktning"
+                kon.ConnectionString = "server=" & Värd("DALRORIO_BESIKTNINGHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=YOUR_USER;pwd=YOUR_PASSWORD;database=Besiktning"
                 kon.Open()
             End If
 
