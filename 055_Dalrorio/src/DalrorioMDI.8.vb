@@ -480,6 +480,10 @@ Partial Public Class DalrorioMDI
             If rs.Fields("Anteckningar").Value IsNot System.DBNull.Value Then
                 fastobj.anteckning = rs.Fields("Anteckningar").Value
             End If
+            ' Bankgiro, plusgiro and Kst as stored: the property card shows them and saves them back.
+            fastobj.bankgiro = rs.Fields("Bankgiro").Value & ""
+            fastobj.plusgiro = rs.Fields("Plusgiro").Value & ""
+            fastobj.Kst = rs.Fields("Kst").Value & ""
             If rs.Fields("Område-ID").Value IsNot System.DBNull.Value Then
                 ' An Område-ID of zero or null means the property has no area.
                 If rs.Fields("Område-ID").Value > 0 Then

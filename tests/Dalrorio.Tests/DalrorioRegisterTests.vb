@@ -55,7 +55,7 @@ Public Class DalrorioRegisterTests
         SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
     End Sub
 
-    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+    Friend Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
         Dim typer As New Dictionary(Of String, String)
         Dim info As New ADODB.Recordset
         info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -80,7 +80,7 @@ Public Class DalrorioRegisterTests
         Return id
     End Function
 
-    Private Shared Function Värde(ByVal sql As String) As Object
+    Friend Shared Function Värde(ByVal sql As String) As Object
         Dim rs As New ADODB.Recordset
         rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
@@ -88,20 +88,20 @@ Public Class DalrorioRegisterTests
         Return v
     End Function
 
-    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
+    Friend Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
         Return CType(StartHelper.Medlem(f, namn), T)
     End Function
 
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+    Friend Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
         Return CType(f.Controls.Find(namn, True)(0), T)
     End Function
 
-    Private Shared Sub Klick(ByVal f As Control, ByVal namn As String)
+    Friend Shared Sub Klick(ByVal f As Control, ByVal namn As String)
         CType(f.Controls.Find(namn, True)(0), Button).PerformClick()
     End Sub
 
     ''' <summary>A step for a modal form of the type: fill runs, then the named button is pressed.</summary>
-    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
+    Friend Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
                    If Not TypeOf f Is T OrElse Not f.Visible Then Return False
@@ -382,7 +382,7 @@ Public Class DalrorioRegisterTests
     End Sub
 
     ''' <summary>A register list opened as the Register menu opens it; test runs inside it while it is shown.</summary>
-    Private Shared Sub IRegister(ByVal rubrik As String, ByVal test As Action(Of minahyresgäster))
+    Friend Shared Sub IRegister(ByVal rubrik As String, ByVal test As Action(Of minahyresgäster))
         Dim klar As Boolean = False
         Using svar As New StartDialogsvar(Function(f As Form)
                                          If Not TypeOf f Is minahyresgäster Then Return False

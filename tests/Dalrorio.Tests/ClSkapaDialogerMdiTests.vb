@@ -1,0 +1,115 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' cl_skapa's dialogs as the registers and Mina objekt open them (issue 48), behind the licence check:
+''' a property's change, supplements, allocation of common areas, the intervals register, mobile info.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class ClSkapaDialogerMdiTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private ReadOnly mdi As DalrorioMDI
+
+    ''' <summary>One owner, a property with bankgiro and address, a let object with its contract; the program started on it.</summary>
+    Public Sub New()
+        StartHelper.GiltigLicens(1)
+        Dim sökväg As String = StartHelper.NyDatabas(mapp)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
+        Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen", "Bankgiro", "111-1111", "Plusgiro", "")
+        Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
+        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "bgpg", "bg")
+        NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
+        NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
+        Dim förra As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
+        NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
+        DalrorioMDI.connobj.Close()
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        SaveSetting("Dalrorio", "Avtal", "Visa", "False")
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
+        mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
+
+    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+        Return DalrorioRegisterTests.NyRad(tabell, idfält, värden)
+    End Function
+
+    Private Shared Function Värde(ByVal sql As String) As Object
+        Return DalrorioRegisterTests.Värde(sql)
+    End Function
+
+    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
+        Return CType(StartHelper.Medlem(f, namn), T)
+    End Function
+
+    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+        Return CType(f.Controls.Find(namn, True)(0), T)
+    End Function
+
+    ''' <summary>Mina objekt (opened again, as a user would) on Lgh 1001, at the tab named flik.</summary>
+    Private Function MinaObjektPå(ByVal flik As String) As frm_minaobjekt
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing AndAlso Not DalrorioMDI.frmMinaObjekt.IsDisposed Then DalrorioMDI.frmMinaObjekt.Close()
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, flik)
+        Application.DoEvents()
+        Return mo
+    End Function
+
+    <Fact>
+    Public Sub Fastighetens_ändring_sparas_och_visas_i_mina_objekt()
+        Dim mo As frm_minaobjekt = MinaObjektPå("HOInfo")
+        M(Of ListView)(mo, "ListView7").Items(1).Selected = True
+        Dim spara As Boolean
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.FAInfo)(Sub(d)
+                                                                                            K(Of Control)(d, "MaxBox2").Text = "Kvarnen Nya"
+                                                                                            spara = K(Of Button)(d, "Button1").Enabled
+                                                                                        End Sub, "Button1"))
+            M(Of Button)(mo, "Button10").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(spara)
+        Assert.Equal("Kvarnen Nya", CStr(Värde("SELECT Fastighetsnamn FROM Fastigheter")))
+        Assert.Equal("1, Kvarnen Nya", M(Of ListView)(mo, "ListView7").Items(1).SubItems(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Tilläggsavisering_skriver_tillägget_och_avin()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                                                K(Of ComboBox)(d, "Kod").SelectedIndex = 0
+                                                                                                K(Of Control)(d, "Belopp").Text = "300"
+                                                                                            End Sub, "Button1"))
+            M(Of Button)(mo, "TillAvisering1").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        ' On the contract for the noticed month chosen, kept off the next notice (Tilläggsavi-ID), and on its own notice.
+        Assert.Equal(300.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Tilläggsavi-ID] = -1 AND Engångsbelopp = -1")))
+        Assert.Equal(New Date(Today.Year, Today.Month, 1).AddMonths(-1).ToShortDateString, CStr(Värde("SELECT Fromdatum FROM Tillägg")))
+        Assert.Equal(300.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE Avinummer = '2" & Today.ToString("yyMM") & "'")))
+    End Sub
+End Class
