@@ -321,11 +321,14 @@ Partial Public Class frm_minaobjekt
             Dim ns As New Avisering.Class1
             ns.conn = connobj
             ns.progsetting = progsetting
+            ns.kontoplan = Database_kontoplan
             Dim a As New avi
             a.avtal = avt
             a.from = Today.ToShortDateString
             a.tom = Today.ToShortDateString
-            a.nr = CStr(Val(ns.LastAvinr(0)) + 1)
+            ' The number as Avisera makes it: the next number, then the year and month (yyMM), the four
+            ' characters LastAvinr cuts off.
+            a.nr = CStr(Val(ns.LastAvinr(0)) + 1) & Today.ToString("yyMM")
             a.Betsätt = avt.Betsätt
             a.ocr = ""
             If a.Betsätt = "bgocr" Or a.Betsätt = "pgocr" Or a.Betsätt = "ag" Then a.ocr = ns.SkapaOCRnr(a.nr)

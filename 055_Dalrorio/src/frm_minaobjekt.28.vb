@@ -104,9 +104,23 @@ Partial Public Class frm_minaobjekt
         If avt Is Nothing Then Exit Sub
         Dim ad As New Avtalsdatum
         ad.avtal = avt
-        ad.AvtalFrom = avt.From
-        ad.AvtalTom = If(avt.Tom = "____-__-__", "9998-12-31", avt.Tom)
         ad.AviFrom = avt.From
+        ' The periods offered are the noticed ones, as for the transfer's supplementary notice
+        ' (frm_verl_telse.4.vb): from the first notice to the last that ended before this month.
+        Dim rsa As New ADODB.Recordset
+        rsa.Open("SELECT * FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Avier.[From];", connobj, 2, 3)
+        If rsa.EOF Then
+            rsa.Close()
+            MsgBox("Det finns inga avier för detta avtal. För att kunna tilläggsaviser ett avtal" & vbCrLf & "så måste det finns minst en aviserad period att tilläggsavisera.", MsgBoxStyle.Exclamation, "Tilläggs avisera")
+            Exit Sub
+        End If
+        ad.AvtalFrom = rsa.Fields("From").Value
+        ad.AvtalTom = ""
+        Do Until rsa.EOF
+            If rsa.Fields("Tom").Value > ad.AvtalTom And rsa.Fields("Tom").Value < Today.ToShortDateString.Substring(0, 8) & "01" Then ad.AvtalTom = rsa.Fields("Tom").Value
+            rsa.MoveNext()
+        Loop
+        rsa.Close()
         Dim cl As cl_skapa.Class1 = Klass()
         cl.kodercoll = Database_koder
         cl.bokf = Database_bokfkonton
@@ -114,7 +128,36 @@ Partial Public Class frm_minaobjekt
         If t Is Nothing Then Exit Sub
         Dim tc As New TilläggCollection
         tc.Add(t)
-        If TilläggsaviserAvtal(avt, tc, True, "Tilläggsavi") = -1 Then VisaAvier(CurrentHOID)
+        If TilläggsaviserAvtal(avt, tc, True, "Tilläggsavi") <> -1 Then Exit Sub
+        ' The supplement goes on the contract as the other supplementary notices put theirs
+        ' (frm_minaobjekt.20.vb), tied to its notice (Tilläggsavi-ID -1) so the next notice leaves it out.
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, 2, 3)
+        Dim ordning As Integer = If(rs.EOF, 0, CInt(rs.Fields("Ordningstal").Value)) + 1
+        rs.Close()
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Tillägg;", connobj, 2, 3)
+        rs.AddNew()
+        rs.Fields("Avtals-ID").Value = avt.ID
+        rs.Fields("Text").Value = t.Text
+        rs.Fields("Textpåavi").Value = t.avitext
+        rs.Fields("Kod-ID").Value = t.Kod.KodID
+        rs.Fields("Konto").Value = t.Konto
+        rs.Fields("Belopp").Value = t.Belopp
+        rs.Fields("Fromdatum").Value = t.From
+        rs.Fields("Tomdatum").Value = t.Tom
+        rs.Fields("Momssats").Value = t.Procent
+        rs.Fields("Period").Value = avt.månader
+        rs.Fields("årmånad").Value = t.årmånad
+        rs.Fields("Ordningstal").Value = ordning
+        rs.Fields("Engångsbelopp").Value = -1
+        rs.Fields("Tilläggsavi-ID").Value = -1
+        rs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
+        rs.Fields("SkapadAv").Value = If(progsetting.CurrentUser Is Nothing, 0, progsetting.CurrentUser.ID)
+        rs.Update()
+        rs.Close()
+        VisaAvier(CurrentHOID)
+        VisaAvtal(avt.ID)
     End Sub
 
     ''' <summary>Förskott/deposition for the contract shown (frmForDep).</summary>
