@@ -320,6 +320,22 @@ Public Class RapporterMdiTests
         End Try
     End Sub
 
+    ' ---- 45.3: the report agent's Dölj (Button2) ----
+
+    <Fact>
+    Public Sub Rapportagent_Dolj_HidesTheWindowToItsTrayIcon()
+        Using f As New report_manager.Form1
+            f.Show()
+            Application.DoEvents()
+            ' The Rapporter tab, where the button is (a start that stops at the check shows the log tab).
+            Del(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+            Application.DoEvents()
+            Del(Of Button)(f, "Button2").PerformClick()
+            Assert.False(f.Visible)
+            Assert.True(Del(Of NotifyIcon)(f, "NotifyIcon1").Visible)
+        End Using
+    End Sub
+
     ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
 
     ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
