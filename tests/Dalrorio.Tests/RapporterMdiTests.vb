@@ -189,6 +189,30 @@ Public Class RapporterMdiTests
         Assert.Matches("180[  ]000,00", text)   ' rent 96000 + 84000
     End Sub
 
+    <Fact>
+    Public Sub Rapporter_EveryListedReport_OpensItsSelection()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim bar As DevComponents.DotNetBar.SideBar = Del(Of DevComponents.DotNetBar.SideBar)(frm, "SideBar1")
+        Dim fel As New List(Of String)
+        Dim antal As Integer = 0
+        Using svar As New DialogAnswerer
+            For Each p As DevComponents.DotNetBar.SideBarPanelItem In bar.Panels
+                For Each knapp As DevComponents.DotNetBar.ButtonItem In p.SubItems.OfType(Of DevComponents.DotNetBar.ButtonItem)().Where(Function(i) i.Tag IsNot Nothing).ToList()
+                    antal += 1
+                    Try
+                        knapp.RaiseClick()
+                        If Not Del(Of Button)(frm, "Button2").Enabled AndAlso Not Del(Of Button)(frm, "Button4").Enabled Then fel.Add(knapp.Text & ": inga knappar")
+                    Catch ex As Exception
+                        fel.Add(knapp.Text & ": " & ex.GetBaseException().Message)
+                    End Try
+                Next
+            Next
+            Assert.Empty(svar.Seen)
+        End Using
+        Assert.True(antal >= 20, "bara " & antal)
+        Assert.Empty(fel)
+    End Sub
+
     ' ---- 38.3: Print with no printer set up leaves a print file ----
 
     <Fact>
