@@ -62,9 +62,11 @@ Public Class RentRollReport
         Try
 
 
-            ' Avtal is an INNER JOIN, so only units with a contract are listed. Indexuppräkning is
-            ' a LEFT JOIN, so contracts without indexation still appear, with Bashyra as DBNull,
-            ' and fall into the Belopp branch below.
+            ' Every unit is listed: the contract and contract row in force on dat are LEFT JOINs (a
+            ' Tomdatum of '____-__-__' is open-ended; the stored dates are compared as text against
+            ' dat.ToShortDateString), so a vacant unit comes with no contract and counts as vacant
+            ' below. Indexuppräkning is a LEFT JOIN too, so contracts without indexation appear
+            ' with Bashyra as DBNull and fall into the Belopp branch below.
             strSQL = "SELECT Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, " & _
             "FastighetsAdresser.Kommun, FastighetsAdresser.Gata, Hyresobjekt.Namn AS HONamn, " & _
             "Kategorier.KategoriNamn, HyresobjektTyper.TypNamn, Hyresgäster.Namn AS HGNamn, " & _
@@ -76,21 +78,13 @@ Public Class RentRollReport
             "INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) " & _
             "INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]) " & _
             "INNER JOIN HyresobjektTyper ON Hyresobjekt.[HyresobjektTyp-ID] = HyresobjektTyper.[HyresobjektTyp-ID]) " & _
-            "INNER JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID]) " & _
+            "LEFT JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID] AND Avtal.Fromdatum <= '" & dat.ToShortDateString & "' AND (Avtal.Tomdatum >= '" & dat.ToShortDateString & "' Or Avtal.Tomdatum = '____-__-__')) " & _
             "INNER JOIN FastighetsAdresser ON Hyresobjekt.[Adress-ID] = FastighetsAdresser.[Adress-ID]) " & _
-            "INNER JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) " & _
-            "INNER JOIN Avtalsrader ON Avtal.[Avtals-ID] = Avtalsrader.[Avtals-ID]) " & _
-            "INNER JOIN Förlängning ON Avtal.[FörlängningsTid-ID] = Förlängning.[Förlängnings-ID]) " & _
-            "INNER JOIN Uppsägning ON Avtal.[UppsägningsTid-ID] = Uppsägning.[Uppsägnings-ID]) " & _
+            "LEFT JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) " & _
+            "LEFT JOIN Avtalsrader ON Avtal.[Avtals-ID] = Avtalsrader.[Avtals-ID] AND Avtalsrader.Fromdatum <= '" & dat.ToShortDateString & "' AND (Avtalsrader.Tomdatum >= '" & dat.ToShortDateString & "' Or Avtalsrader.Tomdatum = '____-__-__')) " & _
+            "LEFT JOIN Förlängning ON Avtal.[FörlängningsTid-ID] = Förlängning.[Förlängnings-ID]) " & _
+            "LEFT JOIN Uppsägning ON Avtal.[UppsägningsTid-ID] = Uppsägning.[Uppsägnings-ID]) " & _
             "LEFT JOIN Indexuppräkning ON Avtal.[Avtals-ID] = Indexuppräkning.[Avtals-ID]"
-
-            ' Both the contract and the contract row must be in force on dat. Tomdatum
-            ' '____-__-__' marks an open-ended term and passes the test. The stored dates are
-            ' compared as text against dat.ToShortDateString.
-            strSQL = strSQL & " WHERE (((Avtal.Fromdatum)<='" & dat.ToShortDateString & "') " & _
-            "AND ((Avtal.Tomdatum)>='" & dat.ToShortDateString & "' Or (Avtal.Tomdatum)='____-__-__') " & _
-            "AND ((Avtalsrader.Fromdatum)<='" & dat.ToShortDateString & "') " & _
-            "AND ((Avtalsrader.Tomdatum)>='" & dat.ToShortDateString & "' Or (Avtalsrader.Tomdatum)='____-__-__'))"
 
             strSQL = strSQL & " ORDER BY Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.Namn;"
 
@@ -110,16 +104,16 @@ Public Class RentRollReport
                     "INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) " & _
                     "INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]) " & _
                     "INNER JOIN HyresobjektTyper ON Hyresobjekt.[HyresobjektTyp-ID] = HyresobjektTyper.[HyresobjektTyp-ID]) " & _
-                    "INNER JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID]) " & _
+                    "LEFT JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID] AND Avtal.Fromdatum <= '" & dat.ToShortDateString & "' AND (Avtal.Tomdatum >= '" & dat.ToShortDateString & "' Or Avtal.Tomdatum = '____-__-__')) " & _
                     "INNER JOIN FastighetsAdresser ON Hyresobjekt.[Adress-ID] = FastighetsAdresser.[Adress-ID]) " & _
-                    "INNER JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) " & _
-                    "INNER JOIN Avtalsrader ON Avtal.[Avtals-ID] = Avtalsrader.[Avtals-ID]) " & _
-                    "INNER JOIN Förlängning ON Avtal.[FörlängningsTid-ID] = Förlängning.[Förlängnings-ID]) " & _
-                    "INNER JOIN Uppsägning ON Avtal.[UppsägningsTid-ID] = Uppsägning.[Uppsägnings-ID]) " & _
+                    "LEFT JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) " & _
+                    "LEFT JOIN Avtalsrader ON Avtal.[Avtals-ID] = Avtalsrader.[Avtals-ID] AND Avtalsrader.Fromdatum <= '" & dat.ToShortDateString & "' AND (Avtalsrader.Tomdatum >= '" & dat.ToShortDateString & "' Or Avtalsrader.Tomdatum = '____-__-__')) " & _
+                    "LEFT JOIN Förlängning ON Avtal.[FörlängningsTid-ID] = Förlängning.[Förlängnings-ID]) " & _
+                    "LEFT JOIN Uppsägning ON Avtal.[UppsägningsTid-ID] = Uppsägning.[Uppsägnings-ID]) " & _
                     "LEFT JOIN Indexuppräkning ON Avtal.[Avtals-ID] = Indexuppräkning.[Avtals-ID]"
 
 
-                    strSQL = strSQL & " WHERE (((Fastighetsägare.[Fastighetsägare-ID])=" & äg.ID & ") AND ((Avtal.Fromdatum)<='" & dat.ToShortDateString & "') AND ((Avtal.Tomdatum)>='" & dat.ToShortDateString & "' Or (Avtal.Tomdatum)='____-__-__') AND ((Avtalsrader.Fromdatum)<='" & dat.ToShortDateString & "') AND ((Avtalsrader.Tomdatum)>='" & dat.ToShortDateString & "' Or (Avtalsrader.Tomdatum)='____-__-__'))"
+                    strSQL = strSQL & " WHERE (((Fastighetsägare.[Fastighetsägare-ID])=" & äg.ID & "))"
 
                     strSQL = strSQL & " ORDER BY Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.Namn;"
 
@@ -373,12 +367,12 @@ Public Class RentRollReport
                     cell.Value2 = "Nej"
                     ' Yes/No fields read as -1 for true, so any other value, including 0, is shown
                     ' as "Nej".
-                    If rs.Fields("Uppsagt").Value = -1 Then
+                    If rs.Fields("Uppsagt").Value IsNot System.DBNull.Value AndAlso rs.Fields("Uppsagt").Value = -1 Then
                         cell.Value2 = "Ja"
                     End If
                     cell = ws.Range("K" & rad)
                     cell.Value2 = "Nej"
-                    If rs.Fields("Moms").Value = -1 Then
+                    If rs.Fields("Moms").Value IsNot System.DBNull.Value AndAlso rs.Fields("Moms").Value = -1 Then
                         cell.Value2 = "Ja"
                     End If
                     cell = ws.Range("L" & rad)
