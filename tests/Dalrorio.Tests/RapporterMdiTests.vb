@@ -85,7 +85,7 @@ Public Class RapporterMdiTests
         Dim frm As Rapporter.frmRapporter = Application.OpenForms.OfType(Of Rapporter.frmRapporter)().Last()
         öppnade.Add(frm)
         Dim until As Date = Now.AddSeconds(20)
-        While Rapportknapp(frm, "Hyresobjektlista") Is Nothing AndAlso Now < until
+        While Rapportknapp(frm, "Felanmälningar") Is Nothing AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
@@ -315,7 +315,51 @@ Public Class RapporterMdiTests
         Loop
         rs.Close()
         Assert.Equal({"Debiteringslista (Specifik):styrelsen@test.local", "In-/Avflyttningslista:styrelsen@test.local"}, rader.ToArray())
-        ' Their time comes; the mail server of the settings is a local sink.
+        Dim logg As List(Of String) = Nothing
+        Assert.Equal(2, KörAgenten(False, logg))
+        Assert.Contains("Debiteringslista (Specifik): rapporten är uttagen.", logg)
+        Assert.Contains("In-/Avflyttningslista: rapporten är uttagen.", logg)
+        ' Each plug-in writes the mailed PDF beside its own DLL.
+        Dim deb As String = PdfText(Path.Combine(Pluginmapp("RptDeblistaYear"), "Debiteringslista (Specifik).pdf"))
+        Assert.Matches("Lgh 1001\s+Eva Hyresgäst\s+8[  ]000 kr", deb)      ' the month of 96 000 a year
+        Assert.Matches("Lgh 1002\s+Olle Inflyttare\s+7[  ]000 kr", deb)    ' and of 84 000 a year
+        Assert.Matches("Summa fastighet:\s+15[  ]000 kr", deb)
+        Assert.Contains("Olle Inflyttare", PdfText(Path.Combine(Pluginmapp("RptUtflInfl"), "In-_Avflyttningslista.pdf")))
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_FindsTheBrfObjektlista_AndPrintsThePeriodItComputed()
+        DalrorioMDI.progsetting.autorapporter = True
+        DalrorioMDI.progsetting.brf = True   ' a BRF key: 065 is called Objektlista
+        StartHelper.NyRad("Åtgärdskoder", "", "Kod-ID", 7, "Namn", "Målning")
+        StartHelper.NyRad("PlaneradeÅtgärder", "", "Fastighets-ID", 1, "Kod-ID", 7, "Intervall-ID", 5, "caKostnad", 5000, "Senastutförd", "2024-03-10")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        ' Listed as Hyresobjektlista (the list asks a plug-in with no settings); scheduled as Objektlista.
+        Dim sel As Control = Välj(frm, "Hyresobjektlista")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        Schemalägg(frm)
+        sel = Välj(frm, "Kostnader för planerade åtgärder")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        Schemalägg(frm)
+        Dim logg As List(Of String) = Nothing
+        Dim n As Integer = KörAgenten(True, logg)
+        Assert.True(n = 2, n & ": " & String.Join(" | ", logg))
+        Assert.Contains("Objektlista: rapporten är uttagen.", logg)
+        Assert.Contains("Kostnader för planerade åtgärder: rapporten är uttagen.", logg)
+        ' Scheduled for the current month (the wizard's choice): the report says that month, not today to today.
+        Dim månad As Date = New Date(Today.Year, Today.Month, 1)
+        Assert.Contains("Period: " & månad.ToString("yyyy-MM-dd") & " - " & månad.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd"),
+                        PdfText(Path.Combine(Pluginmapp("RptPAkostnader"), "Kostnader för planerade åtgärder.pdf")))
+    End Sub
+
+    ''' <summary>
+    ''' The scheduled reports made due, the mail server of the settings a local sink, the report agent run behind its
+    ''' licence check (the settings a key gives, with technical management as the MDI's, brf as asked) on the program's database; returns the number of PDFs
+    ''' mailed and the agent's log.
+    ''' </summary>
+    Private Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String)) As Integer
         DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
         Dim port As Integer = FriPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
@@ -334,32 +378,26 @@ Public Class RapporterMdiTests
         Try
             WaitForPort(port)
             SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
-            ' The agent behind its licence check (the settings a valid key gives), on the program's database.
             Using agent As New report_manager.Form1
-                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1}
+                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1, .brf = brf, .hartf = True}
                 agent.GetType().GetField("progsetting", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(agent, prog)
                 agent.GetType().GetMethod("ÖppnaDatabas", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
                 agent.GetType().GetMethod("KörRapporter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
-                Dim logg As List(Of String) = Del(Of ListView)(agent, "ListView2").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
-                Assert.Contains("Debiteringslista (Specifik): rapporten är uttagen.", logg)
-                Assert.Contains("In-/Avflyttningslista: rapporten är uttagen.", logg)
+                logg = Del(Of ListView)(agent, "ListView2").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
             End Using
             Dim until As Date = Now.AddSeconds(20)
-            While System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count < 2 AndAlso Now < until
+            Dim antal As Integer = 0
+            Do
+                antal = System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count
+                If antal >= 2 OrElse Now > until Then Exit Do
                 Threading.Thread.Sleep(100)
-            End While
-            Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(Inkommet(mottaget), "application/pdf").Count)
-            ' Each plug-in writes the mailed PDF beside its own DLL.
-            Dim deb As String = PdfText(Path.Combine(Pluginmapp("RptDeblistaYear"), "Debiteringslista (Specifik).pdf"))
-            Assert.Matches("Lgh 1001\s+Eva Hyresgäst\s+8[  ]000 kr", deb)      ' the month of 96 000 a year
-            Assert.Matches("Lgh 1002\s+Olle Inflyttare\s+7[  ]000 kr", deb)    ' and of 84 000 a year
-            Assert.Matches("Summa fastighet:\s+15[  ]000 kr", deb)
-            Assert.Contains("Olle Inflyttare", PdfText(Path.Combine(Pluginmapp("RptUtflInfl"), "In-_Avflyttningslista.pdf")))
+            Loop
+            Return antal
         Finally
             SaveSetting("Dalrorio", "Minaobjekt", "epost", förraAvs)
             If Not sink.HasExited Then sink.Kill()
         End Try
-    End Sub
+    End Function
 
     ' ---- 45.3: the report agent's Dölj (Button2) ----
 
