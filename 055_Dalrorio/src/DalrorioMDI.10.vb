@@ -329,6 +329,9 @@ Partial Public Class DalrorioMDI
                 ' The PellaTro copy folder and the BRF dialog's flag, as the settings dialog and frmBRF save them (Fastägare.Save).
                 ä.calberiokatalog = rs.Fields("calberiokatalog").Value & ""
                 If rs.Fields("oäktaförening").Value IsNot System.DBNull.Value Then ä.oäktaförening = rs.Fields("oäktaförening").Value
+                ' The mobile-inspection account the settings dialog saves, which the inspection upload (008) reads.
+                If rs.Fields("mobilbesiktning_kundid").Value IsNot System.DBNull.Value Then ä.mobilbesiktning_kundid = rs.Fields("mobilbesiktning_kundid").Value
+                ä.mobilbesiktning_lösenord = rs.Fields("mobilbesiktning_lösenord").Value & ""
 
                 ä.skrivutdepositionskvitto = False
                 If Not rs.Fields("skrivutdepositionskvitto").Value Is System.DBNull.Value Then

@@ -208,6 +208,9 @@ Partial Public Class DalrorioMDI
             ' The PellaTro copy folder and the BRF dialog's flag, as the settings dialog and frmBRF save them (Fastägare.Save).
             egare.calberiokatalog = rs.Fields("calberiokatalog").Value & ""
             If rs.Fields("oäktaförening").Value IsNot System.DBNull.Value Then egare.oäktaförening = rs.Fields("oäktaförening").Value
+            ' The mobile-inspection account the settings dialog saves, which the inspection upload (008) reads.
+            If rs.Fields("mobilbesiktning_kundid").Value IsNot System.DBNull.Value Then egare.mobilbesiktning_kundid = rs.Fields("mobilbesiktning_kundid").Value
+            egare.mobilbesiktning_lösenord = rs.Fields("mobilbesiktning_lösenord").Value & ""
             egare.skrivutdepositionskvitto = False
             If rs.Fields("skrivutdepositionskvitto").Value IsNot System.DBNull.Value Then
                 egare.skrivutdepositionskvitto = rs.Fields("skrivutdepositionskvitto").Value
@@ -585,6 +588,20 @@ Partial Public Class DalrorioMDI
             ' The address is resolved from adrcoll, so the address pass must run first.
             ho.Adress = adrcoll.GetObjektFromID(rs.Fields("Adress-ID").Value)
             ho.Typ = Database_typer.GetObjektFromID(rs.Fields("HyresobjektTyp-ID").Value)
+            ' The columns the object card saves (hyresobjekt.Save), read back; a null is the class's default.
+            Dim tal As Func(Of String, Double) = Function(n) If(rs.Fields(n).Value Is System.DBNull.Value, 0, CDbl(rs.Fields(n).Value))
+            ho.extra = rs.Fields("extra").Value & ""
+            ho.mäklartext = rs.Fields("mäklartext").Value & ""
+            ho.mätarnummer = rs.Fields("mätarnummer").Value & ""
+            ho.odisponibelt = tal("odisponibel") <> 0
+            ho.harbalkong = tal("balkong") <> 0
+            ho.haraltan = tal("altan") <> 0
+            ho.andelstal = tal("BrfAndelstal")
+            ho.insats = tal("insats")
+            ho.utmätning = tal("utmätning") <> 0
+            ho.exporteratillmobilinfo = tal("exporteratillmobilinfo") <> 0
+            ho.låst_då_hg_bor_kvar = tal("låst_då_hg_bor_kvar") <> 0
+            ho.låst_då_hg_bor_kvar_av = CLng(tal("låst_då_hg_bor_kvar_av"))
             hocoll.Add(ho)
 
             ' lastfastighetsnr starts at 0, so the first row always opens a new group. Each later
@@ -611,6 +628,23 @@ Partial Public Class DalrorioMDI
         End If
         ' Tenants load before contracts because contracts and invoices resolve tenants from
         ' hgcoll.
+        ' The e-invoice intermediators and banks a tenant names (Inter-ID, Bank-ID), as the tenant dialog lists them.
+        Dim intermediatorer As New Dictionary(Of Long, Intermediator)
+        Dim banker As New Dictionary(Of Long, efakturabank)
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Intermediator;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            intermediatorer(CLng(rs.Fields("Inter-ID").Value)) = New Intermediator With {.id = rs.Fields("Inter-ID").Value, .kod = rs.Fields("Kod").Value & "", .Namn = rs.Fields("Namn").Value & ""}
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM EBanker;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            banker(CLng(rs.Fields("Bank-ID").Value)) = New efakturabank With {.id = rs.Fields("Bank-ID").Value, .Namn = rs.Fields("Namn").Value & "", .kod = rs.Fields("Kod").Value & "", .identitet = rs.Fields("ID").Value & ""}
+            rs.MoveNext()
+        Loop
+        rs.Close()
         sSQL = "SELECT * FROM Hyresgäster;"
         rs = New ADODB.Recordset
         rs.Open(sSQL, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -648,6 +682,19 @@ Partial Public Class DalrorioMDI
             If rs.Fields("Anteckningar").Value IsNot System.DBNull.Value Then
                 hg.anteckning = rs.Fields("Anteckningar").Value
             End If
+            ' The columns the tenant dialog saves (hyresgäst.Save) that the notices, slips, late charges and e-invoice read.
+            hg.gln = rs.Fields("gln").Value & ""
+            hg.attention = rs.Fields("Attention").Value & ""
+            If rs.Fields("Nodröj").Value IsNot System.DBNull.Value Then hg.nodröj = rs.Fields("Nodröj").Value
+            If rs.Fields("skyddadidentitet").Value IsNot System.DBNull.Value Then hg.skyddadidentitet = rs.Fields("skyddadidentitet").Value
+            If rs.Fields("valtspråk").Value & "" <> "" Then hg.valtspråk = rs.Fields("valtspråk").Value
+            hg.hgportal_användarnamn = rs.Fields("hgportal_användarnamn").Value & ""
+            hg.hgportal_lösenord = rs.Fields("hgportal_lösenord").Value & ""
+            If rs.Fields("hgportal_upplagd").Value IsNot System.DBNull.Value Then hg.hgportal_upplagd = rs.Fields("hgportal_upplagd").Value
+            If IsNumeric(rs.Fields("bgcinvoice_sekelsiffra").Value) Then hg.bgcinvoice_sekelsiffra = rs.Fields("bgcinvoice_sekelsiffra").Value
+            hg.bgcinvoice_efakturaidentitet = rs.Fields("bgcinvoice_efakturaidentitet").Value & ""
+            If rs.Fields("Inter-ID").Value IsNot System.DBNull.Value AndAlso intermediatorer.ContainsKey(CLng(rs.Fields("Inter-ID").Value)) Then hg.bgcinvoice_intermediator = intermediatorer(CLng(rs.Fields("Inter-ID").Value))
+            If rs.Fields("Bank-ID").Value IsNot System.DBNull.Value AndAlso banker.ContainsKey(CLng(rs.Fields("Bank-ID").Value)) Then hg.bgcinvoice_efakturabank = banker(CLng(rs.Fields("Bank-ID").Value))
             hgcoll.Add(hg)
             rs.MoveNext()
         Loop

@@ -70,7 +70,9 @@ Public Class AviseringsfilerTests
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ägid, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         evaid = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-1234")
-        Dim per As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Per Hyresgäst", "Personnummer", "19800202-5678")
+        ' Per's e-invoice intermediator and GLN, as the tenant dialog saves them.
+        Dim inter As Long = StartHelper.NyRad("Intermediator", "Inter-ID", "Namn", "Banken", "Kod", "BANKSESS")
+        Dim per As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Per Hyresgäst", "Personnummer", "19800202-5678", "Inter-ID", inter, "gln", "7350000000001")
         StartHelper.NyRad("Autogiro", "", "Hyresgäst-ID", evaid, "betnr", "1001", "clearing", "8327", "konto", "1234567", "sekel", "19", "Betaldag", 28, "Medgivandeskickat", "2026-01-01", "Makuleringskickat", "____-__-__")
         agavt = Avtal(fa, adr, "Lgh 1001", evaid, "A-1", "ag", 96000, "SOLRANIA", evaid)
         efavt = Avtal(fa, adr, "Lgh 1002", per, "A-2", "bgocr", 60000, "betalamedefaktura", -1)
@@ -190,6 +192,9 @@ Public Class AviseringsfilerTests
         Assert.Null(Värde("SELECT [Avi-ID] FROM AutogiroAvier"))
         Dim ef As String = File.ReadAllText(effil)
         Assert.Contains("<bgnr>0050501055</bgnr>", ef)
+        ' The tenant's intermediator and GLN, read at start, address the invoice.
+        Assert.Contains("<addresseeIntermediator>BANKSESS</addresseeIntermediator>", ef)
+        Assert.Contains("7350000000001", ef)
         Assert.Contains("document id=""" & CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avi-ID] = " & efavi)) & """", ef)
         Assert.Equal(2, Directory.GetFiles(kopior, "Bostads AB Test_*.pdf").Length)
     End Sub
