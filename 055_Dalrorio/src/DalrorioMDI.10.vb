@@ -726,6 +726,9 @@ Partial Public Class DalrorioMDI
                         xb.telefon = rs.Fields("telefon").Value
                         xb.epost = rs.Fields("epost").Value
                         xb.roll = rs.Fields("uppgift").Value
+                        xb.adress = rs.Fields("adress").Value & ""
+                        xb.postnr = rs.Fields("postnr").Value & ""
+                        xb.ort = rs.Fields("ort").Value & ""
 
                         ä.styrelse.Add(xb)
                         rs.MoveNext()

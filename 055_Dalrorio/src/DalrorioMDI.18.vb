@@ -808,6 +808,21 @@ Partial Public Class DalrorioMDI
             Loop
             rs.Close()
         End If
+        ' The sub-area links område.Save stores (Områdestruktur: parent Område-ID1, child Område-ID2).
+        rs = Läs("SELECT * FROM Områdestruktur;")
+        If rs IsNot Nothing Then
+            Do Until rs.EOF
+                Dim över As område = oc.GetObjektFromID(CLng(Värde(rs, "Område-ID1", 0)))
+                Dim under As område = oc.GetObjektFromID(CLng(Värde(rs, "Område-ID2", 0)))
+                If över IsNot Nothing AndAlso under IsNot Nothing Then
+                    If över.bestårav Is Nothing Then över.bestårav = New områdescoll
+                    över.bestårav.Add(under)
+                    under.ingåri = över
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+        End If
         Database_Områdescoll = oc
     End Sub
 
