@@ -132,17 +132,82 @@ Partial Public Class Skapa
 
 #Region "Layout"
     ''' <summary>
-    ''' Places a step's controls one after another in rows (lists across the step), names each
-    ''' control after its field and gives the ones that show a caption their name until the code
-    ''' sets their text.
+    ''' What a step shows of its controls, each named after its field. A box or list the code reads gets
+    ''' its caption from what the code does with it (the field or column it is saved to); "=Label"
+    ''' takes the label the code captions it with. A button, check box or option gets the text its
+    ''' handler's or reader's job tells. A label whose text the code sets is listed with "". A control
+    ''' that is not listed (no code reads it, or a label no code gives text) is not put on the step.
+    ''' </summary>
+    Private Shared ReadOnly Rubriker As New Dictionary(Of String, String) From {
+        {"Owner_Namn", "Namn:"}, {"Owner_Orgnummer", "Org.nummer:"}, {"Owner_Momsreg", "Momsreg.nr:"}, {"Owner_Adress", "Adress:"},
+        {"Owner_Postnr", "Postnr:"}, {"Owner_Ort", "Ort:"}, {"Owner_Telefon", "Telefon:"}, {"Owner_Telefax", "Telefax:"},
+        {"Owner_Mobil", "Mobil:"}, {"Owner_epost", "e-post:"}, {"Owner_www", "Hemsida:"}, {"Owner_Plusgiro", "Plusgiro:"},
+        {"Owner_Bankgiro", "Bankgiro:"}, {"CheckBox8", "Bostadsrättsförening"}, {"Sök_Ägare", "Sök ägare"}, {"Button6", "Spara ägare"},
+        {"ComboBox2", "Fastighetsägare:"}, {"MaxBox1", "Fastighetsnummer:"}, {"MaxBox2", "Fastighetsnamn:"}, {"Kst", "Kostnadsställe:"},
+        {"MaxBox4", "Bankgiro:"}, {"MaxBox5", "Plusgiro:"}, {"ComboTree1", "Område:"}, {"Button27", "Områden"},
+        {"ListView1", "Adresser:"}, {"Button2", "Lägg till adress"}, {"Button5", "Ta bort adress"}, {"Button3", "Spara fastighet"},
+        {"TextBox1", "Namn:"}, {"Combo_Kategori", "Kategori:"}, {"Combo_Typ", "Typ:"}, {"Combo_Adress", "Adress:"},
+        {"TextBox17", "Adresstillägg på avi:"}, {"TextBox4", "Lägenhetsnummer:"}, {"TextBox3", "Våning:"}, {"TextBox2", "Storlek (kvm):"},
+        {"TextBox5", "Årshyra:"}, {"Månadshyra", ""}, {"TextBox21", "Mätarnummer:"}, {"TextBox12", "Andelstal:"}, {"TextBox11", "Insats:"},
+        {"CheckBox13", "Balkong"}, {"CheckBox14", "Altan"}, {"CheckBox7", "Exportera till mobilinfo"}, {"Button4", "Spara hyresobjekt"},
+        {"HG_Namn", "Namn:"}, {"HG_Persnr", "Personnummer:"}, {"HG_Företag", "Företag"}, {"HG_Att", "Attention:"},
+        {"HG_Adress", "Adress:"}, {"HG_Postnr", "Postnr:"}, {"HG_Ort", "Ort:"}, {"HG_Telefonhem", "Telefon hem:"},
+        {"HG_Telefonarbete", "Telefon arbete:"}, {"HG_Mobil", "Mobil:"}, {"HG_Fax", "Telefax:"}, {"HG_epost", "e-post:"},
+        {"TextBox22", "GLN:"}, {"ComboBox4", "Motpart:"}, {"ComboBox7", "Språk:"}, {"ComboBox14", "Sekelsiffra:"},
+        {"ComboBox13", "E-fakturabank:"}, {"ComboBox15", "Intermediator:"}, {"CheckBox6", "Skicka avi på e-post"},
+        {"CheckBox12", "Skyddad identitet"}, {"CheckBox1", "Ingen dröjsmålsavgift"}, {"CheckBox5", "Autogiro"},
+        {"Button11", "Autogiromedgivande"}, {"Button7", "Spara hyresgäst"},
+        {"Label61", ""}, {"Label60", ""}, {"ComboBox9", "Visa:"}, {"ListView2", ""},
+        {"Label40", ""}, {"ListView3", ""}, {"AddAvtHG", "Hämta hyresgäst"}, {"DelAvtHG", "Ta bort hyresgäst"}, {"Button8", "Ny hyresgäst"},
+        {"Avt_From", "Fr.o.m:"}, {"Avt_Tom", "T.o.m:"}, {"CheckBox2", "Tills vidare"}, {"Avt_Hyra", "=Label45"},
+        {"Avt_Avisätt", "Avisering:"}, {"Avt_Betsätt", "Betalningssätt:"}, {"ComboBox6", "Aviseras (månader/år):"},
+        {"ListaUpps", "Uppsägningstid:"}, {"ListaFörl", "Förlängningstid:"}, {"ComboBox8", "Uppräkning:"}, {"Button10", "Ange uppräkning"},
+        {"CheckBox3", "Moms"}, {"Procent", "Momssats (%):"}, {"TextBox13", "Text på avi:"},
+        {"Label48", ""}, {"Label49", ""}, {"Label143", ""}, {"Label56", ""},
+        {"Label85", ""}, {"ListView4", "Tillägg:"}, {"AddAvtTill", "Lägg till tillägg"}, {"DelAvtTill", "Ta bort tillägg"}, {"Button28", "Ändra index"},
+        {"Kont_HO", ""}, {"Kont_Adress", ""}, {"Kont_HG", ""}, {"Kont_AvtDatum", ""}, {"Kont_Avisätt", ""}, {"Kont_Betalning", ""},
+        {"Label52", ""}, {"Label51", ""}, {"Label68", ""}, {"ComboBox12", "Verksamhet:"}, {"ButtonX2", "Deposition"},
+        {"Label132", ""}, {"M1", "Januari"}, {"M2", "Februari"}, {"M3", "Mars"}, {"M4", "April"}, {"M5", "Maj"}, {"M6", "Juni"},
+        {"M7", "Juli"}, {"M8", "Augusti"}, {"M9", "September"}, {"M10", "Oktober"}, {"M11", "November"}, {"M12", "December"},
+        {"CheckBox17", "Återkommande varje år"}, {"RadioButton3", "Gratis"}, {"RadioButton2", "Ej gratis"},
+        {"TreeView1", ""}, {"TextBox9", "Webbdatabas:"}, {"TextBox8", "Filens innehåll:"},
+        {"TextBox10", "Webbdatabas:"}, {"ListView5", "Felanmälningar att läsa in:"},
+        {"Label140", ""}, {"MaxBox3", "Sök namn:"}, {"sökande", ""}, {"Button18", "Ny sökande"}, {"Button25", "Önskemål"}, {"Button19", "Ta bort ur kön"},
+        {"Label91", ""}, {"ListView6", ""}, {"ListView16", ""}, {"Panel_KÖ_Läggtillönskemål", "Lägg till önskemål"},
+        {"Panel_KÖ_Ändraönskemål", "Ändra önskemål"}, {"Panel_KÖ_Tabortönskemål", "Ta bort önskemål"},
+        {"ListView7", ""}, {"ListView8", ""}, {"ListView9", ""},
+        {"Label104", ""}, {"Label106", ""}, {"Label107", ""}, {"Button22", "Skriv avtal"}, {"Label109", ""}, {"Label108", ""},
+        {"Button23", "Skapa brev"}, {"Label112", ""}, {"Label111", ""}, {"Label193", ""}, {"Label189", ""}, {"Button24", "Erbjud via e-post"},
+        {"Label114", ""}, {"Label115", ""}, {"Label117", ""}, {"Label118", ""}, {"Button17", "Skapa brev"}, {"Label120", ""},
+        {"Label121", ""}, {"Button21", "Skriv avtal"}, {"Label201", ""}, {"Label202", ""},
+        {"ListView18", "Brevmallar:"}, {"RichTextBox1", "E-postens text:"},
+        {"Label150", ""}, {"Label154", ""}, {"DateTimePicker1", "Fr.o.m:"}, {"TextBox14", "Insats:"}, {"TextBox16", "Årsavgift:"},
+        {"ListView13", "Köpare:"}, {"Button30", "Hämta köpare"}, {"Button33", "Ny köpare"}, {"Button32", "Ändra andel"}, {"Button31", "Ta bort köpare"},
+        {"Button29", "Exportera till mobilen"}, {"Button34", "Hämta från mobilen"}, {"Label163", ""}, {"TreeView3", ""},
+        {"Label175", ""}, {"ListView12", ""}, {"Button35", "Hämta åtgärder och felanmälningar"},
+        {"Button36", "Koppla okopplad utrustning i alla objekt till ett rum"}, {"Button37", "Koppla utrustning i ett objekt i taget"},
+        {"ListView15", "Rum:"}, {"ListView14", "Okopplad utrustning:"}, {"Button38", "Koppla till rummet"},
+        {"ListView17", "Hyresobjekt:"}, {"Button39", "Rum och utrustning"},
+        {"ListViewEx1", "Fastighetsägare:"}, {"ListViewEx2", "Visma-företag:"}, {"ButtonX3", "Koppla"},
+        {"TextBox18", "Kundnummer:"}, {"TextBox20", "Användarnamn:"}, {"TextBox19", "Lösenord:"}, {"CheckBox43", "Publicera alltid"},
+        {"RadioButton1", "Förvaltare"}, {"Button42", "Kundnummer per ägare"}}
+
+    ''' <summary>
+    ''' Puts a step's listed controls (see Rubriker) in the order given into a flow that fills the step, so
+    ''' none lies over another or outside it whatever the code shows, hides or moves: a box with its
+    ''' caption before it (the caption hides with the box), a list across the step under its caption, a
+    ''' label the code writes on a line of its own.
     ''' </summary>
     Private Sub Lägg(ByVal pan As Panel, ByVal objekt() As Object)
-        Dim x As Integer = 8, y As Integer = 8, radhöjd As Integer = 0
+        Dim flöde As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .Padding = New Padding(4)}
+        pan.Controls.Add(flöde)
         For Each o As Object In objekt
             Dim c As Control = TryCast(o, Control)
-            If c Is Nothing Then Continue For
+            If c Is Nothing OrElse Not Rubriker.ContainsKey(c.Name) Then Continue For
+            Dim text As String = Rubriker(c.Name)
             If TypeOf c Is ListView Or TypeOf c Is TreeView Or TypeOf c Is RichTextBox Then
-                c.Size = New Size(640, 130)
+                If text <> "" Then flöde.Controls.Add(New Label With {.Text = text, .Name = "Rubrik_" & c.Name, .Size = New Size(650, 18)})
+                c.Size = New Size(650, 120)
                 If TypeOf c Is ListView Then
                     With CType(c, ListView)
                         .View = View.Details
@@ -150,33 +215,41 @@ Partial Public Class Skapa
                         .HideSelection = False
                     End With
                 End If
-            ElseIf TypeOf c Is ListBox Then
-                c.Size = New Size(200, 70)
-            ElseIf TypeOf c Is GroupBox Then
-                c.Size = New Size(200, 24)
-            ElseIf TypeOf c Is ToolBar Then
-                CType(c, ToolBar).Dock = DockStyle.None
-                c.Size = New Size(300, 28)
-            ElseIf TypeOf c Is PictureBox Then
-                c.Size = New Size(20, 20)
-            ElseIf TypeOf c Is Label Or TypeOf c Is CheckBox Or TypeOf c Is RadioButton Then
+                flöde.Controls.Add(c)
+            ElseIf TypeOf c Is Label Or TypeOf c Is DevComponents.DotNetBar.LabelX Then
                 c.AutoSize = True
-            ElseIf TypeOf c Is ButtonBase Or TypeOf c Is DevExpress.XtraEditors.SimpleButton Then
-                c.Size = New Size(100, 24)
+                c.MinimumSize = New Size(650, 0)
+                c.MaximumSize = New Size(650, 0)
+                flöde.Controls.Add(c)
+            ElseIf TypeOf c Is ButtonBase Or TypeOf c Is DevExpress.XtraEditors.SimpleButton Or TypeOf c Is DevComponents.DotNetBar.ButtonX Then
+                c.Text = text
+                If TypeOf c Is CheckBox Or TypeOf c Is RadioButton Then
+                    c.AutoSize = True
+                Else
+                    c.AutoSize = True
+                    c.MinimumSize = New Size(100, 25)
+                End If
+                flöde.Controls.Add(c)
             Else
-                c.Size = New Size(170, 22)
+                Dim rubrik As Label
+                If text.StartsWith("=") Then
+                    Dim f As Reflection.FieldInfo = GetType(Skapa).GetField(text.Substring(1), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+                    If f Is Nothing Then f = GetType(Skapa).GetField("_" & text.Substring(1), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                    rubrik = CType(f.GetValue(Me), Label)
+                Else
+                    rubrik = New Label With {.Text = text, .Name = "Rubrik_" & c.Name}
+                End If
+                rubrik.AutoSize = False
+                rubrik.Size = New Size(130, 22)
+                rubrik.TextAlign = ContentAlignment.MiddleLeft
+                c.Size = If(TypeOf c Is ListBox, New Size(170, 70), New Size(170, 22))
+                Dim cell As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False, .Margin = New Padding(0, 0, 8, 0)}
+                cell.Controls.Add(rubrik)
+                cell.Controls.Add(c)
+                Dim box As Control = c
+                AddHandler c.VisibleChanged, Sub() rubrik.Visible = box.Visible
+                flöde.Controls.Add(cell)
             End If
-            If c.Text = "" And (TypeOf c Is Label Or TypeOf c Is ButtonBase Or TypeOf c Is GroupBox Or TypeOf c Is DevComponents.DotNetBar.LabelX) Then c.Text = c.Name
-            Dim w As Integer = If(c.AutoSize, c.PreferredSize.Width, c.Width)
-            If x + w > 660 And x > 8 Then
-                x = 8
-                y += radhöjd + 6
-                radhöjd = 0
-            End If
-            c.Location = New Point(x, y)
-            pan.Controls.Add(c)
-            x += w + 8
-            radhöjd = Math.Max(radhöjd, If(c.AutoSize, c.PreferredSize.Height, c.Height))
         Next
     End Sub
 
@@ -226,7 +299,7 @@ Partial Public Class Skapa
         Button_Nästa.ImageList = ImageList1
         ComboBox9.Items.AddRange(New Object() {"Lediga hyresobjekt", "Alla hyresobjekt"})
         ComboBox8.Items.AddRange(New Object() {"Ingen uppräkning", "Indexuppräkning", "Procentuppräkning"})
-        ComboBox14.Items.AddRange(New Object() {"Papper", "E-faktura"})
+        ComboBox14.Items.AddRange(New Object() {"19", "20"})
         For i As Integer = 0 To 12
             ComboBox6.Items.Add(CStr(12 - i) & " månader")
         Next

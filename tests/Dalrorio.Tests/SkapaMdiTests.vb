@@ -127,4 +127,32 @@ Public Class SkapaMdiTests
         End Using
     End Sub
 
+    ''' <summary>The shown controls of a step, inside the flows that place them.</summary>
+    Private Shared Sub Blad(ByVal c As Control, ByVal l As List(Of Control))
+        For Each k As Control In c.Controls
+            If Not k.Visible Then Continue For
+            If TypeOf k Is FlowLayoutPanel Then Blad(k, l) Else l.Add(k)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Fastighetssteget_har_rubriker_och_inget_över_något_annat()
+        DalrorioRegisterTests.IMeny(mdi, "Skapa_fastighet", Sub(f As Skapa)
+            Dim steg As Panel = K(Of Panel)(f, "Panel_Fast")
+            Dim l As New List(Of Control)
+            Blad(steg, l)
+            Dim r = l.Select(Function(c) New Drawing.Rectangle(steg.PointToClient(c.PointToScreen(Drawing.Point.Empty)), c.Size)).ToList
+            For i As Integer = 0 To l.Count - 1
+                Assert.NotEqual(l(i).Name, l(i).Text)
+                Assert.True(steg.ClientRectangle.Contains(r(i)), l(i).Name)
+                For j As Integer = i + 1 To l.Count - 1
+                    Assert.False(r(i).IntersectsWith(r(j)), l(i).Name & " / " & l(j).Name)
+                Next
+            Next
+            Assert.Equal("Fastighetsnummer:", K(Of Label)(f, "Rubrik_MaxBox1").Text)
+            ' Without cost centres (the setting kst) the box and its caption are hidden.
+            Assert.DoesNotContain(l, Function(c) c.Name = "Kst" Or c.Name = "Rubrik_Kst")
+        End Sub)
+    End Sub
+
 End Class
