@@ -20,7 +20,7 @@ Partial Public Class frm_minaobjekt
     Private Sub ListView3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView3.SelectedIndexChanged
         Dim avin As avi = ValdAvi()
         Kvittavi.Tag = avin
-        For Each b As Button In New Button() {BetalaAvi, Button3, Button4, Button11, Button17, Kvittavi}
+        For Each b As Button In New Button() {BetalaAvi, Button2, Button3, Button4, Button11, Button17, Kvittavi}
             b.Enabled = avin IsNot Nothing
         Next
     End Sub
@@ -45,6 +45,21 @@ Partial Public Class frm_minaobjekt
         Dim avin As avi = ValdAvi()
         If avin Is Nothing Then Exit Sub
         If Aviseringen().BetalaAvi(avin, Database_bokfkonton) IsNot Nothing Then VisaAviernaIgen(avin)
+    End Sub
+
+    ''' <summary>Ångra/Återbetala avi: undoes or refunds the selected notice's latest payment row (002's Ångrabetalning).</summary>
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+        Dim avin As avi = ValdAvi()
+        If avin Is Nothing Then Exit Sub
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "SELECT [Avirad-ID] FROM Avirader WHERE [Avi-ID] = ? AND Betalning = 1 ORDER BY [Avirad-ID] DESC"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avin.id))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        Dim aviradid As Long = If(rs.EOF, 0, CLng(rs.Fields("Avirad-ID").Value))
+        rs.Close()
+        Dim återbetald As Boolean = False
+        If Aviseringen().Ångrabetalning(avin, aviradid, Database_bokfkonton, återbetald) IsNot Nothing Then VisaAviernaIgen(avin)
     End Sub
 
     ''' <summary>Visa: opens the selected notice's file.</summary>

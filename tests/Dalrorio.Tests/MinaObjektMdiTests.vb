@@ -208,7 +208,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(3, Rader(mo).Count)
     End Sub
 
-    ' 49.1, 49.2: the Avier tab lists the wizard's notices; one is paid, another credited with the picker's date.
+    ' 49.1, 49.2, 49.5: the Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
     <Fact>
     Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
         Avisera(1)
@@ -227,6 +227,16 @@ Public Class MinaObjektMdiTests
             Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
         End Using
         Assert.Equal(5000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        ' Ångra/Återbetala avi undoes that payment.
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmÅngrabetalning)(Sub(d)
+                                                                                   M(Of RadioButton)(d, "RadioButton1").Checked = True
+                                                                                   M(Of Control)(d, "MaxBox3").Text = "Fel belopp"
+                                                                               End Sub, "Button1"))
+            M(Of Button)(mo, "Button2").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(8000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
         ' Credit 2 000 of the rest, dated by the picker.
         Avirader(mo)(0).Selected = True
         Using svar As New StartDialogsvar(Dialog(Of Avisering.frmKrediteraavi)(Sub(d)
@@ -237,7 +247,7 @@ Public Class MinaObjektMdiTests
             M(Of Button)(mo, "Button11").PerformClick()
             Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
         End Using
-        Assert.Equal(3000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(6000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
         Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE [Avi-ID] = " & aviid & " AND Datum = '2027-01-15'")))
         Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE Datum = ''")))
     End Sub
