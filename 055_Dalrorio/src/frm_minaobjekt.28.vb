@@ -20,7 +20,7 @@ Partial Public Class frm_minaobjekt
     Private Sub ListView3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView3.SelectedIndexChanged
         Dim avin As avi = ValdAvi()
         Kvittavi.Tag = avin
-        For Each b As Button In New Button() {BetalaAvi, Button2, Button3, Button4, Button11, Button17, Kvittavi}
+        For Each b As Button In New Button() {BetalaAvi, Button2, Button3, Button4, Button11, Button17, Kvittavi, Btn_nollställ}
             b.Enabled = avin IsNot Nothing
         Next
     End Sub
@@ -60,6 +60,13 @@ Partial Public Class frm_minaobjekt
         rs.Close()
         Dim återbetald As Boolean = False
         If Aviseringen().Ångrabetalning(avin, aviradid, Database_bokfkonton, återbetald) IsNot Nothing Then VisaAviernaIgen(avin)
+    End Sub
+
+    ''' <summary>Nollställ avi (hidden, as the designer has it): zeroes the selected notice's rest through 002's NollaAvi.</summary>
+    Private Sub Btn_nollställ_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_nollställ.Click
+        Dim avin As avi = ValdAvi()
+        If avin Is Nothing Then Exit Sub
+        If Aviseringen().NollaAvi(avin, Database_bokfkonton) Then VisaAviernaIgen(avin)
     End Sub
 
     ''' <summary>Visa: opens the selected notice's file.</summary>

@@ -457,4 +457,20 @@ Public Class MinaObjektMdiTests
             End Sub)
         Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
     End Sub
+
+    ' 49.5: Nollställ avi (hidden as the designer has it) zeroes the notice's rest through NollaAvi.
+    <Fact>
+    Public Sub Nollställ_avi_nollar_resten()
+        Avisera(1)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1002", "Avier")
+        Dim knapp As Button = M(Of Button)(mo, "Btn_nollställ")
+        knapp.Visible = True
+        Dim rad As ListViewItem = Avirader(mo)(0)
+        rad.Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmKrediteraavi)(Sub(d) If M(Of Control)(d, "MaxBox2").Text = "" Then M(Of Control)(d, "MaxBox2").Text = "3010", "Button1"))
+            knapp.PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(rad.Tag))))
+    End Sub
 End Class
