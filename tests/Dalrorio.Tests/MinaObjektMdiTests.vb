@@ -473,4 +473,34 @@ Public Class MinaObjektMdiTests
         End Using
         Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(rad.Tag))))
     End Sub
+
+    ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
+    ' (VisaSpecAvirader) lists the wizard notice's rows, and a new deposit (Angedeposition) returns the amount typed.
+    <Fact>
+    Public Sub Avisering_bibliotek_specifikation_och_ny_deposition()
+        Avisera(1)
+        Dim av As New Avisering.Class1 With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting, .kontoplan = DalrorioMDI.Database_kontoplan, .ägarcoll = DalrorioMDI.Database_ägarecoll, .bokf = DalrorioMDI.Database_bokfkonton}
+        ' The notice as Mina objekt holds it for its notice buttons.
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Avirader(mo)(0).Selected = True
+        Dim avin As Avisering.avi = CType(M(Of Button)(mo, "Kvittavi").Tag, Avisering.avi)
+        Dim rader As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmSpecAvirader OrElse Not f.Visible Then Return False
+                                              rader = M(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            av.VisaSpecAvirader(avin, DalrorioMDI.connobj)
+        End Using
+        Assert.Equal("Avisering", rader(0))
+        Dim tamed, direkt As Boolean
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmNewDeposition)(Sub(d)
+                                                                                  M(Of Control)(d, "TextBox18").Text = "5000"
+                                                                                  M(Of CheckBox)(d, "CheckBox15").Checked = True
+                                                                              End Sub, "Button1"))
+            Assert.Equal(5000.0, av.Angedeposition(tamed, direkt))
+        End Using
+        Assert.True(tamed)
+    End Sub
 End Class
