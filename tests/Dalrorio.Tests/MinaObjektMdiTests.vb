@@ -475,7 +475,8 @@ Public Class MinaObjektMdiTests
     End Sub
 
     ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
-    ' (VisaSpecAvirader) lists the wizard notice's rows, and a new deposit (Angedeposition) returns the amount typed.
+    ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
+    ' deposit is refunded (ÅterbetalaDeposition).
     <Fact>
     Public Sub Avisering_bibliotek_specifikation_och_ny_deposition()
         Avisera(1)
@@ -502,5 +503,11 @@ Public Class MinaObjektMdiTests
             Assert.Equal(5000.0, av.Angedeposition(tamed, direkt))
         End Using
         Assert.True(tamed)
+        ' A paid deposit refunded (ÅterbetalaDeposition): the refund date from its dialog.
+        Dim dep As Long = StartHelper.NyRad("Deposition", "Deposition-ID", "Avtals-ID", avt1, "Belopp", 5000, "OrgBelopp", 5000, "Inbetald", "2026-02-01", "återbetaldnär", "____-__-__", "skapadnär", "2026-01-15")
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetaladeposition)(Sub(d) M(Of Control)(d, "Betaldatum").Text = "2027-02-01", "Button1"))
+            Assert.True(av.ÅterbetalaDeposition(dep))
+        End Using
+        Assert.Equal("2027-02-01", CStr(Värde("SELECT återbetaldnär FROM Deposition WHERE [Deposition-ID] = " & dep)))
     End Sub
 End Class
