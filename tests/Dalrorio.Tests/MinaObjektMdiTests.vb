@@ -476,7 +476,7 @@ Public Class MinaObjektMdiTests
 
     ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
     ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
-    ' deposit is refunded (ÅterbetalaDeposition).
+    ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8).
     <Fact>
     Public Sub Avisering_bibliotek_specifikation_och_ny_deposition()
         Avisera(1)
@@ -509,5 +509,16 @@ Public Class MinaObjektMdiTests
             Assert.True(av.ÅterbetalaDeposition(dep))
         End Using
         Assert.Equal("2027-02-01", CStr(Värde("SELECT återbetaldnär FROM Deposition WHERE [Deposition-ID] = " & dep)))
+        ' Address labels 3x8 (SkrivEtiketter3x8): the label report runs and goes to the print dialog (cancelled here).
+        Dim adr As New Collection
+        adr.Add("Eva Hyresgäst" & vbCrLf & "Storgatan 1" & vbCrLf & "111 22 Staden")
+        Using svar As New StartDialogsvar(Function(d As Form)
+                                              If d.Text <> "Print" OrElse Not d.Visible Then Return False
+                                              d.DialogResult = DialogResult.Cancel
+                                              Return True
+                                          End Function)
+            av.SkrivEtiketter3x8(adr)
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
     End Sub
 End Class
