@@ -476,7 +476,8 @@ Public Class MinaObjektMdiTests
 
     ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
     ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
-    ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8).
+    ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8);
+    ' frmTransaktion takes a voucher row.
     <Fact>
     Public Sub Avisering_bibliotek_specifikation_och_ny_deposition()
         Avisera(1)
@@ -519,6 +520,15 @@ Public Class MinaObjektMdiTests
                                           End Function)
             av.SkrivEtiketter3x8(adr)
             Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        ' The voucher-row dialog frmTransaktion: one of debit and credit, then OK.
+        Using tr As New Avisering.frmTransaktion With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting}
+            Using svar As New StartDialogsvar(Dialog(Of Avisering.frmTransaktion)(Sub(d)
+                                                                                    M(Of Control)(d, "Debet").Text = "100"
+                                                                                    M(Of Control)(d, "Kredit").Text = "0"
+                                                                                End Sub, "Button1"))
+                Assert.Equal(DialogResult.OK, tr.ShowDialog())
+            End Using
         End Using
     End Sub
 End Class
