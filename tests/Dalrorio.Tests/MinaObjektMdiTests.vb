@@ -208,7 +208,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(3, Rader(mo).Count)
     End Sub
 
-    ' 49.1, 49.2: the Avier tab lists the wizard's notices; one is paid, another credited with the picker's date.
+    ' 49.1, 49.2, 49.5: the Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
     <Fact>
     Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
         Avisera(1)
@@ -227,6 +227,16 @@ Public Class MinaObjektMdiTests
             Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
         End Using
         Assert.Equal(5000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        ' Ångra/Återbetala avi undoes that payment.
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmÅngrabetalning)(Sub(d)
+                                                                                   M(Of RadioButton)(d, "RadioButton1").Checked = True
+                                                                                   M(Of Control)(d, "MaxBox3").Text = "Fel belopp"
+                                                                               End Sub, "Button1"))
+            M(Of Button)(mo, "Button2").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(8000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
         ' Credit 2 000 of the rest, dated by the picker.
         Avirader(mo)(0).Selected = True
         Using svar As New StartDialogsvar(Dialog(Of Avisering.frmKrediteraavi)(Sub(d)
@@ -237,7 +247,7 @@ Public Class MinaObjektMdiTests
             M(Of Button)(mo, "Button11").PerformClick()
             Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
         End Using
-        Assert.Equal(3000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(6000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
         Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE [Avi-ID] = " & aviid & " AND Datum = '2027-01-15'")))
         Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE Datum = ''")))
     End Sub
@@ -446,5 +456,79 @@ Public Class MinaObjektMdiTests
                 ägare = M(Of ListView)(f, "ListViewEx2").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
             End Sub)
         Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
+    End Sub
+
+    ' 49.5: Nollställ avi (hidden as the designer has it) zeroes the notice's rest through NollaAvi.
+    <Fact>
+    Public Sub Nollställ_avi_nollar_resten()
+        Avisera(1)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1002", "Avier")
+        Dim knapp As Button = M(Of Button)(mo, "Btn_nollställ")
+        knapp.Visible = True
+        Dim rad As ListViewItem = Avirader(mo)(0)
+        rad.Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmKrediteraavi)(Sub(d) If M(Of Control)(d, "MaxBox2").Text = "" Then M(Of Control)(d, "MaxBox2").Text = "3010", "Button1"))
+            knapp.PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(rad.Tag))))
+    End Sub
+
+    ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
+    ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
+    ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8);
+    ' frmTransaktion takes a voucher row.
+    <Fact>
+    Public Sub Avisering_bibliotek_specifikation_och_ny_deposition()
+        Avisera(1)
+        Dim av As New Avisering.Class1 With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting, .kontoplan = DalrorioMDI.Database_kontoplan, .ägarcoll = DalrorioMDI.Database_ägarecoll, .bokf = DalrorioMDI.Database_bokfkonton}
+        ' The notice as Mina objekt holds it for its notice buttons.
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Avirader(mo)(0).Selected = True
+        Dim avin As Avisering.avi = CType(M(Of Button)(mo, "Kvittavi").Tag, Avisering.avi)
+        Dim rader As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmSpecAvirader OrElse Not f.Visible Then Return False
+                                              rader = M(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            av.VisaSpecAvirader(avin, DalrorioMDI.connobj)
+        End Using
+        Assert.Equal("Avisering", rader(0))
+        Dim tamed, direkt As Boolean
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmNewDeposition)(Sub(d)
+                                                                                  M(Of Control)(d, "TextBox18").Text = "5000"
+                                                                                  M(Of CheckBox)(d, "CheckBox15").Checked = True
+                                                                              End Sub, "Button1"))
+            Assert.Equal(5000.0, av.Angedeposition(tamed, direkt))
+        End Using
+        Assert.True(tamed)
+        ' A paid deposit refunded (ÅterbetalaDeposition): the refund date from its dialog.
+        Dim dep As Long = StartHelper.NyRad("Deposition", "Deposition-ID", "Avtals-ID", avt1, "Belopp", 5000, "OrgBelopp", 5000, "Inbetald", "2026-02-01", "återbetaldnär", "____-__-__", "skapadnär", "2026-01-15")
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetaladeposition)(Sub(d) M(Of Control)(d, "Betaldatum").Text = "2027-02-01", "Button1"))
+            Assert.True(av.ÅterbetalaDeposition(dep))
+        End Using
+        Assert.Equal("2027-02-01", CStr(Värde("SELECT återbetaldnär FROM Deposition WHERE [Deposition-ID] = " & dep)))
+        ' Address labels 3x8 (SkrivEtiketter3x8): the label report runs and goes to the print dialog (cancelled here).
+        Dim adr As New Collection
+        adr.Add("Eva Hyresgäst" & vbCrLf & "Storgatan 1" & vbCrLf & "111 22 Staden")
+        Using svar As New StartDialogsvar(Function(d As Form)
+                                              If d.Text <> "Print" OrElse Not d.Visible Then Return False
+                                              d.DialogResult = DialogResult.Cancel
+                                              Return True
+                                          End Function)
+            av.SkrivEtiketter3x8(adr)
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        ' The voucher-row dialog frmTransaktion: one of debit and credit, then OK.
+        Using tr As New Avisering.frmTransaktion With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting}
+            Using svar As New StartDialogsvar(Dialog(Of Avisering.frmTransaktion)(Sub(d)
+                                                                                    M(Of Control)(d, "Debet").Text = "100"
+                                                                                    M(Of Control)(d, "Kredit").Text = "0"
+                                                                                End Sub, "Button1"))
+                Assert.Equal(DialogResult.OK, tr.ShowDialog())
+            End Using
+        End Using
     End Sub
 End Class
