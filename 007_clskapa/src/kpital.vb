@@ -19,6 +19,11 @@ Public Class kpital
     Public Property index11 As Double
     Public Property index12 As Double
 
+    ''' <summary>As the yearly base-period list shows it: the year and its October index.</summary>
+    Public Overrides Function ToString() As String
+        Return år & " Okt, " & index10
+    End Function
+
     ''' <summary>Writes the year's row, adding it when the year is not stored. Returns False on an error.</summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Try

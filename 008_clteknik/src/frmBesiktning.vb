@@ -38,6 +38,12 @@ Public Class frmBesiktning
             Next
         End If
         If besiktning Is Nothing Then Exit Sub
+        ' With rc left out (Add_Besiktning), the rooms are the unit's own.
+        If rc Is Nothing AndAlso Not besiktning.ho Is Nothing AndAlso Not besiktning.ho.rumcoll Is Nothing Then
+            For Each hr As horum In besiktning.ho.rumcoll
+                ComboBox8.Items.Add(hr.rumstyp)
+            Next
+        End If
         Dim d As Date
         If Date.TryParse(besiktning.datum, d) Then DateTimePicker1.Value = d
         MaxBox1.Text = besiktning.hg1

@@ -514,6 +514,8 @@ Partial Public Class DalrorioMDI
         LäsPlaneradeÅtgärder()
         LäsÅtgärder()
         LäsNycklar()
+        Läsfelanmälningar()
+        Läsbesiktningar()
         If Database_Portalkunder Is Nothing Then Database_Portalkunder = New portalkundcoll
         If Database_efakturabanker Is Nothing Then Database_efakturabanker = New Efakturabanker
         If Database_motpartcoll Is Nothing Then Database_motpartcoll = New Collection
@@ -930,6 +932,11 @@ Partial Public Class DalrorioMDI
                 If Database_planåtgkodcoll IsNot Nothing Then p.kod = Database_planåtgkodcoll.GetObjektFromID(Värde(rs, "Kod-ID", 0))
                 If Database_hocoll IsNot Nothing Then p.ho = Database_hocoll.GetObjektFromID(Värde(rs, "Hyresobjekt-ID", 0))
                 If Database_fastcoll IsNot Nothing Then p.fa = Database_fastcoll.GetObjektFromID(Värde(rs, "Fastighets-ID", 0))
+                If Database_intervallcoll IsNot Nothing Then
+                    For Each it As intervall In Database_intervallcoll
+                        If it.id = CLng(Värde(rs, "Intervall-ID", 0)) Then p.intervall = it
+                    Next
+                End If
                 pc.Add(p)
                 rs.MoveNext()
             Loop
@@ -1177,18 +1184,19 @@ Partial Public Class DalrorioMDI
     ''' <summary>A rental object's rooms and installed equipment (Hyresobjektsrum/-utrustning).</summary>
     Public Shared Sub LäsHORumUtr(ByVal ho As hyresobjekt)
         If ho Is Nothing Then Exit Sub
-        ho.rumcoll = LäsRum("Hyresobjektsrum", "Hyresobjekt-ID", ho.HyresobjektID)
         ho.utrcoll = LäsUtr("Hyresobjektsutrustning", "Hyresobjekt-ID", ho.HyresobjektID)
+        ho.rumcoll = LäsRum("Hyresobjektsrum", "Hyresobjekt-ID", ho.HyresobjektID, ho.utrcoll)
     End Sub
 
     ''' <summary>A property's rooms and installed equipment (Fastighetrum/-utrustning).</summary>
     Public Shared Sub LäsFARumUtr(ByVal fa As Fastighet)
         If fa Is Nothing Then Exit Sub
-        fa.rumcoll = LäsRum("Fastighetrum", "Fastighet-ID", fa.ID)
         fa.utrcoll = LäsUtr("Fastighetutrustning", "Fastighet-ID", fa.ID)
+        fa.rumcoll = LäsRum("Fastighetrum", "Fastighet-ID", fa.ID, fa.utrcoll)
     End Sub
 
-    Private Shared Function LäsRum(ByVal tabell As String, ByVal idfält As String, ByVal id As Long) As Collection
+    ''' <summary>The rooms as their readers take them: cl_teknik.horum, the room type with the room's equipment from utr.</summary>
+    Private Shared Function LäsRum(ByVal tabell As String, ByVal idfält As String, ByVal id As Long, ByVal utr As Collection) As Collection
         Dim rc As New Collection
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = connobj
@@ -1198,7 +1206,12 @@ Partial Public Class DalrorioMDI
         rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Do Until rs.EOF
             For Each r As cl_teknik.rum In Database_rumstyper
-                If r.id = CLng(Värde(rs, "Rum-ID", 0)) Then rc.Add(r)
+                If r.id <> CLng(Värde(rs, "Rum-ID", 0)) Then Continue For
+                Dim hr As New cl_teknik.horum With {.rumstyp = r, .utrustning = New Collection, .rumsdelar = New Collection}
+                For Each ru As cl_teknik.rumutrustning In utr
+                    If ru.rum Is r Then hr.utrustning.Add(ru)
+                Next
+                rc.Add(hr)
             Next
             rs.MoveNext()
         Loop

@@ -866,6 +866,8 @@ Partial Public Class frmGlömej
                                     Dim msginnehall As String = ""
                                     Dim pdfContent As New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
                                     Dim newtask As New cl_skapa.Class1
+                                    newtask.progsetting = DalrorioMDI.progsetting
+                                    newtask.Conn = DalrorioMDI.connobj
                                     strPathAndQuery = DalrorioMDI.progsetting.databaspath & "Dokument\"
                                     ' The PDF is named after löpnr, for example felanmälan_57.pdf.
                                     ' An old file with that name is deleted before export, and the

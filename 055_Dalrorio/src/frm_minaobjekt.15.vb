@@ -338,6 +338,8 @@ Partial Public Class frm_minaobjekt
                 ' Order matters: save, reload the lease from the database, show it, then refresh
                 ' the unit's row in the list.
                 avtal.Save(DalrorioMDI.connobj)
+                If frmkontinfo.Button10.Tag IsNot Nothing AndAlso frmkontinfo.ComboBox8.SelectedIndex = 1 Then avtal.index.Save(DalrorioMDI.connobj, If(DalrorioMDI.progsetting.CurrentUser Is Nothing, 0, DalrorioMDI.progsetting.CurrentUser.ID))
+                If frmkontinfo.Button10.Tag IsNot Nothing AndAlso frmkontinfo.ComboBox8.SelectedIndex <> 1 Then avtal.procuppr.Save(DalrorioMDI.connobj)
                 DalrorioMDI.LäsAvtal(avtal.ID)
                 VisaAvtal(avtal.ID)
                 If UppdateraObjektRad(avtal.Hyresobjekt, Nothing) = False Then

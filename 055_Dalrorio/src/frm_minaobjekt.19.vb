@@ -558,6 +558,7 @@ Partial Public Class frm_minaobjekt
                 End If
 
                 csx.progsetting = progsetting
+                csx.Conn = connobj
 
                 csx.SendAEmail(destfile, "Felanmälan", mottagarLista, feltext)
                 felrap = Nothing

@@ -51,6 +51,7 @@ Partial Public Class frm_minaobjekt
         rs = Nothing
 
         myavtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(CurrentAVTID)
+        DalrorioMDI.LäsHORumUtr(Markerathyresobjekt)
 
         ' A Nothing result means no inspection was created, and nothing further is saved or
         ' printed. flytta_Rum is read after this call to decide whether the report is printed.

@@ -58,6 +58,8 @@ Partial Public Class frm_minaobjekt
                     Dim pdfExport1 As New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
 
                     Dim mycl_skap_class As New cl_skapa.Class1
+                    mycl_skap_class.progsetting = DalrorioMDI.progsetting
+                    mycl_skap_class.Conn = DalrorioMDI.connobj
                     exportPath = DalrorioMDI.progsetting.databaspath & "Dokument\"
                     aktuellaobjekt_ut = exportPath & "felanmälan_" & newchangedfel.löpnr & ".pdf"
                     ' A PDF left from an earlier run with the same löpnr is removed first. With

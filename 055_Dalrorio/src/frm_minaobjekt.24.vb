@@ -85,6 +85,8 @@ Partial Public Class frm_minaobjekt
                             Dim mailtext As String = ""
                             Dim ppdf As New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
                             Dim cls As New cl_skapa.Class1
+                            cls.progsetting = DalrorioMDI.progsetting
+                            cls.Conn = DalrorioMDI.connobj
                             ' The PDF goes to Dokument under the database path, which must end
                             ' with a separator because none is added. For example, löpnr 42 gives
                             ' ...Dokument\felanmälan_42.pdf. Any existing file with that name is

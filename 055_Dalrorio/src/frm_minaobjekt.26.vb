@@ -139,7 +139,7 @@ Partial Public Class frm_minaobjekt
         For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse}
             b.Enabled = CurrentAVTID > 0
         Next
-        For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}
+        For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button21, Button32, Button33, Add_Dokument}
             b.Enabled = True
         Next
         VisaAvier(ho.HyresobjektID)

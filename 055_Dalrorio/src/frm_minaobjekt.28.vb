@@ -184,12 +184,17 @@ Partial Public Class frm_minaobjekt
         Visadokument(ho, Nothing, Nothing, Nothing)
     End Sub
 
-    ''' <summary>Nyckelhantering: the keys register.</summary>
+    ''' <summary>Nyckelhantering: the chosen object's keys (hand-out and return), else the keys register.</summary>
     Private Sub Nyckelhantering_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Nyckelhantering.Click
         Dim tek As New cl_teknik.Class1
         tek.Conn = connobj
         tek.progsetting = progsetting
-        tek.Visanycklar(Database_nyckelcoll)
+        tek.hocoll = Database_hocoll
+        If Markerathyresobjekt IsNot Nothing Then
+            tek.VisaNycklarförHO(Markerathyresobjekt, Database_nyckeltypcoll, Database_extkontcoll)
+        Else
+            tek.Visanycklar(Database_nyckelcoll)
+        End If
         LäsNycklar()
     End Sub
 #End Region
@@ -275,7 +280,7 @@ Partial Public Class frm_minaobjekt
         If Markerathyresobjekt IsNot Nothing Or CurrentFast IsNot Nothing Then Visabesfelåtg(Markerathyresobjekt, CurrentFast)
     End Sub
 
-    ''' <summary>The selected row ("F", "B" or "Å" and its id) goes to the edit and print buttons; actions can be deleted.</summary>
+    ''' <summary>The selected row ("F", "B" or "Å" and its id) goes to the edit, print and mail buttons; actions can be deleted.</summary>
     Private Sub ListView9_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView9.SelectedIndexChanged
         Dim tag As Object = Nothing
         If ListView9.SelectedItems.Count > 0 Then tag = ListView9.SelectedItems(0).Tag
@@ -283,6 +288,7 @@ Partial Public Class frm_minaobjekt
         Button28.Tag = tag
         Button26.Enabled = tag IsNot Nothing
         Button28.Enabled = tag IsNot Nothing
+        Button22.Enabled = tag IsNot Nothing
         Button24.Enabled = tag IsNot Nothing AndAlso CStr(tag).StartsWith("Å")
     End Sub
 
@@ -327,12 +333,29 @@ Partial Public Class frm_minaobjekt
         Visabesfelåtg(Markerathyresobjekt, CurrentFast)
     End Sub
 
+    ''' <summary>Rum & utrustning: the object's (or property's) rooms and equipment in cl_teknik's editor, read again and listed.</summary>
+    Private Sub Button21_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button21.Click
+        Dim cf As Fastighet = CurrentFast
+        If cf Is Nothing And Markerathyresobjekt IsNot Nothing Then cf = Markerathyresobjekt.Fastighet
+        If cf Is Nothing Then Exit Sub
+        Dim tek As New cl_teknik.Class1
+        tek.Conn = connobj
+        tek.progsetting = progsetting
+        tek.VisaRumOchUtr(Markerathyresobjekt, cf, Database_rumstyper, Database_Utrustning, Database_rumsdelar, If(Markerathyresobjekt Is Nothing, "F", "H"))
+        LäsHORumUtr(Markerathyresobjekt)
+        LäsFARumUtr(cf)
+        VisaSelRum(Markerathyresobjekt, cf)
+        Visarumochutrustning()
+    End Sub
+
     ''' <summary>Visa planerade åtgärder of the object and its property.</summary>
     Private Sub Button32_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button32.Click
         Dim tek As New cl_teknik.Class1
         tek.Conn = connobj
         tek.progsetting = progsetting
         Dim cf As Fastighet = CurrentFast
+        tek.planåtgcoll = Database_planåtgcoll
+        tek.intervallcoll = Database_intervallcoll
         If cf Is Nothing And Markerathyresobjekt IsNot Nothing Then cf = Markerathyresobjekt.Fastighet
         tek.Visaplaneradeåtgärder(Markerathyresobjekt, cf, Database_intervallcoll, Database_planåtgkodcoll)
         LäsPlaneradeÅtgärder()
