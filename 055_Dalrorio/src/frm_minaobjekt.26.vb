@@ -147,7 +147,7 @@ Partial Public Class frm_minaobjekt
         Next
         Skriv_Kontrakt.Enabled = CurrentAVTID > 0
         Button20.Enabled = CurrentAVTID > 0
-        For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}
+        For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button21, Button32, Button33, Add_Dokument}
             b.Enabled = True
         Next
         VisaAvier(ho.HyresobjektID)
