@@ -282,10 +282,10 @@ Partial Public Class DalrorioMDI
     End Sub
 
     Private Sub Register2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Visa_externa.Click, MenuItem27.Click, Visa_Kategorier.Click,
-            Menu_Vind.Click, Visa_AviPåmtexter.Click, Menu_prioritering.Click, Visa_KPI.Click, VisaAjournaler.Click,
+            Menu_Vind.Click, Menu_Hyresomkostnader.Click, Visa_AviPåmtexter.Click, Menu_prioritering.Click, Visa_KPI.Click, VisaAjournaler.Click,
             VisaIjournaler.Click, VIsaINFjournaler.Click, VIsaYTFjournaler.Click, VisaDepJournaler.Click, Visa_Outhyrt.Click
         Dim rubriker As New Dictionary(Of Object, String) From {{Visa_externa, "Kontakter"}, {MenuItem27, "E-faktura bank"}, {Visa_Kategorier, "Kategorier"},
-            {Menu_Vind, "Gemensamma ytor"}, {Visa_AviPåmtexter, "Avimeddelande/Påminnelsetexter"}, {Menu_prioritering, "Prioriteringstyper"},
+            {Menu_Vind, "Gemensamma ytor"}, {Menu_Hyresomkostnader, "Hyresomkostnader"}, {Visa_AviPåmtexter, "Avimeddelande/Påminnelsetexter"}, {Menu_prioritering, "Prioriteringstyper"},
             {Visa_KPI, "Konsumentprisindex"}, {VisaAjournaler, "Avijournaler"},
             {VisaIjournaler, "Inbetalningsjournaler"}, {VIsaINFjournaler, "Inrefond journaler"}, {VIsaYTFjournaler, "Yttrefond journaler"},
             {VisaDepJournaler, "Depositionsjournaler"}, {Visa_Outhyrt, "Outhyrt journaler"}}
@@ -314,7 +314,7 @@ Partial Public Class DalrorioMDI
 
     ''' <summary>Teknisk förvaltning registers and keys, through cl_teknik's dialogs.</summary>
     Private Sub TF_Rum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TF_Rum.Click, TF_Rumsdelar.Click, TF_Utrustning.Click,
-            TF_Händelsetyper.Click, TF_Koder.Click, MenuNycklar.Click
+            TF_Händelsetyper.Click, TF_Koder.Click, MenuNycklar.Click, TF_Intervall.Click
         Dim tek As New cl_teknik.Class1
         tek.Conn = connobj
         tek.progsetting = progsetting
@@ -323,6 +323,7 @@ Partial Public Class DalrorioMDI
         If sender Is TF_Utrustning Then tek.VisaUtrustning(Database_Utrustning) : Läsutrustning()
         If sender Is TF_Händelsetyper Then tek.VisaRondHändelser(Myrondhändelsetypcollection) : Läsrondhändelsetyper()
         If sender Is TF_Koder Then tek.Visaåtgärdskoder(Database_planåtgkodcoll) : LäsÅtgärdskoder()
+        If sender Is TF_Intervall Then Klass().HämtaIntervall(connobj) : LäsIntervall()
         If sender Is MenuNycklar Then tek.Visanycklar(Database_nyckelcoll) : LäsNycklar()
     End Sub
 

@@ -27,6 +27,8 @@ Partial Public Class DalrorioMDI
         Me.Menu_Vind = New System.Windows.Forms.MenuItem()
         Me.Visa_AviPåmtexter = New System.Windows.Forms.MenuItem()
         Me.TF_Koder = New System.Windows.Forms.MenuItem()
+        Me.TF_Intervall = New System.Windows.Forms.MenuItem()
+        Me.Menu_Hyresomkostnader = New System.Windows.Forms.MenuItem()
         Me.Visa_motpart = New System.Windows.Forms.MenuItem()
         Me.Menu_prioritering = New System.Windows.Forms.MenuItem()
         Me.Visa_KPI = New System.Windows.Forms.MenuItem()
@@ -246,7 +248,7 @@ Partial Public Class DalrorioMDI
         '
         'ContextMenu2
         '
-        Me.ContextMenu2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Visa_Fastighetsägare, Me.Menu_Stadsdel, Me.Menu_Verksamhet, Me.MenuItem8, Me.Visa_Fastigheter, Me.Visa_Område, Me.Visa_Hyresgäster, Me.Sep_ext, Me.Visa_externa, Me.MenuItem27, Me.LED_KÖ_SEP, Me.Visa_KÖ, Me.Visa_LO, Me.MenuItem3, Me.Visa_Kategorier, Me.Visa_Typer, Me.Visa_Koder, Me.Menu_Vind, Me.Visa_AviPåmtexter, Me.TF_Koder, Me.Visa_motpart, Me.Menu_prioritering, Me.Visa_KPI, Me.MenuNycklarSep, Me.Menu_serviceavtal, Me.MenuNycklar, Me.Visa_Nyckeltyper, Me.MenuItem6, Me.Visa_Kontoplan, Me.Visa_Bokföringskonton, Me.MenuItem19, Me.MenuItem18, Me.Visa_Uppsägningstider, Me.Visa_Förlängningstider, Me.MenuItem10, Me.Visa_Dokumenttyper, Me.Sep_Dokumenttyper, Me.TF, Me.Sep_TF, Me.Visa_Inställningar})
+        Me.ContextMenu2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Visa_Fastighetsägare, Me.Menu_Stadsdel, Me.Menu_Verksamhet, Me.MenuItem8, Me.Visa_Fastigheter, Me.Visa_Område, Me.Visa_Hyresgäster, Me.Sep_ext, Me.Visa_externa, Me.MenuItem27, Me.LED_KÖ_SEP, Me.Visa_KÖ, Me.Visa_LO, Me.MenuItem3, Me.Visa_Kategorier, Me.Visa_Typer, Me.Visa_Koder, Me.Menu_Vind, Me.Menu_Hyresomkostnader, Me.Visa_AviPåmtexter, Me.TF_Koder, Me.TF_Intervall, Me.Visa_motpart, Me.Menu_prioritering, Me.Visa_KPI, Me.MenuNycklarSep, Me.Menu_serviceavtal, Me.MenuNycklar, Me.Visa_Nyckeltyper, Me.MenuItem6, Me.Visa_Kontoplan, Me.Visa_Bokföringskonton, Me.MenuItem19, Me.MenuItem18, Me.Visa_Uppsägningstider, Me.Visa_Förlängningstider, Me.MenuItem10, Me.Visa_Dokumenttyper, Me.Sep_Dokumenttyper, Me.TF, Me.Sep_TF, Me.Visa_Inställningar})
         '
         'Visa_Fastighetsägare
         '
@@ -532,6 +534,16 @@ Partial Public Class DalrorioMDI
         '
         Me.Visa_Inställningar.Index = 39
         Me.Visa_Inställningar.Text = "Inställningar"
+        '
+        'Menu_Hyresomkostnader
+        '
+        Me.Menu_Hyresomkostnader.Index = 18
+        Me.Menu_Hyresomkostnader.Text = "Hyresomkostnader"
+        '
+        'TF_Intervall
+        '
+        Me.TF_Intervall.Index = 21
+        Me.TF_Intervall.Text = "Underhållsintervall"
         '
         'ImageList1
         '

@@ -294,6 +294,8 @@ Partial Public Class DalrorioMDI
     Friend WithEvents TF_Utrustning As System.Windows.Forms.MenuItem
     Friend WithEvents Sep_TF As System.Windows.Forms.MenuItem
     Friend WithEvents TF_Koder As System.Windows.Forms.MenuItem
+    Friend WithEvents TF_Intervall As System.Windows.Forms.MenuItem
+    Friend WithEvents Menu_Hyresomkostnader As System.Windows.Forms.MenuItem
     Friend WithEvents Statistik As System.Windows.Forms.MenuItem
 #End Region
 End Class

@@ -139,10 +139,13 @@ Partial Public Class minahyresgäster
                 visaHyresomkostnader(0)
                 ' The message appears before the redistribution starts, whatever its outcome.
                 MsgBox("Nu kommer hyresomkostnaderna räknas om.", MsgBoxStyle.Information, "Hyresomkostnad")
-                ' The charge code with ID 7 is the one handed to the redistribution. Its result is
-                ' not acted on.
-                Dim kod As cl_skapa.Koder = DalrorioMDI.Database_koder.GetObjektFromID(7)
-                If skap.Ralvidex_FördelavidnyHyresomkostnad(kod) = True Then
+                ' The charge code named as the register (the first customer's database held it as ID 7; a
+                ' database the program makes holds it only when the user has made it) is handed to the
+                ' redistribution. Its result is not acted on.
+                Dim kod As cl_skapa.Koder = DalrorioMDI.Database_koder.Cast(Of cl_skapa.Koder).FirstOrDefault(Function(k) k.Namn = Me.Text)
+                If kod Is Nothing Then
+                    MsgBox("Det fanns inga avtal med detta tillägg. Ingen fördelning utfördes.", MsgBoxStyle.Exclamation, "Avtal saknas")
+                ElseIf skap.Ralvidex_FördelavidnyHyresomkostnad(kod) = True Then
                 End If
             End If
         ElseIf Me.Text = "Gemensamma ytor" Then
@@ -150,9 +153,11 @@ Partial Public Class minahyresgäster
             If skap.Add_Gemensammaytor = True Then
                 visaGemensammaytor(0)
                 MsgBox("Nu kommer gemensamma ytor räknas om.", MsgBoxStyle.Information, "Gemensamma ytor")
-                ' Same as for Hyresomkostnader, but with the charge code with ID 6.
-                Dim kod As cl_skapa.Koder = DalrorioMDI.Database_koder.GetObjektFromID(6)
-                If skap.Ralvidex_FördelavidnyGemensamyta(kod) = True Then
+                ' Same as for Hyresomkostnader, with the charge code named Gemensamma ytor (ID 6 there).
+                Dim kod As cl_skapa.Koder = DalrorioMDI.Database_koder.Cast(Of cl_skapa.Koder).FirstOrDefault(Function(k) k.Namn = Me.Text)
+                If kod Is Nothing Then
+                    MsgBox("Det fanns inga avtal med detta tillägg. Ingen fördelning utfördes.", MsgBoxStyle.Exclamation, "Avtal saknas")
+                ElseIf skap.Ralvidex_FördelavidnyGemensamyta(kod) = True Then
                 End If
             End If
         ElseIf Me.Text = "Stadsdelsförvaltningar" Then

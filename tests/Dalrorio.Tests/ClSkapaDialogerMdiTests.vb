@@ -30,6 +30,9 @@ Public Class ClSkapaDialogerMdiTests
         NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
         NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
+        ' The common areas' charge code, made by the user as the register is named, on the contract.
+        Dim gem As Long = NyRad("Tilläggskoder", "Kod-ID", "Namn", "Gemensamma ytor", "Konto", "3016")
+        NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", gem, "Konto", "3016", "Text", "Gemensamma ytor", "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
         Dim förra As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
         NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
         DalrorioMDI.connobj.Close()
@@ -101,15 +104,73 @@ Public Class ClSkapaDialogerMdiTests
     Public Sub Tilläggsavisering_skriver_tillägget_och_avin()
         Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
         Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
-                                                                                                K(Of ComboBox)(d, "Kod").SelectedIndex = 0
+                                                                                                K(Of ComboBox)(d, "Kod").SelectedIndex = 1
                                                                                                 K(Of Control)(d, "Belopp").Text = "300"
                                                                                             End Sub, "Button1"))
             M(Of Button)(mo, "TillAvisering1").PerformClick()
             Assert.Equal(0, svar.Kvar)
         End Using
         ' On the contract for the noticed month chosen, kept off the next notice (Tilläggsavi-ID), and on its own notice.
-        Assert.Equal(300.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Tilläggsavi-ID] = -1 AND Engångsbelopp = -1")))
-        Assert.Equal(New Date(Today.Year, Today.Month, 1).AddMonths(-1).ToShortDateString, CStr(Värde("SELECT Fromdatum FROM Tillägg")))
+        Assert.Equal(300.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Tilläggsavi-ID] = -1 AND Engångsbelopp = -1 AND Text = 'Parkering'")))
+        Assert.Equal(New Date(Today.Year, Today.Month, 1).AddMonths(-1).ToShortDateString, CStr(Värde("SELECT Fromdatum FROM Tillägg WHERE [Tilläggsavi-ID] = -1")))
         Assert.Equal(300.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE Avinummer = '2" & Today.ToString("yyMM") & "'")))
+    End Sub
+    ''' <summary>A menu item of the Register menu: test runs in the register while it is shown.</summary>
+    Private Sub IRegistermeny(ByVal meny As String, ByVal test As Action(Of Form))
+        Dim klar As Boolean = False
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not f.Visible OrElse Not (TypeOf f Is minahyresgäster OrElse TypeOf f Is cl_skapa.Sök) Then Return False
+                                              test(f)
+                                              f.Close()
+                                              klar = True
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, meny), MenuItem).PerformClick()
+        End Using
+        Assert.True(klar)
+    End Sub
+
+    <Fact>
+    Public Sub Gemensamma_ytor_fördelas_på_avtalen_med_tillägget()
+        IRegistermeny("Menu_Vind", Sub(f)
+                                       Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "24000", "Button1"),
+                                                                         StartDialogsvar.Meddelande("Gemensamma ytor", "OK"), StartDialogsvar.Meddelande("Klart", "OK"))
+                                           K(Of Button)(f, "Button2").PerformClick()
+                                           Assert.Equal(0, svar.Kvar)
+                                       End Using
+                                       Assert.Equal(1, K(Of ListView)(f, "ListView1").Items.Count)
+                                   End Sub)
+        ' The contract's only supplement of the code now carries the whole amount from today.
+        Assert.Equal(24000.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE Text = 'Gemensamma ytor' AND Fromdatum = '" & Today.ToShortDateString & "'")))
+    End Sub
+
+    <Fact>
+    Public Sub Hyresomkostnader_utan_sin_tilläggskod_fördelas_inte()
+        IRegistermeny("Menu_Hyresomkostnader", Sub(f)
+                                                   Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "5000", "Button1"),
+                                                                                     StartDialogsvar.Meddelande("Hyresomkostnad", "OK"), StartDialogsvar.Meddelande("Avtal saknas", "OK"))
+                                                       K(Of Button)(f, "Button2").PerformClick()
+                                                       Assert.Equal(0, svar.Kvar)
+                                                   End Using
+                                               End Sub)
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Hyresomkostnader")))
+    End Sub
+
+    <Fact>
+    Public Sub Underhållsintervall_läggs_till_och_ändras_från_registermenyn()
+        IRegistermeny("TF_Intervall", Sub(f)
+                                          Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddUppsägning)(Sub(d)
+                                                                                                                                     K(Of Control)(d, "TextBox1").Text = "18 månader"
+                                                                                                                                     K(Of Control)(d, "MaxBox2").Text = "18"
+                                                                                                                                 End Sub, "Button1"))
+                                              K(Of Button)(f, "Button3").PerformClick()
+                                          End Using
+                                          K(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "18 månader").Selected = True
+                                          Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddUppsägning)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "20", "Button1"))
+                                              K(Of Button)(f, "Button4").PerformClick()
+                                          End Using
+                                      End Sub)
+        Assert.Equal(20L, CLng(Värde("SELECT månader FROM Intervall WHERE Namn = '18 månader'")))
+        Assert.Contains(DalrorioMDI.Database_intervallcoll.Cast(Of cl_skapa.intervall), Function(i) i.namn = "18 månader")
     End Sub
 End Class
