@@ -516,11 +516,13 @@ Partial Public Class Class1
         hdlg.Label2.Text = äg.Namn
         hdlg.TextBox18.Text = äg.mobilinfo_kundid
         hdlg.TextBox19.Text = äg.mobilinfo_lösenord
+        hdlg.TextBox20.Text = äg.mobilinfo_användarnamn
 
         ' Values are written back to the caller's Fastägare only on OK, and they are not trimmed.
         If hdlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             äg.mobilinfo_kundid = hdlg.TextBox18.Text
             äg.mobilinfo_lösenord = hdlg.TextBox19.Text
+            äg.mobilinfo_användarnamn = hdlg.TextBox20.Text
         End If
         hdlg = Nothing
     End Sub

@@ -65,6 +65,7 @@ Partial Public Class minahyresgäster
         Select Case Me.Text
             Case "Fastighetsägare" : Kol("Namn", "Org.nr", "Momsreg.nr", "Adress", "Postnr", "Ort", "Telefon", "Telefax", "E-post", "Hemsida", "Bankgiro", "Plusgiro", "BGC-avtal") : visafastäg()
             Case "Fastigheter" : Kol("Nr", "Beteckning", "Ägare", "Kst") : visafast()
+            Case "Fastighetsägare - mobil info" : Kol("Namn", "Org.nr", "Kund id", "Användarnamn") : visafastägmobil()
             Case "Lägenhetsregister" : Kol("Lghnr", "Hyresobjekt", "Typ", "Fastighet", "Adress", "Våning", "Storlek") : visalgh()
             Case "Hyresgäster" : visahg(Nothing)
             Case "Kategorier" : Kol("Namn", "Konto", "BRF") : visakat()

@@ -173,4 +173,22 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal(20L, CLng(Värde("SELECT månader FROM Intervall WHERE Namn = '18 månader'")))
         Assert.Contains(DalrorioMDI.Database_intervallcoll.Cast(Of cl_skapa.intervall), Function(i) i.namn = "18 månader")
     End Sub
+
+    <Fact>
+    Public Sub Mobilinfo_sparar_användarnamnet_på_ägaren()
+        DalrorioRegisterTests.IRegister("Fastighetsägare - mobil info", Sub(f)
+                                                                              Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                                                              lista.Items(0).Selected = True
+                                                                              Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmMobinfo)(Sub(d)
+                                                                                                                                                                       K(Of Control)(d, "TextBox18").Text = "42"
+                                                                                                                                                                       K(Of Control)(d, "TextBox19").Text = "hemligt"
+                                                                                                                                                                       K(Of Control)(d, "TextBox20").Text = "kvarnen"
+                                                                                                                                                                   End Sub, "Button1"))
+                                                                                  f.GetType.GetMethod("ListView1_DoubleClick1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {lista, EventArgs.Empty})
+                                                                                  Assert.Equal(0, svar.Kvar)
+                                                                              End Using
+                                                                              Assert.Equal("kvarnen", lista.Items(0).SubItems(3).Text)
+                                                                          End Sub)
+        Assert.Equal("kvarnen", DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First.mobilinfo_användarnamn)
+    End Sub
 End Class
