@@ -463,6 +463,8 @@ Partial Public Class frm_inställningar
         Me.ToolStripMenuItem1.Text = "Visa felanmälan" : Me.IntegerInput1.MinValue = 1 : Me.IntegerInput1.MaxValue = 100
         Me.ComboBox20.Name = "ComboBox20" : Me.ComboBox21.Name = "ComboBox21" : Me.CheckBox50.Name = "CheckBox50" : Me.MaxBox15.Name = "MaxBox15"
         Me.CheckBox11.Name = "CheckBox11" : Me.CheckBox12.Name = "CheckBox12" : Me.TextBox4.Name = "TextBox4" : Me.TextBox1.Width = 300 : Me.TextBox18.Width = 300
+        Me.Label19.Text = "Lägg upp rum per hyresobjektstyp." : Me.Label21.Text = "Lägg upp utrustning per hyresobjektstyp."
+        Me.LabelX1.Text = "Sök efter nyheter" : Me.LabelX4.Text = "Sök efter nya felanmälningar" : Me.LabelX3.Text = "Sök efter nya intresseanmälningar"
         Me.Label101.Text = "Kundnummer:" : Me.Label102.Text = "Lösenord:" : Me.Label69.Text = "Fastighetsägare:"
         Me.ListView3.View = View.Details : Me.ListView3.FullRowSelect = True : Me.ListView3.CheckBoxes = True
         Me.ListView3.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader8, Me.ColumnHeader9, Me.ColumnHeader10, Me.ColumnHeader14, Me.ColumnHeader15, Me.ColumnHeader16, Me.ColumnHeader17, Me.ColumnHeader18, Me.ColumnHeader19})
@@ -494,38 +496,38 @@ Partial Public Class frm_inställningar
         Me.SimpleButton1.Text = "SimpleButton1"
         Me.Button1.Text = "OK"
         Me.Button2.Text = "Avbryt"
-        Me.CheckBox1.Text = "visaguide"
-        Me.CheckBox3.Text = "visakomihåg"
+        Me.CheckBox1.Text = "Visa guide"
+        Me.CheckBox3.Text = "Visa Kom ihåg"
         Me.Button27.Text = "Button27"
         Me.Button28.Text = "Button28"
-        Me.CheckBox13.Text = "skrivjournalerdirekt"
+        Me.CheckBox13.Text = "Skriv journaler direkt"
         Me.Button29.Text = "Avancerat..."
         Me.Button30.Text = "Tillbaka"
-        Me.CheckBox17.Text = "tabortbackadeavier"
+        Me.CheckBox17.Text = "Ta bort backade avier"
         Me.GroupBox9.Text = "GroupBox9"
-        Me.CheckBox14.Text = "angeffdatumomgammalperiod"
+        Me.CheckBox14.Text = "Ange förfallodatum om perioden är gammal"
         Me.Button31.Text = "Avancerat..."
         Me.Button32.Text = "Tillbaka"
         Me.GroupBox12.Text = "GroupBox12"
-        Me.CheckBox15.Text = "hanteraöverskott"
-        Me.CheckBox16.Text = "hanteraunderskott"
+        Me.CheckBox15.Text = "Hantera överskott"
+        Me.CheckBox16.Text = "Hantera underskott"
         Me.Button33.Text = "Button33"
-        Me.CheckBox19.Text = "skapatilläggpåunderskott"
-        Me.CheckBox18.Text = "konteranbortunderskott"
-        Me.CheckBox20.Text = "skrivkvittoomöverellerunderskott"
+        Me.CheckBox19.Text = "Skapa tillägg på underskott"
+        Me.CheckBox18.Text = "Kontera bort underskott"
+        Me.CheckBox20.Text = "Skriv kvitto om över- eller underskott"
         Me.GroupBox10.Text = "GroupBox10"
-        Me.CheckBox23.Text = "periodiseraårsavier"
-        Me.CheckBox22.Text = "periodiserakvartalsavier"
-        Me.CheckBox21.Text = "periodiserahalvårsavier"
-        Me.CheckBox25.Text = "visapersonnummerpårapporter"
-        Me.CheckBox24.Text = "visakön"
-        Me.CheckBox26.Text = "snabbauppavisering"
-        Me.CheckBox27.Text = "taalltidmedsamaviserat"
+        Me.CheckBox23.Text = "Periodisera årsavier"
+        Me.CheckBox22.Text = "Periodisera kvartalsavier"
+        Me.CheckBox21.Text = "Periodisera halvårsavier"
+        Me.CheckBox25.Text = "Visa personnummer på rapporter"
+        Me.CheckBox24.Text = "Visa bostadskön"
+        Me.CheckBox26.Text = "Snabba upp aviseringen"
+        Me.CheckBox27.Text = "Ta alltid med samaviserade avtal"
         Me.Button34.Text = "Button34"
-        Me.CheckBox28.Text = "CheckBox28"
+        Me.CheckBox28.Text = "Spara lösenordet"
         Me.Button35.Text = "Button35"
         Me.Button36.Text = "Button36"
-        Me.CheckBox29.Text = "användsrumsdelar"
+        Me.CheckBox29.Text = "Använd rumsdelar"
         Me.Button37.Text = "Button37"
         Me.TF1.Text = "TF1"
         Me.Button38.Text = "Button38"
@@ -533,25 +535,25 @@ Partial Public Class frm_inställningar
         Me.Användare1.Text = "Användare1"
         Me.Button42.Text = "Button42"
         Me.Button47.Text = "Button47"
-        Me.CheckBox4.Text = "användsie"
+        Me.CheckBox4.Text = "Använd SIE"
         Me.GroupBox1.Text = "GroupBox1"
-        Me.kostb.Text = "kostb"
-        Me.kst.Text = "kst"
+        Me.kostb.Text = "Använd bolag (kostnadsbärare)"
+        Me.kst.Text = "Använd kostnadsställe (Kst)"
         Me.GroupBox2.Text = "GroupBox2"
         Me.Button4.Text = "Standardfärger"
-        Me.CheckBox5.Text = "skrivejutAG"
-        Me.CheckBox6.Text = "visaAGmedd"
-        Me.CheckBox7.Text = "visainteAGkonto"
+        Me.CheckBox5.Text = "Skriv ej ut avier för autogiro"
+        Me.CheckBox6.Text = "Visa autogiromeddelande"
+        Me.CheckBox7.Text = "Visa inte autogirokonto"
         Me.Button7.Text = "Ta bort"
         Me.Button8.Text = "Ändra..."
         Me.Button9.Text = "Lägg till..."
-        Me.Button11.Text = "Rumstyper..."
-        Me.Button12.Text = "Button12"
+        Me.Button11.Text = "Lägg upp rum"
+        Me.Button12.Text = "Rumstyper..."
         Me.Button13.Text = "Utrustning..."
-        Me.Button14.Text = "Button14"
-        Me.GroupBox3.Text = "GroupBox3"
-        Me.RadioButton1.Text = "mo_visaalla"
-        Me.RadioButton2.Text = "RadioButton2"
+        Me.Button14.Text = "Lägg upp utrustning"
+        Me.GroupBox3.Text = "Mina objekt visar"
+        Me.RadioButton1.Text = "Alla objekt"
+        Me.RadioButton2.Text = "Objekten för vald fastighetsägare/fastighet"
         Me.Button15.Text = "Kunduppgifter på webben..."
         Me.Button17.Text = "Välj annan databas..."
         Me.Button16.Text = "Bläddra..."
@@ -560,29 +562,29 @@ Partial Public Class frm_inställningar
         Me.Button19.Text = "Journalval..."
         Me.Button40.Text = "Button40"
         Me.Button41.Text = "Button41"
-        Me.CheckBox31.Text = "CheckBox31"
+        Me.CheckBox31.Text = "Visa kontrollfråga innan avierna sparas"
         Me.GroupBox14.Text = "GroupBox14"
         Me.Button44.Text = "Button44"
-        Me.CheckBox32.Text = "tabortångradebetalningar"
+        Me.CheckBox32.Text = "Ta bort ångrade betalningar"
         Me.Button45.Text = "Avancerat..."
         Me.Button48.Text = "Tillbaka"
         Me.Button46.Text = "OCR-marginaler..."
-        Me.CheckBox34.Text = "egenkontoplan"
-        Me.CheckBox36.Text = "visakomihågperanvändare"
-        Me.CheckBox33.Text = "bokaouthyrt"
+        Me.CheckBox34.Text = "Egen kontoplan per fastighetsägare"
+        Me.CheckBox36.Text = "Visa Kom ihåg per användare"
+        Me.CheckBox33.Text = "Bokför outhyrt"
         Me.Button50.Text = "Logga ut användaren"
         Me.CheckBox35.Text = "CheckBox35"
         Me.Button52.Text = "Button52"
         Me.Button53.Text = "Avancerat..."
         Me.Button54.Text = "Tillbaka"
         Me.Button51.Text = "Button51"
-        Me.CheckBox37.Text = "CheckBox37"
+        Me.CheckBox37.Text = "Använd deposition"
         Me.Button55.Text = "Button55"
         Me.Button56.Text = "Button56"
         Me.GroupBox15.Text = "GroupBox15"
         Me.Button57.Text = "Button57"
         Me.ButtonX1.Text = "ButtonX1"
-        Me.CheckBox39.Text = "CheckBox39"
+        Me.CheckBox39.Text = "Skriv ut depositionskvitto"
         Me.Button60.Text = "Button60"
         Me.ButtonX2.Text = "ButtonX2"
         Me.ButtonX3.Text = "ButtonX3"
@@ -591,26 +593,26 @@ Partial Public Class frm_inställningar
         Me.CheckBox41.Text = "CheckBox41"
         Me.CheckBox40.Text = "CheckBox40"
         Me.GroupBox17.Text = "GroupBox17"
-        Me.CheckBox38.Text = "CheckBox38"
+        Me.CheckBox38.Text = "Visa text på avin"
         Me.Button10.Text = "Button10"
-        Me.CheckBox8.Text = "CheckBox8"
+        Me.CheckBox8.Text = "Använd dröjsmålsdebitering"
         Me.Button49.Text = "Button49"
         Me.Button58.Text = "Button58"
         Me.Button59.Text = "Button59"
         Me.GroupBox18.Text = "GroupBox18"
         Me.CheckBox42.Text = "CheckBox42"
-        Me.CheckBox44.Text = "ändraagffdatum"
+        Me.CheckBox44.Text = "Ändra förfallodatum för autogiro"
         Me.GroupBox19.Text = "GroupBox19"
         Me.Button6.Text = "Button6"
         Me.Button5.Text = "Skapa medgivandefil..."
         Me.Button61.Text = "Button61"
-        Me.CheckBox45.Text = "koppling_vismabyråstöd"
+        Me.CheckBox45.Text = "Koppling till Visma Byråstöd"
         Me.GroupBox20.Text = "GroupBox20"
         Me.Button62.Text = "Avancerat..."
         Me.Button63.Text = "Tillbaka"
         Me.GroupBox22.Text = "GroupBox22"
         Me.Button64.Text = "Button64"
-        Me.CheckBox30.Text = "tamedlghnrpåadress"
+        Me.CheckBox30.Text = "Ta med lägenhetsnummer på adressen"
         Me.Button68.Text = "Button68"
         Me.Button69.Text = "Button69"
         Me.CheckBox47.Text = "CheckBox47"
@@ -629,16 +631,16 @@ Partial Public Class frm_inställningar
         Me.Button20.Text = "Rättigheter..."
         Me.Button21.Text = "Skicka meddelande..."
         Me.GroupBox4.Text = "GroupBox4"
-        Me.CheckBox9.Text = "CheckBox9"
-        Me.GroupBox6.Text = "GroupBox6"
-        Me.RadioButton8.Text = "RadioButton8"
-        Me.RadioButton7.Text = "RadioButton7"
-        Me.RadioButton9.Text = "RadioButton9"
+        Me.CheckBox9.Text = "Kontrollera OCR-nummer"
+        Me.GroupBox6.Text = "Avihuvud"
+        Me.RadioButton8.Text = "Fastighetsägarens namn"
+        Me.RadioButton7.Text = "Inget"
+        Me.RadioButton9.Text = "Fastighetsägarens logotyp"
         Me.Button22.Text = "Button22"
         Me.GroupBox7.Text = "GroupBox7"
         Me.GroupBox8.Text = "GroupBox8"
-        Me.CheckBox2.Text = "taenbackupvidutloggning"
-        Me.CheckBox10.Text = "CheckBox10"
+        Me.CheckBox2.Text = "Ta en backup vid utloggning"
+        Me.CheckBox10.Text = "Visa perioden på aviraderna"
         Me.Button24.Text = "Avancerat..."
         Me.Button23.Text = "Tillbaka"
         Me.CheckBox11.Text = "CheckBox11"
@@ -711,64 +713,71 @@ Partial Public Class frm_inställningar
         Placera(Me.GroupBox6, Me.RadioButton8, Me.RadioButton7, Me.RadioButton9, Me.Button22)
         Placera(Me.GroupBox7, Me.Label30, Me.Label31, Me.Label32)
         Placera(Me.GroupBox8, Me.Label33, Me.Label34, Me.Label35, Me.Label39)
-        Placera(Me.Mobilbesiktning, Me.Button73, Me.Button74, Me.ListView4, Me.Label101, Me.Label102, Me.TextBox5, Me.TextBox23, Me.Button75, Me.Label104, Me.Label103, Me.ComboBox18, Me.CheckBox43)
+        Placera(Me.Mobilbesiktning, "Fastighetsägare:", Me.ComboBox18, Me.Button73, Me.Button74, Me.ListView4, Me.Label101, Me.TextBox5, Me.Label102, Me.TextBox23, Me.Button75, Me.Label104, Me.Label103, Me.CheckBox43)
         Placera(Me.Mobilbesiktning, Me.Button77, Me.Button76)
-        Placera(Me.homeq, Me.MaxBox11, Me.Label110, Me.Button79, Me.MaxBox13, Me.Label113, Me.Button78)
+        Placera(Me.homeq, "Användarnamn:", Me.MaxBox13, "Lösenord:", Me.MaxBox11, Me.Label110, Me.Button79, Me.Label113, Me.Button78)
         Placera(Me.inkasso, Me.ComboBox21, Me.Label109, Me.Button81, Me.Label112, Me.ComboBox20, Me.CheckBox50, Me.MaxBox15, Me.Label115, Me.Button80, Me.Label111, Me.SimpleButton1)
-        Placera(Me.Generella, Me.Label2, Me.CheckBox1, Me.CheckBox3, Me.Avt_Betsätt, Me.Glömejdagar, Me.Label86, Me.TextBox15, Me.Button53, Me.CheckBox37, Me.ComboBox9, Me.CheckBox39, Me.Button62)
-        Placera(Me.Generella, Me.Label98, Me.ComboBox16, Me.GroupBox7, Me.GroupBox8)
-        Placera(Me.Avier, Me.Label3, Me.ComboBox1, Me.CheckBox14, Me.CheckBox23, Me.CheckBox22, Me.CheckBox21, Me.CheckBox26, Me.CheckBox27, Me.CheckBox31, Me.Button45, Me.CheckBox30, Me.GroupBox6)
-        Placera(Me.Avier, Me.TextBox3, Me.CheckBox10, Me.ComboBox4, Me.Button24)
-        Placera(Me.Databas, Me.huvudkatalog, Me.TextBox13, Me.TextBox14, Me.CheckBox28, Me.GroupBox1, Me.Button15, Me.TabControl1, Me.Button17, Me.SQLserver, Me.SQLdatabas, Me.CheckBox2)
+        Placera(Me.Generella, Me.CheckBox1, Me.CheckBox3, "Kom ihåg, antal dagar:", Me.Glömejdagar, "Förvalt betalningssätt:", Me.Avt_Betsätt, "Adress för konsumentprisindex (KPI):", Me.TextBox15, Me.Button53, Me.CheckBox37, "Tilläggskod för deposition:", Me.ComboBox9, Me.CheckBox39, Me.Button62, Me.Label2, Me.Label86)
+        Placera(Me.Generella, "Avier som läses in:", Me.ComboBox16, Me.Label98, Me.GroupBox7, Me.GroupBox8)
+        Placera(Me.Avier, "Avimall:", Me.ComboBox1, Me.CheckBox14, Me.CheckBox23, Me.CheckBox22, Me.CheckBox21, Me.CheckBox26, Me.CheckBox27, Me.CheckBox31, Me.Button45, Me.CheckBox30, Me.GroupBox6, Me.Label3)
+        Placera(Me.Avier, "Antal påminnelser innan krav:", Me.TextBox3, Me.CheckBox10, "Visa avinummer eller kategori:", Me.ComboBox4, Me.Button24)
+        Placera(Me.Databas, "Huvudkatalog:", Me.huvudkatalog, "SQL Server:", Me.SQLserver, "Databas:", Me.SQLdatabas, "Användare (SQL Server):", Me.TextBox13, "Lösenord (SQL Server):", Me.TextBox14, Me.CheckBox28, Me.GroupBox1, Me.Button15, Me.TabControl1, Me.Button17, Me.CheckBox2)
         Placera(Me.Ek_Avanc, Me.Button27, Me.Label41, Me.TextBox6, Me.Button28, Me.Button30, Me.GroupBox9)
-        Placera(Me.Ekonomi, Me.CheckBox13, Me.Button29, Me.CheckBox17, Me.CheckBox4, Me.kostb, Me.kst, Me.TextBox2, Me.Button19, Me.CheckBox32, Me.CheckBox33, Me.ComboBox14)
+        Placera(Me.Ekonomi, Me.CheckBox13, Me.Button29, Me.CheckBox17, Me.CheckBox4, "Katalog för SIE-filer:", Me.TextBox2, Me.kostb, Me.kst, Me.Button19, Me.CheckBox32, Me.CheckBox33, "Momsredovisningsperiod:", Me.ComboBox14)
         Placera(Me.Inbetalningar, Me.Button31, Me.GroupBox5, Me.GroupBox4, Me.CheckBox9)
-        Placera(Me.Inbetalningar1, Me.Button32, Me.GroupBox12, Me.TextBox11, Me.CheckBox15, Me.ComboBox6, Me.TextBox12, Me.CheckBox16, Me.CheckBox19, Me.CheckBox18, Me.CheckBox20, Me.GroupBox10)
+        Placera(Me.Inbetalningar1, Me.Button32, Me.CheckBox15, "Högsta överskott (kr):", Me.TextBox11, Me.CheckBox16, "Högsta underskott (kr):", Me.TextBox12, Me.CheckBox18, Me.CheckBox19, "Tilläggskod för underskott:", Me.ComboBox6, Me.CheckBox20, Me.GroupBox12, Me.GroupBox10)
         Placera(Me.Rapporter, Me.CheckBox25, Me.Label51, Me.Label52, Me.Label53, Me.Label40, Me.Button34, Me.Label54, Me.Label55, Me.Button35, Me.Button36, Me.Button37, Me.TF1)
         Placera(Me.Rapporter, Me.Användare1)
-        Placera(Me.minaobjekt, Me.CheckBox24, Me.Label4, Me.ComboBox2, Me.GroupBox3, Me.Label93, Me.IntegerInput1)
-        Placera(Me.TF, Me.CheckBox29, Me.Button11, Me.Button12, Me.Label18, Me.Label19, Me.Label20, Me.Button13, Me.Label21, Me.Button14, Me.Label22, Me.TextBox22)
+        Placera(Me.minaobjekt, Me.CheckBox24, "Sortering:", Me.ComboBox2, Me.GroupBox3, "Antal visade objekt:", Me.IntegerInput1, Me.Label4, Me.Label93)
+        Placera(Me.TF, Me.CheckBox29, Me.Button12, Me.Label19, Me.Button11, Me.Button13, Me.Label21, Me.Button14, "Rubrik på felanmälan:", Me.TextBox22, Me.Label18, Me.Label20, Me.Label22)
         Placera(Me.Utseende, Me.GroupBox2, Me.Button4)
-        Placera(Me.Autogiro, Me.Label69, Me.ComboBox7, Me.Label8, Me.Label9, Me.MaxBox1, Me.CheckBox5, Me.CheckBox6, Me.CheckBox7, Me.MaxBox5, Me.CheckBox44, Me.Button5)
+        Placera(Me.Autogiro, Me.Label69, Me.ComboBox7, Me.Label8, Me.Label9, "Kundnummer för autogiro:", Me.MaxBox1, Me.CheckBox5, Me.CheckBox6, Me.CheckBox7, "Katalog för autogirofiler:", Me.MaxBox5, Me.CheckBox44, Me.Button5)
         Placera(Me.Användare, Me.Label10, Me.Button7, Me.Button8, Me.Button9, Me.ListView1, Me.CheckBox36, Me.Button50, Me.Button20, Me.Button21)
-        Placera(Me.Kontrakt, Me.Button16, Me.TextBox1, Me.Label24, Me.Button3, Me.Label25, Me.Label26, Me.Label27, Me.Label28, Me.Button18)
+        Placera(Me.Kontrakt, "Katalog för kontraktsmallar:", Me.TextBox1, Me.Button16, Me.Label24, Me.Button3, Me.Label25, Me.Label26, Me.Label27, Me.Label28, Me.Button18)
         Placera(Me.Avier2, Me.Label58, Me.Label59, Me.Button40, Me.Button41, Me.GroupBox14, Me.Button48, Me.Button46)
         Placera(Me.Förvaltare, Me.CheckBox34, Me.Label66, Me.PictureBox9, Me.Label65, Me.PictureBox8, Me.Label64, Me.PictureBox7, Me.Label29, Me.PictureBox6, Me.Label67, Me.CheckBox35)
         Placera(Me.Förvaltare, Me.Button52)
         Placera(Me.Generella1, Me.Button54, Me.Button51, Me.Label23, Me.Label72)
         Placera(Me.Internet, Me.LabelX1, Me.SwitchButton1, Me.LabelX4, Me.SwitchButton3, Me.LabelX3, Me.SwitchButton2, Me.LabelX2, Me.Label74, Me.Label73, Me.TextBox17, Me.Button55, Me.Button56)
         Placera(Me.Internet, Me.GroupBox15)
-        Placera(Me.Mark, Me.Label75, Me.ComboBox10, Me.DateTimeInput1, Me.Button57, Me.Label79, Me.ButtonX1, Me.TextBoxX1, Me.Label76)
-        Placera(Me.Calberio, Me.Button60, Me.TextBox18, Me.Label77, Me.Label78, Me.ComboBox11)
+        Placera(Me.Mark, Me.Label75, Me.ComboBox10, "Tid:", Me.DateTimeInput1, Me.Button57, Me.Label79, Me.ButtonX1, Me.TextBoxX1, Me.Label76)
+        Placera(Me.Calberio, "Fastighetsägare:", Me.ComboBox11, "Katalog:", Me.TextBox18, Me.Button60, Me.Label77, Me.Label78)
         Placera(Me.Vismaadmin, Me.LabelX5, Me.PictureBox22, Me.TextBox16, Me.Label68, Me.ButtonX2, Me.Label80, Me.ButtonX3, Me.GroupBox13, Me.GroupBox17, Me.GroupBox18, Me.GroupBox19, Me.CheckBox45)
-        Placera(Me.Vismaadmin, Me.TextBoxX2, Me.TextBoxX3)
-        Placera(Me.DMB, Me.CheckBox38, Me.MaxBox4, Me.ComboBox3, Me.MaxBox2, Me.MaxBox3, Me.CheckBox8)
-        Placera(Me.Förvaltarportal, Me.ComboBox15, Me.Label87, Me.Label90, Me.TextBox19, Me.Label89, Me.Label88, Me.Label92)
+        Placera(Me.Vismaadmin, "Katalog:", Me.TextBoxX2, "Gemensam katalog:", Me.TextBoxX3)
+        Placera(Me.DMB, Me.CheckBox8, "Ränta (%):", Me.MaxBox2, "Lägsta belopp (kr):", Me.MaxBox3, "Karensdagar:", Me.MaxBox4, "Tilläggskod:", Me.ComboBox3, Me.CheckBox38)
+        Placera(Me.Förvaltarportal, "Läsintervall:", Me.ComboBox15, "Port:", Me.TextBox19, Me.Label87, Me.Label90, Me.Label89, Me.Label88, Me.Label92)
         Placera(Me.Generella2, Me.TextBox21, Me.Label91, Me.TextBox20, Me.Button61, Me.GroupBox20, Me.Button63, Me.GroupBox22)
-        Placera(Me.efaktura, Me.Button68, Me.Button69, Me.MaxBox6, Me.Label71, Me.CheckBox47, Me.CheckBox49, Me.MaxBox7, Me.Label95, Me.GroupBox16)
-        Placera(Me.esignering, Me.Label106, Me.MaxBox9, Me.MaxBox10, Me.Label105, Me.Button65)
+        Placera(Me.efaktura, Me.Button68, Me.Button69, "Katalog för e-fakturor:", Me.MaxBox6, Me.Label71, Me.CheckBox47, Me.CheckBox49, Me.MaxBox7, Me.Label95, Me.GroupBox16)
+        Placera(Me.esignering, "Konto-id:", Me.MaxBox9, "Kontonyckel:", Me.MaxBox10, Me.Label106, Me.Label105, Me.Button65)
         Placera(Me.Fortnox, Me.PictureBox10, Me.LabelX6, Me.Button67, Me.ListView2)
-        Placera(Me.Boendeportal, Me.Button70, Me.Button72, Me.Button71, Me.ListView3, Me.Label108, Me.Label107, Me.TextBox26, Me.TextBox25)
+        Placera(Me.Boendeportal, Me.Button70, Me.Button72, Me.Button71, Me.ListView3, "Användarnamn:", Me.TextBox25, "Lösenord:", Me.TextBox26, Me.Label108, Me.Label107)
         Placera(Me.Avier1, Me.Label36, Me.Button23)
         Placera(Me.Brf, Me.Label37, Me.ComboBox5, Me.CheckBox11, Me.Button25, Me.Button26, Me.CheckBox12, Me.TextBox4, Me.Label38)
         Me.Controls.AddRange(New Control() {Me.Generella, Me.minaobjekt, Me.Inbetalningar, Me.Avier, Me.DMB, Me.Autogiro, Me.Kontrakt, Me.Brf, Me.Ekonomi, Me.TF, Me.Databas, Me.Användare, Me.Utseende, Me.Rapporter, Me.Calberio, Me.Förvaltarportal, Me.Boendeportal, Me.efaktura, Me.Förvaltare, Me.inkasso, Me.Vismaadmin, Me.Fortnox, Me.Mobilbesiktning, Me.esignering, Me.Mark, Me.Internet, Me.homeq, Me.Avier1, Me.Avier2, Me.Ek_Avanc, Me.Generella1, Me.Generella2, Me.Inbetalningar1})
         Me.Controls.AddRange(New Control() {Me.ListBox1, Me.Panel1, Me.Panel2, Me.SideBar1})
         Me.Text = "Inställningar"
-        Me.ClientSize = New Size(900, 620)
+        Me.ClientSize = New Size(1240, 660)
         Me.StartPosition = FormStartPosition.CenterParent
         Me.AcceptButton = Me.Button1 : Me.CancelButton = Me.Button2
     End Sub
 
-    ''' <summary>Adds the controls to the container one under the other (a new column when the page is full).</summary>
-    Private Sub Placera(ByVal box As Control, ByVal ParamArray ctls() As Control)
+    ''' <summary>Adds the controls to the container one under the other (a new column when the page is full); a text adds a caption label.</summary>
+    Private Sub Placera(ByVal box As Control, ByVal ParamArray delar() As Object)
         Dim x As Integer = 10, y As Integer = 20
         For Each c As Control In box.Controls
-            x = Math.Max(x, c.Left) : y = Math.Max(y, c.Bottom + 4)
+            x = Math.Max(x, c.Left)
         Next
-        For Each c As Control In ctls
+        ' Going on below the last column's controls.
+        For Each c As Control In box.Controls
+            If c.Left = x Then y = Math.Max(y, c.Bottom + 4)
+        Next
+        For Each del As Object In delar
+            ' A text is the caption of the box after it (what the save code stores there).
+            Dim c As Control = If(TypeOf del Is String, New Label With {.Text = CStr(del)}, CType(del, Control))
             If TypeOf c Is Label Or TypeOf c Is CheckBox Or TypeOf c Is RadioButton Then c.AutoSize = True
-            If TypeOf c Is Button Then c.Width = Math.Max(c.Width, 130)
-            If TypeOf c Is GroupBox Then c.Size = New Size(330, 60 + 28 * c.Controls.Count)
+            If TypeOf c Is Button Then c.Width = Math.Max(Math.Max(c.Width, 130), TextRenderer.MeasureText(c.Text, c.Font).Width + 16)
+            If TypeOf c Is ComboBox Or TypeOf c Is TextBoxBase Then c.Width = Math.Max(c.Width, 250)
+            If TypeOf c Is GroupBox Then c.Size = New Size(330, Math.Max(60, c.Controls.Cast(Of Control).Select(Function(k) k.Bottom + 12).DefaultIfEmpty(0).Max))
             If y + c.Height > 560 And y > 20 Then x += 340 : y = 20
             c.Location = New Point(x, y)
             box.Controls.Add(c)

@@ -191,4 +191,40 @@ Public Class ClSkapaDialogerMdiTests
                                                                           End Sub)
         Assert.Equal("kvarnen", DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First.mobilinfo_användarnamn)
     End Sub
+
+    ''' <summary>Settings dialog (47.6), opened from the MDI: on every page and sub-page no caption is a setting's
+    ''' name, every control lies inside its page and none covers another; Dröjsmålsdebitering's boxes are captioned.</summary>
+    <Fact>
+    Public Sub Inställningarnas_sidor_går_att_läsa()
+        Dim fel As New List(Of String)
+        Dim drö As String = ""
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If f.GetType.Name <> "frm_inställningar" OrElse Not f.Visible Then Return False
+                                              For Each sida As GroupBox In f.Controls.OfType(Of GroupBox)().ToList
+                                                  sida.Visible = True : sida.BringToFront() : Application.DoEvents()
+                                                  Granska(sida, sida.Text, fel)
+                                                  sida.Visible = False
+                                              Next
+                                              drö = M(Of Control)(f, "CheckBox8").Text & "/" & M(Of Control)(f, "CheckBox38").Text
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(fel.Count = 0, String.Join(vbLf, fel))
+        Assert.Equal("Använd dröjsmålsdebitering/Visa text på avin", drö)
+    End Sub
+
+    Private Shared Sub Granska(ByVal box As Control, ByVal sida As String, ByVal fel As List(Of String))
+        Dim barn As List(Of Control) = box.Controls.Cast(Of Control).ToList
+        For Each c As Control In barn
+            If Text.RegularExpressions.Regex.IsMatch(c.Text, "^[a-zåäö][A-Za-zåäöÅÄÖ_]{6,}$") Then fel.Add(sida & ": '" & c.Text & "'")
+            If Not box.ClientRectangle.Contains(c.Bounds) Then fel.Add(sida & ": '" & c.Text & "' utanför sidan " & c.Bounds.ToString)
+            For Each d As Control In barn.Skip(barn.IndexOf(c) + 1)
+                If c.Bounds.IntersectsWith(d.Bounds) Then fel.Add(sida & ": '" & c.Text & "' över '" & d.Text & "'")
+            Next
+            If TypeOf c Is GroupBox Then Granska(c, sida & "/" & c.Text, fel)
+        Next
+    End Sub
 End Class
