@@ -458,11 +458,20 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
     End Sub
 
-    ' 49.5: Nollställ avi (hidden as the designer has it) zeroes the notice's rest through NollaAvi.
+    ' 49.1, 49.5: Backa reverses Lgh 1001's notice; Nollställ avi (hidden as the designer has it) zeroes Lgh 1002's through NollaAvi.
     <Fact>
-    Public Sub Nollställ_avi_nollar_resten()
+    Public Sub Backa_och_nollställ_avi()
         Avisera(1)
-        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1002", "Avier")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Dim backad As Long = CLng(Avirader(mo)(0).Tag)
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBackaavi)(Sub(d) M(Of Control)(d, "MaxBox1").Text = "Avflyttad", "Button1"))
+            M(Of Button)(mo, "Button4").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.NotEqual(0L, CLng(Värde("SELECT Backad FROM Avier WHERE [Avi-ID] = " & backad)))
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & backad)))
+        mo.VisaObjekt(Objekt("Lgh 1002"))
         Dim knapp As Button = M(Of Button)(mo, "Btn_nollställ")
         knapp.Visible = True
         Dim rad As ListViewItem = Avirader(mo)(0)
