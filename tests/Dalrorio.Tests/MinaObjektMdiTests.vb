@@ -390,7 +390,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Städning"}, rader)
     End Sub
 
-    ' 41.7: a saved pledge is listed in Pantsättning and can be deleted there.
+    ' 41.7: a saved pledge is listed in Pantsättning, a new one is added beside it, and the first is deleted.
     <Fact>
     Public Sub Pantsättning_listar_och_tar_bort_sparad_pant()
         Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Brf")
@@ -398,6 +398,14 @@ Public Class MinaObjektMdiTests
             Sub(f)
                 Dim lista As ListView = M(Of ListView)(f, "ListView1")
                 Assert.Equal(New String() {"P-77"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
+                Using svar As New StartDialogsvar(Dialog(Of cl_brf.frmPantbrev)(Sub(d)
+                                                                                  M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                  M(Of Control)(d, "TextBox1").Text = "P-78"
+                                                                              End Sub, "Button1"))
+                    M(Of Button)(f, "Button2").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Assert.Equal(New String() {"P-77", "P-78"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
                 lista.Items(0).Selected = True
                 Assert.True(M(Of Button)(f, "Button3").Enabled)
                 Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Klart", "OK"))
@@ -405,7 +413,7 @@ Public Class MinaObjektMdiTests
                     Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
                 End Using
             End Sub)
-        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Pantbrev")))
+        Assert.Equal("P-78", CStr(Värde("SELECT group_concat(nr) FROM Pantbrev")))
     End Sub
 
     ' 41.8: Register > Hyresgäster mails the chosen tenant.
