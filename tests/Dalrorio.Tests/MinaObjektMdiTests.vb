@@ -548,4 +548,40 @@ Public Class MinaObjektMdiTests
             End Using
         End Using
     End Sub
+
+    ' 49.1: an overpaid notice (surplus kept) is offset against the tenant's next notice with Kvitta.
+    <Fact>
+    Public Sub Överbetald_avi_kvittas_mot_nästa()
+        Avisera(1)
+        Avisera(2)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Dim jan As ListViewItem = Avirader(mo).First(Function(i) CStr(Värde("SELECT [From] FROM Avier WHERE [Avi-ID] = " & CLng(i.Tag))).Contains("-01-"))
+        Dim janid As Long = CLng(jan.Tag)
+        jan.Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                              M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                              M(Of Control)(d, "MaxBox2").Text = "8400"
+                                                                          End Sub, "Button1"),
+                                          Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmSparaavier OrElse Not f.Visible Then Return False
+                                              f.DialogResult = DialogResult.Cancel
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "BetalaAvi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(-400.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & janid)))
+        Avirader(mo).First(Function(i) CLng(i.Tag) = janid).Selected = True
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmKvitta OrElse Not f.Visible Then Return False
+                                              CType(f, Avisering.frmKvitta).ListView1.Items(0).Checked = True
+                                              CType(f, Avisering.frmKvitta).Button1.PerformClick()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Kvittavi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & janid)))
+        Assert.Equal(7600.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] LIKE '%-02-%'")))
+    End Sub
 End Class
