@@ -390,7 +390,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Städning"}, rader)
     End Sub
 
-    ' 41.7: a saved pledge is listed in Pantsättning and can be deleted there.
+    ' 41.7: a saved pledge is listed in Pantsättning, a new one is added beside it, and the first is deleted.
     <Fact>
     Public Sub Pantsättning_listar_och_tar_bort_sparad_pant()
         Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Brf")
@@ -398,6 +398,14 @@ Public Class MinaObjektMdiTests
             Sub(f)
                 Dim lista As ListView = M(Of ListView)(f, "ListView1")
                 Assert.Equal(New String() {"P-77"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
+                Using svar As New StartDialogsvar(Dialog(Of cl_brf.frmPantbrev)(Sub(d)
+                                                                                  M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                  M(Of Control)(d, "TextBox1").Text = "P-78"
+                                                                              End Sub, "Button1"))
+                    M(Of Button)(f, "Button2").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Assert.Equal(New String() {"P-77", "P-78"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
                 lista.Items(0).Selected = True
                 Assert.True(M(Of Button)(f, "Button3").Enabled)
                 Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Klart", "OK"))
@@ -405,7 +413,7 @@ Public Class MinaObjektMdiTests
                     Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
                 End Using
             End Sub)
-        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Pantbrev")))
+        Assert.Equal("P-78", CStr(Värde("SELECT group_concat(nr) FROM Pantbrev")))
     End Sub
 
     ' 41.8: Register > Hyresgäster mails the chosen tenant.
@@ -458,11 +466,20 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
     End Sub
 
-    ' 49.5: Nollställ avi (hidden as the designer has it) zeroes the notice's rest through NollaAvi.
+    ' 49.1, 49.5: Backa reverses Lgh 1001's notice; Nollställ avi (hidden as the designer has it) zeroes Lgh 1002's through NollaAvi.
     <Fact>
-    Public Sub Nollställ_avi_nollar_resten()
+    Public Sub Backa_och_nollställ_avi()
         Avisera(1)
-        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1002", "Avier")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Dim backad As Long = CLng(Avirader(mo)(0).Tag)
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBackaavi)(Sub(d) M(Of Control)(d, "MaxBox1").Text = "Avflyttad", "Button1"))
+            M(Of Button)(mo, "Button4").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.NotEqual(0L, CLng(Värde("SELECT Backad FROM Avier WHERE [Avi-ID] = " & backad)))
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & backad)))
+        mo.VisaObjekt(Objekt("Lgh 1002"))
         Dim knapp As Button = M(Of Button)(mo, "Btn_nollställ")
         knapp.Visible = True
         Dim rad As ListViewItem = Avirader(mo)(0)
@@ -530,5 +547,41 @@ Public Class MinaObjektMdiTests
                 Assert.Equal(DialogResult.OK, tr.ShowDialog())
             End Using
         End Using
+    End Sub
+
+    ' 49.1: an overpaid notice (surplus kept) is offset against the tenant's next notice with Kvitta.
+    <Fact>
+    Public Sub Överbetald_avi_kvittas_mot_nästa()
+        Avisera(1)
+        Avisera(2)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Dim jan As ListViewItem = Avirader(mo).First(Function(i) CStr(Värde("SELECT [From] FROM Avier WHERE [Avi-ID] = " & CLng(i.Tag))).Contains("-01-"))
+        Dim janid As Long = CLng(jan.Tag)
+        jan.Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                              M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                              M(Of Control)(d, "MaxBox2").Text = "8400"
+                                                                          End Sub, "Button1"),
+                                          Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmSparaavier OrElse Not f.Visible Then Return False
+                                              f.DialogResult = DialogResult.Cancel
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "BetalaAvi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(-400.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & janid)))
+        Avirader(mo).First(Function(i) CLng(i.Tag) = janid).Selected = True
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Avisering.frmKvitta OrElse Not f.Visible Then Return False
+                                              CType(f, Avisering.frmKvitta).ListView1.Items(0).Checked = True
+                                              CType(f, Avisering.frmKvitta).Button1.PerformClick()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Kvittavi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & janid)))
+        Assert.Equal(7600.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] LIKE '%-02-%'")))
     End Sub
 End Class
