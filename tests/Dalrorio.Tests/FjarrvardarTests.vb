@@ -306,4 +306,87 @@ Public Class FjarrvardarTests
             Environment.SetEnvironmentVariable("HOMEQ_URL", Nothing)
         End Try
     End Sub
+    ''' <summary>A local server started for a test (the python with the arguments; Debian's for pyftpdlib), once it takes connections on the port.</summary>
+    Private Shared Function Server(python As String, argument As String, port As Integer) As Process
+        Dim p As Process = Process.Start(New ProcessStartInfo(python, argument) With {.UseShellExecute = False})
+        WaitForPort(port)
+        Return p
+    End Function
+
+    ''' <summary>Förvaltarportalen from the menu: Kunder, the tree row named, then Ändra (Button7); efter answers what follows.</summary>
+    Private Function Förvaltarportalen(rad As String, ParamArray efter As Func(Of Form, Boolean)()) As StartDialogsvar
+        Dim steg As New List(Of Func(Of Form, Boolean)) From {
+            Function(w As Form)
+                If Not TypeOf w Is frmForvaltarportalen OrElse Not w.Visible Then Return False
+                CType(StartHelper.Medlem(w, "Button3"), Button).PerformClick()
+                Dim träd = CType(StartHelper.Medlem(w, "AdvTree1"), DevComponents.AdvTree.AdvTree)
+                Dim nod = träd.Nodes.Cast(Of DevComponents.AdvTree.Node)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of DevComponents.AdvTree.Node)())).First(Function(n) n.Text = rad OrElse n.Cells.Cast(Of DevComponents.AdvTree.Cell)().Any(Function(c) c.Text = rad))
+                w.GetType.GetMethod("AdvTree1_NodeMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w, New Object() {träd, New DevComponents.AdvTree.TreeNodeMouseEventArgs(nod, MouseButtons.Left, 1, 0, 0)})
+                w.BeginInvoke(New Action(Sub() CType(StartHelper.Medlem(w, "Button7"), Button).PerformClick()))
+                Return True
+            End Function}
+        steg.AddRange(efter)
+        steg.Add(Function(w As Form) TypeOf w Is frmForvaltarportalen AndAlso Stäng(w))
+        Return New StartDialogsvar(steg.ToArray())
+    End Function
+
+    ' Förvaltarportalen, Ändra on an owner: a portal user added in its dialog goes into the portal's
+    ' database (the SQL Server stand-in at the portal host of the settings) and the program's
+    ' Portalkunder, and Spara makes the user's folder on the portal's FTP server.
+    <Fact>
+    Public Sub Förvaltarportalen_Ändra_lägger_till_portalanvändare_och_katalog()
+        Dim sqlport As Integer = LedigPort(), ftpport As Integer = LedigPort()
+        Dim ftprot As String = Path.Combine(mapp, "ftp")
+        Directory.CreateDirectory(Path.Combine(ftprot, "Portal"))
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim ftp As Process = Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & ftprot & """ -u ""<ftp-user>"" -P ""<ftp-password>""", ftpport)
+        Dim portal As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=portaldb"
+        Using c As New SqlClient.SqlConnection(portal)
+            c.Open()
+            Call New SqlClient.SqlCommand("CREATE TABLE Portal_Användare (UserID int, KundID nvarchar(50), Användarnamn nvarchar(50), Lösenord nvarchar(50), Namn nvarchar(100), Förnamn nvarchar(50), Efternamn nvarchar(50), Upplagd nvarchar(25), tabortfiler int, tabortnyheter int, kanattestera int)", c).ExecuteNonQuery()
+        End Using
+        Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", "127.0.0.1," & sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", "127.0.0.1:" & ftpport)
+        Try
+            Starta()
+            Using svar As StartDialogsvar = Förvaltarportalen("Bostads AB Ek", Dialog(Of frmAddForvKund)(Sub(w)
+                                                                                                               CType(StartHelper.Medlem(w, "TextBox2"), TextBox).Text = "ekförvaltare"
+                                                                                                               CType(StartHelper.Medlem(w, "TextBox3"), TextBox).Text = "hemligt1"
+                                                                                                               CType(StartHelper.Medlem(w, "TextBox6"), TextBox).Text = "Eva"
+                                                                                                               CType(StartHelper.Medlem(w, "Button3"), Button).PerformClick()
+                                                                                                           End Sub, "Spara"))
+                CType(StartHelper.Medlem(mdi, "menu_forvaltarportalen"), MenuItem).PerformClick()
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Using c As New SqlClient.SqlConnection(portal)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT UserID, Användarnamn, Namn, Förnamn FROM Portal_Användare", c).ExecuteReader()
+                    Assert.True(r.Read())
+                    Assert.Equal(ek & " ekförvaltare Bostads AB Ek Eva", String.Join(" ", r(0), r(1), r(2), r(3)))
+                End Using
+            End Using
+            Assert.Equal("1 ekförvaltare", Värden("SELECT Katalog, username FROM Portalkunder WHERE [Fastighetsägare-ID] = " & ek))
+            Assert.True(Directory.Exists(Path.Combine(ftprot, "Portal", "1")))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", Nothing)
+            Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", Nothing)
+            sql.Kill() : ftp.Kill()
+        End Try
+    End Sub
+
+    ' With the portal's server not answering, Ändra says so as the other portal screens do.
+    <Fact>
+    Public Sub Förvaltarportalen_Ändra_utan_portalserver_säger_att_kommunikationen_inte_fungerade()
+        Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", "127.0.0.1," & LedigPort())
+        Try
+            Starta()
+            Using svar As StartDialogsvar = Förvaltarportalen("Bostads AB Ek", StartDialogsvar.Meddelande("Fel", "OK"))
+                CType(StartHelper.Medlem(mdi, "menu_forvaltarportalen"), MenuItem).PerformClick()
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", Nothing)
+        End Try
+    End Sub
 End Class
