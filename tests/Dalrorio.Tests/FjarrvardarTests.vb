@@ -389,4 +389,39 @@ Public Class FjarrvardarTests
             Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", Nothing)
         End Try
     End Sub
+    ' Kom ihåg's check of the interest portal: the applications waiting for this customer on the
+    ' mobile data server (DALRORIO_MOBILHOST, the SQL Server stand-in) are counted in its tree.
+    <Fact>
+    Public Sub Komihåg_räknar_intresseanmälningar_på_mobilservern()
+        Dim sqlport As Integer = LedigPort()
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Try
+            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
+                c.Open()
+                For Each s As String In {"CREATE TABLE Intresse_Kö (KundID int, Datum nvarchar(10), Namn nvarchar(50))",
+                                         "INSERT INTO Intresse_Kö VALUES (77, '2026-11-02', 'Anna'), (77, '2026-11-01', 'Bo'), (78, '2026-11-01', 'Cecilia')"}
+                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+                Next
+            End Using
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            ' The settings row with the portal's customer number, as the settings dialog saves it.
+            StartHelper.NyRad("Settings", "", "intresseportal_kundid", "77")
+            DalrorioMDI.connobj.Close()
+            Starta(Sub(p) p.intresseportal = True)
+            Dim f As frmGlömej
+            Using svar As New StartDialogsvar()
+                CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+                f = Application.OpenForms.OfType(Of frmGlömej)().First()
+                Assert.Empty(svar.Visade)
+            End Using
+            Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
+            Assert.Contains("Nya intresseanmälningar att hämta: 2 st", träd.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
