@@ -424,4 +424,36 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' Kom ihåg's news check: the web news on the mobile data server (DALRORIO_MOBILHOST, the SQL
+    ' Server stand-in) that fit this installation are copied into the program's Nyheter.
+    <Fact>
+    Public Sub Komihåg_hämtar_webbnyheter_från_mobilservern()
+        Dim sqlport As Integer = LedigPort()
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Try
+            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
+                c.Open()
+                For Each s As String In {"CREATE TABLE Nyheter ([Nyhet-ID] int, steg int, tf int, brf int, webfel int, webintresse int, admin int, Datum nvarchar(10), Rubrik nvarchar(100), Text nvarchar(255), url nvarchar(100))",
+                                         "INSERT INTO Nyheter VALUES (5, 0, 0, 0, 0, 0, 0, '2026-11-20', 'Ny version', 'Nytt i versionen', ''), (6, 0, 0, -1, 0, 0, 0, '2026-11-21', 'För bostadsrättsföreningar', 'Bara brf', '')"}
+                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+                Next
+            End Using
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            ' The settings row with the news check on, as the settings dialog saves it.
+            StartHelper.NyRad("Settings", "", "checkfornew_nyheter", -1)
+            DalrorioMDI.connobj.Close()
+            Starta()
+            Using svar As New StartDialogsvar()
+                CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+                Assert.Empty(svar.Visade)
+            End Using
+            Assert.Equal("5 Ny version", Värden("SELECT [Nyheter-ID], Rubrik FROM Nyheter"))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
