@@ -213,6 +213,7 @@ Public Class FjarrvardarTests
         Next
         Dim nycklar As String() = {"Software\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\SpcsAdm.Exe",
                                    "Software\Microsoft\Windows\CurrentVersion\App Paths\SpcsAdm.Exe"}
+        Dim nya As String() = nycklar.Where(Function(n) Microsoft.Win32.Registry.LocalMachine.OpenSubKey(n) Is Nothing).ToArray()
         Dim gammalt As String = GetSetting("Dalrorio", "Användarinformation", "company", "")
         SaveSetting("Dalrorio", "Användarinformation", "company", "Förvaltning AB")
         Try
@@ -229,7 +230,7 @@ Public Class FjarrvardarTests
             w.Close()
             Assert.Equal({"Fastighets AB Björken", "Fastighets AB Eken"}, lista.Select(Function(f) f.Namn).OrderBy(Function(n) n).ToArray())
         Finally
-            For Each nyckel As String In nycklar
+            For Each nyckel As String In nya
                 Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(nyckel, False)
             Next
             SaveSetting("Dalrorio", "Användarinformation", "company", gammalt)
