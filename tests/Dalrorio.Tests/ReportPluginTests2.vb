@@ -122,6 +122,7 @@ Public Class ReportPluginTests2
         Assert.DoesNotContain("Lgh 1001", text)   ' a rental flat, not a cooperative one
         Assert.Contains("PB-17", text)            ' the pledge sub-report
         Assert.Contains("Swedbank", text)
+        Assert.Matches("Bildades:\s*2019", text)   ' Föreningsuppgifter.Bildades, which the report binds
         Assert.Equal("(((Fastighetsägare.[Fastighetsägare-ID])=1))", db.Prog.genereraautorapport_mottagare)
     End Sub
 
