@@ -641,6 +641,8 @@ Partial Public Class DalrorioMDI
             If rs.Fields("epost").Value IsNot System.DBNull.Value Then
                 hg.epost = rs.Fields("epost").Value
             End If
+            ' "e-post avisering" as the tenant dialog saves it (frmEpostavisering gets these tenants' notices).
+            If rs.Fields("Skickaavipåepost").Value IsNot System.DBNull.Value Then hg.Skickaavipåepost = rs.Fields("Skickaavipåepost").Value
             hg.anteckning = ""
             If rs.Fields("Anteckningar").Value IsNot System.DBNull.Value Then
                 hg.anteckning = rs.Fields("Anteckningar").Value

@@ -52,7 +52,7 @@ Public Class AviseraMdiTests
             sökväg = StartHelper.NyDatabas(mapp)
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
+            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "epost", "info@bostad.test")
             Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
             Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
             Dim ho1 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
@@ -192,5 +192,52 @@ Public Class AviseraMdiTests
             Assert.Contains("Avser: Januari", huvud)
             Assert.Contains(If(avtid = avt1, "Eva Hyresgäst", "Olle Hyresgäst"), huvud)
         Next
+    End Sub
+
+    ' 39.3: after a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
+    ' through frmEpostavisering in the SMTP sink of the settings.
+    <Fact>
+    Public Sub Epostavi_efter_omstart_når_smtp_sink()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim utdata As New Text.StringBuilder
+        Using sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            AddHandler sink.OutputDataReceived, Sub(o, e)
+                                                    SyncLock utdata
+                                                        utdata.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            sink.BeginOutputReadLine()
+            Try
+                Starta()
+                StartHelper.NyRad("Settings", "", "epostval", 0, "smtp", "127.0.0.1", "smtp_port", port, "smtp_useaut", 0, "SSL", 0, "smtp_default", 0, "smtp_user", "", "smtp_passw", "")
+                Omstart()
+                DalrorioMDI.progsetting.visakontrollfråga = False
+                Dim skicka As Func(Of Form, Boolean) = Function(f As Form)
+                                                           If Not TypeOf f Is frmEpostavisering Then Return False
+                                                           For Each n As TreeNode In CType(StartHelper.Medlem(f, "TreeView1"), TreeView).Nodes
+                                                               n.Checked = True
+                                                           Next
+                                                           Knapp(f, "Button1").PerformClick()
+                                                           f.Close()
+                                                           Return True
+                                                       End Function
+                ' Olle's paper notice goes to the print dialog (cancelled), Eva's to the e-mail screen.
+                Dim utskrift As Func(Of Form, Boolean) = Function(f As Form)
+                                                             If f.Text <> "Print" Then Return False
+                                                             f.DialogResult = DialogResult.Cancel
+                                                             Return True
+                                                         End Function
+                Avisering(Sub(f) Spara(f), utskrift, skicka)
+                Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1))
+                Vänta(Function() utdata.ToString.Contains("avi" & nr & ".pdf"))
+                Assert.Contains("eva@hyresgast.test", utdata.ToString)
+                Assert.Contains("avi" & nr & ".pdf", utdata.ToString)
+            Finally
+                sink.Kill()
+            End Try
+        End Using
     End Sub
 End Class

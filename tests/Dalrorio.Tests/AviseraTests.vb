@@ -439,9 +439,6 @@ Public Class AviseraTests
                 Starta(1, "eva@hyresgast.test")
                 NyRad("Settings", "", "epostval", 0, "smtp", "127.0.0.1", "smtp_port", port, "smtp_useaut", 0, "SSL", 0, "smtp_default", 0, "smtp_user", "", "smtp_passw", "")
                 DalrorioMDI.progsetting.smtp = "127.0.0.1"
-                ' As the tenant dialog sets it (the loader of tenants does not read the column).
-                DalrorioMDI.Database_hgcoll(0).Skickaavipåepost = True
-                DalrorioMDI.Database_hgcoll(0).epost = "eva@hyresgast.test"
                 Dim skicka As Func(Of Form, Boolean) = Function(f As Form)
                                                            If Not TypeOf f Is frmEpostavisering Then Return False
                                                            Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
