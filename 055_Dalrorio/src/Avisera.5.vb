@@ -291,7 +291,8 @@ Partial Public Class Avisera
                         ajic.Harsamaviseradeavier = False           '2019-05-31
                         ajic.hyg = tavi.hyresgäst
                         ajic.hob = tavi.hyresobjekt
-                        ajic.anteckning = rs2.Fields("Notering").Value           '2019-05-31
+                        ' A payment row without a note (NULL) reads as "": a DBNull here left the rest of ajic (betsätt) unset.
+                        ajic.anteckning = rs2.Fields("Notering").Value & ""           '2019-05-31
 
                         ajic.ångrad = False
                         ajic.ångraddatum = ""

@@ -64,6 +64,8 @@ Public Class AviseraMdiTests
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
             avt2 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "pgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt2, "Belopp", 74400, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            ' The settings row as the settings dialog saves it: one joint journal, journals written later (from Kom ihåg).
+            StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "KollaOCR", -1, "visakomihåg", -1, "antalpåminnankrav", 2)
             DalrorioMDI.connobj.Close()
             DalrorioMDI.connobj = Nothing
         End If
@@ -212,7 +214,7 @@ Public Class AviseraMdiTests
             sink.BeginOutputReadLine()
             Try
                 Starta()
-                StartHelper.NyRad("Settings", "", "epostval", 0, "smtp", "127.0.0.1", "smtp_port", port, "smtp_useaut", 0, "SSL", 0, "smtp_default", 0, "smtp_user", "", "smtp_passw", "")
+                DalrorioMDI.connobj.Execute("UPDATE Settings SET epostval = 0, smtp = '127.0.0.1', smtp_port = " & port & ", smtp_useaut = 0, SSL = 0, smtp_default = 0")
                 Omstart()
                 DalrorioMDI.progsetting.visakontrollfråga = False
                 Dim skicka As Func(Of Form, Boolean) = Function(f As Form)
@@ -239,5 +241,48 @@ Public Class AviseraMdiTests
                 sink.Kill()
             End Try
         End Using
+    End Sub
+    ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
+    Private Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Dim g As frmGlömej
+        Using svar As New StartDialogsvar()
+            CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+            g = Application.OpenForms.OfType(Of frmGlömej)().First()
+        End Using
+        Dim träd As TreeView = CType(StartHelper.Medlem(g, "TreeView1"), TreeView)
+        Dim alla As New List(Of TreeNode)
+        Dim lägg As Action(Of TreeNodeCollection) = Sub(c)
+                                                       For Each n As TreeNode In c
+                                                           alla.Add(n)
+                                                           lägg(n.Nodes)
+                                                       Next
+                                                   End Sub
+        lägg(träd.Nodes)
+        träd.SelectedNode = alla.FirstOrDefault(Function(n) n.Text.StartsWith(nod))
+        Assert.True(träd.SelectedNode IsNot Nothing, String.Join("; ", alla.Select(Function(n) n.Text)))
+        Return Modal(Of Avisera)(Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty}), kör, steg)
+    End Function
+
+    ' 39.4: Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
+    ' is written and the payment row marked with its number.
+    <Fact>
+    Public Sub Inbetalningsjournal_skrivs_och_raden_markeras()
+        Starta()
+        DalrorioMDI.progsetting.visakontrollfråga = False
+        Avisering(Sub(f) Spara(f))
+        Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
+        ' The payment as the payment screen stores it (a payment without a note leaves Notering NULL).
+        StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", Today.ToString("yyyy-MM-dd"), "Belopp1", 8000, "Belopp2", 8000, "Konto1", "1920", "Konto2", "1510", "betalning", 1, "Notering", DBNull.Value)
+        DalrorioMDI.connobj.Execute("UPDATE Avier SET Rest = 0, Fullbetald = '" & Today.ToString("yyyy-MM-dd") & "' WHERE [Avi-ID] = " & aviid)
+        Dim visade As List(Of String) = Komihåg("EJ journalförd", Sub(f)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Knapp(f, "Button3").PerformClick()
+                                                                  Assert.Equal(1, CType(StartHelper.Medlem(f, "ListView12"), ListView).Items.Count)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Assert.Same(StartHelper.Medlem(f, "Panel_Jou5"), f.CurrentPanel)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                              End Sub, StartDialogsvar.Meddelande("Inbetalningsjournal", "OK"))
+        Assert.True(CLng(Värde("SELECT Journal FROM Avirader WHERE betalning = 1")) > 0, String.Join("; ", visade))
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
 End Class
