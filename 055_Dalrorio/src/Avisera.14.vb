@@ -95,6 +95,15 @@ Partial Public Class Avisera
             rs.MoveNext()
         Loop
         rs.Close()
+        ' The unbooked deposit rows, which the deposit journal (Panel_dep1, Panel_dep2) books.
+        ListView16.Items.Clear()
+        rs = New Recordset
+        rs.Open("SELECT Datum, Belopp1 FROM Depositionsreskontra WHERE journal = 0;", connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Do While Not rs.EOF
+            ListView16.Items.Add(CStr(rs.Fields("Datum").Value & "")).SubItems.Add(CStr(rs.Fields("Belopp1").Value & ""))
+            rs.MoveNext()
+        Loop
+        rs.Close()
         ComboBox7.Items.Clear()
         Dim alla As New cmddatum
         alla.text = "[Alla perioder]"

@@ -112,6 +112,7 @@ Partial Public Class Avisera
             Button_Nästa.ImageIndex = 2
         ElseIf pan Is Panel_dep1 Then
             pan.Visible = True
+            Button_Nästa.Enabled = ListView16.Items.Count > 0
         ElseIf pan Is Panel_dep2 Then
             pan.Visible = True
             Label119.Text = progsetting.databaspath & "Journaler"

@@ -285,4 +285,24 @@ Public Class AviseraMdiTests
         Assert.True(CLng(Värde("SELECT Journal FROM Avirader WHERE betalning = 1")) > 0, String.Join("; ", visade))
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
+
+    ' 39.5: Kom ihåg > EJ journalförd reskontra > Depositionsjournal with one unbooked deposit payment: listed, the
+    ' journal written and the row marked.
+    <Fact>
+    Public Sub Depositionsjournal_skrivs_och_raden_markeras()
+        Starta()
+        ' A paid deposit on the first agreement, as the deposit screens store it.
+        Dim dep As Long = StartHelper.NyRad("Deposition", "Deposition-ID", "Avtals-ID", avt1, "Belopp", 16000, "OrgBelopp", 16000, "Avinummer", "1", "Inbetald", Today.ToString("yyyy-MM-dd"))
+        StartHelper.NyRad("Depositionsreskontra", "Deprad-ID", "Deposition-ID", dep, "Datum", Today.ToString("yyyy-MM-dd"), "Konto1", "1920", "Konto2", "2390", "Belopp1", 16000, "Belopp2", 16000, "inbetalning", 1)
+        Dim visade As List(Of String) = Komihåg("EJ journalförd", Sub(f)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Knapp(f, "Button4").PerformClick()
+                                                                  Assert.Equal(1, CType(StartHelper.Medlem(f, "ListView16"), ListView).Items.Count)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Assert.Same(StartHelper.Medlem(f, "Panel_dep2"), f.CurrentPanel)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                              End Sub, StartDialogsvar.Meddelande("Depositionsjournal", "OK"))
+        Assert.True(CLng(Värde("SELECT journal FROM Depositionsreskontra")) > 0, String.Join("; ", visade))
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
+    End Sub
 End Class
