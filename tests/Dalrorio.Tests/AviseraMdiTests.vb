@@ -52,7 +52,7 @@ Public Class AviseraMdiTests
             sökväg = StartHelper.NyDatabas(mapp)
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
+            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "epost", "info@bostad.test")
             Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
             Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
             Dim ho1 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
@@ -64,6 +64,8 @@ Public Class AviseraMdiTests
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
             avt2 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "pgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt2, "Belopp", 74400, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            ' The settings row as the settings dialog saves it: one joint journal, journals written later (from Kom ihåg).
+            StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "KollaOCR", -1, "visakomihåg", -1, "antalpåminnankrav", 2)
             DalrorioMDI.connobj.Close()
             DalrorioMDI.connobj = Nothing
         End If
@@ -192,5 +194,115 @@ Public Class AviseraMdiTests
             Assert.Contains("Avser: Januari", huvud)
             Assert.Contains(If(avtid = avt1, "Eva Hyresgäst", "Olle Hyresgäst"), huvud)
         Next
+    End Sub
+
+    ' 39.3: after a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
+    ' through frmEpostavisering in the SMTP sink of the settings.
+    <Fact>
+    Public Sub Epostavi_efter_omstart_når_smtp_sink()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim utdata As New Text.StringBuilder
+        Using sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            AddHandler sink.OutputDataReceived, Sub(o, e)
+                                                    SyncLock utdata
+                                                        utdata.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            sink.BeginOutputReadLine()
+            Try
+                Starta()
+                DalrorioMDI.connobj.Execute("UPDATE Settings SET epostval = 0, smtp = '127.0.0.1', smtp_port = " & port & ", smtp_useaut = 0, SSL = 0, smtp_default = 0")
+                Omstart()
+                DalrorioMDI.progsetting.visakontrollfråga = False
+                Dim skicka As Func(Of Form, Boolean) = Function(f As Form)
+                                                           If Not TypeOf f Is frmEpostavisering Then Return False
+                                                           For Each n As TreeNode In CType(StartHelper.Medlem(f, "TreeView1"), TreeView).Nodes
+                                                               n.Checked = True
+                                                           Next
+                                                           Knapp(f, "Button1").PerformClick()
+                                                           f.Close()
+                                                           Return True
+                                                       End Function
+                ' Olle's paper notice goes to the print dialog (cancelled), Eva's to the e-mail screen.
+                Dim utskrift As Func(Of Form, Boolean) = Function(f As Form)
+                                                             If f.Text <> "Print" Then Return False
+                                                             f.DialogResult = DialogResult.Cancel
+                                                             Return True
+                                                         End Function
+                Avisering(Sub(f) Spara(f), utskrift, skicka)
+                Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1))
+                Vänta(Function() utdata.ToString.Contains("avi" & nr & ".pdf"))
+                Assert.Contains("eva@hyresgast.test", utdata.ToString)
+                Assert.Contains("avi" & nr & ".pdf", utdata.ToString)
+            Finally
+                sink.Kill()
+            End Try
+        End Using
+    End Sub
+    ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
+    Private Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Dim g As frmGlömej
+        Using svar As New StartDialogsvar()
+            CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+            g = Application.OpenForms.OfType(Of frmGlömej)().First()
+        End Using
+        Dim träd As TreeView = CType(StartHelper.Medlem(g, "TreeView1"), TreeView)
+        Dim alla As New List(Of TreeNode)
+        Dim lägg As Action(Of TreeNodeCollection) = Sub(c)
+                                                       For Each n As TreeNode In c
+                                                           alla.Add(n)
+                                                           lägg(n.Nodes)
+                                                       Next
+                                                   End Sub
+        lägg(träd.Nodes)
+        träd.SelectedNode = alla.FirstOrDefault(Function(n) n.Text.StartsWith(nod))
+        Assert.True(träd.SelectedNode IsNot Nothing, String.Join("; ", alla.Select(Function(n) n.Text)))
+        Return Modal(Of Avisera)(Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty}), kör, steg)
+    End Function
+
+    ' 39.4: Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
+    ' is written and the payment row marked with its number.
+    <Fact>
+    Public Sub Inbetalningsjournal_skrivs_och_raden_markeras()
+        Starta()
+        DalrorioMDI.progsetting.visakontrollfråga = False
+        Avisering(Sub(f) Spara(f))
+        Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
+        ' The payment as the payment screen stores it (a payment without a note leaves Notering NULL).
+        StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", Today.ToString("yyyy-MM-dd"), "Belopp1", 8000, "Belopp2", 8000, "Konto1", "1920", "Konto2", "1510", "betalning", 1, "Notering", DBNull.Value)
+        DalrorioMDI.connobj.Execute("UPDATE Avier SET Rest = 0, Fullbetald = '" & Today.ToString("yyyy-MM-dd") & "' WHERE [Avi-ID] = " & aviid)
+        Dim visade As List(Of String) = Komihåg("EJ journalförd", Sub(f)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Knapp(f, "Button3").PerformClick()
+                                                                  Assert.Equal(1, CType(StartHelper.Medlem(f, "ListView12"), ListView).Items.Count)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Assert.Same(StartHelper.Medlem(f, "Panel_Jou5"), f.CurrentPanel)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                              End Sub, StartDialogsvar.Meddelande("Inbetalningsjournal", "OK"))
+        Assert.True(CLng(Värde("SELECT Journal FROM Avirader WHERE betalning = 1")) > 0, String.Join("; ", visade))
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
+    End Sub
+
+    ' 39.5: Kom ihåg > EJ journalförd reskontra > Depositionsjournal with one unbooked deposit payment: listed, the
+    ' journal written and the row marked.
+    <Fact>
+    Public Sub Depositionsjournal_skrivs_och_raden_markeras()
+        Starta()
+        ' A paid deposit on the first agreement, as the deposit screens store it.
+        Dim dep As Long = StartHelper.NyRad("Deposition", "Deposition-ID", "Avtals-ID", avt1, "Belopp", 16000, "OrgBelopp", 16000, "Avinummer", "1", "Inbetald", Today.ToString("yyyy-MM-dd"))
+        StartHelper.NyRad("Depositionsreskontra", "Deprad-ID", "Deposition-ID", dep, "Datum", Today.ToString("yyyy-MM-dd"), "Konto1", "1920", "Konto2", "2390", "Belopp1", 16000, "Belopp2", 16000, "inbetalning", 1)
+        Dim visade As List(Of String) = Komihåg("EJ journalförd", Sub(f)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Knapp(f, "Button4").PerformClick()
+                                                                  Assert.Equal(1, CType(StartHelper.Medlem(f, "ListView16"), ListView).Items.Count)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                                  Assert.Same(StartHelper.Medlem(f, "Panel_dep2"), f.CurrentPanel)
+                                                                  Knapp(f, "Button_Nästa").PerformClick()
+                                                              End Sub, StartDialogsvar.Meddelande("Depositionsjournal", "OK"))
+        Assert.True(CLng(Värde("SELECT journal FROM Depositionsreskontra")) > 0, String.Join("; ", visade))
+        Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
 End Class
