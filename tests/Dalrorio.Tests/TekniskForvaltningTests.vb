@@ -29,7 +29,7 @@ Public Class TekniskForvaltningTests
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Smedgatan 2", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 2001", "Lghnr", "1201", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
         Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Tor Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-7", "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-7", "Belopp", 96000, "bgpg", "bg", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1, "Procent", 100)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Rörfirman AB", "epost", "ror@firman.test", "leverantör", -1)
@@ -182,5 +182,163 @@ Public Class TekniskForvaltningTests
                 smtp.Kill()
             End Try
         End Using
+    End Sub
+
+    ''' <summary>A step for a small picker or input form (no type of its own): the combo's item or the text box is set, then OK.</summary>
+    Private Shared Function Välj(ByVal rubrik As String, ByVal värde As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not f.Visible OrElse (rubrik <> "" AndAlso f.Text <> rubrik) Then Return False
+                   Dim alla As List(Of Control) = StartDialogsvar.Alla(f)
+                   Dim cb As ComboBox = alla.OfType(Of ComboBox).FirstOrDefault
+                   Dim tb As TextBox = alla.OfType(Of TextBox).FirstOrDefault
+                   If cb IsNot Nothing Then
+                       cb.SelectedItem = cb.Items.Cast(Of Object).First(Function(o) o.ToString = värde)
+                   ElseIf tb IsNot Nothing Then
+                       tb.Text = värde
+                   Else
+                       Return False
+                   End If
+                   Return StartDialogsvar.Klicka(f, "OK")
+               End Function
+    End Function
+
+    ' Issue 42.3/42.4: a room is added through Rum & utrustning, then an inspection of it is written.
+    <Fact>
+    Public Sub Rum_läggs_till_och_besiktning_skrivs()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Dim rummet As Func(Of Form, Boolean) = Function(f As Form)
+                                                   If Not TypeOf f Is cl_teknik.frmRumOchUtr OrElse Not f.Visible Then Return False
+                                                   Using svar As New StartDialogsvar(Välj("Lägg till rum", "Kök"))
+                                                       K(Of Button)(f, "Add_Rum").PerformClick()
+                                                   End Using
+                                                   K(Of Button)(f, "Button1").PerformClick()
+                                                   Return True
+                                               End Function
+        Using svar As New StartDialogsvar(rummet)
+            M(Of Button)(mo, "Button21").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Hyresobjektsrum INNER JOIN Rum ON Hyresobjektsrum.[Rum-ID] = Rum.[Rum-ID]")))
+        Assert.Contains("Kök", M(Of ComboBox)(mo, "ComboBox7").Items.Cast(Of Object).Select(Function(o) o.ToString))
+
+        Dim besiktning As Func(Of Form, Boolean) = Function(f As Form)
+                                                       If Not TypeOf f Is cl_teknik.frmBesiktning OrElse Not f.Visible Then Return False
+                                                       Dim cb As ComboBox = K(Of ComboBox)(f, "ComboBox8")
+                                                       cb.SelectedItem = cb.Items.Cast(Of Object).First(Function(o) o.ToString = "Kök")
+                                                       K(Of Button)(f, "Button2").PerformClick()
+                                                       K(Of Button)(f, "Button1").PerformClick()
+                                                       Return True
+                                                   End Function
+        Using svar As New StartDialogsvar(besiktning)
+            M(Of MenuItem)(mo, "Skapa_Besiktning").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim besid As Object = Värde("SELECT [Bes-ID] FROM Besiktning")
+        Assert.NotNull(besid)
+        Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Besiktningsrum INNER JOIN Rum ON Besiktningsrum.[Rum-ID] = Rum.[Rum-ID] WHERE [Bes-ID] = " & besid)))
+    End Sub
+
+    ' Issue 42.5: Visa planerade åtgärder lists the object's planned actions.
+    <Fact>
+    Public Sub Planerat_underhåll_listar_objektets_rader()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Dim rader As New List(Of String)
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_teknik.frmPlaneratUnderhåll OrElse Not f.Visible Then Return False
+                                              For Each i As ListViewItem In K(Of ListView)(f, "ListView1").Items
+                                                  rader.Add(String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+                                              Next
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Button32").PerformClick()
+        End Using
+        Assert.Equal(New List(Of String) From {"Hyresobjekt|Byte av filter|1 år|2024-05-01|1200|Filter FTX"}, rader)
+    End Sub
+
+    ' Issue 42.6: the object's keys: one is added, handed out and returned.
+    <Fact>
+    Public Sub Objektets_nycklar_lämnas_ut_och_återlämnas()
+        Dim mo As frm_minaobjekt = MinaObjekt("HOInfo")
+        Dim utlämnad As String = ""
+        Dim nycklar As Func(Of Form, Boolean) = Function(f As Form)
+                                                    If Not TypeOf f Is cl_teknik.frmNycklar OrElse Not f.Visible Then Return False
+                                                    Using svar As New StartDialogsvar(Dialog(Of cl_teknik.frmAddNyckel)(Sub(d)
+                                                                                                                        K(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                                                        K(Of Control)(d, "MaxBox1").Text = "A12"
+                                                                                                                    End Sub, "Button2"))
+                                                        K(Of Button)(f, "Butt_add").PerformClick()
+                                                    End Using
+                                                    K(Of ListView)(f, "ListView1").Items(0).Selected = True
+                                                    Using svar As New StartDialogsvar(Välj("", "Tor Hyresgäst"))
+                                                        K(Of Button)(f, "Butt_utl").PerformClick()
+                                                    End Using
+                                                    utlämnad = Värde("SELECT utlämnaddatum FROM Nycklar") & ":" & Värde("SELECT utlämnadannanpersonnamn FROM Nycklar")
+                                                    K(Of ListView)(f, "ListView1").Items(0).Selected = True
+                                                    K(Of Button)(f, "Butt_åter").PerformClick()
+                                                    f.Close()
+                                                    Return True
+                                                End Function
+        Using svar As New StartDialogsvar(nycklar)
+            M(Of Button)(mo, "Nyckelhantering").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim ho As Long = DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 2001").HyresobjektID
+        Assert.Equal(ho, CLng(Värde("SELECT [Hyresobjekt-ID] FROM Nycklar WHERE Märkning1 = 'A12'")))
+        Assert.Equal(Date.Today.ToShortDateString & ":Tor Hyresgäst", utlämnad)
+        Assert.Equal(Date.Today.ToShortDateString, CStr(Värde("SELECT återlämnaddatum FROM Nycklar")))
+    End Sub
+
+    ' Issue 42.7: Avtalsinformation > Indexuppräkning > Uppräkning: 96 000 kr on KPI 400 (2019) gives 98 880 with 2020's 412; OK saves it on the contract.
+    <Fact>
+    Public Sub Indexuppräkning_räknas_och_sparas_på_avtalet()
+        Dim mo As frm_minaobjekt = MinaObjekt("Avtal")
+        Dim tillägg As String = ""
+        Dim index As Func(Of Form, Boolean) = Function(f As Form)
+                                                  If Not TypeOf f Is cl_skapa.frmIndex OrElse Not f.Visible Then Return False
+                                                  K(Of ComboBox)(f, "ComboBox3").SelectedIndex = 0
+                                                  Dim bas As ComboBox = K(Of ComboBox)(f, "ComboBox1")
+                                                  bas.SelectedItem = bas.Items.Cast(Of Object).First(Function(o) o.ToString.StartsWith("2019"))
+                                                  K(Of Control)(f, "TextBox1").Text = "96000"
+                                                  K(Of Control)(f, "TextBox2").Text = "100"
+                                                  K(Of Button)(f, "Button1").PerformClick()
+                                                  tillägg = K(Of Control)(f, "Label6").Text
+                                                  K(Of Button)(f, "Button3").PerformClick()
+                                                  Return True
+                                              End Function
+        Dim kontinfo As Func(Of Form, Boolean) = Function(f As Form)
+                                                     If Not TypeOf f Is frmKontInfo OrElse Not f.Visible Then Return False
+                                                     M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 1
+                                                     Using svar As New StartDialogsvar(index)
+                                                         M(Of Button)(f, "Button10").PerformClick()
+                                                     End Using
+                                                     M(Of Button)(f, "Button1").PerformClick()
+                                                     Return True
+                                                 End Function
+        Using svar As New StartDialogsvar(kontinfo)
+            M(Of Button)(mo, "Button8").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Index tillägg: + 2 880 kr", tillägg.Replace(ChrW(160), " "))
+        Assert.Equal(96000.0, CDbl(Värde("SELECT Bashyra FROM Indexuppräkning WHERE [Avtals-ID] = " & mo.CurrentAVTID)))
+        Assert.Equal("2019", CStr(Värde("SELECT Basår FROM Indexuppräkning")))
+        Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
+    End Sub
+
+    ' Issue 42.8: the association card saves its changes and closes.
+    <Fact>
+    Public Sub Föreningskortet_sparar_och_stängs()
+        Dim mo As frm_minaobjekt = MinaObjekt("Brf")
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              K(Of Control)(f, "Owner_Telefon").Text = "08-765432"
+                                              K(Of Button)(f, "Button2").PerformClick()
+                                              K(Of Button)(f, "Button1").PerformClick()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Button37").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("08-765432", CStr(Värde("SELECT Telefon FROM Fastighetsägare")))
     End Sub
 End Class
