@@ -36,6 +36,8 @@ Public Class TekniskForvaltningTests
         StartHelper.NyRad("KPI", "", "År", "2019", "Index10", 400)
         StartHelper.NyRad("KPI", "", "År", "2020", "Index10", 412)
         Dim kod As Long = StartHelper.NyRad("Åtgärdskoder", "Regel-ID", "Namn", "Byte av filter", "Beskrivning", "Ventilation")
+        ' The settings row as the settings dialog saves it: mail by SMTP (server set by Sink), the residents' portal's manager number.
+        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp_default", 0, "boendeportal_användarnamn", "5", "boendeportal_lösenord", "hemligt")
         StartHelper.NyRad("PlaneradeÅtgärder", "", "Planåtg-ID", 1, "Hyresobjekt-ID", ho, "Kod-ID", kod, "Intervall-ID", 5, "caKostnad", 1200, "Senastutförd", "2024-05-01", "Notering", "Filter FTX")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
@@ -108,7 +110,7 @@ Public Class TekniskForvaltningTests
                                          End Sub
         p.BeginOutputReadLine()
         WaitForPort(port)
-        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp", "127.0.0.1", "smtp_port", CStr(port), "smtp_useaut", 0, "SSL", 0, "smtp_default", 0, "smtp_user", "", "smtp_passw", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET smtp = '127.0.0.1', smtp_port = '" & port & "'")
         Return p
     End Function
 
@@ -325,20 +327,63 @@ Public Class TekniskForvaltningTests
         Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
     End Sub
 
-    ' Issue 42.8: the association card saves its changes and closes.
+    ' Issue 42.8: the association card saves its changes and closes; its export reaches the residents'
+    ' portal (the SQL Server stand-in, named by Databas\SQLconnstrBoendeportal).
     <Fact>
-    Public Sub Föreningskortet_sparar_och_stängs()
-        Dim mo As frm_minaobjekt = MinaObjekt("Brf")
-        Using svar As New StartDialogsvar(Function(f As Form)
-                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
-                                              K(Of Control)(f, "Owner_Telefon").Text = "08-765432"
-                                              K(Of Button)(f, "Button2").PerformClick()
-                                              K(Of Button)(f, "Button1").PerformClick()
-                                              Return True
-                                          End Function)
-            M(Of Button)(mo, "Button37").PerformClick()
-            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+    Public Sub Föreningskortet_sparar_exporterar_och_stängs()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(root, "stubs", "SqlServerStandIn", "server.py"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim gammal As String = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "")
+        Dim argument As String = """" & Path.Combine(root, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """"
+        Using server As Process = Process.Start(New ProcessStartInfo("python3", argument) With {.UseShellExecute = False})
+            Try
+                WaitForPort(port)
+                Dim connstr As String = "server=127.0.0.1," & port & ";uid=test;pwd=test;database=boende"
+                Dim portal As Func(Of String, Object) = Function(sql)
+                                                            Using c As New SqlClient.SqlConnection(connstr)
+                                                                c.Open()
+                                                                Return New SqlClient.SqlCommand(sql, c).ExecuteScalar()
+                                                            End Using
+                                                        End Function
+                portal("CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(10), Lösenord nvarchar(20))")
+                portal("INSERT INTO Boendeportal_Förvaltare VALUES (3, '5', 'hemligt')")
+                portal("CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, Namn nvarchar(50), password nvarchar(20), FörvID int, url nvarchar(50), epost nvarchar(50), telefon nvarchar(20), visafelanmälan int)")
+                SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", connstr)
+                ' The residents' portal module, as a licence key that includes it gives (no setting or loader sets it).
+                DalrorioMDI.progsetting.boendeportal = True
+                Dim mo As frm_minaobjekt = MinaObjekt("Brf")
+                Using svar As New StartDialogsvar(Function(f As Form)
+                                                      If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                                      K(Of Control)(f, "Owner_Telefon").Text = "08-765432"
+                                                      K(Of CheckBox)(f, "CheckBox4").Checked = True
+                                                      K(Of Button)(f, "Button2").PerformClick()
+                                                      Dim sida As Control = K(Of Button)(f, "Button9").Parent
+                                                      Do Until TypeOf sida Is TabPage OrElse sida Is Nothing
+                                                          sida = sida.Parent
+                                                      Loop
+                                                      If sida IsNot Nothing Then K(Of TabControl)(f, "TabControl1").SelectedTab = CType(sida, TabPage)
+                                                      Using m As New StartDialogsvar(StartDialogsvar.Meddelande("Boendeportal", "OK"))
+                                                          K(Of Button)(f, "Button9").PerformClick()
+                                                      End Using
+                                                      K(Of Button)(f, "Button1").PerformClick()
+                                                      Return True
+                                                  End Function)
+                    M(Of Button)(mo, "Button37").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Assert.Equal("08-765432", CStr(Värde("SELECT Telefon FROM Fastighetsägare")))
+                Assert.Equal("08-765432", CStr(portal("SELECT telefon FROM Boendeportal_Kunder WHERE Namn = 'Brf Verkstan' AND FörvID = 3")))
+                Assert.Equal("1", CStr(Värde("SELECT boendeportal_användarnamn FROM Fastighetsägare")))
+            Finally
+                SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", gammal)
+                server.Kill()
+            End Try
         End Using
-        Assert.Equal("08-765432", CStr(Värde("SELECT Telefon FROM Fastighetsägare")))
     End Sub
 End Class
