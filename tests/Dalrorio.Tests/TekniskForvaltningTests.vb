@@ -32,6 +32,7 @@ Public Class TekniskForvaltningTests
         Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-7", "Belopp", 96000, "bgpg", "bg", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1, "Procent", 100)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        StartHelper.NyRad("Felanmälningar", "Fel-ID", "Löpnr", 1, "Hyresobjekt-ID", ho, "Namn", "Tor Hyresgäst", "Beskrivning", "Trasigt fönster", "Skapad", "2024-03-01")
         StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Rörfirman AB", "epost", "ror@firman.test", "leverantör", -1)
         StartHelper.NyRad("KPI", "", "År", "2019", "Index10", 400)
         StartHelper.NyRad("KPI", "", "År", "2020", "Index10", 412)
@@ -151,15 +152,14 @@ Public Class TekniskForvaltningTests
                     M(Of MenuItem)(mo, "Skapa_Felanmälan").PerformClick()
                     Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
                 End Using
-                Assert.Equal("Droppande kran i köket", CStr(Värde("SELECT Beskrivning FROM Felanmälningar")))
+                Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Felanmälningar WHERE Beskrivning = 'Droppande kran i köket' AND Telefon = '08-123456'")))
                 Vänta(Function() post.ToString.Contains("ror@firman.test") AndAlso post.ToString.Contains(".pdf"))
                 Assert.Contains("ror@firman.test", post.ToString)
                 Assert.Contains("application/pdf", post.ToString)
 
                 M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
                 Dim lista As ListView = M(Of ListView)(mo, "ListView9")
-                Dim rad As ListViewItem = lista.Items.Cast(Of ListViewItem).Single(Function(i) CStr(i.Tag).StartsWith("F"))
-                Assert.Equal("Droppande kran i köket", rad.SubItems(2).Text)
+                Dim rad As ListViewItem = lista.Items.Cast(Of ListViewItem).Single(Function(i) CStr(i.Tag).StartsWith("F") AndAlso i.SubItems(2).Text = "Droppande kran i köket")
                 rad.Selected = True
                 Dim sidor As Integer = 0
                 Using svar As New StartDialogsvar(Function(f As Form)
@@ -184,6 +184,21 @@ Public Class TekniskForvaltningTests
                 smtp.Kill()
             End Try
         End Using
+    End Sub
+
+    ' Issue 42.1: a fault stored before the start is loaded with it: listed under [Alla] in the TF tab, and
+    ' in Kom ihåg when the technical module is on.
+    <Fact>
+    Public Sub Felanmälan_i_databasen_listas_och_fyller_kom_ihåg()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
+        Assert.Contains("Trasigt fönster", M(Of ListView)(mo, "ListView9").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+        ' The technical module, as a licence key that includes it gives.
+        DalrorioMDI.progsetting.hartf = True
+        M(Of ToolStripButton)(mdi, "But_Komihåg").PerformClick()
+        Dim komihåg As frmGlömej = mdi.MdiChildren.OfType(Of frmGlömej).Single
+        Dim fel As TreeNode = M(Of TreeView)(komihåg, "TreeView1").Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.StartsWith("Felanmälningar"))
+        Assert.Contains(fel.Nodes.Cast(Of TreeNode), Function(n) n.Text.EndsWith("Trasigt fönster"))
     End Sub
 
     ''' <summary>A step for a small picker or input form (no type of its own): the combo's item or the text box is set, then OK.</summary>
