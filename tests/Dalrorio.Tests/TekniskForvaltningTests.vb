@@ -29,13 +29,16 @@ Public Class TekniskForvaltningTests
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Smedgatan 2", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 2001", "Lghnr", "1201", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
         Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Tor Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-7", "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-7", "Belopp", 96000, "bgpg", "bg", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1, "Procent", 100)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        StartHelper.NyRad("Felanmälningar", "Fel-ID", "Löpnr", 1, "Hyresobjekt-ID", ho, "Namn", "Tor Hyresgäst", "Beskrivning", "Trasigt fönster", "Skapad", "2024-03-01")
         StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Rörfirman AB", "epost", "ror@firman.test", "leverantör", -1)
         StartHelper.NyRad("KPI", "", "År", "2019", "Index10", 400)
         StartHelper.NyRad("KPI", "", "År", "2020", "Index10", 412)
         Dim kod As Long = StartHelper.NyRad("Åtgärdskoder", "Regel-ID", "Namn", "Byte av filter", "Beskrivning", "Ventilation")
+        ' The settings row as the settings dialog saves it: mail by SMTP (server set by Sink), the residents' portal's manager number.
+        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp_default", 0, "boendeportal_användarnamn", "5", "boendeportal_lösenord", "hemligt")
         StartHelper.NyRad("PlaneradeÅtgärder", "", "Planåtg-ID", 1, "Hyresobjekt-ID", ho, "Kod-ID", kod, "Intervall-ID", 5, "caKostnad", 1200, "Senastutförd", "2024-05-01", "Notering", "Filter FTX")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
@@ -108,7 +111,7 @@ Public Class TekniskForvaltningTests
                                          End Sub
         p.BeginOutputReadLine()
         WaitForPort(port)
-        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp", "127.0.0.1", "smtp_port", CStr(port), "smtp_useaut", 0, "SSL", 0, "smtp_default", 0, "smtp_user", "", "smtp_passw", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET smtp = '127.0.0.1', smtp_port = '" & port & "'")
         Return p
     End Function
 
@@ -149,15 +152,14 @@ Public Class TekniskForvaltningTests
                     M(Of MenuItem)(mo, "Skapa_Felanmälan").PerformClick()
                     Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
                 End Using
-                Assert.Equal("Droppande kran i köket", CStr(Värde("SELECT Beskrivning FROM Felanmälningar")))
+                Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Felanmälningar WHERE Beskrivning = 'Droppande kran i köket' AND Telefon = '08-123456'")))
                 Vänta(Function() post.ToString.Contains("ror@firman.test") AndAlso post.ToString.Contains(".pdf"))
                 Assert.Contains("ror@firman.test", post.ToString)
                 Assert.Contains("application/pdf", post.ToString)
 
                 M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
                 Dim lista As ListView = M(Of ListView)(mo, "ListView9")
-                Dim rad As ListViewItem = lista.Items.Cast(Of ListViewItem).Single(Function(i) CStr(i.Tag).StartsWith("F"))
-                Assert.Equal("Droppande kran i köket", rad.SubItems(2).Text)
+                Dim rad As ListViewItem = lista.Items.Cast(Of ListViewItem).Single(Function(i) CStr(i.Tag).StartsWith("F") AndAlso i.SubItems(2).Text = "Droppande kran i köket")
                 rad.Selected = True
                 Dim sidor As Integer = 0
                 Using svar As New StartDialogsvar(Function(f As Form)
@@ -180,6 +182,222 @@ Public Class TekniskForvaltningTests
                 Assert.Contains("application/pdf", post.ToString)
             Finally
                 smtp.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ' Issue 42.1: a fault stored before the start is loaded with it: listed under [Alla] in the TF tab, and
+    ' in Kom ihåg when the technical module is on.
+    <Fact>
+    Public Sub Felanmälan_i_databasen_listas_och_fyller_kom_ihåg()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
+        Assert.Contains("Trasigt fönster", M(Of ListView)(mo, "ListView9").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+        ' The technical module, as a licence key that includes it gives.
+        DalrorioMDI.progsetting.hartf = True
+        M(Of ToolStripButton)(mdi, "But_Komihåg").PerformClick()
+        Dim komihåg As frmGlömej = mdi.MdiChildren.OfType(Of frmGlömej).Single
+        Dim fel As TreeNode = M(Of TreeView)(komihåg, "TreeView1").Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.StartsWith("Felanmälningar"))
+        Assert.Contains(fel.Nodes.Cast(Of TreeNode), Function(n) n.Text.EndsWith("Trasigt fönster"))
+    End Sub
+
+    ''' <summary>A step for a small picker or input form (no type of its own): the combo's item or the text box is set, then OK.</summary>
+    Private Shared Function Välj(ByVal rubrik As String, ByVal värde As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If Not f.Visible OrElse (rubrik <> "" AndAlso f.Text <> rubrik) Then Return False
+                   Dim alla As List(Of Control) = StartDialogsvar.Alla(f)
+                   Dim cb As ComboBox = alla.OfType(Of ComboBox).FirstOrDefault
+                   Dim tb As TextBox = alla.OfType(Of TextBox).FirstOrDefault
+                   If cb IsNot Nothing Then
+                       cb.SelectedItem = cb.Items.Cast(Of Object).First(Function(o) o.ToString = värde)
+                   ElseIf tb IsNot Nothing Then
+                       tb.Text = värde
+                   Else
+                       Return False
+                   End If
+                   Return StartDialogsvar.Klicka(f, "OK")
+               End Function
+    End Function
+
+    ' Issue 42.3/42.4: a room is added through Rum & utrustning, then an inspection of it is written.
+    <Fact>
+    Public Sub Rum_läggs_till_och_besiktning_skrivs()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Dim rummet As Func(Of Form, Boolean) = Function(f As Form)
+                                                   If Not TypeOf f Is cl_teknik.frmRumOchUtr OrElse Not f.Visible Then Return False
+                                                   Using svar As New StartDialogsvar(Välj("Lägg till rum", "Kök"))
+                                                       K(Of Button)(f, "Add_Rum").PerformClick()
+                                                   End Using
+                                                   K(Of Button)(f, "Button1").PerformClick()
+                                                   Return True
+                                               End Function
+        Using svar As New StartDialogsvar(rummet)
+            M(Of Button)(mo, "Button21").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Hyresobjektsrum INNER JOIN Rum ON Hyresobjektsrum.[Rum-ID] = Rum.[Rum-ID]")))
+        Assert.Contains("Kök", M(Of ComboBox)(mo, "ComboBox7").Items.Cast(Of Object).Select(Function(o) o.ToString))
+
+        Dim besiktning As Func(Of Form, Boolean) = Function(f As Form)
+                                                       If Not TypeOf f Is cl_teknik.frmBesiktning OrElse Not f.Visible Then Return False
+                                                       Dim cb As ComboBox = K(Of ComboBox)(f, "ComboBox8")
+                                                       cb.SelectedItem = cb.Items.Cast(Of Object).First(Function(o) o.ToString = "Kök")
+                                                       K(Of Button)(f, "Button2").PerformClick()
+                                                       K(Of Button)(f, "Button1").PerformClick()
+                                                       Return True
+                                                   End Function
+        Using svar As New StartDialogsvar(besiktning)
+            M(Of MenuItem)(mo, "Skapa_Besiktning").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim besid As Object = Värde("SELECT [Bes-ID] FROM Besiktning")
+        Assert.NotNull(besid)
+        Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Besiktningsrum INNER JOIN Rum ON Besiktningsrum.[Rum-ID] = Rum.[Rum-ID] WHERE [Bes-ID] = " & besid)))
+    End Sub
+
+    ' Issue 42.5: Visa planerade åtgärder lists the object's planned actions.
+    <Fact>
+    Public Sub Planerat_underhåll_listar_objektets_rader()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Dim rader As New List(Of String)
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_teknik.frmPlaneratUnderhåll OrElse Not f.Visible Then Return False
+                                              For Each i As ListViewItem In K(Of ListView)(f, "ListView1").Items
+                                                  rader.Add(String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+                                              Next
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Button32").PerformClick()
+        End Using
+        Assert.Equal(New List(Of String) From {"Hyresobjekt|Byte av filter|1 år|2024-05-01|1200|Filter FTX"}, rader)
+    End Sub
+
+    ' Issue 42.6: the object's keys: one is added, handed out and returned.
+    <Fact>
+    Public Sub Objektets_nycklar_lämnas_ut_och_återlämnas()
+        Dim mo As frm_minaobjekt = MinaObjekt("HOInfo")
+        Dim utlämnad As String = ""
+        Dim nycklar As Func(Of Form, Boolean) = Function(f As Form)
+                                                    If Not TypeOf f Is cl_teknik.frmNycklar OrElse Not f.Visible Then Return False
+                                                    Using svar As New StartDialogsvar(Dialog(Of cl_teknik.frmAddNyckel)(Sub(d)
+                                                                                                                        K(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                                                        K(Of Control)(d, "MaxBox1").Text = "A12"
+                                                                                                                    End Sub, "Button2"))
+                                                        K(Of Button)(f, "Butt_add").PerformClick()
+                                                    End Using
+                                                    K(Of ListView)(f, "ListView1").Items(0).Selected = True
+                                                    Using svar As New StartDialogsvar(Välj("", "Tor Hyresgäst"))
+                                                        K(Of Button)(f, "Butt_utl").PerformClick()
+                                                    End Using
+                                                    utlämnad = Värde("SELECT utlämnaddatum FROM Nycklar") & ":" & Värde("SELECT utlämnadannanpersonnamn FROM Nycklar")
+                                                    K(Of ListView)(f, "ListView1").Items(0).Selected = True
+                                                    K(Of Button)(f, "Butt_åter").PerformClick()
+                                                    f.Close()
+                                                    Return True
+                                                End Function
+        Using svar As New StartDialogsvar(nycklar)
+            M(Of Button)(mo, "Nyckelhantering").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim ho As Long = DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 2001").HyresobjektID
+        Assert.Equal(ho, CLng(Värde("SELECT [Hyresobjekt-ID] FROM Nycklar WHERE Märkning1 = 'A12'")))
+        Assert.Equal(Date.Today.ToShortDateString & ":Tor Hyresgäst", utlämnad)
+        Assert.Equal(Date.Today.ToShortDateString, CStr(Värde("SELECT återlämnaddatum FROM Nycklar")))
+    End Sub
+
+    ' Issue 42.7: Avtalsinformation > Indexuppräkning > Uppräkning: 96 000 kr on KPI 400 (2019) gives 98 880 with 2020's 412; OK saves it on the contract.
+    <Fact>
+    Public Sub Indexuppräkning_räknas_och_sparas_på_avtalet()
+        Dim mo As frm_minaobjekt = MinaObjekt("Avtal")
+        Dim tillägg As String = ""
+        Dim index As Func(Of Form, Boolean) = Function(f As Form)
+                                                  If Not TypeOf f Is cl_skapa.frmIndex OrElse Not f.Visible Then Return False
+                                                  K(Of ComboBox)(f, "ComboBox3").SelectedIndex = 0
+                                                  Dim bas As ComboBox = K(Of ComboBox)(f, "ComboBox1")
+                                                  bas.SelectedItem = bas.Items.Cast(Of Object).First(Function(o) o.ToString.StartsWith("2019"))
+                                                  K(Of Control)(f, "TextBox1").Text = "96000"
+                                                  K(Of Control)(f, "TextBox2").Text = "100"
+                                                  K(Of Button)(f, "Button1").PerformClick()
+                                                  tillägg = K(Of Control)(f, "Label6").Text
+                                                  K(Of Button)(f, "Button3").PerformClick()
+                                                  Return True
+                                              End Function
+        Dim kontinfo As Func(Of Form, Boolean) = Function(f As Form)
+                                                     If Not TypeOf f Is frmKontInfo OrElse Not f.Visible Then Return False
+                                                     M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 1
+                                                     Using svar As New StartDialogsvar(index)
+                                                         M(Of Button)(f, "Button10").PerformClick()
+                                                     End Using
+                                                     M(Of Button)(f, "Button1").PerformClick()
+                                                     Return True
+                                                 End Function
+        Using svar As New StartDialogsvar(kontinfo)
+            M(Of Button)(mo, "Button8").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Index tillägg: + 2 880 kr", tillägg.Replace(ChrW(160), " "))
+        Assert.Equal(96000.0, CDbl(Värde("SELECT Bashyra FROM Indexuppräkning WHERE [Avtals-ID] = " & mo.CurrentAVTID)))
+        Assert.Equal("2019", CStr(Värde("SELECT Basår FROM Indexuppräkning")))
+        Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
+    End Sub
+
+    ' Issue 42.8: the association card saves its changes and closes; its export reaches the residents'
+    ' portal (the SQL Server stand-in, named by Databas\SQLconnstrBoendeportal).
+    <Fact>
+    Public Sub Föreningskortet_sparar_exporterar_och_stängs()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(root, "stubs", "SqlServerStandIn", "server.py"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim gammal As String = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "")
+        Dim argument As String = """" & Path.Combine(root, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """"
+        Using server As Process = Process.Start(New ProcessStartInfo("python3", argument) With {.UseShellExecute = False})
+            Try
+                WaitForPort(port)
+                Dim connstr As String = "server=127.0.0.1," & port & ";uid=test;pwd=test;database=boende"
+                Dim portal As Func(Of String, Object) = Function(sql)
+                                                            Using c As New SqlClient.SqlConnection(connstr)
+                                                                c.Open()
+                                                                Return New SqlClient.SqlCommand(sql, c).ExecuteScalar()
+                                                            End Using
+                                                        End Function
+                portal("CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(10), Lösenord nvarchar(20))")
+                portal("INSERT INTO Boendeportal_Förvaltare VALUES (3, '5', 'hemligt')")
+                portal("CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, Namn nvarchar(50), password nvarchar(20), FörvID int, url nvarchar(50), epost nvarchar(50), telefon nvarchar(20), visafelanmälan int)")
+                SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", connstr)
+                ' The residents' portal module, as a licence key that includes it gives (no setting or loader sets it).
+                DalrorioMDI.progsetting.boendeportal = True
+                Dim mo As frm_minaobjekt = MinaObjekt("Brf")
+                Using svar As New StartDialogsvar(Function(f As Form)
+                                                      If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                                      K(Of Control)(f, "Owner_Telefon").Text = "08-765432"
+                                                      K(Of CheckBox)(f, "CheckBox4").Checked = True
+                                                      K(Of Button)(f, "Button2").PerformClick()
+                                                      Dim sida As Control = K(Of Button)(f, "Button9").Parent
+                                                      Do Until TypeOf sida Is TabPage OrElse sida Is Nothing
+                                                          sida = sida.Parent
+                                                      Loop
+                                                      If sida IsNot Nothing Then K(Of TabControl)(f, "TabControl1").SelectedTab = CType(sida, TabPage)
+                                                      Using m As New StartDialogsvar(StartDialogsvar.Meddelande("Boendeportal", "OK"))
+                                                          K(Of Button)(f, "Button9").PerformClick()
+                                                      End Using
+                                                      K(Of Button)(f, "Button1").PerformClick()
+                                                      Return True
+                                                  End Function)
+                    M(Of Button)(mo, "Button37").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Assert.Equal("08-765432", CStr(Värde("SELECT Telefon FROM Fastighetsägare")))
+                Assert.Equal("08-765432", CStr(portal("SELECT telefon FROM Boendeportal_Kunder WHERE Namn = 'Brf Verkstan' AND FörvID = 3")))
+                Assert.Equal("1", CStr(Värde("SELECT boendeportal_användarnamn FROM Fastighetsägare")))
+            Finally
+                SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", gammal)
+                server.Kill()
             End Try
         End Using
     End Sub
