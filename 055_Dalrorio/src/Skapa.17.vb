@@ -221,9 +221,9 @@ Partial Public Class Skapa
         If c.VisaAGInfo(hg) Then Button11.Tag = hg.autogiro
     End Sub
 
-    ''' <summary>Index (1) or percentage (2) increase: Button10 gives it.</summary>
+    ''' <summary>Index (1), percentage (2) or, where the step lists it, turnover rent (3): Button10 gives it.</summary>
     Private Sub ComboBox8_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox8.SelectedIndexChanged
-        Button10.Enabled = ComboBox8.SelectedIndex = 1 Or ComboBox8.SelectedIndex = 2
+        Button10.Enabled = ComboBox8.SelectedIndex >= 1
     End Sub
 
     ''' <summary>
@@ -253,6 +253,12 @@ Partial Public Class Skapa
             AktivtAvtal.procuppr = pu
             AktivtAvtal.index = Nothing
             Button10.Tag = pu
+        ElseIf ComboBox8.SelectedIndex = 3 Then
+            ' Omsättningshyra: cyvovel's turnover-rent window for the contract.
+            Dim idx As New cyvovel.Class1
+            idx.conn = connobj
+            idx.progsettings = progsetting
+            idx.VisaOmsättning(AktivtAvtal)
         End If
         If sender Is Button28 Then CurrentPanel = Panel_Avt4
     End Sub

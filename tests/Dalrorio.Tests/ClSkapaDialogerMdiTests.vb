@@ -25,6 +25,7 @@ Public Class ClSkapaDialogerMdiTests
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen", "Bankgiro", "111-1111", "Plusgiro", "")
         Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1102", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
         Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
         Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "bgpg", "bg")
         NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
@@ -226,5 +227,43 @@ Public Class ClSkapaDialogerMdiTests
             Next
             If TypeOf c Is GroupBox Then Granska(c, sida & "/" & c.Text, fel)
         Next
+    End Sub
+
+    ''' <summary>Skapa's contract step of a customer whose licence lists turnover rent: Button10 opens cyvovel's turnover-rent window.</summary>
+    <Fact>
+    Public Sub Skapa_avtal_med_omsättningshyra_visar_omsättningshyran()
+        DalrorioMDI.progsetting.company = "Företaget ABB"
+        Dim visat As String = Nothing
+        Dim fel As Exception = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Skapa OrElse Not f.Visible Then Return False
+                                              Try
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  DalrorioRegisterTests.Klick(f, "Button8")
+                                                  K(Of Control)(f, "HG_Namn").Text = "Olle Omsättning"
+                                                  K(Of Control)(f, "HG_Persnr").Text = "19920101-1234"
+                                                  DalrorioRegisterTests.Klick(f, "Button7")
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 3
+                                                  Using oms As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cyvovel.frmVisaOmsättning)(Sub(d)
+                                                                                                                                              K(Of Control)(d, "TextBox1").Text = "1000000"
+                                                                                                                                              K(Of Control)(d, "TextBox2").Text = "10"
+                                                                                                                                              K(Of Button)(d, "Button1").PerformClick()
+                                                                                                                                              visat = K(Of Control)(d, "Label4").Text
+                                                                                                                                          End Sub, "Button2"))
+                                                      M(Of Button)(f, "Button10").PerformClick()
+                                                  End Using
+                                              Catch ex As Exception
+                                                  fel = ex
+                                              End Try
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Skapa_Avtal"), MenuItem).PerformClick()
+        End Using
+        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
+        Assert.Equal("Omsättningshyra: 100000 kr", visat)
     End Sub
 End Class
