@@ -44,6 +44,10 @@ Partial Class frmjournalinst
         Me.ListView1.View = System.Windows.Forms.View.Details
         Me.ListView1.FullRowSelect = True
         Me.ListView1.HideSelection = False
+        ' The owner and two journal-number columns the callers rename or remove (VisaDepJ drops the third).
+        Me.ListView1.Columns.Add("Fastighetsägare", 200)
+        Me.ListView1.Columns.Add("Journalnr", 110)
+        Me.ListView1.Columns.Add("Journalnr", 110)
         Me.ListView1.TabIndex = 2
         Me.Controls.Add(Me.ListView1)
         'Button1

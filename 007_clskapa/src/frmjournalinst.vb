@@ -38,6 +38,9 @@ Partial Public Class frmjournalinst
                 If ListView1.Columns.Count = 3 Then
                     it.SubItems.Add(Tx(rs.Fields(If(brf, "IJ", "AJ")).Value))
                     it.SubItems.Add(Tx(rs.Fields(If(brf, "YTJ", "INJ")).Value))
+                ElseIf ListView1.Columns.Count = 2 Then
+                    ' VisaDepJ's list: the deposit journal number (its "Depo. journalnr" column).
+                    it.SubItems.Add(Tx(rs.Fields("DEPJ").Value))
                 End If
             End If
             rs.MoveNext()

@@ -36,6 +36,8 @@ Public Class ClSkapaDialogerMdiTests
         NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", gem, "Konto", "3016", "Text", "Gemensamma ytor", "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
         Dim förra As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
         NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
+        ' A database in use has its Settings row.
+        DalrorioMDI.connobj.Execute("INSERT INTO Settings (glömejdgr) VALUES (30)")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
@@ -265,5 +267,34 @@ Public Class ClSkapaDialogerMdiTests
         End Using
         If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
         Assert.Equal("Omsättningshyra: 100000 kr", visat)
+    End Sub
+
+    ''' <summary>cl_skapa's calls no screen of the program makes (48.9), called as their callers would: the
+    ''' journal numbering choices, a board member, a post-it removed, a unit price.</summary>
+    <Fact>
+    Public Sub Biblioteksanrop_ger_sina_resultat()
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        Dim egen As Func(Of Form, Boolean) = DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1")
+        Dim inre As Integer, dep As Integer, apris As Double, borta As Boolean
+        Using svar As New StartDialogsvar(egen, DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmaddstymedlem)(Sub(d)
+                                                                                                       K(Of RadioButton)(d, "RadioButton2").Checked = True
+                                                                                                       K(Of Control)(d, "TextBox1").Text = "Stina Styrelse"
+                                                                                                       K(Of Control)(d, "TextBox2").Text = "Ordförande"
+                                                                                                   End Sub, "Button1"),
+                                          StartDialogsvar.Meddelande("Ta bort", "Yes"),
+                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmAngeandel)(Sub(d) K(Of Control)(d, "TextBox1").Text = "12,5", "Button1"))
+            inre = c.VisaInreJYttreJ()
+            dep = c.VisaDepJ()
+            c.AddStyrelseMedlem(DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First, DalrorioMDI.Database_hgcoll)
+            Dim lapp As Long = NyRad("Komihåg", "Komihåg-ID", "Beskrivning", "Ring Eva", "Datum", Today.ToShortDateString)
+            borta = c.Tabort_Postit(New cl_skapa.postitlapp With {.id = lapp})
+            apris = c.AngeApris()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(New Object() {2, 2, True, 12.5}, New Object() {inre, dep, borta, apris})
+        Assert.Equal(2L, CLng(Värde("SELECT BrfJournalval FROM Settings")))
+        Assert.Equal("Ordförande", CStr(Värde("SELECT uppgift FROM Styrelse WHERE Namn = 'Stina Styrelse'")))
+        Assert.Null(Värde("SELECT Beskrivning FROM Komihåg"))
     End Sub
 End Class
