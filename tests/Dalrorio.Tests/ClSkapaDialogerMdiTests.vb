@@ -296,5 +296,25 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal(2L, CLng(Värde("SELECT BrfJournalval FROM Settings")))
         Assert.Equal("Ordförande", CStr(Värde("SELECT uppgift FROM Styrelse WHERE Namn = 'Stina Styrelse'")))
         Assert.Null(Värde("SELECT Beskrivning FROM Komihåg"))
+
+        ' A language, the SOLRANIA tenant, the contract's e-invoice address and a letter template.
+        Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
+        Dim avt As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.Cast(Of cl_skapa.avtal).First
+        Dim språk As cl_skapa.språk, hg As cl_skapa.hyresgäst, mall As Object
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Engelska", "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of ListBox)(d, "ListBox1").SelectedIndex = 0, "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Eva AB", "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Välkomstbrev", "Button1"))
+            språk = c.Add_Språk()
+            hg = c.VäljSOLRANIA(avt.Hyresgäster)
+            c.AngeEFAviseringsadress(avt)
+            mall = c.Add_brevmall(New RichTextBox With {.Text = "Välkommen"})
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("Engelska", språk.namn)
+        Assert.Equal("Eva Hyresgäst", hg.Namn)
+        Assert.Equal("Eva AB", avt.bgcinvoice_adress_namn)
+        Assert.NotNull(mall)
+        Assert.True(File.Exists(Path.Combine(mapp, "Mallar", "brevmall1.rtf")))
     End Sub
 End Class
