@@ -136,7 +136,7 @@ Partial Public Class frm_minaobjekt
             VisaAvtal(ho.kommandeavtal(0).ID)
             Button8.Tag = ho.kommandeavtal(0).ID
         End If
-        For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse}
+        For Each b As Button In New Button() {Button8, Butt_Uppsägning, Button13, Button16, TillAvisering1, Butt_Överlåtelse, Ny_Rad}
             b.Enabled = CurrentAVTID > 0
         Next
         For Each b As Button In New Button() {Nyckelhantering, Btn_Pantbrev, Button32, Button33, Add_Dokument}

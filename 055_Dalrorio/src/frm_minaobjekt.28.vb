@@ -131,6 +131,38 @@ Partial Public Class frm_minaobjekt
         If TilläggsaviserAvtal(avt, tc, True, "Tilläggsavi") <> -1 Then Exit Sub
         ' The supplement goes on the contract as the other supplementary notices put theirs
         ' (frm_minaobjekt.20.vb), tied to its notice (Tilläggsavi-ID -1) so the next notice leaves it out.
+        t.engång = -1
+        SparaTillägg(avt, t, -1)
+        VisaAvier(CurrentHOID)
+        VisaAvtal(avt.ID)
+    End Sub
+
+    ''' <summary>Ny tillägg (Ny_Rad): a supplement for the contract shown, from the day after its last notice
+    ''' (or its start), written to Tillägg as Skapa writes a contract's supplements; the next notice takes it.</summary>
+    Private Sub Ny_Rad_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Ny_Rad.Click
+        Dim avt As avtal = Database_avtalcoll.GetObjektFromID(CurrentAVTID)
+        If avt Is Nothing Then Exit Sub
+        Dim ad As New Avtalsdatum
+        ad.avtal = avt
+        ad.AvtalFrom = avt.From
+        ad.AvtalTom = If(avt.Tom = "____-__-__", "9998-12-31", avt.Tom)
+        ad.AviFrom = avt.From
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Tom FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Tom DESC;", connobj, 2, 3)
+        If Not rs.EOF AndAlso IsDate(rs.Fields("Tom").Value) Then ad.AviFrom = CDate(rs.Fields("Tom").Value).AddDays(1).ToShortDateString
+        rs.Close()
+        Dim cl As cl_skapa.Class1 = Klass()
+        cl.kodercoll = Database_koder
+        cl.bokf = Database_bokfkonton
+        Dim t As tillägg = cl.Add_Tillägg(ad.AviFrom, ad, 0, False, "", "", avt.Hyresobjekt.Fastighet.Ägare)
+        If t Is Nothing Then Exit Sub
+        If t.Tom = "9998-12-31" Then t.Tom = "____-__-__"
+        SparaTillägg(avt, t, 0)
+        VisaAvtal(avt.ID)
+    End Sub
+
+    ''' <summary>A supplement of the contract as a new Tillägg row, last in its order (Tilläggsavi-ID: its supplementary notice, or 0).</summary>
+    Private Sub SparaTillägg(ByVal avt As avtal, ByVal t As tillägg, ByVal tilläggsavi As Integer)
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, 2, 3)
         Dim ordning As Integer = If(rs.EOF, 0, CInt(rs.Fields("Ordningstal").Value)) + 1
@@ -150,14 +182,12 @@ Partial Public Class frm_minaobjekt
         rs.Fields("Period").Value = avt.månader
         rs.Fields("årmånad").Value = t.årmånad
         rs.Fields("Ordningstal").Value = ordning
-        rs.Fields("Engångsbelopp").Value = -1
-        rs.Fields("Tilläggsavi-ID").Value = -1
+        rs.Fields("Engångsbelopp").Value = t.engång
+        rs.Fields("Tilläggsavi-ID").Value = tilläggsavi
         rs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
         rs.Fields("SkapadAv").Value = If(progsetting.CurrentUser Is Nothing, 0, progsetting.CurrentUser.ID)
         rs.Update()
         rs.Close()
-        VisaAvier(CurrentHOID)
-        VisaAvtal(avt.ID)
     End Sub
 
     ''' <summary>Förskott/deposition for the contract shown (frmForDep).</summary>

@@ -317,4 +317,20 @@ Public Class ClSkapaDialogerMdiTests
         Assert.NotNull(mall)
         Assert.True(File.Exists(Path.Combine(mapp, "Mallar", "brevmall1.rtf")))
     End Sub
+
+    <Fact>
+    Public Sub Nytt_tillägg_läggs_på_avtalet_från_dagen_efter_sista_avin()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                                                Dim kod As ComboBox = K(Of ComboBox)(d, "Kod")
+                                                                                                kod.SelectedItem = kod.Items.Cast(Of cl_skapa.Koder).First(Function(k) k.Namn = "Parkering")
+                                                                                                K(Of Control)(d, "Belopp").Text = "1200"
+                                                                                            End Sub, "Button1"))
+            M(Of Button)(mo, "Ny_Rad").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Dim första As String = New Date(Today.Year, Today.Month, 1).ToShortDateString
+        Assert.Equal("1200.0|" & första & "|____-__-__|0", CStr(Värde("SELECT Belopp || '|' || Fromdatum || '|' || Tomdatum || '|' || [Tilläggsavi-ID] FROM Tillägg WHERE Text = 'Parkering'")))
+        Assert.Contains(M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem), Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(si) si.Text = "Parkering"))
+    End Sub
 End Class
