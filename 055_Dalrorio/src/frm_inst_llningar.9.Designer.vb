@@ -539,7 +539,7 @@ Partial Public Class frm_inställningar
         Me.GroupBox1.Text = "GroupBox1"
         Me.kostb.Text = "Använd bolag (kostnadsbärare)"
         Me.kst.Text = "Använd kostnadsställe (Kst)"
-        Me.GroupBox2.Text = "GroupBox2"
+        Me.GroupBox2.Text = "Programmets färger"
         Me.Button4.Text = "Standardfärger"
         Me.CheckBox5.Text = "Skriv ej ut avier för autogiro"
         Me.CheckBox6.Text = "Visa autogiromeddelande"
@@ -674,12 +674,12 @@ Partial Public Class frm_inställningar
         Me.Mark.Text = "Mark´s portal" : Me.Mark.Dock = DockStyle.Fill : Me.Mark.Visible = False
         Me.Internet.Text = "Internet" : Me.Internet.Dock = DockStyle.Fill : Me.Internet.Visible = False
         Me.homeq.Text = "HomeQ" : Me.homeq.Dock = DockStyle.Fill : Me.homeq.Visible = False
-        Me.Avier1.Text = "Avier1" : Me.Avier1.Dock = DockStyle.Fill : Me.Avier1.Visible = False
-        Me.Avier2.Text = "Avier2" : Me.Avier2.Dock = DockStyle.Fill : Me.Avier2.Visible = False
-        Me.Ek_Avanc.Text = "Ek_Avanc" : Me.Ek_Avanc.Dock = DockStyle.Fill : Me.Ek_Avanc.Visible = False
-        Me.Generella1.Text = "Generella1" : Me.Generella1.Dock = DockStyle.Fill : Me.Generella1.Visible = False
-        Me.Generella2.Text = "Generella2" : Me.Generella2.Dock = DockStyle.Fill : Me.Generella2.Visible = False
-        Me.Inbetalningar1.Text = "Inbetalningar1" : Me.Inbetalningar1.Dock = DockStyle.Fill : Me.Inbetalningar1.Visible = False
+        Me.Avier1.Text = "Avisering/Avier, avancerat" : Me.Avier1.Dock = DockStyle.Fill : Me.Avier1.Visible = False
+        Me.Avier2.Text = "Avisering/Avier, avancerat" : Me.Avier2.Dock = DockStyle.Fill : Me.Avier2.Visible = False
+        Me.Ek_Avanc.Text = "Ekonomi inställningar, avancerat" : Me.Ek_Avanc.Dock = DockStyle.Fill : Me.Ek_Avanc.Visible = False
+        Me.Generella1.Text = "Generella inställningar, avancerat" : Me.Generella1.Dock = DockStyle.Fill : Me.Generella1.Visible = False
+        Me.Generella2.Text = "Generella inställningar, avancerat" : Me.Generella2.Dock = DockStyle.Fill : Me.Generella2.Visible = False
+        Me.Inbetalningar1.Text = "Inbetalningar, avancerat" : Me.Inbetalningar1.Dock = DockStyle.Fill : Me.Inbetalningar1.Visible = False
         Me.Button29.Name = "Button29"
         Me.Button31.Name = "Button31"
         Me.Button45.Name = "Button45"
