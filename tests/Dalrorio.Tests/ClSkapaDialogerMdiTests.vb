@@ -25,6 +25,7 @@ Public Class ClSkapaDialogerMdiTests
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen", "Bankgiro", "111-1111", "Plusgiro", "")
         Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1102", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
         Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
         Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "bgpg", "bg")
         NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
@@ -35,6 +36,8 @@ Public Class ClSkapaDialogerMdiTests
         NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", gem, "Konto", "3016", "Text", "Gemensamma ytor", "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
         Dim förra As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
         NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
+        ' A database in use has its Settings row.
+        DalrorioMDI.connobj.Execute("INSERT INTO Settings (glömejdgr) VALUES (30)")
         DalrorioMDI.connobj.Close()
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
@@ -226,5 +229,108 @@ Public Class ClSkapaDialogerMdiTests
             Next
             If TypeOf c Is GroupBox Then Granska(c, sida & "/" & c.Text, fel)
         Next
+    End Sub
+
+    ''' <summary>Skapa's contract step of a customer whose licence lists turnover rent: Button10 opens cyvovel's turnover-rent window.</summary>
+    <Fact>
+    Public Sub Skapa_avtal_med_omsättningshyra_visar_omsättningshyran()
+        DalrorioMDI.progsetting.company = "Företaget ABB"
+        Dim visat As String = Nothing
+        Dim fel As Exception = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is Skapa OrElse Not f.Visible Then Return False
+                                              Try
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  DalrorioRegisterTests.Klick(f, "Button8")
+                                                  K(Of Control)(f, "HG_Namn").Text = "Olle Omsättning"
+                                                  K(Of Control)(f, "HG_Persnr").Text = "19920101-1234"
+                                                  DalrorioRegisterTests.Klick(f, "Button7")
+                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 3
+                                                  Using oms As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cyvovel.frmVisaOmsättning)(Sub(d)
+                                                                                                                                              K(Of Control)(d, "TextBox1").Text = "1000000"
+                                                                                                                                              K(Of Control)(d, "TextBox2").Text = "10"
+                                                                                                                                              K(Of Button)(d, "Button1").PerformClick()
+                                                                                                                                              visat = K(Of Control)(d, "Label4").Text
+                                                                                                                                          End Sub, "Button2"))
+                                                      M(Of Button)(f, "Button10").PerformClick()
+                                                  End Using
+                                              Catch ex As Exception
+                                                  fel = ex
+                                              End Try
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "Skapa_Avtal"), MenuItem).PerformClick()
+        End Using
+        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
+        Assert.Equal("Omsättningshyra: 100000 kr", visat)
+    End Sub
+
+    ''' <summary>cl_skapa's calls no screen of the program makes (48.9), called as their callers would: the
+    ''' journal numbering choices, a board member, a post-it removed, a unit price.</summary>
+    <Fact>
+    Public Sub Biblioteksanrop_ger_sina_resultat()
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        Dim egen As Func(Of Form, Boolean) = DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1")
+        Dim inre As Integer, dep As Integer, apris As Double, borta As Boolean
+        Using svar As New StartDialogsvar(egen, DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmaddstymedlem)(Sub(d)
+                                                                                                       K(Of RadioButton)(d, "RadioButton2").Checked = True
+                                                                                                       K(Of Control)(d, "TextBox1").Text = "Stina Styrelse"
+                                                                                                       K(Of Control)(d, "TextBox2").Text = "Ordförande"
+                                                                                                   End Sub, "Button1"),
+                                          StartDialogsvar.Meddelande("Ta bort", "Yes"),
+                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmAngeandel)(Sub(d) K(Of Control)(d, "TextBox1").Text = "12,5", "Button1"))
+            inre = c.VisaInreJYttreJ()
+            dep = c.VisaDepJ()
+            c.AddStyrelseMedlem(DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First, DalrorioMDI.Database_hgcoll)
+            Dim lapp As Long = NyRad("Komihåg", "Komihåg-ID", "Beskrivning", "Ring Eva", "Datum", Today.ToShortDateString)
+            borta = c.Tabort_Postit(New cl_skapa.postitlapp With {.id = lapp})
+            apris = c.AngeApris()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(New Object() {2, 2, True, 12.5}, New Object() {inre, dep, borta, apris})
+        Assert.Equal(2L, CLng(Värde("SELECT BrfJournalval FROM Settings")))
+        Assert.Equal("Ordförande", CStr(Värde("SELECT uppgift FROM Styrelse WHERE Namn = 'Stina Styrelse'")))
+        Assert.Null(Värde("SELECT Beskrivning FROM Komihåg"))
+
+        ' A language, the SOLRANIA tenant, the contract's e-invoice address and a letter template.
+        Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
+        Dim avt As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.Cast(Of cl_skapa.avtal).First
+        Dim språk As cl_skapa.språk, hg As cl_skapa.hyresgäst, mall As Object
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Engelska", "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of ListBox)(d, "ListBox1").SelectedIndex = 0, "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Eva AB", "Button1"),
+                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Välkomstbrev", "Button1"))
+            språk = c.Add_Språk()
+            hg = c.VäljSOLRANIA(avt.Hyresgäster)
+            c.AngeEFAviseringsadress(avt)
+            mall = c.Add_brevmall(New RichTextBox With {.Text = "Välkommen"})
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal("Engelska", språk.namn)
+        Assert.Equal("Eva Hyresgäst", hg.Namn)
+        Assert.Equal("Eva AB", avt.bgcinvoice_adress_namn)
+        Assert.NotNull(mall)
+        Assert.True(File.Exists(Path.Combine(mapp, "Mallar", "brevmall1.rtf")))
+    End Sub
+
+    <Fact>
+    Public Sub Nytt_tillägg_läggs_på_avtalet_från_dagen_efter_sista_avin()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                                                Dim kod As ComboBox = K(Of ComboBox)(d, "Kod")
+                                                                                                kod.SelectedItem = kod.Items.Cast(Of cl_skapa.Koder).First(Function(k) k.Namn = "Parkering")
+                                                                                                K(Of Control)(d, "Belopp").Text = "1200"
+                                                                                            End Sub, "Button1"))
+            M(Of Button)(mo, "Ny_Rad").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Dim första As String = New Date(Today.Year, Today.Month, 1).ToShortDateString
+        Assert.Equal("1200.0|" & första & "|____-__-__|0", CStr(Värde("SELECT Belopp || '|' || Fromdatum || '|' || Tomdatum || '|' || [Tilläggsavi-ID] FROM Tillägg WHERE Text = 'Parkering'")))
+        Assert.Contains(M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem), Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(si) si.Text = "Parkering"))
     End Sub
 End Class
