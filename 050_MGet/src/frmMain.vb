@@ -348,7 +348,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub GetSettings()
-        ' Dummy
+        ' The support server of the program's settings (Dalrorio\Support\server); this machine when none is set.
+        txtHost.Text = GetSetting("Dalrorio", "Support", "server", "127.0.0.1")
     End Sub
 
     Private Sub SaveSettings()
