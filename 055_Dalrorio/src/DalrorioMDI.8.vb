@@ -841,6 +841,9 @@ Partial Public Class DalrorioMDI
                     index.bashyra = rs2.Fields("Bashyra").Value
                     index.basår = rs2.Fields("Basår").Value
                     index.skillnad = rs2.Fields("Skillnad").Value
+                    index.procent = rs2.Fields("Procent").Value
+                    index.Typ = rs2.Fields("Typ").Value
+                    index.basmånad = rs2.Fields("Basmånad").Value
                     index.avtal = avt
                     index.tillår = ""
                     index.from = rs2.Fields("From").Value

@@ -340,6 +340,8 @@ Public Class TekniskForvaltningTests
         Assert.Equal(96000.0, CDbl(Värde("SELECT Bashyra FROM Indexuppräkning WHERE [Avtals-ID] = " & mo.CurrentAVTID)))
         Assert.Equal("2019", CStr(Värde("SELECT Basår FROM Indexuppräkning")))
         Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
+        Dim rader As List(Of String) = M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToList
+        Assert.True(rader.Select(Function(r) r.Replace(ChrW(160), " ")).Contains("|Index tillägg (Bostad)|2021-01-01|2021-12-31|2 880 kr/år|Nej"), String.Join(" / ", rader))
     End Sub
 
     ' Issue 42.8: the association card saves its changes and closes; its export reaches the residents'
