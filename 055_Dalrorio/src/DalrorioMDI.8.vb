@@ -881,6 +881,7 @@ Partial Public Class DalrorioMDI
                 avt.Tillägg = New TilläggCollection
                 avt.Betsätt = rs.Fields("bgpg").Value
                 avt.From = rs.Fields("Fromdatum").Value
+                If rs.Fields("Belopp").Value IsNot System.DBNull.Value Then avt.Hyra = rs.Fields("Belopp").Value
                 avt.Tom = rs.Fields("Tomdatum").Value
                 avt.Förl = Database_förl.GetObjektFromID(rs.Fields("FörlängningsTid-ID").Value)
                 avt.Upps = Database_upps.GetObjektFromID(rs.Fields("UppsägningsTid-ID").Value)

@@ -316,7 +316,6 @@ Public Class TekniskForvaltningTests
                                                   K(Of ComboBox)(f, "ComboBox3").SelectedIndex = 0
                                                   Dim bas As ComboBox = K(Of ComboBox)(f, "ComboBox1")
                                                   bas.SelectedItem = bas.Items.Cast(Of Object).First(Function(o) o.ToString.StartsWith("2019"))
-                                                  K(Of Control)(f, "TextBox1").Text = "96000"
                                                   K(Of Control)(f, "TextBox2").Text = "100"
                                                   K(Of Button)(f, "Button1").PerformClick()
                                                   tillägg = K(Of Control)(f, "Label6").Text
@@ -339,6 +338,7 @@ Public Class TekniskForvaltningTests
         Assert.Equal("Index tillägg: + 2 880 kr", tillägg.Replace(ChrW(160), " "))
         Assert.Equal(96000.0, CDbl(Värde("SELECT Bashyra FROM Indexuppräkning WHERE [Avtals-ID] = " & mo.CurrentAVTID)))
         Assert.Equal("2019", CStr(Värde("SELECT Basår FROM Indexuppräkning")))
+        Assert.Equal(96000.0, CDbl(Värde("SELECT Belopp FROM Avtal")))
         Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
         Dim rader As List(Of String) = M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToList
         Assert.True(rader.Select(Function(r) r.Replace(ChrW(160), " ")).Contains("|Index tillägg (Bostad)|2021-01-01|2021-12-31|2 880 kr/år|Nej"), String.Join(" / ", rader))
