@@ -907,6 +907,7 @@ Partial Public Class DalrorioMDI
                     index.Typ = rs2.Fields("Typ").Value
                     index.avrunda = rs2.Fields("Avrunda").Value
                     index.fårsänkas = rs2.Fields("fårsänkas").Value
+                    index.basmånad = rs2.Fields("Basmånad").Value
                     index.avtal = avt
                     index.tillår = ""
                     index.from = rs2.Fields("From").Value
@@ -958,6 +959,7 @@ Partial Public Class DalrorioMDI
                 avt.Tillägg = New TilläggCollection
                 avt.Betsätt = rs.Fields("bgpg").Value
                 avt.From = rs.Fields("Fromdatum").Value
+                If rs.Fields("Belopp").Value IsNot System.DBNull.Value Then avt.Hyra = rs.Fields("Belopp").Value
                 avt.Tom = rs.Fields("Tomdatum").Value
                 avt.Förl = Database_förl.GetObjektFromID(rs.Fields("FörlängningsTid-ID").Value)
                 avt.Upps = Database_upps.GetObjektFromID(rs.Fields("UppsägningsTid-ID").Value)
