@@ -126,6 +126,8 @@ Partial Public Class Class1
                     Catch ex As Exception
                         res = Now.ToString & "FEL! & Kunde inte skicka e-post till: " & item.Address & enter & enter & ex.Message
                     End Try
+                    ' Closes the attached file, so a later run can write it again (the report agent's PDFs).
+                    If data IsNot Nothing Then data.Dispose()
                     Return res
                 Next
                 outlkmessage = Nothing
