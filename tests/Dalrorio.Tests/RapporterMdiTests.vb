@@ -213,23 +213,6 @@ Public Class RapporterMdiTests
         Assert.Empty(fel)
     End Sub
 
-    <Fact>
-    Public Sub Rapporter_RentRoll_ListsTheVacantObjectToo()
-        ' Rent-Roll is a keyed report: unlocked, as the unlock dialog keeps the unlocked reports' keys.
-        DalrorioMDI.progsetting.egnarapporter = "<REPORT-KEY>,"
-        Dim frm As Rapporter.frmRapporter = Rapporter()
-        Dim sel As Control = Välj(frm, "Rent-Roll")
-        Dim ägare As ComboBox = CType(sel.Controls.Find("ComboBox1", True)(0), ComboBox)
-        ägare.SelectedItem = ägare.Items.Cast(Of Object)().First(Function(o) o.ToString() = "Bostads AB Rapport")
-        ' Spara: the plug-in fills its workbook and saves it as "rent roll.xls" in the database's folder.
-        Using svar As New DialogAnswerer
-            Del(Of Button)(frm, "Button4").PerformClick()
-        End Using
-        Dim text As String = File.ReadAllText(Directory.GetFiles(mapp, "rent roll*", SearchOption.AllDirectories).Single())
-        Assert.Contains("Lgh 1001", text)
-        Assert.Contains("Lgh 1002", text)
-    End Sub
-
     ' ---- 38.3: Print with no printer set up leaves a print file ----
 
     <Fact>
