@@ -1115,6 +1115,28 @@ Partial Public Class DalrorioMDI
             rs.MoveNext()
         Loop
         rs.Close()
+        ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
+        Dim pkcoll As New portalkundcoll
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Portalkunder;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            Dim pk As New portalkund
+            pk.id = rs.Fields("Portalkund-ID").Value
+            pk.fastighetsägare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+            pk.fastighetsägare.ärportalkund = True
+            pk.katalog = rs.Fields("Katalog").Value
+            pk.username = rs.Fields("username").Value
+            pk.password = rs.Fields("password").Value
+            pk.upplagd = rs.Fields("upplagd").Value
+            pk.upplagdnär = rs.Fields("upplagdär").Value
+            pk.skapadnär = rs.Fields("SkapadNär").Value
+            If Not rs.Fields("SkapadAv").Value Is System.DBNull.Value And Not progsetting.CurrentUser Is Nothing Then
+                pk.skapadav = Database_Usercol.GetObjektFromID(CLng(rs.Fields("SkapadAv").Value))
+            End If
+            pkcoll.Add(pk)
+            rs.MoveNext()
+        Loop
+        rs.Close()
         ' The shared collections are replaced only here, after every pass has finished.
         Database_hocoll = hocoll
         Database_hgcoll = hgcoll
@@ -1122,6 +1144,7 @@ Partial Public Class DalrorioMDI
         Database_fastadrcoll = adrcoll
         Database_ägarecoll = ägcoll
         Database_avtalcoll = avtalcoll
+        Database_Portalkunder = pkcoll
     End Sub
 
 #End Region

@@ -1,0 +1,91 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
+Imports Xunit
+
+''' <summary>
+''' What the start's loader (LäsAllt, LäsBestånd) fills that a later screen reads, behind the
+''' licence check: the managers' portal users (Förvaltarportalen) and an association's board
+''' (frmBRF's Styrelse), each seeded as the program stores it, read after a start.
+''' </summary>
+<Collection("Dalrorio-start")>
+Public Class StartLaddningTests
+    Implements IDisposable
+
+    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Private ReadOnly mapp As String = NewTempFolder()
+    Private mdi As DalrorioMDI
+    Private ek As Long
+
+    Public Sub New()
+        StartHelper.GiltigLicens(1)
+        Dim sökväg As String = StartHelper.NyDatabas(mapp)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        ek = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Eken", "Orgnummer", "769600-0001", "Brf", -1)
+        StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Fastighets AB Asp", "Orgnummer", "556000-0002")
+        Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ek, "Fastighetsnummer", "Eken 1", "Fastighetsnamn", "Eken")
+        Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Ekgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "From", "1900-01-01", "Tom", "____-__-__")
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f Is mdi Then f.Dispose()
+        Next
+        If mdi IsNot Nothing Then mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
+
+    ''' <summary>The program started on the database, with what the licence key gives (licens) set as a valid key would.</summary>
+    Private Sub Starta(Optional licens As Action(Of cl_skapa.progsettings) = Nothing)
+        StartHelper.GiltigLicens(1)
+        If licens IsNot Nothing Then licens(DalrorioMDI.progsetting)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+    End Sub
+
+    ''' <summary>A row written straight into the program's database before the start (as the program stores it).</summary>
+    Private Sub Lagrad(tabell As String, ParamArray värden() As Object)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & GetSetting("Dalrorio", "Databas", "databassökväg", "") & ";")
+        StartHelper.NyRad(tabell, "", värden)
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+    End Sub
+
+    ' Förvaltarportalen from the menu, Kunder: a portal user stored in an earlier session (the row as
+    ' portalkund.Save writes it) is listed under its owner after a start.
+    <Fact>
+    Public Sub Förvaltarportalen_listar_lagrade_portalkunder_efter_start()
+        Lagrad("Portalkunder", "Fastighetsägare-ID", ek, "Katalog", "1", "username", "ekförvaltare", "password", "hemligt1", "upplagd", -1, "upplagdär", "2026-12-01", "SkapadNär", "2026-12-01 10:00")
+        Starta(Sub(p) p.harförvaltarportal = True)
+        Dim rader As New List(Of String)
+        Using svar As New StartDialogsvar(Function(w As Form)
+                                              If Not TypeOf w Is frmForvaltarportalen OrElse Not w.Visible Then Return False
+                                              CType(StartHelper.Medlem(w, "Button3"), Button).PerformClick()
+                                              For Each nod As DevComponents.AdvTree.Node In CType(StartHelper.Medlem(w, "AdvTree1"), DevComponents.AdvTree.AdvTree).Nodes
+                                                  For Each användare As DevComponents.AdvTree.Node In nod.Nodes
+                                                      rader.Add(nod.Text & ": " & String.Join(" ", användare.Cells.Cast(Of DevComponents.AdvTree.Cell).Skip(1).Take(2).Select(Function(c) c.Text)))
+                                                  Next
+                                              Next
+                                              w.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mdi, "menu_forvaltarportalen"), MenuItem).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal({"Brf Eken: 1 ekförvaltare"}, rader.ToArray())
+        Assert.True(DalrorioMDI.Database_ägarecoll.GetObjektFromID(ek).ärportalkund)
+    End Sub
+End Class
