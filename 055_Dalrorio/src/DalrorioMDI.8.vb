@@ -1115,6 +1115,30 @@ Partial Public Class DalrorioMDI
             rs.MoveNext()
         Loop
         rs.Close()
+        ' The associations' boards, as LäsÄgare reads them, now that the tenants a member may be are loaded.
+        If progsetting.brf = True Then
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Styrelse;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+                If egare IsNot Nothing AndAlso egare.brf = True Then
+                    If egare.styrelse Is Nothing Then egare.styrelse = New System.Collections.ArrayList
+                    Dim sm As New styrelsemedlem
+                    sm.id = rs.Fields("Styrelse-ID").Value
+                    If rs.Fields("Hyresgäst-ID").Value > 0 Then sm.ärhyresgäst = hgcoll.GetObjektFromID(CLng(rs.Fields("Hyresgäst-ID").Value))
+                    sm.namn = rs.Fields("Namn").Value
+                    sm.telefon = rs.Fields("telefon").Value
+                    sm.epost = rs.Fields("epost").Value
+                    sm.roll = rs.Fields("uppgift").Value
+                    sm.adress = rs.Fields("adress").Value & ""
+                    sm.postnr = rs.Fields("postnr").Value & ""
+                    sm.ort = rs.Fields("ort").Value & ""
+                    egare.styrelse.Add(sm)
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+        End If
         ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
         Dim pkcoll As New portalkundcoll
         rs = New ADODB.Recordset

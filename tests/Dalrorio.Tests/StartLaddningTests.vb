@@ -88,4 +88,30 @@ Public Class StartLaddningTests
         Assert.Equal({"Brf Eken: 1 ekförvaltare"}, rader.ToArray())
         Assert.True(DalrorioMDI.Database_ägarecoll.GetObjektFromID(ek).ärportalkund)
     End Sub
+
+    ' Mina objekt, Brf tab, Föreningen (Button37), the card's Styrelse tab: it lists the board
+    ' stored in an earlier session (the row as styrelsemedlem.Save writes it) after a start with a BRF key.
+    <Fact>
+    Public Sub Föreningskortet_visar_lagrad_styrelse_efter_start()
+        Lagrad("Styrelse", "Fastighetsägare-ID", ek, "Namn", "Stina Ordförande", "uppgift", "Ordförande", "telefon", "070-111", "epost", "stina@eken.test", "SkapadNär", "2026-12-01 10:00")
+        Starta(Sub(p) p.brf = True)
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "Brf"), TabPage)
+        Application.DoEvents()
+        Dim styrelse As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              CType(f.Controls.Find("TabControl1", True)(0), TabControl).SelectedTab = CType(f.Controls.Find("TabPage2", True)(0), TabPage)
+                                              styrelse = CType(f.Controls.Find("ListView1", True)(0), ListView).Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))).ToArray()
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mo, "Button37"), Button).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal({"Stina Ordförande Ordförande 070-111 stina@eken.test"}, styrelse)
+    End Sub
 End Class
