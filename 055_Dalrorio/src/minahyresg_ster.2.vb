@@ -256,23 +256,25 @@ Partial Public Class minahyresgäster
                 If ägar.Save(connobj, False, Nothing) = True Then
                 End If
 
-                If ägarecoll IsNot Nothing And progsetting.brf = True Then
-                    ' The letter dialog receives the list that was handed to ÄndraÄG.
-                    Dim aviavi As New Avisera
-                    aviavi.brevhgcoll = ägarecoll
-                    If progsetting.visaguide = True Then
-                        aviavi.CurrentPanel = aviavi.Panel_Brev1
-                        aviavi.StartPanel = aviavi.Panel_Brev1
-                    Else
-                        aviavi.CurrentPanel = aviavi.Panel_Brev
-                        aviavi.StartPanel = aviavi.Panel_Brev
-                    End If
+            End If
 
-                    aviavi.HelpProvider1.HelpNamespace = HelpFileName
-                    aviavi.ShowDialog()
-                    aviavi = Nothing
+            ' The board dialog's Brev closes it with No (ÄndraÄG returns False) and its ticked members in
+            ' ägarecoll, so the letters start whatever the dialog returned.
+            If ägarecoll IsNot Nothing And progsetting.brf = True Then
+                ' The letter dialog receives the list that was handed to ÄndraÄG.
+                Dim aviavi As New Avisera
+                aviavi.brevhgcoll = ägarecoll
+                If progsetting.visaguide = True Then
+                    aviavi.CurrentPanel = aviavi.Panel_Brev1
+                    aviavi.StartPanel = aviavi.Panel_Brev1
+                Else
+                    aviavi.CurrentPanel = aviavi.Panel_Brev
+                    aviavi.StartPanel = aviavi.Panel_Brev
                 End If
 
+                aviavi.HelpProvider1.HelpNamespace = HelpFileName
+                aviavi.ShowDialog()
+                aviavi = Nothing
             End If
 
         ElseIf Me.Text = "Kontakter" Then

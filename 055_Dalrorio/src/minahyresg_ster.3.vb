@@ -230,23 +230,25 @@ Partial Public Class minahyresgäster
 
 
                     End If
+                End If
 
-                    ' hglist is passed to ÄndraÄG and then handed to the letter wizard as its
-                    ' recipient list. The wizard runs only in cooperative mode.
-                    If Not hglist Is Nothing And progsetting.brf Then
-                        Dim sklapp As New Avisera
-                        sklapp.brevhgcoll = hglist
-                        If progsetting.visaguide = True Then
-                            sklapp.CurrentPanel = sklapp.Panel_Brev1
-                            sklapp.StartPanel = sklapp.Panel_Brev1
-                        Else
-                            sklapp.CurrentPanel = sklapp.Panel_Brev
-                            sklapp.StartPanel = sklapp.Panel_Brev
-                        End If
-                        sklapp.HelpProvider1.HelpNamespace = HelpFileName
-                        sklapp.ShowDialog()
-                        sklapp = Nothing
+                ' hglist is passed to ÄndraÄG and then handed to the letter wizard as its
+                ' recipient list. The wizard runs only in cooperative mode. The board dialog's Brev
+                ' closes it with No (ÄndraÄG returns False) and its ticked members in hglist, so the
+                ' letters start whatever the dialog returned.
+                If Not hglist Is Nothing And progsetting.brf Then
+                    Dim sklapp As New Avisera
+                    sklapp.brevhgcoll = hglist
+                    If progsetting.visaguide = True Then
+                        sklapp.CurrentPanel = sklapp.Panel_Brev1
+                        sklapp.StartPanel = sklapp.Panel_Brev1
+                    Else
+                        sklapp.CurrentPanel = sklapp.Panel_Brev
+                        sklapp.StartPanel = sklapp.Panel_Brev
                     End If
+                    sklapp.HelpProvider1.HelpNamespace = HelpFileName
+                    sklapp.ShowDialog()
+                    sklapp = Nothing
                 End If
 
             ElseIf Me.Text = "Område" Then

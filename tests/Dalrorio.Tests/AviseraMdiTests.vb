@@ -46,13 +46,15 @@ Public Class AviseraMdiTests
     End Function
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
-    Private Sub Starta(Optional ByVal skapaData As Boolean = True)
+    Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False)
         StartHelper.GiltigLicens(1)
+        ' A key for the housing-cooperative edition sets brf.
+        DalrorioMDI.progsetting.brf = brf
         If skapaData Then
             sökväg = StartHelper.NyDatabas(mapp)
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "epost", "info@bostad.test")
+            Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "epost", "info@bostad.test", "Brf", If(brf, -1, 0))
             Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
             Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
             Dim ho1 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
@@ -304,5 +306,55 @@ Public Class AviseraMdiTests
                                                               End Sub, StartDialogsvar.Meddelande("Depositionsjournal", "OK"))
         Assert.True(CLng(Värde("SELECT journal FROM Depositionsreskontra")) > 0, String.Join("; ", visade))
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
+    End Sub
+
+    ' 39.10: Register > Fastighetsägare, a BRF owner, Ändra, Styrelse: the ticked board member and Brev give the letter
+    ' from the register's start.
+    <Fact>
+    Public Sub Brf_styrelsebrev_från_registret()
+        Starta(brf:=True)
+        Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
+        Directory.CreateDirectory(Path.Combine(mapp, "Dokument"))
+        File.WriteAllText(Path.Combine(mapp, "Mallar", "brevmall1.doc"), "{\rtf1\ansi Kallelse till styrelsemöte\par}")
+        StartHelper.NyRad("Brevmallar", "Mall-ID", "Beskrivning", "Kallelse", "filnamn", "brevmall1.doc")
+        Dim mottagare As New List(Of String)
+        Dim klar As Boolean = False
+        ' The board member added in the board dialog (not a tenant).
+        Dim NyMedlem As Func(Of Form, Boolean) = Function(d As Form)
+                                                     If Not TypeOf d Is cl_skapa.frmaddstymedlem Then Return False
+                                                     d.Controls.Find("TextBox1", True)(0).Text = "Anna Ordförande"
+                                                     d.Controls.Find("TextBox2", True)(0).Text = "Ordförande"
+                                                     d.Controls.Find("TextBox5", True)(0).Text = "Ekvägen 2"
+                                                     Return StartDialogsvar.Klicka(d, "OK")
+                                                 End Function
+        Using svar As New StartDialogsvar(Function(reg As Form)
+                                              If Not TypeOf reg Is minahyresgäster Then Return False
+                                              CType(StartHelper.Medlem(reg, "ListView1"), ListView).Items(0).Selected = True
+                                              Modal(Of Avisera)(Sub() Modal(Of cl_skapa.frmBRF)(Sub() Knapp(reg, "Button3").PerformClick(),
+                                                                                     Sub(brf)
+                                                                                         Dim flikar As TabControl = CType(StartHelper.Medlem(brf, "TabControl1"), TabControl)
+                                                                                         flikar.SelectedTab = flikar.TabPages.Cast(Of TabPage).First(Function(t) t.Text = "Styrelse")
+                                                                                         Knapp(brf, "Btn_läggtillsty").PerformClick()
+                                                                                         CType(StartHelper.Medlem(brf, "ListView1"), ListView).Items(0).Checked = True
+                                                                                         Knapp(brf, "Btn_brev").PerformClick()
+                                                                                     End Sub, NyMedlem),
+                                                                Sub(f)
+                                                                    Knapp(f, "Button_Nästa").PerformClick()
+                                                                    CType(StartHelper.Medlem(f, "ListView6"), ListView).Items(0).Selected = True
+                                                                    Knapp(f, "Button_Nästa").PerformClick()
+                                                                    Knapp(f, "Button_Nästa").PerformClick()
+                                                                    For Each i As ListViewItem In CType(StartHelper.Medlem(f, "ListView7"), ListView).Items
+                                                                        mottagare.Add(i.Text)
+                                                                    Next
+                                                                End Sub)
+                                              reg.Close()
+                                              klar = True
+                                              Return True
+                                          End Function)
+            DalrorioMDI.VisaRegister("Fastighetsägare")
+        End Using
+        Assert.True(klar)
+        Assert.Equal({"Anna Ordförande"}, mottagare.ToArray())
+        Assert.True(File.Exists(Path.Combine(mapp, "Dokument", "Brev.doc")))
     End Sub
 End Class
