@@ -275,7 +275,7 @@ Public Class DatabaseCreator
         conn.Execute("CREATE TABLE Område ([LåstAv] int DEFAULT 0, [Namn] nvarchar(100), [Område-ID] int IDENTITY(1, 1), [SkapadAv] int DEFAULT 0, [SkapadNär] nvarchar(25), [tamedpåintresseanmälan] smallint DEFAULT 0)")
         conn.Execute("CREATE TABLE Områdestruktur ([LåstAv] int DEFAULT 0, [Område-ID1] int DEFAULT 0, [Område-ID2] int DEFAULT 0, [SkapadAv] int DEFAULT 0, [SkapadNär] nvarchar(25))")
         conn.Execute("CREATE TABLE Outhyrt ([Period] nvarchar(25), [Fastighetsägare-ID] int DEFAULT 0, [Bokförd] smallint DEFAULT 0, [SkapadAv] int DEFAULT 0, [SkapadNär] nvarchar(25))")
-        conn.Execute("CREATE TABLE OuthyrtBokfört ([Journal] int DEFAULT 0)")
+        conn.Execute("CREATE TABLE OuthyrtBokfört ([Journal] int DEFAULT 0, [Hyresobjekt-ID] int DEFAULT 0, [Period] nvarchar(25), [SkapadAv] int DEFAULT 0, [SkapadNär] nvarchar(25))")
         conn.Execute("CREATE TABLE Outhyrtreskontra ([Period] nvarchar(25), [Belopp] float DEFAULT 0, [Hyresobjekt-ID] int DEFAULT 0)")
         conn.Execute("CREATE TABLE Pantbrev ([From] nvarchar(10), [Hyresobjekt-ID] int DEFAULT 0, [Långivare-ID] int DEFAULT 0, [LåstAv] int DEFAULT 0, [nr] nvarchar(50), [Pantbrev-ID] int IDENTITY(1, 1), [SkapadAv] int DEFAULT 0, [SkapadNär] nvarchar(25), [Tom] nvarchar(10), [addavgift] smallint DEFAULT 0, [avgift] float DEFAULT 0, [avgiftkod] int DEFAULT 0, [avitext] nvarchar(50), [Lghnr] nvarchar(10))")
         conn.Execute("CREATE TABLE Pantdokument ([Pantbrev-ID] int DEFAULT 0, [dokument] nvarchar(255))")

@@ -550,6 +550,14 @@ Partial Public Class Avisera
                 Loop
                 rs.Close()
                 rs = Nothing
+                ' The owner's vacancy periods of the range are booked (Kom ihåg counts those with Bokförd = 0).
+                Dim bokförd As New ADODB.Command
+                bokförd.ActiveConnection = connobj
+                bokförd.CommandText = "UPDATE Outhyrt SET Bokförd = -1 WHERE [Fastighetsägare-ID] = ? AND Period >= ? AND Period <= ?"
+                bokförd.Parameters.Append(bokförd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ff.ID))
+                bokförd.Parameters.Append(bokförd.CreateParameter("fr", ADODB.DataTypeEnum.adVarWChar, , 25, dat1))
+                bokförd.Parameters.Append(bokförd.CreateParameter("tm", ADODB.DataTypeEnum.adVarWChar, , 25, dat2))
+                bokförd.Execute()
                 '-----------------------------------------------------------------------------
                 If progsetting.koppling_vismaadministration = True Then
                     If AviakI.SparaSIEData("O" & Outjn, progsetting.kst, progsetting.kostb, Nothing, ff.ID, "") Then

@@ -148,7 +148,8 @@ Partial Public Class Avisera
         ElseIf pan Is Panel_Out1 Then
             Label1.Text = "Ta ut journaler"
             Label33.Text = "Journal för outhyrt"
-            Button_Nästa.Enabled = False
+            ' Nästa once an owner is chosen (the owners are listed by Panel_Jou1).
+            Button_Nästa.Enabled = ComboBoxEx1.SelectedItem IsNot Nothing
             pan.Visible = True
         ElseIf pan Is Panel_Out2 Then
             pan.Visible = True

@@ -694,6 +694,19 @@ Partial Public Class DalrorioMDI
                             End If
                             Rs.Fields("SkapadNär").value = Now.ToShortDateString & " " & Now.ToShortTimeString
                             Rs.Update()
+                            ' The period's vacancy, which the vacancy journal books (Outhyrtreskontra): each of the
+                            ' owner's rental objects with no current agreement, with a month of its yearly rent.
+                            For Each ho As cl_skapa.hyresobjekt In Database_hocoll
+                                If ho.nuvarandeavtal Is Nothing And ho.Fastighet.Ägare.ID = Fastägare.ID Then
+                                    Dim cmd As New ADODB.Command
+                                    cmd.ActiveConnection = connobj
+                                    cmd.CommandText = "INSERT INTO Outhyrtreskontra ([Period], [Belopp], [Hyresobjekt-ID]) VALUES (?, ?, ?)"
+                                    cmd.Parameters.Append(cmd.CreateParameter("Period", ADODB.DataTypeEnum.adVarWChar, , 25, Now.ToShortDateString.Substring(0, 8) & "01"))
+                                    cmd.Parameters.Append(cmd.CreateParameter("Belopp", ADODB.DataTypeEnum.adDouble, , , ho.Hyra / 12))
+                                    cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ho.HyresobjektID))
+                                    cmd.Execute()
+                                End If
+                            Next
                         End If
                         Rs.Close()
                         Rs = Nothing
