@@ -92,141 +92,19 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The contracts as the program's start reads them (DalrorioMDI.LäsBestånd), with what the report plug-ins read of
-    ''' them: number, dates, notice period, the rental object (name, category), the rows and supplements, the tenants (Medboende, else the
-    ''' contract's tenant), the index rows in force from its start (the first and the next) and the rent-free periods.
+    ''' The contracts the report plug-ins read, each built by the notice engine's contract builder (002
+    ''' API_Avtal_GetObjektFromID: rows, supplements, index, rent-free periods, tenants and the rental object with
+    ''' its category) on the agent's database and settings.
     ''' </summary>
     Private Sub LäsAvtal()
+        Avisering.API.API_connobj = conn
+        Avisering.API.API_progsetting = progsetting
         AvtCollection = New cl_skapa.AvtalCollection
-        Dim kategorier As New Dictionary(Of Long, cl_skapa.Kategori)
         Dim rs As New Recordset
-        rs.Open("SELECT * FROM Kategorier;", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        rs.Open("SELECT [Avtals-ID] FROM Avtal;", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         Do Until rs.EOF
-            kategorier(CLng(rs.Fields("Kategori-ID").Value)) = New cl_skapa.Kategori("" & rs.Fields("KategoriNamn").Value, CLng(rs.Fields("Kategori-ID").Value), "" & rs.Fields("Konto").Value)
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        rs = New Recordset
-        rs.Open("SELECT Avtal.*, Hyresobjekt.Namn AS HONamn, Hyresobjekt.[Kategori-ID] AS HOKategori, Hyresgäster.Namn AS HGNamn, Hyresgäster.Personnummer FROM (Avtal INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) LEFT JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID];", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As New cl_skapa.avtal
-            avt.ID = CLng(rs.Fields("Avtals-ID").Value)
-            avt.Nr = "" & rs.Fields("Avtalsnr").Value
-            avt.From = "" & rs.Fields("Fromdatum").Value
-            avt.Tom = "" & rs.Fields("Tomdatum").Value
-            If rs.Fields("Månader").Value IsNot DBNull.Value Then avt.månader = rs.Fields("Månader").Value
-            If rs.Fields("Aviserafrom").Value IsNot DBNull.Value Then avt.Aviserafrom = rs.Fields("Aviserafrom").Value
-            If rs.Fields("Uppsagt").Value IsNot DBNull.Value Then avt.Uppsagt = rs.Fields("Uppsagt").Value
-            Select Case "" & rs.Fields("Avisätt").Value
-                Case "Månadsvis" : avt.Avisätt = New cl_skapa.Avisätt("Månadsvis", 1)
-                Case "Kvartalsvis" : avt.Avisätt = New cl_skapa.Avisätt("Kvartalsvis", 3)
-                Case "Halvårsvis" : avt.Avisätt = New cl_skapa.Avisätt("Halvårsvis", 6)
-                Case Else : avt.Avisätt = New cl_skapa.Avisätt("Årsvis", 12)
-            End Select
-            avt.Hyresobjekt = New cl_skapa.hyresobjekt("" & rs.Fields("HONamn").Value)
-            avt.Hyresobjekt.HyresobjektID = CLng(rs.Fields("Hyresobjekt-ID").Value)
-            If kategorier.ContainsKey(CLng("0" & rs.Fields("HOKategori").Value)) Then avt.Hyresobjekt.Kategori = kategorier(CLng(rs.Fields("HOKategori").Value))
-            avt.Hyresgäster = New cl_skapa.HGCollection
-            avt.Rader = New cl_skapa.AvtradCollection
-            avt.Tillägg = New cl_skapa.TilläggCollection
-            If rs.Fields("HGNamn").Value IsNot DBNull.Value Then
-                Dim hg As New cl_skapa.hyresgäst("" & rs.Fields("HGNamn").Value)
-                hg.HyresgästID = CLng(rs.Fields("Hyresgäst-ID").Value)
-                hg.Personnummer = "" & rs.Fields("Personnummer").Value
-                avt.Hyresgäster.Add(hg)
-            End If
-            AvtCollection.Add(avt)
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        ' The co-residents, where the contract has them, are its tenants.
-        Dim medboende As New HashSet(Of Long)
-        rs = New Recordset
-        rs.Open("SELECT Medboende.[Avtals-ID], Hyresgäster.[Hyresgäst-ID], Hyresgäster.Namn, Hyresgäster.Personnummer FROM Medboende INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID];", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As cl_skapa.avtal = AvtCollection.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
-            If avt IsNot Nothing Then
-                If medboende.Add(avt.ID) Then avt.Hyresgäster = New cl_skapa.HGCollection
-                Dim hg As New cl_skapa.hyresgäst("" & rs.Fields("Namn").Value)
-                hg.HyresgästID = CLng(rs.Fields("Hyresgäst-ID").Value)
-                hg.Personnummer = "" & rs.Fields("Personnummer").Value
-                avt.Hyresgäster.Add(hg)
-            End If
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        rs = New Recordset
-        rs.Open("SELECT * FROM Avtalsrader ORDER BY [Avtals-ID], [Avtalsrad-ID];", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As cl_skapa.avtal = AvtCollection.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
-            If avt IsNot Nothing Then
-                Dim rad As New cl_skapa.avtalsrad
-                rad.ID = rs.Fields("Avtalsrad-ID").Value
-                rad.avtal = avt
-                rad.Belopp = rs.Fields("Belopp").Value
-                rad.From = rs.Fields("Fromdatum").Value
-                rad.Tom = rs.Fields("Tomdatum").Value
-                rad.Moms = rs.Fields("Moms").Value
-                rad.Momssats = rs.Fields("Momssats").Value
-                rad.Nyttid = rs.Fields("Nytt-ID").Value
-                avt.Rader.Add(rad)
-            End If
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        rs = New Recordset
-        rs.Open("SELECT Tillägg.*, Tilläggskoder.Namn FROM Tillägg INNER JOIN Tilläggskoder ON Tillägg.[Kod-ID] = Tilläggskoder.[Kod-ID] ORDER BY Tillägg.[Avtals-ID], Tillägg.Ordningstal;", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As cl_skapa.avtal = AvtCollection.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
-            If avt IsNot Nothing Then
-                Dim till As New cl_skapa.tillägg(New cl_skapa.Koder(rs.Fields("Namn").Value, rs.Fields("Konto").Value), rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value, rs.Fields("Belopp").Value, rs.Fields("Momssats").Value, "")
-                till.TillID = rs.Fields("Tilläggs-ID").Value
-                till.AvtalsID = avt.ID
-                till.Kod.KodID = rs.Fields("Kod-ID").Value
-                till.engång = (rs.Fields("Engångsbelopp").Value IsNot DBNull.Value AndAlso rs.Fields("Engångsbelopp").Value = -1)
-                avt.Tillägg.Add(till)
-            End If
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        rs = New Recordset
-        rs.Open("SELECT * FROM Indexuppräkning ORDER BY [Avtals-ID], [From];", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As cl_skapa.avtal = AvtCollection.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
-            Dim tom As String = If(rs.Fields("Tom").Value Is DBNull.Value, "____-__-__", CStr(rs.Fields("Tom").Value))
-            If avt IsNot Nothing AndAlso (tom >= avt.From OrElse tom = "____-__-__") Then
-                Dim index As New cl_skapa.indexuppräkning
-                index.bashyra = rs.Fields("Bashyra").Value
-                index.basår = rs.Fields("Basår").Value
-                index.skillnad = rs.Fields("Skillnad").Value
-                index.avtal = avt
-                index.tillår = "" & rs.Fields("Tillårochmånad").Value
-                index.from = rs.Fields("From").Value
-                index.tom = tom
-                If avt.index Is Nothing Then
-                    avt.index = index
-                ElseIf avt.kommandeindex Is Nothing Then
-                    avt.kommandeindex = index
-                End If
-            End If
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        rs = New Recordset
-        rs.Open("SELECT * FROM Hyresfritt ORDER BY [Avtals-ID], [From];", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim avt As cl_skapa.avtal = AvtCollection.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
-            If avt IsNot Nothing Then
-                Dim ej As New Avisering.hyresfri
-                ej.avtal = avt
-                ej.återkommande = rs.Fields("Återkommande").Value
-                ej.period = rs.Fields("Period").Value
-                ej.gratis = rs.Fields("Gratis").Value
-                ej.tom = rs.Fields("Tom").Value
-                ej.from = rs.Fields("From").Value
-                If avt.hyresfri Is Nothing Then avt.hyresfri = New Collection
-                avt.hyresfri.Add(ej)
-            End If
+            Dim avt As cl_skapa.avtal = Avisering.API.API_Avtal_GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
+            If avt IsNot Nothing Then AvtCollection.Add(avt)
             rs.MoveNext()
         Loop
         rs.Close()

@@ -32,8 +32,8 @@ Public Class RapporterMdiTests
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
         Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "2000-01-01", "Tom", "____-__-__")
         StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 84000, "Storlek", 50, "From", "2000-01-01", "Tom", "____-__-__")
-        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000, "Månader", 12)
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000", "bgcinvoice_sekelsiffra", 19)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 96000, "Månader", 12, "adressförtillägg", 0)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
@@ -277,8 +277,8 @@ Public Class RapporterMdiTests
         DalrorioMDI.progsetting.autorapporter = True
         ' A tenant moves into Lgh 1002 this month (the month the schedules report on).
         Dim inflytt As String = Today.ToString("yyyy-MM-01")
-        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Inflyttare", "Personnummer", "19900101-0000")
-        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", 2, "Hyresgäst-ID", hg, "Avtalsnr", "A-2", "Fromdatum", inflytt, "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", inflytt, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 84000, "Månader", 12)
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Inflyttare", "Personnummer", "19900101-0000", "bgcinvoice_sekelsiffra", 19)
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", 2, "Hyresgäst-ID", hg, "Avtalsnr", "A-2", "Fromdatum", inflytt, "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", inflytt, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 84000, "Månader", 12, "adressförtillägg", 0)
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 84000, "Fromdatum", inflytt, "Tomdatum", "____-__-__")
         Dim frm As Rapporter.frmRapporter = Rapporter()
