@@ -9,70 +9,32 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class ClSkapaDialogerMdiTests
-    Implements IDisposable
-
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
+    Inherits MdiTest
 
     ''' <summary>One owner, a property with bankgiro and address, a let object with its contract; the program started on it.</summary>
     Public Sub New()
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
-        Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
-        Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen", "Bankgiro", "111-1111", "Plusgiro", "")
-        Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
-        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
-        NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1102", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
-        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
-        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "bgpg", "bg")
-        NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
-        NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
-        NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
+        Dim äg As Long = DalrorioRegisterTests.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
+        Dim fa As Long = DalrorioRegisterTests.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen", "Bankgiro", "111-1111", "Plusgiro", "")
+        Dim adr As Long = DalrorioRegisterTests.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+        Dim ho As Long = DalrorioRegisterTests.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Lghnr", "1101", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 96000, "Storlek", 60, "From", "1900-01-01", "Tom", "____-__-__")
+        DalrorioRegisterTests.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Lghnr", "1102", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
+        Dim hg As Long = DalrorioRegisterTests.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
+        Dim avt As Long = DalrorioRegisterTests.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "bgpg", "bg")
+        DalrorioRegisterTests.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
+        DalrorioRegisterTests.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        DalrorioRegisterTests.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
         ' The common areas' charge code, made by the user as the register is named, on the contract.
-        Dim gem As Long = NyRad("Tilläggskoder", "Kod-ID", "Namn", "Gemensamma ytor", "Konto", "3016")
-        NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", gem, "Konto", "3016", "Text", "Gemensamma ytor", "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
+        Dim gem As Long = DalrorioRegisterTests.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Gemensamma ytor", "Konto", "3016")
+        DalrorioRegisterTests.NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", gem, "Konto", "3016", "Text", "Gemensamma ytor", "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
         Dim förra As Date = New Date(Today.Year, Today.Month, 1).AddMonths(-1)
-        NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
+        DalrorioRegisterTests.NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "1" & förra.ToString("yyMM"), "From", förra.ToShortDateString, "Tom", förra.AddMonths(1).AddDays(-1).ToShortDateString, "FFDatum", förra.AddDays(-1).ToShortDateString, "Belopp", 8000, "Rest", 8000, "Period", "Månad", "Fullbetald", "")
         ' A database in use has its Settings row.
         DalrorioMDI.connobj.Execute("INSERT INTO Settings (glömejdgr) VALUES (30)")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
-        Return DalrorioRegisterTests.NyRad(tabell, idfält, värden)
-    End Function
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Return DalrorioRegisterTests.Värde(sql)
-    End Function
-
-    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
-        Return CType(StartHelper.Medlem(f, namn), T)
-    End Function
-
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
-        Return CType(f.Controls.Find(namn, True)(0), T)
-    End Function
 
     ''' <summary>Mina objekt (opened again, as a user would) on Lgh 1001, at the tab named flik.</summary>
     Private Function MinaObjektPå(ByVal flik As String) As frm_minaobjekt
@@ -91,7 +53,7 @@ Public Class ClSkapaDialogerMdiTests
         Dim mo As frm_minaobjekt = MinaObjektPå("HOInfo")
         M(Of ListView)(mo, "ListView7").Items(1).Selected = True
         Dim spara As Boolean
-        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.FAInfo)(Sub(d)
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.FAInfo)(Sub(d)
                                                                                             K(Of Control)(d, "MaxBox2").Text = "Kvarnen Nya"
                                                                                             spara = K(Of Button)(d, "Button1").Enabled
                                                                                         End Sub, "Button1"))
@@ -106,7 +68,7 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Tilläggsavisering_skriver_tillägget_och_avin()
         Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
-        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
                                                                                                 K(Of ComboBox)(d, "Kod").SelectedIndex = 1
                                                                                                 K(Of Control)(d, "Belopp").Text = "300"
                                                                                             End Sub, "Button1"))
@@ -136,7 +98,7 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Gemensamma_ytor_fördelas_på_avtalen_med_tillägget()
         IRegistermeny("Menu_Vind", Sub(f)
-                                       Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "24000", "Button1"),
+                                       Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "24000", "Button1"),
                                                                          StartDialogsvar.Meddelande("Gemensamma ytor", "OK"), StartDialogsvar.Meddelande("Klart", "OK"))
                                            K(Of Button)(f, "Button2").PerformClick()
                                            Assert.Equal(0, svar.Kvar)
@@ -150,7 +112,7 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Hyresomkostnader_utan_sin_tilläggskod_fördelas_inte()
         IRegistermeny("Menu_Hyresomkostnader", Sub(f)
-                                                   Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "5000", "Button1"),
+                                                   Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "5000", "Button1"),
                                                                                      StartDialogsvar.Meddelande("Hyresomkostnad", "OK"), StartDialogsvar.Meddelande("Avtal saknas", "OK"))
                                                        K(Of Button)(f, "Button2").PerformClick()
                                                        Assert.Equal(0, svar.Kvar)
@@ -162,14 +124,14 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Underhållsintervall_läggs_till_och_ändras_från_registermenyn()
         IRegistermeny("TF_Intervall", Sub(f)
-                                          Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddUppsägning)(Sub(d)
+                                          Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddUppsägning)(Sub(d)
                                                                                                                                      K(Of Control)(d, "TextBox1").Text = "18 månader"
                                                                                                                                      K(Of Control)(d, "MaxBox2").Text = "18"
                                                                                                                                  End Sub, "Button1"))
                                               K(Of Button)(f, "Button3").PerformClick()
                                           End Using
                                           K(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "18 månader").Selected = True
-                                          Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddUppsägning)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "20", "Button1"))
+                                          Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddUppsägning)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "20", "Button1"))
                                               K(Of Button)(f, "Button4").PerformClick()
                                           End Using
                                       End Sub)
@@ -182,7 +144,7 @@ Public Class ClSkapaDialogerMdiTests
         DalrorioRegisterTests.IRegister("Fastighetsägare - mobil info", Sub(f)
                                                                               Dim lista As ListView = K(Of ListView)(f, "ListView1")
                                                                               lista.Items(0).Selected = True
-                                                                              Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.frmMobinfo)(Sub(d)
+                                                                              Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmMobinfo)(Sub(d)
                                                                                                                                                                        K(Of Control)(d, "TextBox18").Text = "42"
                                                                                                                                                                        K(Of Control)(d, "TextBox19").Text = "hemligt"
                                                                                                                                                                        K(Of Control)(d, "TextBox20").Text = "kvarnen"
@@ -240,16 +202,16 @@ Public Class ClSkapaDialogerMdiTests
         Using svar As New StartDialogsvar(Function(f As Form)
                                               If Not TypeOf f Is Skapa OrElse Not f.Visible Then Return False
                                               Try
-                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  Klick(f, "Button_Nästa")
                                                   K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
-                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
-                                                  DalrorioRegisterTests.Klick(f, "Button8")
+                                                  Klick(f, "Button_Nästa")
+                                                  Klick(f, "Button8")
                                                   K(Of Control)(f, "HG_Namn").Text = "Olle Omsättning"
                                                   K(Of Control)(f, "HG_Persnr").Text = "19920101-1234"
-                                                  DalrorioRegisterTests.Klick(f, "Button7")
-                                                  DalrorioRegisterTests.Klick(f, "Button_Nästa")
+                                                  Klick(f, "Button7")
+                                                  Klick(f, "Button_Nästa")
                                                   M(Of ComboBox)(f, "ComboBox8").SelectedIndex = 3
-                                                  Using oms As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cyvovel.frmVisaOmsättning)(Sub(d)
+                                                  Using oms As New StartDialogsvar(Dialog(Of cyvovel.frmVisaOmsättning)(Sub(d)
                                                                                                                                               K(Of Control)(d, "TextBox1").Text = "1000000"
                                                                                                                                               K(Of Control)(d, "TextBox2").Text = "10"
                                                                                                                                               K(Of Button)(d, "Button1").PerformClick()
@@ -274,20 +236,20 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Biblioteksanrop_ger_sina_resultat()
         Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
-        Dim egen As Func(Of Form, Boolean) = DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1")
+        Dim egen As Func(Of Form, Boolean) = Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1")
         Dim inre As Integer, dep As Integer, apris As Double, borta As Boolean
-        Using svar As New StartDialogsvar(egen, DalrorioRegisterTests.Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1"),
-                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmaddstymedlem)(Sub(d)
+        Using svar As New StartDialogsvar(egen, Dialog(Of cl_skapa.frmjournalinst)(Sub(d) K(Of RadioButton)(d, "RadioButton2").Checked = True, "Button1"),
+                                          Dialog(Of cl_skapa.frmaddstymedlem)(Sub(d)
                                                                                                        K(Of RadioButton)(d, "RadioButton2").Checked = True
                                                                                                        K(Of Control)(d, "TextBox1").Text = "Stina Styrelse"
                                                                                                        K(Of Control)(d, "TextBox2").Text = "Ordförande"
                                                                                                    End Sub, "Button1"),
                                           StartDialogsvar.Meddelande("Ta bort", "Yes"),
-                                          DalrorioRegisterTests.Dialog(Of cl_skapa.frmAngeandel)(Sub(d) K(Of Control)(d, "TextBox1").Text = "12,5", "Button1"))
+                                          Dialog(Of cl_skapa.frmAngeandel)(Sub(d) K(Of Control)(d, "TextBox1").Text = "12,5", "Button1"))
             inre = c.VisaInreJYttreJ()
             dep = c.VisaDepJ()
             c.AddStyrelseMedlem(DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First, DalrorioMDI.Database_hgcoll)
-            Dim lapp As Long = NyRad("Komihåg", "Komihåg-ID", "Beskrivning", "Ring Eva", "Datum", Today.ToShortDateString)
+            Dim lapp As Long = DalrorioRegisterTests.NyRad("Komihåg", "Komihåg-ID", "Beskrivning", "Ring Eva", "Datum", Today.ToShortDateString)
             borta = c.Tabort_Postit(New cl_skapa.postitlapp With {.id = lapp})
             apris = c.AngeApris()
             Assert.Equal(0, svar.Kvar)
@@ -301,10 +263,10 @@ Public Class ClSkapaDialogerMdiTests
         Directory.CreateDirectory(Path.Combine(mapp, "Mallar"))
         Dim avt As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.Cast(Of cl_skapa.avtal).First
         Dim språk As cl_skapa.språk, hg As cl_skapa.hyresgäst, mall As Object
-        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Engelska", "Button1"),
-                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of ListBox)(d, "ListBox1").SelectedIndex = 0, "Button1"),
-                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Eva AB", "Button1"),
-                                          DalrorioRegisterTests.Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Välkomstbrev", "Button1"))
+        Using svar As New StartDialogsvar(Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Engelska", "Button1"),
+                                          Dialog(Of Form)(Sub(d) K(Of ListBox)(d, "ListBox1").SelectedIndex = 0, "Button1"),
+                                          Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Eva AB", "Button1"),
+                                          Dialog(Of Form)(Sub(d) K(Of Control)(d, "TextBox1").Text = "Välkomstbrev", "Button1"))
             språk = c.Add_Språk()
             hg = c.VäljSOLRANIA(avt.Hyresgäster)
             c.AngeEFAviseringsadress(avt)
@@ -321,7 +283,7 @@ Public Class ClSkapaDialogerMdiTests
     <Fact>
     Public Sub Nytt_tillägg_läggs_på_avtalet_från_dagen_efter_sista_avin()
         Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
-        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
                                                                                                 Dim kod As ComboBox = K(Of ComboBox)(d, "Kod")
                                                                                                 kod.SelectedItem = kod.Items.Cast(Of cl_skapa.Koder).First(Function(k) k.Namn = "Parkering")
                                                                                                 K(Of Control)(d, "Belopp").Text = "1200"

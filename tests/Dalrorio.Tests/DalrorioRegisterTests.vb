@@ -10,18 +10,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class DalrorioRegisterTests
-    Implements IDisposable
-
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
+    Inherits MdiTest
 
     ''' <summary>A database with one owner, property (address), a let object with its tenant and contract, and a vacant object; the program started on it.</summary>
     Public Sub New()
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Dim äg As Long = NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "111-1111")
         Dim fa As Long = NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -34,81 +28,13 @@ Public Class DalrorioRegisterTests
         NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
         Dim sökare As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Sven Sökande", "Personnummer", "19800101-0000")
         NyRad("Sökande", "", "Sökande-ID", 1, "Hyresgäst-ID", sökare, "Inlagd", "2021-01-01", "Tom", "____-__-__", "Kategori-ID", 1, "Typer", "3")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ' Mina objekt is held in a Shared field of the MDI: the next test's MDI makes a new one.
-        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
+    ''' <summary>StartHelper's row, but text columns get "0": the loaders read some of them as numbers or flags.</summary>
     Friend Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
-        Dim typer As New Dictionary(Of String, String)
-        Dim info As New ADODB.Recordset
-        info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Do Until info.EOF
-            typer(CStr(info.Fields("name").Value)) = CStr(info.Fields("type").Value).ToLower
-            info.MoveNext()
-        Loop
-        info.Close()
-        Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        rs.AddNew()
-        For Each kv In typer
-            ' Text columns get "0": the loaders read some of them as numbers or flags.
-            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj("0"), CObj(0))
-        Next
-        For i As Integer = 0 To värden.Length - 1 Step 2
-            rs.Fields(CStr(värden(i))).Value = värden(i + 1)
-        Next
-        rs.Update()
-        Dim id As Long = If(idfält = "", 0, CLng(rs.Fields(idfält).Value))
-        rs.Close()
-        Return id
-    End Function
-
-    Friend Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
-
-    Friend Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
-        Return CType(StartHelper.Medlem(f, namn), T)
-    End Function
-
-    Friend Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
-        Return CType(f.Controls.Find(namn, True)(0), T)
-    End Function
-
-    Friend Shared Sub Klick(ByVal f As Control, ByVal namn As String)
-        CType(f.Controls.Find(namn, True)(0), Button).PerformClick()
-    End Sub
-
-    ''' <summary>A step for a modal form of the type: fill runs, then the named button is pressed.</summary>
-    Friend Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
-        Return Function(f As Form)
-                   ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
-                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
-                   fyll(f)
-                   Klick(f, knapp)
-                   Return True
-               End Function
+        Return StartHelper.NyRadMed("0", tabell, idfält, värden)
     End Function
 
     ''' <summary>

@@ -12,18 +12,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class SkapaMdiTests
-    Implements IDisposable
-
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
+    Inherits MdiTest
 
     ''' <summary>One owner, property and address; Lgh 1001 let to Eva, Lgh 1002 and 1003 vacant; Sven in the queue.</summary>
     Public Sub New()
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001")
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -38,32 +32,8 @@ Public Class SkapaMdiTests
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 80000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         Dim sökare As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Sven Sökande", "Personnummer", "19800101-0000")
         StartHelper.NyRad("Sökande", "", "Sökande-ID", 1, "Hyresgäst-ID", sökare, "Inlagd", "2021-01-01", "Tom", "____-__-__", "Kategori-ID", 1, "Typer", "3")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
-        Return DalrorioRegisterTests.K(Of T)(f, namn)
-    End Function
-
-    Private Shared Sub Klick(ByVal f As Control, ByVal namn As String)
-        DalrorioRegisterTests.Klick(f, namn)
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
     <Fact>

@@ -64,6 +64,11 @@ Public Class StartHelper
 
     ''' <summary>Fills a new row: the given values, '' or 0 (by the column's type) for the rest.</summary>
     Public Shared Function NyRad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
+        Return NyRadMed("", tabell, idfält, värden)
+    End Function
+
+    ''' <summary>Fills a new row: the given values, tom (text columns) or 0 (other columns) for the rest.</summary>
+    Public Shared Function NyRadMed(ByVal tom As String, ByVal tabell As String, ByVal idfält As String, ByVal värden() As Object) As Long
         Dim typer As New Dictionary(Of String, String)
         Dim info As New ADODB.Recordset
         info.Open("PRAGMA table_info([" & tabell & "])", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -76,7 +81,7 @@ Public Class StartHelper
         rs.Open("SELECT * FROM [" & tabell & "]", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.AddNew()
         For Each kv In typer
-            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(""), CObj(0))
+            If kv.Key <> idfält Then rs.Fields(kv.Key).Value = If(kv.Value.Contains("char") Or kv.Value.Contains("text"), CObj(tom), CObj(0))
         Next
         For i As Integer = 0 To värden.Length - 1 Step 2
             rs.Fields(CStr(värden(i))).Value = värden(i + 1)
@@ -86,6 +91,42 @@ Public Class StartHelper
         rs.Close()
         Return id
     End Function
+
+    ''' <summary>A fresh database (NyDatabas) in folder, opened as the program's connobj for the test's rows; its path.</summary>
+    Public Shared Function ÖppnaNyDatabas(ByVal folder As String) As String
+        Dim sökväg As String = NyDatabas(folder)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Return sökväg
+    End Function
+
+    ''' <summary>The test's connobj closed, the database named in databassökväg, a new MDI started on it (Starta must pass).</summary>
+    Public Shared Function StartaPå(ByVal sökväg As String) As DalrorioMDI
+        If DalrorioMDI.connobj IsNot Nothing Then DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        Dim mdi As DalrorioMDI = NyMDI()
+        Using svar As New StartDialogsvar()
+            Xunit.Assert.True(Starta(mdi), String.Join("; ", svar.Visade))
+        End Using
+        Return mdi
+    End Function
+
+    ''' <summary>A test's end: the forms left open, Mina objekt and the MDI disposed, connobj closed, databassökväg restored.</summary>
+    Public Shared Sub Avsluta(ByVal mdi As DalrorioMDI, ByVal gammalSökväg As String)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f Is mdi Then f.Dispose()
+        Next
+        ' Mina objekt is held in a Shared field of the MDI: the next test's MDI makes a new one.
+        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
+        If mdi IsNot Nothing Then mdi.Dispose()
+        Try
+            DalrorioMDI.connobj.Close()
+        Catch
+        End Try
+        DalrorioMDI.connobj = Nothing
+        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+    End Sub
 
     ''' <summary>Runs a fresh database through the program's own first-run path (cl_sql) into folder.</summary>
     Public Shared Function NyDatabas(ByVal folder As String) As String

@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Windows.Forms
+Imports Dalrorio
 
 ' The tests drive WinForms dialogs, local servers and one registry: they run one at a time.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
@@ -25,4 +27,76 @@ Public Module TestHelpers
             End Try
         Loop
     End Sub
+
+    ''' <summary>A free port on this machine for a local server a test starts.</summary>
+    Public Function LedigPort() As Integer
+        Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
 End Module
+
+''' <summary>
+''' Base of the tests that start the MDI behind the licence check: the test's folder, the MDI, the end of a test
+''' (StartHelper.Avsluta) and the helpers the tests reach forms and the database with.
+''' </summary>
+Public MustInherit Class MdiTest
+    Implements IDisposable
+
+    Protected ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+    Protected ReadOnly mapp As String = NewTempFolder()
+    Protected mdi As DalrorioMDI
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        StartHelper.Avsluta(mdi, gammalSökväg)
+    End Sub
+
+    ''' <summary>The first value of a query on the program's connobj (Nothing when it gives no row).</summary>
+    Public Shared Function Värde(ByVal sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+        Return v
+    End Function
+
+    ''' <summary>A member (field or property, e.g. a WithEvents control) of the form.</summary>
+    Public Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
+        Return CType(StartHelper.Medlem(f, namn), T)
+    End Function
+
+    ''' <summary>A control of the form, found by name among all its controls.</summary>
+    Public Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
+        Return CType(f.Controls.Find(namn, True)(0), T)
+    End Function
+
+    Public Shared Function Knapp(ByVal f As Object, ByVal namn As String) As Button
+        Return CType(StartHelper.Medlem(f, namn), Button)
+    End Function
+
+    Public Shared Sub Klick(ByVal f As Control, ByVal namn As String)
+        CType(f.Controls.Find(namn, True)(0), Button).PerformClick()
+    End Sub
+
+    ''' <summary>A step for a modal form of the type: fill runs, then the button named knapp (or, with none so named, the one captioned so) is pressed.</summary>
+    Public Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
+                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                   fyll(f)
+                   If f.Controls.Find(knapp, True).Length > 0 Then Klick(f, knapp) Else StartDialogsvar.Klicka(f, knapp)
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Waits (pumping messages) until the condition holds or 30 s have passed.</summary>
+    Public Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
+        Dim slut As Date = Now.AddSeconds(30)
+        Do Until villkor() OrElse Now > slut
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+End Class
