@@ -10,18 +10,13 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class MinaObjektMdiTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
     Private ReadOnly avt1, avt2, fa As Long
 
     Public Sub New()
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden")
         fa = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -40,61 +35,8 @@ Public Class MinaObjektMdiTests
         StartHelper.NyRad("Pantbrev", "Pantbrev-ID", "Hyresobjekt-ID", CLng(Värde("SELECT [Hyresobjekt-ID] FROM Avtal WHERE [Avtals-ID] = " & avt1)), "nr", "P-77", "Långivare-ID", bank, "From", "2026-02-01", "Tom", "____-__-__", "avitext", "Pantsättningsavgift", "SkapadNär", "2026-02-01 10:00")
         StartHelper.NyRad("Serviceavtal", "Savtal-ID", "Avtalstyp", "Städning", "Kontakt-ID", bank, "Fastigheter", CStr(fa), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "UppsägningsTid-ID", 1, "FörlängningsTid-ID", 1, "Belopp", 1200)
         StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1003", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 60000, "From", "1900-01-01", "Tom", "____-__-__")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
         DalrorioMDI.progsetting.visakontrollfråga = False
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f Is mdi Then f.Dispose()
-        Next
-        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
-
-    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
-        Return CType(StartHelper.Medlem(f, namn), T)
-    End Function
-
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
-        Return CType(f.Controls.Find(namn, True)(0), T)
-    End Function
-
-    ''' <summary>A step for a modal form of the type once shown: fill runs, then the named button is pressed.</summary>
-    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
-        Return Function(f As Form)
-                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
-                   fyll(f)
-                   M(Of Button)(f, knapp).PerformClick()
-                   Return True
-               End Function
-    End Function
-
-    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
-        Dim slut As Date = Now.AddSeconds(20)
-        Do Until villkor() OrElse Now > slut
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
     End Sub
 
     Private Function MinaObjekt() As frm_minaobjekt
@@ -123,33 +65,6 @@ Public Class MinaObjektMdiTests
         Next
         Return l
     End Function
-
-    ''' <summary>
-    ''' A modal form of type T opened by start (as the program opens it); steg runs on it while it is shown,
-    ''' then it is closed. A failure in steg is thrown here.
-    ''' </summary>
-    Private Shared Sub IDialog(Of T As Form)(ByVal start As Action, ByVal steg As Action(Of T))
-        Dim fel As Exception = Nothing
-        Dim klar As Boolean = False
-        Dim svar As StartDialogsvar = Nothing
-        svar = New StartDialogsvar(Function(f As Form)
-                                       If Not TypeOf f Is T OrElse Not f.Visible Then Return False
-                                       svar.Dispose()
-                                       Try
-                                           steg(CType(f, T))
-                                       Catch ex As Exception
-                                           fel = ex
-                                       End Try
-                                       If f.Visible Then f.Close()
-                                       klar = True
-                                       Return True
-                                   End Function)
-        Using svar
-            start()
-        End Using
-        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
-        Assert.True(klar)
-    End Sub
 
     ''' <summary>Notices for the month of next year for both agreements, through the toolbar's notice wizard (its print dialog cancelled).</summary>
     Private Sub Avisera(ByVal månad As Integer, Optional ByVal antal As Integer = 2, Optional ByVal efter As Func(Of Form, Boolean) = Nothing)

@@ -86,10 +86,44 @@ Public MustInherit Class MdiTest
                    ' Not before the dialog's modal loop runs (Visible): closing it earlier disposes it under Mono.
                    If Not TypeOf f Is T OrElse Not f.Visible Then Return False
                    fyll(f)
-                   If f.Controls.Find(knapp, True).Length > 0 Then Klick(f, knapp) Else StartDialogsvar.Klicka(f, knapp)
+                   ' The form's member of that name (some forms make their buttons without a Name), else the control so named.
+                   Dim b As Button = Nothing
+                   Try
+                       b = TryCast(StartHelper.Medlem(f, knapp), Button)
+                   Catch ex As NullReferenceException
+                   End Try
+                   If b Is Nothing AndAlso f.Controls.Find(knapp, True).Length > 0 Then b = K(Of Button)(f, knapp)
+                   If b IsNot Nothing Then b.PerformClick() Else StartDialogsvar.Klicka(f, knapp)
                    Return True
                End Function
     End Function
+
+    ''' <summary>
+    ''' A modal form of type T opened by start (as the program opens it); steg runs on it while it is shown,
+    ''' then it is closed. A failure in steg is thrown here.
+    ''' </summary>
+    Public Shared Sub IDialog(Of T As Form)(ByVal start As Action, ByVal steg As Action(Of T))
+        Dim fel As Exception = Nothing
+        Dim klar As Boolean = False
+        Dim svar As StartDialogsvar = Nothing
+        svar = New StartDialogsvar(Function(f As Form)
+                                       If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                                       svar.Dispose()
+                                       Try
+                                           steg(CType(f, T))
+                                       Catch ex As Exception
+                                           fel = ex
+                                       End Try
+                                       If f.Visible Then f.Close()
+                                       klar = True
+                                       Return True
+                                   End Function)
+        Using svar
+            start()
+        End Using
+        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
+        Xunit.Assert.True(klar)
+    End Sub
 
     ''' <summary>Waits (pumping messages) until the condition holds or 30 s have passed.</summary>
     Public Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
