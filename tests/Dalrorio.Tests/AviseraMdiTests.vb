@@ -12,38 +12,10 @@ Imports System.Net.Sockets
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class AviseraMdiTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private mdi As DalrorioMDI
     Private sökväg As String
     Private avt1, avt2 As Long
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f Is mdi Then f.Dispose()
-        Next
-        If mdi IsNot Nothing Then mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
-
-    Private Shared Function Knapp(ByVal f As Form, ByVal namn As String) As Button
-        Return CType(StartHelper.Medlem(f, namn), Button)
-    End Function
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
     Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False)
@@ -51,9 +23,7 @@ Public Class AviseraMdiTests
         ' A key for the housing-cooperative edition sets brf.
         DalrorioMDI.progsetting.brf = brf
         If skapaData Then
-            sökväg = StartHelper.NyDatabas(mapp)
-            DalrorioMDI.connobj = New ADODB.Connection
-            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            sökväg = StartHelper.ÖppnaNyDatabas(mapp)
             Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Plusgiro", "12345-6", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "epost", "info@bostad.test", "Brf", If(brf, -1, 0))
             Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
             Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -68,14 +38,8 @@ Public Class AviseraMdiTests
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt2, "Belopp", 74400, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
             ' The settings row as the settings dialog saves it: one joint journal, journals written later (from Kom ihåg).
             StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "KollaOCR", -1, "visakomihåg", -1, "antalpåminnankrav", 2)
-            DalrorioMDI.connobj.Close()
-            DalrorioMDI.connobj = Nothing
         End If
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
     ''' <summary>The program closed and started again on the same database (a restart).</summary>
@@ -123,15 +87,6 @@ Public Class AviseraMdiTests
         If fel IsNot Nothing Then Throw New Exception(fel.Message & " | " & String.Join("; ", visade), fel)
         Return visade
     End Function
-
-    ''' <summary>Waits (pumping messages) until the condition holds or 20 s have passed.</summary>
-    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
-        Dim slut As Date = Now.AddSeconds(20)
-        Do Until villkor() OrElse Now > slut
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
 
     Private Shared Function PdfText(ByVal fil As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & fil.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
@@ -202,10 +157,7 @@ Public Class AviseraMdiTests
     ' through frmEpostavisering in the SMTP sink of the settings.
     <Fact>
     Public Sub Epostavi_efter_omstart_når_smtp_sink()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         Dim utdata As New Text.StringBuilder
         Using sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             AddHandler sink.OutputDataReceived, Sub(o, e)

@@ -10,46 +10,10 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class AviseringsfilerTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
     Private ReadOnly kopior As String = Path.Combine(mapp, "PellaTro")
-    Private mdi As DalrorioMDI
     Private ägid, agavt, efavt, evaid As Long
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f Is mdi Then f.Dispose()
-        Next
-        If mdi IsNot Nothing Then mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
-
-    Private Shared Function Knapp(ByVal f As Object, ByVal namn As String) As Button
-        Return CType(StartHelper.Medlem(f, namn), Button)
-    End Function
-
-    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
-        Dim slut As Date = Now.AddSeconds(30)
-        Do Until villkor() OrElse Now > slut
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
 
     ''' <summary>
     ''' The database as the program stores it: the owner (Autogiro customer number, BGC-Invoice agreement,
@@ -61,9 +25,7 @@ Public Class AviseringsfilerTests
         ' Licence-derived, as a key with the e-invoice module for PellaTro AB would set them.
         DalrorioMDI.progsetting.company = "PellaTro AB"
         DalrorioMDI.progsetting.efaktura = True
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Directory.CreateDirectory(kopior)
         ägid = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden",
                                "KundnrAG", "4711", "bgcinvoice_avtalsbgnummer", "5050-1055", "bgcinvoice_avtalsorgnummer", "556000-0001", "calberiokatalog", kopior)
@@ -76,13 +38,7 @@ Public Class AviseringsfilerTests
         StartHelper.NyRad("Autogiro", "", "Hyresgäst-ID", evaid, "betnr", "1001", "clearing", "8327", "konto", "1234567", "sekel", "19", "Betaldag", 28, "Medgivandeskickat", "2026-01-01", "Makuleringskickat", "____-__-__")
         agavt = Avtal(fa, adr, "Lgh 1001", evaid, "A-1", "ag", 96000, "SOLRANIA", evaid)
         efavt = Avtal(fa, adr, "Lgh 1002", per, "A-2", "bgocr", 60000, "betalamedefaktura", -1)
-        DalrorioMDI.connobj.Close()
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi), String.Join("; ", svar.Visade))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
         DalrorioMDI.progsetting.visakontrollfråga = False
     End Sub
 

@@ -46,26 +46,7 @@ Public Class DalrorioRegisterTests
     End Sub
 
     Friend Shared Sub IMeny(ByVal mdi As DalrorioMDI, ByVal meny As String, ByVal steg As Action(Of Skapa))
-        Dim fel As Exception = Nothing
-        Dim klar As Boolean = False
-        Dim svar As StartDialogsvar = Nothing
-        svar = New StartDialogsvar(Function(f As Form)
-                                       If Not TypeOf f Is Skapa Then Return False
-                                       svar.Dispose()
-                                       Try
-                                           steg(CType(f, Skapa))
-                                       Catch ex As Exception
-                                           fel = ex
-                                       End Try
-                                       If f.Visible Then f.Close()
-                                       klar = True
-                                       Return True
-                                   End Function)
-        Using svar
-            CType(StartHelper.Medlem(mdi, meny), MenuItem).PerformClick()
-        End Using
-        If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
-        Assert.True(klar)
+        IDialog(Of Skapa)(Sub() CType(StartHelper.Medlem(mdi, meny), MenuItem).PerformClick(), steg)
     End Sub
 
     <Fact>

@@ -11,35 +11,11 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class HyresforandringTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private mdi As DalrorioMDI
     Private ReadOnly avtid(1), hoid(1) As Long
     Private äg, fa, adr As Long
     Private Shared ReadOnly Hyror() As Double = {96000, 120000}
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f Is mdi Then f.Dispose()
-        Next
-        If mdi IsNot Nothing Then mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
 
     Private Shared Function Rad(ByVal tabell As String, ByVal idfält As String, ByVal ParamArray värden() As Object) As Long
         Return StartHelper.NyRad(tabell, idfält, värden)
@@ -52,9 +28,7 @@ Public Class HyresforandringTests
     ''' </summary>
     Private Sub Starta(Optional ByVal tillägg As Action(Of Integer) = Nothing, Optional ByVal brf As Boolean = False)
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         äg = Rad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Test", "Orgnummer", "556000-0001", "Bankgiro", "5050-1055", "Adress", "Box 1", "Postnr", "111 11", "Ort", "Staden", "Brf", If(brf, -1, 0))
         fa = Rad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055", "Kst", "10")
         adr = Rad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -68,19 +42,9 @@ Public Class HyresforandringTests
             If brf Then Rad("BRFÄgare", "", "Hyresobjekt-ID", hoid(i), "Hyresgäst-ID", hg, "Andel", 100, "From", "2026-01-01", "Tom", "____-__-__")
             If tillägg IsNot Nothing Then tillägg(i)
         Next
-        DalrorioMDI.connobj.Close()
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
         DalrorioMDI.progsetting.visakontrollfråga = False
     End Sub
-
-    Private Shared Function Knapp(ByVal f As Form, ByVal namn As String) As Button
-        Return CType(StartHelper.Medlem(f, namn), Button)
-    End Function
 
     Private Shared Function Lista(ByVal f As Form, ByVal namn As String) As ListView
         Return CType(StartHelper.Medlem(f, namn), ListView)

@@ -12,18 +12,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class TekniskForvaltningTests
-    Implements IDisposable
-
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
+    Inherits MdiTest
 
     ''' <summary>An owner, property with address, a let object (contract 96 000 kr), a contractor with e-mail, KPI 2019-2020 and a planned action; the program started on it.</summary>
     Public Sub New()
         StartHelper.GiltigLicens(1)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Verkstan", "Orgnummer", "769600-0001", "Bankgiro", "111-1111")
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Smedjan 1", "Fastighetsnamn", "Smedjan")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Smedgatan 2", "Postnr", "111 22", "Ort", "Staden")
@@ -40,51 +34,8 @@ Public Class TekniskForvaltningTests
         ' The settings row as the settings dialog saves it: mail by SMTP (server set by Sink), the residents' portal's manager number.
         StartHelper.NyRad("Settings", "", "epostval", 0, "smtp_default", 0, "boendeportal_användarnamn", "5", "boendeportal_lösenord", "hemligt")
         StartHelper.NyRad("PlaneradeÅtgärder", "", "Planåtg-ID", 1, "Hyresobjekt-ID", ho, "Kod-ID", kod, "Intervall-ID", 5, "caKostnad", 1200, "Senastutförd", "2024-05-01", "Notering", "Filter FTX")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If DalrorioMDI.frmMinaObjekt IsNot Nothing Then DalrorioMDI.frmMinaObjekt.Dispose()
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
-    End Sub
-
-    Private Shared Function Värde(ByVal sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        Dim v As Object = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-        Return v
-    End Function
-
-    Private Shared Function M(Of T)(ByVal f As Object, ByVal namn As String) As T
-        Return CType(StartHelper.Medlem(f, namn), T)
-    End Function
-
-    Private Shared Function K(Of T As Control)(ByVal f As Control, ByVal namn As String) As T
-        Return CType(f.Controls.Find(namn, True)(0), T)
-    End Function
-
-    ''' <summary>A step for a shown modal form of type T: fill runs, then the named button (by name or text) is pressed.</summary>
-    Private Shared Function Dialog(Of T As Form)(ByVal fyll As Action(Of Form), ByVal knapp As String) As Func(Of Form, Boolean)
-        Return Function(f As Form)
-                   If Not TypeOf f Is T OrElse Not f.Visible Then Return False
-                   fyll(f)
-                   Dim b() As Control = f.Controls.Find(knapp, True)
-                   If b.Length > 0 Then CType(b(0), Button).PerformClick() Else StartDialogsvar.Klicka(f, knapp)
-                   Return True
-               End Function
-    End Function
 
     ''' <summary>Mina objekt from the MDI's menu, with the let object chosen and the named tab shown.</summary>
     Private Function MinaObjekt(ByVal flik As String) As frm_minaobjekt
@@ -99,10 +50,7 @@ Public Class TekniskForvaltningTests
 
     ''' <summary>A local SMTP sink (aiosmtpd) on a free port, named in the Settings row as the settings dialog stores it; its output is collected.</summary>
     Private Function Sink(ByVal utdata As Text.StringBuilder) As Process
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         Dim p As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         AddHandler p.OutputDataReceived, Sub(o, e)
                                              SyncLock utdata
@@ -123,14 +71,6 @@ Public Class TekniskForvaltningTests
                                                    If K(Of Control)(f, "txtSubject").Text = "" Then K(Of Control)(f, "txtSubject").Text = "Felanmälan"
                                                End Sub, "Button3")
     End Function
-
-    Private Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
-        Dim tills As Date = Now.AddSeconds(15)
-        While Not villkor() AndAlso Now < tills
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        End While
-    End Sub
 
     ' Issue 42.1/42.2: a fault made from the TF tab is saved and mailed to the contractor with its PDF;
     ' it is listed, printed (preview) and mailed again from the list.
@@ -352,10 +292,7 @@ Public Class TekniskForvaltningTests
         Do Until File.Exists(Path.Combine(root, "stubs", "SqlServerStandIn", "server.py"))
             root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         Dim gammal As String = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "")
         Dim argument As String = """" & Path.Combine(root, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """"
         Using server As Process = Process.Start(New ProcessStartInfo("python3", argument) With {.UseShellExecute = False})
