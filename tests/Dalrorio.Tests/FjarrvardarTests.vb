@@ -13,15 +13,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class FjarrvardarTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
     Private ReadOnly gammalKpi As String = GetSetting("Dalrorio", "KPI", "Tjänst", "")
-    Private ReadOnly mapp As String = NewTempFolder()
     Private ReadOnly sökväg As String
     Private ReadOnly webbserver As Process
     Private ReadOnly url As String
-    Private mdi As DalrorioMDI
     Private ek, asp As Long
 
     Public Sub New()
@@ -36,9 +33,7 @@ Public Class FjarrvardarTests
         Environment.SetEnvironmentVariable("FORTNOX_URL", url)
 
         StartHelper.GiltigLicens(1)
-        sökväg = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        sökväg = StartHelper.ÖppnaNyDatabas(mapp)
         ek = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Ek", "Orgnummer", "556000-0001", "fortnoxtoken", "tok-ek")
         asp = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Fastighets AB Asp", "Orgnummer", "556000-0002", "fortnoxtoken", "tok-asp")
         Sie(ek, "2026-11-01", "12", "1510", 8000, 0) : Sie(ek, "2026-11-01", "12", "3011", 0, 8000)
@@ -49,30 +44,13 @@ Public Class FjarrvardarTests
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f Is mdi Then f.Dispose()
-        Next
-        If mdi IsNot Nothing Then mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         webbserver.Kill()
         webbserver.WaitForExit()
         Environment.SetEnvironmentVariable("FORTNOX_URL", Nothing)
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
         SaveSetting("Dalrorio", "KPI", "Tjänst", gammalKpi)
     End Sub
-
-    Private Shared Function LedigPort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
 
     ''' <summary>A journal row as the journals write it into SIE.</summary>
     Private Shared Sub Sie(ägid As Long, datum As String, journal As String, konto As String, debet As Double, kredit As Double)
@@ -83,10 +61,7 @@ Public Class FjarrvardarTests
     Private Sub Starta(Optional licens As Action(Of cl_skapa.progsettings) = Nothing)
         StartHelper.GiltigLicens(1)
         If licens IsNot Nothing Then licens(DalrorioMDI.progsetting)
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
     Private Shared Function Värden(sql As String) As String

@@ -102,7 +102,7 @@ Public Class StartHelper
 
     ''' <summary>The test's connobj closed, the database named in databassökväg, a new MDI started on it (Starta must pass).</summary>
     Public Shared Function StartaPå(ByVal sökväg As String) As DalrorioMDI
-        If DalrorioMDI.connobj IsNot Nothing Then DalrorioMDI.connobj.Close()
+        If DalrorioMDI.connobj IsNot Nothing AndAlso DalrorioMDI.connobj.State = 1 Then DalrorioMDI.connobj.Close()
         DalrorioMDI.connobj = Nothing
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         Dim mdi As DalrorioMDI = NyMDI()
