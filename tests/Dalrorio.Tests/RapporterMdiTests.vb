@@ -13,20 +13,15 @@ Imports Xunit
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class RapporterMdiTests
-    Implements IDisposable
+    Inherits MdiTest
 
-    Private ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
-    Private ReadOnly mapp As String = NewTempFolder()
-    Private ReadOnly mdi As DalrorioMDI
     Private ReadOnly öppnade As New List(Of Form)
     Private portalprocess As Process
 
     Public Sub New()
         StartHelper.GiltigLicens(1)
         DalrorioMDI.progsetting.hartf = True   ' a key with technical management (the TF reports)
-        Dim sökväg As String = StartHelper.NyDatabas(mapp)
-        DalrorioMDI.connobj = New ADODB.Connection
-        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
         Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Bostads AB Rapport", "Orgnummer", "556000-0001", "epost", "styrelsen@test.local")
         Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Kvarnen 1", "Fastighetsnamn", "Kvarnen")
         Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
@@ -37,8 +32,6 @@ Public Class RapporterMdiTests
         StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
-        DalrorioMDI.connobj.Close()
-        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
         ' The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
@@ -52,24 +45,15 @@ Public Class RapporterMdiTests
                 File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
             Next
         Next
-        mdi = StartHelper.NyMDI()
-        Using svar As New StartDialogsvar()
-            Assert.True(StartHelper.Starta(mdi))
-        End Using
+        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         If portalprocess IsNot Nothing AndAlso Not portalprocess.HasExited Then portalprocess.Kill()
         For Each f As Form In öppnade
             f.Dispose()
         Next
-        mdi.Dispose()
-        Try
-            DalrorioMDI.connobj.Close()
-        Catch
-        End Try
-        DalrorioMDI.connobj = Nothing
-        SaveSetting("Dalrorio", "Databas", "databassökväg", gammalSökväg)
+        MyBase.Dispose()
     End Sub
 
     Private Shared Function Del(Of T)(ByVal o As Object, ByVal namn As String) As T
@@ -344,7 +328,7 @@ Public Class RapporterMdiTests
     ''' </summary>
     Private Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String)) As Integer
         DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
-        Dim port As Integer = FriPort()
+        Dim port As Integer = LedigPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
         Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Dim mottaget As New System.Text.StringBuilder
@@ -406,7 +390,7 @@ Public Class RapporterMdiTests
         Do Until File.Exists(Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim port As Integer = FriPort()
+        Dim port As Integer = LedigPort()
         portalprocess = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py") & """ " & port & " """ & Path.Combine(mapp, "portal.db") & """") With {.UseShellExecute = False})
         WaitForPort(port)
         Using c As New System.Data.SqlClient.SqlConnection("server=127.0.0.1," & port & ";uid=test;pwd=test;database=garlalio")
@@ -468,14 +452,6 @@ Public Class RapporterMdiTests
             SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", förra)
         End Try
     End Sub
-
-    Private Shared Function FriPort() As Integer
-        Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
 
     Private Shared Function Klick(ByVal f As Form, ByVal namn As String) As Boolean
         Del(Of Button)(f, namn).PerformClick()
