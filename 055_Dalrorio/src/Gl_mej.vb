@@ -1500,7 +1500,7 @@ Partial Public Class frmGlömej
                                 ' skipped.
                                 If db_bp Is Nothing Then
                                     db_bp = New SqlConnection
-                                    db_bp.ConnectionString = "server=dbserver.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=YOUR_DB_USER;pwd=YOUR_DB_PASSWORD;database=Boendeportal"
+                                    db_bp.ConnectionString = "server=" & Värd("DALRORIO_DATAHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=YOUR_DB_USER;pwd=YOUR_DB_PASSWORD;database=Boendeportal"
                                     db_bp.Open()
                                 End If
                             Catch ex As Exception

@@ -257,7 +257,7 @@ Partial Public Class frmGlömej
                 Try
                     If myConn Is Nothing Then
                         myConn = New SqlConnection()
-                        myConn.ConnectionString = "server=db.example;PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<användare>;pwd=<lösenord>;database=Boendeportal"
+                        myConn.ConnectionString = "server=" & Värd("DALRORIO_DATAHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=<användare>;pwd=<lösenord>;database=Boendeportal"
                         myConn.Open()
                     End If
                 Catch ex As Exception

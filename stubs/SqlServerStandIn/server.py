@@ -15,8 +15,9 @@ COLLATION = bytes([0x09, 0x04, 0xD0, 0x00, 0x34])  # Latin1_General_CI_AS
 
 def sql_for_sqlite(sql):
     """The T-SQL forms SQLite lacks: schema-qualified table names (dbo., garlalio. ...), DELETE without FROM,
-    TOP n, GETDATE()."""
+    TOP n, GETDATE(); columns named with their schema (dbo.table.column)."""
     sql = re.sub(r"(?i)\b(FROM|JOIN|INTO|UPDATE|DELETE|TABLE)(\s+)(?:\[?\w+\]?)\.(?=[\[\w])", r"\1\2", sql)
+    sql = re.sub(r"(?i)\bdbo\.(?=\[?\w+\]?\.)", "", sql)
     sql = re.sub(r"(?i)^(\s*DELETE)(\s+)(?!FROM\b)", r"\1 FROM\2", sql)
     m = re.match(r"(?is)^(\s*SELECT\s+(?:DISTINCT\s+)?)TOP\s*\(?\s*(\d+)\s*\)?\s+(.*?)(;?\s*)$", sql)
     if m:

@@ -457,4 +457,60 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' Kom ihåg, "Uppdaterade uppgifter från boende": the admin picker lists the tenants of this
+    ' manager who changed their details on the residents' portal (DALRORIO_DATAHOST, the SQL Server
+    ' stand-in); Stäng copies them into Hyresgäster and clears the portal's flag.
+    <Fact>
+    Public Sub Komihåg_uppdaterar_boende_från_boendeportalen()
+        Dim sqlport As Integer = LedigPort()
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_DATAHOST", "127.0.0.1," & sqlport)
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            Dim anna As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Anna Ek", "epost", "anna@gammal.se", "Mobil", "")
+            Dim bo As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Bo Asp", "epost", "bo@gammal.se", "Mobil", "")
+            ' The settings row with the portal's manager number, as the settings dialog saves it.
+            StartHelper.NyRad("Settings", "", "boendeportal_användarnamn", "501", "boendeportal_lösenord", "hemligt")
+            DalrorioMDI.connobj.Close()
+            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal")
+                c.Open()
+                For Each s As String In {"CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(20), Lösenord nvarchar(20))",
+                                         "CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, FörvID int)",
+                                         "CREATE TABLE Boendeportal_Hyresgäster (HGID int, [Kund-ID] int, [Hyresgäst-ID] int, Namn nvarchar(50), Personnummer nvarchar(13), Attention nvarchar(50), Telefon_hem nvarchar(20), Telefon_arbete nvarchar(20), Mobil nvarchar(20), epost nvarchar(50), Telefax nvarchar(20), UppdateradAvHG int, UppdateradAvHGNär nvarchar(20))",
+                                         "INSERT INTO Boendeportal_Förvaltare VALUES (3, '501', 'hemligt'), (4, '502', 'annat')",
+                                         "INSERT INTO Boendeportal_Kunder VALUES (10, 3), (11, 4)",
+                                         "INSERT INTO Boendeportal_Hyresgäster VALUES (900, 10, " & anna & ", 'Anna Ek', '', '', '08-111', '08-222', '070-333', 'anna@ny.se', '', -1, '2026-11-30'), (901, 11, " & bo & ", 'Bo Asp', '', '', '1', '2', '3', 'bo@ny.se', '', -1, '2026-11-30')"}
+                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+                Next
+            End Using
+            Starta(Sub(p) p.boendeportal = True)
+            Dim f As frmGlömej
+            Using svar As New StartDialogsvar()
+                CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+                f = Application.OpenForms.OfType(Of frmGlömej)().First()
+                Assert.Empty(svar.Visade)
+            End Using
+            Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
+            träd.SelectedNode = träd.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Uppdaterade uppgifter från boende" AndAlso n.ImageIndex = 0)
+            Dim listade As New List(Of String)
+            Using svar As New StartDialogsvar(
+                    Dialog(Of frmVäljBoendeportaladmin)(Sub(w) listade.AddRange(CType(StartHelper.Medlem(w, "ListView1"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)), "Stäng"),
+                    StartDialogsvar.Meddelande("Klart", "OK"))
+                f.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {träd, EventArgs.Empty})
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Assert.Equal({"Anna Ek"}, listade)
+            Assert.Equal("anna@ny.se 08-111 070-333; bo@gammal.se  ", Värden("SELECT epost, Telefon_hem, Mobil FROM Hyresgäster ORDER BY [Hyresgäst-ID]"))
+            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal")
+                c.Open()
+                Assert.Equal(0L, CLng(New SqlClient.SqlCommand("SELECT UppdateradAvHG FROM Boendeportal_Hyresgäster WHERE HGID = 900", c).ExecuteScalar()))
+                Assert.Equal(-1L, CLng(New SqlClient.SqlCommand("SELECT UppdateradAvHG FROM Boendeportal_Hyresgäster WHERE HGID = 901", c).ExecuteScalar()))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_DATAHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
