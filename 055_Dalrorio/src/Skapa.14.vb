@@ -125,7 +125,7 @@ Partial Public Class Skapa
                             ' Single quotes are doubled so the code text can be placed in the SQL
                             ' literal. SkapadAv is 0 when no user is logged in. If the insert
                             ' fails, kod stays Nothing.
-                            If UtförSQLUttryck("INSERT INTO Åtgärdskoder (Namn, Beskrivning, SkapadNär, SkapadAv) VALUES ('" & Replace(CStr(rs2.Item("Åtgärdskod")), "'", "''") & "', '', '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', " & användarid & ")") Then
+                            If DalrorioMDI.UtförSQLUttryck("INSERT INTO Åtgärdskoder (Namn, Beskrivning, SkapadNär, SkapadAv) VALUES ('" & Replace(CStr(rs2.Item("Åtgärdskod")), "'", "''") & "', '', '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', " & användarid & ")") Then
                                 ' Called before the lookup by text so that the inserted code can
                                 ' be found in Database_planåtgkodcoll.
                                 LäsÅtgärdskoder()
@@ -150,7 +150,7 @@ Partial Public Class Skapa
                         If rs2.Item("Ansvarig") <> "" Then
                             'Vilken user är det?
                             For Each user As cl_skapa.user In Database_Usercol
-                                If user.Namn = rs2.Item("") Then
+                                If user.Namn = rs2.Item("Ansvarig") Then
                                     åtg.användare = user
                                     Exit For
                                 End If
@@ -223,7 +223,7 @@ Partial Public Class Skapa
                             End If
 
                             If rs2("Åtgärdskod") <> "" Then
-                                If UtförSQLUttryck("INSERT INTO Åtgärdskoder (Namn, Beskrivning, SkapadNär, SkapadAv) VALUES ('" & Replace(CStr(rs2.Item("Åtgärdskod")), "'", "''") & "', '', '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', " & användarid & ")") Then
+                                If DalrorioMDI.UtförSQLUttryck("INSERT INTO Åtgärdskoder (Namn, Beskrivning, SkapadNär, SkapadAv) VALUES ('" & Replace(CStr(rs2.Item("Åtgärdskod")), "'", "''") & "', '', '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', " & användarid & ")") Then
                                     LäsÅtgärdskoder()
                                     åtg.kod = Database_planåtgkodcoll.GetObjektFromKod(rs2.Item("Åtgärdskod"))
                                 End If
@@ -354,7 +354,7 @@ Partial Public Class Skapa
                         If rs2.Item("Ansvarig") <> "" Then
                             'Vilken user är det?
                             For Each user As cl_skapa.user In Database_Usercol
-                                If user.Namn = rs2.Item("") Then
+                                If user.Namn = rs2.Item("Ansvarig") Then
                                     fel.Ansvarig_User = user
                                     Exit For
                                 End If

@@ -676,6 +676,8 @@ Partial Public Class Skapa
         Me.ListView9.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader41, Me.ColumnHeader42, Me.ColumnHeader43, Me.ColumnHeader44, Me.ColumnHeader45})
         Me.ListView11.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader46, Me.ColumnHeader47})
         Me.ListView12.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader48, Me.ColumnHeader49, Me.ColumnHeader52, Me.ColumnHeader53, Me.ColumnHeader54})
+        ' The fetch puts actions in groups 0-1 and fault reports in 2-3 (from the mobile server or not).
+        Me.ListView12.Groups.AddRange(New ListViewGroup() {New ListViewGroup("Åtgärder från mobilen"), New ListViewGroup("Åtgärder"), New ListViewGroup("Felanmälningar från mobilen"), New ListViewGroup("Felanmälningar")})
         Me.ListView15.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader56})
         Me.ListView14.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader55})
         Me.ListView17.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader58})

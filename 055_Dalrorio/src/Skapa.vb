@@ -101,6 +101,23 @@ Partial Public Class Skapa
     ''' </summary>
     Dim testconn As SqlConnection
 
+    ''' <summary>
+    ''' A statement on the mobile data server (testconn, opened when none is), as the export agent's
+    ''' (011) does; False when it fails. The mobile steps keep their Mobilinfo tables up to date with it.
+    ''' </summary>
+    Private Function UtförSQLUttryck(ByVal uttryck As String) As Boolean
+        Try
+            If testconn Is Nothing Then
+                testconn = New SqlConnection("Data Source=" & Mobilvärd() & ";MultipleActiveResultSets=True;Password=<password>;User ID=<user>;Initial Catalog=mobildata")
+                testconn.Open()
+            End If
+            Call New SqlCommand(uttryck, testconn).ExecuteNonQuery()
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
 #End Region
 
     ''' <summary>

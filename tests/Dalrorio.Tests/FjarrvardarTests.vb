@@ -513,4 +513,69 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' Mobil information > Hämta från mobilen: the action made on a phone for this customer on the
+    ' mobile data server (DALRORIO_MOBILHOST, the SQL Server stand-in) is listed, Nästa saves it
+    ' in Åtgärder on its object and clears its flags on the server, linking the saved action.
+    <Fact>
+    Public Sub Mobil_hämtar_åtgärd_från_mobilservern_och_sparar_den()
+        Dim sqlport As Integer = LedigPort()
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Dim mobil As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=mobildata"
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ek, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Kst", "10")
+            Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+            ' The settings row with the mobile customer, as Skapa's mobile settings step saves it.
+            StartHelper.NyRad("Settings", "", "mobilinfo_kundid", 77, "mobilinfo_användarnamn", "mob", "mobilinfo_lösenord", "hemligt")
+            DalrorioMDI.connobj.Close()
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                For Each s As String In {"CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77), (78)",
+                                         "CREATE TABLE Mobilinfo_Åtgärder ([Åtg-ID] int, [Kund-ID] int, [Åtgärds-ID] int, [Hyresobjekt-ID] int, [Fastighets-ID] int, SkapadFrånMobil int, UppdateradIMobil int, [Kod-ID] int, Åtgärdskod nvarchar(20), Datum nvarchar(10), Beskrivning nvarchar(100), Utförd int, Ansvarig nvarchar(50))",
+                                         "INSERT INTO Mobilinfo_Åtgärder VALUES (41, 77, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-20', 'Byt packning i köket', 0, ''), (42, 78, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-21', 'Annan kund', 0, '')",
+                                         "CREATE TABLE Mobilinfo_Felanmälningar ([Fel-ID] int, [Kund-ID] int, SkapadFrånMobilinfo int, UppdateradIMobil int)",
+                                         "CREATE TABLE Mobilinfo_Bilder ([Bild-ID] int, [Kund-ID] int, [Åtg-ID] int, [Fel-ID] int, nybild int, bildnamn nvarchar(50), Sökväg nvarchar(100))"}
+                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+                Next
+            End Using
+            Starta(Sub(p) p.harmobilaenheter = True)
+            Dim listade As New List(Of String)
+            Using svar As New StartDialogsvar(
+                    Function(w As Form)
+                        If Not TypeOf w Is Skapa OrElse Not w.Visible Then Return False
+                        CType(StartHelper.Medlem(w, "Button34"), Button).PerformClick()
+                        w.BeginInvoke(New Action(Sub() CType(StartHelper.Medlem(w, "Button35"), Button).PerformClick()))
+                        Return True
+                    End Function,
+                    StartDialogsvar.Meddelande("Felanmälningar", "OK"),
+                    Function(w As Form)
+                        If Not TypeOf w Is Skapa Then Return False
+                        listade.AddRange(CType(StartHelper.Medlem(w, "ListView12"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+                        CType(StartHelper.Medlem(w, "Button_Nästa"), Button).PerformClick()
+                        Return Stäng(w)
+                    End Function)
+                CType(StartHelper.Medlem(mdi, "Menu_dfmobil"), MenuItem).PerformClick()
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Assert.Equal({"Lgh 1001 Byt packning i köket"}, listade)
+            Dim åtgid As String = Värden("SELECT [Åtg-ID] FROM Åtgärder")
+            Assert.Equal(ho & " Byt packning i köket", Värden("SELECT ho, Beskrivning FROM Åtgärder"))
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT [Åtg-ID], SkapadFrånMobil, [Åtgärds-ID] FROM Mobilinfo_Åtgärder ORDER BY [Åtg-ID]", c).ExecuteReader()
+                    Dim rader As New List(Of String)
+                    While r.Read()
+                        rader.Add(String.Join(" ", r(0), r(1), r(2)))
+                    End While
+                    Assert.Equal({"41 0 " & åtgid, "42 -1 "}, rader)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
