@@ -159,13 +159,7 @@ Public Class AviseraMdiTests
     Public Sub Epostavi_efter_omstart_når_smtp_sink()
         Dim port As Integer = LedigPort()
         Dim utdata As New Text.StringBuilder
-        Using sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-            AddHandler sink.OutputDataReceived, Sub(o, e)
-                                                    SyncLock utdata
-                                                        utdata.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            sink.BeginOutputReadLine()
+        Using sink As Process = Smtpsink(port, utdata)
             Try
                 Starta()
                 DalrorioMDI.connobj.Execute("UPDATE Settings SET epostval = 0, smtp = '127.0.0.1', smtp_port = " & port & ", smtp_useaut = 0, SSL = 0, smtp_default = 0")

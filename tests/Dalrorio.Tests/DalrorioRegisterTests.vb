@@ -251,14 +251,6 @@ Public Class DalrorioRegisterTests
         Return DalrorioMDI.frmMinaObjekt
     End Function
 
-    Private Shared Function Rader(ByVal mo As frm_minaobjekt) As List(Of String)
-        Dim l As New List(Of String)
-        For r As Integer = 2 To M(Of FlexCell.Grid)(mo, "Grid1").Rows - 1
-            l.Add(M(Of FlexCell.Grid)(mo, "Grid1").Cell(r, 1).Text)
-        Next
-        Return l
-    End Function
-
     <Fact>
     Public Sub Mina_objekt_listar_filtrerar_och_visar_det_valda_objektet()
         Dim mo As frm_minaobjekt = MinaObjekt()

@@ -58,14 +58,6 @@ Public Class MinaObjektMdiTests
         Return mo
     End Function
 
-    Private Shared Function Rader(ByVal mo As frm_minaobjekt) As List(Of String)
-        Dim l As New List(Of String)
-        For r As Integer = 2 To M(Of FlexCell.Grid)(mo, "Grid1").Rows - 1
-            l.Add(M(Of FlexCell.Grid)(mo, "Grid1").Cell(r, 1).Text)
-        Next
-        Return l
-    End Function
-
     ''' <summary>Notices for the month of next year for both agreements, through the toolbar's notice wizard (its print dialog cancelled).</summary>
     Private Sub Avisera(ByVal månad As Integer, Optional ByVal antal As Integer = 2, Optional ByVal efter As Func(Of Form, Boolean) = Nothing)
         Dim period As String = (Today.Year + 1) & "-" & månad.ToString("00")

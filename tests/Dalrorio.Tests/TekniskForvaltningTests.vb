@@ -51,13 +51,7 @@ Public Class TekniskForvaltningTests
     ''' <summary>A local SMTP sink (aiosmtpd) on a free port, named in the Settings row as the settings dialog stores it; its output is collected.</summary>
     Private Function Sink(ByVal utdata As Text.StringBuilder) As Process
         Dim port As Integer = LedigPort()
-        Dim p As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        AddHandler p.OutputDataReceived, Sub(o, e)
-                                             SyncLock utdata
-                                                 utdata.AppendLine(e.Data)
-                                             End SyncLock
-                                         End Sub
-        p.BeginOutputReadLine()
+        Dim p As Process = Smtpsink(port, utdata)
         WaitForPort(port)
         DalrorioMDI.connobj.Execute("UPDATE Settings SET smtp = '127.0.0.1', smtp_port = '" & port & "'")
         Return p

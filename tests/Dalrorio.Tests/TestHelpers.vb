@@ -36,6 +36,18 @@ Public Module TestHelpers
         l.Stop()
         Return port
     End Function
+
+    ''' <summary>A local SMTP sink (aiosmtpd) on the port; what it receives is collected in utdata.</summary>
+    Public Function Smtpsink(ByVal port As Integer, ByVal utdata As System.Text.StringBuilder) As Process
+        Dim p As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        AddHandler p.OutputDataReceived, Sub(o, e)
+                                             SyncLock utdata
+                                                 utdata.AppendLine(e.Data)
+                                             End SyncLock
+                                         End Sub
+        p.BeginOutputReadLine()
+        Return p
+    End Function
 End Module
 
 ''' <summary>
@@ -124,6 +136,15 @@ Public MustInherit Class MdiTest
         If fel IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fel).Throw()
         Xunit.Assert.True(klar)
     End Sub
+
+    ''' <summary>The first column of Mina objekt's list (Grid1), its rows below the headings.</summary>
+    Public Shared Function Rader(ByVal mo As frm_minaobjekt) As List(Of String)
+        Dim l As New List(Of String)
+        For r As Integer = 2 To M(Of FlexCell.Grid)(mo, "Grid1").Rows - 1
+            l.Add(M(Of FlexCell.Grid)(mo, "Grid1").Cell(r, 1).Text)
+        Next
+        Return l
+    End Function
 
     ''' <summary>Waits (pumping messages) until the condition holds or 30 s have passed.</summary>
     Public Shared Sub Vänta(ByVal villkor As Func(Of Boolean))
