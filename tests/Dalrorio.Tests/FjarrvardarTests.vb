@@ -578,4 +578,100 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' Avisering (toolbar) for January next year, with the residents' portal: saving the notices
+    ' sends the notice of the owner with a portal customer (Bostads AB Ek) and its row to the
+    ' portal's database (DALRORIO_FILESHOST, the SQL Server stand-in); Asp's notice stays out.
+    <Fact>
+    Public Sub Avisering_skickar_ägarens_avi_till_boendeportalen()
+        Dim sqlport As Integer = LedigPort()
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_FILESHOST", "127.0.0.1," & sqlport)
+        Dim portal As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal"
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            ' The owners' bank details as the owner dialog saves them; Ek's portal customer as the settings' Boendeportal step stores it.
+            DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET Bankgiro = '5050-1055', Adress = 'Box 1', Postnr = '111 11', Ort = 'Staden'")
+            DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET har_boendeportal = -1, boendeportal_användarnamn = '601', boendeportal_lösenord = '59499' WHERE [Fastighetsägare-ID] = " & ek)
+            Dim avtal As New List(Of Long)
+            For Each äg As Long In {ek, asp}
+                Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", CStr(äg), "Fastighetsnamn", "Kvarnen " & äg, "Kst", "10")
+                Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+                Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 100" & äg, "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+                Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Hyresgäst " & äg, "Personnummer", "19700101-000" & äg)
+                avtal.Add(StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-" & äg, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1))
+                StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avtal.Last, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            Next
+            StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "visakomihåg", -1)
+            DalrorioMDI.connobj.Close()
+            Using c As New SqlClient.SqlConnection(portal)
+                c.Open()
+                For Each s As String In {"CREATE TABLE Boendeportal_Avtal (AvtalID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avtals-ID] int)",
+                                         "INSERT INTO Boendeportal_Avtal VALUES (5, '601', " & avtal(0) & "), (6, '602', " & avtal(1) & ")",
+                                         "CREATE TABLE Boendeportal_Avier (AviID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avi-ID] int, Avinummer nvarchar(20), Period nvarchar(20), [From] nvarchar(10), Tom nvarchar(10), Belopp float, Rest float, FFDatum nvarchar(10), Fullbetald nvarchar(10), OCR nvarchar(30), avimeddelande nvarchar(100), AvtalID int, bgpg nvarchar(20))",
+                                         "CREATE TABLE Boendeportal_Avirader (AviID int, Text nvarchar(100), Belopp float, [Kund-ID] nvarchar(20))"}
+                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+                Next
+            End Using
+            Starta(Sub(p) p.boendeportal = True)
+            DalrorioMDI.progsetting.visakontrollfråga = False
+            Dim visade As New List(Of String)
+            Dim tim As New Timer With {.Interval = 100}
+            AddHandler tim.Tick, Sub()
+                                     Dim f As Avisera = Application.OpenForms.OfType(Of Avisera)().FirstOrDefault()
+                                     If f Is Nothing OrElse Not f.Visible Then Exit Sub
+                                     tim.Stop()
+                                     ' Message boxes and other windows are noted and answered or closed; the wizard itself is left open.
+                                     Using svar As New StartDialogsvar(Function(x As Form)
+                                                                           If x IsNot f AndAlso x.GetType.Name <> "MessageBoxForm" Then
+                                                                               visade.Add("oväntad " & x.GetType.Name & ":" & x.Text)
+                                                                               x.DialogResult = DialogResult.Cancel
+                                                                               x.Close()
+                                                                           End If
+                                                                           Return False
+                                                                       End Function)
+                                         Dim nästa = Sub() CType(StartHelper.Medlem(f, "Button_Nästa"), Button).PerformClick()
+                                         nästa()
+                                         CType(StartHelper.Medlem(f, "AviÅr"), ComboBox).SelectedItem = CStr(Today.Year + 1)
+                                         CType(StartHelper.Medlem(f, "M1"), CheckBox).Checked = True
+                                         f.GetType.GetMethod("M1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(f, New Object() {StartHelper.Medlem(f, "M1"), EventArgs.Empty})
+                                         nästa()
+                                         For Each äg As DevComponents.AdvTree.Node In CType(StartHelper.Medlem(f, "AdvTree1"), DevComponents.AdvTree.AdvTree).Nodes
+                                             For Each ho As DevComponents.AdvTree.Node In äg.Nodes
+                                                 ho.Nodes(0).Checked = True
+                                             Next
+                                         Next
+                                         nästa() : nästa()
+                                         CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox).SelectedIndex = 0
+                                         nästa()
+                                         Dim slut As Date = Now.AddSeconds(20)
+                                         Do Until CType(StartHelper.Medlem(f, "ListView1"), ListView).Items.Count > 0 OrElse Now > slut
+                                             Application.DoEvents()
+                                         Loop
+                                         nästa()
+                                         visade.AddRange(svar.Visade)
+                                     End Using
+                                     f.Close()
+                                 End Sub
+            tim.Start()
+            CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick()
+            tim.Dispose()
+            ' Only the notices' print dialog came up (cancelled); no message.
+            Assert.Equal({"oväntad DialogForm:Print"}, visade)
+            Using c As New SqlClient.SqlConnection(portal)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT a.[Kund-ID], a.AvtalID, a.Avinummer, a.Belopp, r.Text, r.Belopp FROM Boendeportal_Avier a JOIN Boendeportal_Avirader r ON r.AviID = a.AviID", c).ExecuteReader()
+                    Dim rader As New List(Of String)
+                    While r.Read()
+                        rader.Add(String.Join(" ", r(0), r(1), r(2), r(3), r(4), r(5)))
+                    End While
+                    Assert.True(rader.SequenceEqual({"601 5 " & Värden("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avtal(0)) & " 8000 Hyra 8000"}), String.Join("; ", rader) & " | " & String.Join("; ", visade))
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_FILESHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
