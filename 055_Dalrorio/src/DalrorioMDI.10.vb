@@ -778,6 +778,7 @@ Partial Public Class DalrorioMDI
                         yf1.belopp = rs.Fields("Belopp").Value
                         yf1.debet = rs.Fields("debet").Value
                         yf1.kredit = rs.Fields("kredit").Value
+                        yf1.journal = rs.Fields("Journal").Value
                         yf1.beskrivning = rs.Fields("Beskrivning").Value
                         yf1.låstav = rs.Fields("Låstav").Value
                         yf1.skapadnär = rs.Fields("Skapadnär").Value

@@ -1140,6 +1140,29 @@ Partial Public Class DalrorioMDI
                 rs.MoveNext()
             Loop
             rs.Close()
+            ' Their capital contributions and outer fund, in date order, as LäsÄgare reads them.
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Kapitaltillskott ORDER BY Datum;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+                If egare IsNot Nothing AndAlso egare.brf = True Then
+                    If egare.kapitaltillskott Is Nothing Then egare.kapitaltillskott = New System.Collections.ArrayList
+                    egare.kapitaltillskott.Add(New kt With {.id = rs.Fields("KT-ID").Value, .datum = rs.Fields("Datum").Value, .belopp = rs.Fields("Belopp").Value, .låstav = rs.Fields("Låstav").Value, .skapadnär = rs.Fields("Skapadnär").Value, .skapadav = rs.Fields("Skapadav").Value})
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Yttrefond ORDER BY Datum;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+                If egare IsNot Nothing AndAlso egare.brf = True Then
+                    If egare.yttrefond Is Nothing Then egare.yttrefond = New System.Collections.ArrayList
+                    egare.yttrefond.Add(New yf With {.id = rs.Fields("YF-ID").Value, .datum = rs.Fields("Datum").Value, .belopp = rs.Fields("Belopp").Value, .debet = rs.Fields("debet").Value, .kredit = rs.Fields("kredit").Value, .beskrivning = rs.Fields("Beskrivning").Value, .journal = rs.Fields("Journal").Value, .låstav = rs.Fields("Låstav").Value, .skapadnär = rs.Fields("Skapadnär").Value, .skapadav = rs.Fields("Skapadav").Value})
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
         End If
         ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
         Dim pkcoll As New portalkundcoll

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' What the start's loader (LäsAllt, LäsBestånd) fills that a later screen reads, behind the
 ''' licence check: the managers' portal users (Förvaltarportalen) and an association's board
-''' (frmBRF's Styrelse), each seeded as the program stores it, read after a start.
+''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond), each seeded as the program stores it, read after a start.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class StartLaddningTests
@@ -113,5 +113,54 @@ Public Class StartLaddningTests
             Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
         End Using
         Assert.Equal({"Stina Ordförande Ordförande 070-111 stina@eken.test"}, styrelse)
+    End Sub
+
+    ' The same card's Kapitaltillskott and Yttre fond tabs: they list the contributions and fund rows
+    ' stored in an earlier session (rows as kt.Save and yf.Save write them, the first fund row stamped
+    ' by the Yttrefond journal), and the stamped row stays locked against edits after a start.
+    <Fact>
+    Public Sub Föreningskortet_visar_lagrade_kapitaltillskott_och_yttrefond_efter_start()
+        Lagrad("Kapitaltillskott", "Fastighetsägare-ID", ek, "Datum", "2026-03-01", "Belopp", 25000, "SkapadAv", 0, "SkapadNär", "2026-03-01 10:00", "LåstAv", 0)
+        Lagrad("Yttrefond", "YF-ID", 1, "Fastighetsägare-ID", ek, "Datum", "2026-06-30", "Belopp", -12000, "Beskrivning", "Takrenovering", "debet", "2090", "kredit", "1930", "Journal", 0, "SkapadAv", 0, "SkapadNär", "2026-06-30 10:00", "LåstAv", 0)
+        Lagrad("Yttrefond", "YF-ID", 2, "Fastighetsägare-ID", ek, "Datum", "2026-01-15", "Belopp", 50000, "Beskrivning", "Avsättning", "debet", "2090", "kredit", "1930", "Journal", 3, "SkapadAv", 0, "SkapadNär", "2026-01-15 10:00", "LåstAv", 0)
+        Starta(Sub(p) p.brf = True)
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "Brf"), TabPage)
+        Application.DoEvents()
+        Dim rader As New List(Of String)
+        Dim lista = Function(f As Form, flik As String, lv As String) As ListView
+                        CType(f.Controls.Find("TabControl1", True)(0), TabControl).SelectedTab = CType(f.Controls.Find(flik, True)(0), TabPage)
+                        Dim l As ListView = CType(f.Controls.Find(lv, True)(0), ListView)
+                        rader.AddRange(l.Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text)).Trim()))
+                        Return l
+                    End Function
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              lista(f, "TabPage3", "ListView2")
+                                              Dim stämplad = lista(f, "TabPage4", "ListView3").Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = "2026-01-15")
+                                              If stämplad Is Nothing Then f.Close() : Return True
+                                              stämplad.Selected = True
+                                              f.BeginInvoke(Sub() CType(f.Controls.Find("Btn_ändraytt", True)(0), Button).PerformClick())
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If TypeOf f Is cl_skapa.frmBRF Then Return False
+                                              If Not (f.GetType.Name = "MessageBoxForm" AndAlso StartDialogsvar.Klicka(f, "OK")) Then f.Close()
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF Then Return False
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mo, "Button37"), Button).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            Assert.Contains("MessageBoxForm:Ändra", svar.Visade)
+        End Using
+        Assert.Equal({"2026-03-01 " & Format(25000, "##,##0") & " kr", "2026-01-15 " & Format(50000, "##,##0") & " kr Avsättning",
+                      "2026-06-30 " & Format(-12000, "##,##0") & " kr Takrenovering", "", "Summa: " & Format(38000, "##,##0") & " kr"}, rader.ToArray())
     End Sub
 End Class
