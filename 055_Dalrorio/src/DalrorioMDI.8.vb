@@ -1164,6 +1164,20 @@ Partial Public Class DalrorioMDI
             Loop
             rs.Close()
         End If
+        ' The owners' notice footers (Sidfot), as LäsÄgare reads them; an owner without one keeps none.
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Sidfot;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+            If egare IsNot Nothing Then
+                egare.sidfot = New sidfot With {.ägare = egare, .namn = egare.Namn, .adress = egare.Adress, .postnr = egare.Postnr, .ort = egare.Ort}
+                egare.sidfot.fält_1 = rs.Fields("fält_1").Value : egare.sidfot.fält_2 = rs.Fields("fält_2").Value : egare.sidfot.fält_3 = rs.Fields("fält_3").Value
+                egare.sidfot.fält_4 = rs.Fields("fält_4").Value : egare.sidfot.fält_5 = rs.Fields("fält_5").Value : egare.sidfot.fält_6 = rs.Fields("fält_6").Value
+                egare.sidfot.fält_7 = rs.Fields("fält_7").Value : egare.sidfot.fält_8 = rs.Fields("fält_8").Value : egare.sidfot.fält_9 = rs.Fields("fält_9").Value
+            End If
+            rs.MoveNext()
+        Loop
+        rs.Close()
         ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
         Dim pkcoll As New portalkundcoll
         rs = New ADODB.Recordset

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' What the start's loader (LäsAllt, LäsBestånd) fills that a later screen reads, behind the
 ''' licence check: the managers' portal users (Förvaltarportalen) and an association's board
-''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond), each seeded as the program stores it, read after a start.
+''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond) and an owner's notice footer, each seeded as the program stores it, read after a start.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class StartLaddningTests
@@ -162,5 +162,40 @@ Public Class StartLaddningTests
         End Using
         Assert.Equal({"2026-03-01 " & Format(25000, "##,##0") & " kr", "2026-01-15 " & Format(50000, "##,##0") & " kr Avsättning",
                       "2026-06-30 " & Format(-12000, "##,##0") & " kr Takrenovering", "", "Summa: " & Format(38000, "##,##0") & " kr"}, rader.ToArray())
+    End Sub
+
+    ' The same card's footer button (Button7, frmSidfot): it shows the notice footer stored in an
+    ' earlier session (the row as sidfot.Save writes it) after a start.
+    <Fact>
+    Public Sub Sidfoten_visar_lagrad_sidfot_efter_start()
+        Lagrad("Sidfot", "Fastighetsägare-ID", ek, "fält_1", "Kansliet: 08-123", "fält_9", "Styrelsen svarar")
+        Starta(Sub(p) p.brf = True)
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "Brf"), TabPage)
+        Application.DoEvents()
+        Dim fält As String() = Nothing
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              f.BeginInvoke(Sub() CType(f.Controls.Find("Button7", True)(0), Button).PerformClick())
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If TypeOf f Is cl_skapa.frmBRF Then Return False
+                                              fält = {"ComboBox1", "ComboBox6"}.Select(Function(n) f.Controls.Find(n, True)(0).Text).ToArray()
+                                              f.Close()
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF Then Return False
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mo, "Button37"), Button).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal({"Kansliet: 08-123", "Styrelsen svarar"}, fält)
     End Sub
 End Class
