@@ -1164,6 +1164,43 @@ Partial Public Class DalrorioMDI
             Loop
             rs.Close()
         End If
+        ' With a chart per owner (egenkontoplan), each owner's booking accounts and chart, as LäsÄgare reads them;
+        ' an owner without its own Bokföringskonton row gets the program-wide accounts.
+        If progsetting.egenkontoplan = True Then
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Bokföringskonton;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(Val(rs.Fields("Fastighetsägare-ID").Value & "")))
+                If egare IsNot Nothing Then
+                    Dim bk As New BokfKto(rs.Fields("HF").Value, rs.Fields("MO").Value, rs.Fields("BG").Value, rs.Fields("PG").Value, rs.Fields("KA").Value, rs.Fields("BGOCR").Value, rs.Fields("PGOCR").Value)
+                    If progsetting.brf = True Then bk.IJ = rs.Fields("IJ").Value & "" : bk.YJ = rs.Fields("YJ").Value & ""
+                    bk.FK = rs.Fields("FK").Value & "" : bk.PK = rs.Fields("PK").Value & "" : bk.DP = rs.Fields("DP").Value & ""
+                    bk.MOI = rs.Fields("MOI").Value & "" : bk.SST = rs.Fields("SST").Value & ""
+                    egare.bokföringskonton = bk
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            For Each egare In ägcoll
+                If egare.bokföringskonton Is Nothing Then egare.bokföringskonton = Database_bokfkonton
+                For Each k As konto In Database_kontoplan
+                    If k.ägid <> egare.ID Then Continue For
+                    If egare.kontoplan Is Nothing Then egare.kontoplan = New KontoColl
+                    egare.kontoplan.Add(k)
+                    If egare.bokföringskonton Is Nothing Then Continue For
+                    With egare.bokföringskonton
+                        If .HF = k.konto Then .HF_txt = k.text
+                        If .MO = k.konto Then .MO_txt = k.text
+                        If .BG = k.konto Then .BG_txt = k.text
+                        If .PG = k.konto Then .PG_txt = k.text
+                        If .KA = k.konto Then .KA_txt = k.text
+                        If .KR = k.konto Then .KR_txt = k.text
+                        If .SST = k.konto Then .SST_txt = k.text
+                        .BGOCR_txt = "Bankgiro OCR" : .PGOCR_txt = "Plusgiro OCR"
+                    End With
+                Next
+            Next
+        End If
         ' The owners' notice footers (Sidfot), as LäsÄgare reads them; an owner without one keeps none.
         rs = New ADODB.Recordset
         rs.Open("SELECT * FROM Sidfot;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' What the start's loader (LäsAllt, LäsBestånd) fills that a later screen reads, behind the
 ''' licence check: the managers' portal users (Förvaltarportalen) and an association's board
-''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond) and an owner's notice footer, each seeded as the program stores it, read after a start.
+''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond), an owner's notice footer and booking accounts, each seeded as the program stores it, read after a start.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class StartLaddningTests
@@ -197,5 +197,47 @@ Public Class StartLaddningTests
             Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
         End Using
         Assert.Equal({"Kansliet: 08-123", "Styrelsen svarar"}, fält)
+    End Sub
+
+    ' With a chart per owner (egenkontoplan, as the settings store it), the same card's Yttre fond,
+    ' Lägg till: the new fund row is booked against the association's own fund account (YJ), stored in
+    ' an earlier session (the row as Fastägare.SaveEgna writes it), after a start.
+    <Fact>
+    Public Sub Ny_yttrefondpost_bokas_mot_ägarens_lagrade_konto_efter_start()
+        Lagrad("Bokföringskonton", "Fastighetsägare-ID", ek, "HF", "3010", "YJ", "2091")
+        Lagrad("Settings", "egenkontoplan", -1)
+        Starta(Sub(p) p.brf = True)
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "Brf"), TabPage)
+        Application.DoEvents()
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              CType(f.Controls.Find("TabControl1", True)(0), TabControl).SelectedTab = CType(f.Controls.Find("TabPage4", True)(0), TabPage)
+                                              f.BeginInvoke(Sub() CType(f.Controls.Find("Btn_läggtillytt", True)(0), Button).PerformClick())
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmYFUtIn Then Return False
+                                              f.Controls.Find("MaxBox1", True)(0).Text = "5000"
+                                              f.Controls.Find("MaxBox2", True)(0).Text = "Avsättning"
+                                              f.Controls.Find("TextBox3", True)(0).Text = "1930"
+                                              CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+                                              Return True
+                                          End Function,
+                                          Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF Then Return False
+                                              f.Close()
+                                              Return True
+                                          End Function)
+            CType(StartHelper.Medlem(mo, "Button37"), Button).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT debet, kredit, Belopp FROM Yttrefond;", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("1930 2091 5000", rs.Fields("debet").Value & " " & rs.Fields("kredit").Value & " " & rs.Fields("Belopp").Value)
+        rs.Close()
     End Sub
 End Class
