@@ -480,6 +480,11 @@ Partial Public Class DalrorioMDI
             If rs.Fields("taxvärde_mark").Value IsNot System.DBNull.Value Then
                 fastobj.taxvärde_mark = rs.Fields("taxvärde_mark").Value
             End If
+            ' The rest the property card shows and Fastighet.Save writes back, as LäsFastigheter reads them.
+            If rs.Fields("taxvärde_lokaler").Value IsNot System.DBNull.Value Then fastobj.taxvärde_lokaler = rs.Fields("taxvärde_lokaler").Value
+            If rs.Fields("taxvärde_övrigt").Value IsNot System.DBNull.Value Then fastobj.taxvärde_övrigt = rs.Fields("taxvärde_övrigt").Value
+            If rs.Fields("ansvarig").Value IsNot System.DBNull.Value Then fastobj.ansvarig = rs.Fields("ansvarig").Value
+            If rs.Fields("ansvarigextern").Value IsNot System.DBNull.Value Then fastobj.ansvarigextern = rs.Fields("ansvarigextern").Value
             ' A property with no units keeps this empty collection. The unit pass replaces it for
             ' every property that has units.
             fastobj.hocoll = New HOCollection
@@ -529,6 +534,7 @@ Partial Public Class DalrorioMDI
             If rs.Fields("Kommun").Value IsNot System.DBNull.Value Then
                 adress.Kommun = rs.Fields("Kommun").Value
             End If
+            If rs.Fields("hiss").Value IsNot System.DBNull.Value Then adress.harhiss = rs.Fields("hiss").Value
             ' The property comes from fastcoll, so properties must be loaded before addresses.
             adress.Fastighet = fastcoll.GetObjektFromID(rs.Fields("Fastighets-ID").Value)
             adress.AdressID = rs.Fields("Adress-ID").Value

@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' What the start's loader (LäsAllt, LäsBestånd) fills that a later screen reads, behind the
 ''' licence check: the managers' portal users (Förvaltarportalen) and an association's board
-''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond), an owner's notice footer and booking accounts, each seeded as the program stores it, read after a start.
+''' (frmBRF's Styrelse, Kapitaltillskott, Yttre fond), an owner's notice footer and booking accounts,
+''' a property's responsible contact, each seeded as the program stores it, read after a start.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class StartLaddningTests
@@ -238,6 +239,39 @@ Public Class StartLaddningTests
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT debet, kredit, Belopp FROM Yttrefond;", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Assert.Equal("1930 2091 5000", rs.Fields("debet").Value & " " & rs.Fields("kredit").Value & " " & rs.Fields("Belopp").Value)
+        rs.Close()
+    End Sub
+
+    ' Mina objekt, the property row, Ändra (Button10, the property card, with technical management): the property's responsible
+    ' external contact, stored in an earlier session, is shown after a start and kept when the name is changed.
+    <Fact>
+    Public Sub Fastighetskortet_behåller_lagrad_ansvarig_efter_start()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & GetSetting("Dalrorio", "Databas", "databassökväg", "") & ";")
+        Dim kontakt As Long = StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Fastighetsskötsel AB", "förvaltare", -1)
+        DalrorioMDI.connobj.Execute("UPDATE Fastigheter SET Bankgiro = '123-4567', ansvarigextern = " & kontakt & ", taxvärde_lokaler = 250000")
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        Starta(Sub(p) p.hartf = True)
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        CType(StartHelper.Medlem(mo, "TabControl1"), TabControl).SelectedTab = CType(StartHelper.Medlem(mo, "HOInfo"), TabPage)
+        Application.DoEvents()
+        CType(StartHelper.Medlem(mo, "ListView7"), ListView).Items(1).Selected = True
+        Dim ansvarig As String = Nothing
+        Using svar As New StartDialogsvar(DalrorioRegisterTests.Dialog(Of cl_skapa.FAInfo)(Sub(d)
+                                                                                                                   ansvarig = d.Controls.Find("ComboBox11", True)(0).Text
+                                                                                                                   d.Controls.Find("MaxBox2", True)(0).Text = "Eken Nya"
+                                                                                                               End Sub, "Button1"))
+            CType(StartHelper.Medlem(mo, "Button10"), Button).PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Fastighetsskötsel AB", ansvarig)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Fastighetsnamn, ansvarigextern, taxvärde_lokaler FROM Fastigheter;", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("Eken Nya " & kontakt & " 250000", rs.Fields("Fastighetsnamn").Value & " " & rs.Fields("ansvarigextern").Value & " " & rs.Fields("taxvärde_lokaler").Value)
         rs.Close()
     End Sub
 End Class
