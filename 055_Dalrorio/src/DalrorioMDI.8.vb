@@ -480,6 +480,11 @@ Partial Public Class DalrorioMDI
             If rs.Fields("taxvärde_mark").Value IsNot System.DBNull.Value Then
                 fastobj.taxvärde_mark = rs.Fields("taxvärde_mark").Value
             End If
+            ' The rest the property card shows and Fastighet.Save writes back, as LäsFastigheter reads them.
+            If rs.Fields("taxvärde_lokaler").Value IsNot System.DBNull.Value Then fastobj.taxvärde_lokaler = rs.Fields("taxvärde_lokaler").Value
+            If rs.Fields("taxvärde_övrigt").Value IsNot System.DBNull.Value Then fastobj.taxvärde_övrigt = rs.Fields("taxvärde_övrigt").Value
+            If rs.Fields("ansvarig").Value IsNot System.DBNull.Value Then fastobj.ansvarig = rs.Fields("ansvarig").Value
+            If rs.Fields("ansvarigextern").Value IsNot System.DBNull.Value Then fastobj.ansvarigextern = rs.Fields("ansvarigextern").Value
             ' A property with no units keeps this empty collection. The unit pass replaces it for
             ' every property that has units.
             fastobj.hocoll = New HOCollection
@@ -529,6 +534,7 @@ Partial Public Class DalrorioMDI
             If rs.Fields("Kommun").Value IsNot System.DBNull.Value Then
                 adress.Kommun = rs.Fields("Kommun").Value
             End If
+            If rs.Fields("hiss").Value IsNot System.DBNull.Value Then adress.harhiss = rs.Fields("hiss").Value
             ' The property comes from fastcoll, so properties must be loaded before addresses.
             adress.Fastighet = fastcoll.GetObjektFromID(rs.Fields("Fastighets-ID").Value)
             adress.AdressID = rs.Fields("Adress-ID").Value
@@ -1140,7 +1146,81 @@ Partial Public Class DalrorioMDI
                 rs.MoveNext()
             Loop
             rs.Close()
+            ' Their capital contributions and outer fund, in date order, as LäsÄgare reads them.
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Kapitaltillskott ORDER BY Datum;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+                If egare IsNot Nothing AndAlso egare.brf = True Then
+                    If egare.kapitaltillskott Is Nothing Then egare.kapitaltillskott = New System.Collections.ArrayList
+                    egare.kapitaltillskott.Add(New kt With {.id = rs.Fields("KT-ID").Value, .datum = rs.Fields("Datum").Value, .belopp = rs.Fields("Belopp").Value, .låstav = rs.Fields("Låstav").Value, .skapadnär = rs.Fields("Skapadnär").Value, .skapadav = rs.Fields("Skapadav").Value})
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Yttrefond ORDER BY Datum;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+                If egare IsNot Nothing AndAlso egare.brf = True Then
+                    If egare.yttrefond Is Nothing Then egare.yttrefond = New System.Collections.ArrayList
+                    egare.yttrefond.Add(New yf With {.id = rs.Fields("YF-ID").Value, .datum = rs.Fields("Datum").Value, .belopp = rs.Fields("Belopp").Value, .debet = rs.Fields("debet").Value, .kredit = rs.Fields("kredit").Value, .beskrivning = rs.Fields("Beskrivning").Value, .journal = rs.Fields("Journal").Value, .låstav = rs.Fields("Låstav").Value, .skapadnär = rs.Fields("Skapadnär").Value, .skapadav = rs.Fields("Skapadav").Value})
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
         End If
+        ' With a chart per owner (egenkontoplan), each owner's booking accounts and chart, as LäsÄgare reads them;
+        ' an owner without its own Bokföringskonton row gets the program-wide accounts.
+        If progsetting.egenkontoplan = True Then
+            rs = New ADODB.Recordset
+            rs.Open("SELECT * FROM Bokföringskonton;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Do Until rs.EOF
+                egare = ägcoll.GetObjektFromID(CLng(Val(rs.Fields("Fastighetsägare-ID").Value & "")))
+                If egare IsNot Nothing Then
+                    Dim bk As New BokfKto(rs.Fields("HF").Value, rs.Fields("MO").Value, rs.Fields("BG").Value, rs.Fields("PG").Value, rs.Fields("KA").Value, rs.Fields("BGOCR").Value, rs.Fields("PGOCR").Value)
+                    If progsetting.brf = True Then bk.IJ = rs.Fields("IJ").Value & "" : bk.YJ = rs.Fields("YJ").Value & ""
+                    bk.FK = rs.Fields("FK").Value & "" : bk.PK = rs.Fields("PK").Value & "" : bk.DP = rs.Fields("DP").Value & ""
+                    bk.MOI = rs.Fields("MOI").Value & "" : bk.SST = rs.Fields("SST").Value & ""
+                    egare.bokföringskonton = bk
+                End If
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            For Each egare In ägcoll
+                If egare.bokföringskonton Is Nothing Then egare.bokföringskonton = Database_bokfkonton
+                For Each k As konto In Database_kontoplan
+                    If k.ägid <> egare.ID Then Continue For
+                    If egare.kontoplan Is Nothing Then egare.kontoplan = New KontoColl
+                    egare.kontoplan.Add(k)
+                    If egare.bokföringskonton Is Nothing Then Continue For
+                    With egare.bokföringskonton
+                        If .HF = k.konto Then .HF_txt = k.text
+                        If .MO = k.konto Then .MO_txt = k.text
+                        If .BG = k.konto Then .BG_txt = k.text
+                        If .PG = k.konto Then .PG_txt = k.text
+                        If .KA = k.konto Then .KA_txt = k.text
+                        If .KR = k.konto Then .KR_txt = k.text
+                        If .SST = k.konto Then .SST_txt = k.text
+                        .BGOCR_txt = "Bankgiro OCR" : .PGOCR_txt = "Plusgiro OCR"
+                    End With
+                Next
+            Next
+        End If
+        ' The owners' notice footers (Sidfot), as LäsÄgare reads them; an owner without one keeps none.
+        rs = New ADODB.Recordset
+        rs.Open("SELECT * FROM Sidfot;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Do Until rs.EOF
+            egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+            If egare IsNot Nothing Then
+                egare.sidfot = New sidfot With {.ägare = egare, .namn = egare.Namn, .adress = egare.Adress, .postnr = egare.Postnr, .ort = egare.Ort}
+                egare.sidfot.fält_1 = rs.Fields("fält_1").Value : egare.sidfot.fält_2 = rs.Fields("fält_2").Value : egare.sidfot.fält_3 = rs.Fields("fält_3").Value
+                egare.sidfot.fält_4 = rs.Fields("fält_4").Value : egare.sidfot.fält_5 = rs.Fields("fält_5").Value : egare.sidfot.fält_6 = rs.Fields("fält_6").Value
+                egare.sidfot.fält_7 = rs.Fields("fält_7").Value : egare.sidfot.fält_8 = rs.Fields("fält_8").Value : egare.sidfot.fält_9 = rs.Fields("fält_9").Value
+            End If
+            rs.MoveNext()
+        Loop
+        rs.Close()
         ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
         Dim pkcoll As New portalkundcoll
         rs = New ADODB.Recordset
