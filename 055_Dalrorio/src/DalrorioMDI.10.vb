@@ -236,7 +236,7 @@ Partial Public Class DalrorioMDI
                             ä.bokföringskonton.MO_txt = k.text
                         End If
                         If ä.bokföringskonton.MOI = k.konto Then
-                            ä.bokföringskonton.MO_txt = k.text
+                            ä.bokföringskonton.MOI_txt = k.text
                         End If
                         If ä.bokföringskonton.KR = k.konto Then
                             ä.bokföringskonton.KR_txt = k.text
