@@ -710,27 +710,7 @@ Partial Public Class DalrorioMDI
                         If ä.styrelse Is Nothing Then
                             ä.styrelse = New ArrayList
                         End If
-                        Dim xb As New styrelsemedlem
-                        xb.id = rs.Fields("Styrelse-ID").Value
-                        xb.ärhyresgäst = Nothing
-                        ' A Hyresgäst-ID above zero links the board member to a tenant. Zero
-                        ' leaves ärhyresgäst as Nothing.
-                        If rs.Fields("Hyresgäst-ID").Value > 0 Then
-                            ' The tenant is looked up in Database_hgcoll, so tenants must be
-                            ' loaded before this method runs.
-                            xb.ärhyresgäst = Database_hgcoll.GetObjektFromID(CLng(rs.Fields("Hyresgäst-ID").Value))
-                        End If
-
-
-                        xb.namn = rs.Fields("Namn").Value
-                        xb.telefon = rs.Fields("telefon").Value
-                        xb.epost = rs.Fields("epost").Value
-                        xb.roll = rs.Fields("uppgift").Value
-                        xb.adress = rs.Fields("adress").Value & ""
-                        xb.postnr = rs.Fields("postnr").Value & ""
-                        xb.ort = rs.Fields("ort").Value & ""
-
-                        ä.styrelse.Add(xb)
+                        ä.styrelse.Add(NyStyrelsemedlem(rs, Database_hgcoll))
                         rs.MoveNext()
                     Loop
                     rs.Close()
@@ -799,39 +779,7 @@ Partial Public Class DalrorioMDI
             Database_ägarecoll = xyz
 
             ' Hämta portalkunder
-            Database_Portalkunder = New portalkundcoll
-            ' Portal customers are reloaded in full into a new collection on every call.
-            sqlstr = "SELECT * FROM Portalkunder;"
-            rs = New Recordset
-            rs.Open(sqlstr, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            Dim pk As portalkund
-            Do While rs.EOF = False
-                pk = New portalkund
-                pk.id = rs.Fields("Portalkund-ID").Value
-                ' The owner is looked up in the collection published above, so this step must stay
-                ' after the assignment to Database_ägarecoll. The owner found is flagged as a
-                ' portal customer.
-                pk.fastighetsägare = Database_ägarecoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
-                pk.fastighetsägare.ärportalkund = True
-
-                pk.katalog = rs.Fields("Katalog").Value
-                pk.username = rs.Fields("username").Value
-                pk.password = rs.Fields("password").Value
-                pk.upplagd = rs.Fields("upplagd").Value
-                pk.upplagdnär = rs.Fields("upplagdär").Value
-
-                pk.skapadnär = rs.Fields("SkapadNär").Value
-                ' The creator is only resolved when SkapadAv has a value and a user is logged in.
-                ' Otherwise skapadav is left unset.
-                If Not rs.Fields("SkapadAv").Value Is System.DBNull.Value And Not progsetting.CurrentUser Is Nothing Then
-                    pk.skapadav = Database_Usercol.GetObjektFromID(CLng(rs.Fields("SkapadAv").Value))
-                End If
-
-                Database_Portalkunder.Add(pk)
-                rs.MoveNext()
-            Loop
-            rs.Close()
-            rs = Nothing
+            Database_Portalkunder = LäsPortalkunder(Database_ägarecoll)
 
             ' Each property's owner reference is swapped for the newly loaded owner with the same
             ' ID. This keeps properties from pointing at owner objects from an earlier load.
@@ -849,5 +797,65 @@ Partial Public Class DalrorioMDI
         End Try
         Exit Sub
     End Sub
+
+    ''' <summary>The managers' portal users (Portalkunder), each against its owner in ägcoll, which is flagged as a portal customer.</summary>
+    Private Shared Function LäsPortalkunder(ByVal ägcoll As ÄGCollection) As portalkundcoll
+        Dim pkcoll As New portalkundcoll
+        Dim sqlstr As String
+        Dim rs As Recordset
+        ' Portal customers are reloaded in full into a new collection on every call.
+        sqlstr = "SELECT * FROM Portalkunder;"
+        rs = New Recordset
+        rs.Open(sqlstr, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Dim pk As portalkund
+        Do While rs.EOF = False
+            pk = New portalkund
+            pk.id = rs.Fields("Portalkund-ID").Value
+            ' The owner is looked up in ägcoll, so the owners must be read first. The owner found is
+            ' flagged as a portal customer.
+            pk.fastighetsägare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
+            pk.fastighetsägare.ärportalkund = True
+
+            pk.katalog = rs.Fields("Katalog").Value
+            pk.username = rs.Fields("username").Value
+            pk.password = rs.Fields("password").Value
+            pk.upplagd = rs.Fields("upplagd").Value
+            pk.upplagdnär = rs.Fields("upplagdär").Value
+
+            pk.skapadnär = rs.Fields("SkapadNär").Value
+            ' The creator is only resolved when SkapadAv has a value and a user is logged in.
+            ' Otherwise skapadav is left unset.
+            If Not rs.Fields("SkapadAv").Value Is System.DBNull.Value And Not progsetting.CurrentUser Is Nothing Then
+                pk.skapadav = Database_Usercol.GetObjektFromID(CLng(rs.Fields("SkapadAv").Value))
+            End If
+
+            pkcoll.Add(pk)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        rs = Nothing
+        Return pkcoll
+    End Function
+
+    ''' <summary>A board member from the Styrelse row rs is on; a member who is a tenant is linked to hgcoll's tenant.</summary>
+    Private Shared Function NyStyrelsemedlem(ByVal rs As Recordset, ByVal hgcoll As HGCollection) As styrelsemedlem
+        Dim xb As New styrelsemedlem
+        xb.id = rs.Fields("Styrelse-ID").Value
+        xb.ärhyresgäst = Nothing
+        ' A Hyresgäst-ID above zero links the board member to a tenant. Zero
+        ' leaves ärhyresgäst as Nothing.
+        If rs.Fields("Hyresgäst-ID").Value > 0 Then
+            ' The tenant is looked up in hgcoll, so tenants must be loaded first.
+            xb.ärhyresgäst = hgcoll.GetObjektFromID(CLng(rs.Fields("Hyresgäst-ID").Value))
+        End If
+        xb.namn = rs.Fields("Namn").Value
+        xb.telefon = rs.Fields("telefon").Value
+        xb.epost = rs.Fields("epost").Value
+        xb.roll = rs.Fields("uppgift").Value
+        xb.adress = rs.Fields("adress").Value & ""
+        xb.postnr = rs.Fields("postnr").Value & ""
+        xb.ort = rs.Fields("ort").Value & ""
+        Return xb
+    End Function
 
 End Class

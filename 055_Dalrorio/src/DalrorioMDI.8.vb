@@ -1131,17 +1131,7 @@ Partial Public Class DalrorioMDI
                 egare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
                 If egare IsNot Nothing AndAlso egare.brf = True Then
                     If egare.styrelse Is Nothing Then egare.styrelse = New System.Collections.ArrayList
-                    Dim sm As New styrelsemedlem
-                    sm.id = rs.Fields("Styrelse-ID").Value
-                    If rs.Fields("Hyresgäst-ID").Value > 0 Then sm.ärhyresgäst = hgcoll.GetObjektFromID(CLng(rs.Fields("Hyresgäst-ID").Value))
-                    sm.namn = rs.Fields("Namn").Value
-                    sm.telefon = rs.Fields("telefon").Value
-                    sm.epost = rs.Fields("epost").Value
-                    sm.roll = rs.Fields("uppgift").Value
-                    sm.adress = rs.Fields("adress").Value & ""
-                    sm.postnr = rs.Fields("postnr").Value & ""
-                    sm.ort = rs.Fields("ort").Value & ""
-                    egare.styrelse.Add(sm)
+                    egare.styrelse.Add(NyStyrelsemedlem(rs, hgcoll))
                 End If
                 rs.MoveNext()
             Loop
@@ -1222,27 +1212,7 @@ Partial Public Class DalrorioMDI
         Loop
         rs.Close()
         ' The managers' portal users (Portalkunder), as LäsÄgare reads them, against the owners of this load.
-        Dim pkcoll As New portalkundcoll
-        rs = New ADODB.Recordset
-        rs.Open("SELECT * FROM Portalkunder;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Do Until rs.EOF
-            Dim pk As New portalkund
-            pk.id = rs.Fields("Portalkund-ID").Value
-            pk.fastighetsägare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
-            pk.fastighetsägare.ärportalkund = True
-            pk.katalog = rs.Fields("Katalog").Value
-            pk.username = rs.Fields("username").Value
-            pk.password = rs.Fields("password").Value
-            pk.upplagd = rs.Fields("upplagd").Value
-            pk.upplagdnär = rs.Fields("upplagdär").Value
-            pk.skapadnär = rs.Fields("SkapadNär").Value
-            If Not rs.Fields("SkapadAv").Value Is System.DBNull.Value And Not progsetting.CurrentUser Is Nothing Then
-                pk.skapadav = Database_Usercol.GetObjektFromID(CLng(rs.Fields("SkapadAv").Value))
-            End If
-            pkcoll.Add(pk)
-            rs.MoveNext()
-        Loop
-        rs.Close()
+        Dim pkcoll As portalkundcoll = LäsPortalkunder(ägcoll)
         ' The shared collections are replaced only here, after every pass has finished.
         Database_hocoll = hocoll
         Database_hgcoll = hgcoll
