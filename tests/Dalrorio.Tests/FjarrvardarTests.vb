@@ -289,6 +289,12 @@ Public Class FjarrvardarTests
         Return p
     End Function
 
+    ''' <summary>The SQL Server stand-in (stubs/SqlServerStandIn/server.py, beside the web stand-in's folder) on port.</summary>
+    Private Function SqlServerStandIn(port As Integer) As Process
+        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
+        Return Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & port, port)
+    End Function
+
     ''' <summary>Förvaltarportalen from the menu: Kunder, the tree row named, then Ändra (Button7); efter answers what follows.</summary>
     Private Function Förvaltarportalen(rad As String, ParamArray efter As Func(Of Form, Boolean)()) As StartDialogsvar
         Dim steg As New List(Of Func(Of Form, Boolean)) From {
@@ -314,8 +320,7 @@ Public Class FjarrvardarTests
         Dim sqlport As Integer = LedigPort(), ftpport As Integer = LedigPort()
         Dim ftprot As String = Path.Combine(mapp, "ftp")
         Directory.CreateDirectory(Path.Combine(ftprot, "Portal"))
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Dim ftp As Process = Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & ftprot & """ -u ""<ftp-user>"" -P ""<ftp-password>""", ftpport)
         Dim portal As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=portaldb"
         Using c As New SqlClient.SqlConnection(portal)
@@ -370,8 +375,7 @@ Public Class FjarrvardarTests
     <Fact>
     Public Sub Komihåg_räknar_intresseanmälningar_på_mobilservern()
         Dim sqlport As Integer = LedigPort()
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
         Try
             Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
@@ -405,8 +409,7 @@ Public Class FjarrvardarTests
     <Fact>
     Public Sub Komihåg_hämtar_webbnyheter_från_mobilservern()
         Dim sqlport As Integer = LedigPort()
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
         Try
             Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
@@ -438,8 +441,7 @@ Public Class FjarrvardarTests
     <Fact>
     Public Sub Komihåg_uppdaterar_boende_från_boendeportalen()
         Dim sqlport As Integer = LedigPort()
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_DATAHOST", "127.0.0.1," & sqlport)
         Try
             DalrorioMDI.connobj = New ADODB.Connection
@@ -494,8 +496,7 @@ Public Class FjarrvardarTests
     <Fact>
     Public Sub Mobil_hämtar_åtgärd_från_mobilservern_och_sparar_den()
         Dim sqlport As Integer = LedigPort()
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
         Dim mobil As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=mobildata"
         Try
@@ -559,8 +560,7 @@ Public Class FjarrvardarTests
     <Fact>
     Public Sub Avisering_skickar_ägarens_avi_till_boendeportalen()
         Dim sqlport As Integer = LedigPort()
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Dim sql As Process = Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & sqlport, sqlport)
+        Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_FILESHOST", "127.0.0.1," & sqlport)
         Dim portal As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal"
         Try
