@@ -137,9 +137,12 @@ Partial Public Class Avisera
         Next
     End Sub
 
-    ''' <summary>The Agresso export of one company: nothing to list beforehand.</summary>
+    ''' <summary>
+    ''' The Agresso export: Nästa stays off, as no step after this one writes the file (nothing in the code tells
+    ''' Agresso's file format; the README says so).
+    ''' </summary>
     Private Sub VisaNorsjödata()
-        Button_Nästa.Enabled = progsetting.company = "Solneren AB"
+        Button_Nästa.Enabled = False
     End Sub
 
     ''' <summary>
