@@ -46,6 +46,17 @@ Public Module TestHelpers
                                              End SyncLock
                                          End Sub
         p.BeginOutputReadLine()
+        ' The sink takes a while to start under load: wait until it listens, so no mail is refused before.
+        Dim slut As Date = Now.AddSeconds(20)
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+                End Using
+                Exit Do
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop While Now < slut
         Return p
     End Function
 End Module
