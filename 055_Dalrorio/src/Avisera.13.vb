@@ -839,14 +839,15 @@ Partial Class Avisera
         Me.ListView3.View = System.Windows.Forms.View.Details
         Me.ListView3.FullRowSelect = True
         Me.Panel_Dröj1.Controls.Add(Me.ListView3)
+        ' Panel_Inb: the owner's bankgiro/plusgiro account and the period the payments are for.
         Me.ComboBox2.Location = New System.Drawing.Point(8, 8)
-        Me.ComboBox2.Size = New System.Drawing.Size(220, 22)
+        Me.ComboBox2.Size = New System.Drawing.Size(320, 22)
         Me.ComboBox2.Name = "ComboBox2"
-        Me.Panel_Inb1.Controls.Add(Me.ComboBox2)
-        Me.ComboBox3.Location = New System.Drawing.Point(236, 8)
-        Me.ComboBox3.Size = New System.Drawing.Size(220, 22)
+        Me.Panel_Inb.Controls.Add(Me.ComboBox2)
+        Me.ComboBox3.Location = New System.Drawing.Point(336, 8)
+        Me.ComboBox3.Size = New System.Drawing.Size(150, 22)
         Me.ComboBox3.Name = "ComboBox3"
-        Me.Panel_Inb1.Controls.Add(Me.ComboBox3)
+        Me.Panel_Inb.Controls.Add(Me.ComboBox3)
         Me.TreeView3.Location = New System.Drawing.Point(8, 36)
         Me.TreeView3.Size = New System.Drawing.Size(700, 200)
         Me.TreeView3.Name = "TreeView3"
@@ -857,31 +858,42 @@ Partial Class Avisera
         Me.ListView13.View = System.Windows.Forms.View.Details
         Me.ListView13.FullRowSelect = True
         Me.Panel_Inb1.Controls.Add(Me.ListView13)
-        Me.DateTimePicker1.Location = New System.Drawing.Point(8, 8)
+        ' Panel_Inb2: the search text (notice number or tenant) over the notices to tick, and the payment date.
+        Me.DateTimePicker1.Location = New System.Drawing.Point(236, 8)
         Me.DateTimePicker1.Size = New System.Drawing.Size(150, 22)
         Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Short
         Me.Panel_Inb2.Controls.Add(Me.DateTimePicker1)
         Me.ListView4.Location = New System.Drawing.Point(8, 36)
-        Me.ListView4.Size = New System.Drawing.Size(700, 170)
+        Me.ListView4.Size = New System.Drawing.Size(700, 340)
         Me.ListView4.Name = "ListView4"
         Me.ListView4.View = System.Windows.Forms.View.Details
         Me.ListView4.FullRowSelect = True
+        Me.ListView4.Columns.Add("Avinummer", 90)
+        Me.ListView4.Columns.Add("Hyresgäst", 200)
+        Me.ListView4.Columns.Add("Period", 120)
+        Me.ListView4.Columns.Add("Förfallodatum", 100)
+        Me.ListView4.Columns.Add("Rest", 90, System.Windows.Forms.HorizontalAlignment.Right)
         Me.Panel_Inb2.Controls.Add(Me.ListView4)
-        Me.ListView5.Location = New System.Drawing.Point(8, 212)
-        Me.ListView5.Size = New System.Drawing.Size(700, 170)
+        Me.ListView5.Location = New System.Drawing.Point(8, 8)
+        Me.ListView5.Size = New System.Drawing.Size(700, 370)
         Me.ListView5.Name = "ListView5"
         Me.ListView5.View = System.Windows.Forms.View.Details
         Me.ListView5.FullRowSelect = True
-        Me.Panel_Inb2.Controls.Add(Me.ListView5)
+        Me.ListView5.Columns.Add("Avinummer", 90)
+        Me.ListView5.Columns.Add("Period", 120)
+        Me.ListView5.Columns.Add("Förfallodatum", 100)
+        Me.ListView5.Columns.Add("Inbetalningsdatum", 120)
+        Me.Panel_Inb3.Controls.Add(Me.ListView5)
+        ' CheckBox4 (cleared with the search text on a new search) is left off the steps: no code tells its job.
         Me.CheckBox4.Location = New System.Drawing.Point(8, 8)
         Me.CheckBox4.Size = New System.Drawing.Size(220, 22)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.Text = "CheckBox4"
-        Me.Panel_Inb3.Controls.Add(Me.CheckBox4)
-        Me.MaxBox1.Location = New System.Drawing.Point(236, 8)
-        Me.MaxBox1.Size = New System.Drawing.Size(150, 22)
+        Me.MaxBox1.Location = New System.Drawing.Point(8, 8)
+        Me.MaxBox1.Size = New System.Drawing.Size(220, 22)
         Me.MaxBox1.Name = "MaxBox1"
-        Me.Panel_Inb3.Controls.Add(Me.MaxBox1)
+        Me.Panel_Inb2.Controls.Add(Me.MaxBox1)
         Me.Panel_Avi.Location = New System.Drawing.Point(8, 56)
         Me.Panel_Avi.Size = New System.Drawing.Size(730, 400)
         Me.Panel_Avi.Visible = False

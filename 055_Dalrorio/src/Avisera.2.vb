@@ -99,6 +99,43 @@ Partial Public Class Avisera
         rs = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Panel_Inb1: the unpaid notices (rest above 0) into ListView4, each as its Tag, read per agreement by the
+    ''' program's loader (LäsAvier): those of the account chosen on Panel_Inb (its owner's agreements paid to bankgiro,
+    ''' bg/bgocr/ag, or to plusgiro, pg/pgocr; with none chosen, all), whose period starts in the chosen period and whose
+    ''' number or tenant holds the search text (MaxBox1).
+    ''' </summary>
+    Private Sub VisaInbetalningsavier()
+        Dim konto As cl_skapa.cl_inbet = TryCast(ComboBox2.SelectedItem, cl_skapa.cl_inbet)
+        Dim period As cl_skapa.cl_inbetdat = TryCast(ComboBox3.SelectedItem, cl_skapa.cl_inbetdat)
+        Dim sök As String = MaxBox1.Text.Trim
+        ListView4.Items.Clear()
+        For Each avt As cl_skapa.avtal In DalrorioMDI.Database_avtalcoll
+            If konto IsNot Nothing AndAlso konto.ägare IsNot Nothing Then
+                If avt.Hyresobjekt Is Nothing OrElse avt.Hyresobjekt.Fastighet.Ägare.ID <> konto.ägare.ID Then Continue For
+                Dim giro As String = If(LCase(avt.Betsätt).StartsWith("pg"), "P", If(LCase(avt.Betsätt).StartsWith("bg") Or LCase(avt.Betsätt) = "ag", "B", ""))
+                If giro <> konto.typ Then Continue For
+            End If
+            DalrorioMDI.LäsAvier(avt, Nothing)
+            For Each a As Avisering.avi In avt.aviserings_avier
+                If a.rest <= 0 Then Continue For
+                If period IsNot Nothing AndAlso (a.from < period.from OrElse a.from > period.tom) Then Continue For
+                If sök <> "" AndAlso CStr(a.nr).IndexOf(sök) < 0 AndAlso (a.hyresgäst Is Nothing OrElse a.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
+                Dim lvi As ListViewItem = ListView4.Items.Add(CStr(a.nr))
+                lvi.Tag = a
+                lvi.SubItems.Add(If(a.hyresgäst Is Nothing, "", a.hyresgäst.Namn))
+                lvi.SubItems.Add(a.period)
+                lvi.SubItems.Add(a.ffdatum)
+                lvi.SubItems.Add(Format(a.rest, "##,##0.00"))
+            Next
+        Next
+    End Sub
+
+    ''' <summary>The search text narrows the notices of Panel_Inb2 as it is typed.</summary>
+    Private Sub MaxBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MaxBox1.TextChanged
+        If CurrentPanel Is Panel_Inb2 Then VisaInbetalningsavier()
+    End Sub
+
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         If TreeView1.Visible = True Then
             If CheckBox1.Checked = False Then

@@ -590,11 +590,16 @@ Partial Public Class Avisera
                     Dim ni As ListViewItem = ListView5.Items.Add(avi.nr)
                     ni.SubItems.Add(avi.period)                '2017-01-18
                     ni.SubItems.Add(avi.ffdatum)
-                    ni.SubItems.Add(DateTimePicker1.Value)
+                    ni.SubItems.Add(DateTimePicker1.Value.ToShortDateString)
                 Next
                 CurrentPanel = Panel_Inb3
             End If
         ElseIf CurrentPanel Is Panel_Inb3 Then
+            ' The listed notices' payments go to the payments window (Visa > Inbetalningar), approved there with Spara.
+            For Each li As ListViewItem In ListView5.Items
+                frmMinaBet.AngeInbetalning(li.Text, CDate(li.SubItems(3).Text))
+            Next
+            frmMinaBet.VisaAvier(True, False, False, "", 0, "")
             ' Answering No leaves the panel as it is.
             If MsgBox("Avierna är nu upplagda i fönstret inbetalningar." & nl & nl & "Vill Ni göra en ny sökning av avier?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Klart") = MsgBoxResult.Yes Then
                 ListView4.Items.Clear()

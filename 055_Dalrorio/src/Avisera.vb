@@ -585,6 +585,10 @@ Partial Public Class Avisera
             pan.Visible = True
             Button_Tillbaka.Enabled = False
             Button_Nästa.Enabled = False
+            ' The notices are read while this step shows, then the search step follows.
+            pan.Refresh()
+            VisaInbetalningsavier()
+            CurrentPanel = Panel_Inb2
         ElseIf pan Is Panel_Inb2 Then
             pan.Visible = True
             Label1.Text = "Inbetalningar"

@@ -48,6 +48,30 @@ Partial Public Class frmBetalningar
         SparaInb()
     End Sub
 
+    ''' <summary>Manual payments: Avisera's payment steps (Panel_Inb …), which put the ticked notices' payments in this list.</summary>
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim frm As New Avisera
+        frm.Text = "Inbetalningar"
+        frm.StartPanel = frm.Panel_Inb
+        frm.CurrentPanel = frm.Panel_Inb
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' A payment registered by hand (Avisera's Panel_Inb3): the listed notice numbered nr is paid its rest on datum, as a
+    ''' read file's payment is, to be approved with Spara.
+    ''' </summary>
+    Public Sub AngeInbetalning(ByVal nr As String, ByVal datum As Date)
+        For Each bet As betalning In mybetcoll
+            If CStr(bet.avi.nr) = nr Then
+                bet.inbetalt = bet.rest
+                bet.datum = datum
+                Exit For
+            End If
+        Next
+    End Sub
+
     ''' <summary>
     ''' A copy of each file read is kept in the database folder (Inbetalningsfiler), named by the time
     ''' it was read, so the bank's files stay with the payments they gave.
