@@ -850,13 +850,13 @@ Partial Class Avisera
         Me.TreeView3.Location = New System.Drawing.Point(8, 36)
         Me.TreeView3.Size = New System.Drawing.Size(700, 200)
         Me.TreeView3.Name = "TreeView3"
-        Me.Panel_Inb1.Controls.Add(Me.TreeView3)
+        Me.Panel_Aviom1.Controls.Add(Me.TreeView3)
         Me.ListView13.Location = New System.Drawing.Point(8, 242)
         Me.ListView13.Size = New System.Drawing.Size(700, 170)
         Me.ListView13.Name = "ListView13"
         Me.ListView13.View = System.Windows.Forms.View.Details
         Me.ListView13.FullRowSelect = True
-        Me.Panel_Inb1.Controls.Add(Me.ListView13)
+        Me.Panel_Aviom1.Controls.Add(Me.ListView13)
         Me.DateTimePicker1.Location = New System.Drawing.Point(8, 8)
         Me.DateTimePicker1.Size = New System.Drawing.Size(150, 22)
         Me.DateTimePicker1.Name = "DateTimePicker1"
@@ -1063,10 +1063,12 @@ Partial Class Avisera
         Me.TreeView1.CheckBoxes = True
         Me.TreeView2.CheckBoxes = True
         Me.TreeView3.CheckBoxes = True
+        Me.ListView13.CheckBoxes = True
         Me.ListView6.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader24, Me.ColumnHeader25})
         Me.ListView7.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader26, Me.ColumnHeader27, Me.ColumnHeader28, Me.ColumnHeader29})
         Me.ListView8.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader20, Me.ColumnHeader30, Me.ColumnHeader31, Me.ColumnHeader32, Me.ColumnHeader33, Me.ColumnHeader34})
         Me.ListView2.Columns.Add(Me.Avisätt)
+        Me.ListView13.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {New System.Windows.Forms.ColumnHeader With {.Text = "Hyresobjekt", .Width = 250}, New System.Windows.Forms.ColumnHeader With {.Text = "Hyresgäst", .Width = 160}, New System.Windows.Forms.ColumnHeader With {.Text = "Avisätt", .Width = 100}, New System.Windows.Forms.ColumnHeader With {.Text = "Aviserad t.o.m.", .Width = 120}})
         Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Ägare, Me.Fast, Me.HO, Me.Avt, Me.MenuItem1})
         Me.Ägare.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Ägare_namn, Me.Ägare_orgnummer, Me.Ägare_adress, Me.Ägare_postnr, Me.Ägare_ort, Me.Ägare_telefon, Me.Ägare_telefax, Me.Ägare_Mobil, Me.Ägare_epost, Me.Ägare_Www, Me.Ägare_Pg, Me.Ägare_Bg})
         Me.Fast.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Fast_nr, Me.Fast_beteckning, Me.Fast_Kst, Me.Fast_Bg, Me.Fast_Pg, Me.Fast_Anteckning})

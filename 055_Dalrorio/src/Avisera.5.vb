@@ -666,6 +666,7 @@ Partial Public Class Avisera
             Visabrevurval()
             CurrentPanel = Panel_Brev4
         ElseIf CurrentPanel Is Panel_Aviom Then
+            VisaAvtalsObjekt()
             CurrentPanel = Panel_Aviom1
         ElseIf CurrentPanel Is Panel_Avi Then
             If progsetting.stegversion = 1 Then
@@ -681,7 +682,7 @@ Partial Public Class Avisera
             aviho = New cl_skapa.HOCollection
 
             If progsetting.stegversion = 1 Then
-                For Each item As System.Windows.Forms.ListViewItem In ListView2.Items
+                For Each item As System.Windows.Forms.ListViewItem In ListView13.Items
                     If item.Checked = True And item.SubItems(1).Text <> "Outhyrd" Then
                         aviho.Add(item.Tag)
                     End If
@@ -689,7 +690,7 @@ Partial Public Class Avisera
             Else
                 Dim akt_id As Long = 0
 
-                For Each anode As System.Windows.Forms.TreeNode In TreeView1.Nodes
+                For Each anode As System.Windows.Forms.TreeNode In TreeView3.Nodes
                     ' Tags starting with "F" or "Ä" are never taken as objects. Object tags carry
                     ' a one-letter prefix before the ID, which Substring(1) strips: "X42" gives
                     ' 42. Child nodes under a checked object are added whether or not they are
@@ -808,6 +809,50 @@ Partial Public Class Avisera
             Else
                 CurrentPanel = Panel_Aviom5
             End If
+        ElseIf CurrentPanel Is Panel_Aviom5 Then
+            ' The reprint: the notices already made for the chosen objects in the chosen months (a notice of the
+            ' object's agreement over the month, not backed out, no supplement notice: what the notice run takes as
+            ' "redan aviserat"), each built again from its own row by API.BeräknaAvi and printed as the run prints.
+            Dim utskrivna As New List(Of Long)
+            MyAviBatch.avier = New Avisering.AviCollection
+            For Each ho As cl_skapa.hyresobjekt In aviho
+                For Each m As Avisering.avimånad In MyAviBatch.månader
+                    Dim d4 As Date = CDate(m.ffdatum).AddDays(1)
+                    Dim cmd As New ADODB.Command
+                    cmd.ActiveConnection = connobj
+                    cmd.CommandText = "SELECT Avier.[Avi-ID] FROM Avier INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID] WHERE Avtal.[Hyresobjekt-ID] = ? AND Avier.[From] <= ? AND Avier.Tom >= ? AND Avier.Backad = 0 AND Avier.Tilläggsavi = 0 ORDER BY Avier.[Avi-ID]"
+                    cmd.Parameters.Append(cmd.CreateParameter("ho", ADODB.DataTypeEnum.adInteger, , , ho.HyresobjektID))
+                    cmd.Parameters.Append(cmd.CreateParameter("tom", ADODB.DataTypeEnum.adVarWChar, , 25, d4.AddMonths(1).AddDays(-1).ToShortDateString))
+                    cmd.Parameters.Append(cmd.CreateParameter("from", ADODB.DataTypeEnum.adVarWChar, , 25, d4.ToShortDateString))
+                    Dim rsom As ADODB.Recordset = cmd.Execute()
+                    Do Until rsom.EOF
+                        If Not utskrivna.Contains(CLng(rsom.Fields("Avi-ID").Value)) Then
+                            Dim omavier As Avisering.Avibatch = API.BeräknaAvi(CLng(rsom.Fields("Avi-ID").Value), True)
+                            If omavier IsNot Nothing Then
+                                For Each omavi As Avisering.avi In omavier.avier
+                                    If Not utskrivna.Contains(omavi.id) Then
+                                        utskrivna.Add(omavi.id)
+                                        MyAviBatch.avier.Add(omavi)
+                                    End If
+                                Next
+                            End If
+                        End If
+                        rsom.MoveNext()
+                    Loop
+                    rsom.Close()
+                Next
+            Next
+            If MyAviBatch.avier.Count = 0 Then
+                MsgBox("Inga av de valda hyresobjekten är aviserade för perioden.", MsgBoxStyle.Information, "Skriv ut avier")
+                Exit Sub
+            End If
+            ' Printed in the notices' own layout (avimall 1-3 is the paper type 0-2 of the notice run).
+            nollaavier = New Avisering.AviCollection
+            For Each förstaavi As Avisering.avi In MyAviBatch.avier
+                Aviseringsformat = CType(Math.Max(1, förstaavi.avimall) - 1, dffuncs.Aviformat)
+                Exit For
+            Next
+            If SkrivAvisering() Then Me.Close()
         ElseIf CurrentPanel Is Panel_Avi11 Then
             ' aviavt is rebuilt on every pass. Only the third tree level is read. A checked node
             ' whose tag is not an avtal is skipped. Each chosen agreement starts with an empty

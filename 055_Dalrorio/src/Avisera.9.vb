@@ -82,6 +82,9 @@ Partial Public Class Avisera
             Else : CurrentPanel = Panel_Avi11
             End If
         ElseIf CurrentPanel Is Panel_Avi11 Then : CurrentPanel = Panel_Avi2
+        ElseIf CurrentPanel Is Panel_Aviom5 Then : CurrentPanel = Panel_Avi2
+        ElseIf CurrentPanel Is Panel_Avi2 And StartPanel Is Panel_Aviom Then : CurrentPanel = Panel_Aviom1
+        ElseIf CurrentPanel Is Panel_Aviom1 Then : CurrentPanel = Panel_Aviom
         ElseIf CurrentPanel Is Panel_Avi2 Then
             ' With stegversion 1 the first page is Panel_Avi1 (the list-based start).
             ' Otherwise it is Panel_Avi.
@@ -111,15 +114,16 @@ Partial Public Class Avisera
     ''' <summary>
     ''' ItemCheck fires before the item's Checked state changes, so the new state is read from
     ''' e.NewValue and the changing item is skipped in the loop. Next stays enabled only while
-    ''' at least one item will be checked after this change, and only on Panel_Avi1.
+    ''' at least one item will be checked after this change, and only on the list's step (Panel_Avi1's
+    ''' ListView2, the reprint's Panel_Aviom1 ListView13).
     ''' </summary>
-    Private Sub ListView2_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView2.ItemCheck
-        If CurrentPanel Is Panel_Avi1 Then
+    Private Sub ListView2_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView2.ItemCheck, ListView13.ItemCheck
+        If CurrentPanel Is Panel_Avi1 Or CurrentPanel Is Panel_Aviom1 Then
             If e.NewValue = CheckState.Checked Then
                 Button_Nästa.Enabled = True
             Else
                 Button_Nästa.Enabled = False
-                For Each item2 As ListViewItem In ListView2.Items
+                For Each item2 As ListViewItem In CType(sender, ListView).Items
                     If item2.Checked = True And e.Index <> item2.Index Then
                         Button_Nästa.Enabled = True
                         Exit For
@@ -127,6 +131,17 @@ Partial Public Class Avisera
                 Next
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The reprint's object tree (Panel_Aviom1: owner, property, object, joint object): ticking a node ticks (or
+    ''' clears) everything under it, as the letter tree does; Nästa while an object is ticked.
+    ''' </summary>
+    Private Sub TreeView3_AfterCheck(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView3.AfterCheck
+        For Each nod As TreeNode In e.Node.Nodes
+            nod.Checked = e.Node.Checked
+        Next
+        If CurrentPanel Is Panel_Aviom1 Then Button_Nästa.Enabled = TreeView3.Nodes.Cast(Of TreeNode).Any(Function(ä) ä.Nodes.Cast(Of TreeNode).Any(Function(f) f.Nodes.Cast(Of TreeNode).Any(Function(h) h.Checked)))
     End Sub
 
     ''' <summary>

@@ -37,6 +37,9 @@ Partial Public Class Avisera
         Panel_Avi3.Visible = False
         Panel_Avi4.Visible = False
         Panel_Avi5.Visible = False
+        Panel_Aviom.Visible = False
+        Panel_Aviom1.Visible = False
+        Panel_Aviom5.Visible = False
         Panel_Dröj.Visible = False
         Panel_Dröj1.Visible = False
         Panel_Inb.Visible = False
@@ -209,6 +212,13 @@ Partial Public Class Avisera
             ' Stays disabled until the ListView selection event enables it.
             Button_Nästa.Enabled = False ' Denna förändras i ListView-Eventet
             Me.AcceptButton = Button_Nästa
+        ElseIf pan Is Panel_Aviom5 Then
+            ' The reprint's last step: Nästa prints the chosen objects' notices of the chosen months again.
+            pan.Visible = True
+            Label33.Text = "Skriv ut periodens avier igen"
+            Button_Tillbaka.Enabled = True
+            Button_Nästa.Enabled = True
+            Button_Nästa.ImageIndex = 2
         ElseIf pan Is Panel_Avi1 Then
             PictureBox12.Visible = False
             Panel_Avi1.Visible = True

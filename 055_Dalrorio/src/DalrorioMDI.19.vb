@@ -305,6 +305,16 @@ Partial Public Class DalrorioMDI
         VisaSkapa(frm, sida)
     End Sub
 
+    ''' <summary>Verktyg > Skriv ut avier: Avisera's reprint of a period's notices, from its Panel_Aviom (as the notice run, not for a user who may not notice).</summary>
+    Private Sub Menu_Skrivutavier_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Menu_Skrivutavier.Click
+        If mykanejavisera Then Exit Sub
+        Dim frm As New Avisera
+        frm.StartPanel = frm.Panel_Aviom
+        frm.CurrentPanel = frm.Panel_Aviom
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
     ''' <summary>Uppdelning/Sammanslagning av lokalytor: the termination wizard's split or merge of premises, from its Panel_Lok.</summary>
     Private Sub Uppdelningytor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Uppdelningytor.Click, UppdelningSammanslagningAvLokalytorToolStripMenuItem.Click
         Dim frm As New frmUppsägning

@@ -14,6 +14,7 @@ Partial Class DalrorioMDI
     Friend WithEvents Beställ_Aviblanketter As System.Windows.Forms.MenuItem
     Friend WithEvents Visa_Nyckeltyper As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem20 As System.Windows.Forms.MenuItem
+    Friend WithEvents Menu_Skrivutavier As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem24 As System.Windows.Forms.MenuItem
     Friend WithEvents Visa_Område As System.Windows.Forms.MenuItem
     Friend WithEvents Visa_externa As System.Windows.Forms.MenuItem

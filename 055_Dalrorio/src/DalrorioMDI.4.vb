@@ -127,6 +127,7 @@ Partial Public Class DalrorioMDI
         Me.BRF_Historik = New System.Windows.Forms.MenuItem()
         Me.MenuItem24 = New System.Windows.Forms.MenuItem()
         Me.MenuItem20 = New System.Windows.Forms.MenuItem()
+        Me.Menu_Skrivutavier = New System.Windows.Forms.MenuItem()
         Me.sep_extprog = New System.Windows.Forms.MenuItem()
         Me.Extprog = New System.Windows.Forms.MenuItem()
         Me.menu_inläsning = New System.Windows.Forms.MenuItem()
@@ -800,7 +801,7 @@ Partial Public Class DalrorioMDI
         '
         'ContextMenu3
         '
-        Me.ContextMenu3.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_Indexräknare, Me.MenuItem21, Me.MenuItem22, Me.MenuItem23, Me.Menu_Webfelanmälan, Me.Menu_Webintresse_sep, Me.Menu_Webintresse, Me.sep_dfmobil, Me.Menu_dfmobil, Me.Menu_Lghsep, Me.Menu_Lghregister, Me.Uppdelningytor_sep, Me.Uppdelningytor, Me.Menu_Historiksep, Me.Menu_Historik, Me.BRF_Historik, Me.MenuItem24, Me.MenuItem20, Me.sep_extprog, Me.Extprog, Me.menu_forvportsep, Me.menu_forvaltarportalen, Me.menu_autorapporter, Me.Sep_HGPortal, Me.Menu_HGPortal})
+        Me.ContextMenu3.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_Indexräknare, Me.MenuItem21, Me.MenuItem22, Me.MenuItem23, Me.Menu_Webfelanmälan, Me.Menu_Webintresse_sep, Me.Menu_Webintresse, Me.sep_dfmobil, Me.Menu_dfmobil, Me.Menu_Lghsep, Me.Menu_Lghregister, Me.Uppdelningytor_sep, Me.Uppdelningytor, Me.Menu_Historiksep, Me.Menu_Historik, Me.BRF_Historik, Me.MenuItem24, Me.MenuItem20, Me.Menu_Skrivutavier, Me.sep_extprog, Me.Extprog, Me.menu_forvportsep, Me.menu_forvaltarportalen, Me.menu_autorapporter, Me.Sep_HGPortal, Me.Menu_HGPortal})
         '
         'Menu_Indexräknare
         '
@@ -966,6 +967,11 @@ Partial Public Class DalrorioMDI
         Me.Menu_HGPortal.Index = 24
         Me.Menu_HGPortal.Text = "Hyresgästportal"
         Me.Menu_HGPortal.Visible = False
+        '
+        'Menu_Skrivutavier
+        '
+        Me.Menu_Skrivutavier.Index = 18
+        Me.Menu_Skrivutavier.Text = "Skriv ut avier"
         '
         'Label15
         '
