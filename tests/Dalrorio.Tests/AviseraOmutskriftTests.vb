@@ -44,11 +44,11 @@ Public Class AviseraOmutskriftTests
                End Function
     End Function
 
-    ''' <summary>Avisera's month step (Panel_Avi2): January next year ticked as the user ticks it.</summary>
-    Private Shared Sub Januari(ByVal f As Avisera)
+    ''' <summary>Avisera's month step (Panel_Avi2): the month (1-12) of next year ticked as the user ticks it.</summary>
+    Private Shared Sub Månad(ByVal f As Avisera, ByVal nr As Integer)
         M(Of ComboBox)(f, "AviÅr").SelectedItem = CStr(Today.Year + 1)
-        M(Of CheckBox)(f, "M1").Checked = True
-        f.GetType.GetMethod("M1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {M(Of CheckBox)(f, "M1"), EventArgs.Empty})
+        M(Of CheckBox)(f, "M" & nr).Checked = True
+        f.GetType.GetMethod("M" & nr & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {M(Of CheckBox)(f, "M" & nr), EventArgs.Empty})
         Knapp(f, "Button_Nästa").PerformClick()
     End Sub
 
@@ -59,63 +59,87 @@ Public Class AviseraOmutskriftTests
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    ' 39.7: both agreements noticed for January (toolbar Avisering); Verktyg > Skriv ut avier, the owner's objects and
-    ' January: the two notices are printed again with their own numbers and amounts, and no notice is made.
-    <Fact>
-    Public Sub Skriv_ut_avier_skriver_periodens_avier_igen()
-        Starta()
+    ''' <summary>Toolbar Avisering: January next year for both agreements, saved (the print dialog cancelled).</summary>
+    Private Sub Avisering()
+        Dim visade As New List(Of String)
+        IDialog(Of Avisera)(Sub() M(Of ToolStripButton)(mdi, "But_Avisering").PerformClick(),
+            Sub(f)
+                Using svar As New StartDialogsvar(Utskrift(False))
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Månad(f, 1)
+                    For Each ho As DevComponents.AdvTree.Node In M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree1").Nodes(0).Nodes
+                        ho.Nodes(0).Checked = True
+                    Next
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    M(Of ComboBox)(f, "ComboBox1").SelectedIndex = 0
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Vänta(Function() M(Of ListView)(f, "ListView1").Items.Count > 0)
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
+                    visade.AddRange(svar.Visade)
+                End Using
+            End Sub)
+        Assert.True(CInt(Värde("SELECT COUNT(*) FROM Avier")) = 2, String.Join("; ", visade))
+    End Sub
+
+    ''' <summary>
+    ''' Verktyg > Skriv ut avier: the owner ticked (its property and objects with it), the month of next year, Nästa on
+    ''' Panel_Aviom5 with the print dialog answered OK; the text of the print file (DALRORIO_PRINTDIR), "" when none.
+    ''' The windows shown are added to visade.
+    ''' </summary>
+    Private Function SkrivUtAvier(ByVal nr As Integer, ByVal visade As List(Of String)) As String
         Dim utskrifter As String = Path.Combine(mapp, "print")
         Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
         Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", utskrifter)
         Try
-            Dim visade As New List(Of String)
-            IDialog(Of Avisera)(Sub() M(Of ToolStripButton)(mdi, "But_Avisering").PerformClick(),
-                Sub(f)
-                    Using svar As New StartDialogsvar(Utskrift(False))
-                        Knapp(f, "Button_Nästa").PerformClick()
-                        Januari(f)
-                        For Each ho As DevComponents.AdvTree.Node In M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree1").Nodes(0).Nodes
-                            ho.Nodes(0).Checked = True
-                        Next
-                        Knapp(f, "Button_Nästa").PerformClick()
-                        Knapp(f, "Button_Nästa").PerformClick()
-                        M(Of ComboBox)(f, "ComboBox1").SelectedIndex = 0
-                        Knapp(f, "Button_Nästa").PerformClick()
-                        Vänta(Function() M(Of ListView)(f, "ListView1").Items.Count > 0)
-                        Knapp(f, "Button_Nästa").PerformClick()
-                        Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
-                        visade.AddRange(svar.Visade)
-                    End Using
-                End Sub)
-            Assert.True(CInt(Värde("SELECT COUNT(*) FROM Avier")) = 2, String.Join("; ", visade))
-            Assert.False(Directory.Exists(utskrifter))
-
             IDialog(Of Avisera)(Sub() M(Of MenuItem)(mdi, "Menu_Skrivutavier").PerformClick(),
                 Sub(f)
                     Using svar As New StartDialogsvar(Utskrift(True))
                         Knapp(f, "Button_Nästa").PerformClick()
                         Assert.Same(M(Of Panel)(f, "Panel_Aviom1"), f.CurrentPanel)
-                        ' The owner ticked: its property and objects with it.
                         M(Of TreeView)(f, "TreeView3").Nodes(0).Checked = True
                         Knapp(f, "Button_Nästa").PerformClick()
-                        Januari(f)
+                        Månad(f, nr)
                         Assert.Same(M(Of Panel)(f, "Panel_Aviom5"), f.CurrentPanel)
                         Knapp(f, "Button_Nästa").PerformClick()
                         visade.AddRange(svar.Visade)
                     End Using
                 End Sub)
-            Assert.Equal(2, CInt(Värde("SELECT COUNT(*) FROM Avier")))
-            Dim filer As String() = If(Directory.Exists(utskrifter), Directory.GetFiles(utskrifter, "*.pdf"), New String() {})
-            Assert.True(filer.Length = 1, String.Join("; ", visade))
-            Dim text As String = PdfText(filer(0))
-            For Each avt As Long In {avt1, avt2}
-                Assert.Contains("Avinummer: " & CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt)), text)
-                Assert.Contains(CStr(Värde("SELECT OCR FROM Avier WHERE [Avtals-ID] = " & avt)), text)
-            Next
-            Assert.Contains("8 000,00", text)
-            Assert.Contains("6 200,00", text)
         Finally
             Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
         End Try
+        Dim filer As String() = If(Directory.Exists(utskrifter), Directory.GetFiles(utskrifter, "*.pdf"), New String() {})
+        Assert.True(filer.Length <= 1)
+        Return If(filer.Length = 0, "", PdfText(filer(0)))
+    End Function
+
+    ' 39.7: both agreements noticed for January (toolbar Avisering); Verktyg > Skriv ut avier, the owner's objects and
+    ' January: the two notices are printed again with their own numbers and amounts, and no notice is made.
+    <Fact>
+    Public Sub Skriv_ut_avier_skriver_periodens_avier_igen()
+        Starta()
+        Avisering()
+        Dim visade As New List(Of String)
+        Dim text As String = SkrivUtAvier(1, visade)
+        Assert.True(text <> "", String.Join("; ", visade))
+        Assert.Equal(2, CInt(Värde("SELECT COUNT(*) FROM Avier")))
+        For Each avt As Long In {avt1, avt2}
+            Assert.Contains("Avinummer: " & CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt)), text)
+            Assert.Contains(CStr(Värde("SELECT OCR FROM Avier WHERE [Avtals-ID] = " & avt)), text)
+        Next
+        Assert.Contains("Att betala 8 000,00 kr", text)
+        Assert.Contains("Att betala 6 200,00 kr", text)
+    End Sub
+
+    ' 39.7: both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
+    ' it says so and prints nothing.
+    <Fact>
+    Public Sub Skriv_ut_avier_skriver_inget_för_en_månad_utan_avier()
+        Starta()
+        Avisering()
+        Dim visade As New List(Of String)
+        Assert.Equal("", SkrivUtAvier(2, visade))
+        Assert.Contains("oväntad MessageBoxForm:Skriv ut avier", visade)
     End Sub
 End Class
