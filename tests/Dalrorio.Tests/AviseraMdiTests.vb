@@ -18,7 +18,7 @@ Public Class AviseraMdiTests
     Private avt1, avt2 As Long
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
-    Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False)
+    Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
         StartHelper.GiltigLicens(1)
         ' A key for the housing-cooperative edition sets brf.
         DalrorioMDI.progsetting.brf = brf
@@ -29,15 +29,16 @@ Public Class AviseraMdiTests
             Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
             Dim ho1 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
             Dim ho2 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1002", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
-            ' The e-mail tenant as the tenant dialog saves it ("e-post avisering" ticked).
-            Dim hg1 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000", "epost", "eva@hyresgast.test", "Skickaavipåepost", -1)
+            ' The e-mail tenant as the tenant dialog saves it ("e-post avisering" ticked); without epost a paper tenant.
+            Dim hg1 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000", "epost", If(epost, "eva@hyresgast.test", ""), "Skickaavipåepost", If(epost, -1, 0))
             Dim hg2 As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Hyresgäst", "Personnummer", "19800101-0000")
             avt1 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho1, "Hyresgäst-ID", hg1, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
             avt2 = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho2, "Hyresgäst-ID", hg2, "Avtalsnr", "A-2", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "pgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
             StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt2, "Belopp", 74400, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
-            ' The settings row as the settings dialog saves it: one joint journal, journals written later (from Kom ihåg).
-            StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "KollaOCR", -1, "visakomihåg", -1, "antalpåminnankrav", 2)
+            ' The settings row as the settings dialog saves it: one joint journal, journals written later (from Kom ihåg),
+            ' no control question after printing.
+            StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "KollaOCR", -1, "visakomihåg", -1, "antalpåminnankrav", 2, "visakontrollfråga", 0)
         End If
         mdi = StartHelper.StartaPå(sökväg)
     End Sub
@@ -95,15 +96,32 @@ Public Class AviseraMdiTests
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    ''' <summary>Toolbar Avisering: January next year, both agreements, to the review list (Panel_Avi5); then kör.</summary>
-    Private Function Avisering(ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+    Private Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
+
+    ''' <summary>Avisera's month step (Panel_Avi2): the month of månad ticked as the user ticks it, then Nästa.</summary>
+    Private Shared Sub VäljMånad(ByVal f As Avisera, ByVal månad As Date)
+        M(Of ComboBox)(f, "AviÅr").SelectedItem = CStr(månad.Year)
+        M(Of CheckBox)(f, "M" & månad.Month).Checked = True
+        f.GetType.GetMethod("M" & månad.Month & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {M(Of CheckBox)(f, "M" & månad.Month), EventArgs.Empty})
+        Knapp(f, "Button_Nästa").PerformClick()
+    End Sub
+
+    ''' <summary>The print dialog answered: OK prints, otherwise it is cancelled.</summary>
+    Private Shared Function Utskrift(ByVal ok As Boolean) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If f.Text <> "Print" Then Return False
+                   If ok Then Return StartDialogsvar.Klicka(f, "OK")
+                   f.DialogResult = DialogResult.Cancel
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Toolbar Avisering: the month of månad, both agreements, to the review list (Panel_Avi5); then kör.</summary>
+    Private Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
         Return Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
             Sub(f)
                 Knapp(f, "Button_Nästa").PerformClick()
-                CType(StartHelper.Medlem(f, "AviÅr"), ComboBox).SelectedItem = CStr(Today.Year + 1)
-                CType(StartHelper.Medlem(f, "M1"), CheckBox).Checked = True
-                f.GetType.GetMethod("M1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(f, New Object() {StartHelper.Medlem(f, "M1"), EventArgs.Empty})
-                Knapp(f, "Button_Nästa").PerformClick()
+                VäljMånad(f, månad)
                 ' Owner / rental object / agreement: both agreements ticked.
                 For Each ho As DevComponents.AdvTree.Node In CType(StartHelper.Medlem(f, "AdvTree1"), DevComponents.AdvTree.AdvTree).Nodes(0).Nodes
                     ho.Nodes(0).Checked = True
@@ -129,9 +147,8 @@ Public Class AviseraMdiTests
     <Fact>
     Public Sub Avisering_visar_belopp_och_skriver_avihuvudet()
         Starta()
-        DalrorioMDI.progsetting.visakontrollfråga = False
         Dim belopp As New List(Of String)
-        Dim visade As List(Of String) = Avisering(Sub(f)
+        Dim visade As List(Of String) = Avisering(Januari, Sub(f)
                                                       For Each i As ListViewItem In CType(StartHelper.Medlem(f, "ListView1"), ListView).Items
                                                           belopp.Add(i.SubItems(3).Text)
                                                       Next
@@ -164,7 +181,6 @@ Public Class AviseraMdiTests
                 Starta()
                 DalrorioMDI.connobj.Execute("UPDATE Settings SET epostval = 0, smtp = '127.0.0.1', smtp_port = " & port & ", smtp_useaut = 0, SSL = 0, smtp_default = 0")
                 Omstart()
-                DalrorioMDI.progsetting.visakontrollfråga = False
                 Dim skicka As Func(Of Form, Boolean) = Function(f As Form)
                                                            If Not TypeOf f Is frmEpostavisering Then Return False
                                                            For Each n As TreeNode In CType(StartHelper.Medlem(f, "TreeView1"), TreeView).Nodes
@@ -175,12 +191,7 @@ Public Class AviseraMdiTests
                                                            Return True
                                                        End Function
                 ' Olle's paper notice goes to the print dialog (cancelled), Eva's to the e-mail screen.
-                Dim utskrift As Func(Of Form, Boolean) = Function(f As Form)
-                                                             If f.Text <> "Print" Then Return False
-                                                             f.DialogResult = DialogResult.Cancel
-                                                             Return True
-                                                         End Function
-                Avisering(Sub(f) Spara(f), utskrift, skicka)
+                Avisering(Januari, Sub(f) Spara(f), Utskrift(False), skicka)
                 Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1))
                 Vänta(Function() utdata.ToString.Contains("avi" & nr & ".pdf"))
                 Assert.Contains("eva@hyresgast.test", utdata.ToString)
@@ -216,8 +227,7 @@ Public Class AviseraMdiTests
     <Fact>
     Public Sub Inbetalningsjournal_skrivs_och_raden_markeras()
         Starta()
-        DalrorioMDI.progsetting.visakontrollfråga = False
-        Avisering(Sub(f) Spara(f))
+        Avisering(Januari, Sub(f) Spara(f))
         Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
         ' The payment as the payment screen stores it (a payment without a note leaves Notering NULL).
         StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", Today.ToString("yyyy-MM-dd"), "Belopp1", 8000, "Belopp2", 8000, "Konto1", "1920", "Konto2", "1510", "betalning", 1, "Notering", DBNull.Value)
@@ -332,5 +342,111 @@ Public Class AviseraMdiTests
         ' The booking: debit the category's vacancy account, credit its rent account.
         Assert.Contains(Today.ToString("yyyy-MM") & "-01 10 3911 Hyresförluster outhyrt", text)
         Assert.Contains("3011 Hyror bostäder 5 000,00", text)
+    End Sub
+
+    ''' <summary>
+    ''' Verktyg > Skriv ut avier: the owner ticked (its property and objects with it), the month of månad, Nästa on
+    ''' Panel_Aviom5 with the print dialog answered OK; the text of the print file (DALRORIO_PRINTDIR), "" when none.
+    ''' The windows shown are added to visade.
+    ''' </summary>
+    Private Function SkrivUtAvier(ByVal månad As Date, ByVal visade As List(Of String)) As String
+        Dim utskrifter As String = Path.Combine(mapp, "print")
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
+        Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", utskrifter)
+        Try
+            visade.AddRange(Modal(Of Avisera)(Sub() M(Of MenuItem)(mdi, "Menu_Skrivutavier").PerformClick(),
+                Sub(f)
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Assert.Same(M(Of Panel)(f, "Panel_Aviom1"), f.CurrentPanel)
+                    M(Of TreeView)(f, "TreeView3").Nodes(0).Checked = True
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    VäljMånad(f, månad)
+                    Assert.Same(M(Of Panel)(f, "Panel_Aviom5"), f.CurrentPanel)
+                    Knapp(f, "Button_Nästa").PerformClick()
+                End Sub, Utskrift(True)))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
+        End Try
+        Dim filer As String() = If(Directory.Exists(utskrifter), Directory.GetFiles(utskrifter, "*.pdf"), New String() {})
+        Assert.True(filer.Length <= 1)
+        Return If(filer.Length = 0, "", PdfText(filer(0)))
+    End Function
+
+    ' 39.7: both agreements (paper tenants) noticed for January (toolbar Avisering); Verktyg > Skriv ut avier, the
+    ' owner's objects and January: the two notices are printed again with their own numbers and amounts, and no notice
+    ' is made.
+    <Fact>
+    Public Sub Skriv_ut_avier_skriver_periodens_avier_igen()
+        Starta(epost:=False)
+        Avisering(Januari, Sub(f) Spara(f))
+        Assert.Equal(2, CInt(Värde("SELECT COUNT(*) FROM Avier")))
+        Dim visade As New List(Of String)
+        Dim text As String = SkrivUtAvier(Januari, visade)
+        Assert.True(text <> "", String.Join("; ", visade))
+        Assert.Equal(2, CInt(Värde("SELECT COUNT(*) FROM Avier")))
+        For Each avt As Long In {avt1, avt2}
+            Assert.Contains("Avinummer: " & CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt)), text)
+            Assert.Contains(CStr(Värde("SELECT OCR FROM Avier WHERE [Avtals-ID] = " & avt)), text)
+        Next
+        Assert.Contains("Att betala 8 000,00 kr", text)
+        Assert.Contains("Att betala 6 200,00 kr", text)
+    End Sub
+
+    ' 39.7: both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
+    ' it says so and prints nothing.
+    <Fact>
+    Public Sub Skriv_ut_avier_skriver_inget_för_en_månad_utan_avier()
+        Starta(epost:=False)
+        Avisering(Januari, Sub(f) Spara(f))
+        Assert.Equal(2, CInt(Värde("SELECT COUNT(*) FROM Avier")))
+        Dim visade As New List(Of String)
+        Assert.Equal("", SkrivUtAvier(Januari.AddMonths(1), visade))
+        Assert.Contains("oväntad MessageBoxForm:Skriv ut avier", visade)
+    End Sub
+
+    ' 39.8: this month's notices (toolbar Avisering); Visa > Inbetalningar, Manuell inbetalning: the owner's bankgiro
+    ' and the notices' period, the bankgiro notice ticked with a date, Nästa twice; Spara in the payments window
+    ' registers the payment on its notice.
+    <Fact>
+    Public Sub Manuell_inbetalning_registreras_på_avin()
+        Starta(epost:=False)
+        Avisering(New Date(Today.Year, Today.Month, 1), Sub(f) Spara(f))
+        Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1))
+        Dim från As String = CStr(Värde("SELECT [From] FROM Avier WHERE [Avtals-ID] = " & avt1))
+
+        CType(StartHelper.Medlem(mdi, "Menu_Visa_INB"), MenuItem).PerformClick()
+        Application.DoEvents()
+        Dim fönster As frmBetalningar = DalrorioMDI.frmMinaBet
+        IDialog(Of Avisera)(Sub() Knapp(fönster, "Button3").PerformClick(),
+            Sub(f)
+                Assert.Same(StartHelper.Medlem(f, "Panel_Inb"), f.CurrentPanel)
+                Dim konton As ComboBox = M(Of ComboBox)(f, "ComboBox2")
+                konton.SelectedItem = konton.Items.Cast(Of cl_skapa.cl_inbet)().First(Function(k) k.typ = "B")
+                Dim perioder As ComboBox = M(Of ComboBox)(f, "ComboBox3")
+                perioder.SelectedItem = perioder.Items.Cast(Of cl_skapa.cl_inbetdat)().First(Function(p) p.from = från)
+                Knapp(f, "Button_Nästa").PerformClick()
+                ' The bankgiro agreement's unpaid notice of the period, not the plusgiro one.
+                Assert.Same(StartHelper.Medlem(f, "Panel_Inb2"), f.CurrentPanel)
+                Dim avier As ListView = M(Of ListView)(f, "ListView4")
+                Assert.Equal({nr}, avier.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                avier.Items(0).Checked = True
+                M(Of DateTimePicker)(f, "DateTimePicker1").Value = Today
+                Knapp(f, "Button_Nästa").PerformClick()
+                Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Klart", "No"))
+                    Knapp(f, "Button_Nästa").PerformClick()
+                    Assert.Equal(0, svar.Kvar)
+                End Using
+            End Sub)
+
+        ' Approved in the payments window (Spara): the payment row, the notice's rest 0 and its paid date.
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Inbetalningar", "Yes"))
+            Knapp(fönster, "Button2").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
+        Assert.Equal(8000.0, CDbl(Värde("SELECT Belopp1 FROM Avirader WHERE betalning = 1 AND [Avi-ID] = " & aviid)))
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(Today.ToString("yyyy-MM-dd"), CStr(Värde("SELECT Fullbetald FROM Avier WHERE [Avi-ID] = " & aviid)))
+        Assert.Equal(6200.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt2)))
     End Sub
 End Class
