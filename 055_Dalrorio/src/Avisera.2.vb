@@ -8,6 +8,7 @@ Partial Public Class Avisera
 #Region "Globala variabler"
     Dim avier As Avisering.AviColl
     Dim nl As String
+    Dim inbetalningsavier As List(Of Avisering.avi)
 #End Region
 
     Friend WithEvents TreeView3 As System.Windows.Forms.TreeView
@@ -100,16 +101,14 @@ Partial Public Class Avisera
     End Sub
 
     ''' <summary>
-    ''' Panel_Inb1: the unpaid notices (rest above 0) into ListView4, each as its Tag, read per agreement by the
-    ''' program's loader (LäsAvier): those of the account chosen on Panel_Inb (its owner's agreements paid to bankgiro,
-    ''' bg/bgocr/ag, or to plusgiro, pg/pgocr; with none chosen, all), whose period starts in the chosen period and whose
-    ''' number or tenant holds the search text (MaxBox1).
+    ''' Panel_Inb1: the unpaid notices (rest above 0), read per agreement by the program's loader (LäsAvier): those of
+    ''' the account chosen on Panel_Inb (its owner's agreements paid to bankgiro, bg/bgocr/ag, or to plusgiro, pg/pgocr;
+    ''' with none chosen, all) whose period starts in the chosen period. Panel_Inb2 lists them (VisaInbetalningsavier).
     ''' </summary>
-    Private Sub VisaInbetalningsavier()
+    Private Sub LäsInbetalningsavier()
         Dim konto As cl_skapa.cl_inbet = TryCast(ComboBox2.SelectedItem, cl_skapa.cl_inbet)
         Dim period As cl_skapa.cl_inbetdat = TryCast(ComboBox3.SelectedItem, cl_skapa.cl_inbetdat)
-        Dim sök As String = MaxBox1.Text.Trim
-        ListView4.Items.Clear()
+        inbetalningsavier = New List(Of Avisering.avi)
         For Each avt As cl_skapa.avtal In DalrorioMDI.Database_avtalcoll
             If konto IsNot Nothing AndAlso konto.ägare IsNot Nothing Then
                 If avt.Hyresobjekt Is Nothing OrElse avt.Hyresobjekt.Fastighet.Ägare.ID <> konto.ägare.ID Then Continue For
@@ -120,14 +119,23 @@ Partial Public Class Avisera
             For Each a As Avisering.avi In avt.aviserings_avier
                 If a.rest <= 0 Then Continue For
                 If period IsNot Nothing AndAlso (a.from < period.from OrElse a.from > period.tom) Then Continue For
-                If sök <> "" AndAlso CStr(a.nr).IndexOf(sök) < 0 AndAlso (a.hyresgäst Is Nothing OrElse a.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
-                Dim lvi As ListViewItem = ListView4.Items.Add(CStr(a.nr))
-                lvi.Tag = a
-                lvi.SubItems.Add(If(a.hyresgäst Is Nothing, "", a.hyresgäst.Namn))
-                lvi.SubItems.Add(a.period)
-                lvi.SubItems.Add(a.ffdatum)
-                lvi.SubItems.Add(Format(a.rest, "##,##0.00"))
+                inbetalningsavier.Add(a)
             Next
+        Next
+    End Sub
+
+    ''' <summary>The notices read for Panel_Inb2 into ListView4, each as its Tag: those whose number or tenant holds the search text (MaxBox1).</summary>
+    Private Sub VisaInbetalningsavier()
+        Dim sök As String = MaxBox1.Text.Trim
+        ListView4.Items.Clear()
+        For Each a As Avisering.avi In inbetalningsavier
+            If sök <> "" AndAlso CStr(a.nr).IndexOf(sök) < 0 AndAlso (a.hyresgäst Is Nothing OrElse a.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
+            Dim lvi As ListViewItem = ListView4.Items.Add(CStr(a.nr))
+            lvi.Tag = a
+            lvi.SubItems.Add(If(a.hyresgäst Is Nothing, "", a.hyresgäst.Namn))
+            lvi.SubItems.Add(a.period)
+            lvi.SubItems.Add(a.ffdatum)
+            lvi.SubItems.Add(Format(a.rest, "##,##0.00"))
         Next
     End Sub
 

@@ -597,6 +597,7 @@ Partial Public Class Avisera
             Button_Nästa.Enabled = False
             ' The notices are read while this step shows, then the search step follows.
             pan.Refresh()
+            LäsInbetalningsavier()
             VisaInbetalningsavier()
             CurrentPanel = Panel_Inb2
         ElseIf pan Is Panel_Inb2 Then
