@@ -289,6 +289,16 @@ Public Class FjarrvardarTests
         Return p
     End Function
 
+    ''' <summary>The statements run in order on the stand-in's database named by the connection string.</summary>
+    Private Shared Sub Utför(ByVal anslutning As String, ByVal ParamArray sql() As String)
+        Using c As New SqlClient.SqlConnection(anslutning)
+            c.Open()
+            For Each s As String In sql
+                Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
     ''' <summary>The SQL Server stand-in (stubs/SqlServerStandIn/server.py, beside the web stand-in's folder) on port.</summary>
     Private Function SqlServerStandIn(port As Integer) As Process
         Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
@@ -323,10 +333,7 @@ Public Class FjarrvardarTests
         Dim sql As Process = SqlServerStandIn(sqlport)
         Dim ftp As Process = Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & ftprot & """ -u ""<ftp-user>"" -P ""<ftp-password>""", ftpport)
         Dim portal As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=portaldb"
-        Using c As New SqlClient.SqlConnection(portal)
-            c.Open()
-            Call New SqlClient.SqlCommand("CREATE TABLE Portal_Användare (UserID int, KundID nvarchar(50), Användarnamn nvarchar(50), Lösenord nvarchar(50), Namn nvarchar(100), Förnamn nvarchar(50), Efternamn nvarchar(50), Upplagd nvarchar(25), tabortfiler int, tabortnyheter int, kanattestera int)", c).ExecuteNonQuery()
-        End Using
+        Utför(portal, "CREATE TABLE Portal_Användare (UserID int, KundID nvarchar(50), Användarnamn nvarchar(50), Lösenord nvarchar(50), Namn nvarchar(100), Förnamn nvarchar(50), Efternamn nvarchar(50), Upplagd nvarchar(25), tabortfiler int, tabortnyheter int, kanattestera int)")
         Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", "127.0.0.1," & sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", "127.0.0.1:" & ftpport)
         Try
@@ -378,13 +385,8 @@ Public Class FjarrvardarTests
         Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
         Try
-            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
-                c.Open()
-                For Each s As String In {"CREATE TABLE Intresse_Kö (KundID int, Datum nvarchar(10), Namn nvarchar(50))",
-                                         "INSERT INTO Intresse_Kö VALUES (77, '2026-11-02', 'Anna'), (77, '2026-11-01', 'Bo'), (78, '2026-11-01', 'Cecilia')"}
-                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
-                Next
-            End Using
+            Utför("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio", "CREATE TABLE Intresse_Kö (KundID int, Datum nvarchar(10), Namn nvarchar(50))",
+                                                                                          "INSERT INTO Intresse_Kö VALUES (77, '2026-11-02', 'Anna'), (77, '2026-11-01', 'Bo'), (78, '2026-11-01', 'Cecilia')")
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
             ' The settings row with the portal's customer number, as the settings dialog saves it.
@@ -412,13 +414,8 @@ Public Class FjarrvardarTests
         Dim sql As Process = SqlServerStandIn(sqlport)
         Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
         Try
-            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio")
-                c.Open()
-                For Each s As String In {"CREATE TABLE Nyheter ([Nyhet-ID] int, steg int, tf int, brf int, webfel int, webintresse int, admin int, Datum nvarchar(10), Rubrik nvarchar(100), Text nvarchar(255), url nvarchar(100))",
-                                         "INSERT INTO Nyheter VALUES (5, 0, 0, 0, 0, 0, 0, '2026-11-20', 'Ny version', 'Nytt i versionen', ''), (6, 0, 0, -1, 0, 0, 0, '2026-11-21', 'För bostadsrättsföreningar', 'Bara brf', '')"}
-                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
-                Next
-            End Using
+            Utför("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio", "CREATE TABLE Nyheter ([Nyhet-ID] int, steg int, tf int, brf int, webfel int, webintresse int, admin int, Datum nvarchar(10), Rubrik nvarchar(100), Text nvarchar(255), url nvarchar(100))",
+                                                                                          "INSERT INTO Nyheter VALUES (5, 0, 0, 0, 0, 0, 0, '2026-11-20', 'Ny version', 'Nytt i versionen', ''), (6, 0, 0, -1, 0, 0, 0, '2026-11-21', 'För bostadsrättsföreningar', 'Bara brf', '')")
             DalrorioMDI.connobj = New ADODB.Connection
             DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
             ' The settings row with the news check on, as the settings dialog saves it.
@@ -451,17 +448,12 @@ Public Class FjarrvardarTests
             ' The settings row with the portal's manager number, as the settings dialog saves it.
             StartHelper.NyRad("Settings", "", "boendeportal_användarnamn", "501", "boendeportal_lösenord", "hemligt")
             DalrorioMDI.connobj.Close()
-            Using c As New SqlClient.SqlConnection("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal")
-                c.Open()
-                For Each s As String In {"CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(20), Lösenord nvarchar(20))",
-                                         "CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, FörvID int)",
-                                         "CREATE TABLE Boendeportal_Hyresgäster (HGID int, [Kund-ID] int, [Hyresgäst-ID] int, Namn nvarchar(50), Personnummer nvarchar(13), Attention nvarchar(50), Telefon_hem nvarchar(20), Telefon_arbete nvarchar(20), Mobil nvarchar(20), epost nvarchar(50), Telefax nvarchar(20), UppdateradAvHG int, UppdateradAvHGNär nvarchar(20))",
-                                         "INSERT INTO Boendeportal_Förvaltare VALUES (3, '501', 'hemligt'), (4, '502', 'annat')",
-                                         "INSERT INTO Boendeportal_Kunder VALUES (10, 3), (11, 4)",
-                                         "INSERT INTO Boendeportal_Hyresgäster VALUES (900, 10, " & anna & ", 'Anna Ek', '', '', '08-111', '08-222', '070-333', 'anna@ny.se', '', -1, '2026-11-30'), (901, 11, " & bo & ", 'Bo Asp', '', '', '1', '2', '3', 'bo@ny.se', '', -1, '2026-11-30')"}
-                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
-                Next
-            End Using
+            Utför("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal", "CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(20), Lösenord nvarchar(20))",
+                                                                                              "CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, FörvID int)",
+                                                                                              "CREATE TABLE Boendeportal_Hyresgäster (HGID int, [Kund-ID] int, [Hyresgäst-ID] int, Namn nvarchar(50), Personnummer nvarchar(13), Attention nvarchar(50), Telefon_hem nvarchar(20), Telefon_arbete nvarchar(20), Mobil nvarchar(20), epost nvarchar(50), Telefax nvarchar(20), UppdateradAvHG int, UppdateradAvHGNär nvarchar(20))",
+                                                                                              "INSERT INTO Boendeportal_Förvaltare VALUES (3, '501', 'hemligt'), (4, '502', 'annat')",
+                                                                                              "INSERT INTO Boendeportal_Kunder VALUES (10, 3), (11, 4)",
+                                                                                              "INSERT INTO Boendeportal_Hyresgäster VALUES (900, 10, " & anna & ", 'Anna Ek', '', '', '08-111', '08-222', '070-333', 'anna@ny.se', '', -1, '2026-11-30'), (901, 11, " & bo & ", 'Bo Asp', '', '', '1', '2', '3', 'bo@ny.se', '', -1, '2026-11-30')")
             Starta(Sub(p) p.boendeportal = True)
             Dim f As frmGlömej
             Using svar As New StartDialogsvar()
@@ -507,16 +499,11 @@ Public Class FjarrvardarTests
             ' The settings row with the mobile customer, as Skapa's mobile settings step saves it.
             StartHelper.NyRad("Settings", "", "mobilinfo_kundid", 77, "mobilinfo_användarnamn", "mob", "mobilinfo_lösenord", "hemligt")
             DalrorioMDI.connobj.Close()
-            Using c As New SqlClient.SqlConnection(mobil)
-                c.Open()
-                For Each s As String In {"CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77), (78)",
-                                         "CREATE TABLE Mobilinfo_Åtgärder ([Åtg-ID] int, [Kund-ID] int, [Åtgärds-ID] int, [Hyresobjekt-ID] int, [Fastighets-ID] int, SkapadFrånMobil int, UppdateradIMobil int, [Kod-ID] int, Åtgärdskod nvarchar(20), Datum nvarchar(10), Beskrivning nvarchar(100), Utförd int, Ansvarig nvarchar(50))",
-                                         "INSERT INTO Mobilinfo_Åtgärder VALUES (41, 77, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-20', 'Byt packning i köket', 0, ''), (42, 78, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-21', 'Annan kund', 0, '')",
-                                         "CREATE TABLE Mobilinfo_Felanmälningar ([Fel-ID] int, [Kund-ID] int, SkapadFrånMobilinfo int, UppdateradIMobil int)",
-                                         "CREATE TABLE Mobilinfo_Bilder ([Bild-ID] int, [Kund-ID] int, [Åtg-ID] int, [Fel-ID] int, nybild int, bildnamn nvarchar(50), Sökväg nvarchar(100))"}
-                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
-                Next
-            End Using
+            Utför(mobil, "CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77), (78)",
+                         "CREATE TABLE Mobilinfo_Åtgärder ([Åtg-ID] int, [Kund-ID] int, [Åtgärds-ID] int, [Hyresobjekt-ID] int, [Fastighets-ID] int, SkapadFrånMobil int, UppdateradIMobil int, [Kod-ID] int, Åtgärdskod nvarchar(20), Datum nvarchar(10), Beskrivning nvarchar(100), Utförd int, Ansvarig nvarchar(50))",
+                         "INSERT INTO Mobilinfo_Åtgärder VALUES (41, 77, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-20', 'Byt packning i köket', 0, ''), (42, 78, NULL, " & ho & ", " & fa & ", -1, 0, NULL, NULL, '2026-11-21', 'Annan kund', 0, '')",
+                         "CREATE TABLE Mobilinfo_Felanmälningar ([Fel-ID] int, [Kund-ID] int, SkapadFrånMobilinfo int, UppdateradIMobil int)",
+                         "CREATE TABLE Mobilinfo_Bilder ([Bild-ID] int, [Kund-ID] int, [Åtg-ID] int, [Fel-ID] int, nybild int, bildnamn nvarchar(50), Sökväg nvarchar(100))")
             Starta(Sub(p) p.harmobilaenheter = True)
             Dim listade As New List(Of String)
             Using svar As New StartDialogsvar(
@@ -580,15 +567,10 @@ Public Class FjarrvardarTests
             Next
             StartHelper.NyRad("Settings", "", "Journalval", 1, "skrivjournalerdirekt", 0, "visakomihåg", -1)
             DalrorioMDI.connobj.Close()
-            Using c As New SqlClient.SqlConnection(portal)
-                c.Open()
-                For Each s As String In {"CREATE TABLE Boendeportal_Avtal (AvtalID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avtals-ID] int)",
-                                         "INSERT INTO Boendeportal_Avtal VALUES (5, '601', " & avtal(0) & "), (6, '602', " & avtal(1) & ")",
-                                         "CREATE TABLE Boendeportal_Avier (AviID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avi-ID] int, Avinummer nvarchar(20), Period nvarchar(20), [From] nvarchar(10), Tom nvarchar(10), Belopp float, Rest float, FFDatum nvarchar(10), Fullbetald nvarchar(10), OCR nvarchar(30), avimeddelande nvarchar(100), AvtalID int, bgpg nvarchar(20))",
-                                         "CREATE TABLE Boendeportal_Avirader (AviID int, Text nvarchar(100), Belopp float, [Kund-ID] nvarchar(20))"}
-                    Call New SqlClient.SqlCommand(s, c).ExecuteNonQuery()
-                Next
-            End Using
+            Utför(portal, "CREATE TABLE Boendeportal_Avtal (AvtalID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avtals-ID] int)",
+                          "INSERT INTO Boendeportal_Avtal VALUES (5, '601', " & avtal(0) & "), (6, '602', " & avtal(1) & ")",
+                          "CREATE TABLE Boendeportal_Avier (AviID INTEGER PRIMARY KEY, [Kund-ID] nvarchar(20), [Avi-ID] int, Avinummer nvarchar(20), Period nvarchar(20), [From] nvarchar(10), Tom nvarchar(10), Belopp float, Rest float, FFDatum nvarchar(10), Fullbetald nvarchar(10), OCR nvarchar(30), avimeddelande nvarchar(100), AvtalID int, bgpg nvarchar(20))",
+                          "CREATE TABLE Boendeportal_Avirader (AviID int, Text nvarchar(100), Belopp float, [Kund-ID] nvarchar(20))")
             Starta(Sub(p) p.boendeportal = True)
             DalrorioMDI.progsetting.visakontrollfråga = False
             Dim visade As New List(Of String)
