@@ -305,6 +305,8 @@ Public Class progsettings
         v.Add("efpath", efpath)
         v.Add("förvaltarportal_lästimmar", förvaltarportal_lästimmar)
         v.Add("förvaltarportal_port", förvaltarportal_port)
+        v.Add("portalkundnummer", portalkundnummer)
+        v.Add("portalkundkatalog", portalkundkatalog)
         v.Add("koppling_vismabyråstöd", koppling_vismabyråstöd)
         v.Add("koppling_vismabyråstödpath", koppling_vismabyråstödpath)
         v.Add("koppling_vismabyråstödgemensampath", koppling_vismabyråstödgemensampath)

@@ -106,9 +106,9 @@ Partial Public Class frmForvaltarportalen
                     cell.Tag = användare
                     nod2.Cells.Add(cell)
 
-                    ' The three rights columns must keep this order (delete news, delete
-                    ' documents, approve) to match the column headers.
-                    If användare.tabortnyhet = True Then
+                    ' The three rights columns must keep this order (delete documents, delete
+                    ' news, approve) to match the column headers.
+                    If användare.tabortdokument = True Then
                         cell = New DevComponents.AdvTree.Cell("Ja")
                         cell.Tag = användare
                         nod2.Cells.Add(cell)
@@ -117,7 +117,7 @@ Partial Public Class frmForvaltarportalen
                         cell.Tag = användare
                         nod2.Cells.Add(cell)
                     End If
-                    If användare.tabortdokument = True Then
+                    If användare.tabortnyhet = True Then
                         cell = New DevComponents.AdvTree.Cell("Ja")
                         cell.Tag = användare
                         nod2.Cells.Add(cell)

@@ -193,7 +193,6 @@ Partial Public Class frmForvaltarportalen
 
     Private Sub Button99_Click(sender As Object, e As EventArgs)
         Dim frm As New frmAddForvKund
-        Dim firstused As Boolean = False
         frm.BackColor = progsetting.col2
 
         frm.Button1.BackColor = progsetting.col1
@@ -227,6 +226,20 @@ Partial Public Class frmForvaltarportalen
             Visa()
 
             If MsgBox("Skall fastighetsägaren läggas upp på portalen?" & nl & "Annars gör Ni det via knappen 'Ladda upp'.", 36, "Uppdatera portal") = MsgBoxResult.Yes Then
+                Laddaupp(pk)
+            End If
+        End If
+        frm = Nothing
+    End Sub
+
+    ''' <summary>Ladda upp: the owner of the portal user chosen in the tree onto the portal, as Lägg till (Button99_Click) offers to.</summary>
+    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
+        If currpk IsNot Nothing AndAlso currpk.id > 0 Then Laddaupp(currpk)
+    End Sub
+
+    ''' <summary>The user's folder on the portal's FTP server, its owner's PropertyOwner row (and Folders row when new); the user is marked uploaded.</summary>
+    Private Sub Laddaupp(pk As portalkund)
+        Dim firstused As Boolean = False
                 Dim fråga As String = ""
                 Dim rs As ADODB.Recordset = Nothing
                 Try
@@ -307,9 +320,6 @@ Partial Public Class frmForvaltarportalen
                     Cursor = Cursors.Default
                     MsgBox("Det gick inte spara fastighetsägaren på portalen." & nl & ex.Message & nl & nl & "Försök igen senare.", 64, "Fel")
                 End Try
-            End If
-        End If
-        frm = Nothing
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
@@ -462,11 +472,31 @@ Partial Public Class frmForvaltarportalen
         End If
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged, TextBox2.TextChanged
         Button9.Enabled = False
         If TextBox1.Text.Trim <> "" And TextBox2.Text.Trim <> "" Then
             Button9.Enabled = True
         End If
+    End Sub
+
+    ''' <summary>Testa kommunikation: the customer number and folder kept with the settings (Settings row), then the portal's database and the folder on its FTP server tried.</summary>
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
+        progsetting.portalkundnummer = TextBox1.Text.Trim
+        progsetting.portalkundkatalog = TextBox2.Text.Trim
+        progsetting.Save(connobj)
+        If Not Portalansluten() Then Exit Sub
+        Try
+            If DoesDirectoryExist("ftp://" & Portalftp() & "/Portal/" & progsetting.portalkundkatalog & "/") Then
+                MsgBox("Kommunikationen med portalen fungerar.", 64, "Klar")
+                Exit Sub
+            End If
+        Catch ex As Exception
+        End Try
+        MsgBox("Er portalkatalog saknas.", 48, "Fel")
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Close()
     End Sub
 
     Public Shared Function ÖppnaSQLTabell(conn As System.Data.SqlClient.SqlConnection, fråga As String) As System.Data.SqlClient.SqlDataReader

@@ -319,13 +319,17 @@ Partial Public Class frmForvaltarportalen
         ComboBox1_SelectedIndexChanged(Nothing, Nothing)
     End Sub
 
-    ''' <summary>Lägg till: a new link on the portal (Portal_Filer, Typ Länk), for all customers (UserID 0) or each ticked owner.</summary>
-    Private Sub Button24_Click(sender As Object, e As EventArgs) Handles Button24.Click
+    ''' <summary>
+    ''' Lägg till: a new link on the portal (Portal_Filer, Typ Länk), or from the news page (Add_Nyhet) a news item
+    ''' (Portal_Nyheter), for all customers (UserID 0) or each ticked owner.
+    ''' </summary>
+    Private Sub Button24_Click(sender As Object, e As EventArgs) Handles Button24.Click, Add_Nyhet.Click
+        Dim nyhet As Boolean = sender Is Add_Nyhet
         Dim Add_Edit As New frmAddportalNews
         Dim userlist As String = ","
-        Add_Edit.Text = "Lägg till länk"
+        Add_Edit.Text = If(nyhet, "Lägg till nyhet", "Lägg till länk")
         Add_Edit.Label1.Text = "Rubrik: (Visas på portalen)"
-        Add_Edit.Label2.Text = "URL: (Komplett adress t.ex http://www.foretaget.example)"
+        Add_Edit.Label2.Text = If(nyhet, "Text:", "URL: (Komplett adress t.ex http://www.foretaget.example)")
         Add_Edit.Button1.Enabled = False
         For Each portalkund As cl_skapa.portalkund In Database_Portalkunder
             If userlist.IndexOf("," & portalkund.fastighetsägare.ID & ",") < 0 Then
@@ -341,11 +345,49 @@ Partial Public Class frmForvaltarportalen
             If Not Add_Edit.CheckBox1.Checked Then mottagare.Add(CType(lvItem.Tag, cl_skapa.portalkund).fastighetsägare.ID)
         Next
         For Each id As Long In mottagare
-            If Not UtförSQLUttryck("INSERT INTO Portal_Filer (KundID, UserID, Uppladdad, Filnamn, Sökväg, Typ) VALUES (@p0, @p1, @p2, @p3, @p4, 'Länk')", testconn, progsetting.portalkundnummer, id, Now.ToShortDateString & " " & Now.ToShortTimeString, Add_Edit.TextBox1.Text.Trim, Add_Edit.TextBox2.Text.Trim) Then
-                MsgBox("Kunde inte spara länken på Er portal.", MsgBoxStyle.Critical, "Fel")
+            If Not UtförSQLUttryck(If(nyhet, "INSERT INTO Portal_Nyheter (KundID, UserID, Skapad, HeadLine, [Text]) VALUES (@p0, @p1, @p2, @p3, @p4)", "INSERT INTO Portal_Filer (KundID, UserID, Uppladdad, Filnamn, Sökväg, Typ) VALUES (@p0, @p1, @p2, @p3, @p4, 'Länk')"), testconn, progsetting.portalkundnummer, id, Now.ToShortDateString & " " & Now.ToShortTimeString, Add_Edit.TextBox1.Text.Trim, Add_Edit.TextBox2.Text.Trim) Then
+                MsgBox(If(nyhet, "Kunde inte spara nyheten på Er portal.", "Kunde inte spara länken på Er portal."), MsgBoxStyle.Critical, "Fel")
             End If
         Next
-        Visalänkar()
+        If nyhet Then Visanyheter() Else Visalänkar()
+    End Sub
+
+    ''' <summary>Nyheter, Ändra: the chosen news item's heading and text changed in the news dialog (its recipients as listed).</summary>
+    Private Sub Change_Nyhet_Click(sender As Object, e As EventArgs) Handles Change_Nyhet.Click
+        If ListView2.SelectedItems.Count = 0 Then Exit Sub
+        Dim rad As ListViewItem = ListView2.SelectedItems(0)
+        Dim Add_Edit As New frmAddportalNews
+        Add_Edit.Text = "Ändra nyhet"
+        Add_Edit.Label1.Text = "Rubrik: (Visas på portalen)"
+        Add_Edit.Label2.Text = "Text:"
+        Add_Edit.TextBox1.Text = rad.Text
+        Add_Edit.TextBox2.Text = rad.SubItems(1).Text
+        Add_Edit.CheckBox1.Checked = rad.SubItems(2).Text = "Alla"
+        If Not Add_Edit.CheckBox1.Checked Then Add_Edit.ListView1.Items.Add(rad.SubItems(2).Text).Checked = True
+        Add_Edit.CheckBox1.Enabled = False
+        Add_Edit.ListView1.Enabled = False
+        If Add_Edit.ShowDialog() <> DialogResult.OK OrElse Not Portalansluten() Then Exit Sub
+        If Not UtförSQLUttryck("UPDATE Portal_Nyheter SET HeadLine = @p0, [Text] = @p1 WHERE ID = @p2 AND KundID = @p3", testconn, Add_Edit.TextBox1.Text.Trim, Add_Edit.TextBox2.Text.Trim, rad.Tag, progsetting.portalkundnummer) Then
+            MsgBox("Kunde inte spara nyheten på Er portal.", MsgBoxStyle.Critical, "Fel")
+        End If
+        Visanyheter()
+    End Sub
+
+    ''' <summary>Nyheter, Ta bort: the chosen news items off the portal.</summary>
+    Private Sub Del_Nyhet_Click(sender As Object, e As EventArgs) Handles Del_Nyhet.Click
+        If ListView2.SelectedItems.Count = 0 Then Exit Sub
+        If MsgBox("Vill Ni verkligen ta bort markerad nyhet från portalen?", MsgBoxStyle.Question + vbYesNo, "Ta bort") <> MsgBoxResult.Yes OrElse Not Portalansluten() Then Exit Sub
+        For Each rad As ListViewItem In ListView2.SelectedItems
+            If Not UtförSQLUttryck("DELETE FROM Portal_Nyheter WHERE [ID] = @p0 AND KundID = @p1", testconn, rad.Tag, progsetting.portalkundnummer) Then
+                MsgBox("Kunde inte radera nyheten från Er portal.", MsgBoxStyle.Critical, "Fel")
+            End If
+        Next
+        Visanyheter()
+    End Sub
+
+    Private Sub ListView2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView2.SelectedIndexChanged
+        Change_Nyhet.Enabled = ListView2.SelectedItems.Count > 0
+        Del_Nyhet.Enabled = ListView2.SelectedItems.Count > 0
     End Sub
 
     ''' <summary>

@@ -616,7 +616,6 @@ Partial Class frmForvaltarportalen
         Me.Button12.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolTip1.SetToolTip(Me.Button12, "Ladda upp fastighetsägaren på portalen")
         Me.Button12.UseVisualStyleBackColor = True
-        Me.Button12.Visible = False
         '
         'ImageList2
         '
