@@ -1105,7 +1105,7 @@ Partial Public Class DalrorioMDI
 
     Public Shared Sub LäsVerksamheter()
         Dim vc As New VerksamhetColl
-        Dim rs As ADODB.Recordset = Läs("SELECT * FROM Verksamhetsinriktning ORDER BY Namn;")
+        Dim rs As ADODB.Recordset = Läs("SELECT * FROM Verksamhet ORDER BY Namn;")
         If rs IsNot Nothing Then
             Do Until rs.EOF
                 Dim v As New verksamhet

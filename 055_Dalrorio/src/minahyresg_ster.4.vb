@@ -168,6 +168,7 @@ Partial Public Class minahyresgäster
         ElseIf Me.Text = "Verksamhetsinriktning" Then
             Dim verksam As cl_skapa.verksamhet = skap.Add_Verksamhet
             If Not verksam Is Nothing Then
+                DalrorioMDI.database_verksamhetcoll.Add(verksam)
                 visaVerksamhet(verksam.id)
             End If
         ElseIf Me.Text = "Fastighetsägare" Then
