@@ -151,7 +151,7 @@ Partial Public Class minahyresgäster
                     visaHyresomkostnader(0)
                 End If
 
-            ElseIf Me.Text = "Gemensammaytor" Then
+            ElseIf Me.Text = "Gemensamma ytor" Then
                 Dim senastId As Long = 0
                 Dim föregId As Long = 0
                 Dim senasttom As String = ""

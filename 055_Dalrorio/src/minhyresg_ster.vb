@@ -56,7 +56,7 @@ Partial Public Class minahyresgäster
                     Button3.Enabled = progsettings.CurrentUser.rights.ChangeRegister
                     Button4.Enabled = progsettings.CurrentUser.rights.ChangeRegister
                 End If
-            ElseIf Me.Text = "Hyresomkostnader" Then
+            ElseIf Me.Text = "Hyresomkostnader" Or Me.Text = "Gemensamma ytor" Then
                 Button3.Enabled = True
                 Button4.Enabled = True
             ElseIf Me.Text = "Fastighetsägare" Then
