@@ -52,6 +52,7 @@ Partial Public Class frm_minaobjekt
             ComboBox1.Items.Add(CStr(år))
         Next
         ComboBox1.SelectedIndex = 0
+        ComboBox2.SelectedIndex = 0
         VisaObjekt(Nothing)
     End Sub
 
