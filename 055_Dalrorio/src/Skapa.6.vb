@@ -133,6 +133,7 @@ Partial Public Class Skapa
             If Not AktivtAvtal.Aviadress Is System.DBNull.Value Then
                 adotemp1.Fields("Aviadress").Value = AktivtAvtal.Aviadress.Trim
             End If
+            adotemp1.Fields("adressförtillägg").Value = AktivtAvtal.adressförtillägg
             adotemp1.Fields("Referens").Value = ""
             If Not AktivtAvtal.avireferens Is DBNull.Value Then
                 adotemp1.Fields("Referens").Value = AktivtAvtal.avireferens.Trim
