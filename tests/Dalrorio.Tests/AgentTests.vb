@@ -36,21 +36,21 @@ Public Class AgentTests
     End Sub
 
     ' A private field, or a control (WithEvents fields are properties in Visual Basic).
-    Private Shared Function Fält(ByVal o As Object, ByVal namn As String) As Object
+    Friend Shared Function Fält(ByVal o As Object, ByVal namn As String) As Object
         Dim f As FieldInfo = o.GetType().GetField(namn, BindingFlags.Instance Or BindingFlags.NonPublic)
         If f IsNot Nothing Then Return f.GetValue(o)
         Return o.GetType().GetProperty(namn, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o, Nothing)
     End Function
 
-    Private Shared Sub SättFält(ByVal o As Object, ByVal namn As String, ByVal värde As Object)
+    Friend Shared Sub SättFält(ByVal o As Object, ByVal namn As String, ByVal värde As Object)
         o.GetType().GetField(namn, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(o, värde)
     End Sub
 
-    Private Shared Function Kör(ByVal o As Object, ByVal namn As String, ParamArray args As Object()) As Object
+    Friend Shared Function Kör(ByVal o As Object, ByVal namn As String, ParamArray args As Object()) As Object
         Return o.GetType().GetMethod(namn, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
     End Function
 
-    Private Shared Function Rader(ByVal lv As ListView) As List(Of String)
+    Friend Shared Function Rader(ByVal lv As ListView) As List(Of String)
         Dim l As New List(Of String)
         For Each i As ListViewItem In lv.Items
             l.Add(i.SubItems(i.SubItems.Count - 1).Text)
@@ -75,7 +75,7 @@ Public Class AgentTests
     End Function
 
     ' The plug-in is put in the Rapporter folder beside the agent, as the build copies the report plug-ins there.
-    Private Shared Sub LäggInPlugin()
+    Friend Shared Sub LäggInPlugin()
         Dim mapp As String = Path.Combine(Path.GetDirectoryName(GetType(report_manager.Form1).Assembly.Location), "Rapporter")
         Directory.CreateDirectory(mapp)
         Dim dll As String = GetType(AgentPlugin.AgentTestRapport).Assembly.Location

@@ -125,7 +125,7 @@ Public Class TekniskForvaltningTests
     <Fact>
     Public Sub Felanmälan_i_databasen_listas_och_fyller_kom_ihåg()
         Dim mo As frm_minaobjekt = MinaObjekt("TF")
-        M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
+        M(Of Button)(mo, "Button33").PerformClick()
         Assert.Contains("Trasigt fönster", M(Of ListView)(mo, "ListView9").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
         ' The technical module, as a licence key that includes it gives.
         DalrorioMDI.progsetting.hartf = True
