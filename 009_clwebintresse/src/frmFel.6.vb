@@ -83,6 +83,9 @@ Partial Public Class frmFel
 
     End Sub
 
+    ' The first bad row's reason, kept for Hämta's question.
+    Private msg As String = ""
+
     ''' <summary>
     ''' Returns the number of rows parsed successfully. Both lists are replaced on every call, so
     ''' earlier results are discarded.
@@ -98,7 +101,7 @@ Partial Public Class frmFel
         Dim intresse As intresseanmälan = Nothing
         Dim vals() As String
         Dim intx As Integer = 0
-        Dim msg As String = ""
+        msg = ""
         Dim kundid As Long = 0
 
         ListViewEx3.Items.Clear()
@@ -177,7 +180,6 @@ Partial Public Class frmFel
         Dim result As DialogResult = DialogResult.No
         Dim intx As Integer = 0
         Dim meddelande As String = ""
-        Dim msg As String = ""
 
 
         nya = LäsNerIntresse()

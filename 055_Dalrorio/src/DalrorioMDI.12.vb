@@ -526,7 +526,7 @@ Partial Public Class DalrorioMDI
                         ' aviheader is 0 by default, 1 for RadioButton8 and 2 for RadioButton9.
                         Settings.Fields("aviheader").Value = 0
                         Settings.Fields("visaavidatum").Value = 0
-                        Settings.Fields("visakontrollfråga").Value = -1
+                        Settings.Fields("visakontrollfråga").Value = 0
                         If Inställningar.CheckBox10.Checked = True Then Settings.Fields("visaavidatum").Value = -1
                         If Inställningar.CheckBox31.Checked = True Then Settings.Fields("visakontrollfråga").Value = -1
                         If Inställningar.RadioButton8.Checked Then
