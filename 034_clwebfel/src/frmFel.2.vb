@@ -100,7 +100,7 @@ Partial Public Class frmFel
         Dim tidigarenamn As String = ""
 
         Dim objAgare As Fastägare
-        Dim objFast As Object
+        Dim objFast As Fastighet
         Dim objHO As hyresobjekt
         Dim hyrID As Long = 0
 

@@ -981,7 +981,19 @@ Partial Public Class DalrorioMDI
                 If Database_planåtgkodcoll IsNot Nothing Then a.kod = Database_planåtgkodcoll.GetObjektFromID(Värde(rs, "Kod-ID", 0))
                 If Database_hocoll IsNot Nothing Then a.HO = Database_hocoll.GetObjektFromID(Värde(rs, "ho", 0))
                 If Database_fastcoll IsNot Nothing Then a.FA = Database_fastcoll.GetObjektFromID(Värde(rs, "fa", 0))
+                a.bilder = New cl_teknik.BildCollection
                 ac.Add(a)
+                rs.MoveNext()
+            Loop
+            rs.Close()
+        End If
+        ' Each action's pictures (Åtgbilder), as the inspection loader gives its inspections theirs.
+        rs = Läs("SELECT * FROM Åtgbilder;")
+        If rs IsNot Nothing AndAlso Database_bildcoll IsNot Nothing Then
+            Do Until rs.EOF
+                Dim a As cl_teknik.Åtg = ac.GetObjektFromID(Värde(rs, "Åtg-ID", 0))
+                Dim b As cl_teknik.bild = Database_bildcoll.GetObjektFromID(Värde(rs, "Bild-ID", 0))
+                If a IsNot Nothing AndAlso b IsNot Nothing Then a.bilder.Add(b)
                 rs.MoveNext()
             Loop
             rs.Close()
