@@ -96,7 +96,7 @@ Public Class AviseraMdiTests
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    Private Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
+    Friend Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
 
     ''' <summary>Avisera's month step (Panel_Avi2): the month of månad ticked as the user ticks it, then Nästa.</summary>
     Private Shared Sub VäljMånad(ByVal f As Avisera, ByVal månad As Date)
@@ -118,6 +118,10 @@ Public Class AviseraMdiTests
 
     ''' <summary>Toolbar Avisering: the month of månad, both agreements, to the review list (Panel_Avi5); then kör.</summary>
     Private Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Return Avisering(mdi, månad, kör, steg)
+    End Function
+
+    Friend Shared Function Avisering(ByVal mdi As DalrorioMDI, ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
         Return Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
             Sub(f)
                 Knapp(f, "Button_Nästa").PerformClick()

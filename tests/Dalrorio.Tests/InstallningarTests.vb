@@ -86,7 +86,7 @@ Public Class InstallningarTests
         Return StartHelper.Medlem(f, namn)
     End Function
 
-    Private Shared Sub Sida(ByVal f As Form, ByVal namn As String)
+    Friend Shared Sub Sida(ByVal f As Form, ByVal namn As String)
         Dim lista As ListBox = CType(M(f, "ListBox1"), ListBox)
         For Each it As Institem In lista.Items
             If it.Namn = namn Then lista.SelectedItem = it : Exit Sub

@@ -39,6 +39,10 @@ Public Class TekniskForvaltningTests
 
     ''' <summary>Mina objekt from the MDI's menu, with the let object chosen and the named tab shown.</summary>
     Private Function MinaObjekt(ByVal flik As String) As frm_minaobjekt
+        Return MinaObjekt(mdi, flik)
+    End Function
+
+    Friend Shared Function MinaObjekt(ByVal mdi As DalrorioMDI, ByVal flik As String) As frm_minaobjekt
         CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
         Application.DoEvents()
         Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
