@@ -72,7 +72,7 @@ Partial Public Class minahyresgäster
             Case "Typer" : Kol("Namn") : visatyper()
             Case "Tilläggskoder" : Kol("Namn", "Konto") : visakoder(Nothing, curräg)
             Case "Kontoplan" : visakontocol() : Visakontoplan(Nothing)
-            Case "Bokföringskonton" : Kol("Konto", "Benämning") : Visabokfkonto(curräg)
+            Case "Bokföringskonton" : Kol("Benämning", "Konto") : Visabokfkonto(curräg)
             Case "Bokföringsserier" : Kol("Serie", "Benämning") : Visabokfserie(curräg)
             Case "Konsumentprisindex" : Kol("År", "Jan", "Feb", "Mar", "Apr", "Maj", "Jun", "Jul", "Aug", "Sep", "Okt", "Nov", "Dec") : Button6.Visible = True : Visakpi(Nothing)
             Case "Område" : visaomr()
@@ -170,13 +170,15 @@ Partial Public Class minahyresgäster
         Next
     End Sub
 
-    ''' <summary>The owner's booking accounts (BokfKto: the kinds and their accounts).</summary>
+    ''' <summary>The booking accounts (BokfKto), one row per account with its label first: the edit (ListView1_DoubleClick1) picks the account by that label, so only labelled accounts are listed.</summary>
     Public Sub Visabokfkonto(ByVal ägare As Fastägare)
         Tom()
-        Dim b As BokfKto = Database_bokfkonton
+        Dim b As BokfKto = If(ägare Is Nothing, Database_bokfkonton, ägare.bokföringskonton)
         If b Is Nothing Then Exit Sub
-        For Each p As Reflection.PropertyInfo In GetType(BokfKto).GetProperties
-            If p.PropertyType Is GetType(String) AndAlso p.GetIndexParameters.Length = 0 Then Rad(p.Name, Nothing, p.GetValue(b, Nothing), p.Name)
+        For Each s As String() In New String()() {New String() {b.HF_txt, b.HF}, New String() {b.DP_txt, b.DP}, New String() {b.IJ_txt, b.IJ}, New String() {b.YJ_txt, b.YJ}, New String() {b.MO_txt, b.MO},
+                New String() {b.MOI_txt, b.MOI}, New String() {b.BG_txt, b.BG}, New String() {b.PG_txt, b.PG}, New String() {b.BGOCR_txt, b.bgocr}, New String() {b.PGOCR_txt, b.pgocr},
+                New String() {b.KA_txt, b.KA}, New String() {b.FK_txt, b.FK}, New String() {b.PK_txt, b.PK}, New String() {b.SST_txt, b.SST}}
+            If s(0) <> "" Then Rad(s(0), Nothing, s(0), s(1))
         Next
     End Sub
 
@@ -406,10 +408,12 @@ Partial Public Class minahyresgäster
         Tom()
         Dim mapp As String = progsetting.databaspath & "Journaler\"
         If Not IO.Directory.Exists(mapp) Then Exit Sub
-        Dim slag As String = Me.Text.Split(" "c)(0).Replace("journaler", "")
+        ' The journals are written as AJ<nr>, IJ<nr>, INFJ<nr>, YTFJ<nr>, DJ<nr> and OU<nr>.pdf (002's NoticeService).
+        Dim slag As String = New Dictionary(Of String, String) From {{"Avijournaler", "AJ"}, {"Inbetalningsjournaler", "IJ"}, {"Inrefond journaler", "INFJ"},
+            {"Yttrefond journaler", "YTFJ"}, {"Depositionsjournaler", "DJ"}, {"Outhyrt journaler", "OU"}}(Me.Text)
         For Each f As String In IO.Directory.GetFiles(mapp)
             Dim fi As New IO.FileInfo(f)
-            If fi.Name.ToUpper.Contains(slag.ToUpper) Then Rad(fi.FullName, Nothing, fi.Name, fi.LastWriteTime.ToShortDateString)
+            If fi.Name.ToUpper.StartsWith(slag) Then Rad(fi.FullName, Nothing, fi.Name, fi.LastWriteTime.ToShortDateString)
         Next
     End Sub
 
