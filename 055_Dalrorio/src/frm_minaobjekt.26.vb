@@ -134,6 +134,8 @@ Partial Public Class frm_minaobjekt
         ListView7.Items(1).SubItems(1).Text = ho.Fastighet.Nr & ", " & ho.Fastighet.Namn
         ListView7.Items(2).Tag = ho
         ListView7.Items(2).SubItems(1).Text = ho.Namn
+        ' A row left selected raises no SelectedIndexChanged: its info and buttons follow the new tags here.
+        ListView7_SelectedIndexChanged(ListView7, EventArgs.Empty)
         VisaHyresgäster(ho.HyresobjektID)
         If ho.nuvarandeavtal IsNot Nothing Then
             VisaAvtal(ho.nuvarandeavtal.ID)
