@@ -172,6 +172,20 @@ Partial Public Class Class1
 
 #Region "Skicka till förvaltarens dokumentportal"
 
+    ''' <summary>
+    ''' The portal hosts, named by the settings the program's other portal code reads (055's Värdar): the first of
+    ''' the environment variables set, else this machine. The managers' portal: FTP DALRORIO_PORTALFTP, SQL Server
+    ''' DALRORIO_PORTALSQL, both else DALRORIO_PORTALHOST; the residents' portal's FTP DALRORIO_FILESFTP, else
+    ''' DALRORIO_FILESHOST.
+    ''' </summary>
+    Private Shared Function Portalvärd(ByVal ParamArray inställningar() As String) As String
+        For Each inställning As String In inställningar
+            Dim v As String = Environment.GetEnvironmentVariable(inställning)
+            If Not String.IsNullOrEmpty(v) Then Return v.Trim
+        Next
+        Return "127.0.0.1"
+    End Function
+
     Public Function send_förvaltarportal_dokument(ByVal fil As String, ByVal namn As String, ByVal ägkatalog As String, ByVal mapp As String, Optional ByVal repl As Boolean = False) As String
 
         Dim allpathparts() As String = fil.Split("\")
@@ -179,7 +193,7 @@ Partial Public Class Class1
 
         ' The remote name is the last "\" segment of fil, placed in the owner folder under the
         ' customer folder.
-        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://files.example/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
+        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://" & Portalvärd("DALRORIO_PORTALFTP", "DALRORIO_PORTALHOST") & "/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
         webbRequest.Credentials = New Net.NetworkCredential("ftpuser", "FTP_PASSWORD")
         webbRequest.Method = WebRequestMethods.Ftp.UploadFile
 
@@ -223,7 +237,7 @@ Partial Public Class Class1
 
         End Try
         If uploadresult = True Then
-            mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=files.example;PersistSecurityInfo=True;MultipleActiveResultSets=True")
+            mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & Portalvärd("DALRORIO_PORTALSQL", "DALRORIO_PORTALHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
 
             mytring = mytring & ";uid=portaluser;pwd=DB_PASSWORD;database=portaldb"
             cn = New SqlConnection
@@ -255,7 +269,7 @@ Partial Public Class Class1
                     fstrl = adelpath
                 Next
 
-                fstrl = "Kund:PORTAL_PASSWORD@files.example/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & fstrl
+                fstrl = "Kund:PORTAL_PASSWORD@" & Portalvärd("DALRORIO_PORTALFTP", "DALRORIO_PORTALHOST") & "/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & fstrl
                 ' With repl, rows with the same customer, owner folder and portal name are deleted
                 ' first, so the insert below replaces them. Delete errors are ignored and the
                 ' insert still runs.
@@ -310,7 +324,7 @@ Partial Public Class Class1
         Dim allpathparts() As String = fil.Split("\")
         Dim fi As New FileInfo(fil)
 
-        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://files.example/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
+        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://" & Portalvärd("DALRORIO_PORTALFTP", "DALRORIO_PORTALHOST") & "/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
         webbRequest.Credentials = New Net.NetworkCredential("ftpuser", "FTP_PASSWORD")
         webbRequest.Method = WebRequestMethods.Ftp.UploadFile
 
@@ -350,7 +364,7 @@ Partial Public Class Class1
 
         End Try
         If uploadresult = True Then
-            mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=files.example;PersistSecurityInfo=True;MultipleActiveResultSets=True")
+            mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & Portalvärd("DALRORIO_PORTALSQL", "DALRORIO_PORTALHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
 
             mytring = mytring & ";uid=portaluser;pwd=DB_PASSWORD;database=portaldb"
             cn = New SqlConnection
@@ -377,7 +391,7 @@ Partial Public Class Class1
                     fstrl = adelpath
                 Next
 
-                fstrl = "Kund:PORTAL_PASSWORD@files.example/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & fstrl
+                fstrl = "Kund:PORTAL_PASSWORD@" & Portalvärd("DALRORIO_PORTALFTP", "DALRORIO_PORTALHOST") & "/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & fstrl
 
                 cmd = New SqlCommand("INSERT INTO Portal_Filer (KundID, UserID, Uppladdad, Filnamn, Sökväg, Storlek, Typ, Mapp, förattest, [Dokument-ID]) VALUES (@kundid, @userid, @uppladdad, @filnamn, @sokvag, @storlek, 'pdf', @mapp, @forattest, @dokid)", cn)
                 cmd.Parameters.AddWithValue("@kundid", progsetting.portalkundkatalog)
@@ -415,7 +429,7 @@ Partial Public Class Class1
 
         ' Tenant-portal uploads go to the Dokument folder of the boendeportal user, and nothing is
         ' recorded in the web database.
-        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://files.example/Boendeportal/" & progsetting.boendeportal_användarnamn & "/Dokument/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
+        Dim webbRequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://" & Portalvärd("DALRORIO_FILESFTP", "DALRORIO_FILESHOST") & "/Boendeportal/" & progsetting.boendeportal_användarnamn & "/Dokument/" & allpathparts(allpathparts.Length - 1)), FtpWebRequest)
         webbRequest.Credentials = New Net.NetworkCredential("ftpuser", "FTP_PASSWORD")
         webbRequest.Method = WebRequestMethods.Ftp.UploadFile
 
