@@ -18,7 +18,7 @@ Public Class AviseraMdiTests
     Private avt1, avt2 As Long
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
-    Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
+    Friend Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
         StartHelper.GiltigLicens(1)
         ' A key for the housing-cooperative edition sets brf.
         DalrorioMDI.progsetting.brf = brf
@@ -96,7 +96,7 @@ Public Class AviseraMdiTests
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    Private Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
+    Friend Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
 
     ''' <summary>Avisera's month step (Panel_Avi2): the month of månad ticked as the user ticks it, then Nästa.</summary>
     Private Shared Sub VäljMånad(ByVal f As Avisera, ByVal månad As Date)
@@ -117,7 +117,7 @@ Public Class AviseraMdiTests
     End Function
 
     ''' <summary>Toolbar Avisering: the month of månad, both agreements, to the review list (Panel_Avi5); then kör.</summary>
-    Private Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+    Friend Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
         Return Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
             Sub(f)
                 Knapp(f, "Button_Nästa").PerformClick()
@@ -137,7 +137,7 @@ Public Class AviseraMdiTests
     End Function
 
     ''' <summary>The wizard's notices saved (Nästa on the review list).</summary>
-    Private Shared Sub Spara(ByVal f As Avisera)
+    Friend Shared Sub Spara(ByVal f As Avisera)
         Knapp(f, "Button_Nästa").PerformClick()
         Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
     End Sub
@@ -202,7 +202,7 @@ Public Class AviseraMdiTests
         End Using
     End Sub
     ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
-    Private Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+    Friend Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
         Dim g As frmGlömej
         Using svar As New StartDialogsvar()
             CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()

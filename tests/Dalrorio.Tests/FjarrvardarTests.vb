@@ -283,7 +283,7 @@ Public Class FjarrvardarTests
         End Try
     End Sub
     ''' <summary>A local server started for a test (the python with the arguments; Debian's for pyftpdlib), once it takes connections on the port.</summary>
-    Private Shared Function Server(python As String, argument As String, port As Integer) As Process
+    Friend Shared Function Server(python As String, argument As String, port As Integer) As Process
         Dim p As Process = Process.Start(New ProcessStartInfo(python, argument) With {.UseShellExecute = False})
         WaitForPort(port)
         Return p

@@ -64,7 +64,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>The toolbar's Rapporter, as the user presses it; the host once Load has listed the reports.</summary>
-    Private Function Rapporter() As Rapporter.frmRapporter
+    Friend Function Rapporter() As Rapporter.frmRapporter
         Del(Of ToolStripButton)(mdi, "But_Rapporter").PerformClick()
         Dim frm As Rapporter.frmRapporter = Application.OpenForms.OfType(Of Rapporter.frmRapporter)().Last()
         öppnade.Add(frm)
@@ -87,7 +87,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Chooses the report in the list; its selection control, as the host shows it.</summary>
-    Private Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
+    Friend Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
         Dim knapp As DevComponents.DotNetBar.ButtonItem = Rapportknapp(frm, namn)
         Assert.True(knapp IsNot Nothing, namn & " finns inte i listan")
         knapp.RaiseClick()
@@ -95,7 +95,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Ticks the named entry of a selection's drop-down list and closes it, as the user does.</summary>
-    Private Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
+    Friend Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
         Dim ct As DevComponents.DotNetBar.Controls.ComboTree = CType(sel.Controls.Find(träd, True)(0), DevComponents.DotNetBar.Controls.ComboTree)
         Dim visa As MethodInfo = ct.GetType().GetMethod("ShowPopup", BindingFlags.Instance Or BindingFlags.NonPublic)
         visa.Invoke(ct, Nothing)
@@ -385,7 +385,7 @@ Public Class RapporterMdiTests
     ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
 
     ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
-    Private Function Portal(ByVal sql As String()) As String
+    Friend Function Portal(ByVal sql As String()) As String
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
@@ -402,7 +402,7 @@ Public Class RapporterMdiTests
         Return "127.0.0.1," & port
     End Function
 
-    Private Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
+    Friend Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
         Using c As New System.Data.SqlClient.SqlConnection("server=" & server & ";uid=test;pwd=test;database=garlalio")
             c.Open()
             Return CInt(New System.Data.SqlClient.SqlCommand(sql, c).ExecuteScalar())
