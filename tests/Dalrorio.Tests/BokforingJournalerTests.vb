@@ -114,48 +114,87 @@ Public Class BokforingJournalerTests
         Assert.Equal(60.0, CDbl(Värde("SELECT Storlek FROM Hyresobjekt WHERE Namn = 'Lgh 1001'")))
     End Sub
 
-    ' 57.4: Rapporter's Skicka to the managers' portal: the report lands on the portal's FTP server and in its
-    ' Portal_Filer (the FTP and SQL Server stand-ins at DALRORIO_PORTALFTP and DALRORIO_PORTALHOST), with its
-    ' GenRapporter row.
-    <Fact>
-    Public Sub Rapporter_skickar_rapporten_till_förvaltarportalens_ftp_och_databas()
-        Dim ftpport As Integer = LedigPort()
-        Dim ftprot As String = Path.Combine(mapp, "ftp")
+    ''' <summary>
+    ''' The managers' portal for test, on RapporterMdiTests' program started with a key that has the portal and automatic
+    ''' reports and with its owner a portal customer (Portalkunder as Förvaltarportalen stores it): the portal's FTP (the
+    ''' owner's folder) and SQL Server (Portal_Filer) stand-ins at DALRORIO_PORTALFTP and DALRORIO_PORTALHOST, with
+    ''' Databas\SQLconnstrWebfel unset as on a new machine. test gets the program, the owner's folder on the FTP server
+    ''' and the SQL Server stand-in's address.
+    ''' </summary>
+    Private Sub MedPortalen(ByVal test As Action(Of RapporterMdiTests, String, String))
         Dim förra As String = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "")
         Try
             DeleteSetting("Dalrorio", "Databas", "SQLconnstrWebfel")
         Catch ex As ArgumentException
         End Try
-        Using r As New RapporterMdiTests
-            Dim ägid As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
-            ' The owner's folder on the portal, as Förvaltarportalen makes it.
-            Directory.CreateDirectory(Path.Combine(ftprot, "Portal", CStr(ägid)))
-            Dim ftp As Process = FjarrvardarTests.Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & ftprot & """ -u ftpuser -P FTP_PASSWORD", ftpport)
-            Dim server As String = r.Portal({"CREATE TABLE Portal_Filer (ID INTEGER PRIMARY KEY, KundID TEXT, UserID TEXT, Uppladdad TEXT, Filnamn TEXT, Sökväg TEXT, Storlek INTEGER, Typ TEXT, Mapp TEXT, förattest INTEGER, [Dokument-ID] INTEGER)"})
-            Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", server)
-            Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", "127.0.0.1:" & ftpport)
+        Dim ftpport As Integer = LedigPort()
+        Dim ftp As Process = Nothing
+        Using r As New RapporterMdiTests(Sub()
+                                             DalrorioMDI.progsetting.harförvaltarportal = True
+                                             DalrorioMDI.progsetting.autorapporter = True
+                                             StartHelper.NyRad("Portalkunder", "", "Fastighetsägare-ID", Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"), "Katalog", "1", "username", "förvaltare", "password", "hemligt1", "upplagd", -1, "upplagdär", "2026-12-01", "SkapadNär", "2026-12-01 10:00")
+                                         End Sub)
             Try
-                DalrorioMDI.progsetting.harförvaltarportal = True   ' a key with the managers' portal
-                Dim frm As Rapporter.frmRapporter = r.Rapporter()
-                Dim sel As Control = RapporterMdiTests.Välj(frm, "Hyresobjektlista")
-                CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
-                RapporterMdiTests.Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
-                Using svar As New StartDialogsvar(Dialog(Of Rapporter.frmportal)(Sub(d)
-                                                                                 End Sub, "Button1"), StartDialogsvar.Meddelande("Klart", "OK"))
-                    M(Of Button)(frm, "Button7").PerformClick()
-                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
-                End Using
-                Dim filer As String() = Directory.GetFiles(Path.Combine(ftprot, "Portal", CStr(ägid)), "*.pdf")
-                Assert.Single(filer)
-                Assert.Equal("Hyresobjektlista", CStr(Värde("SELECT Rapport FROM GenRapporter WHERE [Fastighetsägare-ID] = " & ägid)))
-                Assert.Equal(1, RapporterMdiTests.Portalrader(server, "SELECT COUNT(*) FROM Portal_Filer WHERE UserID = '" & ägid & "' AND Filnamn = 'Hyresobjektlista' AND Sökväg LIKE '%@127.0.0.1:" & ftpport & "/Portal/%" & Path.GetFileName(filer(0)) & "'"))
+                Dim ägarmapp As String = Path.Combine(mapp, "ftp", "Portal", CStr(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")))
+                Directory.CreateDirectory(ägarmapp)
+                ftp = FjarrvardarTests.Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & Path.Combine(mapp, "ftp") & """ -u ftpuser -P FTP_PASSWORD", ftpport)
+                Dim server As String = r.Portal({"CREATE TABLE Portal_Filer (ID INTEGER PRIMARY KEY, KundID TEXT, UserID TEXT, Uppladdad TEXT, Filnamn TEXT, Sökväg TEXT, Storlek INTEGER, Typ TEXT, Mapp TEXT, förattest INTEGER, [Dokument-ID] INTEGER)"})
+                Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", server)
+                Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", "127.0.0.1:" & ftpport)
+                test(r, ägarmapp, server)
             Finally
                 Environment.SetEnvironmentVariable("DALRORIO_PORTALHOST", Nothing)
                 Environment.SetEnvironmentVariable("DALRORIO_PORTALFTP", Nothing)
-                ftp.Kill()
+                If ftp IsNot Nothing Then ftp.Kill()
                 If förra <> "" Then SaveSetting("Dalrorio", "Databas", "SQLconnstrWebfel", förra)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>The portal's Portal_Filer rows of the owner whose link names the file on the portal's FTP server.</summary>
+    Private Shared Function Portalfiler(ByVal server As String, ByVal fil As String) As Integer
+        Return RapporterMdiTests.Portalrader(server, "SELECT COUNT(*) FROM Portal_Filer WHERE UserID = '" & CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")) &
+                                                     "' AND Sökväg LIKE '%@" & Environment.GetEnvironmentVariable("DALRORIO_PORTALFTP") & "/Portal/%/" & Path.GetFileName(fil) & "'")
+    End Function
+
+    ' 57.4: Rapporter's Skicka to the managers' portal: the report lands on the portal's FTP server and in its
+    ' Portal_Filer, with its GenRapporter row.
+    <Fact>
+    Public Sub Rapporter_skickar_rapporten_till_förvaltarportalens_ftp_och_databas()
+        MedPortalen(Sub(r, ägarmapp, server)
+                        Dim frm As Rapporter.frmRapporter = r.Rapporter()
+                        Dim sel As Control = RapporterMdiTests.Välj(frm, "Hyresobjektlista")
+                        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+                        RapporterMdiTests.Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+                        Using svar As New StartDialogsvar(Dialog(Of Rapporter.frmportal)(Sub(d)
+                                                                                         End Sub, "Button1"), StartDialogsvar.Meddelande("Klart", "OK"))
+                            M(Of Button)(frm, "Button7").PerformClick()
+                            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                        End Using
+                        Dim filer As String() = Directory.GetFiles(ägarmapp, "*.pdf")
+                        Assert.Single(filer)
+                        Assert.Equal("Hyresobjektlista", CStr(Värde("SELECT Rapport FROM GenRapporter")))
+                        Assert.Equal(1, Portalfiler(server, filer(0)))
+                    End Sub)
+    End Sub
+
+    ' 57.4: a report scheduled from Rapporter for the managers' portal (Skapa automatisk rapport, the portal ticked for
+    ' the owner), run by the report agent: it lands on the portal's FTP server and in its Portal_Filer.
+    <Fact>
+    Public Sub Rapportagenten_lägger_den_schemalagda_rapporten_på_förvaltarportalen()
+        MedPortalen(Sub(r, ägarmapp, server)
+                        Dim frm As Rapporter.frmRapporter = r.Rapporter()
+                        Dim sel As Control = RapporterMdiTests.Välj(frm, "Debiteringslista (Specifik)")
+                        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+                        RapporterMdiTests.Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+                        RapporterMdiTests.Schemalägg(frm)
+                        Assert.Equal("porta", CStr(Värde("SELECT Media FROM AutoGenRapporter")))
+                        Dim logg As List(Of String) = Nothing
+                        r.KörAgenten(False, logg, True)
+                        Dim filer As String() = Directory.GetFiles(ägarmapp, "*.pdf")
+                        Assert.True(filer.Length = 1, String.Join(" | ", logg))
+                        Assert.Equal(1, Portalfiler(server, filer(0)))
+                    End Sub)
     End Sub
 
     ' 57.5: Verktyg > Historik Bostadsrätter, the owner row of Lgh 1001, Ändra (ButtonX3): the dialog opens and its

@@ -19,6 +19,11 @@ Public Class RapporterMdiTests
     Private portalprocess As Process
 
     Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    ''' <summary>As New(), with före run just before the start (a key's settings, rows an earlier session stored).</summary>
+    Friend Sub New(ByVal före As Action)
         StartHelper.GiltigLicens(1)
         DalrorioMDI.progsetting.hartf = True   ' a key with technical management (the TF reports)
         Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
@@ -45,6 +50,7 @@ Public Class RapporterMdiTests
                 File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
             Next
         Next
+        If före IsNot Nothing Then före()
         mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
@@ -249,7 +255,7 @@ Public Class RapporterMdiTests
     ' ---- 38.5: automatic reports made from Rapporter, run and mailed by the report agent (056) ----
 
     ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
-    Private Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
+    Friend Shared Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
         Using svar As New DialogAnswerer
             Del(Of Button)(frm, "Button6").PerformClick()
         End Using
@@ -323,10 +329,10 @@ Public Class RapporterMdiTests
 
     ''' <summary>
     ''' The scheduled reports made due, the mail server of the settings a local sink, the report agent run behind its
-    ''' licence check (the settings a key gives, with technical management as the MDI's, brf as asked) on the program's database; returns the number of PDFs
+    ''' licence check (the settings a key gives, with technical management as the MDI's, brf and the managers' portal as asked) on the program's database; returns the number of PDFs
     ''' mailed and the agent's log.
     ''' </summary>
-    Private Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String)) As Integer
+    Friend Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String), Optional ByVal portal As Boolean = False) As Integer
         DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
         Dim port As Integer = LedigPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
@@ -346,7 +352,7 @@ Public Class RapporterMdiTests
             WaitForPort(port)
             SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
             Using agent As New report_manager.Form1
-                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1, .brf = brf, .hartf = True}
+                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1, .brf = brf, .hartf = True, .harförvaltarportal = portal}
                 agent.GetType().GetField("progsetting", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(agent, prog)
                 agent.GetType().GetMethod("ÖppnaDatabas", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
                 agent.GetType().GetMethod("KörRapporter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
