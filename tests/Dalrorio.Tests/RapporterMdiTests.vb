@@ -19,6 +19,11 @@ Public Class RapporterMdiTests
     Private portalprocess As Process
 
     Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    ''' <summary>As New(), with före run just before the start (a key's settings, rows an earlier session stored).</summary>
+    Friend Sub New(ByVal före As Action)
         StartHelper.GiltigLicens(1)
         DalrorioMDI.progsetting.hartf = True   ' a key with technical management (the TF reports)
         Dim sökväg As String = StartHelper.ÖppnaNyDatabas(mapp)
@@ -45,6 +50,7 @@ Public Class RapporterMdiTests
                 File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
             Next
         Next
+        If före IsNot Nothing Then före()
         mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
@@ -64,7 +70,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>The toolbar's Rapporter, as the user presses it; the host once Load has listed the reports.</summary>
-    Private Function Rapporter() As Rapporter.frmRapporter
+    Friend Function Rapporter() As Rapporter.frmRapporter
         Del(Of ToolStripButton)(mdi, "But_Rapporter").PerformClick()
         Dim frm As Rapporter.frmRapporter = Application.OpenForms.OfType(Of Rapporter.frmRapporter)().Last()
         öppnade.Add(frm)
@@ -87,7 +93,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Chooses the report in the list; its selection control, as the host shows it.</summary>
-    Private Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
+    Friend Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
         Dim knapp As DevComponents.DotNetBar.ButtonItem = Rapportknapp(frm, namn)
         Assert.True(knapp IsNot Nothing, namn & " finns inte i listan")
         knapp.RaiseClick()
@@ -95,7 +101,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Ticks the named entry of a selection's drop-down list and closes it, as the user does.</summary>
-    Private Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
+    Friend Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
         Dim ct As DevComponents.DotNetBar.Controls.ComboTree = CType(sel.Controls.Find(träd, True)(0), DevComponents.DotNetBar.Controls.ComboTree)
         Dim visa As MethodInfo = ct.GetType().GetMethod("ShowPopup", BindingFlags.Instance Or BindingFlags.NonPublic)
         visa.Invoke(ct, Nothing)
@@ -249,7 +255,7 @@ Public Class RapporterMdiTests
     ' ---- 38.5: automatic reports made from Rapporter, run and mailed by the report agent (056) ----
 
     ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
-    Private Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
+    Friend Shared Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
         Using svar As New DialogAnswerer
             Del(Of Button)(frm, "Button6").PerformClick()
         End Using
@@ -323,10 +329,10 @@ Public Class RapporterMdiTests
 
     ''' <summary>
     ''' The scheduled reports made due, the mail server of the settings a local sink, the report agent run behind its
-    ''' licence check (the settings a key gives, with technical management as the MDI's, brf as asked) on the program's database; returns the number of PDFs
+    ''' licence check (the settings a key gives, with technical management as the MDI's, brf and the managers' portal as asked) on the program's database; returns the number of PDFs
     ''' mailed and the agent's log.
     ''' </summary>
-    Private Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String)) As Integer
+    Friend Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String), Optional ByVal portal As Boolean = False) As Integer
         DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
         Dim port As Integer = LedigPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
@@ -346,7 +352,7 @@ Public Class RapporterMdiTests
             WaitForPort(port)
             SaveSetting("Dalrorio", "Minaobjekt", "epost", "forvaltare@test.local")
             Using agent As New report_manager.Form1
-                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1, .brf = brf, .hartf = True}
+                Dim prog As New cl_skapa.progsettings With {.stegversion = 2, .maxobjekt = 100000, .antalanvändare = 1, .brf = brf, .hartf = True, .harförvaltarportal = portal}
                 agent.GetType().GetField("progsetting", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(agent, prog)
                 agent.GetType().GetMethod("ÖppnaDatabas", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
                 agent.GetType().GetMethod("KörRapporter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(agent, Nothing)
@@ -385,7 +391,7 @@ Public Class RapporterMdiTests
     ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
 
     ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
-    Private Function Portal(ByVal sql As String()) As String
+    Friend Function Portal(ByVal sql As String()) As String
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(rot, "stubs", "SqlServerStandIn", "server.py"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
@@ -402,7 +408,7 @@ Public Class RapporterMdiTests
         Return "127.0.0.1," & port
     End Function
 
-    Private Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
+    Friend Shared Function Portalrader(ByVal server As String, ByVal sql As String) As Integer
         Using c As New System.Data.SqlClient.SqlConnection("server=" & server & ";uid=test;pwd=test;database=garlalio")
             c.Open()
             Return CInt(New System.Data.SqlClient.SqlCommand(sql, c).ExecuteScalar())
