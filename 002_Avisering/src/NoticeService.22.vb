@@ -2789,9 +2789,9 @@ Partial Public Class NoticeService
                 ' journal ends up as the number of the last per-owner journal written, or the
                 ' starting id when none was written.
                 journal = ijid
-                ' AJIJval 1 writes one journal for all owners, numbered with the id from
-                ' GetLastInbJournalID.
-                If progsetting.AJIJval = 1 And arrfakt.Count > 0 And arrhyrg.Count > 0 Then
+                ' AJIJval 1 (and 0, as the notice journal takes it) writes one journal for all
+                ' owners, numbered with the id from GetLastInbJournalID.
+                If progsetting.AJIJval <= 1 And arrfakt.Count > 0 And arrhyrg.Count > 0 Then
                     rpt = New rptInbetjournal
                     rpt2 = New rptInbetjournal2
                     rpt.progsetting = progsetting

@@ -629,7 +629,8 @@ Partial Public Class NoticeService
         frmBF.Connection = DbConnection
         If progsetting.company = "Exempelbolaget HB" Then frmBF.ButtonX1.Visible = True
         If frmBF.ShowDialog = DialogResult.OK Then
-
+            ' The reversal journal of the notices reversed (AJ, under the journal number their rows carry).
+            If frmBF.Backadeavier.Count > 0 Then SkrivBackadAviseringsjournal(LastAvijournalnr())
 
             SQL = "SELECT Avier.[Avi-ID], Avier.Avinummer, Avier.Period, Avier.Belopp, Avier.[Avtals-ID], Avier.[From], Avier.Rest"
             ' After the dialog, this counts the lease's notices that are still fully unpaid

@@ -663,31 +663,43 @@ Partial Class Avisera
         Me.ListView9.Name = "ListView9"
         Me.ListView9.View = System.Windows.Forms.View.Details
         Me.ListView9.FullRowSelect = True
+        Me.ListView9.Columns.Add("Objekt", 260)
+        Me.ListView9.Columns.Add("Hyresgäst", 200)
+        Me.ListView9.Columns.Add("Belopp", 90, System.Windows.Forms.HorizontalAlignment.Right)
         Me.Panel_För1.Controls.Add(Me.ListView9)
         Me.Label73.Location = New System.Drawing.Point(8, 8)
         Me.Label73.Size = New System.Drawing.Size(340, 20)
         Me.Label73.Name = "Label73"
         Me.Panel_För2.Controls.Add(Me.Label73)
         Me.RadioButton1.Location = New System.Drawing.Point(356, 8)
-        Me.RadioButton1.Size = New System.Drawing.Size(220, 22)
+        Me.RadioButton1.Size = New System.Drawing.Size(350, 22)
         Me.RadioButton1.Name = "RadioButton1"
-        Me.RadioButton1.Text = "RadioButton1"
+        Me.RadioButton1.Text = "Använd datum då förskottet kom in."
+        Me.RadioButton1.Checked = True
         Me.Panel_För2.Controls.Add(Me.RadioButton1)
         Me.RadioButton2.Location = New System.Drawing.Point(8, 36)
         Me.RadioButton2.Size = New System.Drawing.Size(220, 22)
         Me.RadioButton2.Name = "RadioButton2"
-        Me.RadioButton2.Text = "RadioButton2"
+        Me.RadioButton2.Text = "Använd avins förfallodatum"
         Me.Panel_För2.Controls.Add(Me.RadioButton2)
         Me.RadioButton3.Location = New System.Drawing.Point(236, 36)
         Me.RadioButton3.Size = New System.Drawing.Size(220, 22)
         Me.RadioButton3.Name = "RadioButton3"
-        Me.RadioButton3.Text = "RadioButton3"
+        Me.RadioButton3.Text = "Använd datum:"
         Me.Panel_För2.Controls.Add(Me.RadioButton3)
+        Me.DateTimePicker2.Location = New System.Drawing.Point(464, 36)
+        Me.DateTimePicker2.Size = New System.Drawing.Size(150, 22)
+        Me.DateTimePicker2.Name = "DateTimePicker2"
+        Me.Panel_För2.Controls.Add(Me.DateTimePicker2)
         Me.ListView10.Location = New System.Drawing.Point(8, 64)
         Me.ListView10.Size = New System.Drawing.Size(700, 170)
         Me.ListView10.Name = "ListView10"
         Me.ListView10.View = System.Windows.Forms.View.Details
         Me.ListView10.FullRowSelect = True
+        Me.ListView10.Columns.Add("Avinummer", 90)
+        Me.ListView10.Columns.Add("Belopp", 90, System.Windows.Forms.HorizontalAlignment.Right)
+        Me.ListView10.Columns.Add("Rest", 90, System.Windows.Forms.HorizontalAlignment.Right)
+        Me.ListView10.Columns.Add("Förfallodatum", 100)
         Me.Panel_För2.Controls.Add(Me.ListView10)
         Me.Label48.Location = New System.Drawing.Point(8, 8)
         Me.Label48.Size = New System.Drawing.Size(340, 20)
@@ -829,10 +841,6 @@ Partial Class Avisera
         Me.ListView7.View = System.Windows.Forms.View.Details
         Me.ListView7.FullRowSelect = True
         Me.Panel_Brev4.Controls.Add(Me.ListView7)
-        Me.DateTimePicker2.Location = New System.Drawing.Point(8, 8)
-        Me.DateTimePicker2.Size = New System.Drawing.Size(150, 22)
-        Me.DateTimePicker2.Name = "DateTimePicker2"
-        Me.Panel_Dröj.Controls.Add(Me.DateTimePicker2)
         Me.ListView3.Location = New System.Drawing.Point(8, 8)
         Me.ListView3.Size = New System.Drawing.Size(700, 170)
         Me.ListView3.Name = "ListView3"

@@ -948,6 +948,19 @@ Partial Public Class DalrorioMDI
                     If rs2.Fields("Tom").Value IsNot System.DBNull.Value Then avt.procuppr.tom = rs2.Fields("Tom").Value
                 End If
                 rs2.Close()
+                ' The contract's prepayment with money left (its first Förskott row with Belopp > 0), as 002's contract builder reads it.
+                avt.forskott = Nothing
+                pcmd = New ADODB.Command
+                pcmd.ActiveConnection = connobj
+                pcmd.CommandText = "SELECT * FROM Förskott WHERE [Avtals-ID] = ? AND Belopp > 0"
+                pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
+                rs2 = New ADODB.Recordset
+                rs2.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                If rs2.EOF = False Then
+                    avt.forskott = New forskott With {.ID = rs2.Fields("Forskott-ID").Value, .avt = avt, .belopp = rs2.Fields("Belopp").Value, .ursprungsbelopp = rs2.Fields("Ursprungsbelopp").Value,
+                        .datum = rs2.Fields("Datum").Value & "", .konto = rs2.Fields("Konto").Value & "", .skapadav = rs2.Fields("SkapadAv").Value, .Skapadnär = rs2.Fields("SkapadNär").Value & ""}
+                End If
+                rs2.Close()
                 avt.ID = rs.Fields("Avtals-ID").Value
                 avt.Nr = rs.Fields("Avtalsnr").Value
 

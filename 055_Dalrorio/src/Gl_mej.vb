@@ -1276,6 +1276,11 @@ Partial Public Class frmGlömej
                             If ao.Count > 0 Then
                                 h.connobj = DalrorioMDI.connobj
                                 h.progsettings = DalrorioMDI.progsetting
+                                ' The notices as the program holds them (the loaded owner with its BGC-Invoice agreement), as the notice wizard hands them over.
+                                h.aviseradcoll = New Avisering.AviCollection
+                                For Each retur10 In ao
+                                    h.aviseradcoll.Add(Global.Dalrorio.API.API_Avier_GetObjektFromID(retur10))
+                                Next
                                 ' The radio buttons pick the format letter. With none checked, an
                                 ' empty string is passed.
                                 If frm.RadioButton1.Checked = True Then

@@ -80,11 +80,15 @@ Partial Public Class frm_minaobjekt
         End Try
     End Sub
 
-    ''' <summary>Backa: reverses the selected notice.</summary>
+    ''' <summary>Backa: reverses the selected notice, then writes the reversal journal (AJ, under the journal number its rows carry).</summary>
     Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button4.Click
         Dim avin As avi = ValdAvi()
         If avin Is Nothing Then Exit Sub
-        If Aviseringen().BackaAvi(avin, connobj, Database_bokfkonton, Database_kontoplan) Then VisaAviernaIgen(avin)
+        Dim av As Avisering.Class1 = Aviseringen()
+        If av.BackaAvi(avin, connobj, Database_bokfkonton, Database_kontoplan) Then
+            av.SkrivBackadAviseringsjournal(av.LastAvijournalnr())
+            VisaAviernaIgen(avin)
+        End If
     End Sub
 
     ''' <summary>Kreditera: credits the selected notice.</summary>
