@@ -15,10 +15,10 @@ Public Class AviseraMdiTests
     Inherits MdiTest
 
     Private sökväg As String
-    Private avt1, avt2 As Long
+    Friend avt1, avt2 As Long
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
-    Private Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
+    Friend Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
         StartHelper.GiltigLicens(1)
         ' A key for the housing-cooperative edition sets brf.
         DalrorioMDI.progsetting.brf = brf
@@ -44,7 +44,7 @@ Public Class AviseraMdiTests
     End Sub
 
     ''' <summary>The program closed and started again on the same database (a restart).</summary>
-    Private Sub Omstart()
+    Friend Sub Omstart()
         mdi.Dispose()
         DalrorioMDI.connobj.Close()
         DalrorioMDI.connobj = Nothing
@@ -89,14 +89,14 @@ Public Class AviseraMdiTests
         Return visade
     End Function
 
-    Private Shared Function PdfText(ByVal fil As String) As String
+    Friend Shared Function PdfText(ByVal fil As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & fil.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
         Dim utdata As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    Private Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
+    Friend Shared ReadOnly Januari As New Date(Today.Year + 1, 1, 1)
 
     ''' <summary>Avisera's month step (Panel_Avi2): the month of månad ticked as the user ticks it, then Nästa.</summary>
     Private Shared Sub VäljMånad(ByVal f As Avisera, ByVal månad As Date)
@@ -107,7 +107,7 @@ Public Class AviseraMdiTests
     End Sub
 
     ''' <summary>The print dialog answered: OK prints, otherwise it is cancelled.</summary>
-    Private Shared Function Utskrift(ByVal ok As Boolean) As Func(Of Form, Boolean)
+    Friend Shared Function Utskrift(ByVal ok As Boolean) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    If f.Text <> "Print" Then Return False
                    If ok Then Return StartDialogsvar.Klicka(f, "OK")
@@ -117,7 +117,7 @@ Public Class AviseraMdiTests
     End Function
 
     ''' <summary>Toolbar Avisering: the month of månad, both agreements, to the review list (Panel_Avi5); then kör.</summary>
-    Private Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+    Friend Function Avisering(ByVal månad As Date, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
         Return Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
             Sub(f)
                 Knapp(f, "Button_Nästa").PerformClick()
@@ -137,7 +137,7 @@ Public Class AviseraMdiTests
     End Function
 
     ''' <summary>The wizard's notices saved (Nästa on the review list).</summary>
-    Private Shared Sub Spara(ByVal f As Avisera)
+    Friend Shared Sub Spara(ByVal f As Avisera)
         Knapp(f, "Button_Nästa").PerformClick()
         Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
     End Sub
@@ -202,7 +202,12 @@ Public Class AviseraMdiTests
         End Using
     End Sub
     ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
-    Private Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+    Friend Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Return Modal(Of Avisera)(KomihågNod(nod), kör, steg)
+    End Function
+
+    ''' <summary>Kom ihåg (toolbar) with its node starting with nod selected: the double-click on it.</summary>
+    Friend Function KomihågNod(ByVal nod As String) As Action
         Dim g As frmGlömej
         Using svar As New StartDialogsvar()
             CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
@@ -219,7 +224,7 @@ Public Class AviseraMdiTests
         lägg(träd.Nodes)
         träd.SelectedNode = alla.FirstOrDefault(Function(n) n.Text.StartsWith(nod))
         Assert.True(träd.SelectedNode IsNot Nothing, String.Join("; ", alla.Select(Function(n) n.Text)))
-        Return Modal(Of Avisera)(Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty}), kör, steg)
+        Return Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty})
     End Function
 
     ' 39.4: Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal

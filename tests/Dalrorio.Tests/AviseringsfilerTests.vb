@@ -52,7 +52,7 @@ Public Class AviseringsfilerTests
     End Function
 
     ''' <summary>A step for a file dialog (Mono's Save/Open form): the file name typed, then its Save/Open button.</summary>
-    Private Shared Function Filval(ByVal fil As String) As Func(Of Form, Boolean)
+    Friend Shared Function Filval(ByVal fil As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    Dim alla As List(Of Control) = StartDialogsvar.Alla(f)
                    Dim knapp As Button = alla.OfType(Of Button).FirstOrDefault(Function(b) {"&Save", "Save", "&Spara", "Spara"}.Contains(b.Text))
@@ -74,7 +74,7 @@ Public Class AviseringsfilerTests
     End Function
 
     ''' <summary>A step for the owner choice (frmAGMedg/frmEfaktura): the owner ticked, Lägg till, OK; the rows listed are kept.</summary>
-    Private Shared Function Ägarval(ByVal typnamn As String, ByVal listat As List(Of String)) As Func(Of Form, Boolean)
+    Friend Shared Function Ägarval(ByVal typnamn As String, ByVal listat As List(Of String)) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    If f.GetType.Name <> typnamn Then Return False
                    Dim träd As DevComponents.DotNetBar.Controls.ComboTree = CType(StartHelper.Medlem(f, "ComboTree1"), DevComponents.DotNetBar.Controls.ComboTree)

@@ -70,7 +70,7 @@ Public MustInherit Class MdiTest
 
     Protected ReadOnly gammalSökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
     Protected ReadOnly mapp As String = NewTempFolder()
-    Protected mdi As DalrorioMDI
+    Protected Friend mdi As DalrorioMDI
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         StartHelper.Avsluta(mdi, gammalSökväg)
