@@ -15,7 +15,7 @@ Public Class AviseraMdiTests
     Inherits MdiTest
 
     Private sökväg As String
-    Private avt1, avt2 As Long
+    Friend avt1, avt2 As Long
 
     ''' <summary>The database with the two agreements, then the program started on it.</summary>
     Friend Sub Starta(Optional ByVal skapaData As Boolean = True, Optional ByVal brf As Boolean = False, Optional ByVal epost As Boolean = True)
@@ -44,7 +44,7 @@ Public Class AviseraMdiTests
     End Sub
 
     ''' <summary>The program closed and started again on the same database (a restart).</summary>
-    Private Sub Omstart()
+    Friend Sub Omstart()
         mdi.Dispose()
         DalrorioMDI.connobj.Close()
         DalrorioMDI.connobj = Nothing
@@ -89,7 +89,7 @@ Public Class AviseraMdiTests
         Return visade
     End Function
 
-    Private Shared Function PdfText(ByVal fil As String) As String
+    Friend Shared Function PdfText(ByVal fil As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & fil.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
         Dim utdata As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
@@ -107,7 +107,7 @@ Public Class AviseraMdiTests
     End Sub
 
     ''' <summary>The print dialog answered: OK prints, otherwise it is cancelled.</summary>
-    Private Shared Function Utskrift(ByVal ok As Boolean) As Func(Of Form, Boolean)
+    Friend Shared Function Utskrift(ByVal ok As Boolean) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    If f.Text <> "Print" Then Return False
                    If ok Then Return StartDialogsvar.Klicka(f, "OK")
@@ -207,6 +207,11 @@ Public Class AviseraMdiTests
     End Sub
     ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
     Friend Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
+        Return Modal(Of Avisera)(KomihågNod(nod), kör, steg)
+    End Function
+
+    ''' <summary>Kom ihåg (toolbar) with its node starting with nod selected: the double-click on it.</summary>
+    Friend Function KomihågNod(ByVal nod As String) As Action
         Dim g As frmGlömej
         Using svar As New StartDialogsvar()
             CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
@@ -223,7 +228,7 @@ Public Class AviseraMdiTests
         lägg(träd.Nodes)
         träd.SelectedNode = alla.FirstOrDefault(Function(n) n.Text.StartsWith(nod))
         Assert.True(träd.SelectedNode IsNot Nothing, String.Join("; ", alla.Select(Function(n) n.Text)))
-        Return Modal(Of Avisera)(Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty}), kör, steg)
+        Return Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty})
     End Function
 
     ' 39.4: Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
