@@ -137,7 +137,7 @@ Public Class SmaRattelserTests
         mdi = StartHelper.StartaPå(sökväg)
 
         Dim mo As frm_minaobjekt = TekniskForvaltningTests.MinaObjekt(mdi, "TF")
-        M(Of ComboBox)(mo, "ComboBox2").SelectedIndex = 0
+        M(Of Button)(mo, "Button33").PerformClick()
         Dim lista As ListView = M(Of ListView)(mo, "ListView9")
         Dim åtgärder As Func(Of List(Of ListViewItem)) = Function() lista.Items.Cast(Of ListViewItem).Where(Function(i) CStr(i.Tag).StartsWith("Å")).OrderBy(Function(i) i.Text).ToList()
         Assert.Equal({"Byt packning i köket", "Måla om hallen"}, åtgärder().Select(Function(i) i.SubItems(2).Text).ToArray())
