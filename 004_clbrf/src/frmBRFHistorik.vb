@@ -297,6 +297,9 @@ Public Class frmBRFHistorik
         ' such as 2014-09-15. In a day-first format, 01/03/2015 would sort before 15/02/2014.
         datcoll.Sort()
 
+        ' The range is opened to 0 before the slider is set back to 0 (a previous apartment left its
+        ' minimum at 1), so that setting the position below always shows the new apartment's lists.
+        Slider1.Minimum = 0
         Slider1.Value = 0
         Slider1.Maximum = antal
         Slider1.Minimum = 1

@@ -580,9 +580,9 @@ Partial Public Class Class1
                 dok = frmadd.dok
 
                 Dim strArr() As String
-                ' The file name is the last segment after "\". For example, "C:\docs\a.pdf" gives
-                ' "a.pdf", and a path with no backslash is kept whole.
-                strArr = fn.Split("\")
+                ' The file name is the last segment after "\" or this platform's separator. For example,
+                ' "C:\docs\a.pdf" and "/home/docs/a.pdf" give "a.pdf", and a path with neither is kept whole.
+                strArr = fn.Split("\"c, IO.Path.DirectorySeparatorChar)
 
 
                 For Each s As String In strArr

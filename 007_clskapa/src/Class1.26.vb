@@ -528,12 +528,13 @@ Partial Public Class Class1
         End If
     End Function
     ''' <summary>
-    ''' Without an owner the account is searched across every owner's chart of accounts.
+    ''' The account is looked up as the account picker (Sök.Visakontoplan) lists it: in the owner's own chart
+    ''' when each owner keeps one (egenkontoplan), otherwise, or without an owner, across the Kontoplan table.
     ''' </summary>
     Function FinnsKonto(ByVal kto As String, Optional ByVal ägare As Fastägare = Nothing) As Boolean
         Dim rs As New ADODB.Recordset
         Dim sql As String = ""
-        If ägare IsNot Nothing Then
+        If ägare IsNot Nothing AndAlso progsetting IsNot Nothing AndAlso progsetting.egenkontoplan Then
             sql = "SELECT * FROM Kontoplan WHERE [Fastighetsägare-ID] = " & ägare.ID & " AND Konto = ?;"
         Else
             sql = "SELECT * FROM Kontoplan WHERE Konto = ?;"

@@ -68,9 +68,10 @@ Public Class AddKategori
         Dim sqlstr As String = ""
         Dim rs As ADODB.Recordset
         cls.Conn = Conn
+        cls.progsetting = Me.progsetting
 
         ' The account boxes are read-only, so their text comes only from the HämtaKonto picker.
-        ' FinnsKonto is still asked, with ägare, whether the account exists.
+        ' FinnsKonto is still asked, with ägare and the settings the picker had, whether the account exists.
         If TextBoxX2.Visible Then
             If cls.FinnsKonto(Me.TextBoxX2.Text, Me.ägare) Then
             Else

@@ -260,6 +260,7 @@ Partial Public Class Skapa
 
                 If res = MsgBoxResult.Cancel Then
                     Me.Close()
+                    VisaIMinaObjekt(objekt)
 
                 End If
             Else 'Från lokal uppdelning

@@ -664,12 +664,7 @@ Partial Public Class Skapa
                     Button_Nästa.Enabled = True
                 Else
                     Me.Close()
-                    If frmMinaObjekt IsNot Nothing Then
-                        If frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = True Then
-                            Dim s As String = frmMinaObjekt.ComboBoxEx1.Text.Trim
-                        ElseIf frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = False Then
-                        End If
-                    End If
+                    VisaIMinaObjekt(ho)
                 End If
             ElseIf a = 0 Then
                 MsgBox("Något gick fel när Ni skulle skapa avtal." & NL & _
@@ -679,6 +674,23 @@ Partial Public Class Skapa
                 MsgBox("Spara avtal avbröts.", MsgBoxStyle.Information, "Spara avtal")
             End If
 
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Mina objekt, when open (not closed), shows what was saved: its list rebuilt in the mode it is
+    ''' in (search text, selected filter, or plain) with ho selected, as the termination does after its save.
+    ''' </summary>
+    Private Sub VisaIMinaObjekt(ByVal ho As hyresobjekt)
+        If frmMinaObjekt IsNot Nothing AndAlso Not frmMinaObjekt.IsDisposed Then
+            If frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = True Then
+                Dim s As String = frmMinaObjekt.ComboBoxEx1.Text.Trim
+                frmMinaObjekt.VisaObjekt(Nothing, s)
+            ElseIf frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = False Then
+                frmMinaObjekt.VisaObjekt(ho, "", frmMinaObjekt.ComboBoxEx1.SelectedItem)
+            Else
+                frmMinaObjekt.VisaObjekt(ho, "")
+            End If
         End If
     End Sub
 

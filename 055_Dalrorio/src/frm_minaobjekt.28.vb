@@ -183,7 +183,8 @@ Partial Public Class frm_minaobjekt
         VisaAvtal(avt.ID)
     End Sub
 
-    ''' <summary>A supplement of the contract as a new Tillägg row, last in its order (Tilläggsavi-ID: its supplementary notice, or 0).</summary>
+    ''' <summary>A supplement of the contract as a new Tillägg row, last in its order (Tilläggsavi-ID: its supplementary notice, or 0),
+    ''' and on the contract in memory with the row's ID, as the other supplement paths put theirs (minahyresg_ster.4.vb).</summary>
     Private Sub SparaTillägg(ByVal avt As avtal, ByVal t As tillägg, ByVal tilläggsavi As Integer)
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, 2, 3)
@@ -209,7 +210,11 @@ Partial Public Class frm_minaobjekt
         rs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
         rs.Fields("SkapadAv").Value = If(progsetting.CurrentUser Is Nothing, 0, progsetting.CurrentUser.ID)
         rs.Update()
+        rs.MoveLast()
+        t.TillID = rs.Fields("Tilläggs-ID").Value
         rs.Close()
+        If avt.Tillägg Is Nothing Then avt.Tillägg = New TilläggCollection
+        avt.Tillägg.Add(t)
     End Sub
 
     ''' <summary>Förskott/deposition for the contract shown (frmForDep).</summary>
