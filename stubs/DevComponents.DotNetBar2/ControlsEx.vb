@@ -227,17 +227,6 @@ Namespace DevComponents.DotNetBar.Controls
         Public Property Style As eDotNetBarStyle
         Public Property LabelWidth As Integer
 
-        ' The callers set Value before the range (Value = 0, then Maximum and Minimum): a value outside the
-        ' range is taken as its nearest end (TrackBar throws).
-        Public Shadows Property Value As Integer
-            Get
-                Return MyBase.Value
-            End Get
-            Set(value As Integer)
-                MyBase.Value = Math.Max(MyBase.Minimum, Math.Min(MyBase.Maximum, value))
-            End Set
-        End Property
-
         ' A new range that moves Value raises ValueChanged (TrackBar moves it silently).
         Public Shadows Property Minimum As Integer
             Get
