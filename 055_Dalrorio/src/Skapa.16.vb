@@ -684,7 +684,7 @@ Partial Public Class Skapa
         Me.ListView18.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader57, Me.ColumnHeader60})
         Me.ListViewEx1.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader61, Me.ColumnHeader62})
         Me.ListViewEx2.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader63})
-        Me.ListView2.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader5, Me.ColumnHeader6, Me.ColumnHeader8})
+        Me.ListView2.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader5, Me.ColumnHeader6, Me.ColumnHeader8, Me.ColumnHeader4})
         Me.ListView3.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader9, Me.ColumnHeader10})
         Me.ListView4.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader11, Me.ColumnHeader12, Me.ColumnHeader13, Me.ColumnHeader14, Me.ColumnHeader15})
         Me.ListView13.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader50, Me.ColumnHeader51})

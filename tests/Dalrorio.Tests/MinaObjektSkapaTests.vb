@@ -233,4 +233,17 @@ Public Class MinaObjektSkapaTests
             End Sub)
         Assert.Equal(New String() {"Anna Andel", "Bo Bostad"}, ägare.ToArray)
     End Sub
+
+    ' With a BRF licence, Skapa > Avtal's objects step captions its columns for members and lists the objects.
+    <Fact>
+    Public Sub Skapa_avtal_med_brf_licens_listar_objekten()
+        StartHelper.Avsluta(mdi, gammalSökväg)
+        StartHelper.GiltigLicens(1)
+        DalrorioMDI.progsetting.brf = True
+        mdi = StartHelper.StartaPå(sökväg)
+        DalrorioRegisterTests.IMeny(mdi, "Skapa_Avtal", Sub(f As Skapa)
+            Klick(f, "Button_Nästa")
+            Assert.Contains("Lgh 1002", K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        End Sub)
+    End Sub
 End Class
