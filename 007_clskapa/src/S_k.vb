@@ -341,7 +341,10 @@ Partial Public Class Sök
             Case "dokumenttyp" : c.Add_Dokumenttyp()
             Case "intervall" : c.Add_Intervall()
             Case "åtgärdskoder" : c.Add_Planåtgkod()
-            Case "kontoplan" : c.Add_Konto(ägare)
+            Case "kontoplan"
+                ' Add_Konto gives the account back unsaved (minahyresgäster writes it itself); the VISMA marker is no account.
+                Dim k As konto = c.Add_Konto(ägare)
+                If k IsNot Nothing AndAlso k.text <> "VISMA" AndAlso k.Save(Conn) AndAlso ägare IsNot Nothing AndAlso ägare.kontoplan IsNot Nothing Then ägare.kontoplan = ägare.kontoplan.Läsomkontoplan(Conn, ägare.ID)
         End Select
         VisaIgen()
     End Sub
