@@ -147,6 +147,36 @@ Partial Public Class frmForvaltarportalen
         If bolAnvändare = True Then Button12.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' The users' names and rights live on the portal (Portal_Användare, as frmAddForvKund saves them), not in
+    ''' Portalkunder: they are read back onto Database_Portalkunder. With the portal not reached they stay as they are
+    ''' (Ändra and Ta bort say so when they need it).
+    ''' </summary>
+    Private Sub LäsPortalanvändare()
+        Try
+            If testconn Is Nothing Then
+                testconn = New SqlClient.SqlConnection
+                testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
+                testconn.Open()
+            End If
+        Catch ex As Exception
+            testconn = Nothing
+            Exit Sub
+        End Try
+        For Each användare As cl_skapa.portalkund In Database_Portalkunder
+            dr1 = ÖppnaSQLTabellParam(testconn, "SELECT Förnamn, Efternamn, tabortfiler, tabortnyheter, kanattestera FROM Portal_Användare WHERE UserID = @p0 AND KundID = @p1 AND Användarnamn = @p2;", användare.fastighetsägare.ID, progsetting.portalkundnummer, användare.username)
+            If dr1 Is Nothing Then Continue For
+            If dr1.Read Then
+                användare.förnamn = dr1("Förnamn") & ""
+                användare.efternamn = dr1("Efternamn") & ""
+                användare.tabortdokument = Val(dr1("tabortfiler") & "") <> 0
+                användare.tabortnyhet = Val(dr1("tabortnyheter") & "") <> 0
+                användare.attestera = Val(dr1("kanattestera") & "") <> 0
+            End If
+            dr1.Close()
+        Next
+    End Sub
+
     Public Sub Visanyheter()
 
         Dim strSQL As String = "", rsArende As Recordset = Nothing

@@ -327,6 +327,7 @@ Partial Public Class frmForvaltarportalen
             MsgBox("Kommunikationen fungerade inte.", 64, "Fel")
             Exit Sub
         End Try
+        LäsPortalanvändare()
         If currpk.id > 0 Then
             still_new = True
         End If

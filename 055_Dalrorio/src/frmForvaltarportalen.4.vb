@@ -232,6 +232,7 @@ Partial Public Class frmForvaltarportalen
         Panel2.Visible = False
         If sender Is Button2 Then panel_kundinfo.Visible = True
         If sender Is Button3 Then
+            LäsPortalanvändare()
             Visa()
             panel_addkund.Visible = True
         End If
