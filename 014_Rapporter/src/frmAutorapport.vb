@@ -24,14 +24,14 @@ Public Class frmautoRapport
 
     ''' <summary>
     ''' This loads the semicolon-separated recipient list from the user's VB settings, lets the user
-    ''' edit it, and saves it back on OK. On Cancel, both outputs are "-". An empty setting splits
-    ''' into one empty entry.
+    ''' edit it, and saves it back on OK with the sender given, kept where the report agent reads it
+    ''' (Minaobjekt\epostnamn, epost). On Cancel, both outputs are "-". Empty entries are left out.
     ''' </summary>
     Private Sub Hämtaavsändare(ByRef namn As String, ByRef epost As String)
         Dim f As frmEpostavs = New frmEpostavs
         Dim s, s2 As String
         s = GetSetting("Dalrorio", "Rapporter", "epostmottagare", "")
-        Dim words As String() = s.Split(New Char() {";"c})
+        Dim words As String() = s.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
         f.epostmott = New Collection
         For Each word As String In words
             f.epostmott.Add(word)
@@ -42,14 +42,15 @@ Public Class frmautoRapport
             For Each s2 In f.epostmott
                 s = s & s2 & ";"
             Next
-            ' This drops the trailing ";". A list holding only one empty entry joins to ";", which
-            ' has length 1 and is kept as is.
+            ' This drops the trailing ";".
             If s.Length > 1 Then s = s.Substring(0, s.Length - 1)
             SaveSetting("Dalrorio", "Rapporter", "epostmottagare", s)
             prog.portalförvaltar_namn = f.TextBoxDropDown1.Text.Trim
             prog.portalförvaltar_epost = f.TextBoxDropDown2.Text.Trim
             namn = prog.portalförvaltar_namn
             epost = prog.portalförvaltar_epost
+            SaveSetting("Dalrorio", "Minaobjekt", "epostnamn", namn)
+            SaveSetting("Dalrorio", "Minaobjekt", "epost", epost)
         Else
             namn = "-"
             epost = "-"
@@ -289,11 +290,12 @@ Public Class frmautoRapport
             ElseIf CheckBoxX11.Checked And ListViewEx2.CheckedItems.Count > 0 Then
                 'E-post mottagare.
                 Dim ep As cl_skapa.epostmottagare = Nothing
-                ' This message does not stop the save; execution goes on to the recipient loop.
+                ' This message does not stop the save; the sender is asked for (Hämtaavsändare), then the recipient loop.
                 If prog.portalförvaltar_epost = "" Or prog.portalförvaltar_namn = "" Then
                     MsgBox("För att kunna generera rapporter automatiskt och leverera dem via e-post," & crlf & _
                            "så krävs det att Ni angivit en avsändare." & crlf & _
                            "Ni gör detta under")
+                    Hämtaavsändare("", "")
                 End If
                 chk = False
                 For Each q As ListViewItem In ListViewEx2.CheckedItems

@@ -13,6 +13,9 @@ Partial Public Class DalrorioMDI
         progsetting.col2 = Registerfärg("col2", "224,221,188")
         progsetting.col3 = Registerfärg("col3", "221,182,81")
         progsetting.färg_linjer = Registerfärg("linjer", "192,192,192")
+        ' The managers' sender, where the mail form and Rapporter's automatic-report wizard keep it and the report agent reads it.
+        progsetting.portalförvaltar_namn = GetSetting("Dalrorio", "Minaobjekt", "epostnamn", "")
+        progsetting.portalförvaltar_epost = GetSetting("Dalrorio", "Minaobjekt", "epost", "")
         myver = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString()
         Timer1.Enabled = True
     End Sub
