@@ -283,14 +283,14 @@ Public Class FjarrvardarTests
         End Try
     End Sub
     ''' <summary>A local server started for a test (the python with the arguments; Debian's for pyftpdlib), once it takes connections on the port.</summary>
-    Private Shared Function Server(python As String, argument As String, port As Integer) As Process
+    Friend Shared Function Server(python As String, argument As String, port As Integer) As Process
         Dim p As Process = Process.Start(New ProcessStartInfo(python, argument) With {.UseShellExecute = False})
         WaitForPort(port)
         Return p
     End Function
 
     ''' <summary>The statements run in order on the stand-in's database named by the connection string.</summary>
-    Private Shared Sub Utför(ByVal anslutning As String, ByVal ParamArray sql() As String)
+    Friend Shared Sub Utför(ByVal anslutning As String, ByVal ParamArray sql() As String)
         Using c As New SqlClient.SqlConnection(anslutning)
             c.Open()
             For Each s As String In sql
@@ -306,7 +306,7 @@ Public Class FjarrvardarTests
     End Function
 
     ''' <summary>Förvaltarportalen from the menu: Kunder, the tree row named, then Ändra (Button7); efter answers what follows.</summary>
-    Private Function Förvaltarportalen(rad As String, ParamArray efter As Func(Of Form, Boolean)()) As StartDialogsvar
+    Friend Shared Function Förvaltarportalen(rad As String, ParamArray efter As Func(Of Form, Boolean)()) As StartDialogsvar
         Dim steg As New List(Of Func(Of Form, Boolean)) From {
             Function(w As Form)
                 If Not TypeOf w Is frmForvaltarportalen OrElse Not w.Visible Then Return False

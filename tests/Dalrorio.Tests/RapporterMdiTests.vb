@@ -33,7 +33,12 @@ Public Class RapporterMdiTests
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        ' The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).
+        KopieraPlugins()
+        mdi = StartHelper.StartaPå(sökväg)
+    End Sub
+
+    ''' <summary>The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).</summary>
+    Friend Shared Sub KopieraPlugins()
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(rot, "055_Dalrorio"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
@@ -45,7 +50,6 @@ Public Class RapporterMdiTests
                 File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
             Next
         Next
-        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
     Public Overrides Sub Dispose()
@@ -76,7 +80,7 @@ Public Class RapporterMdiTests
         Return frm
     End Function
 
-    Private Shared Function Rapportknapp(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As DevComponents.DotNetBar.ButtonItem
+    Friend Shared Function Rapportknapp(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As DevComponents.DotNetBar.ButtonItem
         Dim bar As DevComponents.DotNetBar.SideBar = Del(Of DevComponents.DotNetBar.SideBar)(frm, "SideBar1")
         For Each p As DevComponents.DotNetBar.SideBarPanelItem In bar.Panels
             For Each i As DevComponents.DotNetBar.BaseItem In p.SubItems
@@ -87,7 +91,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Chooses the report in the list; its selection control, as the host shows it.</summary>
-    Private Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
+    Friend Shared Function Välj(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As Control
         Dim knapp As DevComponents.DotNetBar.ButtonItem = Rapportknapp(frm, namn)
         Assert.True(knapp IsNot Nothing, namn & " finns inte i listan")
         knapp.RaiseClick()
@@ -95,7 +99,7 @@ Public Class RapporterMdiTests
     End Function
 
     ''' <summary>Ticks the named entry of a selection's drop-down list and closes it, as the user does.</summary>
-    Private Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
+    Friend Shared Sub Kryssa(ByVal sel As Control, ByVal träd As String, ByVal text As String)
         Dim ct As DevComponents.DotNetBar.Controls.ComboTree = CType(sel.Controls.Find(träd, True)(0), DevComponents.DotNetBar.Controls.ComboTree)
         Dim visa As MethodInfo = ct.GetType().GetMethod("ShowPopup", BindingFlags.Instance Or BindingFlags.NonPublic)
         visa.Invoke(ct, Nothing)

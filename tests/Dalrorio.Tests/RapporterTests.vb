@@ -261,7 +261,8 @@ End Class
 
 ' Answers the modal dialogs the host opens, from a timer that ticks inside their message loops: message boxes
 ' (Yes/OK; their titles are kept in Seen), the file dialog (Save, with the name already set), the auto-report
-' wizard (Next until it saves), the mail form (Send, to the stored recipients when CheckAllRecipients) and the
+' wizard (Next until it saves), its sender dialog (the Avsändare given with OK, else Avbryt), the mail form (Send, to
+' the stored recipients when CheckAllRecipients) and the
 ' report viewer (closed; its title and page count are kept in Viewed).
 ' A click is posted (BeginInvoke), so a dialog it opens runs outside the tick and the timer goes on answering.
 Friend Class DialogAnswerer
@@ -272,6 +273,7 @@ Friend Class DialogAnswerer
     Public ReadOnly Seen As New List(Of String)
     Public ReadOnly Viewed As New List(Of String)
     Public CheckAllRecipients As Boolean
+    Public Avsändare As String()
 
     Public Sub New()
         AddHandler timer.Tick, AddressOf Tick
@@ -288,6 +290,12 @@ Friend Class DialogAnswerer
                     Post(f, "&Save", "Save", "&Spara", "Spara")
                 Case "frmautoRapport"
                     Post(f, "Button_Nästa")
+                Case "frmEpostavs"
+                    If Avsändare IsNot Nothing Then
+                        f.Controls.Find("TextBoxDropDown1", True)(0).Text = Avsändare(0)
+                        f.Controls.Find("TextBoxDropDown2", True)(0).Text = Avsändare(1)
+                    End If
+                    If Post(f, If(Avsändare Is Nothing, "Avbryt", "OK")) Then Seen.Add(f.Text)
                 Case "Repviewer"
                     Dim viewer As cl_skapa.Repviewer = CType(f, cl_skapa.Repviewer)
                     Viewed.Add(viewer.Text & ":" & viewer.arvMain.Document.Pages.Count)
