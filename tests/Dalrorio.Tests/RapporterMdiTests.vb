@@ -38,7 +38,13 @@ Public Class RapporterMdiTests
         StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
         StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", fa, "Hyresobjekt-ID", ho, "Skapad", "2026-11-05", "Beskrivning", "Droppande kran", "Namn", "Eva Hyresgäst")
         SaveSetting("Dalrorio", "Avtal", "Visa", "False")
-        ' The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).
+        KopieraPlugins()
+        If före IsNot Nothing Then före()
+        mdi = StartHelper.StartaPå(sökväg)
+    End Sub
+
+    ''' <summary>The plug-ins beside the host and the report agent, as the build copies them (Rapporter.Plugins.props).</summary>
+    Friend Shared Sub KopieraPlugins()
         Dim rot As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(rot, "055_Dalrorio"))
             rot = Path.GetDirectoryName(rot.TrimEnd(Path.DirectorySeparatorChar))
@@ -50,8 +56,6 @@ Public Class RapporterMdiTests
                 File.Copy(dll, Path.Combine(plugins, Path.GetFileName(dll)), True)
             Next
         Next
-        If före IsNot Nothing Then före()
-        mdi = StartHelper.StartaPå(sökväg)
     End Sub
 
     Public Overrides Sub Dispose()
@@ -82,7 +86,7 @@ Public Class RapporterMdiTests
         Return frm
     End Function
 
-    Private Shared Function Rapportknapp(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As DevComponents.DotNetBar.ButtonItem
+    Friend Shared Function Rapportknapp(ByVal frm As Rapporter.frmRapporter, ByVal namn As String) As DevComponents.DotNetBar.ButtonItem
         Dim bar As DevComponents.DotNetBar.SideBar = Del(Of DevComponents.DotNetBar.SideBar)(frm, "SideBar1")
         For Each p As DevComponents.DotNetBar.SideBarPanelItem In bar.Panels
             For Each i As DevComponents.DotNetBar.BaseItem In p.SubItems
