@@ -9,6 +9,17 @@ Partial Public Class DalrorioMDI
 #Region "Läs program-db"
 
 
+    ''' <summary>The rows of sql, whose one ? is the contract's ID, for contract avtalsnr.</summary>
+    Private Shared Function LäsFörAvtal(ByVal sql As String, ByVal avtalsnr As Long) As ADODB.Recordset
+        Dim pcmd As New ADODB.Command
+        pcmd.ActiveConnection = connobj
+        pcmd.CommandText = sql
+        pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
+        Dim rs As New ADODB.Recordset
+        rs.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Return rs
+    End Function
+
     ''' <summary>
     ''' Loads the whole register into memory in dependency order: owners, properties, addresses,
     ''' units, tenants, contracts, then invoices. Each pass resolves IDs against collections built
@@ -936,12 +947,7 @@ Partial Public Class DalrorioMDI
                 rs2.Close()
                 ' The contract's percentage increase (its first Procentuppräkning row), as Skapa saves it.
                 avt.procuppr = Nothing
-                Dim pcmd As New ADODB.Command
-                pcmd.ActiveConnection = connobj
-                pcmd.CommandText = "SELECT * FROM Procentuppräkning WHERE [Avtals-ID] = ?"
-                pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
-                rs2 = New ADODB.Recordset
-                rs2.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs2 = LäsFörAvtal("SELECT * FROM Procentuppräkning WHERE [Avtals-ID] = ?", avtalsnr)
                 If rs2.EOF = False Then
                     avt.procuppr = New procuppräkning With {.ID = rs2.Fields("Proc-ID").Value, .avtal = avt, .procent = rs2.Fields("Procent").Value,
                         .basdatum = rs2.Fields("Basår").Value & "", .bashyra = rs2.Fields("Bashyra").Value, .höjdatum = rs2.Fields("Datum").Value & ""}
@@ -950,12 +956,7 @@ Partial Public Class DalrorioMDI
                 rs2.Close()
                 ' The contract's prepayment with money left (its first Förskott row with Belopp > 0), as 002's contract builder reads it.
                 avt.forskott = Nothing
-                pcmd = New ADODB.Command
-                pcmd.ActiveConnection = connobj
-                pcmd.CommandText = "SELECT * FROM Förskott WHERE [Avtals-ID] = ? AND Belopp > 0"
-                pcmd.Parameters.Append(pcmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsnr))
-                rs2 = New ADODB.Recordset
-                rs2.Open(pcmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs2 = LäsFörAvtal("SELECT * FROM Förskott WHERE [Avtals-ID] = ? AND Belopp > 0", avtalsnr)
                 If rs2.EOF = False Then
                     avt.forskott = New forskott With {.ID = rs2.Fields("Forskott-ID").Value, .avt = avt, .belopp = rs2.Fields("Belopp").Value, .ursprungsbelopp = rs2.Fields("Ursprungsbelopp").Value,
                         .datum = rs2.Fields("Datum").Value & "", .konto = rs2.Fields("Konto").Value & "", .skapadav = rs2.Fields("SkapadAv").Value, .Skapadnär = rs2.Fields("SkapadNär").Value & ""}
