@@ -49,6 +49,30 @@ Public Class DalrorioRegisterTests
         IDialog(Of Skapa)(Sub() CType(StartHelper.Medlem(mdi, meny), MenuItem).PerformClick(), steg)
     End Sub
 
+    ''' <summary>Skapa > Avtal on the object named objekt for a new tenant (namn, persnr) with the steps' defaults, saved;
+    ''' how many of the answers ("Avtal sparat": No) were left unasked.</summary>
+    Friend Shared Function SkapaAvtal(ByVal mdi As DalrorioMDI, ByVal objekt As String, ByVal namn As String, ByVal persnr As String) As Integer
+        Dim kvar As Integer
+        IMeny(mdi, "Skapa_Avtal", Sub(f As Skapa)
+            Klick(f, "Button_Nästa")
+            K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = objekt).Selected = True
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button8")
+            K(Of Control)(f, "HG_Namn").Text = namn
+            K(Of Control)(f, "HG_Persnr").Text = persnr
+            Klick(f, "Button7")
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button_Nästa")
+            Assert.True(M(Of Control)(f, "Panel_Avt5").Visible)
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
+                Klick(f, "Button_Nästa")
+                kvar = svar.Kvar
+            End Using
+        End Sub)
+        Return kvar
+    End Function
+
     <Fact>
     Public Sub Skapa_gör_ägare_fastighet_med_adress_och_hyresobjekt()
         IMeny("Skapa_Ägare", Sub(f As Skapa)

@@ -91,23 +91,7 @@ Public Class MinaObjektSkapaTests
         End Sub)
         Assert.NotNull(Värde("SELECT [HyresObjekt-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 1003'"))
         Assert.Contains("Lgh 1003", Rader(mo))
-        DalrorioRegisterTests.IMeny(mdi, "Skapa_Avtal", Sub(f As Skapa)
-            Klick(f, "Button_Nästa")
-            K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1003").Selected = True
-            Klick(f, "Button_Nästa")
-            Klick(f, "Button8")
-            K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
-            K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
-            Klick(f, "Button7")
-            Klick(f, "Button_Nästa")
-            Klick(f, "Button_Nästa")
-            Klick(f, "Button_Nästa")
-            Assert.True(M(Of Control)(f, "Panel_Avt5").Visible)
-            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
-                Klick(f, "Button_Nästa")
-                Assert.Equal(0, svar.Kvar)
-            End Using
-        End Sub)
+        Assert.Equal(0, DalrorioRegisterTests.SkapaAvtal(mdi, "Lgh 1003", "Olle Ny", "19900101-1234"))
         Dim avtid As Object = Värde("SELECT Avtal.[Avtals-ID] FROM Avtal INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID] WHERE Hyresobjekt.Namn = 'Lgh 1003'")
         Assert.NotNull(avtid)
         Assert.Same(mo, DalrorioMDI.frmMinaObjekt)

@@ -94,21 +94,7 @@ Public Class RegisterAvtalTests
     <Fact>
     Public Sub Rapportagenten_kör_en_förfallen_rapport_med_ett_avtal_från_skapa()
         mdi = StartHelper.StartaPå(sökväg)
-        DalrorioRegisterTests.IMeny(mdi, "Skapa_Avtal", Sub(f As Skapa)
-                                                            Klick(f, "Button_Nästa")
-                                                            K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
-                                                            Klick(f, "Button_Nästa")
-                                                            Klick(f, "Button8")
-                                                            K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
-                                                            K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
-                                                            Klick(f, "Button7")
-                                                            Klick(f, "Button_Nästa")
-                                                            Klick(f, "Button_Nästa")
-                                                            Klick(f, "Button_Nästa")
-                                                            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
-                                                                Klick(f, "Button_Nästa")
-                                                            End Using
-                                                        End Sub)
+        DalrorioRegisterTests.SkapaAvtal(mdi, "Lgh 1002", "Olle Ny", "19900101-1234")
         Dim avtid As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal"))
         DalrorioRegisterTests.NyRad("AutoGenRapporter", "Auto-ID", "Rapport", AgentPlugin.AgentTestRapport.Namn, "Datum", Today.AddDays(-1).ToShortDateString, "Tid", "06:00", "intervall", "Dagligen", "Media", "")
         AgentTests.LäggInPlugin()
