@@ -37,7 +37,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' The program's database as Dalrorio keeps it: the setting databassökväg is the connection string when the key
-    ''' gives SQL Server, else the Access file. The first Settings row gives the mail server and the unlocked reports;
+    ''' gives SQL Server, else the Access file. The first Settings row gives the mail server, the unlocked reports and the
+    ''' managers' portal customer number and folder;
     ''' the reports are sent from the sender the program's mail form keeps (Minaobjekt\epostnamn, epost).
     ''' </summary>
     Private Sub ÖppnaDatabas()
@@ -51,10 +52,12 @@ Partial Public Class Form1
             End If
             conn.Open()
             rst = New Recordset
-            rst.Open("SELECT smtp, egnarapporter FROM Settings;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            rst.Open("SELECT smtp, egnarapporter, portalkundnummer, portalkundkatalog FROM Settings;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             If Not rst.EOF Then
                 progsetting.smtp = "" & rst.Fields("smtp").Value
                 progsetting.egnarapporter = "" & rst.Fields("egnarapporter").Value
+                progsetting.portalkundnummer = "" & rst.Fields("portalkundnummer").Value
+                progsetting.portalkundkatalog = "" & rst.Fields("portalkundkatalog").Value
             End If
             rst.Close()
             rst = Nothing

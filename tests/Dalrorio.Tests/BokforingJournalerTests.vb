@@ -116,8 +116,9 @@ Public Class BokforingJournalerTests
 
     ''' <summary>
     ''' The managers' portal for test, on RapporterMdiTests' program started with a key that has the portal and automatic
-    ''' reports and with its owner a portal customer (Portalkunder as Förvaltarportalen stores it): the portal's FTP (the
-    ''' owner's folder) and SQL Server (Portal_Filer) stand-ins at DALRORIO_PORTALFTP and DALRORIO_PORTALHOST, with
+    ''' reports, the customer number and folder in the Settings row as Förvaltarportalen saves them, and with its owner a
+    ''' portal customer (Portalkunder as Förvaltarportalen stores it): the portal's FTP (the owner's folder in the
+    ''' customer's folder) and SQL Server (Portal_Filer) stand-ins at DALRORIO_PORTALFTP and DALRORIO_PORTALHOST, with
     ''' Databas\SQLconnstrWebfel unset as on a new machine. test gets the program, the owner's folder on the FTP server
     ''' and the SQL Server stand-in's address.
     ''' </summary>
@@ -132,10 +133,11 @@ Public Class BokforingJournalerTests
         Using r As New RapporterMdiTests(Sub()
                                              DalrorioMDI.progsetting.harförvaltarportal = True
                                              DalrorioMDI.progsetting.autorapporter = True
+                                             StartHelper.NyRad("Settings", "", "portalkundnummer", "4711", "portalkundkatalog", "DALR")
                                              StartHelper.NyRad("Portalkunder", "", "Fastighetsägare-ID", Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"), "Katalog", "1", "username", "förvaltare", "password", "hemligt1", "upplagd", -1, "upplagdär", "2026-12-01", "SkapadNär", "2026-12-01 10:00")
                                          End Sub)
             Try
-                Dim ägarmapp As String = Path.Combine(mapp, "ftp", "Portal", CStr(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")))
+                Dim ägarmapp As String = Path.Combine(mapp, "ftp", "Portal", "DALR", CStr(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")))
                 Directory.CreateDirectory(ägarmapp)
                 ftp = FjarrvardarTests.Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & Path.Combine(mapp, "ftp") & """ -u ftpuser -P FTP_PASSWORD", ftpport)
                 Dim server As String = r.Portal({"CREATE TABLE Portal_Filer (ID INTEGER PRIMARY KEY, KundID TEXT, UserID TEXT, Uppladdad TEXT, Filnamn TEXT, Sökväg TEXT, Storlek INTEGER, Typ TEXT, Mapp TEXT, förattest INTEGER, [Dokument-ID] INTEGER)"})
@@ -151,10 +153,10 @@ Public Class BokforingJournalerTests
         End Using
     End Sub
 
-    ''' <summary>The portal's Portal_Filer rows of the owner whose link names the file on the portal's FTP server.</summary>
+    ''' <summary>The portal's Portal_Filer rows of the owner under the customer's folder whose link names the file on the portal's FTP server.</summary>
     Private Shared Function Portalfiler(ByVal server As String, ByVal fil As String) As Integer
-        Return RapporterMdiTests.Portalrader(server, "SELECT COUNT(*) FROM Portal_Filer WHERE UserID = '" & CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")) &
-                                                     "' AND Sökväg LIKE '%@" & Environment.GetEnvironmentVariable("DALRORIO_PORTALFTP") & "/Portal/%/" & Path.GetFileName(fil) & "'")
+        Return RapporterMdiTests.Portalrader(server, "SELECT COUNT(*) FROM Portal_Filer WHERE KundID = 'DALR' AND UserID = '" & CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")) &
+                                                     "' AND Sökväg LIKE '%@" & Environment.GetEnvironmentVariable("DALRORIO_PORTALFTP") & "/Portal/DALR/%/" & Path.GetFileName(fil) & "'")
     End Function
 
     ' 57.4: Rapporter's Skicka to the managers' portal: the report lands on the portal's FTP server and in its
