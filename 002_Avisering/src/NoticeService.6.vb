@@ -628,9 +628,10 @@ Partial Public Class NoticeService
         frmBF.progsetting = progsetting
         frmBF.Connection = DbConnection
         If progsetting.company = "Exempelbolaget HB" Then frmBF.ButtonX1.Visible = True
+        Dim nr As String = LastAvijournalnr() 'the number frmBF stamps the rows with
         If frmBF.ShowDialog = DialogResult.OK Then
             ' The reversal journal of the notices reversed (AJ, under the journal number their rows carry).
-            If frmBF.Backadeavier.Count > 0 Then SkrivBackadAviseringsjournal(LastAvijournalnr())
+            If frmBF.Backadeavier.Count > 0 Then SkrivBackadAviseringsjournal(nr)
 
             SQL = "SELECT Avier.[Avi-ID], Avier.Avinummer, Avier.Period, Avier.Belopp, Avier.[Avtals-ID], Avier.[From], Avier.Rest"
             ' After the dialog, this counts the lease's notices that are still fully unpaid

@@ -85,8 +85,9 @@ Partial Public Class frm_minaobjekt
         Dim avin As avi = ValdAvi()
         If avin Is Nothing Then Exit Sub
         Dim av As Avisering.Class1 = Aviseringen()
+        Dim nr As String = av.LastAvijournalnr() 'the number BackaAvi stamps the rows with
         If av.BackaAvi(avin, connobj, Database_bokfkonton, Database_kontoplan) Then
-            av.SkrivBackadAviseringsjournal(av.LastAvijournalnr())
+            av.SkrivBackadAviseringsjournal(nr)
             VisaAviernaIgen(avin)
         End If
     End Sub

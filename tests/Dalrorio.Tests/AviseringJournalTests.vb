@@ -62,10 +62,14 @@ Public Class AviseringJournalTests
         Return Directory.GetFiles(Path.Combine(DalrorioMDI.progsetting.databaspath, "Journaler"), "AJ*.pdf")
     End Function
 
-    ''' <summary>The one AJ journal written since före, and that it lists Lgh 1001's notice (8 000) reversed.</summary>
+    ''' <summary>
+    ''' The one AJ journal written since före, under the journal number its rows carry (61.1), and that it lists
+    ''' Lgh 1001's notice (8 000) reversed.
+    ''' </summary>
     Private Shared Sub Backningsjournal(ByVal före As String())
         Dim nya As String() = Directory.GetFiles(Path.GetDirectoryName(före(0)), "AJ*.pdf").Except(före).ToArray
         Assert.Single(nya)
+        Assert.Equal("AJ" & CLng(Värde("SELECT MAX(Journal) FROM Avirader")) & ".pdf", Path.GetFileName(nya(0)))
         Dim text As String = AviseraMdiTests.PdfText(nya(0))
         Assert.Contains("Backad", text)
         Assert.Contains("-8 000,00", text)
@@ -91,7 +95,7 @@ Public Class AviseringJournalTests
     End Sub
 
     ' 54.1: the same reversal from Mina objekt's Uppsägning on Lgh 1001's agreement, Se avier (BackaFleraAvier): the
-    ' notice ticked and reversed there writes its reversal journal.
+    ' notice ticked and reversed there writes its reversal journal; 61.1: February's notice run then writes its own.
     <Fact>
     Public Sub Backa_från_uppsägningens_Se_avier_skriver_backningsjournalen()
         Dim före As String() = AviseratMedJournaler()
@@ -115,6 +119,13 @@ Public Class AviseringJournalTests
                 End Using
             End Sub)
         Backningsjournal(före)
+        före = Directory.GetFiles(Path.GetDirectoryName(före(0)), "AJ*.pdf")
+        Dim nr As Long = CLng(Värde("SELECT MAX(Journal) FROM Avirader")) + 1
+        a.Avisering(AviseraMdiTests.Januari.AddMonths(1), Sub(f)
+                                                               Knapp(f, "Button_Nästa").PerformClick()
+                                                               Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 4)
+                                                           End Sub, AviseraMdiTests.Utskrift(False))
+        Assert.Equal({"AJ" & nr & ".pdf"}, Directory.GetFiles(Path.GetDirectoryName(före(0)), "AJ*.pdf").Except(före).Select(Function(f) Path.GetFileName(f)))
     End Sub
 
     ' 54.2: a prepayment stored before a restart is listed in Kom ihåg > Förskottsinbetalningar, and its node opens
