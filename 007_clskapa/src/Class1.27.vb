@@ -91,7 +91,7 @@ Partial Public Class Class1
                         Next
                         If fanns = False Then
                             lyckades = True
-                            konto.Save(connobj)
+                            If konto.Save(connobj) Then progsetting.kontoplan.Add(konto)
                         End If
                     End If
                 Next

@@ -170,6 +170,8 @@ Partial Public Class DalrorioMDI
         End Get
         Set(ByVal value As KontoColl)
             mykontoplan = value
+            ' The account picker (Sök) and its Visma fetch read the shared chart from progsetting.kontoplan.
+            If progsetting IsNot Nothing Then progsetting.kontoplan = value
         End Set
     End Property
     Public Shared Property Database_hocoll() As HOCollection

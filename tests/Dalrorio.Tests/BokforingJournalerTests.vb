@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' Issue 57, behind the licence check: Register > Bokföringskonton's edit, the Journaler lists after a notice run's
 ''' journals, Mina objekt's object buttons after another object is clicked, Rapporter's Skicka to the managers' portal
-''' (the FTP and SQL Server stand-ins at the portal settings) and the owner change of Historik Bostadsrätter.
+''' (the FTP and SQL Server stand-ins at the portal settings) and the owner change of Historik Bostadsrätter; issue 62.4:
+''' the Bokföringskonton account picker's Ny > Hämta konto från Visma.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class BokforingJournalerTests
@@ -57,6 +58,38 @@ Public Class BokforingJournalerTests
         Assert.Equal("1910", CStr(Värde("SELECT HF FROM Bokföringskonton")))
         Assert.Equal("1910", DalrorioMDI.Database_bokfkonton.HF)
         Assert.Contains("Hyresfordringar 1910", rader)
+    End Sub
+
+    ' 62.4: in Bokföringskonton's account picker, Ny > Hämta konto från Visma twice (VismaTests' company, named as the owner,
+    ' with 1510, 1930 and 3010): its new account 3010 is stored once and listed by the picker and by Register > Kontoplan.
+    <Fact>
+    Public Sub Bokföringskonton_konto_hämtat_från_Visma_sparas_en_gång_och_listas()
+        Using visma As New VismaTests
+            Starta(Sub(ho)
+                       DalrorioMDI.progsetting.koppling_vismaadministration = True
+                       DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET Namn = 'Fastighets AB Björken'")
+                   End Sub)
+            Dim valbara As String() = Nothing
+            IDialog(Of minahyresgäster)(Sub() CType(StartHelper.Medlem(mdi, "Visa_Bokföringskonton"), MenuItem).PerformClick(),
+                Sub(f)
+                    Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                    lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Hyresfordringar").Selected = True
+                    IDialog(Of cl_skapa.Sök)(Sub() Dubbelklick(lista),
+                        Sub(d)
+                            For n As Integer = 1 To 2
+                                Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmKtoFrom)(Sub(x) Return, "ButtonX1"), Dialog(Of cl_skapa.Sök)(Sub(x) Return, "Button1"))
+                                    Knapp(d, "Button3").PerformClick()
+                                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                                End Using
+                            Next
+                            valbara = K(Of ListView)(d, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+                        End Sub)
+                End Sub)
+            Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Kontoplan WHERE Konto = '3010'")))
+            Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Kontoplan WHERE Konto = '1510'")))
+            Assert.Equal(1, valbara.Count(Function(k) k = "3010"))
+            Assert.Equal(1, Registerrader(mdi, "Visa_Kontoplan").Count(Function(k) k = "3010"))
+        End Using
     End Sub
 
     ' 57.2: after a notice run, its notice journal and a payment journal written from Kom ihåg, Register > Journaler >
