@@ -240,10 +240,11 @@ Public Class frmHanterasökande
                                 If UseSameMessageForAll <= 1 Then
                                     ' The previous text is passed in for each new prompt.
                                     strmeddelande = test2.GetMeddelande(strmeddelande, "Ange meddelande om förfallen intresseanmälan.", False, 500)
+                                    If strmeddelande = "-1" Then strmeddelande = ""
                                 End If
 
-                                ' An empty message skips this applicant and leaves the state
-                                ' unchanged, so the next applicant is prompted again.
+                                ' An empty message (or Avbryt, "-1") skips this applicant and leaves
+                                ' the state unchanged, so the next applicant is prompted again.
                                 If strmeddelande <> "" Then
 
                                     test2.SendEmailDirect("", "Förnyelse av intresseanmälan", sh.epost, f.Namn, f.Epost, strmeddelande, True, -1)

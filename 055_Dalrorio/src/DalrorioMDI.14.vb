@@ -12,7 +12,7 @@ Partial Public Class DalrorioMDI
     Public Shared UserTimerCount As Integer
 
 
-    Private Sub ToolStrip1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStrip1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip1.Click
 
         If Not progsetting.CurrentUser Is Nothing Then
             UserTimerCount = 0

@@ -198,7 +198,7 @@ Partial Public Class DalrorioMDI
     ''' <summary>
     ''' Every minute: shows a message waiting for the logged-in user, and logs out a user who has
     ''' been idle longer than the user's logout time (0 = never, then 15, 30, 45, 60, 120, 180, 240
-    ''' minutes). Activity elsewhere resets UserTimerCount.
+    ''' minutes). A click on the toolbar (ToolStrip1_Click) resets UserTimerCount.
     ''' </summary>
     Private Sub UserTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserTimer.Tick
         Dim us As cl_skapa.user = progsetting.CurrentUser

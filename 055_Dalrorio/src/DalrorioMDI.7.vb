@@ -714,8 +714,8 @@ Partial Public Class DalrorioMDI
 
                 End If
                 ' Applicants whose end date has passed are deleted; rows with the no-end-date
-                ' marker are kept. This step has no Try, so an error here ends the routine before
-                ' the menus below are set.
+                ' marker are kept, and the applicants loaded above are read again. This step has
+                ' no Try, so an error here ends the routine before the menus below are set.
                 Sqlstring = "SELECT * FROM Sökande WHERE Tom < '" & Now.ToShortDateString & "' AND Tom <> '____-__-__';"
 
                 Rs = New ADODB.Recordset
@@ -726,6 +726,7 @@ Partial Public Class DalrorioMDI
                 End While
                 Rs.Close()
                 Rs = Nothing
+                LäsSökande()
 
 
                 ' The contract checks run before Sätträttigheter, which receives Nothing when no
