@@ -715,6 +715,7 @@ Partial Public Class DalrorioMDI
             If rs.Fields("valtspråk").Value & "" <> "" Then hg.valtspråk = rs.Fields("valtspråk").Value
             hg.hgportal_användarnamn = rs.Fields("hgportal_användarnamn").Value & ""
             hg.hgportal_lösenord = rs.Fields("hgportal_lösenord").Value & ""
+            hg.hgportal_kod = rs.Fields("hgportal_kod").Value & ""
             If rs.Fields("hgportal_upplagd").Value IsNot System.DBNull.Value Then hg.hgportal_upplagd = rs.Fields("hgportal_upplagd").Value
             If IsNumeric(rs.Fields("bgcinvoice_sekelsiffra").Value) Then hg.bgcinvoice_sekelsiffra = rs.Fields("bgcinvoice_sekelsiffra").Value
             hg.bgcinvoice_efakturaidentitet = rs.Fields("bgcinvoice_efakturaidentitet").Value & ""

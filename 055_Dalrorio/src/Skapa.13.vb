@@ -161,6 +161,7 @@ Partial Public Class Skapa
         con = New cl_skapa.hyresgäst(rs.Fields("Namn").Value)
         con.HyresgästID = rs.Fields("Hyresgäst-ID").Value
         con.Personnummer = rs.Fields("Personnummer").Value
+        con.hgportal_kod = portalkod
         con.attention = rs.Fields("Attention").Value
         con.Adress = New cl_skapa.HG_Adress("", "", "", con)
         con.Adress.Adress = ""
