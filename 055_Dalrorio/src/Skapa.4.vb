@@ -463,6 +463,8 @@ Partial Public Class Skapa
             ElseIf CStr(Avt_Betsätt.SelectedItem).IndexOf("E-faktura") > -1 Then
                 AktivtAvtal.Betsätt = "ef"
             End If
+            ' Autogiro's payer is chosen among the contract's tenants; without one SparaAvtal saves "bg".
+            AktivtAvtal.solrania = If(AktivtAvtal.Betsätt = "ag", Klass().VäljSOLRANIA(AktivtAvtal.Hyresgäster), Nothing)
 
             ' Fewer than 12 billed months sends the wizard to the rent-free month panel before the
             ' add-ons; 12 months goes straight to the add-ons.

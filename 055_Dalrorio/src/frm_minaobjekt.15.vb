@@ -258,7 +258,9 @@ Partial Public Class frm_minaobjekt
                 ElseIf CStr(frmkontinfo.Avt_Betsätt.SelectedItem).IndexOf("Plusgiro") = 0 Then
                     avtal.Betsätt = "pg"
                 ElseIf CStr(frmkontinfo.Avt_Betsätt.SelectedItem).IndexOf("Autogiro") = 0 Then
-                    avtal.Betsätt = "ag"
+                    ' A contract without a payer chooses one among its tenants; without one it is paid by "bg", as Skapa saves it.
+                    If avtal.solrania Is Nothing Then avtal.solrania = DalrorioMDI.Klass().VäljSOLRANIA(avtal.Hyresgäster)
+                    avtal.Betsätt = If(avtal.solrania Is Nothing, "bg", "ag")
                 End If
                 ' E-invoicing applies only when the owner has an agreement bankgiro number. If
                 ' tamedhgutanbgnr is set, the main tenant is used unless notices go by e-mail. If

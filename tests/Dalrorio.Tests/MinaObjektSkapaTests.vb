@@ -61,7 +61,7 @@ Public Class MinaObjektSkapaTests
     End Function
 
     ''' <summary>A step for a file dialog of the program (made where it is shown): the file typed and Open pressed.</summary>
-    Private Shared Function VäljFil(ByVal fil As String) As Func(Of Form, Boolean)
+    Friend Shared Function VäljFil(ByVal fil As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
                    Dim ägare As Reflection.FieldInfo = f.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                    Dim dialog As FileDialog = If(ägare Is Nothing, Nothing, TryCast(ägare.GetValue(f), FileDialog))
