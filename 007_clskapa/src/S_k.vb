@@ -344,7 +344,11 @@ Partial Public Class Sök
             Case "kontoplan"
                 ' Add_Konto gives the account back unsaved (minahyresgäster writes it itself); the VISMA marker is no account.
                 Dim k As konto = c.Add_Konto(ägare)
-                If k IsNot Nothing AndAlso k.text <> "VISMA" AndAlso k.Save(Conn) AndAlso ägare IsNot Nothing AndAlso ägare.kontoplan IsNot Nothing Then ägare.kontoplan = ägare.kontoplan.Läsomkontoplan(Conn, ägare.ID)
+                If k IsNot Nothing AndAlso k.text <> "VISMA" AndAlso k.Save(Conn) Then
+                    If ägare IsNot Nothing AndAlso ägare.kontoplan IsNot Nothing Then ägare.kontoplan = ägare.kontoplan.Läsomkontoplan(Conn, ägare.ID)
+                    ' The program's chart (progsetting.kontoplan, the whole Kontoplan table) holds it too.
+                    If progsetting IsNot Nothing AndAlso progsetting.kontoplan IsNot Nothing Then progsetting.kontoplan.Add(k)
+                End If
         End Select
         VisaIgen()
     End Sub
