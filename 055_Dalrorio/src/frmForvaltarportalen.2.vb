@@ -153,16 +153,10 @@ Partial Public Class frmForvaltarportalen
     ''' (Ändra and Ta bort say so when they need it).
     ''' </summary>
     Private Sub LäsPortalanvändare()
-        Try
-            If testconn Is Nothing Then
-                testconn = New SqlClient.SqlConnection
-                testconn.ConnectionString = "server=" & Portalvärd() & ";PersistSecurityInfo=True;MultipleActiveResultSets=True;uid=portaluser;pwd=<password>;database=portaldb"
-                testconn.Open()
-            End If
-        Catch ex As Exception
+        If Not Portalansluten(True) Then
             testconn = Nothing
             Exit Sub
-        End Try
+        End If
         For Each användare As cl_skapa.portalkund In Database_Portalkunder
             dr1 = ÖppnaSQLTabellParam(testconn, "SELECT Förnamn, Efternamn, tabortfiler, tabortnyheter, kanattestera FROM Portal_Användare WHERE UserID = @p0 AND KundID = @p1 AND Användarnamn = @p2;", användare.fastighetsägare.ID, progsetting.portalkundnummer, användare.username)
             If dr1 Is Nothing Then Continue For

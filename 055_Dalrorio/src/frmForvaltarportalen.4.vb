@@ -286,8 +286,8 @@ Partial Public Class frmForvaltarportalen
         rs.Close()
     End Sub
 
-    ''' <summary>Opens the portal connection (testconn) when it isn't open; False, after the message, when it can't be reached.</summary>
-    Private Function Portalansluten() As Boolean
+    ''' <summary>Opens the portal connection (testconn) when it isn't open; False, after the message (none when tyst), when it can't be reached.</summary>
+    Private Function Portalansluten(Optional ByVal tyst As Boolean = False) As Boolean
         Try
             If testconn Is Nothing Then
                 testconn = New SqlClient.SqlConnection
@@ -296,7 +296,7 @@ Partial Public Class frmForvaltarportalen
             End If
             Return True
         Catch ex As Exception
-            MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
+            If Not tyst Then MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
             Return False
         End Try
     End Function
