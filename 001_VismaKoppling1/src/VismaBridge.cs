@@ -625,6 +625,8 @@ namespace VismaKoppling1
                             CmdOlikaVerif = new OleDbCommand("SELECT SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, Count(SIE.[SIE-ID]) AS [AntalförSIE-ID], SIE.Överförd FROM SIE GROUP BY SIE.[Fastighetsägare-ID], SIE.Datum, SIE.Journal, SIE.Överförd HAVING (((SIE.[Fastighetsägare-ID])=" + fastID.ToString() + " ) AND ((SIE.Datum)=?)AND ((SIE.Överförd)=0));", conn);
                             CmdOlikaVerif.Parameters.AddWithValue("@p1", datum);
 
+                            CmdOlikaDatum = new OleDbCommand("SELECT * FROM SIE WHERE (((SIE.[Överförd])=0) AND Datum=? AND ((SIE.[Fastighetsägare-ID])=" + fastID.ToString() + ")) ORDER BY SIE.Datum, SIE.Journal", conn);
+                            CmdOlikaDatum.Parameters.AddWithValue("@p1", datum);
                         }
                         OleDbDataReader r2 = CmdOlikaDatum.ExecuteReader();
 

@@ -149,4 +149,25 @@ Public Class VismaTests
         Assert.Equal({"Inbetalningsjournal 4;A;20260210;1930 9000|1510 -9000"}, Verifikationer())
         Assert.Equal("A13 1510=0, A13 3011=0, I4 1510=-1, I4 1930=-1", Överförda(ägid))
     End Sub
+
+    ' Formstart's Datum button: only the owner's unsent rows of the typed date become a voucher.
+    <Fact>
+    Public Sub Datum_sends_only_the_vouchers_of_the_typed_date()
+        Dim ägid As Integer = Ägare("Fastighets AB Björken")
+        SieRad(ägid, "2026-01-01", "A12", "1510", 12000, 0)
+        SieRad(ägid, "2026-01-01", "A12", "3010", 0, 12000)
+        SieRad(ägid, "2026-01-15", "I3", "1930", 5000, 0)
+        SieRad(ägid, "2026-01-15", "I3", "1510", 0, 5000)
+
+        Using f As New VismaKoppling1.Formstart, svar As New Dialogsvar
+            f.Show()
+            MdiTest.K(Of System.Windows.Forms.TextBox)(f, "tbFastighetsagare").Text = ägid.ToString()
+            MdiTest.K(Of System.Windows.Forms.TextBox)(f, "tbDatum").Text = "2026-01-15"
+            MdiTest.Klick(f, "btnDatum")
+            Assert.Empty(svar.Sett)
+        End Using
+
+        Assert.Equal({"Inbetalningsjournal 3;A;20260115;1930 5000|1510 -5000"}, Verifikationer())
+        Assert.Equal("A12 1510=0, A12 3010=0, I3 1510=-1, I3 1930=-1", Överförda(ägid))
+    End Sub
 End Class
