@@ -41,9 +41,11 @@ internal class WicTiffGenerator : ImageGenerator2<GcWicTiffWriter>
                 var converter = UseDithering
                     ? new FormatConverter(WicPixelFormat.Format1bppIndexed) { DitherType = WicDitherType.Solid2x2 }
                     : new FormatConverter(WicPixelFormat.Format8bppGray) { DitherType = WicDitherType.None };
-                // Transform returns a new bitmap; only that result is disposed after it is
-                // appended.
-                _backgroundBitmap = _backgroundBitmap.Transform(converter);
+                // Transform returns a new bitmap; the source is disposed here and the result is
+                // disposed after it is appended.
+                var sourceBitmap = _backgroundBitmap;
+                _backgroundBitmap = sourceBitmap.Transform(converter);
+                sourceBitmap.Dispose();
                 break;
         }
 
