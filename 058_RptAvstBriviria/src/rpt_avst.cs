@@ -1051,15 +1051,16 @@ namespace Rpt_AvstBriviria
                 SQL += " GROUP BY Avier.[Avtals-ID], Avier.Backad";
                 SQL = SQL + " HAVING (((Avier.[Avtals-ID])=?) AND ((Sum(Avier.Rest))<>0));" ;
                 rs = OpenRecordset(SQL, datum.From, avtalsid);
-                if (!rs.EOF) {
+                while (!rs.EOF) {
                     try {
                         this.TextBox2.Text = Strings.Format(Conversions.ToDouble(rs.Fields["SummaförRest"].Value), "#,##0") + " kr";
-                        saldo = Conversions.ToDouble(rs.Fields["SummaförRest"].Value);
+                        saldo += Conversions.ToDouble(rs.Fields["SummaförRest"].Value);
                     }
                     catch (Exception) {
                         this.TextBox2.Text = Strings.Format(0, "#,##0") +" kr";
                         saldo = 0.0;
                     }
+                    rs.MoveNext();
                 }
                 rs.Close();
                 rs = null;
