@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Autogiro's payer (issue 61.2), behind the licence check: an owner whose property has a bankgiro, Lgh 1001 let to
+''' Autogiro's payer, behind the licence check: an owner whose property has a bankgiro, Lgh 1001 let to
 ''' Eva (her Autogiro mandate stored) on Bankgiro OCR and Lgh 1002 vacant. Where Autogiro is chosen as the contract's
 ''' payment, the payer is picked among its tenants (frmVäljSOLRANIA).
 ''' </summary>

@@ -6,7 +6,7 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>
-''' Issue 39, behind the licence check: one owner (Bg and Pg), one property, two rental objects, two tenants (one
+''' Behind the licence check: one owner (Bg and Pg), one property, two rental objects, two tenants (one
 ''' taking notices by e-mail), two agreements (bankgiro OCR 96 000 a year, plusgiro OCR 74 400 a year); each job
 ''' opened from the MDI's toolbar, menu or Kom ihåg as the user opens it.
 ''' </summary>
@@ -146,7 +146,7 @@ Public Class AviseraMdiTests
         Vänta(Function() CInt(Värde("SELECT COUNT(*) FROM Avier")) >= 2)
     End Sub
 
-    ' 39.1/39.2: the review list shows each notice's amount; the printed slips (BGAvi for bankgiro OCR, PGAvi2 for
+    ' The review list shows each notice's amount; the printed slips (BGAvi for bankgiro OCR, PGAvi2 for
     ' plusgiro OCR) carry the header block's values.
     <Fact>
     Public Sub Avisering_visar_belopp_och_skriver_avihuvudet()
@@ -174,7 +174,7 @@ Public Class AviseraMdiTests
         Next
     End Sub
 
-    ' 39.3: after a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
+    ' After a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
     ' through frmEpostavisering in the SMTP sink of the settings.
     <Fact>
     Public Sub Epostavi_efter_omstart_når_smtp_sink()
@@ -231,7 +231,7 @@ Public Class AviseraMdiTests
         Return Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty})
     End Function
 
-    ' 39.4: Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
+    ' Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
     ' is written and the payment row marked with its number.
     <Fact>
     Public Sub Inbetalningsjournal_skrivs_och_raden_markeras()
@@ -253,7 +253,7 @@ Public Class AviseraMdiTests
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
 
-    ' 39.5: Kom ihåg > EJ journalförd reskontra > Depositionsjournal with one unbooked deposit payment: listed, the
+    ' Kom ihåg > EJ journalförd reskontra > Depositionsjournal with one unbooked deposit payment: listed, the
     ' journal written and the row marked.
     <Fact>
     Public Sub Depositionsjournal_skrivs_och_raden_markeras()
@@ -273,7 +273,7 @@ Public Class AviseraMdiTests
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
 
-    ' 39.10: Register > Fastighetsägare, a BRF owner, Ändra, Styrelse: the ticked board member and Brev give the letter
+    ' Register > Fastighetsägare, a BRF owner, Ändra, Styrelse: the ticked board member and Brev give the letter
     ' from the register's start.
     <Fact>
     Public Sub Brf_styrelsebrev_från_registret()
@@ -322,7 +322,7 @@ Public Class AviseraMdiTests
         Assert.Equal({"Anna Ordförande"}, mottagare.ToArray())
         Assert.True(File.Exists(Path.Combine(mapp, "Dokument", "Brev.doc")))
     End Sub
-    ' 39.6: with vacancy booking on (bokaouthyrt), the start records the month's vacant rental object (a month of its
+    ' With vacancy booking on (bokaouthyrt), the start records the month's vacant rental object (a month of its
     ' yearly rent); Kom ihåg > EJ journalförd reskontra > Outhyrt writes the vacancy journal and books the period.
     <Fact>
     Public Sub Outhyrtjournal_bokar_månadens_outhyrda_objekt()
@@ -381,7 +381,7 @@ Public Class AviseraMdiTests
         Return If(filer.Length = 0, "", PdfText(filer(0)))
     End Function
 
-    ' 39.7: both agreements (paper tenants) noticed for January (toolbar Avisering); Verktyg > Skriv ut avier, the
+    ' Both agreements (paper tenants) noticed for January (toolbar Avisering); Verktyg > Skriv ut avier, the
     ' owner's objects and January: the two notices are printed again with their own numbers and amounts, and no notice
     ' is made.
     <Fact>
@@ -401,7 +401,7 @@ Public Class AviseraMdiTests
         Assert.Contains("Att betala 6 200,00 kr", text)
     End Sub
 
-    ' 39.7: both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
+    ' Both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
     ' it says so and prints nothing.
     <Fact>
     Public Sub Skriv_ut_avier_skriver_inget_för_en_månad_utan_avier()
@@ -413,7 +413,7 @@ Public Class AviseraMdiTests
         Assert.Contains("oväntad MessageBoxForm:Skriv ut avier", visade)
     End Sub
 
-    ' 39.8: this month's notices (toolbar Avisering); Visa > Inbetalningar, Manuell inbetalning: the owner's bankgiro
+    ' This month's notices (toolbar Avisering); Visa > Inbetalningar, Manuell inbetalning: the owner's bankgiro
     ' and the notices' period, the bankgiro notice ticked with a date, Nästa twice; Spara in the payments window
     ' registers the payment on its notice.
     <Fact>

@@ -8,8 +8,8 @@ Imports DocumentFormat.OpenXml.Packaging
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 
 ''' <summary>
-''' Notices, journals, late charges, letters and the notice lock (issue 20), and reminders, demands, e-mail
-''' notices and Kom ihåg (issue 22), behind the licence check: the program is started with StartHelper on a
+''' Notices, journals, late charges, letters and the notice lock, and reminders, demands, e-mail
+''' notices and Kom ihåg, behind the licence check: the program is started with StartHelper on a
 ''' database holding one owner, property, rental object, tenant and agreement (8 000 kr a month, bankgiro OCR).
 ''' </summary>
 <Collection("Dalrorio-start")>
@@ -156,7 +156,7 @@ Public Class AviseraTests
         End Using
     End Sub
 
-    ' Job 1: notices for a chosen month for the agreement made above.
+    ' Notices for a chosen month for the agreement made above.
     <Fact>
     Public Sub Avisering_för_vald_månad_skapar_avier_rader_ocr_och_pdf()
         Starta()
@@ -175,7 +175,7 @@ Public Class AviseraTests
         Assert.Contains(ocr, text)
     End Sub
 
-    ' Job 1: with no agreement chosen the wizard refuses to go on.
+    ' With no agreement chosen the wizard refuses to go on.
     <Fact>
     Public Sub Avisering_utan_valt_avtal_nekas()
         Starta()
@@ -187,7 +187,7 @@ Public Class AviseraTests
         Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM Avier")))
     End Sub
 
-    ' Job 3: while another user holds the notice lock, a second user waits; cancelling the wait closes the wizard.
+    ' While another user holds the notice lock, a second user waits; cancelling the wait closes the wizard.
     <Fact>
     Public Sub Avilås_hos_annan_användare_nekar_andra_användaren()
         Starta()
@@ -219,7 +219,7 @@ Public Class AviseraTests
         Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM Avier")))
     End Sub
 
-    ' Job 4: the notice journal of the new notices, with its SIE rows.
+    ' The notice journal of the new notices, with its SIE rows.
     <Fact>
     Public Sub Aviseringsjournal_skrivs_med_sie_rader()
         Starta()
@@ -245,7 +245,7 @@ Public Class AviseraTests
         Assert.NotEmpty(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "*.pdf", SearchOption.AllDirectories))
     End Sub
 
-    ' Job 17: a late payment of the notice (8 000 kr, 30 days late at 8 %) gives a charge that is booked as a supplement.
+    ' A late payment of the notice (8 000 kr, 30 days late at 8 %) gives a charge that is booked as a supplement.
     <Fact>
     Public Sub Dröjsmålsdebitering_beräknas_och_bokas_som_tillägg()
         Starta()
@@ -274,7 +274,7 @@ Public Class AviseraTests
         Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM Dröjsmålsdebitering")))
     End Sub
 
-    ' Job 16: a letter from a template to the agreement's tenant, its text macros filled in.
+    ' A letter from a template to the agreement's tenant, its text macros filled in.
     <Fact>
     Public Sub Brev_från_mall_till_avtalets_hyresgäst()
         Starta()
@@ -306,7 +306,7 @@ Public Class AviseraTests
         End Using
     End Sub
 
-    ' Job 16, the template edited in the wizard: a field put in from the template's field menu (Avt > from) is filled
+    ' The template edited in the wizard: a field put in from the template's field menu (Avt > from) is filled
     ' with the agreement's value; ticking the owner in the recipient tree ticks its agreement.
     <Fact>
     Public Sub Brevmall_fält_från_menyn_fylls_med_avtalets_värde()
@@ -354,7 +354,7 @@ Public Class AviseraTests
         Return f
     End Function
 
-    ' Job 28: a reminder of the overdue notice: its row, the fee as a supplement and a PDF with tenant, amount and OCR.
+    ' A reminder of the overdue notice: its row, the fee as a supplement and a PDF with tenant, amount and OCR.
     <Fact>
     Public Sub Påminnelse_för_förfallen_avi()
         Starta()
@@ -380,7 +380,7 @@ Public Class AviseraTests
         Assert.Contains(ocr, text)
     End Sub
 
-    ' Job 29: a demand for the overdue notice: its row, the fee as a supplement and a PDF with tenant, amount and OCR.
+    ' A demand for the overdue notice: its row, the fee as a supplement and a PDF with tenant, amount and OCR.
     <Fact>
     Public Sub Krav_för_förfallen_avi()
         Starta()
@@ -406,7 +406,7 @@ Public Class AviseraTests
         Assert.Contains(ocr, text)
     End Sub
 
-    ' Job 28: with no overdue notice marked the reminder wizard refuses to go on.
+    ' With no overdue notice marked the reminder wizard refuses to go on.
     <Fact>
     Public Sub Påminnelse_utan_markerad_avi_nekas()
         Starta()
@@ -420,7 +420,7 @@ Public Class AviseraTests
         Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM Påminnelser")))
     End Sub
 
-    ' Job 11/88: the notice of a tenant who takes notices by e-mail goes to the SMTP server of the settings (a local sink), the PDF attached.
+    ' The notice of a tenant who takes notices by e-mail goes to the SMTP server of the settings (a local sink), the PDF attached.
     <Fact>
     Public Sub Epostavi_når_smtp_servern_med_pdf()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
@@ -481,7 +481,7 @@ Public Class AviseraTests
         Return l
     End Function
 
-    ' Jobs 85-86: Kom ihåg lists the agreement that ends soon and the agreement with unpaid notices; a double-click on
+    ' Kom ihåg lists the agreement that ends soon and the agreement with unpaid notices; a double-click on
     ' the unsent e-mail notices opens the e-mail screen.
     <Fact>
     Public Sub Komihåg_listar_avtal_som_upphör_och_obetalda_avier()

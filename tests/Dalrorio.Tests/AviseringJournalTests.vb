@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 54, behind the licence check, on AviseraMdiTests' database and steps (one owner, Lgh 1001 let to Eva at
+''' Behind the licence check, on AviseraMdiTests' database and steps (one owner, Lgh 1001 let to Eva at
 ''' 8 000 kr a month, Lgh 1002 to Olle at 6 200, paper notices; the toolbar's notice wizard, Kom ihåg): the reversal
 ''' journal, a stored prepayment after a restart, the payment journal with no saved settings, Kom ihåg's e-invoice.
 ''' </summary>
@@ -63,7 +63,7 @@ Public Class AviseringJournalTests
     End Function
 
     ''' <summary>
-    ''' The one AJ journal written since före, under the journal number its rows carry (61.1), and that it lists
+    ''' The one AJ journal written since före, under the journal number its rows carry, and that it lists
     ''' Lgh 1001's notice (8 000) reversed.
     ''' </summary>
     Private Shared Sub Backningsjournal(ByVal före As String())
@@ -80,7 +80,7 @@ Public Class AviseringJournalTests
         Return StartHelper.NyRad("Förskott", "Forskott-ID", "Avtals-ID", avt, "Ursprungsbelopp", belopp, "Belopp", belopp, "Datum", "2026-12-01", "Konto", "1920", "SkapadNär", "2026-12-01 10:00")
     End Function
 
-    ' 54.1: journals written at once, January noticed; Backa on Lgh 1001's notice in Mina objekt writes the reversal
+    ' Journals written at once, January noticed; Backa on Lgh 1001's notice in Mina objekt writes the reversal
     ' journal (AJ) beside the notice journal.
     <Fact>
     Public Sub Backa_i_Mina_objekt_skriver_backningsjournalen()
@@ -94,8 +94,8 @@ Public Class AviseringJournalTests
         Backningsjournal(före)
     End Sub
 
-    ' 54.1: the same reversal from Mina objekt's Uppsägning on Lgh 1001's agreement, Se avier (BackaFleraAvier): the
-    ' notice ticked and reversed there writes its reversal journal; 61.1: February's notice run then writes its own.
+    ' The same reversal from Mina objekt's Uppsägning on Lgh 1001's agreement, Se avier (BackaFleraAvier): the
+    ' notice ticked and reversed there writes its reversal journal; February's notice run then writes its own.
     <Fact>
     Public Sub Backa_från_uppsägningens_Se_avier_skriver_backningsjournalen()
         Dim före As String() = AviseratMedJournaler()
@@ -128,7 +128,7 @@ Public Class AviseringJournalTests
         Assert.Equal({"AJ" & nr & ".pdf"}, Directory.GetFiles(Path.GetDirectoryName(före(0)), "AJ*.pdf").Except(före).Select(Function(f) Path.GetFileName(f)))
     End Sub
 
-    ' 54.2: a prepayment stored before a restart is listed in Kom ihåg > Förskottsinbetalningar, and its node opens
+    ' A prepayment stored before a restart is listed in Kom ihåg > Förskottsinbetalningar, and its node opens
     ' Förskottsbetalningar on it.
     <Fact>
     Public Sub Lagrat_förskott_listas_i_Komihåg_efter_omstart()
@@ -144,7 +144,7 @@ Public Class AviseringJournalTests
         Assert.Equal(id.ToString, vald)
     End Sub
 
-    ' 54.2, 54.3: a prepayment stored before a restart is offered after the notice run (Förskottsbetalningar), opens
+    ' A prepayment stored before a restart is offered after the notice run (Förskottsbetalningar), opens
     ' with the prepayment's date chosen and settles Olle's notice on that date; Mina objekt still lists the notice.
     <Fact>
     Public Sub Lagrat_förskott_kvittas_efter_avisering_med_datum()
@@ -178,7 +178,7 @@ Public Class AviseringJournalTests
         Assert.Contains(aviid.ToString, Avier(a.avt2).Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)))
     End Sub
 
-    ' 54.4: January noticed, one payment (1920/1510, 8 000) as the payment screen stores it; in a database whose
+    ' January noticed, one payment (1920/1510, 8 000) as the payment screen stores it; in a database whose
     ' settings were never saved (no Settings row), Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal writes the
     ' IJ journal and marks the payment.
     <Fact>
@@ -202,7 +202,7 @@ Public Class AviseringJournalTests
         Assert.Contains("8 000,00", text)
     End Sub
 
-    ' 54.5: the owner with a BGC-Invoice agreement, Olle paying by e-invoice (as the owner and agreement screens save
+    ' The owner with a BGC-Invoice agreement, Olle paying by e-invoice (as the owner and agreement screens save
     ' them), the e-invoice module on; January noticed (the wizard's own e-invoice step cancelled); Kom ihåg > E-fakturor,
     ' the owner ticked, Lägg till, OK: the file is written with Olle's notice.
     <Fact>

@@ -205,7 +205,7 @@ Public Class AviseringTests
         Return System.Text.RegularExpressions.Regex.Replace(utdata.Replace(ChrW(160), " "), "[ ]+", " ")
     End Function
 
-    ' Job 1/2: a batch of two notices is written with its rows, journal rows and OCR numbers.
+    ' A batch of two notices is written with its rows, journal rows and OCR numbers.
     <Fact>
     Public Sub SkapaAvisering_SkriverAvierMedRaderOchOcrMedKontrollsiffra()
         Dim avier = SkapaBatch(NyAvi("10001", "2026-02-01"), NyAvi("10002", "2026-03-01"))
@@ -231,7 +231,7 @@ Public Class AviseringTests
         Assert.Equal(ns.HämtaChecksiffra(ocr.Substring(0, ocr.Length - 1)), CInt(ocr.Substring(ocr.Length - 1)))
     End Sub
 
-    ' Job 15: the notice journal of the batch, written as a PDF with its totals.
+    ' The notice journal of the batch, written as a PDF with its totals.
     <Fact>
     Public Sub SkrivAviseringsjournal_SkriverPdfMedSummor()
         SkapaBatch(NyAvi("10001", "2026-02-01"), NyAvi("10002", "2026-03-01"))
@@ -258,7 +258,7 @@ Public Class AviseringTests
         Return ns.BetalaAvi(a, bokf)
     End Function
 
-    ' Job 7: paying one notice in full clears its rest and writes the payment journal as a PDF.
+    ' Paying one notice in full clears its rest and writes the payment journal as a PDF.
     <Fact>
     Public Sub BetalaAvi_HelaBeloppet_RestNollOchInbetalningsjournalPdf()
         Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
@@ -275,7 +275,7 @@ Public Class AviseringTests
         Assert.Matches("Summa 12 500,00 12 500,00", text)
     End Sub
 
-    ' Job 7, a part payment: the rest stays and the question of crediting it is answered no.
+    ' A part payment: the rest stays and the question of crediting it is answered no.
     <Fact>
     Public Sub BetalaAvi_Delbetalning_RestKvarOchEjFullbetald()
         Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
@@ -289,7 +289,7 @@ Public Class AviseringTests
         Assert.Contains("frmSparaavier", svar.Sett)
     End Sub
 
-    ' Job 8: several notices paid at once, each by its own kontorad.
+    ' Several notices paid at once, each by its own kontorad.
     <Fact>
     Public Sub BetalaFleraAvi_BetalarVarjeAviMedSittBelopp()
         Dim avier = SkapaBatch(NyAvi("10001", "2026-02-01"), NyAvi("10002", "2026-03-01"))
@@ -307,7 +307,7 @@ Public Class AviseringTests
         Assert.Equal(15000.0, CDbl(Värde("SELECT Sum(Belopp2) FROM Avirader WHERE betalning = 1 AND Konto2 = '1510'")))
     End Sub
 
-    ' Job 11: crediting the whole rest books it against the loss account, VAT apart, and leaves nothing to pay.
+    ' Crediting the whole rest books it against the loss account, VAT apart, and leaves nothing to pay.
     <Fact>
     Public Sub KrediteraAvi_HelaResten_BokasMotKontoOchMomsRestNoll()
         Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
@@ -329,7 +329,7 @@ Public Class AviseringTests
         Assert.Equal(2500.0, CDbl(Värde("SELECT Belopp1 FROM Avirader WHERE kreditering = 1 AND Konto1 = '2610' AND [Avi-ID] = " & a.id)))
     End Sub
 
-    ' Job 11, the dialog's rule: no account, no credit.
+    ' The dialog's rule: no account, no credit.
     <Fact>
     Public Sub KrediteraAvi_UtanKonto_IngetBokas()
         Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
@@ -346,7 +346,7 @@ Public Class AviseringTests
         Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Avirader WHERE kreditering = 1")))
     End Sub
 
-    ' Job 13: backing a notice marks it backed, empties its rest and writes the reversal rows.
+    ' Backing a notice marks it backed, empties its rest and writes the reversal rows.
     <Fact>
     Public Sub BackaAvi_MarkerasBackadOchRestNoll()
         Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
@@ -363,7 +363,7 @@ Public Class AviseringTests
         Assert.Equal(0.0, a.rest)
     End Sub
 
-    ' Job 17/18: the journal's postings saved for SIE and sent as a SIE 4 file from the transfer dialog.
+    ' The journal's postings saved for SIE and sent as a SIE 4 file from the transfer dialog.
     <Fact>
     Public Sub SieÖverföring_SkriverSie4FilOchMarkerarRaderna()
         SkapaBatch(NyAvi("10001", "2026-02-01"))
@@ -387,7 +387,7 @@ Public Class AviseringTests
         Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM SIE WHERE Överförd = 0")))
     End Sub
 
-    ' Job 28: a camt.054.001.02 bank notification, written as a bank sends it, read into Avisering.Document.
+    ' A camt.054.001.02 bank notification, written as a bank sends it, read into Avisering.Document.
     <Fact>
     Public Sub Camt054_LäsesInIDocumentMedBelopp()
         Dim fil = Path.Combine(mapp, "camt054.xml")

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Files made after notices (issue 46), behind the licence check: an owner with an Autogiro customer number,
+''' Files made after notices, behind the licence check: an owner with an Autogiro customer number,
 ''' a BGC-Invoice agreement and a PellaTro copy folder; one agreement paid by Autogiro with a stored payer, one
 ''' by e-invoice; notices through the toolbar's Avisering wizard; a deposit notice from Mina objekt.
 ''' </summary>
@@ -87,7 +87,7 @@ Public Class AviseringsfilerTests
                End Function
     End Function
 
-    ' Job 46.1: the start reads the agreement's stored Autogiro payer (and the e-invoice flag the agreement screen saves).
+    ' The start reads the agreement's stored Autogiro payer (and the e-invoice flag the agreement screen saves).
     <Fact>
     Public Sub Start_med_lagrad_autogirobetalare()
         Starta()
@@ -98,7 +98,7 @@ Public Class AviseringsfilerTests
         Assert.Equal(kopior, DalrorioMDI.Database_ägarecoll.GetObjektFromID(ägid).calberiokatalog)
     End Sub
 
-    ' Jobs 46.2-46.4: notices for January through the wizard; the Autogiro file, the e-invoice file and PellaTro's copies.
+    ' Notices for January through the wizard; the Autogiro file, the e-invoice file and PellaTro's copies.
     <Fact>
     Public Sub Avisering_ger_autogirofil_efakturafil_och_kopior()
         Starta()
@@ -155,7 +155,7 @@ Public Class AviseringsfilerTests
         Assert.Equal(2, Directory.GetFiles(kopior, "Bostads AB Test_*.pdf").Length)
     End Sub
 
-    ' Job 46.5: Mina objekt > Förskott/deposition > deposition with "Skapa en avi": the deposit, its notice row and its slip.
+    ' Mina objekt > Förskott/deposition > deposition with "Skapa en avi": the deposit, its notice row and its slip.
     <Fact>
     Public Sub Deposition_med_avi_ger_avi_och_utskrift()
         Starta()

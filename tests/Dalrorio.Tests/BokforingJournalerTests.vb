@@ -4,9 +4,9 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 57, behind the licence check: Register > Bokföringskonton's edit, the Journaler lists after a notice run's
+''' Behind the licence check: Register > Bokföringskonton's edit, the Journaler lists after a notice run's
 ''' journals, Mina objekt's object buttons after another object is clicked, Rapporter's Skicka to the managers' portal
-''' (the FTP and SQL Server stand-ins at the portal settings) and the owner change of Historik Bostadsrätter; issue 62.4:
+''' (the FTP and SQL Server stand-ins at the portal settings) and the owner change of Historik Bostadsrätter, and
 ''' the Bokföringskonton account picker's Ny > Hämta konto från Visma.
 ''' </summary>
 <Collection("Dalrorio-start")>
@@ -39,7 +39,7 @@ Public Class BokforingJournalerTests
         Return rader
     End Function
 
-    ' 57.1: the Hyresfordringar row (account 1510) double-clicked, 1910 picked in the chart: saved, and the
+    ' The Hyresfordringar row (account 1510) double-clicked, 1910 picked in the chart: saved, and the
     ' program's accounts (which the notice run books on) and the list have it.
     <Fact>
     Public Sub Bokföringskonton_ett_ändrat_konto_sparas_och_används()
@@ -60,7 +60,7 @@ Public Class BokforingJournalerTests
         Assert.Contains("Hyresfordringar 1910", rader)
     End Sub
 
-    ' 62.4: in Bokföringskonton's account picker, Ny > Hämta konto från Visma twice (VismaTests' company, named as the owner,
+    ' In Bokföringskonton's account picker, Ny > Hämta konto från Visma twice (VismaTests' company, named as the owner,
     ' with 1510, 1930 and 3010): its new account 3010 is stored once and listed by the picker and by Register > Kontoplan.
     <Fact>
     Public Sub Bokföringskonton_konto_hämtat_från_Visma_sparas_en_gång_och_listas()
@@ -92,7 +92,7 @@ Public Class BokforingJournalerTests
         End Using
     End Sub
 
-    ' 57.2: after a notice run, its notice journal and a payment journal written from Kom ihåg, Register > Journaler >
+    ' After a notice run, its notice journal and a payment journal written from Kom ihåg, Register > Journaler >
     ' Avijournaler and Inbetalningsjournaler each list the journal of their kind.
     <Fact>
     Public Sub Journaler_listar_journalerna_som_körningen_skrev()
@@ -129,7 +129,7 @@ Public Class BokforingJournalerTests
         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(M(Of DataGridView)(mo, "Grid1"), New Object() {New DataGridViewCellEventArgs(1, Rader(mo).IndexOf(namn) + 2)})
     End Sub
 
-    ' 57.3: Lgh 1001 clicked and its row in the object info selected, then Lgh 1002 clicked: Ändra changes Lgh 1002.
+    ' Lgh 1001 clicked and its row in the object info selected, then Lgh 1002 clicked: Ändra changes Lgh 1002.
     <Fact>
     Public Sub Mina_objekt_knapparna_följer_det_senast_klickade_objektet()
         Starta()
@@ -192,7 +192,7 @@ Public Class BokforingJournalerTests
                                                      "' AND Sökväg LIKE '%@" & Environment.GetEnvironmentVariable("DALRORIO_PORTALFTP") & "/Portal/DALR/%/" & Path.GetFileName(fil) & "'")
     End Function
 
-    ' 57.4: Rapporter's Skicka to the managers' portal: the report lands on the portal's FTP server and in its
+    ' Rapporter's Skicka to the managers' portal: the report lands on the portal's FTP server and in its
     ' Portal_Filer, with its GenRapporter row.
     <Fact>
     Public Sub Rapporter_skickar_rapporten_till_förvaltarportalens_ftp_och_databas()
@@ -213,7 +213,7 @@ Public Class BokforingJournalerTests
                     End Sub)
     End Sub
 
-    ' 57.4: a report scheduled from Rapporter for the managers' portal (Skapa automatisk rapport, the portal ticked for
+    ' A report scheduled from Rapporter for the managers' portal (Skapa automatisk rapport, the portal ticked for
     ' the owner), run by the report agent: it lands on the portal's FTP server and in its Portal_Filer.
     <Fact>
     Public Sub Rapportagenten_lägger_den_schemalagda_rapporten_på_förvaltarportalen()
@@ -232,7 +232,7 @@ Public Class BokforingJournalerTests
                     End Sub)
     End Sub
 
-    ' 57.5: Verktyg > Historik Bostadsrätter, the owner row of Lgh 1001, Ändra (ButtonX3): the dialog opens and its
+    ' Verktyg > Historik Bostadsrätter, the owner row of Lgh 1001, Ändra (ButtonX3): the dialog opens and its
     ' new share is saved on the owner's row.
     <Fact>
     Public Sub Historik_bostadsrätter_ändrar_ägarens_andel()

@@ -57,7 +57,7 @@ Public Class BridgeTests
         srv = fixture
     End Sub
 
-    ' Job 45/46: publish a vacant object to HomeQ as 055 S_gaUppAvtal does: the estate, then its apartment.
+    ' Publish a vacant object to HomeQ as 055 S_gaUppAvtal does: the estate, then its apartment.
     <Fact>
     Public Sub HomeQ_creates_estate_and_apartment_with_their_data()
         Dim homeq As New HomeQ5.Class1
@@ -92,7 +92,7 @@ Public Class BridgeTests
         Assert.Equal(posts, srv.Received("POST", "/api/v4/estate").Count)
     End Sub
 
-    ' Job 38: send an agreement for e-signing as 055 frm_minaobjekt does; the reply comes back.
+    ' Send an agreement for e-signing as 055 frm_minaobjekt does; the reply comes back.
     <Fact>
     Public Sub Eavtal_sends_agreement_and_returns_reply()
         Dim eavtal As New eavt35.Class1

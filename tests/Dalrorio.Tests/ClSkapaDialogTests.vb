@@ -4,7 +4,7 @@ Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports Xunit
 
-' cl_skapa.Class1's dialog jobs (issue 12): each test calls the Class1 function, which creates
+' cl_skapa.Class1's dialog jobs: each test calls the Class1 function, which creates
 ' and shows its dialog; the dialog is filled and closed with its OK button as a user would, from
 ' a WinForms timer that runs inside the dialog's modal loop. The database is a fresh one made by
 ' cl_sql.DatabaseCreator.Skapatabeller, through the ADODB stand-in (SQLite).

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' cl_skapa's dialogs as the registers and Mina objekt open them (issue 48), behind the licence check:
+''' cl_skapa's dialogs as the registers and Mina objekt open them, behind the licence check:
 ''' a property's change, supplements, allocation of common areas, the intervals register, mobile info.
 ''' </summary>
 <Collection("Dalrorio-start")>
@@ -157,7 +157,7 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal("kvarnen", DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First.mobilinfo_användarnamn)
     End Sub
 
-    ''' <summary>Settings dialog (47.6), opened from the MDI: on every page and sub-page no caption is a setting's
+    ''' <summary>Settings dialog, opened from the MDI: on every page and sub-page no caption is a setting's
     ''' name, every control lies inside its page and none covers another; Dröjsmålsdebitering's boxes are captioned.</summary>
     <Fact>
     Public Sub Inställningarnas_sidor_går_att_läsa()
@@ -231,7 +231,7 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal("Omsättningshyra: 100000 kr", visat)
     End Sub
 
-    ''' <summary>cl_skapa's calls no screen of the program makes (48.9), called as their callers would: the
+    ''' <summary>cl_skapa's calls no screen of the program makes, called as their callers would: the
     ''' journal numbering choices, a board member, a post-it removed, a unit price.</summary>
     <Fact>
     Public Sub Biblioteksanrop_ger_sina_resultat()

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' The register screens behind the licence check (issues 17, 18): the Skapa wizard creates an
+''' The register screens behind the licence check: the Skapa wizard creates an
 ''' owner, property, rental object, tenant and contract; Mina objekt lists and changes them; the
 ''' register lists show, add, change and delete entries.
 ''' </summary>

@@ -6,7 +6,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' The remote hosts (issue 44), behind the licence check: Fortnox (the transfer from Kom ihåg and
+''' The remote hosts, behind the licence check: Fortnox (the transfer from Kom ihåg and
 ''' FN2's window), the KPI fetch, Visma's company list and the Visma Business file, against the web
 ''' stand-in (stubs/WebApiStandIn/server.py) on a free port, found through FORTNOX_URL and the KPI
 ''' setting. Two owners with their own journal rows (SIE) as the journals write them.

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Förvaltarportalen from the toolbar's Verktyg > Förvaltarportalen (issue 53), behind the licence check, with two
+''' Förvaltarportalen from the toolbar's Verktyg > Förvaltarportalen, behind the licence check, with two
 ''' owners, the portal's database on the SQL Server stand-in (DALRORIO_PORTALHOST; the news list's host
 ''' DALRORIO_MOBILHOST on the same) and its FTP server on a local pyftpdlib (DALRORIO_PORTALFTP).
 ''' </summary>

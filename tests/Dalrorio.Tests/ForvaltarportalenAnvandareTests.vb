@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 53, behind the licence check: the managers' portal users' names and rights after a restart (Verktyg >
+''' Behind the licence check: the managers' portal users' names and rights after a restart (Verktyg >
 ''' Förvaltarportalen on the SQL Server and FTP stand-ins, as FjarrvardarTests tries the portal), the sender of the
 ''' automatic reports (Rapporter's Skapa automatisk rapport) and the first-run wizard's chart Ny. One owner, Bostads
 ''' AB Ek, with a let object, its tenant and contract.
@@ -93,7 +93,7 @@ Public Class ForvaltarportalenAnvandareTests
                 M(Of MenuItem)(mdi, "menu_forvaltarportalen").PerformClick()
                 Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
             End Using
-            ' The tree's row: the name and, last, the approval right (the other two rights' columns are issue 53's item 2).
+            ' The tree's row: the name and, last, the approval right.
             Assert.Contains("Eva Ek", träd)
             Assert.Equal("Ja", träd.Last)
             Assert.Equal({"ekförvaltare", "hemligt1", "Eva", "Ek", "Ja", "Nej", "Ja"}, lista.ToArray())

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 43: payments typed in Mina betalningar, the percentage and index uplifts and the other rent
+''' Payments typed in Mina betalningar, the percentage and index uplifts and the other rent
 ''' changes, the conversion to a cooperative, the fund journals and the transfer's buyer, behind the
 ''' licence check: the program is started with StartHelper on a database with one owner and property,
 ''' two rental objects with a tenant each, and their contracts (96 000 and 120 000 kr a year from 2026-01-01).
@@ -106,7 +106,7 @@ Public Class HyresforandringTests
         End Using
     End Sub
 
-    ' 43.1: Visa > Inbetalningar: a payment typed and saved, then a second typed in the list and saved.
+    ' Visa > Inbetalningar: a payment typed and saved, then a second typed in the list and saved.
     <Fact>
     Public Sub Två_inbetalningar_skrivna_i_listan_sparas_efter_varandra()
         Starta()
@@ -119,7 +119,7 @@ Public Class HyresforandringTests
         Assert.Equal(5000.0, CDbl(Värde("SELECT Rest FROM Avier WHERE Avinummer = '102'")))
     End Sub
 
-    ' 43.2: the percentage uplift: the contracts listed, ticked by their property, previewed, and their next uplift date moved a year.
+    ' The percentage uplift: the contracts listed, ticked by their property, previewed, and their next uplift date moved a year.
     <Fact>
     Public Sub Procentuppräkning_listar_förhandsvisar_och_flyttar_datum()
         Starta(Sub(i) Rad("Procentuppräkning", "Proc-ID", "Avtals-ID", avtid(i), "Procent", 3, "Basår", "2025", "Bashyra", Hyror(i), "Datum", "2027-04-01", "Tom", "____-__-__"))
@@ -141,7 +141,7 @@ Public Class HyresforandringTests
         Next
     End Sub
 
-    ' 43.3: the index uplift of both contracts, KPI 400 -> 410 on 100 % of the base rent.
+    ' The index uplift of both contracts, KPI 400 -> 410 on 100 % of the base rent.
     <Fact>
     Public Sub Indexuppräkning_räknar_på_procent_av_bashyran()
         Starta(Sub(i)
@@ -162,7 +162,7 @@ Public Class HyresforandringTests
         Next
     End Sub
 
-    ' 43.4: after a retroactive change of both contracts the next rent change lists each contract once.
+    ' After a retroactive change of both contracts the next rent change lists each contract once.
     <Fact>
     Public Sub Efter_retroaktiv_hyresförändring_listas_varje_avtal_en_gång()
         Starta(Sub(i) If i = 0 Then Rad("Tilläggskoder", "Kod-ID", "Namn", "Retroaktiv hyra", "Konto", "3011"))
@@ -195,7 +195,7 @@ Public Class HyresforandringTests
         Return f
     End Function
 
-    ' 43.6: a rental owner turned cooperative: each of its two flats keeps the insats and fee typed for it.
+    ' A rental owner turned cooperative: each of its two flats keeps the insats and fee typed for it.
     <Fact>
     Public Sub Konvertering_behåller_varje_objekts_upplåtelseavgift()
         Starta()
@@ -218,7 +218,7 @@ Public Class HyresforandringTests
         Next
     End Sub
 
-    ' 43.7: the outer and inner fund journals of a cooperative (as Kom ihåg opens them) are saved in the Journaler folder.
+    ' The outer and inner fund journals of a cooperative (as Kom ihåg opens them) are saved in the Journaler folder.
     <Fact>
     Public Sub Fondjournaler_sparas_i_mappen_Journaler()
         Starta(Sub(i)
@@ -238,7 +238,7 @@ Public Class HyresforandringTests
         Assert.Equal({"INFJ1.pdf", "YTFJ1.pdf"}, Directory.GetFiles(journaler).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray())
     End Sub
 
-    ' 43.8: a transfer of the first cooperative flat: the buyer's co-resident row is on the notice (PåAvi), and the notice is addressed to the buyer.
+    ' A transfer of the first cooperative flat: the buyer's co-resident row is on the notice (PåAvi), and the notice is addressed to the buyer.
     <Fact>
     Public Sub Överlåtelse_köparen_står_på_avin()
         Dim köpare As Long
@@ -291,7 +291,7 @@ Public Class HyresforandringTests
                End Function
     End Function
 
-    ' 43.5: Verktyg > Uppdelning/Sammanslagning av lokalytor: a vacant object split in two, then two vacant objects merged into one.
+    ' Verktyg > Uppdelning/Sammanslagning av lokalytor: a vacant object split in two, then two vacant objects merged into one.
     <Fact>
     Public Sub Lokalytor_delas_upp_och_slås_samman()
         Starta(Sub(i)

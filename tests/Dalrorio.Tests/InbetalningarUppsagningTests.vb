@@ -4,8 +4,8 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Payments (issue 21: bank files read, reviewed and saved in Mina betalningar, Autogiro messages,
-''' deposits) and termination, rent change and transfer (issue 19), behind the licence check: the
+''' Payments (bank files read, reviewed and saved in Mina betalningar, Autogiro messages,
+''' deposits) and termination, rent change and transfer, behind the licence check: the
 ''' program is started with StartHelper on a database with one owner, property, rental object, tenant
 ''' and agreement (96 000 kr a year from 2026-01-01, bankgiro OCR).
 ''' </summary>
@@ -162,7 +162,7 @@ Public Class InbetalningarUppsagningTests
         Return fil
     End Function
 
-    ' Job 20: a BgMax file, two payments by OCR and one matching none.
+    ' A BgMax file, two payments by OCR and one matching none.
     <Fact>
     Public Sub BgMax_två_betalningar_mot_avier_och_en_omatchad()
         Starta()
@@ -177,7 +177,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Single(Directory.GetFiles(Path.Combine(DalrorioMDI.progsetting.databaspath, "Inbetalningsfiler")))
     End Sub
 
-    ' Job 27: February's notice paid while January's is unpaid: the review offers the older notice, and a ticked row pays it instead.
+    ' February's notice paid while January's is unpaid: the review offers the older notice, and a ticked row pays it instead.
     <Fact>
     Public Sub BgMax_betalning_flyttas_till_äldre_obetald_avi()
         Starta()
@@ -201,7 +201,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal({0.0, 8000.0}, Rester())
     End Sub
 
-    ' Job 27: the review prints its import report (Button4), then Avbryt leaves the notices unpaid.
+    ' The review prints its import report (Button4), then Avbryt leaves the notices unpaid.
     <Fact>
     Public Sub BgMax_inläsningsrapport_visas_och_avbryt_betalar_inget()
         Starta()
@@ -229,7 +229,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal({8000.0, 8000.0}, Rester())
     End Sub
 
-    ' Job 21: the same in a camt.054 notification.
+    ' The same in a camt.054 notification.
     <Fact>
     Public Sub Camt054_två_betalningar_mot_avier_och_en_omatchad()
         Starta()
@@ -253,7 +253,7 @@ Public Class InbetalningarUppsagningTests
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
     End Sub
 
-    ' Job 22: a Total-IN file (Plusgiro).
+    ' A Total-IN file (Plusgiro).
     <Fact>
     Public Sub TotalIN_två_betalningar_mot_avier_och_en_omatchad()
         Starta()
@@ -271,7 +271,7 @@ Public Class InbetalningarUppsagningTests
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
     End Sub
 
-    ' Job 25: Visa > Inbetalningar, an amount typed in a notice's row of the grid, then Spara.
+    ' Visa > Inbetalningar, an amount typed in a notice's row of the grid, then Spara.
     <Fact>
     Public Sub Inbetalning_skriven_i_listan_sparas()
         Starta()
@@ -309,7 +309,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal({8000.0, 8000.0}, Rester())
     End Sub
 
-    ' Job 23: an Autogiro mandate file; its messages are shown in frmAGmedd.
+    ' An Autogiro mandate file; its messages are shown in frmAGmedd.
     <Fact>
     Public Sub Autogiro_medgivanden_visas()
         Starta()
@@ -357,7 +357,7 @@ Public Class InbetalningarUppsagningTests
         Return f
     End Function
 
-    ' Job 31: a billed contract terminated at a date: its Tom and its rows end there.
+    ' A billed contract terminated at a date: its Tom and its rows end there.
     <Fact>
     Public Sub Uppsägning_sätter_tom_på_avtal_och_rader()
         Starta()
@@ -370,7 +370,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
     End Sub
 
-    ' Job 31: a contract never billed may be deleted with its rows.
+    ' A contract never billed may be deleted with its rows.
     <Fact>
     Public Sub Uppsägning_av_oaviserat_avtal_tar_bort_det()
         Starta()
@@ -414,7 +414,7 @@ Public Class InbetalningarUppsagningTests
         Return f
     End Function
 
-    ' Job 39: the whole share of a cooperative flat sold to a new owner: the seller's contract ends
+    ' The whole share of a cooperative flat sold to a new owner: the seller's contract ends
     ' the day before the move-in date, the buyer's starts on it, and the buyer owns the flat.
     <Fact>
     Public Sub Överlåtelse_stänger_säljarens_avtal_och_skapar_köparens()
@@ -448,7 +448,7 @@ Public Class InbetalningarUppsagningTests
     End Sub
 
 
-    ' Job 40: a rental owner turned cooperative: its flats of the chosen category become cooperative
+    ' A rental owner turned cooperative: its flats of the chosen category become cooperative
     ' flats, owned by the contract's tenant and a co-owner added on the way, half each.
     <Fact>
     Public Sub Konvertering_till_bostadsrätt_med_tillagd_ägare()
@@ -512,7 +512,7 @@ Public Class InbetalningarUppsagningTests
         Return f
     End Function
 
-    ' Job 33: the base rent raised by an amount: previewed, then a new contract row from the date.
+    ' The base rent raised by an amount: previewed, then a new contract row from the date.
     <Fact>
     Public Sub Hyresförändring_med_belopp_förhandsvisas_och_utförs()
         Starta()
@@ -526,7 +526,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-01-01'")))
     End Sub
 
-    ' Job 33: the same by a percentage of the yearly rent.
+    ' The same by a percentage of the yearly rent.
     <Fact>
     Public Sub Hyresförändring_med_procent_förhandsvisas_och_utförs()
         Starta()
@@ -538,7 +538,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal(98400.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-07-01'")))
     End Sub
 
-    ' Job 35: the index uplift to the latest KPI year: previewed, then a new index row from the date.
+    ' The index uplift to the latest KPI year: previewed, then a new index row from the date.
     <Fact>
     Public Sub Indexuppräkning_förhandsvisas_och_utförs()
         Starta()
@@ -567,7 +567,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tom FROM Indexuppräkning WHERE [Avtals-ID] = " & avtid & " AND [From] = '2026-01-01'")))
     End Sub
 
-    ' Job 36: a supplement made once and added to the chosen contracts, from the date it is given.
+    ' A supplement made once and added to the chosen contracts, from the date it is given.
     <Fact>
     Public Sub Tillägg_läggs_på_valda_avtal()
         Starta()
@@ -597,7 +597,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal(6000.0, CDbl(Värde("SELECT Belopp FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Text = 'Parkering' AND Fromdatum = '2026-08-01'")))
     End Sub
 
-    ' Job 36: a supplement of one code raised by a percentage on the chosen contracts: the old row
+    ' A supplement of one code raised by a percentage on the chosen contracts: the old row
     ' ends the day before and a new row with the new amount follows.
     <Fact>
     Public Sub Tillägg_av_en_kod_höjs_med_procent()
@@ -623,7 +623,7 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Tillägg WHERE [Avtals-ID] = " & avtid & " AND Fromdatum = '2026-01-01'")))
     End Sub
 
-    ' Job 37: a retroactive change: the new rent from the date it goes on the contract, and the
+    ' A retroactive change: the new rent from the date it goes on the contract, and the
     ' difference since the earlier date it holds from charged as a supplement.
     <Fact>
     Public Sub Retroaktiv_hyresförändring_ger_ny_rad_och_tillägg()
@@ -654,7 +654,7 @@ Public Class InbetalningarUppsagningTests
     End Sub
 
 
-    ' Job 38: an amount spread over the chosen objects by area and charged once on their contracts.
+    ' An amount spread over the chosen objects by area and charged once on their contracts.
     <Fact>
     Public Sub Fördelning_läggs_som_engångstillägg()
         Starta()
@@ -701,7 +701,7 @@ Public Class InbetalningarUppsagningTests
                End Function
     End Function
 
-    ' Job 30: a deposit registered on the contract, paid, then refunded.
+    ' A deposit registered on the contract, paid, then refunded.
     <Fact>
     Public Sub Deposition_registreras_och_återbetalas()
         Starta()

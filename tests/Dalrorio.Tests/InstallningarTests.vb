@@ -3,7 +3,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 16, behind the licence check, from the MDI's Inställningar: each page's changed setting is
+''' Behind the licence check, from the MDI's Inställningar: each page's changed setting is
 ''' there after a restart of the program; users are added, changed and deleted on the Users page; the
 ''' rights set in frmUserRights (opened from the Users page) are saved.
 ''' </summary>

@@ -3,9 +3,9 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 62, behind the licence check: the idle log-out's count restarted by the toolbar (item 2); Kom ihåg >
+''' Behind the licence check: the idle log-out's count restarted by the toolbar; Kom ihåg >
 ''' "Sökande vars intresseanmälan förfaller" after the start's clean-up of ended applications, its reminder mail
-''' with Avbryt on the message (item 3).
+''' with Avbryt on the message.
 ''' </summary>
 <Collection("Dalrorio-start")>
 Public Class KomihagSokandeTests
@@ -18,7 +18,7 @@ Public Class KomihagSokandeTests
         MyBase.Dispose()
     End Sub
 
-    ' 62.2: a user logged out after 15 idle minutes; after 8 minutes (the program's minute timer ticked 8 times) a
+    ' A user logged out after 15 idle minutes; after 8 minutes (the program's minute timer ticked 8 times) a
     ' click on the toolbar starts the count again.
     <Fact>
     Public Sub Verktygsfältet_nollställer_utloggningsräkningen()
@@ -47,7 +47,7 @@ Public Class KomihagSokandeTests
         Assert.Equal(0, DalrorioMDI.UserTimerCount)
     End Sub
 
-    ' 62.3: three applicants, Eva's and Anna's applications ending within the reminder days, Cilla's ended yesterday
+    ' Three applicants, Eva's and Anna's applications ending within the reminder days, Cilla's ended yesterday
     ' (deleted by the start). Kom ihåg > Eva's node: the list shows Eva and Anna; their reminder, Avbryt on Eva's
     ' message, a message for Anna: only Anna gets mail.
     <Fact>

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issues 15, 16 and 26 (Support menu), behind the licence check: the MDI's menus and toolbar open their
+''' Behind the licence check: the MDI's menus (Support too) and toolbar open their
 ''' screens, backup and restore, the settings dialog saves what the loader reads back, a user made read-only
 ''' in frmUserRights gets closed menus at the next login, the Tools window's buttons open their screens.
 ''' </summary>

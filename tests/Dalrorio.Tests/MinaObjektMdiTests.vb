@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Mina objekt from the MDI behind the licence check (issues 41, 49): one owner, a property with three objects,
+''' Mina objekt from the MDI behind the licence check: one owner, a property with three objects,
 ''' two of them let (Eva on Lgh 1001 at 8 000 kr a month, Olle on Lgh 1002 at 6 500), one vacant; notices are
 ''' made by the toolbar's notice wizard.
 ''' </summary>
@@ -101,7 +101,7 @@ Public Class MinaObjektMdiTests
         Return M(Of ListView)(mo, "ListView3").Items.Cast(Of ListViewItem).Where(Function(i) i.Tag IsNot Nothing).ToList
     End Function
 
-    ' 41.1: the list filters Outhyrda and Uthyrda objekt.
+    ' The list filters Outhyrda and Uthyrda objekt.
     <Fact>
     Public Sub Filtren_outhyrda_och_uthyrda_objekt()
         Dim mo As frm_minaobjekt = MinaObjekt()
@@ -115,7 +115,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(3, Rader(mo).Count)
     End Sub
 
-    ' 49.1, 49.2, 49.5: the Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
+    ' The Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
     <Fact>
     Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
         Avisera(1)
@@ -159,7 +159,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE Datum = ''")))
     End Sub
 
-    ' 41.2: Skriv kontrakt (and Hyresfria mån.) can be pressed for a let object's agreement, not for a vacant object;
+    ' Skriv kontrakt (and Hyresfria mån.) can be pressed for a let object's agreement, not for a vacant object;
     ' pressing it offers the contract choice (the plug-in folder is the program's own, beside Dalrorio.exe).
     <Fact>
     Public Sub Skriv_kontrakt_kan_tryckas_för_ett_avtal()
@@ -174,7 +174,7 @@ Public Class MinaObjektMdiTests
         End Using
     End Sub
 
-    ' 41.3: a supplement row of the contract list is deleted with Ta bort rad.
+    ' A supplement row of the contract list is deleted with Ta bort rad.
     <Fact>
     Public Sub Tillägg_tas_bort_från_avtalslistan()
         Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3011")
@@ -191,7 +191,7 @@ Public Class MinaObjektMdiTests
         Assert.Null(Värde("SELECT [Tilläggs-ID] FROM Tillägg WHERE [Tilläggs-ID] = " & till))
     End Sub
 
-    ' 49.3: rent-free months given in Mina objekt are left out of the next notices.
+    ' Rent-free months given in Mina objekt are left out of the next notices.
     <Fact>
     Public Sub Hyresfria_månader_hoppas_över_av_nästa_avisering()
         Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
@@ -210,7 +210,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(6500.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE [Avtals-ID] = " & avt2)))
     End Sub
 
-    ' 49.4: a prepayment made in Mina objekt is settled against the next notices in Förskottsbetalningar,
+    ' A prepayment made in Mina objekt is settled against the next notices in Förskottsbetalningar,
     ' which the notice wizard opens at its end.
     <Fact>
     Public Sub Förskott_kvittas_mot_nästa_avier()
@@ -253,7 +253,7 @@ Public Class MinaObjektMdiTests
         Assert.NotNull(Värde("SELECT [Avirad-ID] FROM Avirader WHERE Inbfrånförskott = " & forsid))
     End Sub
 
-    ' 41.4: a document added to the chosen object shows in its list; the dialog stays open after "Välj en fil.".
+    ' A document added to the chosen object shows in its list; the dialog stays open after "Välj en fil.".
     <Fact>
     Public Sub Tillagt_dokument_visas_för_objektet()
         Dim fil As String = Path.Combine(mapp, "ritning.pdf")
@@ -284,7 +284,7 @@ Public Class MinaObjektMdiTests
         Assert.True(M(Of Button)(mo, "Button29").Enabled)
     End Sub
 
-    ' 41.6: the service agreements of the property marked in the object panel.
+    ' The service agreements of the property marked in the object panel.
     <Fact>
     Public Sub Serviceavtal_för_markerad_fastighet()
         Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "HOInfo")
@@ -297,7 +297,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Städning"}, rader)
     End Sub
 
-    ' 41.7: a saved pledge is listed in Pantsättning, a new one is added beside it, and the first is deleted.
+    ' A saved pledge is listed in Pantsättning, a new one is added beside it, and the first is deleted.
     <Fact>
     Public Sub Pantsättning_listar_och_tar_bort_sparad_pant()
         Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Brf")
@@ -323,7 +323,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal("P-78", CStr(Värde("SELECT group_concat(nr) FROM Pantbrev")))
     End Sub
 
-    ' 41.8: Register > Hyresgäster mails the chosen tenant.
+    ' Register > Hyresgäster mails the chosen tenant.
     <Fact>
     Public Sub Hyresgästregistret_skickar_epost_till_vald_hyresgäst()
         Dim mottagare As String() = Nothing
@@ -341,7 +341,7 @@ Public Class MinaObjektMdiTests
         Assert.Contains(CStr(Värde("SELECT epost FROM Hyresgäster WHERE Namn = 'Eva Hyresgäst'")), mottagare(0))
     End Sub
 
-    ' 41.5: with a BRF licence an object's share is changed from its edit dialog, and BRF history shows the owners of a date.
+    ' With a BRF licence an object's share is changed from its edit dialog, and BRF history shows the owners of a date.
     <Fact>
     Public Sub Brf_andelstal_ändras_och_historiken_visar_ägarna()
         Dim ho As Long = Objekt("Lgh 1001").HyresobjektID
@@ -373,7 +373,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Eva Hyresgäst", "Olle Hyresgäst"}, ägare.OrderBy(Function(s) s).ToArray)
     End Sub
 
-    ' 49.1, 49.5: Backa reverses Lgh 1001's notice; Nollställ avi (hidden as the designer has it) zeroes Lgh 1002's through NollaAvi.
+    ' Backa reverses Lgh 1001's notice; Nollställ avi (hidden as the designer has it) zeroes Lgh 1002's through NollaAvi.
     <Fact>
     Public Sub Backa_och_nollställ_avi()
         Avisera(1)
@@ -398,7 +398,7 @@ Public Class MinaObjektMdiTests
         Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(rad.Tag))))
     End Sub
 
-    ' 49.5: 002's calls with no caller in this program, tried as a caller would: the notice-row specification
+    ' 002's calls with no caller in this program, tried as a caller would: the notice-row specification
     ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
     ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8);
     ' frmTransaktion takes a voucher row.
@@ -456,7 +456,7 @@ Public Class MinaObjektMdiTests
         End Using
     End Sub
 
-    ' 49.1: an overpaid notice (surplus kept) is offset against the tenant's next notice with Kvitta.
+    ' An overpaid notice (surplus kept) is offset against the tenant's next notice with Kvitta.
     <Fact>
     Public Sub Överbetald_avi_kvittas_mot_nästa()
         Avisera(1)

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Mina objekt and Skapa from the MDI behind the licence check (issue 55, 1-5): an owner with
+''' Mina objekt and Skapa from the MDI behind the licence check: an owner with
 ''' Lgh 1001 let to Eva on a fixed-term contract (2026-01-01 to 2027-12-31) and Lgh 1002 vacant; two associations
 ''' (Brf Eken, Brf Linden) with one flat and its member each. The rows are those Skapa writes (numeric contract number).
 ''' </summary>
@@ -73,7 +73,7 @@ Public Class MinaObjektSkapaTests
                End Function
     End Function
 
-    ' 55.1: what Skapa saves shows in the Mina objekt the start opened: a new object (the dialog closed with Avbryt),
+    ' What Skapa saves shows in the Mina objekt the start opened: a new object (the dialog closed with Avbryt),
     ' then a contract made on it.
     <Fact>
     Public Sub Skapa_objekt_och_avtal_visas_i_öppna_mina_objekt()
@@ -99,7 +99,7 @@ Public Class MinaObjektSkapaTests
         Assert.Equal("Lgh 1003", M(Of ListView)(mo, "ListView7").Items(2).SubItems(1).Text)
     End Sub
 
-    ' 55.2: a supplement from Ny rad, then the contract terminated in the same session: the contract, its row and
+    ' A supplement from Ny rad, then the contract terminated in the same session: the contract, its row and
     ' the supplement end at the termination date.
     <Fact>
     Public Sub Nytt_tillägg_och_sedan_uppsägning_avslutar_avtal_rad_och_tillägg()
@@ -129,7 +129,7 @@ Public Class MinaObjektSkapaTests
         Assert.Contains(M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem), Function(i) CStr(i.Tag).StartsWith("t") AndAlso i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(s) s.Text = "2027-06-30"))
     End Sub
 
-    ' 55.3: Ny rad > Ny kod with the shared chart: the account chosen in the picker is taken, the code saved
+    ' Ny rad > Ny kod with the shared chart: the account chosen in the picker is taken, the code saved
     ' and put on the supplement.
     <Fact>
     Public Sub Ny_kod_i_nytt_tillägg_tar_kontot_valt_ur_kontoplanen()
@@ -175,7 +175,7 @@ Public Class MinaObjektSkapaTests
         Assert.Contains(M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem), Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(t) t.Text.Contains("Förråd")))
     End Sub
 
-    ' 55.4: a document chosen in the file dialog is stored and listed under the file's name.
+    ' A document chosen in the file dialog is stored and listed under the file's name.
     <Fact>
     Public Sub Dokument_lagras_och_listas_med_filens_namn()
         Dim fil As String = Path.Combine(mapp, "ritning.pdf")
@@ -195,7 +195,7 @@ Public Class MinaObjektSkapaTests
         Assert.Equal(New String() {"ritning.pdf"}, M(Of ListView)(mo, "ListView10").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
     End Sub
 
-    ' 55.5: Verktyg > Historik Bostadsrätter (the program started again with a BRF licence) shows the members of
+    ' Verktyg > Historik Bostadsrätter (the program started again with a BRF licence) shows the members of
     ' one association's flat, then of another's.
     <Fact>
     Public Sub Brf_historik_visar_en_andra_förenings_lägenhet()

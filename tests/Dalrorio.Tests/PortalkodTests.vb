@@ -6,7 +6,7 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
 Imports Xunit
 
 ''' <summary>
-''' Issue 62, behind the licence check: the residents' portal code Skapa > Hyresgäst gives a new tenant is shown
+''' Behind the licence check: the residents' portal code Skapa > Hyresgäst gives a new tenant is shown
 ''' in Register > Hyresgäster > Ändra ("Registerkod boendeportal"), in the session and after a restart, and is
 ''' printed (_HGRegkod_) in the document Mina objekt's Skriv kontrakt writes for the tenant's contract.
 ''' </summary>

@@ -6,7 +6,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issues 38 and 45: the MDI's Rapporter (frmRapporter) with the report plug-ins, their print, the report agent (056),
+''' The MDI's Rapporter (frmRapporter) with the report plug-ins, their print, the report agent (056),
 ''' the web interest wizard (009) and the mobile export's guard (011), behind the licence check: StartHelper starts the
 ''' program on a database with one owner, property, a let and a vacant object, a tenant, a contract and a notice.
 ''' The plug-ins are in the Rapporter folder beside the host, as the build puts them beside the program.
@@ -169,7 +169,7 @@ Public Class RapporterMdiTests
         End Try
     End Sub
 
-    ' ---- 38.1: the owner and property lists come from the start ----
+    ' ---- The owner and property lists come from the start ----
 
     <Fact>
     Public Sub Rapporter_Hyresobjektlista_ListsTheOwnersFromTheStart_AndItsObjectsAndRents()
@@ -207,7 +207,7 @@ Public Class RapporterMdiTests
         Assert.Empty(fel)
     End Sub
 
-    ' ---- 38.3: Print with no printer set up leaves a print file ----
+    ' ---- Print with no printer set up leaves a print file ----
 
     <Fact>
     Public Sub Rapporter_Print_WritesThePrintFile_WhereNoPrinterIsSetUp()
@@ -233,7 +233,7 @@ Public Class RapporterMdiTests
         End Try
     End Sub
 
-    ' ---- 38.2, 38.4: a plug-in without a selection; a fault on an object printed once ----
+    ' ---- A plug-in without a selection; a fault on an object printed once ----
 
     <Fact>
     Public Sub Rapporter_InternaKunder_OpensWithAnEmptySelection()
@@ -256,7 +256,7 @@ Public Class RapporterMdiTests
         Assert.Contains("Lgh 1001", text)
     End Sub
 
-    ' ---- 38.5: automatic reports made from Rapporter, run and mailed by the report agent (056) ----
+    ' ---- Automatic reports made from Rapporter, run and mailed by the report agent (056) ----
 
     ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
     Friend Shared Sub Schemalägg(ByVal frm As Rapporter.frmRapporter)
@@ -376,7 +376,7 @@ Public Class RapporterMdiTests
         End Try
     End Function
 
-    ' ---- 45.3: the report agent's Dölj (Button2) ----
+    ' ---- The report agent's Dölj (Button2) ----
 
     <Fact>
     Public Sub Rapportagent_Dolj_HidesTheWindowToItsTrayIcon()
@@ -392,7 +392,7 @@ Public Class RapporterMdiTests
         End Using
     End Sub
 
-    ' ---- 45.1, 45.2: the web interest wizard's first step; the mobile export's guard ----
+    ' ---- The web interest wizard's first step; the mobile export's guard ----
 
     ''' <summary>The SQL Server stand-in on a free port with the tables sent; its address (127.0.0.1,port).</summary>
     Friend Function Portal(ByVal sql As String()) As String

@@ -3,7 +3,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issue 55, items 6-9, behind the licence check: the Verksamhetsinriktning and Gemensamma ytor registers, Mina
+''' Behind the licence check: the Verksamhetsinriktning and Gemensamma ytor registers, Mina
 ''' objekt's fault list after a fault is saved, and the report agent's due run over a contract made in Skapa. One
 ''' owner with a property and a vacant object, as the program stores them.
 ''' </summary>
@@ -31,7 +31,7 @@ Public Class RegisterAvtalTests
         Return K(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
     End Function
 
-    ' Item 6: Ny saves the entry to Verksamhet; the list shows it at once and again when the register is opened anew
+    ' Ny saves the entry to Verksamhet; the list shows it at once and again when the register is opened anew
     ' (the MDI reads the register again as it closes).
     <Fact>
     Public Sub Verksamhetsinriktning_ny_visas_i_registret_och_när_det_öppnas_igen()
@@ -47,7 +47,7 @@ Public Class RegisterAvtalTests
         IRegister("Menu_Verksamhet", Sub(f) Assert.Equal(New String() {"Restaurang"}, Texter(f)))
     End Sub
 
-    ' Item 7: a chosen row of Gemensamma ytor enables Ändra and Ta bort; a double-click changes its amount.
+    ' A chosen row of Gemensamma ytor enables Ändra and Ta bort; a double-click changes its amount.
     <Fact>
     Public Sub Gemensamma_ytor_vald_rad_kan_ändras_med_dubbelklick()
         mdi = StartHelper.StartaPå(sökväg)
@@ -72,7 +72,7 @@ Public Class RegisterAvtalTests
         Assert.Equal(1500.0, CDbl(Värde("SELECT MAX(Belopp) FROM Gemensammaytor")))
     End Sub
 
-    ' Item 8: a fault saved from Mina objekt's TF tab is listed there without a type picked first.
+    ' A fault saved from Mina objekt's TF tab is listed there without a type picked first.
     <Fact>
     Public Sub Felanmälan_listas_i_mina_objekt_direkt_efter_sparandet()
         mdi = StartHelper.StartaPå(sökväg)
@@ -90,7 +90,7 @@ Public Class RegisterAvtalTests
         Assert.Contains("Läckande element", M(Of ListView)(mo, "ListView9").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
     End Sub
 
-    ' Item 9: a contract made in Skapa is built by 002's contract builder, so the report agent's due run runs.
+    ' A contract made in Skapa is built by 002's contract builder, so the report agent's due run runs.
     <Fact>
     Public Sub Rapportagenten_kör_en_förfallen_rapport_med_ett_avtal_från_skapa()
         mdi = StartHelper.StartaPå(sökväg)

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Xunit
 
-' Report plug-ins 015-049 (issue 32), each loaded by reflection from the Rapporter folder the build copies
+' Report plug-ins 015-049, each loaded by reflection from the Rapporter folder the build copies
 ' them into and driven as the report host drives it: properties set, GetRapportSelektering, the selection
 ' filled in, GetRapport; the report is exported to PDF and its text read with pdftotext. The database is
 ' made by cl_sql.DatabaseCreator.Skapatabeller with the few rows below.

@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
 
-' Report plug-ins 057-082 (issue 33). Each test runs a plug-in as the report host (014 frmRapporter) does: it makes
+' Report plug-ins 057-082. Each test runs a plug-in as the report host (014 frmRapporter) does: it makes
 ' the plug-in (public parameterless constructor, through IRapportData), hands it progsettings, asks for its
 ' selection control with GetRapportSelektering(conn, ""), makes the selection a user would, calls GetRapport(conn)
 ' and exports the report to PDF; the PDF's text (pdftotext) must hold the rows and totals of the database that

@@ -6,7 +6,7 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
 Imports Xunit
 
 ''' <summary>
-''' Skapa's steps from the MDI behind the licence check (issue 40): Visa > Lediga objekt lists the
+''' Skapa's steps from the MDI behind the licence check: Visa > Lediga objekt lists the
 ''' vacant objects and goes on to an offer, Verktyg > Skapa brev writes a letter from a template for
 ''' the tenants picked, and the steps can be read (every control captioned, none over another).
 ''' </summary>

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Issues 56 and 58, behind the licence check: the control question switched off in Inställningar, the web interest
+''' Behind the licence check: the control question switched off in Inställningar, the web interest
 ''' download's reason, Mina objekt's saved actions after a restart and the web fault portal's object export.
 ''' </summary>
 <Collection("Dalrorio-start")>
@@ -48,7 +48,7 @@ Public Class SmaRattelserTests
         Return p
     End Function
 
-    ' 56.1: Inställningar > Avisering/Avier, "Visa kontrollfråga innan avierna sparas" unticked and OK; after a restart
+    ' Inställningar > Avisering/Avier, "Visa kontrollfråga innan avierna sparas" unticked and OK; after a restart
     ' the toolbar's notice run saves the notice without asking (frmSparaavier).
     <Fact>
     Public Sub Kontrollfrågan_avslagen_frågas_inte_efter_omstart()
@@ -81,7 +81,7 @@ Public Class SmaRattelserTests
         Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Avier")))
     End Sub
 
-    ' 56.2: Verktyg > Intresseanmälan via Internet, logged in, Hämta with an application the fields can't read: the
+    ' Verktyg > Intresseanmälan via Internet, logged in, Hämta with an application the fields can't read: the
     ' question names the reason.
     <Fact>
     Public Sub Intresseanmälan_Hämta_visar_varför_en_anmälan_inte_lästes()
@@ -121,7 +121,7 @@ Public Class SmaRattelserTests
         End Using
     End Sub
 
-    ' 58.1: two actions saved on the object (one with a picture) are loaded by the start: Mina objekt's TF tab lists
+    ' Two actions saved on the object (one with a picture) are loaded by the start: Mina objekt's TF tab lists
     ' them under [Alla], the picture marked; Ta bort deletes one and the list shows the other.
     <Fact>
     Public Sub Sparade_åtgärder_listas_och_en_tas_bort_efter_start()
@@ -152,7 +152,7 @@ Public Class SmaRattelserTests
         Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Åtgärder")))
     End Sub
 
-    ' 58.2: Verktyg > Webbfelanmälan, Exportera objekt lists the owner's property and its objects; the ticked object is
+    ' Verktyg > Webbfelanmälan, Exportera objekt lists the owner's property and its objects; the ticked object is
     ' sent to the portal's object table.
     <Fact>
     Public Sub Webbfelanmälan_Exportera_objekt_skickar_markerat_objekt()

@@ -4,7 +4,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' The program's start behind the licence check (issues 13, 14): a new database through the first-run
+''' The program's start behind the licence check: a new database through the first-run
 ''' path and wizard, an existing database loaded into the shared collections, log-in, backup.
 ''' </summary>
 <Collection("Dalrorio-start")>

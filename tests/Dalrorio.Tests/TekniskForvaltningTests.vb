@@ -6,7 +6,7 @@ Imports Dalrorio
 Imports Xunit
 
 ''' <summary>
-''' Technical management from Mina objekt behind the licence check (issue 42): faults saved, listed,
+''' Technical management from Mina objekt behind the licence check: faults saved, listed,
 ''' printed and mailed; rooms and an inspection; planned maintenance; the object's keys; an index
 ''' increase on the contract; the association card.
 ''' </summary>
@@ -70,7 +70,7 @@ Public Class TekniskForvaltningTests
                                                End Sub, "Button3")
     End Function
 
-    ' Issue 42.1/42.2: a fault made from the TF tab is saved and mailed to the contractor with its PDF;
+    ' A fault made from the TF tab is saved and mailed to the contractor with its PDF;
     ' it is listed, printed (preview) and mailed again from the list.
     <Fact>
     Public Sub Felanmälan_sparas_listas_skrivs_ut_och_mejlas()
@@ -124,7 +124,7 @@ Public Class TekniskForvaltningTests
         End Using
     End Sub
 
-    ' Issue 42.1: a fault stored before the start is loaded with it: listed under [Alla] in the TF tab, and
+    ' A fault stored before the start is loaded with it: listed under [Alla] in the TF tab, and
     ' in Kom ihåg when the technical module is on.
     <Fact>
     Public Sub Felanmälan_i_databasen_listas_och_fyller_kom_ihåg()
@@ -157,7 +157,7 @@ Public Class TekniskForvaltningTests
                End Function
     End Function
 
-    ' Issue 42.3/42.4: a room is added through Rum & utrustning, then an inspection of it is written.
+    ' A room is added through Rum & utrustning, then an inspection of it is written.
     <Fact>
     Public Sub Rum_läggs_till_och_besiktning_skrivs()
         Dim mo As frm_minaobjekt = MinaObjekt("TF")
@@ -193,7 +193,7 @@ Public Class TekniskForvaltningTests
         Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Besiktningsrum INNER JOIN Rum ON Besiktningsrum.[Rum-ID] = Rum.[Rum-ID] WHERE [Bes-ID] = " & besid)))
     End Sub
 
-    ' Issue 42.5: Visa planerade åtgärder lists the object's planned actions.
+    ' Visa planerade åtgärder lists the object's planned actions.
     <Fact>
     Public Sub Planerat_underhåll_listar_objektets_rader()
         Dim mo As frm_minaobjekt = MinaObjekt("TF")
@@ -211,7 +211,7 @@ Public Class TekniskForvaltningTests
         Assert.Equal(New List(Of String) From {"Hyresobjekt|Byte av filter|1 år|2024-05-01|1200|Filter FTX"}, rader)
     End Sub
 
-    ' Issue 42.6: the object's keys: one is added, handed out and returned.
+    ' The object's keys: one is added, handed out and returned.
     <Fact>
     Public Sub Objektets_nycklar_lämnas_ut_och_återlämnas()
         Dim mo As frm_minaobjekt = MinaObjekt("HOInfo")
@@ -244,7 +244,7 @@ Public Class TekniskForvaltningTests
         Assert.Equal(Date.Today.ToShortDateString, CStr(Värde("SELECT återlämnaddatum FROM Nycklar")))
     End Sub
 
-    ' Issue 42.7: Avtalsinformation > Indexuppräkning > Uppräkning: 96 000 kr on KPI 400 (2019) gives 98 880 with 2020's 412; OK saves it on the contract.
+    ' Avtalsinformation > Indexuppräkning > Uppräkning: 96 000 kr on KPI 400 (2019) gives 98 880 with 2020's 412; OK saves it on the contract.
     <Fact>
     Public Sub Indexuppräkning_räknas_och_sparas_på_avtalet()
         Dim mo As frm_minaobjekt = MinaObjekt("Avtal")
@@ -282,7 +282,7 @@ Public Class TekniskForvaltningTests
         Assert.True(rader.Select(Function(r) r.Replace(ChrW(160), " ")).Contains("|Index tillägg (Bostad)|2021-01-01|2021-12-31|2 880 kr/år|Nej"), String.Join(" / ", rader))
     End Sub
 
-    ' Issue 42.8: the association card saves its changes and closes; its export reaches the residents'
+    ' The association card saves its changes and closes; its export reaches the residents'
     ' portal (the SQL Server stand-in, named by Databas\SQLconnstrBoendeportal).
     <Fact>
     Public Sub Föreningskortet_sparar_exporterar_och_stängs()

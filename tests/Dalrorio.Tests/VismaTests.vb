@@ -3,7 +3,7 @@ Imports AdkNet4Wrapper.Api
 Imports Microsoft.Win32
 Imports Xunit
 
-' Job 51 (issue 25): the transfer frmSIEÖverföring starts for "Visma Administration",
+' The transfer frmSIEÖverföring starts for "Visma Administration",
 ' VismaBridge.StartTransfer(owner): the owner's unsent SIE rows, read through the OleDb stand-in
 ' from the program's database, become vouchers in the owner's company of the accounting program
 ' (the ADK stand-in) and are marked Överförd.

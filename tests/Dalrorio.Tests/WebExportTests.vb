@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports Xunit
 
-' Web, export and small extension parts (issue 29): the interest-application portal (009), the fault-report
+' Web, export and small extension parts: the interest-application portal (009), the fault-report
 ' portal (034), the Excel export (047), consumption to surcharges (012), the log viewer (031) and the
 ' internal-customer plug-in (046). The portals are SQL Servers: here the SQL Server stand-in
 ' (stubs/SqlServerStandIn/server.py) on a local port, which the setting Databas\SQLconnstrWebfel points at.
