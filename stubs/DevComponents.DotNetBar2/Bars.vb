@@ -46,7 +46,7 @@ Namespace DevComponents.DotNetBar
         Public Event UserCustomize As EventHandler
 
         Public Sub New()
-            _panels = New SubItemsCollection(DirectCast(Me, IItemHost))
+            _panels = New SubItemsCollection(Me)
             Controls.Add(_content)
             AddHandler _content.Resize, Sub(s, e) FitItemWidths()
             _content.AllowDrop = True
@@ -229,7 +229,7 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly _flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
 
         Public Sub New()
-            _items = New SubItemsCollection(DirectCast(Me, IItemHost))
+            _items = New SubItemsCollection(Me)
             Controls.Add(_flow)
         End Sub
 

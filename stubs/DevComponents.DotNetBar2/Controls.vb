@@ -17,7 +17,7 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly _subItems As SubItemsCollection
 
         Public Sub New()
-            _subItems = New SubItemsCollection(DirectCast(Me, IItemHost))
+            _subItems = New SubItemsCollection(Me)
         End Sub
 
         ' Items shown as a menu below the button when it is clicked.
