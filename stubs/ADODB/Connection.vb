@@ -54,8 +54,7 @@ Namespace ADODB
         ''' <summary>Runs the SQL; a row-returning statement gives an open read-only Recordset, any other a closed one.</summary>
         Public Function Execute(ByVal CommandText As String, Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
             Dim rs As New Recordset()
-            Dim affected As Integer = rs.Load(Me, CommandText, Nothing, False)
-            RecordsAffected = affected
+            RecordsAffected = rs.Load(Me, CommandText, Nothing, False)
             Return rs
         End Function
 
