@@ -45,8 +45,7 @@ def split_statements(sql):
 
 
 def bvarchar(s):
-    b = s.encode("utf-16-le")
-    return bytes([len(s)]) + b
+    return bytes([len(s)]) + s.encode("utf-16-le")
 
 
 def usvarchar(s):
