@@ -129,8 +129,8 @@ Partial Public Class Avisera
         Dim sök As String = MaxBox1.Text.Trim
         ListView4.Items.Clear()
         For Each a As Avisering.avi In inbetalningsavier
-            If sök <> "" AndAlso CStr(a.nr).IndexOf(sök) < 0 AndAlso (a.hyresgäst Is Nothing OrElse a.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
-            Dim lvi As ListViewItem = ListView4.Items.Add(CStr(a.nr))
+            If sök <> "" AndAlso a.nr.IndexOf(sök) < 0 AndAlso (a.hyresgäst Is Nothing OrElse a.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
+            Dim lvi As ListViewItem = ListView4.Items.Add(a.nr)
             lvi.Tag = a
             lvi.SubItems.Add(If(a.hyresgäst Is Nothing, "", a.hyresgäst.Namn))
             lvi.SubItems.Add(a.period)

@@ -64,7 +64,7 @@ Partial Public Class frmBetalningar
     ''' </summary>
     Public Sub AngeInbetalning(ByVal nr As String, ByVal datum As Date)
         For Each bet As betalning In mybetcoll
-            If CStr(bet.avi.nr) = nr Then
+            If bet.avi.nr = nr Then
                 bet.inbetalt = bet.rest
                 bet.datum = datum
                 Exit For
@@ -114,7 +114,7 @@ Partial Public Class frmBetalningar
             For Each bet As betalning In mybetcoll
                 If endastinbetalda AndAlso bet.inbetalt = 0 Then Continue For
                 If avtalsid <> 0 AndAlso (bet.avi.avtal Is Nothing OrElse bet.avi.avtal.ID <> avtalsid) Then Continue For
-                If sök <> "" AndAlso CStr(bet.avi.nr).IndexOf(sök) < 0 AndAlso (bet.avi.hyresgäst Is Nothing OrElse bet.avi.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
+                If sök <> "" AndAlso bet.avi.nr.IndexOf(sök) < 0 AndAlso (bet.avi.hyresgäst Is Nothing OrElse bet.avi.hyresgäst.Namn.IndexOf(sök, StringComparison.CurrentCultureIgnoreCase) < 0) Then Continue For
                 rader.Add(bet)
             Next
         End If
@@ -128,7 +128,7 @@ Partial Public Class frmBetalningar
         summainbetalt = 0
         For r As Integer = 1 To rader.Count
             Dim bet As betalning = rader(r - 1)
-            Dim värden() As String = {CStr(bet.avi.nr), If(bet.avi.hyresgäst Is Nothing, "", bet.avi.hyresgäst.Namn), bet.avi.period,
+            Dim värden() As String = {bet.avi.nr, If(bet.avi.hyresgäst Is Nothing, "", bet.avi.hyresgäst.Namn), bet.avi.period,
                 Format(bet.belopp, "##,##0.00"), Format(bet.rest, "##,##0.00"), Format(bet.inbetalt, "##,##0.00"), If(bet.inbetalt <> 0, CStr(bet.datum), "")}
             For c As Integer = 1 To värden.Length
                 Grid1.Cell(r, c).Text = värden(c - 1)
