@@ -686,8 +686,7 @@ Partial Public Class Skapa
     Private Sub VisaIMinaObjekt(ByVal ho As hyresobjekt)
         If frmMinaObjekt IsNot Nothing AndAlso Not frmMinaObjekt.IsDisposed Then
             If frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = True Then
-                Dim s As String = frmMinaObjekt.ComboBoxEx1.Text.Trim
-                frmMinaObjekt.VisaObjekt(Nothing, s)
+                frmMinaObjekt.VisaObjekt(Nothing, frmMinaObjekt.ComboBoxEx1.Text.Trim)
             ElseIf frmMinaObjekt.ComboBoxEx1.Visible = True And frmMinaObjekt.Söker = False Then
                 frmMinaObjekt.VisaObjekt(ho, "", frmMinaObjekt.ComboBoxEx1.SelectedItem)
             Else
