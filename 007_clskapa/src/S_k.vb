@@ -165,7 +165,7 @@ Partial Public Class Sök
             Dim it As New intervall(Tx(rs.Fields("Namn").Value), Tx(rs.Fields("månader").Value), rs.Fields("Intervall-ID").Value)
             If Passar(MaxBox1.Text, it.namn) Then
                 Dim li As ListViewItem = ListView1.Items.Add(it.namn)
-                li.SubItems.Add(CStr(it.månader))
+                li.SubItems.Add(it.månader)
                 li.Tag = it
                 If välj IsNot Nothing AndAlso välj.id = it.id Then li.Selected = True
             End If
