@@ -71,7 +71,7 @@ Partial Public Class frmBRF
     ''' <summary>Adds a tenant to the member register (Medlemsregister) from today, open-ended.</summary>
     Private Sub LäggTillMedlem(ByVal hg As hyresgäst)
         Dim rs As New Recordset
-        rs.Open("SELECT * FROM Medlemsregister;", conn, 2, 3)
+        rs.Open("SELECT * FROM Medlemsregister;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         rs.AddNew()
         rs.Fields("Hyresgäst-ID").Value = hg.HyresgästID
         rs.Fields("Fastighetsägare-ID").Value = ägare.ID
@@ -115,7 +115,7 @@ Partial Public Class frmBRF
         If valt_atid <= 0 Then Return
         If MsgBox("Vill Ni ta bort andelstalet?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Ta bort") <> MsgBoxResult.Yes Then Return
         Dim rs As New Recordset
-        rs.Open("SELECT * FROM Andelstal;", conn, 2, 3)
+        rs.Open("SELECT * FROM Andelstal;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Do While rs.EOF = False
             If CLng(rs.Fields("AT-ID").Value) = valt_atid Then
                 rs.Delete(AffectEnum.adAffectCurrent)
@@ -136,7 +136,7 @@ Partial Public Class frmBRF
         Dim insatser As New Dictionary(Of Long, Double)
         Dim summa As Double = 0
         Dim rs As New Recordset
-        rs.Open("SELECT Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.insats, Kategorier.Brf, Fastigheter.[Fastighetsägare-ID] FROM (Fastigheter INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID];", conn, 2, 3)
+        rs.Open("SELECT Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.insats, Kategorier.Brf, Fastigheter.[Fastighetsägare-ID] FROM (Fastigheter INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID];", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Do While rs.EOF = False
             If CLng(rs.Fields("Fastighetsägare-ID").Value) = ägare.ID AndAlso CLng(rs.Fields("Brf").Value) = -1 Then
                 Dim insats As Double = If(rs.Fields("insats").Value Is DBNull.Value, 0, CDbl(rs.Fields("insats").Value))
@@ -154,7 +154,7 @@ Partial Public Class frmBRF
         If MsgBox("Vill Ni räkna om andelstalen efter insatserna?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Andelstal") <> MsgBoxResult.Yes Then Return
         Dim kvar As New Dictionary(Of Long, Double)(insatser)
         rs = New Recordset
-        rs.Open("SELECT * FROM Andelstal;", conn, 2, 3)
+        rs.Open("SELECT * FROM Andelstal;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Do While rs.EOF = False
             Dim hoid As Long = CLng(rs.Fields("Hyresobjekt-ID").Value)
             If insatser.ContainsKey(hoid) AndAlso CStr(rs.Fields("Tomdatum").Value) = "____-__-__" Then
