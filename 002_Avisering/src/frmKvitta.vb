@@ -44,7 +44,7 @@ Public Class frmKvitta
         fyller = True
         ListView1.Items.Clear()
         Dim rs As New ADODB.Recordset
-        rs.Open("SELECT [Avi-ID], Avinummer, Period, Rest FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Rest > 0 AND Backad = 0 ORDER BY FFDatum;", DbConnection, 2, 3)
+        rs.Open("SELECT [Avi-ID], Avinummer, Period, Rest FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Rest > 0 AND Backad = 0 ORDER BY FFDatum;", DbConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Do While Not rs.EOF
             Dim itm = ListView1.Items.Add(CStr(rs.Fields("Avinummer").Value))
             itm.Tag = rs.Fields("Avi-ID").Value

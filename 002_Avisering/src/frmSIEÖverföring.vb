@@ -70,7 +70,7 @@ Public Class frmSIEÖverföring
     ''' <summary>The owner's rows, untransferred only unless CheckBox1 is checked, in voucher order.</summary>
     Private Function LäsRader() As ADODB.Recordset
         Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM SIE WHERE [Fastighetsägare-ID] = " & Ägare.ID & If(CheckBox1.Checked, "", " AND Överförd = 0") & " ORDER BY Datum, Journal, [SIE-ID];", conn, 2, 3)
+        rs.Open("SELECT * FROM SIE WHERE [Fastighetsägare-ID] = " & Ägare.ID & If(CheckBox1.Checked, "", " AND Överförd = 0") & " ORDER BY Datum, Journal, [SIE-ID];", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Return rs
     End Function
 
