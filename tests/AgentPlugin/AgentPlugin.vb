@@ -71,7 +71,7 @@ Public Class AgentTestRapport
                 Dim mm As Integer = CStr(rs2.Fields("intervall").Value).Substring(6)
                 Dim dd As Date = rs2.Fields("Datum").Value
                 For i As Integer = 1 To 7
-                    If CType(dd.AddDays(i).DayOfWeek, DayOfWeek) = mm Then rs2.Fields("Datum").Value = dd.AddDays(i).ToShortDateString
+                    If dd.AddDays(i).DayOfWeek = mm Then rs2.Fields("Datum").Value = dd.AddDays(i).ToShortDateString
                 Next
                 rs2.Update()
             End If
