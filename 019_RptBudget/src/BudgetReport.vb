@@ -893,7 +893,7 @@ Public Class BudgetReport
                     Dim mm As Integer = CStr(rs2.Fields("intervall").Value).Substring(6, CStr(rs2.Fields("intervall").Value).Length - 6)
                     Dim dd As Date = rs2.Fields("Datum").Value
                     For i As Integer = 1 To 7
-                        If CType(dd.AddDays(i).DayOfWeek, DayOfWeek) = mm Then rs2.Fields("Datum").Value = dd.AddDays(i).ToShortDateString
+                        If dd.AddDays(i).DayOfWeek = mm Then rs2.Fields("Datum").Value = dd.AddDays(i).ToShortDateString
                     Next
                     rs2.Update()
                 ElseIf CStr(rs2.Fields("intervall").Value).Substring(0, 4) = "Dag=" Then
