@@ -83,7 +83,7 @@ internal class ImageGenerator: IGenerator, IDisposable
         PageImageWriter gr = _renderer(new PageRenderOptions
         {
             BackgroundColor = BackgroundColor,
-            PixelSize = new Size((int)((sizeTwips.Width * DpiX) / 1440), (int)((sizeTwips.Height * DpiY) / 1440)),
+            PixelSize = new Size((int)((sizeTwips.Width * DpiX) / TwipsPerInch), (int)((sizeTwips.Height * DpiY) / TwipsPerInch)),
             HorizontalDpi = DpiX,
             VerticalDpi = DpiY,
             JpegQuality = JpegQuality
