@@ -157,8 +157,7 @@ public class AgreementClient
                    var response = "";
                    // UploadString throws WebException for an error status, so a rejected agreement
                    // is handled in the catch below.
-                   var requeststring = client.UploadString(new Uri(BaseUrl + "/v2/agreements.json"), "POST", json);
-                   return requeststring;
+                   return client.UploadString(new Uri(BaseUrl + "/v2/agreements.json"), "POST", json);
                 
             }
             catch (WebException we)
