@@ -714,19 +714,20 @@ Partial Public Class DalrorioMDI
 
                 End If
                 ' Applicants whose end date has passed are deleted; rows with the no-end-date
-                ' marker are kept, and the applicants loaded above are read again. This step has
+                ' marker are kept, and when any went the applicants loaded above are read again. This step has
                 ' no Try, so an error here ends the routine before the menus below are set.
                 Sqlstring = "SELECT * FROM Sökande WHERE Tom < '" & Now.ToShortDateString & "' AND Tom <> '____-__-__';"
 
                 Rs = New ADODB.Recordset
                 Rs.Open(Sqlstring, conn, 2, 3)
+                Dim sökandeRaderade As Boolean = Not Rs.EOF
                 While Not Rs.EOF
                     Rs.Delete(ADODB.AffectEnum.adAffectCurrent)
                     Rs.MoveNext()
                 End While
                 Rs.Close()
                 Rs = Nothing
-                LäsSökande()
+                If sökandeRaderade Then LäsSökande()
 
 
                 ' The contract checks run before Sätträttigheter, which receives Nothing when no
