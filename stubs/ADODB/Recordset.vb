@@ -115,6 +115,21 @@ Namespace ADODB
             End Get
         End Property
 
+        Public ReadOnly Property EditMode As EditModeEnum
+            Get
+                Return If(_adding, EditModeEnum.adEditAdd, If(_editing, EditModeEnum.adEditInProgress, EditModeEnum.adEditNone))
+            End Get
+        End Property
+
+        ''' <summary>Drops the changes of the current or new row that Update has not written.</summary>
+        Public Sub CancelUpdate()
+            CheckOpen()
+            _adding = False
+            _editing = False
+            _buffer = Nothing
+            _changed = Nothing
+        End Sub
+
         Public ReadOnly Property EOF As Boolean
             Get
                 CheckOpen()

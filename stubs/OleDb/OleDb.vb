@@ -152,6 +152,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbDataAdapter
+        Inherits System.ComponentModel.Component
 
         Private ReadOnly _sql As String
         Private ReadOnly _connection As OleDbConnection
