@@ -12,10 +12,11 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgs
     Private ttlChrgsAndTaxAmtField As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsTtlChrgsAndTaxAmt
     
     ''' <summary>
-    ''' This is a single value, not an array. If a file holds several Rcrd elements, XmlSerializer
-    ''' keeps the first and skips the rest.
+    ''' The first Rcrd element. All Rcrd elements of the entry are kept in rcrdsField.
     ''' </summary>
     Private rcrdField As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrd
+    
+    Private rcrdsField() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrd
     
     Public Property TtlChrgsAndTaxAmt() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsTtlChrgsAndTaxAmt
         Get
@@ -26,12 +27,33 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgs
         End Set
     End Property
     
+    <System.Xml.Serialization.XmlIgnoreAttribute()>  _
     Public Property Rcrd() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrd
         Get
             Return Me.rcrdField
         End Get
         Set
             Me.rcrdField = value
+            If value Is Nothing Then
+                Me.rcrdsField = Nothing
+            Else
+                Me.rcrdsField = New DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrd() {value}
+            End If
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute("Rcrd")>  _
+    Public Property Rcrds() As DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrd()
+        Get
+            Return Me.rcrdsField
+        End Get
+        Set
+            Me.rcrdsField = value
+            If value Is Nothing OrElse value.Length = 0 Then
+                Me.rcrdField = Nothing
+            Else
+                Me.rcrdField = value(0)
+            End If
         End Set
     End Property
 End Class
