@@ -245,12 +245,13 @@ Public Class avi
     ''' </summary>
     Public Function GetRader(ByVal conn As ADODB.Connection) As Boolean
         Dim Sqlstr As String = ""
+        Dim myrs As ADODB.Recordset = Nothing
         Try
             If id > 0 Then
                 ' Sorted by Avirad-ID, so the row changed below is the matching row with the
                 ' lowest id.
                 Sqlstr = "SELECT * FROM Avirader WHERE [Avi-ID] = " & id & " AND aviseringsrad = -1 ORDER BY [Avirad-ID];"
-                Dim myrs As ADODB.Recordset = New ADODB.Recordset
+                myrs = New ADODB.Recordset
                 myrs.Open(Sqlstr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' Only the current (first) row is changed; any further matching rows keep their
                 ' old values.
@@ -267,6 +268,7 @@ Public Class avi
         Catch ex As Exception
             ' Any ADO error ends up here and is reported only as False, including a lock conflict
             ' raised by Update.
+            CloseRs(myrs)
             GetRader = False
         End Try
     End Function
@@ -276,10 +278,11 @@ Public Class avi
     ''' </summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Dim Sqlstr As String = ""
+        Dim myrs As ADODB.Recordset = Nothing
         Try
             If id > 0 Then
                 Sqlstr = "SELECT * FROM Avier WHERE [Avi-ID] = " & id & ";"
-                Dim myrs As ADODB.Recordset = New ADODB.Recordset
+                myrs = New ADODB.Recordset
                 ' With an optimistic lock, Update fails if the row changed after it was read, and
                 ' the catch turns that into False.
                 myrs.Open(Sqlstr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -294,7 +297,16 @@ Public Class avi
                 Save = True
             End If
         Catch ex As Exception
+            CloseRs(myrs)
             Save = False
         End Try
     End Function
+    Private Sub CloseRs(ByVal rs As ADODB.Recordset)
+        Try
+            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        Catch
+        End Try
+    End Sub
 End Class
