@@ -155,11 +155,17 @@ Partial Public Class NoticeService
                             rsinsert.Close()
 
                         Catch ex As Exception
+                            If rsinsert IsNot Nothing AndAlso rsinsert.State = ADODB.ObjectStateEnum.adStateOpen Then
+                                If rsinsert.EditMode <> ADODB.EditModeEnum.adEditNone Then rsinsert.CancelUpdate()
+                                rsinsert.Close()
+                            End If
                             If Me.progsetting.SQL = False Then cn.RollbackTrans()
+                            rs.Close()
                             KvittaAviEfterbetalning = False
                             Exit Function
                         End Try
                         If Me.progsetting.SQL = False Then cn.CommitTrans()
+                        rs.Close()
                         KvittaAviEfterbetalning = True
                         ' Only the first list row with a non-zero amount is settled; the function
                         ' returns after it, so the other rows in the dialog are not booked by this
@@ -234,6 +240,7 @@ Partial Public Class NoticeService
             itm.SubItems.Add(rs("Belopp2").Value)
             rs.MoveNext()
         Loop
+        rs.Close()
 
         Dim resultat As DialogResult = frm.ShowDialog
         ' Abort is the dialog's result for cancelling the advance.
@@ -257,6 +264,7 @@ Partial Public Class NoticeService
             rs.Close()
             rs = Nothing
         End If
+        frm.Dispose()
         frm = Nothing
     End Sub
 
