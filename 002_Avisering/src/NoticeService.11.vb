@@ -218,9 +218,8 @@ Partial Public Class NoticeService
                 If MsgBox("Avin är överbetald med " & Format(avibetalning.belopp - avin.rest, "##,##0") & " kr" & CRLF &
                        "Då detta är en deposition så kan inte det överbetalda beloppet hanteras utan avin kommer enbart betalas med avins belopp. Överskottet får Ni hantera på annat sätt." & CRLF & CRLF &
                        "Vill Ni fortsätta med betalningen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Betala deposition") = MsgBoxResult.Yes Then
-                    ' A deposit payment is capped at the notice's full amount (belopp), not its
-                    ' rest.
-                    avibetalning.belopp = avin.belopp
+                    ' A deposit payment is capped at the notice's rest.
+                    avibetalning.belopp = avin.rest
                 Else
                     Return Nothing
                 End If
@@ -284,6 +283,8 @@ Partial Public Class NoticeService
                     rs.Fields("Journalfil").Value = CType(utdatabuffert.Item(1), kontorad).journalfil
                 End If
                 rs.Update()
+                rs.Close()
+                rs = Nothing
                 'uppdatera avirad
                 strTemp = "SELECT * FROM Avier WHERE [Avi-ID] = " & avin.id & ";"
                 rs1 = New ADODB.Recordset
@@ -345,9 +346,8 @@ Partial Public Class NoticeService
                 ctrlBetalning1.betsätt = CType(NyBetalning.ComboBox1.SelectedItem, betalningssätt)
                 ctrlBetalning1.motkonto = bokföringskonto.HF
                 ctrlBetalning1.motkontotext = bokföringskonto.HF_txt
-                ' Spreading only happens when the payment exceeds the notice's full amount
-                ' (belopp), not merely its rest.
-                If ctrlBetalning1.Harsamaviseradeavier And avibetalning.belopp > avin.belopp Then
+                ' Spreading happens when the payment exceeds the notice's rest.
+                If ctrlBetalning1.Harsamaviseradeavier And avibetalning.belopp > avin.rest Then
                     'betala avier med samma text 
 
                     '--> hitta alla avier och dess betalningar
@@ -519,7 +519,7 @@ Partial Public Class NoticeService
                                     If progsetting.boendeportal = True Then
                                         If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
                                             Dim f As New cl_skapa.Class1
-                                            f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & k1.avi.rest & ", Fullbetald = '" & k1.avi.fullbetald & "' WHERE [Avi-ID] = " & k1.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
+                                            f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & k1.avi.rest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '" & k1.avi.fullbetald & "' WHERE [Avi-ID] = " & k1.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                                         End If
                                     End If
                                 Catch ex As Exception
@@ -595,7 +595,7 @@ Partial Public Class NoticeService
                                 If progsetting.boendeportal = True Then
                                     If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
                                         Dim f As New cl_skapa.Class1
-                                        f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avibetalning.avi.rest & ", Fullbetald = '" & avibetalning.avi.fullbetald & "' WHERE [Avi-ID] = " & avibetalning.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
+                                        f.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avibetalning.avi.rest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '" & avibetalning.avi.fullbetald & "' WHERE [Avi-ID] = " & avibetalning.avi.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                                     End If
                                 End If
                             Catch ex As Exception
@@ -738,6 +738,8 @@ Partial Public Class NoticeService
                         ' The returned collection may be empty when no payment was late.
                         Return dröjsmålsdebiteringsamling
                     Catch ex As Exception
+                        StängRecordset(rs1)
+                        StängRecordset(rs)
                         ' The message names the notice and amount being saved when the error
                         ' occurred.
                         MsgBox(felet & CRLF & CRLF & ex.Message, MsgBoxStyle.Critical, "Fel")
@@ -751,6 +753,17 @@ Partial Public Class NoticeService
 
 
     End Function
+
+    Private Sub StängRecordset(ByRef r As ADODB.Recordset)
+        Try
+            If r IsNot Nothing AndAlso r.State = ObjectStateEnum.adStateOpen Then
+                If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
+                r.Close()
+            End If
+        Catch
+        End Try
+        r = Nothing
+    End Sub
 #End Region
 
 End Class

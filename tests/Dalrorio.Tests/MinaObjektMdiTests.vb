@@ -491,4 +491,82 @@ Public Class MinaObjektMdiTests
         Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & janid)))
         Assert.Equal(7600.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] LIKE '%-02-%'")))
     End Sub
+
+    ' A deposit notice (Förskott/deposition > deposition with "Skapa en avi") paid in part, then with more than its rest:
+    ' the payment kept to the notice, as its question says, books the rest (2 000), not the notice's amount.
+    <Fact>
+    Public Sub Överbetald_depositionsavi_bokas_med_resten()
+        ' The deposit account (Register > Bokföringskonton) and the deposit code (Inställningar) as the program stores them.
+        Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Deposition", "Konto", "2890")
+        DalrorioMDI.connobj.Execute("UPDATE Bokföringskonton SET DP = '2890'")
+        If CInt(Värde("SELECT COUNT(*) FROM Bokföringskonton")) = 0 Then StartHelper.NyRad("Bokföringskonton", "", "DP", "2890")
+        If CInt(Värde("SELECT COUNT(*) FROM Settings")) = 0 Then StartHelper.NyRad("Settings", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET depositionkod = " & kod & ", använddeposition = -1")
+        DalrorioMDI.Läsinställningar()
+        StartHelper.Anropa(mdi, "LäsBokföringskonton")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
+        M(Of Button)(mo, "Btn_forskott").Visible = True
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is frmForDep Then Return False
+                                              f.BeginInvoke(Sub() Knapp(f, "ButtonX2").PerformClick())
+                                              Return True
+                                          End Function,
+                                          StartDialogsvar.Meddelande("Deposition", "Yes"),
+                                          Function(f As Form)
+                                              If f.GetType.Name <> "frmBetaladeposition" Then Return False
+                                              M(Of Control)(f, "MaxBox2").Text = "5000"
+                                              M(Of CheckBox)(f, "CheckBox1").Checked = True
+                                              Return StartDialogsvar.Klicka(f, "Spara")
+                                          End Function,
+                                          Function(f As Form)
+                                              If f.Text <> "Print" Then Return False
+                                              f.DialogResult = DialogResult.Cancel
+                                              Return True
+                                          End Function, StartDialogsvar.Meddelande("Deposition", "OK"))
+            M(Of Button)(mo, "Btn_forskott").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE depositionsavi = -1"))
+        mo = MinaObjektPå("Lgh 1001", "Avier")
+        For Each betalt As String In {"3000", "4000"}
+            Avirader(mo).First(Function(i) CLng(i.Tag) = aviid).Selected = True
+            Dim steg As New List(Of Func(Of Form, Boolean)) From {Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                                                        M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                                        M(Of Control)(d, "MaxBox2").Text = betalt
+                                                                                                    End Sub, "Button1")}
+            If betalt = "4000" Then steg.Add(StartDialogsvar.Meddelande("Betala deposition", "Yes"))
+            Using svar As New StartDialogsvar(steg.ToArray)
+                M(Of Button)(mo, "BetalaAvi").PerformClick()
+                Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            End Using
+        Next
+        Assert.Equal(2000.0, CDbl(Värde("SELECT Belopp1 FROM Avirader WHERE [Avi-ID] = " & aviid & " AND betalning = 1 ORDER BY [Avirad-ID] DESC")))
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
+    End Sub
+
+    ' Lgh 1002's notice joint with Lgh 1001's (Samaviseradmed, as the notice run stores it). Lgh 1001's notice, 3 000
+    ' paid, then 7 000 (above its rest, below its amount): its rest is paid and the 2 000 over goes to the joint notice.
+    <Fact>
+    Public Sub Överskott_på_avi_med_samaviserad_betalar_den_samaviserade()
+        Avisera(1)
+        Dim eva As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
+        Dim olle As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt2))
+        DalrorioMDI.connobj.Execute("UPDATE Avier SET Samaviseradmed = " & eva & " WHERE [Avi-ID] = " & olle)
+        ' The address supplement and century digit as the agreement and tenant screens save them (002 reads the joint notice's).
+        DalrorioMDI.connobj.Execute("UPDATE Avtal SET adressförtillägg = 0")
+        DalrorioMDI.connobj.Execute("UPDATE Hyresgäster SET bgcinvoice_sekelsiffra = 19")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        For Each betalt As String In {"3000", "7000"}
+            Avirader(mo).First(Function(i) CLng(i.Tag) = eva).Selected = True
+            Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                                  M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                                  M(Of Control)(d, "MaxBox2").Text = betalt
+                                                                              End Sub, "Button1"))
+                M(Of Button)(mo, "BetalaAvi").PerformClick()
+                Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            End Using
+        Next
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & eva)))
+        Assert.Equal(4500.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & olle)))
+    End Sub
 End Class
