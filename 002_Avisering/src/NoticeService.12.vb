@@ -147,7 +147,7 @@ Partial Public Class NoticeService
                         If progsetting.boendeportal Then
                             If Not currinbetalning.avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
                                 Dim cls = New cl_skapa.Class1
-                                cls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & currkontorad.avi.rest & ", Fullbetald = '" & fullbetaldDatum & "' WHERE [Avi-ID] = " & currinbetalning.avi.id & " AND [Kund-ID] = " & currkontorad.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, currinbetalning.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
+                                cls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & currkontorad.avi.rest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '" & fullbetaldDatum & "' WHERE [Avi-ID] = " & currinbetalning.avi.id & " AND [Kund-ID] = " & currkontorad.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, currinbetalning.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                             End If
                         End If
                     End If
@@ -157,6 +157,13 @@ Partial Public Class NoticeService
         Catch ex As System.Exception
             MsgBox(felmedd + cr + cr + ex.Message, MsgBoxStyle.Critical, "Fel")
             BetalaFleraAvi = False
+            Try
+                If Not rs Is Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                    rs.Close()
+                End If
+            Catch
+            End Try
         End Try
     End Function
 
@@ -184,7 +191,7 @@ Partial Public Class NoticeService
             For Each currbetalning In ktocoll
 
                 pset = progsetting
-                If progsetting.egenkontoplan Then
+                If progsetting.egenkontoplan AndAlso Not currbetalning.curravi Is Nothing Then
                     pset = progsetting
                     pset.hanteraunderskott = currbetalning.curravi.hyresobjekt.Fastighet.Ägare.hanteraunderskott
                     pset.hanteraunderskottmax = currbetalning.curravi.hyresobjekt.Fastighet.Ägare.hanteraunderskottmax
@@ -227,7 +234,7 @@ Partial Public Class NoticeService
                                         aviacctrl_ctrl.betaldatum = currbetalning.betaldatum
 
                                         currbetalning.curravi.rest = 0
-                                        ktocoll.Add(aviacctrl_ctrl, , , currbetalning)
+                                        ktocoll.Add(aviacctrl_ctrl)
                                     End If
                                 End If
                             End If
