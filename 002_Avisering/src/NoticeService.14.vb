@@ -40,6 +40,7 @@ Partial Public Class NoticeService
             Do Until rs.EOF
                 ' Each grouped row becomes a debit row and a credit row with the same sum, so
                 ' every pair in SIE balances.
+                DbConnection.BeginTrans()
                 Try
                     'Posterna läggs till Sietabellen
                     sie.AddNew()
@@ -103,17 +104,23 @@ Partial Public Class NoticeService
                     sie.Fields("ÖverfördNär").Value = ""
 
                     sie.Update()
+                    DbConnection.CommitTrans()
 
                 Catch ex As Exception
                     ' An error returns False at once. Rows stored by earlier Update calls stay in
-                    ' SIE, including a debit row whose credit row failed.
+                    ' SIE, while the pair being written is rolled back.
+                    If sie.EditMode <> ADODB.EditModeEnum.adEditNone Then sie.CancelUpdate()
+                    DbConnection.RollbackTrans()
                     MsgBox("Fel uppstod när reskontra skulle sparas." & crlf & crlf & ex.Message, vbCritical, "Fel")
+                    rs.Close()
+                    sie.Close()
                     Return False
                 End Try
                 rs.MoveNext()
             Loop
             rs.Close()
             rs = Nothing
+            sie.Close()
             Return True
 
         ElseIf journal.Substring(0, 3) = "YTF" Then
@@ -135,6 +142,7 @@ Partial Public Class NoticeService
             rs = New ADODB.Recordset
             rs.Open(sql, DbConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do Until rs.EOF
+                DbConnection.BeginTrans()
                 Try
                     'Posterna läggs till Sietabellen
                     sie.AddNew()
@@ -196,15 +204,21 @@ Partial Public Class NoticeService
                     sie.Fields("ÖverfördNär").Value = ""
 
                     sie.Update()
+                    DbConnection.CommitTrans()
 
                 Catch ex As Exception
+                    If sie.EditMode <> ADODB.EditModeEnum.adEditNone Then sie.CancelUpdate()
+                    DbConnection.RollbackTrans()
                     MsgBox("Fel uppstod när reskontra skulle sparas." & crlf & crlf & ex.Message, vbCritical, "Fel")
+                    rs.Close()
+                    sie.Close()
                     Return False
                 End Try
                 rs.MoveNext()
             Loop
             rs.Close()
             rs = Nothing
+            sie.Close()
             Return True
         End If
     End Function
@@ -456,7 +470,7 @@ Partial Public Class NoticeService
                             ' Each cost centre is declared once as #OBJEKT under dimension 1, with
                             ' FN as its name. Codes already written are kept in a ";"-joined
                             ' string.
-                            If kstarray.IndexOf(tr.sie.kst) < 0 Then
+                            If (";" & kstarray).IndexOf(";" & tr.sie.kst.Trim & ";") < 0 Then
                                 kstarray &= tr.sie.kst.Trim & ";"
                                 file.WriteLine("#OBJEKT 1 " & Chr(34) & tr.sie.kst.Trim & Chr(34) & " " & Chr(34) & tr.sie.FN & Chr(34))
                             End If
