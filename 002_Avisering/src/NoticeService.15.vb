@@ -99,21 +99,21 @@ Partial Public Class NoticeService
             Return False
         End If
 
-        datum = Now.ToShortDateString
+        datum = Now.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
 
-        ' This needs the short date format to be yyyy-MM-dd, which becomes yyyyMMdd. The line sits
-        ' outside the Try, so a shorter format throws to the caller instead of showing a message.
+        ' The date is taken as yyyy-MM-dd, which becomes yyyyMMdd.
         datum = datum.Substring(0, 4) & datum.Substring(5, 2) & datum.Substring(8, 2)
 
 
         ' The file is named after the customer number and is overwritten on each run.
         filenamn = spara & "\" & org & ".txt"
 
+        Dim file As StreamWriter = Nothing
         Try
 
             Dim line As String = ""
             ' ISO-8859-15 keeps Swedish letters as single bytes.
-            Dim file As StreamWriter = New StreamWriter(filenamn, False, System.Text.Encoding.GetEncoding("ISO-8859-15"))
+            file = New StreamWriter(filenamn, False, System.Text.Encoding.GetEncoding("ISO-8859-15"))
             'Header
             line = "4;3;"
             file.WriteLine(line)
@@ -203,12 +203,14 @@ Partial Public Class NoticeService
             objSIE.Button1.BackColor = progsetting.col1
             objSIE.ListBox1.Items.Add(filenamn)
             objSIE.ShowDialog()
+            objSIE.Dispose()
             objSIE = Nothing
 
 
             SkapaVismafil = True
 
         Catch ex As Exception
+            If file IsNot Nothing Then file.Close()
             VB.MsgBox("Ett fel uppstod när filen skapades." & enter & enter & ex.Message, MsgBoxStyle.Critical, "Fel när filen skulle skapas (2)")
             Return False
         End Try
