@@ -73,8 +73,8 @@ Partial Public Class NoticeService
         Dim projektnr As Long = 0
 
         Dim ds As New DataSet()
-        Dim dataadapter As OleDb.OleDbDataAdapter
-        Dim objConnection As OleDb.OleDbConnection
+        Dim dataadapter As OleDb.OleDbDataAdapter = Nothing
+        Dim objConnection As OleDb.OleDbConnection = Nothing
 
         Dim rpt As New rptouthyrtjournal1
         Dim rpt2 As New rptouthyrtjournal2
@@ -101,6 +101,8 @@ Partial Public Class NoticeService
             objConnection = New OleDbConnection(DbConnection.ConnectionString)
             dataadapter = New OleDbDataAdapter(strSQL, objConnection)
             dataadapter.Fill(ds)
+            dataadapter.Dispose()
+            objConnection.Dispose()
 
             rpt.nr = journalnummer
             rpt.conn = DbConnection
@@ -114,6 +116,10 @@ Partial Public Class NoticeService
 
         Catch ex As Exception
             MsgBox("Fel när del 1 av journalen för outhyrt skulle skrivas." & radbrytning & radbrytning & ex.Message, MsgBoxStyle.Critical, "Fel")
+            If dataadapter IsNot Nothing Then dataadapter.Dispose()
+            If objConnection IsNot Nothing Then objConnection.Dispose()
+            rpt.Dispose()
+            rpt2.Dispose()
             Return False
         End Try
 
@@ -142,6 +148,8 @@ Partial Public Class NoticeService
 
             dataadapter = New OleDbDataAdapter(strSQL, objConnection)
             dataadapter.Fill(ds)
+            dataadapter.Dispose()
+            objConnection.Dispose()
 
             rpt2.kst = progsetting.kst
             rpt2.progsetting = progsetting
@@ -161,6 +169,10 @@ Partial Public Class NoticeService
 
         Catch ex As Exception
             MsgBox("Fel när del 2 av journalen för outhyrt skulle skrivas." & radbrytning & radbrytning & ex.Message, MsgBoxStyle.Critical, "Fel")
+            If dataadapter IsNot Nothing Then dataadapter.Dispose()
+            If objConnection IsNot Nothing Then objConnection.Dispose()
+            rpt.Dispose()
+            rpt2.Dispose()
             Return False
         End Try
 
@@ -205,6 +217,9 @@ Partial Public Class NoticeService
 
         If r = MsgBoxResult.Yes Then
             rpt.Document.Print(True, False)
+        Else
+            rpt.Dispose()
+            rpt2.Dispose()
         End If
 
         rpt = Nothing
