@@ -92,7 +92,7 @@ Partial Public Class NoticeService
                             SQL = "SELECT Fastighetsägare.Namn AS ÄGNamn, AJ1.Datum, AJ1.Journalförd, Hyresobjekt.Namn AS HONamn, Avier.[Avi-ID], Avier.Avinummer, Avier.Period, Avier.[From], Avier.Tom, Hyresgäster.Namn, AJ1.Moms, AJ1.Belopp, AJ1.Notering, AJ1.Period AS AJ1Period, Avier.Journal, Fastighetsägare.[Fastighetsägare-ID]"
                             SQL = SQL & " FROM ((((AJ1 INNER JOIN Hyresobjekt ON AJ1.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Hyresgäster ON AJ1.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Avier ON AJ1.[Avi-ID] = Avier.[Avi-ID]"
                             If period1 = "" Then
-                                SQL = SQL & " ORDER BY Fastighetsägare.Namn, AJ1.Datum, Hyresobjekt.Namn;"
+                                SQL = SQL & " WHERE (AJ1.Journalförd = 0) ORDER BY Fastighetsägare.Namn, AJ1.Datum, Hyresobjekt.Namn;"
                             Else
                                 SQL = SQL & " WHERE (AJ1.Journalförd = 0 AND AJ1.Datum = '" & periodSql & "') ORDER BY Fastighetsägare.Namn, AJ1.Datum, Hyresobjekt.Namn;"
                             End If
@@ -159,6 +159,8 @@ Partial Public Class NoticeService
 
                     rpt.Run()
                 End If
+                rs.Close()
+                rs = Nothing
 
                 If progsetting.skrivjournalerdirekt = True Then
                     If ägid > 0 Then
@@ -190,6 +192,7 @@ Partial Public Class NoticeService
                             SQL = "SELECT Fastighetsägare.Namn, Fastighetsägare.[Fastighetsägare-ID], AJ2.Datum, AJ2.Konto, AJ2.Kst, AJ2.Text, AJ2.Journalförd, Sum(AJ2.Debet) AS SummaförDebet, Sum(AJ2.Kredit) AS SummaförKredit"
                             SQL = SQL & " FROM ((((AJ2 INNER JOIN Avier ON AJ2.[Avi-ID] = Avier.[Avi-ID]) INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]"
                             If period1 = "" Then
+                                SQL = SQL & " WHERE (AJ2.Journalförd = 0)"
                             Else
                                 SQL = SQL & " WHERE (AJ2.Journalförd = 0 AND AJ2.Datum = '" & periodSql & "')"
                             End If
@@ -514,6 +517,8 @@ Partial Public Class NoticeService
                             rpt.Document.Pages.Add(p)
                         Next
                     End If
+                    rs3.Close()
+                    rs3 = Nothing
 
                     ' Everything below runs only for owners whose second report produced pages:
                     ' the PDF, the print question, saving the AJ counter and marking the notices.
@@ -592,6 +597,7 @@ Partial Public Class NoticeService
             SkrivAviseringsjournal = True
 
         Catch ex As Exception
+            If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             ' Any error ends the whole run with a message and False. Files, counters and markings
             ' already written stay as they are.
             MsgBox("Fel uppstod när aviseringsjournalen skulle tas ut." & Radbrytning & Radbrytning & "Felbeskrivning: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fel")
