@@ -121,6 +121,8 @@ Partial Public Class NoticeService
                     rpt1.DataMember = dt.Tables(0).TableName
                     rpt1.Run()
                 End If
+                Rs.Close()
+                Rs = Nothing
 
 
                 ' The summary sums Belopp1 and Belopp2 for each owner, date, account pair and cost
@@ -373,6 +375,8 @@ Partial Public Class NoticeService
                             rpt1.Document.Pages.Add(sida)
                         Next
                     End If
+                    Rs2.Close()
+                    Rs2 = Nothing
                     ' An owner with no unjournalled entries produces no pages. That owner gets no
                     ' file, no prompt, no DEPJ increment and no marking.
                     If rpt1.Document.Pages.Count > 0 Then
