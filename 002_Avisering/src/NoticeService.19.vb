@@ -23,9 +23,9 @@ Partial Public Class NoticeService
 		Dim FrgÄgNr As Boolean = False
         Dim V_IFID As Long
         Dim sql As String
-        Dim rs1 As ADODB.Recordset
-        Dim rs3 As ADODB.Recordset
-        Dim rs4 As ADODB.Recordset
+        Dim rs1 As ADODB.Recordset = Nothing
+        Dim rs3 As ADODB.Recordset = Nothing
+        Dim rs4 As ADODB.Recordset = Nothing
         Dim doc1 As New rptinrefond1
         Dim doc2 As New rptinrefond2
         Dim sqlstr As String
@@ -186,7 +186,7 @@ Partial Public Class NoticeService
                         doc1.Run()
 
                         sqlstr = "SELECT Fastighetsägare.Namn, Fastighetsägare.[Fastighetsägare-ID], Inrefond.Datum, Sum(Inrefond.Belopp) AS SumOfBelopp, Inrefond.debet, Inrefond.kredit, Kontoplan.Text AS Debettext, Kontoplan_1.Text AS Kredittext"
-                        sqlstr &= " FROM (((Inrefond INNER JOIN Hyresobjekt ON Inrefond.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastighetsägare ON Inrefond.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Kontoplan ON Inrefond.debet = Kontoplan.Konto) INNER JOIN Kontoplan AS Kontoplan_1 ON Inrefond.kredit = Kontoplan_1.Konto"
+                        sqlstr &= " FROM (((Inrefond INNER JOIN Hyresobjekt ON Inrefond.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastighetsägare ON Inrefond.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) LEFT JOIN Kontoplan ON Inrefond.debet = Kontoplan.Konto) LEFT JOIN Kontoplan AS Kontoplan_1 ON Inrefond.kredit = Kontoplan_1.Konto"
                         sqlstr = sqlstr & " WHERE (((Inrefond.Journal)<=0) AND ((Inrefond.[Fastighetsägare-ID])=" & rs1.Fields("Fastighetsägare-ID").Value & "))"
                         sqlstr &= " GROUP BY Fastighetsägare.Namn, Fastighetsägare.[Fastighetsägare-ID], Inrefond.Datum, Inrefond.debet, Inrefond.kredit, Kontoplan.Text, Kontoplan_1.Text"
                         sqlstr &= " ORDER BY Fastighetsägare.Namn, Inrefond.Datum;"
@@ -290,6 +290,9 @@ Partial Public Class NoticeService
 		Catch ex As Exception
             ' Owners processed before the failure keep their advanced numbers and stamped entries.
             ' Only the owner being processed and those after it are left untouched.
+            StängRecordset(rs4)
+            StängRecordset(rs3)
+            StängRecordset(rs1)
             MsgBox("Fel uppstod när inrefond journalen skulle tas ut." & radbrytning & radbrytning & "Felbeskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
             SkrivInrefondjournal = False
 		End Try
