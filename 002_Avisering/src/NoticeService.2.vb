@@ -159,6 +159,11 @@ Partial Public Class NoticeService
             If frm.M10.Checked = True Then period = period & "10,"
             If frm.M11.Checked = True Then period = period & "11,"
             If frm.M12.Checked = True Then period = period & "12,"
+            If period = "" Then
+                hf1.period = "SLUT"
+                hfcoll1.Add(hf1)
+                Return hfcoll1
+            End If
             period = period.Substring(0, period.Length - 1)
             hfper = period.Split(",")
             For Each p In hfper
@@ -167,7 +172,7 @@ Partial Public Class NoticeService
                     Case Is > Date.Now.Month
                         hf1.from = Date.Now.Year & "-" & p & "-01"
                     Case Else
-                        hf1.from = Date.Now.Year & "-" & p & "-01"
+                        hf1.from = Date.Now.Year + 1 & "-" & p & "-01"
                 End Select
 
                 hf1.tom = CDate(hf1.from).AddMonths(1).AddDays(-1).ToShortDateString.ToString

@@ -210,6 +210,19 @@ Public Class MinaObjektMdiTests
         Assert.Equal(6500.0, CDbl(Värde("SELECT Belopp FROM Avier WHERE [Avtals-ID] = " & avt2)))
     End Sub
 
+    ' Endast i år with every month unchecked ends the stored rent-free months, as OK does.
+    <Fact>
+    Public Sub Hyresfria_månader_avslutas_med_Endast_i_år_utan_månader()
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
+        For Each steg In {New Object() {True, "Button1"}, New Object() {False, "Button3"}}
+            Using svar As New StartDialogsvar(Dialog(Of Avisering.frmHyresfri)(Sub(d) CType(d, Avisering.frmHyresfri).M3.Checked = CBool(steg(0)), CStr(steg(1))))
+                M(Of Button)(mo, "Button20").PerformClick()
+                Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            End Using
+        Next
+        Assert.Null(Värde("SELECT Period FROM Hyresfritt WHERE [Avtals-ID] = " & avt1))
+    End Sub
+
     ' A prepayment made in Mina objekt is settled against the next notices in Förskottsbetalningar,
     ' which the notice wizard opens at its end.
     <Fact>
