@@ -24,6 +24,8 @@ Partial Public Class NoticeService
         Dim yf As New rptyttrefond1
         Dim yf2 As New rptyttrefond2
         Dim ds As New DataSet
+        Dim rs As Recordset = Nothing
+        Dim rs2 As Recordset = Nothing
         Try
 
             ' Only Journal = 0 rows are read, so entries already journaled never appear again.
@@ -129,7 +131,7 @@ Partial Public Class NoticeService
                 Dim str As String
                 Dim skrivutVal As Integer = 0
                 str = "SELECT [Fastighetsägare-ID], YTJ FROM Fastighetsägare ORDER BY Fastighetsägare.Namn;"
-                Dim rs As New Recordset
+                rs = New Recordset
                 ' The owner recordset is opened updatable because YTJ is written back per owner.
                 rs.Open(str, DbConnection, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 Do While rs.EOF = False
@@ -144,7 +146,7 @@ Partial Public Class NoticeService
                     str = str & " FROM Yttrefond INNER JOIN Fastighetsägare ON Yttrefond.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]"
                     str = str & " WHERE (((Yttrefond.[Fastighetsägare-ID])=" & rs("Fastighetsägare-ID").Value & ") AND ((Yttrefond.Journal)=0))"
                     str = str & " ORDER BY Yttrefond.[Fastighetsägare-ID], Yttrefond.Datum;"
-                    Dim rs2 As New Recordset
+                    rs2 = New Recordset
                     rs2.Open(str, DbConnection, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                     ' Owners without unjournaled entries get no report, and their YTJ is not
                     ' advanced.
@@ -264,6 +266,8 @@ Partial Public Class NoticeService
 
             Return True
         Catch ex As Exception
+            StängRecordset(rs2)
+            StängRecordset(rs)
             MsgBox("Fel uppstod när Yttrefond journalen skulle tas ut." & radbrytning & radbrytning & "Felbeskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
             Return False
         End Try
