@@ -24,7 +24,7 @@ Partial Public Class NoticeService
         Dim rptAVI3 As New rptavijournal2
         Dim sSQL As String = ""
         Dim mainRS As Recordset = Nothing
-        Dim AVIRS As Recordset
+        Dim AVIRS As Recordset = Nothing
         Dim ds As New DataSet
 
         ' When direct journal printing is turned off, nothing is built or saved, and the call
@@ -75,7 +75,7 @@ Partial Public Class NoticeService
                     adapter.Fill(ds)
 
                     rptAVI3.nr = nr
-                    rptAvi.progversion = progversion
+                    rptAVI3.progversion = progversion
                     rptAVI3.progsetting = progsetting
                     rptAVI3.DataSource = ds
                     rptAVI3.DataMember = ds.Tables(0).TableName
@@ -194,7 +194,7 @@ Partial Public Class NoticeService
                         adapter.Fill(ds)
 
                         rptAVI3.nr = mainRS.Fields("Journal").Value
-                        rptAvi.progversion = progversion
+                        rptAVI3.progversion = progversion
                         rptAVI3.progsetting = progsetting
                         rptAVI3.DataSource = ds
                         rptAVI3.DataMember = ds.Tables(0).TableName
@@ -260,6 +260,8 @@ Partial Public Class NoticeService
                         End If
 
                     End If
+                    mainRS.Close()
+                    mainRS = Nothing
                     AVIRS.MoveNext()
                 End While
 
@@ -273,6 +275,8 @@ Partial Public Class NoticeService
         Catch ex As Exception
             ' Any failure ends the whole run with False. In per-owner mode, PDFs and AJ updates
             ' already made for earlier owners remain.
+            StängRecordset(mainRS)
+            StängRecordset(AVIRS)
             MsgBox("Fel uppstod när aviseringsjournalen skulle tas ut." & s & s & "Felbeskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
             Return False
         End Try
