@@ -84,8 +84,8 @@ Partial Public Class NoticeService
         Try
             ' p is set from the current payment before any skip test, and the receipt step after
             ' the loop reads p as the last payment left it. With an empty betcoll, or one where
-            ' every payment lacks curravi, p is still Nothing there. The exception is then caught
-            ' by the handler at the end, the error message is shown, and Nothing is returned.
+            ' every payment lacks curravi, p is still Nothing there, and the receipt step is then
+            ' skipped.
             For Each betalning In betcoll
                 Dim bokföringskonton As BokfKto
                 ' With own charts of accounts (egenkontoplan), the accounts and the eight
@@ -157,6 +157,9 @@ Partial Public Class NoticeService
                             ' The VAT share is worked out only when the MOI account is the literal
                             ' "9999" and nocalcinterim is off. For any other MOI value no
                             ' rebooking row is built.
+                            sumbelopp = 0
+                            andelmoms = 0
+                            momsattla = 0
                             If bokföringskonton.MOI = "9999" And Not betalning.nocalcinterim Then
                                 Dim sql As String = ""
                                 Dim rsii As ADODB.Recordset = Nothing
@@ -2653,7 +2656,7 @@ Partial Public Class NoticeService
             Next
             'here we should print the control report for deduction and overpayment
 
-            If p.skrivkvittoomöverellerunderskott And note <> "" Then
+            If Not p Is Nothing AndAlso p.skrivkvittoomöverellerunderskott And note <> "" Then
                 ' Receipt listing how shortfalls and surpluses were handled. It is printed only
                 ' when something was noted and the setting in p asks for it; with egenkontoplan, p
                 ' holds the last payment owner's value. It goes to the printer without a print
