@@ -67,9 +67,11 @@ Partial Public Class NoticeService
             Do While Not rs.EOF
                 it = F.ListView1.Items.Add(rs.Fields("Skapad").Value)
                 it.Tag = rs.Fields("Avirad-ID").Value
+                Dim konto1Text As String = ""
+                If rs.Fields("Konto1").Value IsNot DBNull.Value Then konto1Text = rs.Fields("Konto1").Value
                 ' A row with HF on the debit side and no payment, credit, undo or refund flag is
                 ' the notice itself. It starts the Avisering state that later rows rely on.
-                If rs.Fields("Konto1").Value = bokf.HF And rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 Then
+                If konto1Text = bokf.HF And rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 Then
                     Avisering = True
                     it.SubItems.Add("Avisering")
                 ElseIf rs.Fields("Konto2").Value = bokf.HF And Avisering Then
@@ -95,7 +97,7 @@ Partial Public Class NoticeService
                         it.Tag = rs.Fields("Avirad-ID").Value
                         it.SubItems.Add("Ångrad betalning med " & Format(rs.Fields("Belopp1").Value, "##,##0") & " kr")
                         Avisering = False
-                    ElseIf rs.Fields("betalning").Value = 1 And rs.Fields("Konto1").Value = bokf.FK Then
+                    ElseIf rs.Fields("betalning").Value = 1 And konto1Text = bokf.FK Then
                         it.SubItems.Add("Hyresförlust bokad med " & Format(rs.Fields("Belopp1").Value, "##,##0") & " kr")
                         Avisering = False
                     ElseIf rs.Fields("betalning").Value = 1 Then
@@ -108,7 +110,7 @@ Partial Public Class NoticeService
                         it.SubItems.Add("Återbetalning av " & Format(rs.Fields("Belopp1").Value, "##,##0") & " kr")
                         Avisering = False
                     End If
-                ElseIf rs.Fields("Konto1").Value <> bokf.HF And rs.Fields("Konto1").Value <> "" Then
+                ElseIf konto1Text <> bokf.HF And konto1Text <> "" Then
                     If rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 And Avisering Then
                         it.SubItems.Add("Avisering")
                     ElseIf Backad Then
@@ -137,10 +139,10 @@ Partial Public Class NoticeService
                         it.SubItems.Add("Återbetalning av " & Format(rs.Fields("Belopp1").Value, "##,##0") & " kr")
                         Avisering = False
                     End If
-                ElseIf rs.Fields("Konto1").Value = bokf.HF And rs.Fields("återbetald").Value = 1 Then
+                ElseIf konto1Text = bokf.HF And rs.Fields("återbetald").Value = 1 Then
                     it.SubItems.Add("Återbetalning av " & Format(rs.Fields("Belopp1").Value, "##,##0") & " kr")
                     Avisering = False
-                ElseIf rs.Fields("Konto2").Value = bokf.HF And rs.Fields("Konto1").Value = "" Then
+                ElseIf rs.Fields("Konto2").Value = bokf.HF And konto1Text = "" Then
                     it.SubItems.Add("Backad")
                     Backad = True
                     Avisering = False
@@ -231,6 +233,8 @@ Partial Public Class NoticeService
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State <> 0 Then rs.Close()
+            rs = Nothing
             MsgBox("Ett fel uppstod när avin skulle visas." & fcrLF & fcrLF & ex.Message, MsgBoxStyle.Critical, "Fel")
         End Try
 
