@@ -21,6 +21,7 @@ Partial Public Class NoticeService
 
         Dim myack As avirad = Nothing
         Dim hyresdelintäkt As Double
+        Dim ack As ADODB.Recordset = Nothing
 
         Try
             ' The global IJ account comes from the first row of Bokföringskonton. If the table is
@@ -40,7 +41,7 @@ Partial Public Class NoticeService
             Dim ackobj As New ArrayList
 
             mySQL = "SELECT * FROM Inrefond;"
-            Dim ack As New ADODB.Recordset
+            ack = New ADODB.Recordset
             ack.Open(mySQL, DbConnection, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
             For Each annonser As Notice In batch.avier
@@ -76,6 +77,8 @@ Partial Public Class NoticeService
 
                         If rs.EOF = False Then
                             myinrefond = rs.Fields("Värde").Value
+                        Else
+                            myinrefond = 0
                         End If
 
                         rs.Close()
@@ -97,6 +100,8 @@ Partial Public Class NoticeService
 
                             If rs.EOF = False Then
                                 summanoll = rs.Fields("SummaförVärde").Value
+                            Else
+                                summanoll = 0
                             End If
 
                             rs.Close()
@@ -122,7 +127,11 @@ Partial Public Class NoticeService
                                 ' with an allocation of 40000 gives 1000. Adding 0.5 before Fix
                                 ' rounds half up only for positive results, because Fix truncates
                                 ' toward zero.
-                                ack.Fields("Belopp").Value = Fix((myinrefond / summanoll) * annonser.hyresobjekt.Fastighet.Ägare.inrefondavsvärde + 0.5)
+                                If summanoll <> 0 Then
+                                    ack.Fields("Belopp").Value = Fix((myinrefond / summanoll) * annonser.hyresobjekt.Fastighet.Ägare.inrefondavsvärde + 0.5)
+                                Else
+                                    ack.Fields("Belopp").Value = 0
+                                End If
                             ElseIf annonser.hyresobjekt.Fastighet.Ägare.inrefondavstyp = 2 Then
                                 ack.Fields("Belopp").Value = annonser.hyresobjekt.Fastighet.Ägare.inrefondavsvärde
                             ElseIf annonser.hyresobjekt.Fastighet.Ägare.inrefondavstyp = 1 Then
@@ -168,7 +177,11 @@ Partial Public Class NoticeService
                 myackobjekt.Läsinrefond(DbConnection)
             Next
 
+            myreturn = True
+
         Catch ex As Exception
+            StängRecordset(rs)
+            StängRecordset(ack)
         End Try
 
         Return myreturn
@@ -239,7 +252,8 @@ Partial Public Class NoticeService
         Loop While filnamn = ""
 
         ' Any existing file with this name is overwritten, not appended to.
-        Dim myfile As StreamWriter = New StreamWriter(filnamn, False, System.Text.Encoding.UTF8)
+        Dim utfil As StreamWriter = New StreamWriter(filnamn, False, System.Text.Encoding.UTF8)
+        Dim myfile As TextWriter = utfil
 
         Dim delar() As String
         Dim countx As Integer = 0
@@ -253,9 +267,10 @@ Partial Public Class NoticeService
         myfile.WriteLine(vbTab & vbTab & "<VatRegNo/>")
         myfile.WriteLine(vbTab & "</Seller>")
         For Each myavi As Notice In mytempavibatch.avier
-            ' An error partway through a notice leaves the tags already written in the file and
+            ' An error partway through a notice leaves that notice out of the file and
             ' goes on with the next notice.
             Try
+                myfile = New StringWriter
 
                 myfile.WriteLine(vbTab & "<Invoice>")
 
@@ -270,24 +285,24 @@ Partial Public Class NoticeService
                     delar = myavi.avtal.Aviadress.Split(New String() {kopioradbrytning}, StringSplitOptions.None)
                     For Each mydel In delar
                         If countx = 0 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name1>" & mydel & "</Name1>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name1>" & System.Security.SecurityElement.Escape(mydel) & "</Name1>")
                         ElseIf countx = 1 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name2>" & mydel & "</Name2>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name2>" & System.Security.SecurityElement.Escape(mydel) & "</Name2>")
                         ElseIf countx = 2 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Address1>" & mydel & "</Address1>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Address1>" & System.Security.SecurityElement.Escape(mydel) & "</Address1>")
                         ElseIf countx = 3 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Address2>" & mydel & "</Address2>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Address2>" & System.Security.SecurityElement.Escape(mydel) & "</Address2>")
                         ElseIf countx = 4 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<ZipCode>" & mydel & "</ZipCode>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<ZipCode>" & System.Security.SecurityElement.Escape(mydel) & "</ZipCode>")
                         ElseIf countx = 5 Then
-                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<City>" & mydel & "</City>")
+                            myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<City>" & System.Security.SecurityElement.Escape(mydel) & "</City>")
                         End If
                         countx = countx + 1
                     Next
                 Else
                     ' Without a notice address, the tenant's name and the rental object's address
                     ' are used, with the extra text added to Address1 when present.
-                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name1>" & myavi.hyresgäst.Namn & "</Name1>")
+                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name1>" & System.Security.SecurityElement.Escape(myavi.hyresgäst.Namn) & "</Name1>")
                     myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Name2/>")
                     If myavi.hyresobjekt.extra <> "" Then
                         myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Address1>" & myavi.hyresobjekt.Adress.Adress & " " & myavi.hyresobjekt.extra & "</Address1>")
@@ -339,7 +354,7 @@ Partial Public Class NoticeService
                     myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Quantity>1</Quantity>")
                     myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<UnitMeasure></UnitMeasure>")
                     myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<Description>" & myrad.text & "</Description>")
-                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<UnitAmount>" & myrad.belopp & "</UnitAmount>")
+                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<UnitAmount>" & CStr(myrad.belopp).Replace(",", ".") & "</UnitAmount>")
                     If myrad.moms > 0 Then
                         myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<VATPct>" & CInt(myrad.momssats) & "</VATPct>")
                         ' Assigning the Double to a String uses the current culture, and replacing
@@ -360,7 +375,7 @@ Partial Public Class NoticeService
                     mysum = myrad.belopp + (myrad.belopp * (myrad.momssats / 100))
                     mysum = mysum.Replace(",", ".")
                     myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LineAmountInclVAT>" & mysum & "</LineAmountInclVAT>")
-                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LineAmountExclVAT>" & myrad.belopp & "</LineAmountExclVAT>")
+                    myfile.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LineAmountExclVAT>" & CStr(myrad.belopp).Replace(",", ".") & "</LineAmountExclVAT>")
                     myfile.WriteLine(vbTab & vbTab & vbTab & "</Line>")
                 Next
 
@@ -455,7 +470,7 @@ Partial Public Class NoticeService
                 mysum = myavi.belopp - themoms
                 mysum = mysum.Replace(",", ".")
                 myfile.WriteLine(vbTab & vbTab & "<TotalAmountExclVAT>" & mysum & "</TotalAmountExclVAT>")
-                myfile.WriteLine(vbTab & vbTab & "<TotalAmount>" & myavi.belopp & "</TotalAmount>")
+                myfile.WriteLine(vbTab & vbTab & "<TotalAmount>" & CStr(myavi.belopp).Replace(",", ".") & "</TotalAmount>")
 
                 ' Rounding is the negated gap, so 0.5 above is written as -0.5. TotalAmountInclVAT
                 ' already carries the +0.5.
@@ -468,12 +483,15 @@ Partial Public Class NoticeService
                 End If
 
                 myfile.WriteLine(vbTab & "</Invoice>")
+                utfil.Write(myfile.ToString)
 
 
             Catch ex As Exception
+                MsgBox("Avi " & myavi.nr & " kunde inte skrivas till xml-filen.")
             End Try
         Next
 
+        myfile = utfil
         myfile.WriteLine("</InvoiceList>")
 
         myfile.Close()
