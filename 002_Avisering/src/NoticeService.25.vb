@@ -30,13 +30,13 @@ Partial Public Class NoticeService
                 ' With the owner's own chart of accounts, the bokf argument is ignored and the
                 ' accounts are taken from the owner of the notice's property. This is decided per
                 ' notice, so one batch can post to several charts.
-                If progsetting.egenkontoplan Then
-                    avibokf = batchavi.hyresobjekt.Fastighet.Ägare.bokföringskonton
-                End If
                 ' The try wraps one whole notice. A failure partway leaves the rows already
                 ' updated for that notice in the table, and the loop goes on with the next notice
                 ' without any message.
                 Try
+                    If progsetting.egenkontoplan Then
+                        avibokf = batchavi.hyresobjekt.Fastighet.Ägare.bokföringskonton
+                    End If
                     rs.AddNew()
                     rs.Fields("Avinummer").Value = batchavi.nr
                     rs.Fields("Typ").Value = "AVI"
@@ -112,7 +112,7 @@ Partial Public Class NoticeService
                         rs.Update()
                     End If
                 Catch ex As Exception
-
+                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
                 End Try
             Next
         ElseIf Not avin Is Nothing Then
@@ -121,10 +121,10 @@ Partial Public Class NoticeService
             ' positive amount.
             Dim avibokf As BokfKto = bokf
             momssumma = 0
-            If progsetting.egenkontoplan Then
-                avibokf = avin.hyresobjekt.Fastighet.Ägare.bokföringskonton
-            End If
             Try
+                If progsetting.egenkontoplan Then
+                    avibokf = avin.hyresobjekt.Fastighet.Ägare.bokföringskonton
+                End If
                 rs.AddNew()
                 rs.Fields("Avinummer").Value = avin.nr
                 rs.Fields("Typ").Value = "AVI"
@@ -161,7 +161,7 @@ Partial Public Class NoticeService
                         rs.Fields("Aktivitet").Value = Hämtaaktivitet(avirad.konto)
                         rs.Fields("Motpart").Value = avin.hyresgäst.motpart
                         rs.Fields("Momskod").Value = 0
-                        rs.Fields("Belopp").Value = avirad.belopp * -1
+                        rs.Fields("Belopp").Value = avirad.belopp
                         rs.Fields("VerText").Value = avin.nr
                         rs.Fields("VerDatum").Value = avin.from
                         rs.Fields("SkapadAv").Value = 0
@@ -195,7 +195,8 @@ Partial Public Class NoticeService
                     rs.Update()
                 End If
             Catch ex As Exception
-
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                MsgBox("Fel uppstod när aviseringen skulle sparas." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
             End Try
 
         End If
@@ -257,10 +258,10 @@ Partial Public Class NoticeService
 
         For Each kr As konteringsrad In ktocoll
             Dim avibokf As BokfKto = bokf
-            If progsetting.egenkontoplan Then
-                avibokf = kr.avi.hyresobjekt.Fastighet.Ägare.bokföringskonton
-            End If
             Try
+                If progsetting.egenkontoplan Then
+                    avibokf = kr.avi.hyresobjekt.Fastighet.Ägare.bokföringskonton
+                End If
                 rs.AddNew()
                 rs.Fields("Avinummer").Value = kr.avi.nr
                 rs.Fields("Typ").Value = "INB"
@@ -295,6 +296,7 @@ Partial Public Class NoticeService
             Catch ex As Exception
                 ' The error is shown and the loop continues with the next row, so the rows before
                 ' it stay written.
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
                 MsgBox("Fel uppstod när reskontra skulle sparas." & br & br & ex.Message, MsgBoxStyle.Critical, "Fel")
             End Try
         Next
@@ -326,6 +328,8 @@ Partial Public Class NoticeService
 
             Dim datum As String = ""
             Dim br As String = vbNewLine
+            Dim ostream As System.IO.Stream = Nothing
+            Dim oFileStream As System.IO.FileStream = Nothing
 
             Try
                 Dim buffLength As Integer = 2048
@@ -333,8 +337,8 @@ Partial Public Class NoticeService
                 Dim buff(buffLength - 1) As Byte
 
 
-                Dim ostream As System.IO.Stream = ftp.GetRequestStream
-                Dim oFileStream As System.IO.FileStream = fi.OpenRead
+                ostream = ftp.GetRequestStream
+                oFileStream = fi.OpenRead
                 ' Read returns 0 at end of file, which ends the loop. Each pass writes only the
                 ' bytes actually read, so the last partial chunk is not padded.
                 Dim intent As Integer = oFileStream.Read(buff, 0, buffLength)
@@ -350,7 +354,8 @@ Partial Public Class NoticeService
 
                 statusOK = True
             Catch ex As System.Net.WebException
-
+                If oFileStream IsNot Nothing Then oFileStream.Dispose()
+                If ostream IsNot Nothing Then ostream.Dispose()
                 statusOK = False
                 out = ex.Message.ToString()
                 Return out
