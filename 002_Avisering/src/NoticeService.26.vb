@@ -50,6 +50,7 @@ Partial Public Class NoticeService
             For Each avibered As Notice In avicoll
                 If avibered.samaviseradmedavi Is Nothing Then
                     dblBelopp = avibered.belopp
+                    dblRest = 0
                     strSQL = "SELECT Rest FROM Avier WHERE [Avi-ID] = " & avibered.id & ";"
                     objRst = New ADODB.Recordset
                     objRst.Open(strSQL, myconn, 2, 3)
@@ -88,9 +89,9 @@ Partial Public Class NoticeService
                             avibered.fullbetald = "____-__-__"
                         End If
                         If IsDate(avibered.anståndsdatum) = True Then
-                            UtförSQLUttryck("INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, Sökväg, ÄgarID) VALUES (" & progsetting.boendeportal_användarnamn & ", " & avibered.id & ", '" & SqlText(avibered.nr) & "', '" & SqlText(avibered.period) & "', '" & SqlText(avibered.from) & "', '" & SqlText(avibered.tom) & "', " & dblBelopp & ", " & dblRest & ", '" & SqlText(avibered.anståndsdatum) & "', '" & SqlText(avibered.fullbetald) & "', '" & SqlText(avibered.ocr) & "', '" & SqlText(avibered.avimeddelande) & "', " & avibered.avtal.ID & ", '" & SqlText(strFil) & "', " & avibered.hyresobjekt.Fastighet.Ägare.ID & ")")
+                            UtförSQLUttryck("INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, Sökväg, ÄgarID) VALUES (" & progsetting.boendeportal_användarnamn & ", " & avibered.id & ", '" & SqlText(avibered.nr) & "', '" & SqlText(avibered.period) & "', '" & SqlText(avibered.from) & "', '" & SqlText(avibered.tom) & "', " & dblBelopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & dblRest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", '" & SqlText(avibered.anståndsdatum) & "', '" & SqlText(avibered.fullbetald) & "', '" & SqlText(avibered.ocr) & "', '" & SqlText(avibered.avimeddelande) & "', " & avibered.avtal.ID & ", '" & SqlText(strFil) & "', " & avibered.hyresobjekt.Fastighet.Ägare.ID & ")")
                         Else
-                            UtförSQLUttryck("INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, Sökväg, ÄgarID) VALUES (" & progsetting.boendeportal_användarnamn & ", " & avibered.id & ", '" & SqlText(avibered.nr) & "', '" & SqlText(avibered.period) & "', '" & SqlText(avibered.from) & "', '" & SqlText(avibered.tom) & "', " & dblBelopp & ", " & dblRest & ", '" & SqlText(avibered.ffdatum) & "', '" & SqlText(avibered.fullbetald) & "', '" & SqlText(avibered.ocr) & "', '" & SqlText(avibered.avimeddelande) & "', " & avibered.avtal.ID & ", '" & SqlText(strFil) & "', " & avibered.hyresobjekt.Fastighet.Ägare.ID & ")")
+                            UtförSQLUttryck("INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, Sökväg, ÄgarID) VALUES (" & progsetting.boendeportal_användarnamn & ", " & avibered.id & ", '" & SqlText(avibered.nr) & "', '" & SqlText(avibered.period) & "', '" & SqlText(avibered.from) & "', '" & SqlText(avibered.tom) & "', " & dblBelopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & dblRest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", '" & SqlText(avibered.ffdatum) & "', '" & SqlText(avibered.fullbetald) & "', '" & SqlText(avibered.ocr) & "', '" & SqlText(avibered.avimeddelande) & "', " & avibered.avtal.ID & ", '" & SqlText(strFil) & "', " & avibered.hyresobjekt.Fastighet.Ägare.ID & ")")
                         End If
                     End If
                 End If
@@ -128,10 +129,12 @@ Partial Public Class NoticeService
                     End If
                 End If
             Catch ex As Exception
+                MsgBox("Fel när filnamnet för avin skulle skapas.", MsgBoxStyle.Information, "Fel")
+                Exit Sub
             End Try
             strFilnamn = strFilnamn & ".pdf"
-            If strSökväg.Substring(strSökväg.Length - 1, 1) <> "\" Then strSökväg = strSökväg & "\"
             Try
+                If strSökväg.Substring(strSökväg.Length - 1, 1) <> "\" Then strSökväg = strSökväg & "\"
                 System.IO.File.Copy(avi.fil, strSökväg & strFilnamn, True)
                 MsgBox("Avin är nu kopierad till angiven sökväg." & strRadbrytning & strRadbrytning & strSökväg, MsgBoxStyle.Information, "Klart")
             Catch ex As Exception
@@ -139,6 +142,7 @@ Partial Public Class NoticeService
             End Try
         ElseIf (avicoll Is Nothing) = False Then
             Dim listanPåSökvägar As String = ""
+            Dim blnFel As Boolean = False
             For Each avi2 As Notice In avicoll
                 strSökväg = avi2.hyresobjekt.Fastighet.Ägare.calberiokatalog
                 If listanPåSökvägar.IndexOf(strSökväg) < 0 Then listanPåSökvägar = listanPåSökvägar & strSökväg & ";"
@@ -160,20 +164,24 @@ Partial Public Class NoticeService
                         End If
                     End If
                 Catch ex As Exception
+                    MsgBox("Fel när filnamnet för avin skulle skapas.", MsgBoxStyle.Information, "Fel")
+                    blnFel = True
+                    Continue For
                 End Try
                 strFilnamn = strFilnamn & ".pdf"
-                If strSökväg.Substring(strSökväg.Length - 1, 1) <> "\" Then strSökväg = strSökväg & "\"
                 Try
+                    If strSökväg.Substring(strSökväg.Length - 1, 1) <> "\" Then strSökväg = strSökväg & "\"
                     System.IO.File.Copy(avi2.fil, strSökväg & strFilnamn, True)
                 Catch ex As Exception
+                    blnFel = True
                     MsgBox("Fel när avin skulle kopieras till angiven sökväg." & strRadbrytning & strRadbrytning & strSökväg, MsgBoxStyle.Information, "Fel")
                 End Try
             Next
             Dim arrSökvägar() As String
             arrSökvägar = listanPåSökvägar.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
-            If arrSökvägar.Count > 1 Then
+            If blnFel = False AndAlso arrSökvägar.Count > 1 Then
                 MsgBox("Avierna är nu kopierade till angivna sökvägar.", MsgBoxStyle.Information, "Klart")
-            Else
+            ElseIf blnFel = False Then
                 MsgBox("Avierna är nu kopierade till angiven sökväg." & strRadbrytning & strRadbrytning & strSökväg, MsgBoxStyle.Information, "Klart")
             End If
         End If
