@@ -771,16 +771,11 @@ Partial Public Class NoticeService
 								End If
 
 								rs2("Text").Value = bk.PK_txt
-								' The sign is dropped. Month 1 is always credited to PK and later
-								' months are always debited. That matches a net debit in month 1
-								' and a net credit in later months, which is the case when the
-								' notice total is positive.
+								' A month with a net debit is credited to PK, and a month with a
+								' net credit is debited to PK.
 								If sumdebet < 0 Then
-									sumdebet = sumdebet * -1
-								End If
-								If månad = 1 Then
 									rs2("Debet").Value = 0
-									rs2("Kredit").Value = sumdebet
+									rs2("Kredit").Value = sumdebet * -1
 								Else
 									rs2("Debet").Value = sumdebet
 									rs2("Kredit").Value = 0
@@ -1402,6 +1397,9 @@ Partial Public Class NoticeService
 				End If
 
 			Catch ex As Exception
+				StängRecordset(rs)
+				StängRecordset(rs2)
+				StängRecordset(rs3)
 				' Only the current notice is rolled back.
 				If progsetting.SQL = False Then myconn.RollbackTrans()
 				errtext = errtext & "Avi " & tmpavi.nr & " gick EJ att spara i databasen." & crlf
@@ -1528,8 +1526,16 @@ Partial Public Class NoticeService
 								Exit Do
 							Catch ex As Exception
 								addagar = addagar + 1
+								If tmpavi.avtal.solrania.autogiro.betdag - addagar < 1 Then
+									nya = tmpavi.ffdatum
+									Exit Do
+								End If
 							End Try
 						Loop
+						If Not IsDate(nya) Then
+							rs.CancelUpdate()
+							Continue For
+						End If
 						rs("Typ").Value = "A"
 
 						Try
