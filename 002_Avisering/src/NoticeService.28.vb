@@ -145,14 +145,13 @@ Partial Public Class NoticeService
                                 Next
                             End If
                             objWriter.Write(betnr)
-                            ' Whole amounts get zeros to 10 digits plus two decimal zeros, e.g.
-                            ' 1500 becomes 000000150000. Values of 12 or more characters are
-                            ' written as they stand, without the 00.
+                            ' The amount is held in öre and padded with zeros to 12 digits, e.g.
+                            ' 1500 becomes 000000150000 and 1500,50 becomes 000000150050.
+                            medgift = CStr(CLng(Math.Round(CDec(medgift) * 100, MidpointRounding.AwayFromZero)))
                             If medgift.Length < 12 Then
-                                For i As Integer = 12 - medgift.Length - 2 To 1 Step -1
+                                For i As Integer = 12 - medgift.Length To 1 Step -1
                                     medgift = "0" & medgift
                                 Next
-                                medgift = medgift & "00"
                             End If
                             objWriter.Write(medgift)
                             objWriter.Write("82")
@@ -197,11 +196,11 @@ Partial Public Class NoticeService
                                 Next
                             End If
                             objWriter.Write(betnr)
+                            medgift = CStr(CLng(Math.Round(CDec(medgift) * 100, MidpointRounding.AwayFromZero)))
                             If medgift.Length < 12 Then
-                                For i As Integer = 12 - medgift.Length - 2 To 1 Step -1
+                                For i As Integer = 12 - medgift.Length To 1 Step -1
                                     medgift = "0" & medgift
                                 Next
-                                medgift = medgift & "00"
                             End If
                             objWriter.Write(medgift)
                             objWriter.Write(strBG)
@@ -283,11 +282,15 @@ Partial Public Class NoticeService
                                 End If
                                 objWriter.Write(betnr)
                                 objWriter.Write(rs.Fields("Dag").Value)
+                                objWriter.Write("0")
+                                objWriter.Write("   ")
+                                objWriter.Write(" ")
+                                objWriter.Write(betnr)
+                                medgift = CStr(CLng(Math.Round(CDec(medgift) * 100, MidpointRounding.AwayFromZero)))
                                 If medgift.Length < 12 Then
-                                    For i As Integer = 12 - medgift.Length - 2 To 1 Step -1
+                                    For i As Integer = 12 - medgift.Length To 1 Step -1
                                         medgift = "0" & medgift
                                     Next
-                                    medgift = medgift & "00"
                                 End If
                                 objWriter.Write(medgift)
                                 objWriter.Write("82")
@@ -325,11 +328,11 @@ Partial Public Class NoticeService
                                     Next
                                 End If
                                 objWriter.Write(betnr)
+                                medgift = CStr(CLng(Math.Round(CDec(medgift) * 100, MidpointRounding.AwayFromZero)))
                                 If medgift.Length < 12 Then
-                                    For i As Integer = 12 - medgift.Length - 2 To 1 Step -1
+                                    For i As Integer = 12 - medgift.Length To 1 Step -1
                                         medgift = "0" & medgift
                                     Next
-                                    medgift = medgift & "00"
                                 End If
                                 objWriter.Write(medgift)
                                 objWriter.Write(strBG)
@@ -370,6 +373,7 @@ Partial Public Class NoticeService
         Catch ex As Exception
             ' Any failure after the file opens ends here with False. Rows already removed stay
             ' removed.
+            objWriter.Close()
             MsgBox("Ett fel uppstod när fil för betalningsunderlag skulle skapas." & nyrad & nyrad & "Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
             SkapaAGfil = False
         End Try
