@@ -100,7 +100,7 @@ Partial Public Class NoticeService
                         ' Both queries already restrict to Typ 'M', so this is true for every row
                         ' that gets here.
                         If rs.Fields("Typ").Value = "M" Then
-                            amount = CStr(rs.Fields("Belopp").Value)
+                            amount = CStr(CLng(Math.Round(CDec(rs.Fields("Belopp").Value) * 100, MidpointRounding.AwayFromZero)))
                             ' The sign is dropped, so a negative amount is written as its absolute
                             ' value.
                             If CDbl(amount) < 0 Then amount = CStr(CDbl(amount) * -1)
@@ -129,16 +129,14 @@ Partial Public Class NoticeService
                             dueDate = CStr(rs.Fields("Dag").Value)
                             dueDate = dueDate.Replace("-", "")
                             writer.Write(dueDate)
-                            ' Pads to 10 characters and appends "00", treating the amount as whole
-                            ' units. For example, "1500" becomes "0000001500" plus "00" =
-                            ' "000000150000", and a 10-character amount gets only the "00".
+                            ' The amount is held in öre and padded to 12 characters. For example,
+                            ' 1500 becomes "000000150000" and 1500.50 becomes "000000150050".
                             If amount.Length < 12 Then
-                                pad = 12 - amount.Length - 2
+                                pad = 12 - amount.Length
                                 Do While pad <> 0
                                     amount = "0" & amount
                                     pad -= 1
                                 Loop
-                                amount &= "00"
                             End If
                             writer.Write(amount)
                             writer.Write("82")
@@ -204,7 +202,7 @@ Partial Public Class NoticeService
                                 writer.WriteLine("  ")
                             End If
                             If rs.Fields("Typ").Value = "M" Then
-                                amount = CStr(rs.Fields("Belopp").Value)
+                                amount = CStr(CLng(Math.Round(CDec(rs.Fields("Belopp").Value) * 100, MidpointRounding.AwayFromZero)))
                                 If CDbl(amount) < 0 Then amount = CStr(CDbl(amount) * -1)
                                 writer.Write("25")
                                 writer.Write(bankgiroNo)
@@ -225,12 +223,11 @@ Partial Public Class NoticeService
                                 dueDate = dueDate.Replace("-", "")
                                 writer.Write(dueDate)
                                 If amount.Length < 12 Then
-                                    pad = 12 - amount.Length - 2
+                                    pad = 12 - amount.Length
                                     Do While pad <> 0
                                         amount = "0" & amount
                                         pad -= 1
                                     Loop
-                                    amount &= "00"
                                 End If
                                 writer.Write(amount)
                                 writer.Write("82")
@@ -264,6 +261,9 @@ Partial Public Class NoticeService
             ' method returns False instead of throwing.
             MsgBox("Ett fel uppstod när fil för betalningsunderlag skulle skapas." & crlf & crlf & "Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
             success = False
+        Finally
+            If writer IsNot Nothing Then writer.Close()
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
         Return success
     End Function
