@@ -58,7 +58,7 @@ Partial Public Class NoticeService
                 '1. Den tidsperiod för vilken aktuell bruttohyra efterfrågas börjar eller slutar under ett avtal och inte mitt i ett avtal.
                 '  => plocka den beräknade hyran per månad som ska betalas (och justera hyran för en reducerad hyresperiod)
 
-                If rs.Fields("Fromdatum").Value > perioddatumfrom And rs.Fields("Fromdatum").Value < perioddatumtom And rs.Fields("Tomdatum").Value > perioddatumfrom And rs.Fields("Tomdatum").Value < perioddatumtom And rs.Fields("Tomdatum").Value <> "____-__-__" Then
+                If rs.Fields("Fromdatum").Value > perioddatumfrom And rs.Fields("Fromdatum").Value < perioddatumtom And rs.Fields("Tomdatum").Value > perioddatumfrom And rs.Fields("Tomdatum").Value <= perioddatumtom And rs.Fields("Tomdatum").Value <> "____-__-__" Then
                     ' The +1 counts both the first and the last day.
                     antaldagar = DateDiff(DateInterval.Day, CType(rs.Fields("Fromdatum").Value, Date), CType(rs.Fields("Tomdatum").Value, Date)) + 1
                     ' Belopp is divided by 12 for a monthly amount, then scaled by days covered
@@ -69,7 +69,7 @@ Partial Public Class NoticeService
                 ElseIf rs.Fields("Fromdatum").Value > perioddatumfrom And rs.Fields("Fromdatum").Value < perioddatumtom And (rs.Fields("Tomdatum").Value > perioddatumtom Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                     antaldagar = DateDiff(DateInterval.Day, CType(rs.Fields("Fromdatum").Value, Date), CType(perioddatumtom, Date)) + 1
                     månadsbelopp = rs.Fields("Belopp").Value / 12 * (antaldagar / Val(perioddatumtom.Substring(8, 2)))
-                ElseIf rs.Fields("Tomdatum").Value > perioddatumfrom And rs.Fields("Tomdatum").Value < perioddatumtom And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= perioddatumfrom Then
+                ElseIf rs.Fields("Tomdatum").Value > perioddatumfrom And rs.Fields("Tomdatum").Value <= perioddatumtom And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= perioddatumfrom Then
                     antaldagar = DateDiff(DateInterval.Day, CType(perioddatumfrom, Date), CType(rs.Fields("Tomdatum").Value, Date)) + 1
                     månadsbelopp = rs.Fields("Belopp").Value / 12 * (antaldagar / Val(perioddatumtom.Substring(8, 2)))
                 ElseIf (rs.Fields("Tomdatum").Value > perioddatumtom Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= perioddatumfrom Then
@@ -101,16 +101,17 @@ Partial Public Class NoticeService
             tilläggsetjänst.conn = DbConnection
             tilläggsetjänst.LäsKPI()
             tillägg = tilläggsetjänst.Räknauttillägg(avt.index, "")
+            ejberäknat = False
 
             ' The index supplement goes through the same four cases as the rent rows. The value
             ' from Räknauttillägg is divided by 12 like a yearly Belopp.
-            If avt.index.from > perioddatumfrom.ToString And avt.index.from < perioddatumtom.ToString And avt.index.tom > perioddatumfrom.ToString And avt.index.tom < perioddatumtom.ToString And avt.index.tom <> ("____-__-__") Then
+            If avt.index.from > perioddatumfrom.ToString And avt.index.from < perioddatumtom.ToString And avt.index.tom > perioddatumfrom.ToString And avt.index.tom <= perioddatumtom.ToString And avt.index.tom <> ("____-__-__") Then
                 antaldagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
             ElseIf avt.index.from > perioddatumfrom.ToString And avt.index.from < perioddatumtom.ToString And (avt.index.tom > perioddatumtom.ToString Or avt.index.tom = ("____-__-__")) Then
                 antaldagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(perioddatumtom)) + 1
                 månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
-            ElseIf avt.index.tom > perioddatumfrom.ToString And avt.index.tom < perioddatumtom.ToString And avt.index.tom <> ("____-__-__") And avt.index.from <= perioddatumfrom.ToString Then
+            ElseIf avt.index.tom > perioddatumfrom.ToString And avt.index.tom <= perioddatumtom.ToString And avt.index.tom <> ("____-__-__") And avt.index.from <= perioddatumfrom.ToString Then
                 antaldagar = DateDiff(DateInterval.Day, CDate(perioddatumfrom), CDate(avt.index.tom)) + 1
                 månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
             ElseIf (avt.index.tom > perioddatumtom.ToString Or avt.index.tom = ("____-__-__")) And avt.index.from <= perioddatumfrom.ToString Then
@@ -124,13 +125,13 @@ Partial Public Class NoticeService
                 If avt.kommandeindex IsNot Nothing Then
                     tillägg = tilläggsetjänst.Räknauttillägg(avt.kommandeindex, "")
 
-                    If avt.kommandeindex.from > perioddatumfrom.ToString And avt.kommandeindex.from < perioddatumtom.ToString And avt.kommandeindex.tom > perioddatumfrom.ToString And avt.kommandeindex.tom < perioddatumtom.ToString And avt.kommandeindex.tom <> "____-__-__" Then
+                    If avt.kommandeindex.from > perioddatumfrom.ToString And avt.kommandeindex.from < perioddatumtom.ToString And avt.kommandeindex.tom > perioddatumfrom.ToString And avt.kommandeindex.tom <= perioddatumtom.ToString And avt.kommandeindex.tom <> "____-__-__" Then
                         antaldagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                         månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
                     ElseIf avt.kommandeindex.from > perioddatumfrom.ToString And avt.kommandeindex.from < perioddatumtom.ToString And (avt.kommandeindex.tom > perioddatumtom.ToString Or avt.kommandeindex.tom = ("____-__-__")) Then
                         antaldagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(perioddatumtom)) + 1
                         månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
-                    ElseIf avt.kommandeindex.tom > perioddatumfrom.ToString And avt.kommandeindex.tom < perioddatumtom.ToString And avt.kommandeindex.tom <> ("____-__-__") And avt.kommandeindex.from <= perioddatumfrom.ToString Then
+                    ElseIf avt.kommandeindex.tom > perioddatumfrom.ToString And avt.kommandeindex.tom <= perioddatumtom.ToString And avt.kommandeindex.tom <> ("____-__-__") And avt.kommandeindex.from <= perioddatumfrom.ToString Then
                         antaldagar = DateDiff(DateInterval.Day, CDate(perioddatumfrom), CDate(avt.kommandeindex.tom)) + 1
                         månadsbelopp = tillägg / 12 * (antaldagar / Val(perioddatumtom.ToString.Substring(8, 2)))
                     ElseIf (avt.kommandeindex.tom > perioddatumtom.ToString Or avt.kommandeindex.tom = ("____-__-__")) And avt.kommandeindex.from <= perioddatumfrom.ToString Then
@@ -173,13 +174,13 @@ Partial Public Class NoticeService
                 ejberäknat = False
                 '1. Den tidsperiod för vilken aktuell bruttohyra efterfrågas börjar eller slutar under ett avtal och inte mitt i ett avtal.
                 '  => plocka den beräknade hyran per månad som ska betalas (och justera hyran för en reducerad hyresperiod)
-                If rs1.Fields("TillFrom").Value > perioddatumfrom And rs1.Fields("TillFrom").Value < perioddatumtom And rs1.Fields("TillTom").Value > perioddatumfrom And rs1.Fields("TillTom").Value < perioddatumtom And rs1.Fields("TillTom").Value <> "____-__-__" Then
+                If rs1.Fields("TillFrom").Value > perioddatumfrom And rs1.Fields("TillFrom").Value < perioddatumtom And rs1.Fields("TillTom").Value > perioddatumfrom And rs1.Fields("TillTom").Value <= perioddatumtom And rs1.Fields("TillTom").Value <> "____-__-__" Then
                     antaldagar = DateDiff(DateInterval.Day, CType(rs1.Fields("TillFrom").Value, Date), CType(rs1.Fields("TillTom").Value, Date)) + 1
                     tillägg = rs1.Fields("TillBelopp").Value / 12 * (antaldagar / Val(perioddatumtom.Substring(8, 2)))
                 ElseIf rs1.Fields("TillFrom").Value > perioddatumfrom And rs1.Fields("TillFrom").Value < perioddatumtom And (rs1.Fields("TillTom").Value > perioddatumtom Or rs1.Fields("TillTom").Value = "____-__-__") Then
                     antaldagar = DateDiff(DateInterval.Day, CType(rs1.Fields("TillFrom").Value, Date), CType(perioddatumtom, Date)) + 1
                     tillägg = rs1.Fields("TillBelopp").Value / 12 * (antaldagar / Val(perioddatumtom.Substring(8, 2)))
-                ElseIf rs1.Fields("TillTom").Value > perioddatumfrom And rs1.Fields("TillTom").Value < perioddatumtom And rs1.Fields("TillTom").Value <> "____-__-__" And rs1.Fields("TillFrom").Value <= perioddatumfrom Then
+                ElseIf rs1.Fields("TillTom").Value > perioddatumfrom And rs1.Fields("TillTom").Value <= perioddatumtom And rs1.Fields("TillTom").Value <> "____-__-__" And rs1.Fields("TillFrom").Value <= perioddatumfrom Then
                     antaldagar = DateDiff(DateInterval.Day, CType(perioddatumfrom, Date), CType(rs1.Fields("TillTom").Value, Date)) + 1
                     tillägg = rs1.Fields("TillBelopp").Value / 12 * (antaldagar / Val(perioddatumtom.Substring(8, 2)))
                 ElseIf (rs1.Fields("TillTom").Value > perioddatumtom Or rs1.Fields("TillTom").Value = "____-__-__") And rs1.Fields("TillFrom").Value <= perioddatumfrom Then

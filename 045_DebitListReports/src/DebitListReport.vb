@@ -1134,7 +1134,7 @@ Public Class DebitListReport
 
                 'Behandla Baraposter
 
-                If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
+                If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("Fromdatum").Value), CDate(MyRec.Fields("Tomdatum").Value)) + 1
                     ' Rent Belopp is divided by 12 here, not by avt.månader as in Detail_Format.
                     ' Example: 12000 / 12 * (10 / 31) gives about 322.58.
@@ -1142,7 +1142,7 @@ Public Class DebitListReport
                 ElseIf MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") Then 'Början utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("Fromdatum").Value), CDate(myslutdate)) + 1
                     daggrej = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
-                ElseIf MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Slut utanför
+                ElseIf MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Slut utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(MyRec.Fields("Tomdatum").Value)) + 1
                     daggrej = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                 ElseIf (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Hela inom
@@ -1166,13 +1166,13 @@ Public Class DebitListReport
             myclassindex.conn = Conn
             myclassindex.LäsKPI()
             ut = myclassindex.Räknauttillägg(avt.index, "")
-            If avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > mystartdate.ToString And avt.index.tom < myslutdate.ToString And avt.index.tom <> "____-__-__") Then ' hela innan
+            If avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > mystartdate.ToString And avt.index.tom <= myslutdate.ToString And avt.index.tom <> "____-__-__") Then ' hela innan
                 hyresdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
             ElseIf avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > myslutdate.ToString Or avt.index.tom = "____-__-__") Then 'börjar igenom
                 hyresdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(myslutdate)) + 1
                 daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
-            ElseIf avt.index.tom > mystartdate.ToString And avt.index.tom < myslutdate.ToString And avt.index.tom <> "____-__-__" And avt.index.from <= mystartdate.ToString Then 'slutar igenom
+            ElseIf avt.index.tom > mystartdate.ToString And avt.index.tom <= myslutdate.ToString And avt.index.tom <> "____-__-__" And avt.index.from <= mystartdate.ToString Then 'slutar igenom
                 hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(avt.index.tom)) + 1
                 daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
             ElseIf (avt.index.tom > myslutdate.ToString Or avt.index.tom = "____-__-__") And avt.index.from <= mystartdate.ToString Then 'pågår alltig
@@ -1185,13 +1185,13 @@ Public Class DebitListReport
                     hyrahela = True
                 Else
                     ut = myclassindex.Räknauttillägg(avt.kommandeindex, "")
-                    If avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom < myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__") Then
+                    If avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom <= myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__") Then
                         hyresdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                         daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                     ElseIf avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > myslutdate.ToString Or avt.kommandeindex.tom = "____-__-__") Then
                         hyresdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(myslutdate)) + 1
                         daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
-                    ElseIf avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom < myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= mystartdate.ToString Then
+                    ElseIf avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom <= myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= mystartdate.ToString Then
                         hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(avt.kommandeindex.tom)) + 1
                         daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                     ElseIf (avt.kommandeindex.tom > myslutdate.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= mystartdate.ToString Then
@@ -1231,7 +1231,7 @@ Public Class DebitListReport
                 ElseIf MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And (MyRec.Fields("TillTom").Value > myslutdate Or MyRec.Fields("TillTom").Value = "____-__-__") Then 'Början utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("TillFrom").Value), CDate(myslutdate)) + 1
                     ut = (MyRec.Fields("TillBelopp").Value / MyRec.Fields("period").Value) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
-                ElseIf MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value < myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" And MyRec.Fields("TillFrom").Value <= mystartdate Then 'Slut utanför
+                ElseIf MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value <= myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" And MyRec.Fields("TillFrom").Value <= mystartdate Then 'Slut utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(MyRec.Fields("TillTom").Value)) + 1
                     ut = (MyRec.Fields("TillBelopp").Value / MyRec.Fields("period").Value) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                 ElseIf (MyRec.Fields("TillTom").Value > myslutdate Or MyRec.Fields("TillTom").Value = "____-__-__") And MyRec.Fields("TillFrom").Value <= mystartdate Then 'Hela inom
@@ -1362,7 +1362,7 @@ Public Class DebitListReport
                                 raknvardet = 0
                                 hyrahela = False
                                 'Behandla Baraposter
-                                If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
+                                If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
                                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("Fromdatum").Value), CDate(MyRec.Fields("Tomdatum").Value)) + 1
                                     raknvardet = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                                 ElseIf MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") Then 'Början utanför
@@ -1413,7 +1413,7 @@ Public Class DebitListReport
                             Else
                                 avirad.månad = classdatum.GörOmDatum(from, 1) & " - " & classdatum.GörOmDatum(tom, 1)
                             End If
-                            If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
+                            If MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" Then 'hela utanför
                                 hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("Fromdatum").Value), CDate(MyRec.Fields("Tomdatum").Value)) + 1
                                 mybeloppöre = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                             ElseIf MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") Then 'Början utanför
@@ -1464,7 +1464,7 @@ Public Class DebitListReport
                             Dim ut As Double
                             myclassindex.conn = Conn
                             ut = myclassindex.Räknauttillägg(avt.index, "")
-                            If avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > mystartdate.ToString And avt.index.tom < myslutdate.ToString And avt.index.tom <> "____-__-__") Then ' hela innan
+                            If avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > mystartdate.ToString And avt.index.tom <= myslutdate.ToString And avt.index.tom <> "____-__-__") Then ' hela innan
                                 hyresdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                                 mybeloppöre = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                             ElseIf avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > myslutdate.ToString Or avt.index.tom = "____-__-__") Then 'börjar igenom
@@ -1481,13 +1481,13 @@ Public Class DebitListReport
                                     hyrahela = True
                                 Else
                                     ut = myclassindex.Räknauttillägg(avt.kommandeindex, "")
-                                    If avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom < myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__") Then
+                                    If avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom <= myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__") Then
                                         hyresdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                                         mybeloppöre = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                                     ElseIf avt.kommandeindex.from > mystartdate.ToString And avt.kommandeindex.from < myslutdate.ToString And (avt.kommandeindex.tom > myslutdate.ToString Or avt.kommandeindex.tom = "____-__-__") Then
                                         hyresdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(myslutdate)) + 1
                                         mybeloppöre = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
-                                    ElseIf avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom < myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= mystartdate.ToString Then
+                                    ElseIf avt.kommandeindex.tom > mystartdate.ToString And avt.kommandeindex.tom <= myslutdate.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= mystartdate.ToString Then
                                         hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(avt.kommandeindex.tom)) + 1
                                         mybeloppöre = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                                     ElseIf (avt.kommandeindex.tom > myslutdate.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= mystartdate.ToString Then
@@ -1547,7 +1547,7 @@ Public Class DebitListReport
                             ' höjdatum, its "MM-dd" part. Example: basdatum Y and a höjdatum in
                             ' month 04 on day 01 give "Y-04-01". That string is then compared as
                             ' yyyy-MM-dd text.
-                            If avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) > mystartdate.ToString And avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) < myslutdate.ToString And (avt.procuppr.tom > mystartdate.ToString And avt.procuppr.tom < myslutdate.ToString And avt.procuppr.tom <> "____-__-__") Then ' hela innan
+                            If avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) > mystartdate.ToString And avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) < myslutdate.ToString And (avt.procuppr.tom > mystartdate.ToString And avt.procuppr.tom <= myslutdate.ToString And avt.procuppr.tom <> "____-__-__") Then ' hela innan
                                 hyresdagar = DateDiff(DateInterval.Day, CDate(avt.procuppr.basdatum), CDate(avt.procuppr.tom)) + 1
                                 mybeloppöre = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
                             ElseIf avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) > mystartdate.ToString And avt.procuppr.basdatum & "-" & avt.procuppr.höjdatum.Substring(5, 5) < myslutdate.ToString And (avt.procuppr.tom > myslutdate.ToString Or avt.procuppr.tom = "____-__-__") Then 'börjar igenom
@@ -1661,7 +1661,7 @@ Public Class DebitListReport
                                 hittat = True
                                 raknvardet = 0
                                 hyrahela = False
-                                If MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value < myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" Then 'hela utanför
+                                If MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value <= myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" Then 'hela utanför
                                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("TillFrom").Value), CDate(MyRec.Fields("TillTom").Value)) + 1
                                     raknvardet = (MyRec.Fields("TillBelopp").Value / MyRec.Fields("period").Value) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                                 ElseIf MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And (MyRec.Fields("TillTom").Value > myslutdate Or MyRec.Fields("TillTom").Value = "____-__-__") Then 'Början utanför
@@ -1691,7 +1691,7 @@ Public Class DebitListReport
                         If hittat = False Then
                             raknvardet = 0
                             hyrahela = False
-                            If MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value < myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" Then 'hela utanför
+                            If MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And MyRec.Fields("TillTom").Value > mystartdate And MyRec.Fields("TillTom").Value <= myslutdate And MyRec.Fields("TillTom").Value <> "____-__-__" Then 'hela utanför
                                 hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("TillFrom").Value), CDate(MyRec.Fields("TillTom").Value)) + 1
                                 raknvardet = (MyRec.Fields("TillBelopp").Value / MyRec.Fields("period").Value) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                             ElseIf MyRec.Fields("TillFrom").Value > mystartdate And MyRec.Fields("TillFrom").Value < myslutdate And (MyRec.Fields("TillTom").Value > myslutdate Or MyRec.Fields("TillTom").Value = "____-__-__") Then 'Början utanför

@@ -164,7 +164,7 @@ Partial Module API
                                 ' inside it, or covers the whole of it. The comparisons are
                                 ' strict, so a row starting exactly on sen matches none of them
                                 ' and is treated as ended.
-                                If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
+                                If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value <= sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
                                     löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value) + 1
                                     ' A part-month charges the monthly share for the days covered,
                                     ' divided by the day number of sen. Example: Belopp 3000,
@@ -249,7 +249,7 @@ Partial Module API
                                 End If
                             End If
                             ts1 = ""
-                            If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
+                            If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value <= sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value) + 1
                                 mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
@@ -307,7 +307,7 @@ Partial Module API
                         fm = indexclass.Räknauttillägg(avt.index, sen)
 
                         'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
-                        If avt.index.from > psok.ToString And avt.index.from < sen.ToString And avt.index.tom > psok.ToString And avt.index.tom < sen.ToString And avt.index.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
+                        If avt.index.from > psok.ToString And avt.index.from < sen.ToString And avt.index.tom > psok.ToString And avt.index.tom <= sen.ToString And avt.index.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
                             löpdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                             mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                         ElseIf avt.index.from > psok.ToString And avt.index.from < sen.ToString And (avt.index.tom > sen.ToString Or avt.index.tom = "____-__-__") Then ' eller slutar aldrig?
@@ -326,7 +326,7 @@ Partial Module API
                                 fm = indexclass.Räknauttillägg(avt.kommandeindex, sen)
 
                                 'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
-                                If avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom < sen.ToString And avt.kommandeindex.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
+                                If avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom <= sen.ToString And avt.kommandeindex.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
                                     löpdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                                     mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ElseIf avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And (avt.kommandeindex.tom > sen.ToString Or avt.kommandeindex.tom = "____-__-__") Then ' eller slutar aldrig?
@@ -541,7 +541,7 @@ Partial Module API
                                 suppressa = True
                                 fm = 0
                                 slutat = False
-                                If rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__") Then
+                                If rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value <= sen And rs.Fields("TillTom").Value <> "____-__-__") Then
                                     löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, rs.Fields("TillTom").Value) + 1
                                     ' Supplements are divided by their own period field, not by
                                     ' avt.månader.
@@ -592,7 +592,7 @@ Partial Module API
                             ts1 = ""
                             aviges = New avisering.avirad
                             ' Detta är tillägget som skall skrivas ut.
-                            If rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__") Then
+                            If rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value <= sen And rs.Fields("TillTom").Value <> "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, rs.Fields("TillTom").Value) + 1
                                 fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
                                 ts1 = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
@@ -628,7 +628,7 @@ Partial Module API
                             If slutat = False Then
                                 ' The date note is rebuilt against the whole range from..tom. When
                                 ' none of these cases match, the note from the month window stays.
-                                If rs.Fields("TillFrom").Value > from And rs.Fields("TillFrom").Value < tom And (rs.Fields("TillTom").Value > from And rs.Fields("TillTom").Value < tom And rs.Fields("TillTom").Value <> "____-__-__") Then
+                                If rs.Fields("TillFrom").Value > from And rs.Fields("TillFrom").Value < tom And (rs.Fields("TillTom").Value > from And rs.Fields("TillTom").Value <= tom And rs.Fields("TillTom").Value <> "____-__-__") Then
                                     ts1 = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
                                 ElseIf rs.Fields("TillFrom").Value > from And rs.Fields("TillFrom").Value < tom And (rs.Fields("TillTom").Value > tom Or rs.Fields("TillTom").Value = "____-__-__") Then
                                     ts1 = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"

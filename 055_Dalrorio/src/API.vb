@@ -60,10 +60,10 @@ Partial Module API
             If Not excluded Then
                 tilläggexcluded = False
                 dagar = 0
-                ' Row starts and ends strictly inside the period, so only its own days count.
+                ' Row starts inside the period and ends inside it or on its last day, so only its own days count.
                 ' Example: 3000 every month (månader 1), row 03-11..03-20, period 03-01..03-31
                 ' gives 3000 × 10/31 ≈ 967.74.
-                If rs.Fields("Fromdatum").Value > dfrom And rs.Fields("Fromdatum").Value < dleto And (rs.Fields("Tomdatum").Value > dfrom And rs.Fields("Tomdatum").Value < dleto And rs.Fields("Tomdatum").Value <> "____-__-__") Then
+                If rs.Fields("Fromdatum").Value > dfrom And rs.Fields("Fromdatum").Value < dleto And (rs.Fields("Tomdatum").Value > dfrom And rs.Fields("Tomdatum").Value <= dleto And rs.Fields("Tomdatum").Value <> "____-__-__") Then
                     dagarxtot = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1
                     ' Substring(8, 2) reads the day from a yyyy-MM-dd string, so the divisor is
                     ' the day number of the period's last date.
@@ -96,7 +96,7 @@ Partial Module API
             ' KPI values are loaded before Räknauttillägg uses them.
             cyvovel.LäsKPI()
             är = cyvovel.Räknauttillägg(avt.index, "")
-            If avt.index.from > dfrom.ToString() And avt.index.from < dleto.ToString() And (avt.index.tom > dfrom.ToString() And avt.index.tom < dleto.ToString() And avt.index.tom <> "____-__-__") Then
+            If avt.index.from > dfrom.ToString() And avt.index.from < dleto.ToString() And (avt.index.tom > dfrom.ToString() And avt.index.tom <= dleto.ToString() And avt.index.tom <> "____-__-__") Then
                 dagarxtot = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 dagar = ((är / avt.månader) * (dagarxtot / Val(dleto.ToString().Substring(8, 2))))
             ElseIf avt.index.from > dfrom.ToString() And avt.index.from < dleto.ToString() And (avt.index.tom > dleto.ToString() Or avt.index.tom = "____-__-__") Then
@@ -113,7 +113,7 @@ Partial Module API
                 tilläggexcluded = False
                 If Not avt.kommandeindex Is Nothing Then
                     är = cyvovel.Räknauttillägg(avt.kommandeindex, "")
-                    If avt.kommandeindex.from > dfrom.ToString() And avt.kommandeindex.from < dleto.ToString() And (avt.kommandeindex.tom > dfrom.ToString() And avt.kommandeindex.tom < dleto.ToString() And avt.kommandeindex.tom <> "____-__-__") Then
+                    If avt.kommandeindex.from > dfrom.ToString() And avt.kommandeindex.from < dleto.ToString() And (avt.kommandeindex.tom > dfrom.ToString() And avt.kommandeindex.tom <= dleto.ToString() And avt.kommandeindex.tom <> "____-__-__") Then
                         dagarxtot = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                         dagar = ((är / avt.månader) * (dagarxtot / Val(dleto.ToString().Substring(8, 2))))
                     ElseIf avt.kommandeindex.from > dfrom.ToString() And avt.kommandeindex.from < dleto.ToString() And (avt.kommandeindex.tom > dleto.ToString() Or avt.kommandeindex.tom = "____-__-__") Then
@@ -138,7 +138,7 @@ Partial Module API
             Dim cyvovel As New cyvovel.Class1
             cyvovel.conn = DalrorioMDI.connobj
             är = cyvovel.Räknautprocenttillägg(avt, Now.ToShortDateString)
-            If avt.From > dfrom.ToString() And avt.From < dleto.ToString() And (avt.Tom > dfrom.ToString() And avt.Tom < dleto.ToString() And avt.Tom <> "____-__-__") Then
+            If avt.From > dfrom.ToString() And avt.From < dleto.ToString() And (avt.Tom > dfrom.ToString() And avt.Tom <= dleto.ToString() And avt.Tom <> "____-__-__") Then
                 dagarxtot = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
                 dagar = ((är / avt.månader) * (dagarxtot / Val(dleto.ToString().Substring(8, 2))))
             ElseIf avt.From > dfrom.ToString() And avt.From < dleto.ToString() And (avt.Tom > dleto.ToString() Or avt.Tom = "____-__-__") Then
@@ -177,7 +177,7 @@ Partial Module API
                 tilläggexcluded = False
                 ' Same four overlap cases as for rent. Here each amount is divided by the
                 ' surcharge's own period in place of avt.månader.
-                If rstillägg.Fields("TillFrom").Value > dfrom And rstillägg.Fields("TillFrom").Value < dleto And (rstillägg.Fields("TillTom").Value > dfrom And rstillägg.Fields("TillTom").Value < dleto And rstillägg.Fields("TillTom").Value <> "____-__-__") Then
+                If rstillägg.Fields("TillFrom").Value > dfrom And rstillägg.Fields("TillFrom").Value < dleto And (rstillägg.Fields("TillTom").Value > dfrom And rstillägg.Fields("TillTom").Value <= dleto And rstillägg.Fields("TillTom").Value <> "____-__-__") Then
                     dagarxtot = DateDiff(DateInterval.Day, CDate(rstillägg.Fields("TillFrom").Value), CDate(rstillägg.Fields("TillTom").Value)) + 1
                     är = ((rstillägg.Fields("TillBelopp").Value / rstillägg.Fields("period").Value) * (dagarxtot / Val(dleto.Substring(8, 2))))
                 ElseIf (rstillägg.Fields("TillFrom").Value > dfrom And rstillägg.Fields("TillFrom").Value < dleto) And (rstillägg.Fields("TillTom").Value > dleto Or rstillägg.Fields("TillTom").Value = "____-__-__") Then

@@ -46,7 +46,7 @@ Partial Public Class Avisera
                 fårbrytas = False
                 belopp = 0
                 'hyresmånaden i sin helhet
-                If rs.Fields("Fromdatum").Value > fromStr And rs.Fields("Fromdatum").Value < tomStr And rs.Fields("Tomdatum").Value > fromStr And rs.Fields("Tomdatum").Value < tomStr And rs.Fields("Tomdatum").Value <> "____-__-__" Then
+                If rs.Fields("Fromdatum").Value > fromStr And rs.Fields("Fromdatum").Value < tomStr And rs.Fields("Tomdatum").Value > fromStr And rs.Fields("Tomdatum").Value <= tomStr And rs.Fields("Tomdatum").Value <> "____-__-__" Then
                     ' The +1 makes the day count inclusive, so a row from the 10th to the 19th
                     ' counts 10 days.
                     dagarinom = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1
@@ -90,7 +90,7 @@ Partial Public Class Avisera
             index_utfall = [class].Räknauttillägg(avt.index, "")
 
             'hyresmånaden i sin helhet
-            If avt.index.from > fromStr.ToString And avt.index.from < tomStr.ToString And avt.index.tom > fromStr.ToString And avt.index.tom < tomStr.ToString And avt.index.tom <> "____-__-__" Then
+            If avt.index.from > fromStr.ToString And avt.index.from < tomStr.ToString And avt.index.tom > fromStr.ToString And avt.index.tom <= tomStr.ToString And avt.index.tom <> "____-__-__" Then
                 dagarinom = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
@@ -113,7 +113,7 @@ Partial Public Class Avisera
                 fårbrytas = False
                 If Not avt.kommandeindex Is Nothing Then
                     index_utfall = [class].Räknauttillägg(avt.kommandeindex, "")
-                    If (avt.kommandeindex.from > fromStr.ToString And avt.kommandeindex.from < tomStr.ToString And avt.kommandeindex.tom > fromStr.ToString And avt.kommandeindex.tom < tomStr.ToString And avt.kommandeindex.tom <> "____-__-__") Then
+                    If (avt.kommandeindex.from > fromStr.ToString And avt.kommandeindex.from < tomStr.ToString And avt.kommandeindex.tom > fromStr.ToString And avt.kommandeindex.tom <= tomStr.ToString And avt.kommandeindex.tom <> "____-__-__") Then
                         dagarinom = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
@@ -152,7 +152,7 @@ Partial Public Class Avisera
             index_utfall = clprocuppr.Räknautprocenttillägg(avt, tomStr)
 
             'hyresmånaden i sin helhet
-            If avt.From > fromStr.ToString And avt.From < tomStr.ToString And avt.Tom > fromStr.ToString And avt.Tom < tomStr.ToString And avt.Tom <> "____-__-__" Then
+            If avt.From > fromStr.ToString And avt.From < tomStr.ToString And avt.Tom > fromStr.ToString And avt.Tom <= tomStr.ToString And avt.Tom <> "____-__-__" Then
                 dagarinom = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
                 dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 
@@ -194,7 +194,7 @@ Partial Public Class Avisera
             If historisk = False Then
                 dbelopp = 0
                 fårbrytas = False
-                If rsT.Fields("TillFrom").Value > fromStr And rsT.Fields("TillFrom").Value < tomStr And rsT.Fields("TillTom").Value > fromStr And rsT.Fields("TillTom").Value < tomStr And rsT.Fields("TillTom").Value <> "____-__-__" Then
+                If rsT.Fields("TillFrom").Value > fromStr And rsT.Fields("TillFrom").Value < tomStr And rsT.Fields("TillTom").Value > fromStr And rsT.Fields("TillTom").Value <= tomStr And rsT.Fields("TillTom").Value <> "____-__-__" Then
                     dagarinom = DateDiff(DateInterval.Day, CDate(rsT.Fields("TillFrom").Value), CDate(rsT.Fields("TillTom").Value)) + 1
                     ' Supplements are divided by their own period field rather than the contract's
                     ' månader. A period of 0 or null in the row would fail here.
@@ -288,7 +288,7 @@ Partial Public Class Avisera
                             ' index call above passes an empty string.
                             index_utfall = clindex.Räknauttillägg(t.index, tom)
                             'hyresmånaden i sin helhet
-                            If t.index.from > fromStr.ToString And t.index.from < tomStr.ToString And t.index.tom > fromStr.ToString And t.index.tom < tomStr.ToString And t.index.tom <> "____-__-__" Then
+                            If t.index.from > fromStr.ToString And t.index.from < tomStr.ToString And t.index.tom > fromStr.ToString And t.index.tom <= tomStr.ToString And t.index.tom <> "____-__-__" Then
                                 dagarinom = DateDiff(DateInterval.Day, CDate(t.index.from), CDate(t.index.tom)) + 1
                                 ' The supplement's index increase is divided by the contract's
                                 ' månader, not by the supplement's period.
@@ -310,7 +310,7 @@ Partial Public Class Avisera
                                 fårbrytas = False
                                 If Not t.kommandeindex Is Nothing Then
                                     index_utfall = clindex.Räknauttillägg(t.kommandeindex, tom)
-                                    If (t.kommandeindex.from > fromStr.ToString And t.kommandeindex.from < tomStr.ToString And t.kommandeindex.tom > fromStr.ToString And t.kommandeindex.tom < tomStr.ToString And t.kommandeindex.tom <> "____-__-__") Then
+                                    If (t.kommandeindex.from > fromStr.ToString And t.kommandeindex.from < tomStr.ToString And t.kommandeindex.tom > fromStr.ToString And t.kommandeindex.tom <= tomStr.ToString And t.kommandeindex.tom <> "____-__-__") Then
                                         dagarinom = DateDiff(DateInterval.Day, CDate(t.kommandeindex.from), CDate(t.kommandeindex.tom)) + 1
                                         dbelopp = (index_utfall / avt.månader) * (dagarinom / Val(tomStr.ToString.Substring(8, 2)))
 

@@ -174,6 +174,25 @@ Public Class AviseraMdiTests
         Next
     End Sub
 
+    ' A rent-free period that is not free is billed by the other months: a rent row that starts in it and ends on
+    ' its last day is part of that bill.
+    <Fact>
+    Public Sub Ej_gratis_hyresfri_period_tar_med_raden_som_slutar_sista_dagen()
+        Starta()
+        Dim år As Integer = Januari.Year
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 12000, "Fromdatum", år & "-03-10", "Tomdatum", år & "-03-31", "Textpåavi", "Parkering")
+        StartHelper.NyRad("Hyresfritt", "", "Avtals-ID", avt1, "Period", "Mars", "Återkommande", 0, "Gratis", 0, "From", år & "-03-01", "Tom", år & "-03-31")
+        Omstart()
+        Dim belopp As New List(Of String)
+        Avisering(Januari, Sub(f)
+                               For Each i As ListViewItem In CType(StartHelper.Medlem(f, "ListView1"), ListView).Items
+                                   belopp.Add(i.SubItems(3).Text)
+                               Next
+                           End Sub)
+        ' March's 8000 + 12000 / 12 * 22 / 31 = 8710, spread over the other 11 months: 8000 + 792 (rounded).
+        Assert.Contains("8792,00", belopp)
+    End Sub
+
     ' After a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
     ' through frmEpostavisering in the SMTP sink of the settings.
     <Fact>
