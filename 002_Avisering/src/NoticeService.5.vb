@@ -87,14 +87,16 @@ Partial Public Class NoticeService
                     End If
                 End If
                 ' The VAT account is MOI when it is set, otherwise MO.
-                If bokf.MOI <> "" Then
-                    'Det finns ett konto för inbetalning av momsposten
-                    If rs.Fields("Konto2").Value = bokf.MOI Then
-                        momssum += rs.Fields("Belopp2").Value
-                    End If
-                Else
-                    If rs.Fields("Konto2").Value = bokf.MO Then
-                        momssum += rs.Fields("Belopp2").Value
+                If Not rs.Fields("Konto2").Value Is DBNull.Value Then
+                    If bokf.MOI <> "" Then
+                        'Det finns ett konto för inbetalning av momsposten
+                        If rs.Fields("Konto2").Value = bokf.MOI Then
+                            momssum += rs.Fields("Belopp2").Value
+                        End If
+                    Else
+                        If rs.Fields("Konto2").Value = bokf.MO Then
+                            momssum += rs.Fields("Belopp2").Value
+                        End If
                     End If
                 End If
 
@@ -303,7 +305,7 @@ Partial Public Class NoticeService
                 kredbet.avibelopp = avin.belopp
                 kredbet.avirest = arest
 
-                kredbet.betalt = kredfrm.MaxBox4.Text
+                kredbet.betalt = kred.moms
                 kredbet.avinr = avin.nr
                 kredbet.curravi = avin
                 kredbet.hyg = avin.hyresgäst
@@ -395,7 +397,7 @@ Partial Public Class NoticeService
                         rs.AddNew()
                         rs.Fields("Avi-ID").Value = kred.avi.id
                         rs.Fields("Datum").Value = kred.datum
-                        rs.Fields("Belopp1").Value = kredfrm.MaxBox4.Text
+                        rs.Fields("Belopp1").Value = kred.moms
                         rs.Fields("Konto1").Value = bokf.MO
                         rs.Fields("Kst1").Value = ""
                         If progsetting.kst Then
@@ -410,7 +412,7 @@ Partial Public Class NoticeService
                             End If
                         End If
                         rs.Fields("Kostb1").Value = kred.avi.hyresobjekt.Fastighet.Ägare.Kostb
-                        rs.Fields("Belopp2").Value = kredfrm.MaxBox4.Text
+                        rs.Fields("Belopp2").Value = kred.moms
                         rs.Fields("Konto2").Value = bokf.HF
                         rs.Fields("Kst2").Value = ""
                         If progsetting.kst Then
@@ -433,7 +435,7 @@ Partial Public Class NoticeService
                         End If
                         rs.Fields("betalning").Value = 0
                         rs.Fields("kreditering").Value = 1
-                        rs.Fields("sapåverkan").Value = kredfrm.MaxBox4.Text
+                        rs.Fields("sapåverkan").Value = kred.moms
                         rs.Fields("Notering").Value = kred.notering.Trim
                         rs.Fields("Journal").Value = 0
                         rs.Fields("Journalfil").Value = ""
