@@ -34,6 +34,7 @@ Partial Public Class NoticeService
         Dim bokf As cl_skapa.BokfKto
         Dim i As Integer = 0
         Dim Skomplettering As DialogResult = DialogResult.No
+        Dim transStartad As Boolean = False
 
         'bestäm vilket bokföringskontoobjekt som ska användas vid backningstransaktionen
         If progsetting.AJIJval <= 1 Then
@@ -74,6 +75,7 @@ Partial Public Class NoticeService
             ' rows and the notice's Fullbetald, and is parsed again for the AJ1 period.
             b.datum = frmbacka.Backadatum.Value.ToShortDateString.ToString
             b.notering = CType(frmbacka.MaxBox1, System.Windows.Forms.TextBox).Text.Trim
+            frmbacka.Dispose()
 
             'kontrollera om avin har samaviserade avier och om denne ska backas med
             If avin.harsamaviseradavier And progsetting.stegversion > 1 Then
@@ -313,7 +315,9 @@ Partial Public Class NoticeService
                                             If Not rs2.EOF Then
                                                 Try
                                                     rs2.Fields("Aviserafrom").Value = CDate(rs2.Fields("Aviserafrom").Value).AddMonths(-1 * avin.avtal.Avisätt.Månader)
-                                                    avin.avtal.Aviserafrom = rs2.Fields("Aviserafrom").Value
+                                                    If tid = avin.avtal.ID Then
+                                                        avin.avtal.Aviserafrom = rs2.Fields("Aviserafrom").Value
+                                                    End If
                                                     rs2.Update()
                                                 Catch ex As Exception
                                                 End Try
@@ -365,6 +369,7 @@ Partial Public Class NoticeService
                     ' off. With it on, each Update is stored at once and an error leaves earlier
                     ' writes in place.
                     DbConnection.BeginTrans()
+                    transStartad = True
                 End If
 
                 For Each avix As Notice In AVIcoll 'likformade, men förekommer flera ggr. med originalavi och dess samaviserade avier.
@@ -976,7 +981,7 @@ Partial Public Class NoticeService
                 ' True is returned only here, after the loop and the counter update have finished.
                 Return True
             Catch ex As Exception
-                If progsetting.SQL = False Then
+                If progsetting.SQL = False AndAlso transStartad Then
                     ' Rollback happens only when the SQL setting is off, and only undoes writes
                     ' made after BeginTrans. The AJ table clearing and the autogiro deletion above
                     ' are not undone.
@@ -987,7 +992,7 @@ Partial Public Class NoticeService
             End Try
 
         Else
-
+            frmbacka.Dispose()
         End If
 
 
