@@ -183,9 +183,9 @@ Partial Public Class NoticeService
                     Betkontrol.periodvisare = False
                     Betkontrol.långperiod = avi.period & ", " & CDate(avi.tom).Year.ToString
                     Betkontrol.avibelopp = avi.belopp
-                    ' avi.rest is the in-memory value from before the refund, not the Rest just
-                    ' written.
-                    Betkontrol.avirest = avi.rest
+                    ' avi.rest is the in-memory value from before the refund, so the refunded
+                    ' amount is added to match the Rest just written.
+                    Betkontrol.avirest = avi.rest + åbelopp
                     Betkontrol.betalt = åbelopp
                     Betkontrol.avinr = avi.nr
                     Betkontrol.curravi = avi
@@ -209,9 +209,17 @@ Partial Public Class NoticeService
                 Radset = New ADODB.Recordset
                 Radset.Open(sqlsats, DbConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 While Radset.EOF = False
+                    If Radset("ångrad").Value = 1 Then
+                        MsgBox("Ni har redan ångrat den senaste betalningen för denna avi." & nl & "Ångra betalning går bara att utföra en gång.", MsgBoxStyle.Exclamation, "Ångra betalning")
+                        Radset.Close()
+                        Return Nothing
+                    End If
+                    Radset.MoveNext()
+                End While
+                If Radset.BOF = False Then Radset.MoveFirst()
+                While Radset.EOF = False
                     ' A row already flagged ångrad stops the whole undo with a message, and
-                    ' Nothing is returned. Changes already saved for an earlier row in the same
-                    ' loop stay saved.
+                    ' Nothing is returned. All rows are checked above before any is changed.
                     If Radset("ångrad").Value = 1 Then
                         MsgBox("Ni har redan ångrat den senaste betalningen för denna avi." & nl & "Ångra betalning går bara att utföra en gång.", MsgBoxStyle.Exclamation, "Ångra betalning")
                         Radset.Close()
@@ -312,6 +320,8 @@ Partial Public Class NoticeService
 
                     seqRad.Update()
                 End If
+                seqRad.Close()
+                seqRad = Nothing
                 Return nycoll
             Catch ex As Exception
                 ' Meddtext names the step last started. If the failure comes before it is set,
