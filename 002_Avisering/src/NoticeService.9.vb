@@ -196,7 +196,13 @@ Partial Public Class NoticeService
                             rstaviupdate.Update()
                             rstaviupdate.Close()
                         Catch ex As Exception
+                            If Not rstaviupdate Is Nothing AndAlso rstaviupdate.State <> ObjectStateEnum.adStateClosed Then
+                                If rstaviupdate.EditMode <> EditModeEnum.adEditNone Then rstaviupdate.CancelUpdate()
+                                rstaviupdate.Close()
+                            End If
                             If Not progsetting.SQL Then DbConnection.RollbackTrans()
+                            rstemp.Close()
+                            frmkv.Dispose()
                             Return False
                         End Try
                         If Not progsetting.SQL Then DbConnection.CommitTrans()
@@ -207,8 +213,10 @@ Partial Public Class NoticeService
             rstemp.Close()
             rstemp = Nothing
 
+            frmkv.Dispose()
             Return True
         Else
+            frmkv.Dispose()
             Return False
         End If
 
@@ -282,10 +290,11 @@ Partial Public Class NoticeService
                         avid = lvi.Tag
                         belopp = lvi.SubItems(2).Text.Substring(0, lvi.SubItems(2).Text.Length - 3) ' - 3 för kr-strängen
 
-                        ' There is no transaction here. On an exception the IDs gathered so far
-                        ' are returned, the rows already written stay, and the deposit's Belopp
-                        ' keeps its old value because the write-back after the loop is never
-                        ' reached.
+                        ' Each checked notice gets its own transaction, and only when
+                        ' progsetting.SQL is off. On an exception that notice is rolled back,
+                        ' the error is shown and the loop stops; the deposit's Belopp is then
+                        ' written down by the notices already booked.
+                        If Not progsetting.SQL Then DbConnection.BeginTrans()
                         Try
                             '2014 - Tidigare Ägares kostnadskonton tycks styra innehavet. INgen egenkontoplan ska användas!
                             strsql = "SELECT * FROM Avirader;"
@@ -343,7 +352,6 @@ Partial Public Class NoticeService
 
 
                             'beloppet minskas av avin
-                            kvarbelopp = kvarbelopp - belopp
                             strsql = "SELECT * FROM Avier WHERE [Avi-ID] = " & avid & ";"
                             rstaviupdate = New ADODB.Recordset
                             rstaviupdate.Open(strsql, DbConnection, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -427,10 +435,18 @@ Partial Public Class NoticeService
                             rstaviupdate = Nothing 'aviuppdatering
 
                             aviidcoll.Add(depraddid)
+                            kvarbelopp = kvarbelopp - belopp
                         Catch ex As Exception
-                            Return aviidcoll
+                            If Not rstaviupdate Is Nothing AndAlso rstaviupdate.State <> ObjectStateEnum.adStateClosed Then
+                                If rstaviupdate.EditMode <> EditModeEnum.adEditNone Then rstaviupdate.CancelUpdate()
+                                rstaviupdate.Close()
+                            End If
+                            If Not progsetting.SQL Then DbConnection.RollbackTrans()
+                            MsgBox(ex.Message, MsgBoxStyle.Critical, "Kvitta deposition")
+                            Exit For
 
                         End Try
+                        If Not progsetting.SQL Then DbConnection.CommitTrans()
                     End If
 
                 Next
@@ -443,10 +459,12 @@ Partial Public Class NoticeService
                 rstemp = Nothing 'deposition
                 Return aviidcoll
             Else
+                rstemp.Close()
                 Return aviidcoll
             End If
         Else
             'Else ska aldrig hamna här. rad måste finnas ...
+            rstemp.Close()
         End If
 
     End Function
