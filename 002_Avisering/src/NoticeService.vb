@@ -20,7 +20,7 @@ Partial Public Class NoticeService
         ' Run must come before printing, because the label document has no pages until the report
         ' has run.
         myletter.Run()
-        GrapeCity.ActiveReports.PrintExtension.Print(myletter.Document, True, False)
+        Return GrapeCity.ActiveReports.PrintExtension.Print(myletter.Document, True, False)
     End Function
     ''' <summary>
     ''' OK returns the amount and sets tamed. Retry does the same and also sets skrivdirekt. Any
@@ -333,7 +333,7 @@ Partial Public Class NoticeService
                 If valdatum = True And Betaldatumvalt.ToShortDateString <> "1900-01-01" Then
                     depositionsrs.Fields("återbetaldnär").Value = Betaldatumvalt.ToShortDateString
                     återbetald = True
-                Else
+                ElseIf valdatum = True Then
                     depositionsrs.Fields("återbetaldnär").Value = "    -  -"
                 End If
 
@@ -342,14 +342,18 @@ Partial Public Class NoticeService
                 kvitta = True
             ElseIf answer = DialogResult.Abort Then 'borttagen
                 borttagen = True
+                depositionsrs.Close()
                 Return False
 
             Else
+                depositionsrs.Close()
                 Return False
             End If
+            depositionsrs.Close()
             Return True
         Else
             ' A missing row shows an error and returns False without opening the form.
+            depositionsrs.Close()
             MsgBox("Hittar inte depositionen i databasen.", MsgBoxStyle.Critical, "Deposition")
             Return False
         End If
