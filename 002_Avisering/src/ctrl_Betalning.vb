@@ -352,9 +352,9 @@ Public Class ctrl_Betalning
             ' raised.
             BELOPP.Focus()
             FULLBET.Checked = False
-            ' BELOPP starts out holding avirest from that property's setter. The conversion to
-            ' Double throws if the text is not numeric.
-            betalt = BELOPP.Text
+            ' BELOPP starts out holding avirest from that property's setter. Text that is not
+            ' numeric counts as 0 paid.
+            If IsNumeric(BELOPP.Text) Then betalt = BELOPP.Text Else betalt = 0
             RaiseEvent GodkännClick(Me)
         Else
             BELOPP.Enabled = False
@@ -385,9 +385,10 @@ Public Class ctrl_Betalning
         If curravi.inkasso = 1 Then
             Dim msrep As MsgBoxResult = MsgBox("Skall markeringen om inkasso tas bort?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Inkasso")
             If msrep = MsgBoxResult.Yes Then
-                ' Only the object in memory changes here, with no Save, unlike PictureBox3_Click.
+                ' Saved through connobj, as in PictureBox3_Click.
                 curravi.inkasso = 0
-                Button1.Visible = False
+                curravi.Save(connobj)
+                PictureBox3.Visible = False
             End If
         End If
         ' Raised whatever the answer, and also when the notice has no collection flag.
