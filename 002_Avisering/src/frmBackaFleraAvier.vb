@@ -58,7 +58,7 @@ Public Class frmBackaFleraAvier
         If e.NewValue = CheckState.Checked Then
             Me.Button1.Enabled = True
         Else
-            If Me.ListView1.CheckedItems.Count > 0 Then
+            If Me.ListView1.CheckedItems.Count > 1 Then
                 Me.Button1.Enabled = True
             End If
         End If
@@ -758,7 +758,7 @@ Public Class frmBackaFleraAvier
                         Else
                             If Me.progsetting.CurrentUser Is Nothing Then
                                 Connection.Execute("INSERT INTO Inrefond ([Avtals-ID], [Avi-ID], [Hyresobjekt-ID], Datum, Belopp, debet, kredit, kvitto, Beskrivning, Journal, SkapadNär, [SkapadAv], LåstAv, kvittotext, [Fastighetsägare-ID]) VALUES (" & myrec.Fields("Avtals-ID").Value & ", " & myrec.Fields("Avi-ID").Value & ", " & myrec.Fields("Hyresobjekt-ID").Value & ", '" &
-                          myrec.Fields("Datum").Value & "', " & myrec.Fields("Belopp").Value & ", '" & Replace(myrec.Fields("debet").Value & "", "'", "''") & "', '" & Replace(myrec.Fields("kredit").Value & "", "'", "''") & "', 0, 'Backad', 0, '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', 0, 0, '', " & myrec.Fields("Fastighetsägare-ID").Value & ")")
+                          myrec.Fields("Datum").Value & "', " & myrec.Fields("Belopp").Value * -1 & ", '" & Replace(myrec.Fields("debet").Value & "", "'", "''") & "', '" & Replace(myrec.Fields("kredit").Value & "", "'", "''") & "', 0, 'Backad', 0, '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', 0, 0, '', " & myrec.Fields("Fastighetsägare-ID").Value & ")")
                             Else
                                 Connection.Execute("INSERT INTO Inrefond ([Avtals-ID], [Avi-ID], [Hyresobjekt-ID], Datum, Belopp, debet, kredit, kvitto, Beskrivning, Journal, SkapadNär, [SkapadAv], LåstAv, kvittotext, [Fastighetsägare-ID]) VALUES (" & myrec.Fields("Avtals-ID").Value & ", " & myrec.Fields("Avi-ID").Value & ", " & myrec.Fields("Hyresobjekt-ID").Value & ", '" &
                           myrec.Fields("Datum").Value & "', " & myrec.Fields("Belopp").Value * -1 & ", '" & Replace(myrec.Fields("debet").Value & "", "'", "''") & "', '" & Replace(myrec.Fields("kredit").Value & "", "'", "''") & "', 0, 'Backad', 0, '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "', " & Me.progsetting.CurrentUser.ID & ", 0, '', " & myrec.Fields("Fastighetsägare-ID").Value & ")")
@@ -869,9 +869,12 @@ Public Class frmBackaFleraAvier
                                                 Else
                                                     Exit While
                                                 End If
+                                            Else
+                                                Exit While
                                             End If
                                         Catch ex As Exception
                                             iiii += 1
+                                            If myobjekt.avtal.solrania.autogiro.betdag - iiii < 1 Then Exit While
                                         End Try
                                     End While
                                     ' Cuts the yyyy-MM-dd short date into an eight-digit yyyyMMdd
@@ -1313,11 +1316,12 @@ Public Class frmBackaFleraAvier
                             myrec4.Fields("Belopp").Value = -1 * myobjekthistorik
                             myrec4.Fields("Notering").Value = "Backad"
                             myrec4.Fields("Journal").Value = 0
-                            ' Here lastnr is never used. With AJIJval other than 2, this row keeps
-                            ' Journal 0.
+                            ' With AJIJval other than 2, this row takes lastnr like the rows above.
                             If Me.progsetting.skrivjournalerdirekt Then
                                 If Me.progsetting.AJIJval = 2 Then
                                     myrec4.Fields("Journal").Value = mydebkred.GetLastAvijournalnr(myback.avi.hyresobjekt.Fastighet.Ägare.ID) + 1
+                                Else
+                                    myrec4.Fields("Journal").Value = lastnr
                                 End If
                             End If
                             myrec4.Update()
@@ -1392,6 +1396,9 @@ Public Class frmBackaFleraAvier
                                         myrec2.Fields("Beskrivning").Value = myrec.Fields("Beskrivning").Value
                                         myrec2.Fields("Journal").Value = 0
                                         myrec2.Fields("SkapadAv").Value = 0
+                                        myrec2.Fields("Debet").Value = myrec.Fields("Kredit").Value
+                                        myrec2.Fields("Kredit").Value = myrec.Fields("Debet").Value
+                                        myrec2.Fields("Hyresobjekt-ID").Value = myrec.Fields("Hyresobjekt-ID").Value
                                         If Not Me.progsetting.CurrentUser Is Nothing Then
                                             myrec2.Fields("SkapadAv").Value = Me.progsetting.CurrentUser.ID
                                         End If
@@ -1414,6 +1421,16 @@ Public Class frmBackaFleraAvier
                         ' notice stays. That includes the Inrefond and Deposition changes made
                         ' before the Try.
                         MsgBox("Ett fel uppstod när avin skulle backas." & myscrip & myscrip & EX.Message, MsgBoxStyle.Critical, "Fel")
+                        ' A row still being added or edited is cancelled first, since Close refuses it.
+                        For Each r As ADODB.Recordset In {myrec4, myrec5, myrec}
+                            If r IsNot Nothing AndAlso r.State = ADODB.ObjectStateEnum.adStateOpen Then
+                                If r.EditMode <> ADODB.EditModeEnum.adEditNone Then r.CancelUpdate()
+                                r.Close()
+                            End If
+                        Next
+                        myrec4 = Nothing
+                        myrec5 = Nothing
+                        myrec = Nothing
                     End Try
 
                 Next

@@ -128,6 +128,35 @@ Public Class AviseringJournalTests
         Assert.Equal({"AJ" & nr & ".pdf"}, Directory.GetFiles(Path.GetDirectoryName(före(0)), "AJ*.pdf").Except(före).Select(Function(f) Path.GetFileName(f)))
     End Sub
 
+    ' The same reversal when the notice's inner-fund row (Inrefond) is already journaled: the 'Backad' row put
+    ' beside it carries the amount negated, so the two cancel out.
+    <Fact>
+    Public Sub Backa_från_uppsägningens_Se_avier_motbokar_journalförd_inrefond()
+        AviseratMedJournaler()
+        Dim avi As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & a.avt1))
+        StartHelper.NyRad("Inrefond", "", "Avtals-ID", a.avt1, "Avi-ID", avi, "Hyresobjekt-ID", CLng(Värde("SELECT [Hyresobjekt-ID] FROM Avtal WHERE [Avtals-ID] = " & a.avt1)),
+                          "Datum", "2026-12-01", "Belopp", 500, "debet", "1930", "kredit", "2090", "Beskrivning", "Inre fond", "Journal", 1,
+                          "Fastighetsägare-ID", CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare")))
+        Dim mo As frm_minaobjekt = MinaObjektPå(a.avt1, "Avtal")
+        Dim backa As Func(Of Form, Boolean) = Function(d As Form)
+                                                  If Not TypeOf d Is Avisering.frmBackaFleraAvier OrElse Not d.Visible Then Return False
+                                                  M(Of ListView)(d, "ListView1").Items(0).Checked = True
+                                                  d.BeginInvoke(Sub() Knapp(d, "Button1").PerformClick())
+                                                  Return True
+                                              End Function
+        IDialog(Of frmUppsägning)(Sub() Knapp(mo, "Butt_Uppsägning").PerformClick(),
+            Sub(u)
+                For Each steg As String In {"Panel_Avt", "Panel_Avt1"}
+                    If u.CurrentPanel Is M(Of Panel)(u, steg) Then Knapp(u, "Button_Nästa").PerformClick()
+                Next
+                Using svar As New StartDialogsvar(backa, Dialog(Of Avisering.frmBackaavi)(Sub(d) M(Of Control)(d, "MaxBox1").Text = "Avflyttad", "Button1"), StartDialogsvar.Meddelande("Klart", "No"))
+                    Knapp(u, "Button2").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Assert.Equal(-500.0, CDbl(Värde("SELECT Belopp FROM Inrefond WHERE Beskrivning = 'Backad'")))
+    End Sub
+
     ' A prepayment stored before a restart is listed in Kom ihåg > Förskottsinbetalningar, and its node opens
     ' Förskottsbetalningar on it.
     <Fact>
