@@ -152,8 +152,8 @@ Public Class frmSpecAvirader
           ' The row Tag holds the Avirader id. A row with no tag keeps 0 and skips the lookup.
           If Not R.Tag Is Nothing Then raid = CType(R.Tag, Long)
         End If
-        ' Only negative ids are looked up. Any other id leaves the button disabled.
-        If raid < 0 Then
+        ' Any nonzero id is looked up. An id of 0 leaves the button disabled.
+        If raid <> 0 Then
             Button4.Tag = ""
             sql = "SELECT * FROM Avirader WHERE [Avirad-ID] = " & raid & ";"
             rs = New Recordset
