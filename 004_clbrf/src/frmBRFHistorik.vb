@@ -123,7 +123,7 @@ Public Class frmBRFHistorik
             If MsgBox("Ni har ändrat uppgifter för transaktioner, skall dessa sparas?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Spara ändringar") = MsgBoxResult.Yes Then
                 For Each item As ListViewItem In ListViewEx1.Items
                     Dim transaktion As brftrans = DirectCast(item.Tag, brftrans)
-                    ' Errors are swallowed per row, so one failing row does not stop the others.
+                    ' Errors are reported per row, so one failing row does not stop the others.
                     Try
                         ' Rows are matched by old buyer, old date and apartment, because the date
                         ' itself may be one of the edited values.
@@ -138,19 +138,23 @@ Public Class frmBRFHistorik
                         Dim rs2 As Recordset = New ADODB.Recordset
                         rs2.Open(str, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
-                        Do Until rs2.EOF = True
-                            rs2.Fields("Datum").Value = transaktion.datum
-                            rs2.Fields("Arv").Value = transaktion.Arv
-                            rs2.Fields("Belopp").Value = transaktion.belopp
-                            rs2.Fields("UpplAvgift").Value = transaktion.avgift
-                            rs2.Update()
-                            rs2.MoveNext()
-                        Loop
-
-                        rs2.Close()
+                        Try
+                            Do Until rs2.EOF = True
+                                rs2.Fields("Datum").Value = transaktion.datum
+                                rs2.Fields("Arv").Value = transaktion.Arv
+                                rs2.Fields("Belopp").Value = transaktion.belopp
+                                rs2.Fields("UpplAvgift").Value = transaktion.avgift
+                                rs2.Update()
+                                rs2.MoveNext()
+                            Loop
+                        Finally
+                            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                            rs2.Close()
+                        End Try
                         rs2 = Nothing
 
                     Catch ex As Exception
+                        MsgBox("Ändringen kunde inte sparas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Spara ändringar")
                     End Try
                 Next
             End If
@@ -222,6 +226,8 @@ Public Class frmBRFHistorik
                 ComboBoxEx2.Items.Add(objekt)
                 rs.MoveNext()
             Loop
+            rs.Close()
+            rs = Nothing
         End If
         If ComboBoxEx2.Items.Count > 0 Then
             ComboBoxEx2.Enabled = True
@@ -358,6 +364,7 @@ Public Class frmBRFHistorik
                         Dim rs2 As Recordset = New ADODB.Recordset
                         rs2.Open(str, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
+                        Try
                         Do Until rs2.EOF = True
                             rs2.Fields("Datum").Value = transaktion.datum
                             rs2.Fields("Arv").Value = transaktion.Arv
@@ -366,11 +373,14 @@ Public Class frmBRFHistorik
                             rs2.Update()
                             rs2.MoveNext()
                         Loop
-
-                        rs2.Close()
+                        Finally
+                            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                            rs2.Close()
+                        End Try
                         rs2 = Nothing
 
                     Catch ex As Exception
+                        MsgBox("Ändringen kunde inte sparas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Spara ändringar")
                     End Try
                 Next
             End If
@@ -477,6 +487,7 @@ Public Class frmBRFHistorik
                 brft = New brftrans
                 brft.hyresobjektid = objekt.HyresobjektID
                 brft.säljareid = rs("Säljare-ID").Value
+                sMsg = ""
 
                 ' A purchase stored with seller 0 on a date after the first is paired with a
                 ' seller recorded separately on the same date. The sale collection, keyed on
@@ -633,6 +644,7 @@ Public Class frmBRFHistorik
                         rs2 = New ADODB.Recordset
                         rs2.Open(str, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
+                        Try
                         Do Until rs2.EOF = True
                             rs2.Fields("Datum").Value = transaktion.datum
                             rs2.Fields("Arv").Value = transaktion.Arv
@@ -641,11 +653,14 @@ Public Class frmBRFHistorik
                             rs2.Update()
                             rs2.MoveNext()
                         Loop
-
-                        rs2.Close()
+                        Finally
+                            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                            rs2.Close()
+                        End Try
                         rs2 = Nothing
 
                     Catch ex As Exception
+                        MsgBox("Ändringen kunde inte sparas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Spara ändringar")
                     End Try
                 Next
             End If
@@ -939,6 +954,7 @@ Public Class frmBRFHistorik
                         rs2 = New ADODB.Recordset
                         rs2.Open(str, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
+                        Try
                         Do Until rs2.EOF = True
                             rs2.Fields("Datum").Value = transaktion.datum
                             rs2.Fields("Arv").Value = transaktion.Arv
@@ -947,11 +963,14 @@ Public Class frmBRFHistorik
                             rs2.Update()
                             rs2.MoveNext()
                         Loop
-
-                        rs2.Close()
+                        Finally
+                            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                            rs2.Close()
+                        End Try
                         rs2 = Nothing
 
                     Catch ex As Exception
+                        MsgBox("Ändringen kunde inte sparas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Spara ändringar")
                     End Try
                 Next
                 transändrade = False
@@ -1018,6 +1037,7 @@ Public Class frmBRFHistorik
                         " AND Datum = '" & SqlText(transaktion.olddatum) & "' AND [Köpare-ID] = 0;"
                 rs2 = New ADODB.Recordset
                 rs2.Open(str, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                Try
                 Do Until rs2.EOF = True
                     rs2.Fields("Datum").Value = transaktion.datum
                     rs2.Fields("Arv").Value = transaktion.Arv
@@ -1026,10 +1046,14 @@ Public Class frmBRFHistorik
                     rs2.Update()
                     rs2.MoveNext()
                 Loop
-                rs2.Close()
+                Finally
+                    If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                    rs2.Close()
+                End Try
                 rs2 = Nothing
 
             Catch ex As Exception
+                MsgBox("Ändringen kunde inte sparas." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Spara ändringar")
             End Try
         Next
 
@@ -1267,7 +1291,7 @@ Public Class frmBRFHistorik
         End If
 
         ' Each tenant is confirmed separately, and No skips only that tenant. A failing insert is
-        ' swallowed and the loop goes on.
+        ' reported and the loop goes on.
         For Each hyresgäst In hypl
             If MsgBox("Vill Ni lägga till " & hyresgäst.Namn & " som delägare fr.o.m. " & pdatum, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Lägg till ägare/köpare") = MsgBoxResult.No Then
                 Continue For
@@ -1301,7 +1325,7 @@ hyresgäst.HyresgästID & ", 0, '" & SqlText(pdatum) & "', '" & SqlText(ldatum) 
                 rs.Close()
                 rs = Nothing
             Catch ex As Exception
-
+                MsgBox(hyresgäst.Namn & " kunde inte läggas till." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Lägg till ägare/köpare")
             End Try
         Next
 
@@ -1440,7 +1464,7 @@ hyresgäst.HyresgästID & ", 0, '" & SqlText(pdatum) & "', '" & SqlText(ldatum) 
                 Exit Sub
             End If
             ' Every row matching apartment, seller, buyer and date is deleted.
-            sSQL = "SELECT * FROM BRFTransaktioner WHERE (BRFTransaktioner.[Hyresobjekt-ID] = " & brft.hyresobjektid & ") AND (BRFTransaktioner.[Säljare-ID] = " & brft.säljareid & ") AND (BRFTransaktioner.[Köpare-ID] = " & brft.köpareid & ") AND (BRFTransaktioner.Datum = '" & SqlText(brft.datum) & "');"
+            sSQL = "SELECT * FROM BRFTransaktioner WHERE (BRFTransaktioner.[Hyresobjekt-ID] = " & brft.hyresobjektid & ") AND (BRFTransaktioner.[Säljare-ID] = " & brft.oldsäljareid & ") AND (BRFTransaktioner.[Köpare-ID] = " & brft.köpareid & ") AND (BRFTransaktioner.Datum = '" & SqlText(brft.datum) & "');"
             rs = New ADODB.Recordset
             rs.Open(sSQL, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             Do While Not rs.EOF
