@@ -15,7 +15,11 @@ Public Class frmChÄgare
     Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX1.Click
         brft.andel = DoubleInput3.Value
         brft.from = DateTimeInput1.Value.ToShortDateString
-        brft.tom = DateTimeInput2.Value.ToShortDateString
+        If CheckBoxX1.Checked Then
+            brft.tom = "____-__-__"
+        Else
+            brft.tom = DateTimeInput2.Value.ToShortDateString
+        End If
         ' This button's DialogResult is OK, so a modal caller sees OK.
         Me.Close()
     End Sub

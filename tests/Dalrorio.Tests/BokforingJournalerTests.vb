@@ -256,4 +256,28 @@ Public Class BokforingJournalerTests
             End Sub)
         Assert.Equal(60.0, CDbl(Värde("SELECT Andel FROM BRFÄgare")))
     End Sub
+
+    ' The same Ändra on an owner row that ends 2026-12-31, with Tillsvidare ticked: the row is stored open-ended
+    ' ("____-__-__", as the history stores it), not with the end date the disabled picker still holds.
+    <Fact>
+    Public Sub Historik_bostadsrätter_tillsvidare_sparar_ägandet_utan_slutdatum()
+        Starta(Sub(ho)
+                   DalrorioMDI.progsetting.brf = True
+                   DalrorioMDI.connobj.Execute("UPDATE Kategorier SET Brf = -1 WHERE [Kategori-ID] = 1")
+                   Dim hg As Long = DalrorioRegisterTests.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Eva Hyresgäst", "Personnummer", "19700101-0000")
+                   StartHelper.NyRad("BRFÄgare", "", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Andel", 100, "From", "2026-01-01", "Tom", "2026-12-31")
+               End Sub)
+        IDialog(Of cl_brf.frmBRFHistorik)(Sub() CType(StartHelper.Medlem(mdi, "BRF_Historik"), MenuItem).PerformClick(),
+            Sub(f)
+                M(Of ComboBox)(f, "ComboBoxEx1").SelectedIndex = 0
+                Dim obj As ComboBox = M(Of ComboBox)(f, "ComboBoxEx2")
+                obj.SelectedItem = obj.Items.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn.StartsWith("Lgh 1001,"))
+                M(Of ListView)(f, "ListViewEx2").Items(0).Selected = True
+                Using svar As New StartDialogsvar(Dialog(Of cl_brf.frmChÄgare)(Sub(d) M(Of CheckBox)(d, "CheckBoxX1").Checked = True, "ButtonX1"))
+                    M(Of Button)(f, "ButtonX3").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Assert.Equal("____-__-__", CStr(Värde("SELECT Tom FROM BRFÄgare")))
+    End Sub
 End Class
