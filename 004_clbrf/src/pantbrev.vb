@@ -123,6 +123,7 @@ Public Class pantbrev
                 vsql = "SELECT * FROM Pantbrev WHERE [Pantbrev-ID] = " & Me.id & ";"
                 Dim myrs As New ADODB.Recordset
                 myrs.Open(vsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                Try
                 If Not myrs.EOF Then
                     ' hyresobjekt and långivare must be set before saving. If either is Nothing,
                     ' the exception ends Save with False.
@@ -142,12 +143,16 @@ Public Class pantbrev
                     myrs.Fields("Låstav").Value = 0
                     myrs.Update()
                 End If
-                myrs.Close()
+                Finally
+                    If myrs.EditMode <> ADODB.EditModeEnum.adEditNone Then myrs.CancelUpdate()
+                    myrs.Close()
+                End Try
                 myrs = Nothing
             Else
                 vsql = "SELECT * FROM Pantbrev;"
                 Dim myrs As New ADODB.Recordset
                 myrs.Open(vsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                Try
                 myrs.AddNew()
                 myrs.Fields("Hyresobjekt-ID").Value = Me.hyresobjekt.HyresobjektID
                 myrs.Fields("nr").Value = Me.nr
@@ -168,7 +173,10 @@ Public Class pantbrev
                 ' Reads back the new Pantbrev-ID so the document rows below can link to it.
                 myrs.MoveLast()
                 Me.id = myrs.Fields("Pantbrev-ID").Value
-                myrs.Close()
+                Finally
+                    If myrs.EditMode <> ADODB.EditModeEnum.adEditNone Then myrs.CancelUpdate()
+                    myrs.Close()
+                End Try
                 myrs = Nothing
             End If
 
@@ -197,16 +205,18 @@ Public Class pantbrev
             vsql = "SELECT * FROM Pantbrev WHERE [Pantbrev-ID] = " & Me.id & ";"
             Dim myrs As New ADODB.Recordset
             myrs.Open(vsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            Try
             If Not myrs.EOF Then
                 Me.nr = myrs.Fields("nr").Value
                 Me.långivare = extkontcoll.GetObjektFromID(myrs.Fields("Långivare-ID").Value)
-                Me.from = myrs.Fields("Lghnr").Value
                 Me.from = myrs.Fields("From").Value
                 Me.tom = myrs.Fields("Tom").Value
                 ' Reloading always shows the pledge as unlocked.
                 Me.låstav = 0
             End If
-            myrs.Close()
+            Finally
+                myrs.Close()
+            End Try
             myrs = Nothing
         Catch ex As Exception
         End Try
