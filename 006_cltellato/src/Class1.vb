@@ -24,6 +24,7 @@ Public Class Class1
         dr.data = Bilplatsavtal_3(avt, ho, hg)
         ' An empty string is the failure signal from Bilplatsavtal_3, which returns "" on any
         ' exception, so in that case no request is sent.
+        Try
         If dr.data <> "" Then
             ' The generated client's CreateDocument takes a CreateDocumentRequest, which wraps a
             ' request body, which in turn wraps the DocumentRequest.
@@ -37,6 +38,13 @@ Public Class Class1
         Else
 
         End If
+        Finally
+            If dserv.State = CommunicationState.Faulted Then
+                dserv.Abort()
+            Else
+                dserv.Close()
+            End If
+        End Try
 
         Return True
 
@@ -148,6 +156,7 @@ Public Class Class1
             strData &= "<Data Key='Hyresvard4_Und' Type='TextBox' MaxLength='36' Value='X' Locked='0'/>"
             strData &= "<Data Key='Hyresvard5_Und' Type='TextBox' MaxLength='36' Value='X' Locked='0'/>"
             strData &= "<Data Key='Pnrorgnr_hyresgast' Type='TextBox' MaxLength='37' Value='X' Locked='0'/>"
+            strData &= "</Template>"
 
 
         Catch ex As Exception
