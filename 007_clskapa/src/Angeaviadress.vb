@@ -15,13 +15,13 @@ Public Class Angeaviadress
     ''' <summary>
     ''' Button1's DialogResult is OK, so the form returns OK even when nothing is written because
     ''' avtalsadress is Nothing. The reference comes from TextBox1, which is hidden by default, and
-    ''' namn is always cleared.
+    ''' namn comes from TextBox2.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Not Me.avtalsadress Is Nothing And Me.Button1.Text = "Spara" Then
             Me.avtalsadress.referens = Me.TextBox1.Text.Trim
             Me.avtalsadress.adress = Me.Adress.Text.Trim
-            Me.avtalsadress.namn = ""
+            Me.avtalsadress.namn = Me.TextBox2.Text.Trim
         End If
         Me.Close()
     End Sub
