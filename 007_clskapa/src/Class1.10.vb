@@ -1,7 +1,7 @@
 Partial Public Class Class1
 
     Public Function ÄndraText(ByVal txt As String) As String
-        Dim frmE As New frmEdittext
+        Using frmE As New frmEdittext
         frmE.BackColor = progsetting.col2
         frmE.Panel1.BackColor = progsetting.col2
         frmE.Button1.BackColor = progsetting.col1
@@ -13,6 +13,7 @@ Partial Public Class Class1
             ' Cancel returns the original text unchanged.
             Return txt
         End If
+        End Using
     End Function
 
     Public Function Vilkenålder(ByVal pnr As String) As Integer
@@ -120,7 +121,7 @@ loppslut:
 
         If nästahöjning < avt.procuppr.höjdatum Then
             While nästahöjning < avt.procuppr.höjdatum
-                h = h + (h * (1 + (p / 100)))
+                h = h * (1 + (p / 100))
                 nästahöjning = CDate(nästahöjning).AddYears(1)
             End While
         End If
