@@ -128,7 +128,7 @@ Partial Public Class Class1
                     End Try
                     ' Closes the attached file, so a later run can write it again (the report agent's PDFs).
                     If data IsNot Nothing Then data.Dispose()
-                    Return res
+                    Message.Dispose()
                 Next
                 outlkmessage = Nothing
             Catch ex As Exception
@@ -295,7 +295,7 @@ Partial Public Class Class1
                 If keep.epost IsNot Nothing Then
                     If keep.epost.Trim <> "" Then
                         For Each item_node As DevComponents.AdvTree.Node In frm.ComboTree1.Nodes
-                            If item_node.Text.IndexOf(keep.epost) > -1 Then
+                            If item_node.Text = keep.epost Then
                                 used = True
                                 item_node.Checked = True
                                 Exit For
@@ -434,6 +434,7 @@ Partial Public Class Class1
                     Catch ex As Exception
                         MsgBox("Kunde inte skicka e-post till: " & adress.Address & enter & enter & ex.Message, MsgBoxStyle.Critical, "Fel")
                     End Try
+                    Message.Dispose()
                 Next
                 outlkmessage = Nothing
             End If
@@ -499,10 +500,10 @@ Partial Public Class Class1
                 End If
 
                 If res = MsgBoxResult.Yes Then
-                    it.namn = frm.TextBox1.Text
                     ' CInt runs before the database is opened, so empty or non-numeric months end
                     ' in the Catch with nothing written.
                     it.månader = CInt(frm.MaxBox2.Text.Trim)
+                    it.namn = frm.TextBox1.Text
 
                     sql = "SELECT * FROM Intervall WHERE [Intervall-ID] = " & it.id & ";"
                     rs = New ADODB.Recordset
