@@ -6,7 +6,7 @@ Partial Public Class Class1
         Dim AddUpp As New AddUppsägning
         Dim str As String = vbCrLf
         Dim tmstr As String = ""
-        Dim adoRs As ADODB.Recordset
+        Dim adoRs As ADODB.Recordset = Nothing
         Dim pa As Boolean = False
 
         Try
@@ -23,11 +23,10 @@ Partial Public Class Class1
                 adoRs("Namn").Value = inter.namn
                 adoRs("månader").Value = inter.månader
                 adoRs.Update()
-                ' The new ID is read after MoveLast, which relies on the added row being last in
-                ' this cursor's order.
-                adoRs.MoveLast()
                 ' The intervall was built with ID 0; the database ID replaces it here.
                 inter.id = adoRs("Intervall-ID").Value
+                ' The new ID is read before MoveLast, while the added row is still current.
+                adoRs.MoveLast()
                 adoRs.Close()
                 adoRs = Nothing
                 Add_Intervall = inter
@@ -38,6 +37,13 @@ Partial Public Class Class1
             ' Any failure while opening or saving ends here, and the caller gets Nothing, the same
             ' as after a cancelled dialog.
             MsgBox("Det gick inte att ändra/spara intervallet.", MsgBoxStyle.Exclamation, "Ändra")
+            If Not adoRs Is Nothing Then
+                If adoRs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If adoRs.EditMode <> ADODB.EditModeEnum.adEditNone Then adoRs.CancelUpdate()
+                    adoRs.Close()
+                End If
+                adoRs = Nothing
+            End If
             Add_Intervall = Nothing
         End Try
     End Function
@@ -144,7 +150,8 @@ Partial Public Class Class1
                 ' is left unset on the new row.
                 If Not sök.prio Is Nothing Then adoRs.Fields("prio").Value = sök.prio.prio
                 sök.område = Nothing
-                adoRs.Fields("Inlagd").Value = frmweb.DateTimePicker2.Value.ToShortDateString
+                sök.inlagd = frmweb.DateTimePicker2.Value.ToShortDateString
+                adoRs.Fields("Inlagd").Value = sök.inlagd
                 adoRs.Fields("Tom").Value = sök.tom
                 adoRs.Fields("Maxhyra").Value = 0
                 adoRs.Fields("Minstorlek").Value = 0
@@ -164,8 +171,8 @@ Partial Public Class Class1
                 adoRs.Fields("webönskemål").Value = sök.webönskemål
                 adoRs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                 adoRs.Update()
-                adoRs.MoveLast()
                 sök.id = adoRs.Fields("Sökande-ID").Value
+                adoRs.MoveLast()
                 adoRs.Close()
                 adoRs = Nothing
                 LäggtillWebÖnskemål = sök
@@ -194,7 +201,7 @@ Partial Public Class Class1
         frmweb.progsetting = progsetting
         frmweb.Label1.Text = "Önskemål för " & sök.hyresgäst.Namn
         frmweb.hg = sök.hyresgäst
-        If sök.tom <> "____-__-__" Or sök.tom = "9998-12-31" Then
+        If sök.tom <> "____-__-__" And sök.tom <> "9998-12-31" Then
             frmweb.CheckBox1.Checked = False
             frmweb.DateTimePicker1.Value = sök.tom
         Else
@@ -417,8 +424,8 @@ Partial Public Class Class1
             Next
             adoRs("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
             adoRs.Update()
-            adoRs.MoveLast()
             sök.id = adoRs("Sökande-ID").Value
+            adoRs.MoveLast()
             adoRs.Close()
             adoRs = Nothing
             LäggtillÖnskemål = sök
