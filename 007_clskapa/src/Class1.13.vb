@@ -220,7 +220,7 @@ Partial Public Class Class1
         If progsetting.harförvaltarportal = True Then
             frmadd.GroupBox1.Visible = True
             frmadd.CheckBox1.Checked = dok.exportera
-            frmadd.CheckBox2.Checked = dok.attesterad
+            frmadd.CheckBox2.Checked = dok.förattest
             If dok.attesteradnär <> "" Then
                 frmadd.CheckBox3.Checked = True
                 frmadd.CheckBox3.Text = "Attesterad: " & dok.attesteradnär
@@ -374,11 +374,19 @@ Partial Public Class Class1
 
                     End If
                 ElseIf frmadd.ComboBox2.SelectedItem.IndexOf("Hyresgästen") > -1 Then
-                    rs.Fields("Hyresgäst-ID").Value = dok.hg.HyresgästID
+                    If Not dok.hg Is Nothing Then
+                        rs.Fields("Hyresgäst-ID").Value = dok.hg.HyresgästID
+                    ElseIf Not dok.avtal Is Nothing Then
+                        rs.Fields("Hyresgäst-ID").Value = dok.avtal.Hyresgäster(0).HyresgästID
+                    End If
 
                 ElseIf frmadd.ComboBox2.SelectedItem.IndexOf("Avtal för") > -1 Then
 
-                    rs.Fields("Avtals-ID").Value = dok.avtal.ID
+                    If Not dok.avtal Is Nothing Then
+                        rs.Fields("Avtals-ID").Value = dok.avtal.ID
+                    ElseIf Not dok.ho Is Nothing Then
+                        rs.Fields("Avtals-ID").Value = dok.ho.nuvarandeavtal.ID
+                    End If
 
                 End If
                 ' Portal columns are written only when the portal is enabled. Otherwise their
@@ -434,7 +442,7 @@ Partial Public Class Class1
         frmadd.Button2.TabIndex = 2
 
         If frmadd.ShowDialog = Windows.Forms.DialogResult.OK Then
-            sql = "SELECT * FROM Dokumenttyp;"
+            sql = "SELECT * FROM Dokumenttyp ORDER BY [Dokumenttyp-ID];"
             rs = New ADODB.Recordset
 
             rs.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -443,8 +451,8 @@ Partial Public Class Class1
             Dim dt As dokumenttyp
             Dim Namn As String = frmadd.MaxBox1.Text
             rs.Update()
-            ' The new ID is read after MoveLast. This assumes the row just added is the last row
-            ' of the reopened recordset.
+            ' The new ID is read after MoveLast. The recordset is in key order, so the row just
+            ' added is its last row.
             rs.MoveLast()
             dt = New dokumenttyp(Namn, rs.Fields("Dokumenttyp-ID").Value)
 
@@ -577,7 +585,19 @@ Partial Public Class Class1
             sökpath = frmadd.TextBox1.Tag
             For Each fn As String In sökpath
 
-                dok = frmadd.dok
+                dok = New dokument
+                dok.typ = frmadd.dok.typ
+                dok.beskrivning = frmadd.dok.beskrivning
+                dok.ägare = frmadd.dok.ägare
+                dok.fa = frmadd.dok.fa
+                dok.ho = frmadd.dok.ho
+                dok.hg = frmadd.dok.hg
+                dok.avtal = frmadd.dok.avtal
+                dok.exportera = frmadd.dok.exportera
+                dok.förattest = frmadd.dok.förattest
+                dok.attesterad = frmadd.dok.attesterad
+                dok.portalmapp = frmadd.dok.portalmapp
+                dok.portalnamn = frmadd.dok.portalnamn
 
                 Dim strArr() As String
                 ' The file name is the last segment after "\" or this platform's separator. For example,
