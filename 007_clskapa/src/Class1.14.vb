@@ -253,9 +253,10 @@ Partial Public Class Class1
                 ag.betdag = frm.ComboBox1.SelectedItem
                 ag.sekel = frm.MaxBox4.Text
 
-                ' Unchecked boxes leave the flags as they were loaded, so clearing a box does not
-                ' reset its flag. When both boxes are checked, CheckBox2 runs last and leaves only
-                ' skallmakuleras set.
+                ' Both flags are cleared first, so an unchecked box leaves its flag unset. When both
+                ' boxes are checked, CheckBox2 runs last and leaves only skallmakuleras set.
+                ag.förmedgivande = False
+                ag.skallmakuleras = False
                 If frm.CheckBox1.Checked Then
                     ag.förmedgivande = True
                     ag.skallmakuleras = False
