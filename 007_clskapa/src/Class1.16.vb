@@ -294,9 +294,9 @@ Partial Public Class Class1
         If IsDate(avtdat.AviFrom) = True Then
             tillfrm.From.MinDate = avtdat.AviFrom
             tillfrm.ToolTip1.SetToolTip(tillfrm.Label2, "Fr.o.m kan vara tidigast " & avtdat.AviFrom)
-            ' A till.From on or before AviFrom is not applied. From then keeps the picker's value,
+            ' A till.From before AviFrom is not applied. From then keeps the picker's value,
             ' which MinDate holds at AviFrom or later.
-            If till.From > avtdat.AviFrom Then
+            If till.From >= avtdat.AviFrom Then
                 tillfrm.From.Value = till.From
             End If
         Else
