@@ -282,6 +282,7 @@ Partial Public Class Class1
 
         ' Reached when no row has this id. Nothing is locked, and False is returned as if the
         ' record were free.
+        Rs.Close()
         Return False
 
     End Function
