@@ -32,6 +32,7 @@ Partial Public Class Class1
             If rs.Fields("epost").Value IsNot DBNull.Value Then hg.epost = rs.Fields("epost").Value
             hg.anteckning = ""
             If rs.Fields("Anteckningar").Value IsNot DBNull.Value Then hg.anteckning = rs.Fields("Anteckningar").Value
+            rs.Close()
             Return hg
         Else
             rs.Close()
@@ -134,8 +135,12 @@ Partial Public Class Class1
             If ägare.styrelse Is Nothing Then ägare.styrelse = New ArrayList
 
             ägare.styrelse.Add(sm)
+            form1.Dispose()
+            form1 = Nothing
+            Return sm
         End If
 
+        form1.Dispose()
         form1 = Nothing
 
     End Function
