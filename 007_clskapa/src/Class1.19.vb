@@ -326,7 +326,7 @@ Partial Public Class Class1
                 If Not rs.EOF Then
                     If rs.Fields("webönskemål").Value IsNot DBNull.Value Then
                         str2 = rs.Fields("webönskemål").Value
-                        str2 = str2.Replace(id.Personnummer, HGform.MaxBox2.Text.Trim)
+                        If id.Personnummer <> "" Then str2 = str2.Replace(id.Personnummer, HGform.MaxBox2.Text.Trim)
                         rs.Fields("webönskemål").Value = str2
                         rs.Update()
                     End If
@@ -478,7 +478,7 @@ Partial Public Class Class1
                                 objAvt = efavt.GetObjektFromID(rs.Fields("Avtals-ID").Value)
                                 ' An unchecked contract is cleared only if this tenant is its
                                 ' current payer. Another payer is left as is.
-                                If rs.Fields("EGHG").Value = id.HyresgästID Then
+                                If rs.Fields("EGHG").Value IsNot DBNull.Value AndAlso rs.Fields("EGHG").Value = id.HyresgästID Then
                                     If objAvt IsNot Nothing Then
                                         objAvt.betalamedefaktura = False
                                         objAvt.efhg = Nothing
@@ -491,6 +491,7 @@ Partial Public Class Class1
                         End If
                     Next
                 End If
+                fefaktura.Dispose()
                 fefaktura = Nothing
 
             Else
@@ -518,9 +519,11 @@ Partial Public Class Class1
                                 avt.betalamedefaktura = True
                             Else
                                 objAvt = efavt.GetObjektFromID(rs.Fields("Avtals-ID").Value)
-                                objAvt.efhg = objAvt.Hyresgäster(0)
-                                objAvt.betalamedefaktura = True
-                                objAvt.Save(Conn)
+                                If objAvt IsNot Nothing Then
+                                    objAvt.efhg = objAvt.Hyresgäster(0)
+                                    objAvt.betalamedefaktura = True
+                                    objAvt.Save(Conn)
+                                End If
                             End If
                         Else
                             objAvt = efavt.GetObjektFromID(rs.Fields("Avtals-ID").Value)
@@ -621,12 +624,14 @@ Partial Public Class Class1
                     id.autogiro = Nothing
                 End If
             End If
+            HGform.Dispose()
             ' If saving fails, the function falls through and returns the default False.
             If id.Save(Conn) = True Then
                 ÄndraHG = True
                 Exit Function
             End If
         Else
+            HGform.Dispose()
             ' The lock is released only on cancel, and only in multi-user mode where it was
             ' checked.
             If progsetting.antalanvändare > 1 Then
