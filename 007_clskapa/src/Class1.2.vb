@@ -90,7 +90,7 @@ Partial Public Class Class1
                 mymaxdat = mydat.ToShortDateString
                 frm.DateTimePicker1.MinDate = CDate(rs.Fields("Fromdatum").Value).AddDays(1)
             Else
-                frm.DateTimePicker1.MinDate = mymaxdat
+                frm.DateTimePicker1.MinDate = CDate(mymaxdat).AddDays(1)
             End If
         End If
         rs.Close()
@@ -100,7 +100,7 @@ Partial Public Class Class1
         frm.Button1.BackColor = progsetting.col1
         frm.Button2.BackColor = progsetting.col1
         frm.TextBox1.Text = "0"
-        frm.DateTimePicker1.Value = Now
+        frm.DateTimePicker1.Value = If(Now < frm.DateTimePicker1.MinDate, frm.DateTimePicker1.MinDate, Now)
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             str = "SELECT * FROM Gemensammaytor;"
@@ -162,7 +162,6 @@ Partial Public Class Class1
             str = "SELECT * FROM Hyresomkostnader WHERE [Hyresomkostnad-ID] = " & id & ";"
             rs = New ADODB.Recordset
             rs.Open(str, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-            rs.AddNew()
             rs.Fields("Belopp").Value = frm.TextBox1.Text
             rs.Fields("Fromdatum").Value = frm.DateTimePicker1.Value.ToShortDateString
             If frm.CheckBox1.Checked Then
@@ -213,7 +212,6 @@ Partial Public Class Class1
             str = "SELECT * FROM Gemensammaytor WHERE [Gemensammaytor-ID] = " & id & ";"
             rs = New ADODB.Recordset
             rs.Open(str, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-            rs.AddNew()
             rs.Fields("Belopp").Value = frm.TextBox1.Text
             rs.Fields("Fromdatum").Value = frm.DateTimePicker1.Value.ToShortDateString
             If frm.CheckBox1.Checked Then
@@ -295,7 +293,7 @@ Partial Public Class Class1
                         ' / 30 = 33.33.
                         mybelopp = (rs.Fields("Belopp").Value / rs.Fields("period").Value) * (mymonth / Val(datum.ToString.Substring(8, 2)))
                     ElseIf ((rs.Fields("Fromdatum").Value > idag _
-                                            And rs.Fields("Fromdatum").Value < datum) _
+                                            And rs.Fields("Fromdatum").Value <= datum) _
                                             And (rs.Fields("Tomdatum").Value > datum Or rs.Fields("Tomdatum").Value = "____-__-__")) Then
                         'Giltighetstiden för tillägget börjar inom aktuell månad och avtalstillägget har fortsatt giltighet efter slutdatum för rapportmånaden
                         mymonth = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(datum)) + 1
@@ -340,6 +338,7 @@ Partial Public Class Class1
             ' negative total is truncated toward zero.
             Return Fix(total + 0.5)
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
             Return 0
         End Try
     End Function

@@ -121,6 +121,20 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Hyresomkostnader")))
     End Sub
 
+    ' Ändra on a chosen operating cost changes its row; no second period is added.
+    <Fact>
+    Public Sub Hyresomkostnad_ändras_på_sin_rad()
+        DalrorioRegisterTests.NyRad("Hyresomkostnader", "Hyresomkostnad-ID", "Belopp", 5000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        IRegistermeny("Menu_Hyresomkostnader", Sub(f)
+                                                   K(Of ListView)(f, "ListView1").Items(0).Selected = True
+                                                   Using svar As New StartDialogsvar(Dialog(Of cl_skapa.frmAddHyresomkostnader)(Sub(d) K(Of Control)(d, "TextBox1").Text = "6000", "Button1"))
+                                                       K(Of Button)(f, "Button3").PerformClick()
+                                                       Assert.Equal(0, svar.Kvar)
+                                                   End Using
+                                               End Sub)
+        Assert.Equal(New Object() {1L, 6000.0}, New Object() {CLng(Värde("SELECT COUNT(*) FROM Hyresomkostnader")), CDbl(Värde("SELECT Belopp FROM Hyresomkostnader"))})
+    End Sub
+
     <Fact>
     Public Sub Underhållsintervall_läggs_till_och_ändras_från_registermenyn()
         IRegistermeny("TF_Intervall", Sub(f)
