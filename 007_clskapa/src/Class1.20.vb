@@ -77,7 +77,7 @@ Partial Public Class Class1
         ' In multi-user mode, a locked record aborts before the dialog opens. Otherwise the
         ' property is reloaded so the dialog shows current database values.
         If progsetting.antalanvändare > 1 Then
-            If ÄrPostLåst("Fastigheter", id.ID, progsetting.CurrentUser) = True Then Return Nothing
+            If ÄrPostLåst("Fastigheter", id.ID, progsetting.CurrentUser) = True Then dlg.Dispose() : Return Nothing
             id = LäsOmFastighet(id)
         End If
 
@@ -284,7 +284,7 @@ Partial Public Class Class1
             id.ansvarig = 0
             id.ansvarigextern = 0
 
-            If progsetting.hartf = True And progsetting.stegversion > 1 Then
+            If progsetting.hartf = True Then
                 If dlg.ComboBox11.SelectedItem Is Nothing = False Then
 
                     If dlg.ComboBox11.SelectedItem.användare Is Nothing = False Then
@@ -360,12 +360,14 @@ Partial Public Class Class1
 
             id.Save(Me.Conn, progsetting.loggfunktion, progsetting.CurrentUser)
 
+            dlg.Dispose()
             Return id
         Else
 
             ' On cancel in multi-user mode, the record is unlocked. Nothing is saved.
             If progsetting.antalanvändare > 1 Then id.Unlock(connobj)
         End If
+        dlg.Dispose()
         Return Nothing
     End Function
 
@@ -411,9 +413,9 @@ Partial Public Class Class1
 
                     Do While rs3.EOF = False
                         Try
-                            ' A file that cannot be deleted does not stop the removal; the error
-                            ' is ignored.
-                            If System.IO.File.Exists(rs3.Fields("filpath").Value) = True Then System.IO.File.Delete(rs3.Fields("filpath").Value)
+                            ' The file path is collected and the file is deleted only after
+                            ' commit. A file that cannot be deleted does not stop the removal.
+                            If rs3.Fields("filpath").Value Is System.DBNull.Value = False Then newfilelist.Add(rs3.Fields("filpath").Value)
                         Catch ex As Exception
 
                         End Try
@@ -502,11 +504,15 @@ Partial Public Class Class1
                     rs3.Close()
 
                     Conn.CommitTrans()
-                    ' Runs only after a successful commit. A failure here is caught below, where
-                    ' the rollback has nothing left to undo.
+                    ' Runs only after a successful commit. A file that cannot be deleted here is
+                    ' skipped.
                     If newfilelist.Count > 0 Then
                         For Each fil As String In newfilelist
-                            If System.IO.File.Exists(fil) Then System.IO.File.Delete(fil)
+                            Try
+                                If System.IO.File.Exists(fil) Then System.IO.File.Delete(fil)
+                            Catch ex As Exception
+
+                            End Try
                         Next
                     End If
 
@@ -515,6 +521,10 @@ Partial Public Class Class1
 
                     ' Rolls back every database delete in this call and reports the error text to
                     ' the user.
+                    StängRecordsetOmÖppen(rs4)
+                    StängRecordsetOmÖppen(rs3)
+                    StängRecordsetOmÖppen(rs2)
+                    StängRecordsetOmÖppen(rs)
                     Conn.RollbackTrans()
                     MsgBox("Fastighetsägaren gick ej ta bort." & nl & "Ett fel uppstod. Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
                     Return False
@@ -529,5 +539,13 @@ Partial Public Class Class1
         End If
 
     End Function
+
+    Private Sub StängRecordsetOmÖppen(rs As Recordset)
+        Try
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+        Catch ex As Exception
+
+        End Try
+    End Sub
 
 End Class
