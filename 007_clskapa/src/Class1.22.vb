@@ -32,8 +32,8 @@ Partial Public Class Class1
         Dim hitlista2 As ADODB.Recordset
         Dim hitlista3 As ADODB.Recordset
         Dim hitlista4 As ADODB.Recordset
-        ' Collects the invoice file paths while the rows are deleted, so the files can be removed
-        ' once the commit has succeeded.
+        ' Collects the invoice and document file paths while the rows are deleted, so the files
+        ' can be removed once the commit has succeeded.
         Dim arrFilnamn As New ArrayList()
 
 
@@ -197,25 +197,6 @@ Partial Public Class Class1
                             hitlista2.Close()
                             hitlista2 = Nothing
 
-                            SQLstr = "SELECT * FROM Dokument " & _
-                                    "WHERE [Hyresobjekt-ID] = " & id.HyresobjektID & ";"
-                            hitlista2 = New ADODB.Recordset
-                            hitlista2.Open(SQLstr, Conn, 2, 3)
-                            While Not hitlista2.EOF
-                                Try
-                                    ' A failing file delete is swallowed here, so the Dokument row
-                                    ' is still deleted and the transaction goes on.
-                                    If File.Exists(hitlista2.Fields("filpath").Value) Then
-                                        File.Delete(hitlista2.Fields("filpath").Value)
-                                    End If
-                                Catch ex As Exception
-                                End Try
-                                hitlista2.Delete(1)
-                                hitlista2.MoveNext()
-                            End While
-                            hitlista2.Close()
-                            hitlista2 = Nothing
-
                             'radera aviner och avirader
                             SQLstr = "SELECT * FROM Avier " & _
                                     "WHERE [Avtals-ID] = " & hitlista4.Fields("Avtals-ID").Value & ";"
@@ -261,11 +242,30 @@ Partial Public Class Class1
                             hitlista2 = Nothing
 
                             ' The contract is deleted after its rows, co-tenants, sublets,
-                            ' add-ons, documents and invoices.
+                            ' add-ons and invoices.
                             hitlista4.Delete(1)
                             hitlista4.MoveNext()
                         End While
                         hitlista4.Close()
+
+                        SQLstr = "SELECT * FROM Dokument " & _
+                                "WHERE [Hyresobjekt-ID] = " & id.HyresobjektID & ";"
+                        hitlista2 = New ADODB.Recordset
+                        hitlista2.Open(SQLstr, Conn, 2, 3)
+                        While Not hitlista2.EOF
+                            Try
+                                ' The file path is collected here and the file is removed after
+                                ' the commit; the Dokument row is deleted in the transaction.
+                                If Not hitlista2.Fields("filpath").Value Is System.DBNull.Value Then
+                                    arrFilnamn.Add(hitlista2.Fields("filpath").Value)
+                                End If
+                            Catch ex As Exception
+                            End Try
+                            hitlista2.Delete(1)
+                            hitlista2.MoveNext()
+                        End While
+                        hitlista2.Close()
+                        hitlista2 = Nothing
 
                         ' The unit row is deleted last, after every table that refers to it has
                         ' been emptied, so no remaining row points to a deleted unit.
@@ -276,13 +276,16 @@ Partial Public Class Class1
 
                     Conn.CommitTrans()
 
-                    ' Invoice files are deleted only after the commit, so a rollback never leaves
-                    ' invoice rows whose files are already gone.
+                    ' Invoice and document files are deleted only after the commit, so a rollback
+                    ' never leaves rows whose files are already gone.
                     If arrFilnamn.Count > 0 Then
                         For Each fil As String In arrFilnamn
-                            If File.Exists(fil) Then
-                                File.Delete(fil)
-                            End If
+                            Try
+                                If File.Exists(fil) Then
+                                    File.Delete(fil)
+                                End If
+                            Catch exFil As Exception
+                            End Try
                         Next
                     End If
 
@@ -291,6 +294,10 @@ Partial Public Class Class1
                     ' An error before the commit undoes every row deleted in this transaction,
                     ' including those of earlier contracts and invoices.
                     Conn.RollbackTrans()
+                    If hitlista3 IsNot Nothing AndAlso hitlista3.State <> 0 Then hitlista3.Close()
+                    If hitlista2 IsNot Nothing AndAlso hitlista2.State <> 0 Then hitlista2.Close()
+                    If hitlista4 IsNot Nothing AndAlso hitlista4.State <> 0 Then hitlista4.Close()
+                    If hitlista1 IsNot Nothing AndAlso hitlista1.State <> 0 Then hitlista1.Close()
                     MsgBox("Hyresobjektet gick ej ta bort." & tempstr & "Ett fel uppstod. Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
                     Return False
                 End Try
