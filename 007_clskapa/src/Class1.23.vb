@@ -45,7 +45,7 @@ Partial Public Class Class1
                 rs2.Open(SQL, Conn, CursorTypeEnum.adOpenDynamic, 3)
                 If rs2.EOF = False Then
                     äg.ekonomiskplan = rs2.Fields("ekonomiskplan").Value
-                    If rs2.Fields("brfjournaler").Value Is Nothing = False Then
+                    If rs2.Fields("brfjournaler").Value Is DBNull.Value = False Then
                         äg.brfjournaler = rs2.Fields("brfjournaler").Value
                     End If
                     If rs2.Fields("visaIFtext").Value Is DBNull.Value = False Then
@@ -68,10 +68,10 @@ Partial Public Class Class1
                     End If
                     äg.inrefondavstyp = rs2.Fields("inrefondavstyp").Value
                     äg.inrefondavsvärde = rs2.Fields("inrefondavsvärde").Value
-                    If rs2.Fields("ekförvaltare-ID").Value Is Nothing = False Then
+                    If rs2.Fields("ekförvaltare-ID").Value Is DBNull.Value = False Then
                         äg.ekförvaltare = externcoll.GetObjektFromID(rs2.Fields("ekförvaltare-ID").Value)
                     End If
-                    If rs2.Fields("tekförvaltare-ID").Value Is Nothing = False Then
+                    If rs2.Fields("tekförvaltare-ID").Value Is DBNull.Value = False Then
                         äg.tekförvaltare = externcoll.GetObjektFromID(rs2.Fields("tekförvaltare-ID").Value)
                     End If
                     If rs2.Fields("infokupath").Value Is Nothing = False Then
