@@ -149,11 +149,11 @@ Partial Public Class Class1
             ' Otherwise it is a program-wide setting and is saved immediately, even if the owner
             ' save later fails.
             If progsetting.egenkontoplan = True Then
-                If id.bokföringskonton.MOI <> "" Then
+                If id.bokföringskonton.MOI <> "" And newfastägare.ComboBox1.SelectedIndex >= 0 Then
                     id.momsredovisningsperiod = newfastägare.ComboBox1.SelectedIndex
                 End If
             Else
-                If bokf.MOI <> "" Then
+                If bokf.MOI <> "" And newfastägare.ComboBox1.SelectedIndex >= 0 Then
                     progsetting.momsredovisningsperiod = newfastägare.ComboBox1.SelectedIndex
                     progsetting.Save(Conn)
                 End If
@@ -202,7 +202,7 @@ Partial Public Class Class1
                     End If
                     Dim rsavtal As ADODB.Recordset
                     Dim avtal As avtal = Nothing
-                    sql = "SELECT Fastigheter.[Fastighetsägare-ID], Avtal.[Avtals-ID]"
+                    sql = "SELECT Fastigheter.[Fastighetsägare-ID], Avtal.[Avtals-ID], Avtal.bgpg, Avtal.EGHG"
                     sql = sql & " FROM (Fastigheter INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) INNER JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID]"
                     sql = sql & " WHERE (((Fastigheter.[Fastighetsägare-ID])=" & id.ID & "));"
 
@@ -246,7 +246,7 @@ Partial Public Class Class1
             id.brf = newfastägare.CheckBox1.Checked
             ' With stegversion above 1, a giro change reaches the properties only when the new
             ' number is non-empty, differs from the old one, and the user confirms. On Yes every
-            ' property of this owner gets the new number.
+            ' property of this owner whose number equals the owner's old one gets the new number.
             If progsetting.stegversion > 1 Then
                 ' Spaces are removed before comparing, so "5050 1055" and "50501055" count as the
                 ' same bankgiro.
@@ -261,6 +261,7 @@ Partial Public Class Class1
                         rs = New ADODB.Recordset
                         rs.Open(sql, Conn, 2, 3)
                         While rs.EOF = False
+                            If Convert.ToString(rs.Fields("Bankgiro").Value) = id.Bankgiro Then
                             Try
                                 ' Any exception from the log condition or from AddLogg is ignored,
                                 ' so the property row is still updated. A log entry is written
@@ -272,6 +273,7 @@ Partial Public Class Class1
 
                             rs.Fields("Bankgiro").Value = newfastägare.Owner_Bankgiro.Text.Replace(" ", "").Trim
                             rs.Update()
+                            End If
                             rs.MoveNext()
                         End While
                         rs.Close()
@@ -295,6 +297,7 @@ Partial Public Class Class1
                         rs = New ADODB.Recordset
                         rs.Open(sql, Conn, 2, 3)
                         While rs.EOF = False
+                            If Convert.ToString(rs.Fields("Plusgiro").Value) = id.Plusgiro Then
                             Try
                                 If progsetting.loggfunktion = True And rs.Fields("Plusgiro").Value <> newfastägare.Owner_Plusgiro.Text.Replace(" ", "").Trim Then AddLogg("PG", "Fastighet", rs.Fields("Fastighets-ID").Value, "Ändrade plusgiro", progsetting.CurrentUser, rs.Fields("Plusgiro").Value, newfastägare.Owner_Plusgiro.Text.Replace(" ", "").Trim)
                             Catch ex As Exception
@@ -303,6 +306,7 @@ Partial Public Class Class1
 
                             rs.Fields("Plusgiro").Value = newfastägare.Owner_Plusgiro.Text.Replace(" ", "").Trim
                             rs.Update()
+                            End If
                             rs.MoveNext()
                         End While
                         rs.Close()
@@ -329,9 +333,9 @@ Partial Public Class Class1
                 rs = New ADODB.Recordset
                 rs.Open(sql, Conn, 2, 3)
                 While rs.EOF = False
-                    If progsetting.loggfunktion = True And rs.Fields("Bankgiro").Value <> id.Bankgiro Then AddLogg("BG", "Fastighet", rs.Fields("Fastighets-ID").Value, "Ändrade bankgiro", progsetting.CurrentUser, rs.Fields("Bankgiro").Value, id.Bankgiro)
+                    If progsetting.loggfunktion = True AndAlso Convert.ToString(rs.Fields("Bankgiro").Value) <> id.Bankgiro Then AddLogg("BG", "Fastighet", rs.Fields("Fastighets-ID").Value, "Ändrade bankgiro", progsetting.CurrentUser, Convert.ToString(rs.Fields("Bankgiro").Value), id.Bankgiro)
                     rs.Fields("Bankgiro").Value = id.Bankgiro
-                    If progsetting.loggfunktion = True And rs.Fields("Plusgiro").Value <> id.Plusgiro Then AddLogg("PG", "Fastighet", rs.Fields("Fastighets-ID").Value, "Ändrade plusgiro", progsetting.CurrentUser, rs.Fields("Plusgiro").Value, id.Plusgiro)
+                    If progsetting.loggfunktion = True AndAlso Convert.ToString(rs.Fields("Plusgiro").Value) <> id.Plusgiro Then AddLogg("PG", "Fastighet", rs.Fields("Fastighets-ID").Value, "Ändrade plusgiro", progsetting.CurrentUser, Convert.ToString(rs.Fields("Plusgiro").Value), id.Plusgiro)
                     rs.Fields("Plusgiro").Value = id.Plusgiro
 
                     rs.Update()
