@@ -129,6 +129,8 @@ Partial Public Class Class1
 
             rs.MoveNext()
         Loop
+        rs.Close()
+        rs = Nothing
 
         For Each fast In frm.ComboBox4.Items
             If fast.ID = id.Fastighet.ID Then
@@ -227,7 +229,7 @@ Partial Public Class Class1
 
             ' Only the share-ratio entry covering today is overwritten and saved immediately.
             ' Entries for other periods are left unchanged.
-            If progsetting.brf Then
+            If progsetting.brf AndAlso id.andelstalcoll IsNot Nothing Then
                 For Each a As brfandelstal In id.andelstalcoll
                     If a.from <= Now.ToShortDateString And (a.tom >= Now.ToShortDateString Or a.tom = "____-__-__") Then
                         a.tal = frm.MaxBox6.Text
@@ -270,6 +272,7 @@ Partial Public Class Class1
                     End If
                 End If
             End If
+            frm.Dispose()
             Return id
         Else
             ' On cancel, the lock taken for multi-user editing is released. On OK, the unit is
@@ -277,6 +280,7 @@ Partial Public Class Class1
             If progsetting.antalanvändare > 1 Then
                 id.Unlock(Me.Conn)
             End If
+            frm.Dispose()
             Return Nothing
         End If
     End Function
@@ -320,6 +324,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return adr
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         Else
@@ -338,13 +343,12 @@ Partial Public Class Class1
 
                 rs.Update()
 
-                ' After Update, the row reached by MoveLast is taken as the inserted one, and its
-                ' key is read back.
-                rs.MoveLast()
+                ' After Update, the inserted row stays the current one, and its key is read back.
                 adr.AdressID = rs.Fields("Adress-ID").Value
                 rs.Close()
                 Return adr
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         End If
@@ -372,6 +376,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         Else
@@ -386,11 +391,11 @@ Partial Public Class Class1
                 rs.Fields("Konto").Value = kat.Konto
                 rs.Update()
 
-                rs.MoveLast()
                 kat.KategoriID = rs.Fields("Kategori-ID").Value
                 rs.Close()
                 Return kat
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         End If
@@ -415,6 +420,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return dt
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         Else
@@ -428,11 +434,11 @@ Partial Public Class Class1
                 rs.Fields("Namn").Value = dt.namn
                 rs.Update()
 
-                rs.MoveLast()
                 dt.id = rs.Fields("Dokumenttyp-ID").Value
                 rs.Close()
                 Return dt
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         End If
@@ -457,6 +463,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         Else
@@ -470,15 +477,27 @@ Partial Public Class Class1
                 rs.Fields("TypNamn").Value = kat.Namn
                 rs.Update()
 
-                rs.MoveLast()
                 kat.TypID = rs.Fields("HyresobjektTyp-ID").Value
                 rs.Close()
                 Return kat
             Catch ex As Exception
+                StängRs(rs)
                 Return Nothing
             End Try
         End If
     End Function
+
+    Private Sub StängRs(rs As ADODB.Recordset)
+        If rs Is Nothing OrElse rs.State <> ADODB.ObjectStateEnum.adStateOpen Then Return
+        Try
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+        Catch ex As Exception
+        End Try
+        Try
+            rs.Close()
+        Catch ex As Exception
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Shows a supplement read-only except for its end date. It returns the supplement with the
