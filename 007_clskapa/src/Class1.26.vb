@@ -83,6 +83,7 @@ Partial Public Class Class1
                     End If
                     borg.borgensman1 = hg
                 End If
+                rs2.Close()
                 ' The first guarantor is always looked up, the second only when its ID is above
                 ' zero.
                 If rs.Fields("Borgensman2-ID").Value > 0 Then
@@ -109,8 +110,10 @@ Partial Public Class Class1
             Catch ex As Exception
                 borg = Nothing
             End Try
+            rs.Close()
             Return borg
         Else
+            rs.Close()
             Return Nothing
         End If
     End Function
@@ -132,8 +135,10 @@ Partial Public Class Class1
             aht.anteckning = rs.Fields("Kommentar").Value
             aht.from = rs.Fields("from").Value
             aht.tom = rs.Fields("tom").Value
+            rs.Close()
             Return aht
         Else
+            rs.Close()
             Return Nothing
         End If
     End Function
@@ -389,11 +394,8 @@ Partial Public Class Class1
             If Not ägare Is Nothing And Not ägcol Is Nothing Then
                 If ägcol.Count > 1 Then
                     If MsgBox("Skall denna kategori skapas för de övriga fastighetsägarna också?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Spara kategori") = MsgBoxResult.Yes Then
-                        ' The same Kategori instance is saved once per other owner with ägid
-                        ' switched, and KategoriID is zeroed before and after each save. After a
-                        ' Yes, the returned object carries the calling owner's ägid but KategoriID
-                        ' 0.
-                        kat.KategoriID = 0
+                        ' Each other owner gets its own copy of the category saved with its own
+                        ' ägid. The returned object keeps the calling owner's ägid and KategoriID.
                         For Each ä As Fastägare In ägcol
                             finnsredan = False
                             hittade = False
@@ -414,21 +416,25 @@ Partial Public Class Class1
                                         End If
                                     Next
                                     If hittade Then
-                                        kat.ägid = ä.ID
-                                        If kat.Save(Conn) Then
+                                        Dim nykat As New Kategori(kat.Namn, 0, kat.Konto)
+                                        nykat.outhyrtkonto_debet = kat.outhyrtkonto_debet
+                                        nykat.outhyrtkonto_kredit = kat.outhyrtkonto_kredit
+                                        nykat.tamedpåintresseanmälan = kat.tamedpåintresseanmälan
+                                        nykat.brf = kat.brf
+                                        nykat.ägid = ä.ID
+                                        If nykat.Save(Conn) Then
                                             sparat = False
                                             For Each k As Kategori In ä.kategorier
-                                                If k.Namn > kat.Namn Then
+                                                If k.Namn > nykat.Namn Then
                                                     sparat = True
-                                                    ä.kategorier.Insert(ä.kategorier.IndexOf(k), kat)
+                                                    ä.kategorier.Insert(ä.kategorier.IndexOf(k), nykat)
                                                     Exit For
                                                 End If
                                             Next
                                             If Not sparat Then
-                                                ä.kategorier.Add(kat)
+                                                ä.kategorier.Add(nykat)
                                             End If
                                         End If
-                                        kat.KategoriID = 0
                                     End If
                                 End If
 
@@ -486,6 +492,7 @@ Partial Public Class Class1
         If rs.EOF = False Then
             If MsgBox("Vill Ni ta bort 'kom ihåg-lappen'?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Ta bort") = MsgBoxResult.Yes Then
                 rs.Delete()
+                rs.Close()
                 Return True
             End If
         End If
@@ -512,9 +519,7 @@ Partial Public Class Class1
                 rs.Fields("skapadav").Value = progsetting.CurrentUser.ID
             End If
             rs.Update()
-            ' The new autonumber ID is read from the last row after Update, which relies on the
-            ' added row being last in this recordset.
-            rs.MoveLast()
+            ' After Update, the added row stays the current one, and its autonumber ID is read.
             posit = New postitlapp
             posit.id = rs.Fields("Komihåg-ID").Value
             posit.beskrivning = dialog.MaxBox1.Text.Trim
@@ -548,8 +553,10 @@ Partial Public Class Class1
         cmd.Parameters.Append(cmd.CreateParameter("Konto", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(kto)), If(kto, "")))
         rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF = False Then
+            rs.Close()
             Return True
         End If
+        rs.Close()
         Return False
     End Function
 End Class
