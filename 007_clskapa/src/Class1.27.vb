@@ -412,9 +412,7 @@ Partial Public Class Class1
             ' New rows start unlocked.
             rs.Fields("LåstAv").Value = 0
             rs.Update()
-            ' The new Kod-ID is read after MoveLast, which relies on the added row being the last
-            ' one in the recordset.
-            rs.MoveLast()
+            ' After Update, the added row stays the current one, and its new Kod-ID is read.
             ' The returned object gets the trimmed name, while the row got the text as typed.
             Dim nyplan As New planåtgkod(frm.MaxBox1.Text.Trim, rs.Fields("Kod-ID").Value)
             rs.Close()
@@ -451,7 +449,7 @@ Partial Public Class Class1
             End If
             rs.Close()
             rs = Nothing
-            Return planplan
+            Return åk
         Else
             Return Nothing
         End If
@@ -553,9 +551,7 @@ Partial Public Class Class1
                 rs.Fields("Namn").Value = frm.TextBox1.Text
                 rs.Fields("Månader").Value = frm.ComboBox1.SelectedIndex
                 rs.Update()
-                ' The new id is read after MoveLast, which relies on the added row being the last
-                ' one.
-                rs.MoveLast()
+                ' After Update, the added row stays the current one, and its new id is read.
                 upps.ID = rs.Fields("Uppsägnings-ID").Value
                 rs.Close()
 
@@ -612,9 +608,6 @@ Partial Public Class Class1
 
 
                 If svar = MsgBoxResult.Yes Then
-                    upps.Namn = frm.TextBox1.Text
-                    upps.Månader = frm.ComboBox1.SelectedIndex
-
                     sql = "SELECT * FROM Uppsägning WHERE [Uppsägnings-ID] = " & upps.ID & ";"
                     rs = New ADODB.Recordset
                     rs.Open(sql, connobj, 2, 3)
@@ -624,6 +617,8 @@ Partial Public Class Class1
                     rs.Fields("månader").Value = frm.ComboBox1.SelectedIndex
                     rs.Fields("Låstav").Value = 0
                     rs.Update()
+                    upps.Namn = frm.TextBox1.Text
+                    upps.Månader = frm.ComboBox1.SelectedIndex
                     rs.Close()
                 End If
 
@@ -683,7 +678,6 @@ Partial Public Class Class1
                 rs.Fields("Namn").Value = frm.TextBox1.Text
                 rs.Fields("Månader").Value = frm.ComboBox1.SelectedIndex
                 rs.Update()
-                rs.MoveLast()
                 förl.ID = rs.Fields("Förlängnings-ID").Value
                 rs.Close()
 
