@@ -13,6 +13,8 @@ Partial Public Class Class1
         Dim ny As String = vbNewLine
         Dim harAvtal As Boolean = False
         myFörl = Förl
+        Dim gammaltNamn As String = Förl.Namn
+        Dim gammalMånader As Integer = Förl.Månader
         If ÄrPostLåst("Förlängning", Förl.ID, progsetting.CurrentUser) Then
             Return Nothing
         Else
@@ -65,6 +67,20 @@ Partial Public Class Class1
                 Return Förl
             Catch ex As Exception
                 MsgBox("Det gick inte att ändra/spara förlängningstiden.", MsgBoxStyle.Exclamation, "Ändra")
+                Try
+                    If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                        If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                        rs.Close()
+                    End If
+                    rs = New ADODB.Recordset
+                    rs.Open("SELECT * FROM Förlängning WHERE [Förlängnings-ID] = " & Förl.ID & ";", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    rs.Fields("Låstav").Value = 0
+                    rs.Update()
+                    rs.Close()
+                Catch
+                End Try
+                Förl.Namn = gammaltNamn
+                Förl.Månader = gammalMånader
                 Return myFörl
             End Try
         End If
@@ -119,18 +135,18 @@ Partial Public Class Class1
                                             End If
                                         Next
                                         If harKonto Then
-                                            kode.ägid = ä.ID
-                                            If kode.Save(Conn) Then
-                                                ä.tilläggskoder.Add(kode)
+                                            Dim kopia As New Koder(nyfr, AK.TextBoxX2.Text.Trim)
+                                            kopia.KodID = 0
+                                            kopia.ägid = ä.ID
+                                            If kopia.Save(Conn) Then
+                                                ä.tilläggskoder.Add(kopia)
                                             End If
-                                            kode.KodID = 0
                                         End If
                                     End If
                                 End If
                             Next
                         End If
-                        ' ägid is restored to the chosen owner, because the copy loop left it on
-                        ' the last owner it saved for.
+                        ' ägid is set to the chosen owner; each copy carries its own ägid.
                         kode.ägid = ägare.ID
                     End If
                 End If
@@ -542,7 +558,7 @@ Partial Public Class Class1
                 ' culture's number format.
                 Dim b As Double = AK.MaxBox1.Text
             Catch ex As Exception
-                Return ""
+                Return 0
             End Try
             ' The text is converted to Double on return. On Cancel nothing is assigned, so the
             ' caller gets 0.
@@ -563,8 +579,10 @@ Partial Public Class Class1
         rs = New ADODB.Recordset
         rs.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF = False Then
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
     End Function
