@@ -150,6 +150,7 @@ Partial Public Class Class1
                         ' last row active on datum.
                         area = (rad.Belopp / avt.Hyresobjekt.Storlek)
                         sats = area * avt.Hyresobjekt.Storlek
+                        If avt.Hyresobjekt.Storlek = 0 Then sats = 0
                     Catch ex As Exception
                         sats = 0
                     End Try
@@ -200,7 +201,7 @@ Partial Public Class Class1
                 ' Only leases found in avtcoll get a share, and only their areas count in areatot.
                 avtal2 = avtcoll.GetObjektFromID(Rs.Fields("Avtals-ID").Value)
                 If avtal2 IsNot Nothing Then
-                    areatot += Rs.Fields("Storlek").Value
+                    If Not Rs.Fields("Storlek").Value Is System.DBNull.Value Then areatot += Rs.Fields("Storlek").Value
 
                     AvtColl.Add(avtal2)
                 End If
@@ -212,6 +213,7 @@ Partial Public Class Class1
             If AvtColl.Count > 0 And gemensamyta > 0 And areatot > 0 Then
                 For Each avtal2 In AvtColl
                     Dim summa As Double = 0
+                    fom = ""
                     If avtal2.Hyresobjekt.Storlek > 0 Then
                         ' Share is proportional to area. For example, 12000 remaining with 50 of
                         ' 400 total gives Fix(1500 + 0.5) = 1500. An area of 0 or less gives no
