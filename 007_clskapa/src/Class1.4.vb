@@ -269,6 +269,7 @@ Partial Public Class Class1
                     ' is nonzero.
                     dblBeloppAndel = r.Belopp / avt.Hyresobjekt.Storlek
                     dblBeloppAndThisObject = dblBeloppAndel * avt.Hyresobjekt.Storlek
+                    If avt.Hyresobjekt.Storlek = 0 Then dblBeloppAndThisObject = 0
 
                 Catch ex As Exception
                     dblBeloppAndThisObject = 0 'No object
@@ -333,7 +334,7 @@ Partial Public Class Class1
                     If avtalThisObject.ID <> avt.ID Then
 
 
-                        dblTotalStorlek += RS.Fields("Storlek").Value
+                        If Not RS.Fields("Storlek").Value Is System.DBNull.Value Then dblTotalStorlek += RS.Fields("Storlek").Value
                         colAvtal.Add(avtalThisObject)
                     End If
 
@@ -347,6 +348,7 @@ Partial Public Class Class1
                 For Each avtalThisObject In colAvtal
                     'Räkna ut hur mycket som ska debiteras objektet förhyran
                     dblBeloppSplit = 0
+                    TomAvier = ""
 
                     If avtalThisObject.Hyresobjekt.Storlek > 0 Then
                         ' Same half-up rounding as in the creation spread. For example, 12000 over

@@ -57,7 +57,7 @@ Public Class InbetalningarUppsagningTests
     ''' cooperative flat (category Bostadsrätt) that the tenant owns whole, and a second person is
     ''' on the register.
     ''' </summary>
-    Private Sub Starta(Optional ByVal brf As Boolean = False)
+    Private Sub Starta(Optional ByVal brf As Boolean = False, Optional ByVal mer As Action = Nothing)
         StartHelper.GiltigLicens(1)
         Dim sökväg As String = StartHelper.NyDatabas(mapp)
         DalrorioMDI.connobj = New ADODB.Connection
@@ -73,6 +73,7 @@ Public Class InbetalningarUppsagningTests
             NyRad("BRFÄgare", "", "Hyresobjekt-ID", hoid, "Hyresgäst-ID", hg, "Andel", 100, "From", "2026-01-01", "Tom", "____-__-__")
             köpare = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Karl Köpare", "Personnummer", "19800101-0000")
         End If
+        If mer IsNot Nothing Then mer()
         DalrorioMDI.connobj.Close()
         DalrorioMDI.connobj = Nothing
         SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
@@ -393,6 +394,40 @@ Public Class InbetalningarUppsagningTests
             Assert.Equal(0, svar.Kvar)
         End Using
         Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
+    ' With the shared-area spread on termination (the Ralvidex company), the shared-area charge of each other
+    ' contract with that code goes on from its first unbilled day: for a contract never billed, the day after
+    ' the end date, not the date another contract was billed to.
+    <Fact>
+    Public Sub Uppsägning_fördelar_gemensam_yta_från_varje_avtals_första_oaviserade_dag()
+        Dim andra As New List(Of Long)
+        Starta(mer:=Sub()
+                        NyRad("Tilläggskoder", "Kod-ID", "Kod-ID", 6, "Namn", "Gemensamma ytor", "Konto", "3013")
+                        NyRad("Gemensammaytor", "Gemensammaytor-ID", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Belopp", 12000)
+                        Dim fa As Long = CLng(Värde("SELECT [Fastighets-ID] FROM Hyresobjekt WHERE [HyresObjekt-ID] = " & hoid))
+                        Dim adr As Long = CLng(Värde("SELECT [Adress-ID] FROM Hyresobjekt WHERE [HyresObjekt-ID] = " & hoid))
+                        For Each nr As String In {"1002", "1003"}
+                            Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh " & nr, "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Storlek", 40, "Hyra", 60000)
+                            Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Hyresgäst " & nr, "Personnummer", "19750101-" & nr)
+                            andra.Add(NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-" & nr, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1))
+                            NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", andra.Last, "Belopp", 60000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+                        Next
+                        For Each avt As Long In {avtid, andra(0), andra(1)}
+                            StartHelper.NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", 6, "Belopp", 1000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Text", "Gemensamma ytor", "Textpåavi", "Gemensamma ytor", "Konto", "3013", "period", 3)
+                        Next
+                        ' Lgh 1002 is billed to the end of September; Lgh 1003 not yet.
+                        StartHelper.NyRad("Avier", "Avi-ID", "Avtals-ID", andra(0), "Avinummer", "201", "From", "2026-07-01", "Tom", "2026-09-30", "Backad", 0)
+                    End Sub)
+        DalrorioMDI.progsetting.company = "Ralvidex S:t Dalrevan Sjukhus/Säkerhetstjänsten"
+        Dim f As frmUppsägning = Uppsägning(CDate("2026-06-30"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Uppsagt avtal", "Yes"), StartDialogsvar.Meddelande("Ta bort/Säg upp avtal", "No"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim från As String = "SELECT Fromdatum FROM Tillägg WHERE [Kod-ID] = 6 AND [Avtals-ID] = {0} ORDER BY [Tilläggs-ID] DESC"
+        Assert.Equal("2026-10-01", CStr(Värde(String.Format(från, andra(0)))))
+        Assert.Equal("2026-07-01", CStr(Värde(String.Format(från, andra(1)))))
     End Sub
 
     ''' <summary>
