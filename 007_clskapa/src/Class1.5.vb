@@ -52,12 +52,6 @@ Partial Public Class Class1
             ' The lease being terminated is left out of both the area total and the list, so its
             ' cost lands only on the other leases.
             If rsMy.Fields("Avtals-ID").Value <> avt.ID Then
-                If rsMy.Fields("Storlek").Value IsNot DBNull.Value Then
-                    ' Area is added once for each matching charge row, and this happens before the
-                    ' duplicate check below. Null areas add nothing to the total.
-                    storlekstotal += rsMy.Fields("Storlek").Value
-                End If
-
                 avtalx = avtcoll.GetObjektFromID(rsMy.Fields("Avtals-ID").Value)
                 bMoms = False
                 ' The join gives one row per charge row, so a lease can come back more than once.
@@ -70,6 +64,11 @@ Partial Public Class Class1
                 Next
                 If bMoms = False Then
                     AvtCollMoms.Add(avtalx)
+                    If rsMy.Fields("Storlek").Value IsNot DBNull.Value Then
+                        ' Area is added once for each lease, together with the list entry.
+                        ' Null areas add nothing to the total.
+                        storlekstotal += rsMy.Fields("Storlek").Value
+                    End If
                 End If
             End If
             rsMy.MoveNext()
@@ -196,6 +195,7 @@ Partial Public Class Class1
                     End If
                 End If
             Next
+            Return True
 
         Else
             ' These checks are independent, so more than one message can appear.
