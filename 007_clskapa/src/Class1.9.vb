@@ -182,6 +182,7 @@ Partial Public Class Class1
             Next
             ' The count includes every current lease, also those skipped for lacking area.
             MsgBox("Tillägg för hyresomkostnad räknades om på " & aktuellaAvtal.Count & " avtal.", MsgBoxStyle.Information, "Klart")
+            Return True
         Else
             ' More than one of these messages can appear in one call.
             If aktuellaAvtal.Count = 0 Then
@@ -345,6 +346,7 @@ Partial Public Class Class1
                 End If
             Next
             MsgBox("Tillägg för gemensam yta räknades om på " & aktuellaAvtal.Count & " avtal.", MsgBoxStyle.Information, "Klart")
+            Return True
         Else
             If aktuellaAvtal.Count = 0 Then
                 MsgBox("Det fanns inga avtal med detta tillägg. Ingen fördelning utfördes.", MsgBoxStyle.Exclamation, "Avtal saknas")
@@ -371,7 +373,7 @@ Partial Public Class Class1
         For Each s As String In val
             If s.IndexOf("äg=") = 0 Then
                 dela = s.Split(New Char() {CChar("=")})
-                If dela(1).IndexOf(",") <> 0 Then
+                If dela(1).IndexOf(",") >= 0 Then
                     ägcoll = New Collection
                     Dim ägstringar() As String = dela(1).Split(New Char() {CChar(",")})
                     For Each st As String In ägstringar
@@ -383,7 +385,7 @@ Partial Public Class Class1
                 End If
             ElseIf s.IndexOf("fast=") = 0 Then
                 dela = s.Split(New Char() {CChar("=")})
-                If dela(1).IndexOf(",") <> 0 Then
+                If dela(1).IndexOf(",") >= 0 Then
                     fastcoll = New Collection
                     Dim faststringar() As String = dela(1).Split(New Char() {CChar(",")})
                     For Each st As String In faststringar
@@ -435,7 +437,8 @@ Partial Public Class Class1
     Public Function Vilketkön(ByVal pnr As String) As String
         Dim gk = ""
         Try
-            If pnr.Trim.Length = 11 Then
+            pnr = pnr.Trim
+            If pnr.Length = 11 Then
                 ' The month is compared as text. Above "12" the result is an empty string, not
                 ' "O".
                 If pnr.Substring(2, 2) > "12" Then
@@ -458,7 +461,7 @@ Partial Public Class Class1
         End Try
     End Function
     Public Function ÄndraRTFText(ByVal txt As String) As String
-        Dim frmEd As New frmEditor
+        Using frmEd As New frmEditor
         frmEd.BackColor = progsetting.col2
         frmEd.PanelEx1.BackColor = progsetting.col2
         frmEd.Button1.BackColor = progsetting.col1
@@ -479,5 +482,6 @@ Partial Public Class Class1
         Else
             Return frmEd.textrtf
         End If
+        End Using
     End Function
 End Class
