@@ -53,7 +53,7 @@ Partial Public Class Class1
         hdlg.SimpleButton2.BackColor = progsetting.col2
         hdlg.TextEdit1.Text = eb.Namn
         hdlg.TextEdit2.Text = eb.kod
-        hdlg.TextEdit3.Text = eb.id
+        hdlg.TextEdit3.Text = eb.identitet
 
         ' eb is edited in place, and the same object is returned whether the dialog ends with OK
         ' or is cancelled.
@@ -98,7 +98,7 @@ Partial Public Class Class1
                 If rs.Fields("Översättning").Value Is DBNull.Value = False Then
                     res = rs.Fields("Översättning").Value & avslut
                 Else
-                    res = rs.Fields("Översättning").Value & avslut
+                    res = def
                 End If
             Else
 
@@ -110,6 +110,7 @@ Partial Public Class Class1
             Return res
         Catch ex As Exception
             ' Any database error falls back to def, the same as when no row is found.
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             Return def
         End Try
 
@@ -207,13 +208,15 @@ Partial Public Class Class1
         Dim mytring As String = ""
         Dim cmdstrng As String = Vbcr & vbLf
 
+        Dim strm As Stream = Nothing
+        Dim descrstrm As FileStream = Nothing
         ' Only WebException is caught. I/O errors from OpenRead or Read still reach the caller.
         Try
             Dim buffLength As Integer = 2048
             Dim buff As Integer = 0
             Dim buffer As Byte() = New Byte(buffLength - 1) {}
-            Dim strm As Stream = webbRequest.GetRequestStream()
-            Dim descrstrm As FileStream = fi.OpenRead
+            strm = webbRequest.GetRequestStream()
+            descrstrm = fi.OpenRead
 
             Dim bytesSentindex As Integer = descrstrm.Read(buffer, 0, buffLength)
 
@@ -232,9 +235,13 @@ Partial Public Class Class1
         Catch ex As WebException
 
             uploadresult = False
-            ' Callers get this exception text, the fixed success text, or an insert error message.
+            ' Callers get this exception text, the fixed success text, or a delete or insert error
+            ' message.
             Return ex.Message.ToString
 
+        Finally
+            If descrstrm IsNot Nothing Then descrstrm.Close()
+            If strm IsNot Nothing Then strm.Close()
         End Try
         If uploadresult = True Then
             mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & Portalvärd("DALRORIO_PORTALSQL", "DALRORIO_PORTALHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
@@ -271,8 +278,8 @@ Partial Public Class Class1
 
                 fstrl = "Kund:PORTAL_PASSWORD@" & Portalvärd("DALRORIO_PORTALFTP", "DALRORIO_PORTALHOST") & "/Portal/" & progsetting.portalkundkatalog & "/" & ägkatalog & "/" & fstrl
                 ' With repl, rows with the same customer, owner folder and portal name are deleted
-                ' first, so the insert below replaces them. Delete errors are ignored and the
-                ' insert still runs.
+                ' first, so the insert below replaces them. If the delete fails, the connection is
+                ' closed and the error text returned.
                 If repl = True Then
                     Try
                         cmd = New SqlCommand("DELETE Portal_Filer WHERE KundID = @kundid AND UserID = @userid AND Filnamn = @filnamn", cn)
@@ -281,7 +288,9 @@ Partial Public Class Class1
                         cmd.Parameters.AddWithValue("@filnamn", If(namn, ""))
                         cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        cn.Close()
+                        cn = Nothing
+                        Return ex.Message.ToString
                     End Try
                 End If
 
@@ -336,12 +345,14 @@ Partial Public Class Class1
         Dim mytring As String = ""
         Dim cmdstrng As String = Vbcr & vbLf
 
+        Dim strm As Stream = Nothing
+        Dim descrstrm As FileStream = Nothing
         Try
             Dim buffLength As Integer = 2048
             Dim buff As Integer = 0
             Dim buffer As Byte() = New Byte(buffLength - 1) {}
-            Dim strm As Stream = webbRequest.GetRequestStream()
-            Dim descrstrm As FileStream = fi.OpenRead
+            strm = webbRequest.GetRequestStream()
+            descrstrm = fi.OpenRead
 
             Dim bytesSentindex As Integer = descrstrm.Read(buffer, 0, buffLength)
 
@@ -362,6 +373,9 @@ Partial Public Class Class1
             uploadresult = False
             Return ex.Message.ToString
 
+        Finally
+            If descrstrm IsNot Nothing Then descrstrm.Close()
+            If strm IsNot Nothing Then strm.Close()
         End Try
         If uploadresult = True Then
             mytring = GetSetting("Dalrorio", "Databas", "SQLconnstrWebfel", "server=" & Portalvärd("DALRORIO_PORTALSQL", "DALRORIO_PORTALHOST") & ";PersistSecurityInfo=True;MultipleActiveResultSets=True")
@@ -441,12 +455,14 @@ Partial Public Class Class1
             Dim mytring As String = ""
             Dim cmdstrng As String = Vbcr & vbLf
 
+            Dim strm As Stream = Nothing
+            Dim descrstrm As FileStream = Nothing
             Try
                 Dim buffLength As Integer = 2048
                 Dim buff As Integer = 0
                 Dim buffer As Byte() = New Byte(buffLength - 1) {}
-                Dim strm As Stream = webbRequest.GetRequestStream()
-                Dim descrstrm As FileStream = fi.OpenRead
+                strm = webbRequest.GetRequestStream()
+                descrstrm = fi.OpenRead
 
                 Dim bytesSentindex As Integer = descrstrm.Read(buffer, 0, buffLength)
 
@@ -467,6 +483,9 @@ Partial Public Class Class1
                 uploadresult = False
                 Return ex.Message.ToString
 
+            Finally
+                If descrstrm IsNot Nothing Then descrstrm.Close()
+                If strm IsNot Nothing Then strm.Close()
             End Try
             If uploadresult = True Then
                 Return "Uppladdningen lyckades."
@@ -513,6 +532,7 @@ Partial Public Class Class1
             Return ummanung
 
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             Return 0
         End Try
 
@@ -727,6 +747,7 @@ Partial Public Class Class1
             Return kl
 
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             Dim ls As String = vbCrLf
             MsgBox("Kunde inte läsa in kpi-talen." & ls & ls & ex.Message, MsgBoxStyle.Critical, "Fel")
             Return Nothing
