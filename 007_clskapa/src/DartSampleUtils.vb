@@ -42,7 +42,7 @@ Module DartSampleUtils
 				' OpenOrCreate plus seeking to the end appends, so earlier entries are kept.
 				fs.Seek(0, System.IO.SeekOrigin.End)
 				fs.Write(System.Text.Encoding.Default.GetBytes(DataString.ToCharArray()), _
-						 0, System.Text.Encoding.ASCII.GetByteCount(DataString.ToCharArray()))
+						 0, System.Text.Encoding.Default.GetByteCount(DataString.ToCharArray()))
 				' Close the file.
 				fs.Close()
 				' Zero ends the loop after a successful write.
@@ -103,6 +103,7 @@ Module DartSampleUtils
 			rk = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dart\Sample Applications\" & ApplicationName)
 			' save the settings 
 			rk.SetValue(Keyname, Value)
+			rk.Close()
 		Catch
 		End Try
 	End Sub
@@ -116,6 +117,7 @@ Module DartSampleUtils
 			rk = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dart\Sample Applications\" & ApplicationName)
 			' save the settings 
 			rk.SetValue(Keyname, Value)
+			rk.Close()
 		Catch
 		End Try
 	End Sub
@@ -131,6 +133,7 @@ Module DartSampleUtils
 			rk = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dart\Sample Applications\" & ApplicationName)
 			' Return the requested setting 
 			GetDartSampleSettingAsObject = rk.GetValue(Keyname, DefVal)
+			rk.Close()
 		Catch
 			GetDartSampleSettingAsObject = DefVal
 		End Try
@@ -146,6 +149,7 @@ Module DartSampleUtils
 			rk = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dart\Sample Applications\" & ApplicationName)
 			' Return the requested setting 
 			GetDartSampleSetting = rk.GetValue(Keyname, DefVal)
+			rk.Close()
 		Catch
 			GetDartSampleSetting = DefVal
 		End Try
