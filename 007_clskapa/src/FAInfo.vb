@@ -250,6 +250,13 @@ Public Class FAInfo
                             Exit Sub
                         End If
 
+                        ' Om version 2 kontrollera om bankgiro & plusgiro är ifyllt
+                        If Me.progsettings.stegversion > 1 Then
+                            If Me.MaxBox3.Text.Trim = "" And Me.MaxBox4.Text.Trim = "" Then
+                                Exit Sub
+                            End If
+                        End If
+
                         If Me.ListView1.Items.Count = 0 Then
                             Exit Sub
                         End If
@@ -315,6 +322,13 @@ Public Class FAInfo
                             End If
                             If Me.MaxBox2.Text.Trim = "" Then
                                 Exit Sub
+                            End If
+
+                            ' Om version 2 kontrollera om bankgiro & plusgiro är ifyllt
+                            If Me.progsettings.stegversion > 1 Then
+                                If Me.MaxBox3.Text.Trim = "" And Me.MaxBox4.Text.Trim = "" Then
+                                    Exit Sub
+                                End If
                             End If
 
                             If Me.ListView1.Items.Count = 0 Then
@@ -407,6 +421,13 @@ Public Class FAInfo
             Exit Sub
         End If
 
+        ' Om version 2 kontrollera om bankgiro & plusgiro är ifyllt
+        If Me.progsettings.stegversion > 1 Then
+            If Me.MaxBox3.Text.Trim = "" And Me.MaxBox4.Text.Trim = "" Then
+                Exit Sub
+            End If
+        End If
+
         If Me.ListView1.Items.Count = 0 Then
             Exit Sub
         End If
@@ -447,6 +468,13 @@ Public Class FAInfo
 
         If Me.MaxBox2.Text.Trim = "" Then
             Exit Sub
+        End If
+
+        ' Om version 2 kontrollera om bankgiro & plusgiro är ifyllt
+        If Me.progsettings.stegversion > 1 Then
+            If Me.MaxBox3.Text.Trim = "" And Me.MaxBox4.Text.Trim = "" Then
+                Exit Sub
+            End If
         End If
 
         If Me.ListView1.Items.Count = 0 Then
