@@ -336,7 +336,7 @@ Public Class Fastighet
     ''' </summary>
     Public Function Save(conn As ADODB.Connection, Optional logg As Boolean = False, Optional user As user = Nothing) As Boolean
         Dim str As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim f As New Class1
         ' These locals shadow the bankgiro and plusgiro properties, so the current values must be
         ' read through Me.
@@ -394,7 +394,7 @@ Public Class Fastighet
 
             Else
 
-                str = "SELECT * FROM Fastigheter;"
+                str = "SELECT * FROM Fastigheter ORDER BY [Fastighets-ID];"
 
                 rs = New ADODB.Recordset
                 rs.Open(str, conn, 2, 3)
@@ -442,6 +442,7 @@ Public Class Fastighet
             End If
             Return True
         Catch ex As Exception
+            StängRs(rs)
             Return False
         End Try
 
@@ -454,12 +455,13 @@ Public Class Fastighet
     Public Sub Refresh(ByVal conn As ADODB.Connection)
 
         Dim str As String = ""
+        Dim rs As ADODB.Recordset = Nothing
 
         Try
 
             str = "SELECT * FROM Fastigheter WHERE [Fastighets-ID] = " & ID & ";"
 
-            Dim rs As New ADODB.Recordset
+            rs = New ADODB.Recordset
             rs.Open(str, conn, 2, 3)
 
             If Not rs.EOF Then
@@ -474,8 +476,10 @@ Public Class Fastighet
                 If rs("Anteckningar").Value IsNot System.DBNull.Value Then anteckning = rs("Anteckningar").Value
                 ' A null Kst keeps whatever value the object already had.
                 If rs("Kst").Value IsNot System.DBNull.Value Then Kst = rs("Kst").Value
-                bankgiro = rs("Bankgiro").Value
-                plusgiro = rs("Plusgiro").Value
+                bankgiro = ""
+                If rs("Bankgiro").Value IsNot System.DBNull.Value Then bankgiro = rs("Bankgiro").Value
+                plusgiro = ""
+                If rs("Plusgiro").Value IsNot System.DBNull.Value Then plusgiro = rs("Plusgiro").Value
                 ansvarig = rs("ansvarig").Value
                 ansvarigextern = rs("ansvarigextern").Value
             End If
@@ -484,9 +488,18 @@ Public Class Fastighet
             rs = Nothing
 
         Catch ex As Exception
-
+            StängRs(rs)
         End Try
 
+    End Sub
+
+    Private Shared Sub StängRs(rs As ADODB.Recordset)
+        Try
+            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        Catch
+        End Try
     End Sub
     ''' <summary>
     ''' Clears LåstAv for this property's row. A missing row or any error is silently ignored.
@@ -624,7 +637,7 @@ Public Class Fastighetsadress
     ''' </summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Dim str As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Try
             If AdressID > 0 Then
                 str = "SELECT * FROM FastighetsAdresser WHERE [Adress-ID] = " & AdressID & ";"
@@ -642,7 +655,7 @@ Public Class Fastighetsadress
                 rs.Close()
                 rs = Nothing
             Else
-                str = "SELECT * FROM FastighetsAdresser;"
+                str = "SELECT * FROM FastighetsAdresser ORDER BY [Adress-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(str, conn, 2, 3)
                 rs.AddNew()
@@ -653,8 +666,8 @@ Public Class Fastighetsadress
                 rs("Kommun").Value = Kommun
                 rs("hiss").Value = harhiss
                 rs.Update()
-                ' The new Adress-ID is read from the last row, which assumes the inserted row
-                ' sorts last.
+                ' The new Adress-ID is read from the last row. The recordset is in key order, so
+                ' the inserted row sorts last.
                 rs.MoveLast()
                 AdressID = rs("Adress-ID").Value
                 rs.Close()
@@ -664,10 +677,20 @@ Public Class Fastighetsadress
 
             Return True
         Catch ex As Exception
+            StängRs(rs)
             Return False
         End Try
 
     End Function
+
+    Private Shared Sub StängRs(rs As ADODB.Recordset)
+        Try
+            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        Catch
+        End Try
+    End Sub
     ''' <summary>
     ''' Reloads the address fields and resets the local lock marker. If no row matches, nothing
     ''' changes, and errors are swallowed.
