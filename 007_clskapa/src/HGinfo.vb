@@ -35,7 +35,7 @@ Partial Public Class HGinfo
     Private Sub MaxBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaxBox1.TextChanged
         Button1.Enabled = False
         ' Spara requires a non-blank name and number. When MaxBox8 is shown it must also be
-        ' filled, but only this handler checks that.
+        ' filled.
         If MaxBox1.Text.Trim <> "" And MaxBox2.Text.Trim <> "" Then
             Button1.Enabled = True
         End If
@@ -50,6 +50,11 @@ Partial Public Class HGinfo
         Button1.Enabled = False
         If MaxBox1.Text.Trim <> "" And MaxBox2.Text.Trim <> "" Then
             Button1.Enabled = True
+        End If
+        If Me.MaxBox8.Visible = True Then
+            If Me.MaxBox8.Text.Trim = "" Then
+                Button1.Enabled = False
+            End If
         End If
     End Sub
 
