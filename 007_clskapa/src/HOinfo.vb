@@ -69,7 +69,7 @@ Public Class HOinfo
         If MaxBox6.Visible And MaxBox6.Enabled And MaxBox6.Text.Trim = "" Then
             Return (False)
         End If
-        If Not [myclass].Ärnumerisk(MaxBox6.Text) Then
+        If Not [myclass].Ärnumerisk(MaxBox6.Text) And (MaxBox6.Visible And MaxBox6.Enabled) Then
             MaxBox6.Focus()
             Return (False)
         End If
@@ -103,7 +103,6 @@ Public Class HOinfo
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim tmpkat As Kategori
-        Button1.Enabled = Kolla()
         tmpkat = ComboBox1.SelectedItem
         ' Share, deposit and the broker text button are turned off first, so they stay usable only
         ' while a brf category is selected.
@@ -116,6 +115,7 @@ Public Class HOinfo
             Button3.Visible = True
             Button3.Enabled = True
         End If
+        Button1.Enabled = Kolla()
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
@@ -174,7 +174,7 @@ Public Class HOinfo
             rs = Nothing
             DateTimePicker1.Enabled = False
         Else
-            DateTimePicker1.Enabled = True
+            DateTimePicker1.Enabled = CheckBox2.Checked
             ' The picker holds the first day the unit no longer applies, so the label shows the
             ' day before. Picking the 1st of a month shows the last day of the previous month.
             Label8.Text = "Objektet gäller t.o.m.: " & DateTimePicker1.Value.AddDays(-1).ToShortDateString
