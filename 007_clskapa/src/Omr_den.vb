@@ -92,7 +92,7 @@ Public Class område
     ''' </summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Dim SQL As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim ro As område
 
         Try
@@ -131,7 +131,7 @@ Public Class område
                     Next
                 End If
             Else
-                SQL = "SELECT * FROM Område;"
+                SQL = "SELECT * FROM Område ORDER BY [Område-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(SQL, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
@@ -151,6 +151,14 @@ Public Class område
             End If
             Save = True
         Catch ex As Exception
+            Try
+                If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                    rs.Close()
+                End If
+            Catch
+            End Try
+            rs = Nothing
             Save = False
         End Try
     End Function
