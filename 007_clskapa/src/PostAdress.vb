@@ -21,6 +21,9 @@ Public Class PostAdress
         Adress = aAdress
         Postnr = aPostnr
         Ort = aOrt
+        Kommun = aKommun
+        Adress2 = aAdress2
+        Land = aLand
     End Sub
 
     ''' <summary>
