@@ -184,13 +184,14 @@ Public Class styrelsemedlem
                 RS.Update()
                 ' The new key is read back into id so a later Save updates this row instead of
                 ' adding another.
-                RS.MoveLast()
                 id = CLng(RS.Fields("Styrelse-ID").Value)
+                RS.MoveLast()
                 RS.Close()
                 RS = Nothing
             End If
             Return True
         Catch ex As Exception
+            CloseRecordset(RS)
             Return False
         End Try
     End Function
@@ -213,8 +214,18 @@ Public Class styrelsemedlem
             RS = Nothing
             Return deleted
         Catch ex As Exception
+            CloseRecordset(RS)
             Return False
         End Try
     End Function
+
+    Private Sub CloseRecordset(ByVal RS As ADODB.Recordset)
+        Try
+            If RS Is Nothing OrElse (RS.State And ADODB.ObjectStateEnum.adStateOpen) = 0 Then Return
+            If RS.EditMode <> ADODB.EditModeEnum.adEditNone Then RS.CancelUpdate()
+            RS.Close()
+        Catch
+        End Try
+    End Sub
 
 End Class
