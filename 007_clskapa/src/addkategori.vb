@@ -118,6 +118,7 @@ Public Class AddKategori
             If rs.EOF Then
             Else
                 MsgBox("Det finns redan en kategori med detta namn." & vbcr & "Välj ett annat namn och försök igen.", MsgBoxStyle.Information, "Lägg till kategori")
+                rs.Close()
                 ' Cancel replaces the OK that Button1 carries, so the caller sees Cancel for a
                 ' duplicate.
                 Me.DialogResult = DialogResult.Cancel
@@ -137,6 +138,7 @@ Public Class AddKategori
             If rs.EOF Then
             Else
                 MsgBox("Det finns redan en typ med detta namn." & vbcr & "Välj ett annat namn och försök igen.", MsgBoxStyle.Information, "Lägg till typ")
+                rs.Close()
                 Me.DialogResult = DialogResult.Cancel
                 Me.MaxBox1.Text = ""
                 Exit Sub
