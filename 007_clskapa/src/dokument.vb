@@ -142,11 +142,11 @@ Public Class dokument
 	' *************************************************************************************
 	Public Function Save(ByVal conn As ADODB.Connection) As Boolean
 		Dim sqlstring As String = ""
+		Dim rs As ADODB.Recordset = Nothing
 		Try
 			' An id of 0 inserts a new row; any other id updates the matching row.
 			If Me.id = 0 Then
-				sqlstring = "SELECT * FROM Dokument;"
-				Dim rs As ADODB.Recordset
+				sqlstring = "SELECT * FROM Dokument ORDER BY [Dokument-ID];"
 				rs = New ADODB.Recordset
 				' Cursor type 2 and lock type 3 are the ADODB dynamic cursor and optimistic
 				' locking, which allow AddNew and Update here.
@@ -183,7 +183,6 @@ Public Class dokument
 				rs = Nothing
 			Else
 				sqlstring = "SELECT * FROM Dokument WHERE [Dokument-ID] = " & Me.id & ";"
-				Dim rs As ADODB.Recordset
 				rs = New ADODB.Recordset
 				rs.Open(sqlstring, conn, 2, 3)
 
@@ -214,17 +213,19 @@ Public Class dokument
 			Save = True
 		Catch ex As Exception
 			' Any failure returns False, and the exception detail is dropped.
+			StängRs(rs)
 			Save = False
 		End Try
 	End Function
 
 	Public Function Delete(ByVal conn As ADODB.Connection) As Boolean
 		Dim sqlstring As String = ""
+		Dim rs As ADODB.Recordset = Nothing
 		Try
 			' An unsaved document (id 0) or a missing row still counts as a successful delete.
 			If Me.id <> 0 Then
 				sqlstring = "SELECT * FROM Dokument WHERE [Dokument-ID] = " & Me.id & ";"
-				Dim rs As New ADODB.Recordset
+				rs = New ADODB.Recordset
 
 				rs.Open(sqlstring, conn, 2, 3)
 				' 1 deletes only the current record.
@@ -235,8 +236,20 @@ Public Class dokument
 			End If
 			Delete = True
 		Catch ex As Exception
+			StängRs(rs)
 			Delete = False
 		End Try
 	End Function
+
+	Private Sub StängRs(ByVal rs As ADODB.Recordset)
+		Try
+			If rs Is Nothing Then Return
+			If rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+				If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+				rs.Close()
+			End If
+		Catch
+		End Try
+	End Sub
 
 End Class
