@@ -42,19 +42,25 @@ Public Class dokumenttyp
 		Dim sqlstring As String = ""
 		Try
 			If Me.id = 0 Then
-				sqlstring = "SELECT * FROM Dokumenttyp;"
+				sqlstring = "SELECT * FROM Dokumenttyp ORDER BY [Dokumenttyp-ID];"
 				Dim rs As ADODB.Recordset
 				rs = New ADODB.Recordset
-				rs.Open(sqlstring, conn, 2, 3)
+				Try
+					rs.Open(sqlstring, conn, 2, 3)
 
-				rs.AddNew()
-				rs.Fields("Namn").Value = namn
-				rs.Fields("LåstAv").Value = 0 ' unlock
-				rs.Update()
+					rs.AddNew()
+					rs.Fields("Namn").Value = namn
+					rs.Fields("LåstAv").Value = 0 ' unlock
+					rs.Update()
 
-				rs.MoveLast()
-				id = rs.Fields("Dokumenttyp-ID").Value
-				rs.Close()
+					rs.MoveLast()
+					id = rs.Fields("Dokumenttyp-ID").Value
+				Finally
+					If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+						If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+						rs.Close()
+					End If
+				End Try
 				rs = Nothing
 			Else
 				sqlstring = "SELECT * FROM Dokumenttyp WHERE [Dokumenttyp-ID] = " & Me.id & ";"
