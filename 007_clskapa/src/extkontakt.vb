@@ -251,7 +251,7 @@ Public Class extkontakt
     ''' </summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Dim sSQL As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Try
             If ID > 0 Then
                 sSQL = "SELECT * FROM Externakontakter WHERE [Kontakt-ID] = " & ID & ";"
@@ -284,7 +284,7 @@ Public Class extkontakt
                 rs.Close()
                 rs = Nothing
             Else
-                sSQL = "SELECT * FROM Externakontakter;"
+                sSQL = "SELECT * FROM Externakontakter ORDER BY [Kontakt-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
@@ -320,6 +320,14 @@ Public Class extkontakt
             End If
             Save = True
         Catch ex As Exception
+            Try
+                If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                    rs.Close()
+                End If
+            Catch
+            End Try
+            rs = Nothing
             Save = False
         End Try
     End Function
