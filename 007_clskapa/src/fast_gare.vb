@@ -447,6 +447,7 @@ Public Class Fastägare
                     rs.Fields("bgcinvoice_efpath").Value = bgcinvoice_efpath
                     rs.Fields("bgcinvoice_skrivut").Value = bgcinvoice_skrivut
                     rs.Fields("bgcinvoice_tamedhgutanbgnr").Value = bgcinvoice_tamedhgutanbgnr
+                    rs.Fields("bgcinvoice_skickabrevsom").Value = bgcinvoice_skickabrevsom
                     rs.Fields("eposterbjudande").Value = eposterbjudande
 
                     ' The old giro values are read before the lines below overwrite them, so the
@@ -504,7 +505,11 @@ Public Class Fastägare
                             rs2.Fields("Använd").Value = True
                             rs2.Fields("Ränta").Value = dröj.ränta
                             rs2.Fields("Minbelopp").Value = dröj.minbelopp
-                            rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                            If Not dröj.kod Is Nothing Then
+                                rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                            Else
+                                rs2.Fields("Kod-ID").Value = 0
+                            End If
                             rs2.Fields("Karens").Value = dröj.karensdagar
                             rs2.Fields("visatext").Value = dröj.visatext
 
@@ -513,7 +518,11 @@ Public Class Fastägare
                             rs2.Fields("Använd").Value = True
                             rs2.Fields("Ränta").Value = dröj.ränta
                             rs2.Fields("Minbelopp").Value = dröj.minbelopp
-                            rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                            If Not dröj.kod Is Nothing Then
+                                rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                            Else
+                                rs2.Fields("Kod-ID").Value = 0
+                            End If
                             rs2.Fields("Karens").Value = dröj.karensdagar
                             rs2.Fields("visatext").Value = dröj.visatext
                             rs2.Update()
@@ -624,8 +633,7 @@ Public Class Fastägare
                 rs.Fields("Låstav").Value = 0
                 rs.Update()
 
-                rs.MoveLast()
-                ' MoveLast relies on the new row being last in the recordset. ID is taken from it
+                ' After Update the recordset stays on the new row. ID is taken from it
                 ' so the log and the steps below use the generated value.
                 ID = rs.Fields("Fastighetsägare-ID").Value
 
@@ -673,9 +681,21 @@ Public Class Fastägare
             End If
             Return True
         Catch ex As Exception
+            StängRecordset(rs)
+            StängRecordset(rs2)
             Return False
         End Try
     End Function
+
+    Private Sub StängRecordset(ByVal r As ADODB.Recordset)
+        Try
+            If r Is Nothing Then Exit Sub
+            If r.State = ObjectStateEnum.adStateClosed Then Exit Sub
+            If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
+            r.Close()
+        Catch
+        End Try
+    End Sub
 
 
     '2021-10-06
@@ -771,7 +791,8 @@ Public Class Fastägare
                     rs2.Fields("Använd").Value = True
                     rs2.Fields("Ränta").Value = dröj.ränta
                     rs2.Fields("Minbelopp").Value = dröj.minbelopp
-                    rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                    rs2.Fields("Kod-ID").Value = 0
+                    If Not dröj.kod Is Nothing Then rs2.Fields("Kod-ID").Value = dröj.kod.KodID
                     rs2.Fields("Karens").Value = dröj.karensdagar
                     rs2.Fields("visatext").Value = dröj.visatext
 
@@ -780,7 +801,8 @@ Public Class Fastägare
                     rs2.Fields("Använd").Value = True
                     rs2.Fields("Ränta").Value = dröj.ränta
                     rs2.Fields("Minbelopp").Value = dröj.minbelopp
-                    rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                    rs2.Fields("Kod-ID").Value = 0
+                    If Not dröj.kod Is Nothing Then rs2.Fields("Kod-ID").Value = dröj.kod.KodID
                     rs2.Fields("Karens").Value = dröj.karensdagar
                     rs2.Fields("visatext").Value = dröj.visatext
                     rs2.Update()
@@ -1010,7 +1032,8 @@ Public Class Fastägare
             Dim kodnamn As String = ""
             If Not dröj Is Nothing Then
                 sqlstr = "SELECT Dröjsmålsinställningar.[Kod-ID], Tilläggskoder.Namn"
-                sqlstr = sqlstr & " FROM Dröjsmålsinställningar INNER JOIN Tilläggskoder ON Dröjsmålsinställningar.[Kod-ID] = Tilläggskoder.[Kod-ID];"
+                sqlstr = sqlstr & " FROM Dröjsmålsinställningar INNER JOIN Tilläggskoder ON Dröjsmålsinställningar.[Kod-ID] = Tilläggskoder.[Kod-ID]"
+                sqlstr = sqlstr & " WHERE Dröjsmålsinställningar.[Fastighetsägare-ID] = " & ID & ";"
 
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -1021,13 +1044,15 @@ Public Class Fastägare
                 rs = Nothing
                 Dim tillk As Koder
                 ' Matching is by name; if no code has this name, dröj.kod keeps its earlier value.
-                For Each tillk In tilläggskoder
-                    If tillk.Namn = kodnamn Then
-                        dröj.kod = tillk
-                        Exit For
-                    End If
+                If Not tilläggskoder Is Nothing Then
+                    For Each tillk In tilläggskoder
+                        If tillk.Namn = kodnamn Then
+                            dröj.kod = tillk
+                            Exit For
+                        End If
 
-                Next tillk
+                    Next tillk
+                End If
 
                 ' The delay-interest row was written earlier in this method with the code as it
                 ' stood then. This second pass stores the remapped Kod-ID.
@@ -1051,7 +1076,8 @@ Public Class Fastägare
 
                     rs2.Update()
                 Else
-                    rs2.Fields("Kod-ID").Value = dröj.kod.KodID
+                    rs2.Fields("Kod-ID").Value = 0
+                    If Not dröj.kod Is Nothing Then rs2.Fields("Kod-ID").Value = dröj.kod.KodID
                     rs2.Update()
                 End If
                 rs2.Close()
@@ -1063,6 +1089,7 @@ Public Class Fastägare
             ' the charge-code loop.
             If Me.skapatilläggpåunderskottkod > 0 Then
                 'sök skapatilläggkod.konto 
+                kodnamn = ""
                 sqlstr = "SELECT * FROM Tilläggskoder WHERE [Kod-ID] = " & Me.skapatilläggpåunderskottkod & ";"
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -1073,13 +1100,15 @@ Public Class Fastägare
                 rs = Nothing
 
                 Dim tillk As Koder
-                For Each tillk In tilläggskoder
-                    If tillk.Namn = kodnamn Then
-                        Me.skapatilläggpåunderskottkod = tillk.KodID
-                        Exit For
-                    End If
+                If Not tilläggskoder Is Nothing Then
+                    For Each tillk In tilläggskoder
+                        If tillk.Namn = kodnamn Then
+                            Me.skapatilläggpåunderskottkod = tillk.KodID
+                            Exit For
+                        End If
 
-                Next tillk
+                    Next tillk
+                End If
 
                 sqlstr = "SELECT * FROM Fastighetsägare WHERE [Fastighetsägare-ID] = " & ID & ";"
                 rs = New ADODB.Recordset
@@ -1098,6 +1127,7 @@ Public Class Fastägare
             ' owner's Kod-ID, then written to the owner row.
             If Me.depositionskod > 0 Then
                 'sök skapatilläggkod.konto 
+                kodnamn = ""
                 sqlstr = "SELECT Namn FROM Tilläggskoder WHERE [Kod-ID] = " & Me.depositionskod & ";"
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -1108,13 +1138,15 @@ Public Class Fastägare
                 rs = Nothing
 
                 Dim tillk As Koder
-                For Each tillk In tilläggskoder
-                    If tillk.Namn = kodnamn Then
-                        Me.depositionskod = tillk.KodID
-                        Exit For
-                    End If
+                If Not tilläggskoder Is Nothing Then
+                    For Each tillk In tilläggskoder
+                        If tillk.Namn = kodnamn Then
+                            Me.depositionskod = tillk.KodID
+                            Exit For
+                        End If
 
-                Next tillk
+                    Next tillk
+                End If
 
                 sqlstr = "SELECT depositionkod FROM Fastighetsägare WHERE [Fastighetsägare-ID] = " & ID & ";"
                 rs = New ADODB.Recordset
