@@ -150,6 +150,7 @@ Partial Public Class Class1
                 rs.Update()
 
             End If
+            rs.Close()
         End If
         Return påmt
     End Function
@@ -177,6 +178,7 @@ Partial Public Class Class1
                 rs.Update()
 
             End If
+            rs.Close()
         End If
         Return påmt
     End Function
@@ -456,7 +458,7 @@ Public Class deposition
 
                 Save = True
             Else
-                sql = "SELECT * FROM Deposition;"
+                sql = "SELECT * FROM Deposition ORDER BY [Deposition-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
