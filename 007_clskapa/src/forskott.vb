@@ -13,7 +13,7 @@ Public Class forskott
     ''' matching row. Returns False on any exception, including when avt is Nothing.
     ''' </summary>
     Public Function Save(conn As ADODB.Connection) As Boolean
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim SQLstring As String = ""
         Try
             If ID = 0 Then
@@ -32,8 +32,7 @@ Public Class forskott
                 rs.Fields("SkapadAv").Value = skapadav
                 rs.Fields("SkapadNär").Value = Skapadnär
                 rs.Update()
-                rs.MoveLast()
-                'hämta det högsta ID't
+                'hämta ID't för den nya raden
                 ID = rs.Fields("Forskott-ID").Value
 
                 rs.Close()
@@ -60,6 +59,11 @@ Public Class forskott
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
         End Try
     End Function
 
