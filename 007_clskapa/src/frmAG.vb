@@ -119,6 +119,8 @@ Public Class frmAG
         ' another payer number.
         If rs.EOF = False Then
             MsgBox("Det finns redan en hyresgäst med detta betalarnummer." & crlf & crlf & "Ange ett nytt.", MsgBoxStyle.Information, "Fel betalarnummer")
+            rs.Close()
+            rs = Nothing
         Else
             rs.Close()
             rs = Nothing
