@@ -143,15 +143,16 @@ Partial Public Class frmBRF
         ägare.Postnr = Owner_Postnr.Text.Trim
         ägare.Ort = Owner_Ort.Text.Trim
 
+        Dim tidigareinsats As Double = ägare.totalinsats
         ägare.totalinsats = 0
-        ' If MaxBox6 is not a number, the exception is swallowed and totalinsats stays 0.
+        ' If MaxBox6 is not a number, the exception is swallowed: a blank box gives 0, other text keeps the previous value.
         Try
             If ägare.totalinsats <> CDbl(MaxBox6.Text) Then
                 insats = True
             End If
             ägare.totalinsats = CDbl(MaxBox6.Text)
         Catch ex As Exception
-
+            If MaxBox6.Text.Trim <> "" Then ägare.totalinsats = tidigareinsats
         End Try
 
         ' Turning the portal on only stores the flag. Turning it off asks before deleting, and the
@@ -185,7 +186,7 @@ Partial Public Class frmBRF
                     ' Setting hyror makes Button1 return OK at the end.
                     hyror = True
 
-                    ' This rewrites Bankgiro on every property row belonging to this owner.
+                    ' This rewrites Bankgiro on the owner's property rows whose Bankgiro equals the owner's.
                     sql = "SELECT Bankgiro FROM Fastigheter " &
                             "WHERE [Fastighetsägare-ID] =" & ägare.ID & ";"
 
@@ -195,9 +196,11 @@ Partial Public Class frmBRF
                     rs.Open(sql, conn, 2, 3)
                     Do While rs.EOF = False
 
-                        rs.Fields("Bankgiro").Value = Owner_Bankgiro.Text.Replace(" ", "").Trim
+                        If rs.Fields("Bankgiro").Value & "" = ägare.Bankgiro Then
+                            rs.Fields("Bankgiro").Value = Owner_Bankgiro.Text.Replace(" ", "").Trim
 
-                        rs.Update()
+                            rs.Update()
+                        End If
 
                         rs.MoveNext()
                     Loop
@@ -225,9 +228,11 @@ Partial Public Class frmBRF
                     rs.Open(sql, conn, 2, 3)
                     Do While rs.EOF = False
 
-                        rs.Fields("Plusgiro").Value = Owner_Plusgiro.Text.Replace(" ", "").Trim
+                        If rs.Fields("Plusgiro").Value & "" = ägare.Plusgiro Then
+                            rs.Fields("Plusgiro").Value = Owner_Plusgiro.Text.Replace(" ", "").Trim
 
-                        rs.Update()
+                            rs.Update()
+                        End If
 
                         rs.MoveNext()
                     Loop
@@ -359,6 +364,8 @@ Partial Public Class frmBRF
             rs.MoveNext()
 
         Loop
+        rs.Close()
+        rs = Nothing
         If medlemid > 0 Then
             For Each lvi In ListView5.Items
                 If CLng(lvi.Tag) = medlemid Then
@@ -491,7 +498,7 @@ Partial Public Class frmBRF
         If hoid <> 0 Then
             For Each lvi In ListView4.Items
                 If Not lvi.Tag Is Nothing Then
-                    If CLng(lvi.Tag) = hoid Then
+                    If CLng(CStr(lvi.Tag).Split(","c)(0)) = hoid Then
                         lvi.Selected = True
                         lvi.EnsureVisible()
                         Exit For

@@ -338,4 +338,28 @@ Public Class TekniskForvaltningTests
             End Try
         End Using
     End Sub
+
+    ' The association card's new bankgiro, with Yes to changing the properties' too: only the
+    ' owner's properties whose bankgiro is the owner's get it; one with its own bankgiro keeps it.
+    <Fact>
+    Public Sub Föreningskortets_nya_bankgiro_ändrar_bara_fastigheter_med_ägarens_bankgiro()
+        Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
+        StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Smedjan 2", "Fastighetsnamn", "Härden", "Bankgiro", "111-1111")
+        StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "Städet 1", "Fastighetsnamn", "Städet", "Bankgiro", "222-2222")
+        Dim mo As frm_minaobjekt = MinaObjekt("Brf")
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is cl_skapa.frmBRF OrElse Not f.Visible Then Return False
+                                              K(Of Control)(f, "Owner_Bankgiro").Text = "333-3333"
+                                              Using m As New StartDialogsvar(StartDialogsvar.Meddelande("Ändra bankgiro på fastigheterna", "Yes"))
+                                                  K(Of Button)(f, "Button2").PerformClick()
+                                              End Using
+                                              K(Of Button)(f, "Button1").PerformClick()
+                                              Return True
+                                          End Function)
+            M(Of Button)(mo, "Button37").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("333-3333", CStr(Värde("SELECT Bankgiro FROM Fastigheter WHERE Fastighetsnummer = 'Smedjan 2'")))
+        Assert.Equal("222-2222", CStr(Värde("SELECT Bankgiro FROM Fastigheter WHERE Fastighetsnummer = 'Städet 1'")))
+    End Sub
 End Class
