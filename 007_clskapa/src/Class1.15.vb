@@ -333,7 +333,7 @@ Partial Public Class Class1
         If ägaradd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Opens the whole owner table so that AddNew can append to it through the
             ' optimistic-lock recordset.
-            sqlstr = "SELECT * FROM Fastighetsägare;"
+            sqlstr = "SELECT * FROM Fastighetsägare ORDER BY [Fastighetsägare-ID];"
             rs = New Recordset
             rs.Open(sqlstr, connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
@@ -349,8 +349,8 @@ Partial Public Class Class1
             rs.Fields("epost").Value = ägaradd.Epost.Text
 
             rs.Update()
-            ' Reads the generated Fastighetsägare-ID after Update. This relies on the cursor
-            ' landing on the new row when moving to the last record.
+            ' Reads the generated Fastighetsägare-ID after Update. The recordset is in key order,
+            ' so the new row is the last record.
             rs.MoveLast()
 
             Dim ägare As New Fastägare(CLng(rs.Fields("Fastighetsägare-ID").Value), CStr(rs.Fields("Namn").Value))

@@ -270,7 +270,7 @@ Partial Public Class Class1
         End If
         rs.Update()
         If godkantid > 0 Then
-          sqlstr = "SELECT * FROM Avtalsrader;"
+          sqlstr = "SELECT * FROM Avtalsrader ORDER BY [Avtalsrad-ID];"
           delrs = New ADODB.Recordset
           delrs.Open(sqlstr, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
           delrs.AddNew()

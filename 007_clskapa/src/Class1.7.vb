@@ -236,7 +236,7 @@ Partial Public Class Class1
                     hyraändrad = True
                     ' spara raden i avtalsdata
                     ' spara det nya beloppet
-                    strsql = "SELECT * FROM Avtalsrader;"
+                    strsql = "SELECT * FROM Avtalsrader ORDER BY [Avtalsrad-ID];"
                     rs2 = New ADODB.Recordset
                     rs2.Open(strsql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 

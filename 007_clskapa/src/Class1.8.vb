@@ -265,7 +265,7 @@ Partial Public Class Class1
                     skapatrs.Update()
 
                     If atrid > 0 Then
-                        strSQL = "SELECT * FROM Avtalsrader;"
+                        strSQL = "SELECT * FROM Avtalsrader ORDER BY [Avtalsrad-ID];"
                         atrrs1 = New ADODB.Recordset
                         atrrs1.Open(strSQL, Me.Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 

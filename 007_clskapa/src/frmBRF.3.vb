@@ -620,7 +620,7 @@ Partial Public Class frmBRF
             modAndelstal.progsetting = prog
             vardet = modAndelstal.Angeandelstal(-1, "Ange andelstal", "Andelstal:", vardet)
             If vardet > 0 Then
-                SQL = "SELECT * FROM Andelstal;"
+                SQL = "SELECT * FROM Andelstal ORDER BY [AT-ID];"
                 rs = New Recordset
                 rs.Open(SQL, conn, 2, 3)
                 rs.AddNew()

@@ -71,7 +71,7 @@ Partial Public Class frmBRF
     ''' <summary>Adds a tenant to the member register (Medlemsregister) from today, open-ended.</summary>
     Private Sub LäggTillMedlem(ByVal hg As hyresgäst)
         Dim rs As New Recordset
-        rs.Open("SELECT * FROM Medlemsregister;", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        rs.Open("SELECT * FROM Medlemsregister ORDER BY [Medlem-ID];", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         rs.AddNew()
         rs.Fields("Hyresgäst-ID").Value = hg.HyresgästID
         rs.Fields("Fastighetsägare-ID").Value = ägare.ID

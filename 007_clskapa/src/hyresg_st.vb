@@ -269,7 +269,7 @@ Public Class hyresgäst
                 rs = Nothing
                 Save = True
             Else
-                sSQL = "SELECT * FROM Hyresgäster;"
+                sSQL = "SELECT * FROM Hyresgäster ORDER BY [Hyresgäst-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()

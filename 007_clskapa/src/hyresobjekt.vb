@@ -478,7 +478,7 @@ Public Class hyresobjekt
                 rs = Nothing
 
             Else
-                strsql = "SELECT * FROM Hyresobjekt;"
+                strsql = "SELECT * FROM Hyresobjekt ORDER BY [Hyresobjekt-ID];"
                 rs = New ADODB.Recordset
                 rs.Open(strsql, conn, 2, 3)
                 rs.AddNew()
