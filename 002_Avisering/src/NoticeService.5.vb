@@ -474,7 +474,7 @@ Partial Public Class NoticeService
                                 Dim bpcls As New cl_skapa.Class1
                                 ' Apostrophes are doubled because Fullbetald is placed inside a
                                 ' quoted SQL literal.
-                                bpcls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest & ", Fullbetald = '" & Replace(avin.fullbetald, "'", "''") & "' WHERE [Avi-ID] = " & avin.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
+                                bpcls.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '" & Replace(avin.fullbetald, "'", "''") & "' WHERE [Avi-ID] = " & avin.id & " AND [Kund-ID] = " & avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                             End If
                         End If
                     Catch ex As Exception

@@ -270,7 +270,7 @@ Partial Public Class NoticeService
                             ' Only owners with a portal user name are updated.
                             If avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn <> "" Then
                                 Dim clh As New cl_skapa.Class1
-                                clh.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest & ", Fullbetald = '" & avin.fullbetald & "' WHERE [Avi-ID] = " & kredit.avi.id & " AND [Kund-ID] = " & kredit.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
+                                clh.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & avin.rest.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '" & avin.fullbetald & "' WHERE [Avi-ID] = " & kredit.avi.id & " AND [Kund-ID] = " & kredit.avi.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, avin.hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn)
                             End If
                         End If
                     Catch ex As Exception

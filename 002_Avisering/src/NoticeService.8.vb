@@ -165,7 +165,7 @@ Partial Public Class NoticeService
                             If progsetting.boendeportal Then
                                 If Not avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
                                     Dim boendeportalcl As cl_skapa.Class1 = New cl_skapa.Class1
-                                    boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & seqRad.Fields("Rest").Value & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
+                                    boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & Convert.ToString(seqRad.Fields("Rest").Value, System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                                 End If
                             End If
                         Catch ex As Exception
@@ -311,7 +311,7 @@ Partial Public Class NoticeService
                         If progsetting.boendeportal Then
                             If Not avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn = "" Then
                                 Dim boendeportalcl As cl_skapa.Class1 = New cl_skapa.Class1
-                                boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & seqRad.Fields("Rest").Value & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
+                                boendeportalcl.UppdateraBoendeportal("UPDATE Boendeportal_Avier SET Rest = " & Convert.ToString(seqRad.Fields("Rest").Value, System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = '____-__-__' WHERE [Avi-ID] = " & avi.id & " AND [Kund-ID] = " & avi.avtal.Hyresobjekt.Fastighet.Ägare.boendeportal_användarnamn, "")
                             End If
                         End If
                     Catch ex As Exception

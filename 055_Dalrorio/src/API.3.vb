@@ -243,7 +243,7 @@ Partial Module API
 
                 If Not rs.EOF Then
                     Dim cmd = sqlconn.CreateCommand
-                    cmd.CommandText = "UPDATE Boendeportal_Avier SET Belopp = " & rs.Fields("Belopp").Value & ", Rest = " & rs.Fields("Rest").Value & ", Fullbetald = @fullbetald WHERE AviID = " & aviid2
+                    cmd.CommandText = "UPDATE Boendeportal_Avier SET Belopp = " & Convert.ToString(rs.Fields("Belopp").Value, System.Globalization.CultureInfo.InvariantCulture) & ", Rest = " & Convert.ToString(rs.Fields("Rest").Value, System.Globalization.CultureInfo.InvariantCulture) & ", Fullbetald = @fullbetald WHERE AviID = " & aviid2
                     cmd.Parameters.AddWithValue("@fullbetald", FältText(rs.Fields("Fullbetald").Value))
                     rresult = cmd.ExecuteNonQuery()
                 End If
@@ -314,7 +314,7 @@ Partial Module API
                                 For Each avirad As Avisering.avirad In curravi.avirader
                                     avirader += avirad.belopp
                                     cmd = sqlconn.CreateCommand
-                                    cmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & aviid2 & ", @text, " & avirad.belopp & ", @kundid)"
+                                    cmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & aviid2 & ", @text, " & avirad.belopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", @kundid)"
                                     cmd.Parameters.AddWithValue("@text", If(avirad.text, ""))
                                     cmd.Parameters.AddWithValue("@kundid", kund_sträng)
                                     rresult = cmd.ExecuteNonQuery()
