@@ -100,9 +100,8 @@ Partial Public Class NoticeService
                                 End If
                             End If
                             objWriter.Write("01")
-                            ' Takes characters 0-3, 5-6 and 8-9 of the short date, so this yields
-                            ' yyyyMMdd only when the short date pattern is yyyy-MM-dd.
-                            objWriter.Write(Date.Now.ToShortDateString.Substring(0, 4) & Date.Now.ToShortDateString.Substring(5, 2) & Date.Now.ToShortDateString.Substring(8, 2))
+                            ' Today's date as yyyyMMdd, whatever the culture's short date pattern.
+                            objWriter.Write(Date.Now.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture))
                             objWriter.Write("AUTOGIRO")
                             objWriter.Write("                                            ")
                             objWriter.Write(strAG)
@@ -258,7 +257,7 @@ Partial Public Class NoticeService
                                     End If
                                 End If
                                 objWriter.Write("01")
-                                objWriter.Write(Date.Now.ToShortDateString.Substring(0, 4) & Date.Now.ToShortDateString.Substring(5, 2) & Date.Now.ToShortDateString.Substring(8, 2))
+                                objWriter.Write(Date.Now.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture))
                                 objWriter.Write("AUTOGIRO")
                                 objWriter.Write("                                            ")
                                 objWriter.Write(strAG)

@@ -87,10 +87,8 @@ Partial Public Class NoticeService
                             ' Header record: 01, the run date (8), AUTOGIRO (8), blank filler,
                             ' customer number (6), bankgiro number (10), then two blanks.
                             writer.Write("01")
-                            ' Takes characters 0-3, 5-6 and 8-9 of the short date string. This
-                            ' gives yyyyMMdd only when the current culture's short date is
-                            ' year-first with single separators, as in yyyy-MM-dd.
-                            writer.Write(Date.Now.ToShortDateString().Substring(0, 4) & Date.Now.ToShortDateString().Substring(5, 2) & Date.Now.ToShortDateString().Substring(8, 2))
+                            ' Today's date as yyyyMMdd, whatever the culture's short date pattern.
+                            writer.Write(Date.Now.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture))
                             writer.Write("AUTOGIRO")
                             writer.Write("                                            ")
                             writer.Write(customerNo)
@@ -194,7 +192,7 @@ Partial Public Class NoticeService
                                     End If
                                 End If
                                 writer.Write("01")
-                                writer.Write(Date.Now.ToShortDateString().Substring(0, 4) & Date.Now.ToShortDateString().Substring(5, 2) & Date.Now.ToShortDateString().Substring(8, 2))
+                                writer.Write(Date.Now.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture))
                                 writer.Write("AUTOGIRO")
                                 writer.Write("                                            ")
                                 writer.Write(customerNo)

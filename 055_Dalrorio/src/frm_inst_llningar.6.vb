@@ -229,11 +229,8 @@ Partial Public Class frm_inställningar
 
                                     'Skriv ut huvudposten
                                     sw.Write("01") 'Posttyp
-                                    ' Relies on the current culture's short date being yyyy-MM-dd.
-                                    ' The substrings at 0, 5 and 8 then give yyyyMMdd, so a
-                                    ' 10-character "yyyy-MM-dd" becomes 8 digits. Any other
-                                    ' short-date pattern shifts or breaks the date field.
-                                    sw.Write(Date.Now.ToShortDateString.Substring(0, 4) & Date.Now.ToShortDateString.Substring(5, 2) & Date.Now.ToShortDateString.Substring(8, 2)) 'Datum
+                                    ' Today's date as yyyyMMdd, whatever the culture's short date pattern.
+                                    sw.Write(Date.Now.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)) 'Datum
                                     sw.Write("AUTOGIRO") '8 Fält
                                     sw.Write("                                            ") '44 Fält (44 tomma fält)
                                     sw.Write(kundnr) '6 tecken
