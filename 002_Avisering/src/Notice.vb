@@ -268,7 +268,7 @@ Public Class avi
         Catch ex As Exception
             ' Any ADO error ends up here and is reported only as False, including a lock conflict
             ' raised by Update.
-            CloseRs(myrs)
+            StängRecordset(myrs)
             GetRader = False
         End Try
     End Function
@@ -297,16 +297,8 @@ Public Class avi
                 Save = True
             End If
         Catch ex As Exception
-            CloseRs(myrs)
+            StängRecordset(myrs)
             Save = False
         End Try
     End Function
-    Private Sub CloseRs(ByVal rs As ADODB.Recordset)
-        Try
-            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
-            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-            rs.Close()
-        Catch
-        End Try
-    End Sub
 End Class

@@ -753,17 +753,6 @@ Partial Public Class NoticeService
 
 
     End Function
-
-    Private Sub StängRecordset(ByRef r As ADODB.Recordset)
-        Try
-            If r IsNot Nothing AndAlso r.State = ObjectStateEnum.adStateOpen Then
-                If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
-                r.Close()
-            End If
-        Catch
-        End Try
-        r = Nothing
-    End Sub
 #End Region
 
 End Class

@@ -157,13 +157,7 @@ Partial Public Class NoticeService
         Catch ex As System.Exception
             MsgBox(felmedd + cr + cr + ex.Message, MsgBoxStyle.Critical, "Fel")
             BetalaFleraAvi = False
-            Try
-                If Not rs Is Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
-                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                    rs.Close()
-                End If
-            Catch
-            End Try
+            StängRecordset(rs)
         End Try
     End Function
 

@@ -521,10 +521,10 @@ Partial Public Class Class1
 
                     ' Rolls back every database delete in this call and reports the error text to
                     ' the user.
-                    StängRecordsetOmÖppen(rs4)
-                    StängRecordsetOmÖppen(rs3)
-                    StängRecordsetOmÖppen(rs2)
-                    StängRecordsetOmÖppen(rs)
+                    StängRecordset(rs4)
+                    StängRecordset(rs3)
+                    StängRecordset(rs2)
+                    StängRecordset(rs)
                     Conn.RollbackTrans()
                     MsgBox("Fastighetsägaren gick ej ta bort." & nl & "Ett fel uppstod. Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Fel")
                     Return False
@@ -539,13 +539,5 @@ Partial Public Class Class1
         End If
 
     End Function
-
-    Private Sub StängRecordsetOmÖppen(rs As Recordset)
-        Try
-            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
-        Catch ex As Exception
-
-        End Try
-    End Sub
 
 End Class

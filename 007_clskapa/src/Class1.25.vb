@@ -324,7 +324,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return adr
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         Else
@@ -348,7 +348,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return adr
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         End If
@@ -376,7 +376,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         Else
@@ -395,7 +395,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         End If
@@ -420,7 +420,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return dt
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         Else
@@ -438,7 +438,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return dt
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         End If
@@ -463,7 +463,7 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         Else
@@ -481,23 +481,11 @@ Partial Public Class Class1
                 rs.Close()
                 Return kat
             Catch ex As Exception
-                StängRs(rs)
+                StängRecordset(rs)
                 Return Nothing
             End Try
         End If
     End Function
-
-    Private Sub StängRs(rs As ADODB.Recordset)
-        If rs Is Nothing OrElse rs.State <> ADODB.ObjectStateEnum.adStateOpen Then Return
-        Try
-            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-        Catch ex As Exception
-        End Try
-        Try
-            rs.Close()
-        Catch ex As Exception
-        End Try
-    End Sub
 
     ''' <summary>
     ''' Shows a supplement read-only except for its end date. It returns the supplement with the

@@ -442,7 +442,7 @@ Public Class Fastighet
             End If
             Return True
         Catch ex As Exception
-            StängRs(rs)
+            StängRecordset(rs)
             Return False
         End Try
 
@@ -488,18 +488,9 @@ Public Class Fastighet
             rs = Nothing
 
         Catch ex As Exception
-            StängRs(rs)
+            StängRecordset(rs)
         End Try
 
-    End Sub
-
-    Private Shared Sub StängRs(rs As ADODB.Recordset)
-        Try
-            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
-            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-            rs.Close()
-        Catch
-        End Try
     End Sub
     ''' <summary>
     ''' Clears LåstAv for this property's row. A missing row or any error is silently ignored.
@@ -677,20 +668,11 @@ Public Class Fastighetsadress
 
             Return True
         Catch ex As Exception
-            StängRs(rs)
+            StängRecordset(rs)
             Return False
         End Try
 
     End Function
-
-    Private Shared Sub StängRs(rs As ADODB.Recordset)
-        Try
-            If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Exit Sub
-            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-            rs.Close()
-        Catch
-        End Try
-    End Sub
     ''' <summary>
     ''' Reloads the address fields and resets the local lock marker. If no row matches, nothing
     ''' changes, and errors are swallowed.

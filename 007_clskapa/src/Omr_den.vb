@@ -151,13 +151,7 @@ Public Class område
             End If
             Save = True
         Catch ex As Exception
-            Try
-                If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
-                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                    rs.Close()
-                End If
-            Catch
-            End Try
+            StängRecordset(rs)
             rs = Nothing
             Save = False
         End Try

@@ -3,8 +3,9 @@ Imports ADODB
 ''' <summary>
 ''' Opening of one row by its key for the model classes written from their callers (Kategori, Typ,
 ''' Koder, konto, kpital, avtal ...). Values are bound as parameters, as in Class1.ÖppnaRecordset.
+''' StängRecordset is public: the error paths of cl_skapa, Avisering and clbrf share it.
 ''' </summary>
-Friend Module Postlagring
+Public Module Postlagring
 
     ''' <summary>
     ''' Opens an updatable recordset for sql, binding each value in order to a positional ?.
@@ -67,4 +68,14 @@ Friend Module Postlagring
         If fält.Value Is Nothing OrElse fält.Value Is System.DBNull.Value Then Return ersättning
         Return fält.Value
     End Function
+    ''' <summary>Closes rs when it is open, first dropping a row that Update has not written,
+    ''' since Close refuses a pending edit. rs may be Nothing; errors are ignored.</summary>
+    Public Sub StängRecordset(ByVal rs As ADODB.Recordset)
+        Try
+            If rs Is Nothing OrElse (rs.State And ADODB.ObjectStateEnum.adStateOpen) = 0 Then Return
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        Catch
+        End Try
+    End Sub
 End Module

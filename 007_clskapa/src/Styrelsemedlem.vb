@@ -191,7 +191,7 @@ Public Class styrelsemedlem
             End If
             Return True
         Catch ex As Exception
-            CloseRecordset(RS)
+            StängRecordset(RS)
             Return False
         End Try
     End Function
@@ -214,18 +214,9 @@ Public Class styrelsemedlem
             RS = Nothing
             Return deleted
         Catch ex As Exception
-            CloseRecordset(RS)
+            StängRecordset(RS)
             Return False
         End Try
     End Function
-
-    Private Sub CloseRecordset(ByVal RS As ADODB.Recordset)
-        Try
-            If RS Is Nothing OrElse (RS.State And ADODB.ObjectStateEnum.adStateOpen) = 0 Then Return
-            If RS.EditMode <> ADODB.EditModeEnum.adEditNone Then RS.CancelUpdate()
-            RS.Close()
-        Catch
-        End Try
-    End Sub
 
 End Class

@@ -213,7 +213,7 @@ Public Class dokument
 			Save = True
 		Catch ex As Exception
 			' Any failure returns False, and the exception detail is dropped.
-			StängRs(rs)
+			StängRecordset(rs)
 			Save = False
 		End Try
 	End Function
@@ -236,20 +236,9 @@ Public Class dokument
 			End If
 			Delete = True
 		Catch ex As Exception
-			StängRs(rs)
+			StängRecordset(rs)
 			Delete = False
 		End Try
 	End Function
-
-	Private Sub StängRs(ByVal rs As ADODB.Recordset)
-		Try
-			If rs Is Nothing Then Return
-			If rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-				If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-				rs.Close()
-			End If
-		Catch
-		End Try
-	End Sub
 
 End Class

@@ -320,13 +320,7 @@ Public Class extkontakt
             End If
             Save = True
         Catch ex As Exception
-            Try
-                If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                    rs.Close()
-                End If
-            Catch
-            End Try
+            StängRecordset(rs)
             rs = Nothing
             Save = False
         End Try

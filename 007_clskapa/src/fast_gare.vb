@@ -687,16 +687,6 @@ Public Class Fastägare
         End Try
     End Function
 
-    Private Sub StängRecordset(ByVal r As ADODB.Recordset)
-        Try
-            If r Is Nothing Then Exit Sub
-            If r.State = ObjectStateEnum.adStateClosed Then Exit Sub
-            If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
-            r.Close()
-        Catch
-        End Try
-    End Sub
-
 
     '2021-10-06
     Public Function SaveEgna(ByVal conn As ADODB.Connection, Optional ByVal logg As Boolean = False, Optional ByVal user As user = Nothing) As Boolean
