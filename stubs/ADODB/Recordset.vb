@@ -109,6 +109,13 @@ Namespace ADODB
             End Using
         End Function
 
+        ''' <summary>The connection the recordset was opened on.</summary>
+        Public ReadOnly Property ActiveConnection As Connection
+            Get
+                Return _conn
+            End Get
+        End Property
+
         Public ReadOnly Property State As Integer
             Get
                 Return If(_open, 1, 0)

@@ -86,6 +86,7 @@ Namespace ADODB
         '     Jet reads any word there as a column name and SQLite does not take keywords there.
         '  8. In "UPDATE T SET T.col = …" the "T." before the columns set is dropped (Jet takes it,
         '     SQLite takes a plain column name there).
+        '  9. "@@IDENTITY" becomes "last_insert_rowid()", the key of the connection's last added row.
         ' Other functions SQLite lacks are added to it instead of rewritten (classes below):
         '  VAL(text) (Jet), LEN(text).
         ' "ALTER TABLE t ADD [COLUMN] c", "[bracketed names]", IIF, "Is Null", nested Jet joins
@@ -99,6 +100,7 @@ Namespace ADODB
                 OpenDatabase("Provider=SQLOLEDB;Initial Catalog=" & cd.Groups(1).Value).Dispose()
                 Return "SELECT 0 WHERE 0"
             End If
+            sql = System.Text.RegularExpressions.Regex.Replace(sql, "@@IDENTITY\b", "last_insert_rowid()", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim toks As List(Of String) = Tokenize(sql)
             Dim isDdl As Boolean = False
             Dim first As String = FirstWord(toks)
