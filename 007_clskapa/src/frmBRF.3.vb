@@ -372,12 +372,22 @@ Partial Public Class frmBRF
                 yf.beskrivning = frmendrahyf.MaxBox2.Text.Trim
                 yf.belopp = frmendrahyf.MaxBox1.Text
 
-                If yf.belopp < 0 Then
-                    yf.debet = class1.GetBokföringskonto("YJ").f
-                    yf.kredit = frmendrahyf.TextBox3.Text
+                If prog.egenkontoplan = True Then
+                    If yf.belopp < 0 Then
+                        yf.debet = ägare.bokföringskonton.YJ
+                        yf.kredit = frmendrahyf.TextBox3.Text
+                    Else
+                        yf.debet = frmendrahyf.TextBox3.Text
+                        yf.kredit = ägare.bokföringskonton.YJ
+                    End If
                 Else
-                    yf.debet = frmendrahyf.TextBox3.Text
-                    yf.kredit = class1.GetBokföringskonto("YJ").f
+                    If yf.belopp < 0 Then
+                        yf.debet = class1.GetBokföringskonto("YJ").f
+                        yf.kredit = frmendrahyf.TextBox3.Text
+                    Else
+                        yf.debet = frmendrahyf.TextBox3.Text
+                        yf.kredit = class1.GetBokföringskonto("YJ").f
+                    End If
                 End If
 
                 If yf.Save(conn, prog) = True Then
@@ -474,7 +484,7 @@ Partial Public Class frmBRF
         Btn_tabortytt.Enabled = False
         Btn_ändraytt.Tag = Nothing
         Btn_tabortytt.Tag = Nothing
-        If Me.ListView3.SelectedItems.Count > 0 Then
+        If Me.ListView3.SelectedItems.Count > 0 AndAlso ListView3.SelectedItems(0).Tag IsNot Nothing Then
             Dim yf As yf
             yf = ListView3.SelectedItems(0).Tag
             Btn_ändraytt.Tag = yf
