@@ -138,9 +138,9 @@ Public Class frmEditor
 #Region "btnBulletedList"
     Private Sub btnBulletedList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBulletedList.Click
         Try
-            ' The button's own Checked state drives the toggle. The selection's SelectionBullet is
-            ' never read, and SelectionChanged does not update this button.
-            If btnBulletedList.Checked Then
+            ' The selection's SelectionBullet drives the toggle, and the button's Checked state
+            ' follows it. SelectionChanged does not update this button.
+            If RichTextBox1.SelectionBullet Then
                 btnBulletedList.Checked = False
                 RichTextBox1.SelectionBullet = False
             Else
@@ -158,14 +158,19 @@ Public Class frmEditor
     End Sub
     Private Sub cmbFontName_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbFontName.KeyUp
         If e.KeyCode = Keys.Enter Then
-            ' cmbFontSize.Text must be a whole number such as "12". An empty or non-numeric size
-            ' makes CInt throw, and no Try surrounds this call.
-            RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+            ' An empty or non-numeric size makes CInt throw; the font is then left as it is.
+            Try
+                RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+            Catch ex As Exception
+            End Try
         End If
     End Sub
     Private Sub cmbFontName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFontName.SelectedIndexChanged
 
-        RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+        Try
+            RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+        Catch ex As Exception
+        End Try
 
 
     End Sub
@@ -175,7 +180,10 @@ Public Class frmEditor
 
         ' Font Size Changed
         If e.KeyCode = Keys.Enter Then
-            RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+            Try
+                RichTextBox1.SelectionFont = New Font(cmbFontName.Text, CInt(cmbFontSize.Text))
+            Catch ex As Exception
+            End Try
         End If
     End Sub
     Private Sub cmbFontSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFontSize.SelectedIndexChanged
@@ -245,6 +253,7 @@ Public Class frmEditor
             Dim ido As Object = Clipboard.GetDataObject()
             Clipboard.SetImage(imag)
             RichTextBox1.Paste()
+            imag.Dispose()
             Clipboard.SetDataObject(ido)
         End If
     End Sub
@@ -274,8 +283,8 @@ Public Class frmEditor
         DialogFont.FixedPitchOnly = False
 
 
-        ' Cancel returns initFont, so callers can assign the result unconditionally and the
-        ' selection keeps its font.
+        ' Cancel returns initFont, so the selection keeps its font. initFont is Nothing for a
+        ' mixed-font selection, so callers check the result before assigning it.
         If DialogFont.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Return DialogFont.Font
         Else
@@ -300,7 +309,8 @@ Public Class frmEditor
 #End Region
 #Region "mnuFont"
     Private Sub mnuFont_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFont.Click
-        RichTextBox1.SelectionFont = GetFont(RichTextBox1.SelectionFont)
+        Dim f As Font = GetFont(RichTextBox1.SelectionFont)
+        If f IsNot Nothing Then RichTextBox1.SelectionFont = f
     End Sub
 #End Region
 #Region "mnuColors"
@@ -469,6 +479,12 @@ Public Class frmEditor
             Return ""
         End If
     End Function
+    Private Function StreamTypeFor(ByVal fil As String) As RichTextBoxStreamType
+        If String.Equals(Path.GetExtension(fil), ".txt", StringComparison.OrdinalIgnoreCase) Then
+            Return RichTextBoxStreamType.PlainText
+        End If
+        Return RichTextBoxStreamType.RichText
+    End Function
     ''' <summary>
     ''' With saveas the file dialog is always shown and textrtf is updated too. Otherwise the dialog
     ''' appears only while _path is empty. A write error is swallowed, and _path then keeps its old
@@ -481,18 +497,18 @@ Public Class frmEditor
                 If fil <> "" Then
                     textrtf = RichTextBox1.Rtf
 
-                    RichTextBox1.SaveFile(fil, RichTextBoxStreamType.RichText)
+                    RichTextBox1.SaveFile(fil, StreamTypeFor(fil))
                     _path = fil
                 End If
             Else
                 If _path = "" Then
                     Dim fil As String = SetFilePath()
                     If fil <> "" Then
-                        RichTextBox1.SaveFile(fil, RichTextBoxStreamType.RichText)
+                        RichTextBox1.SaveFile(fil, StreamTypeFor(fil))
                         _path = fil
                     End If
                 Else
-                    RichTextBox1.SaveFile(_path, RichTextBoxStreamType.RichText)
+                    RichTextBox1.SaveFile(_path, StreamTypeFor(_path))
                 End If
             End If
         Catch ex As Exception
