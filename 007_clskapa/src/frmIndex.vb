@@ -157,6 +157,7 @@ Public Class frmIndex
                     If akpi.index10 = 0 Then
                         item1 = New ListViewItem(akpi.år)
                         item1.SubItems.Add("Saknas")
+                        ListView1.Items.Add(item1)
                         Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                         Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                         item1.EnsureVisible()
@@ -224,6 +225,7 @@ Public Class frmIndex
                         If akpi.index1 = 0 Then
                             item1.SubItems.Add("Jan")
                             item1.SubItems.Add("Saknas")
+                            ListView1.Items.Add(item1)
                             Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                             Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                             item1.EnsureVisible()
@@ -243,6 +245,7 @@ Public Class frmIndex
                         If akpi.index4 = 0 Then
                             item1.SubItems.Add("April")
                             item1.SubItems.Add("Saknas")
+                            ListView1.Items.Add(item1)
                             Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                             Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                             item1.EnsureVisible()
@@ -260,6 +263,7 @@ Public Class frmIndex
                         If akpi.index7 = 0 Then
                             item1.SubItems.Add("Juli")
                             item1.SubItems.Add("Saknas")
+                            ListView1.Items.Add(item1)
                             Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                             Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                             item1.EnsureVisible()
@@ -277,6 +281,7 @@ Public Class frmIndex
                         If akpi.index10 = 0 Then
                             item1.SubItems.Add("Okt")
                             item1.SubItems.Add("Saknas")
+                            ListView1.Items.Add(item1)
                             Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                             Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                             item1.EnsureVisible()
@@ -301,7 +306,6 @@ Public Class frmIndex
                                 ökning = Fix(ökning * 100 + 0.5)
                                 ökning = ökning / 100
                             End If
-                            item1.SubItems.Add(Fix(omräknat + omräknat * ökning + 0.5))
                             ' Only the floor at omräknat applies in the quarterly calculation.
                             ' CheckBox3 is not read here.
                             If Fix(omräknat + omräknat * ökning + 0.5) < omräknat Then
@@ -323,6 +327,7 @@ Public Class frmIndex
                                 If akpi.index4 = 0 Then
                                     item1.SubItems.Add("April")
                                     item1.SubItems.Add("Saknas")
+                                    ListView1.Items.Add(item1)
                                     Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                                     Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                                     item1.EnsureVisible()
@@ -336,6 +341,7 @@ Public Class frmIndex
                                 If akpi.index7 = 0 Then
                                     item1.SubItems.Add("Juli")
                                     item1.SubItems.Add("Saknas")
+                                    ListView1.Items.Add(item1)
                                     Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                                     Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                                     item1.EnsureVisible()
@@ -349,6 +355,7 @@ Public Class frmIndex
                                 If akpi.index10 = 0 Then
                                     item1.SubItems.Add("Okt")
                                     item1.SubItems.Add("Saknas")
+                                    ListView1.Items.Add(item1)
                                     Label5.Text = "Nytt index baserat på" & mellanseom & sistaårmedindex & " års oktoberindex är:"
                                     Label6.Text = "Index tillägg: + " & Format(nuvarandeindex - omräknat, "##,##0") & " kr"
                                     item1.EnsureVisible()
@@ -499,6 +506,10 @@ Public Class frmIndex
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If Not IsNumeric(TextBox1.Text.Trim) Then
+            MsgBox("Fel bashyra", MsgBoxStyle.Critical, "Fel")
+            Exit Sub
+        End If
         If index Is Nothing Then index = New indexuppräkning
         If ComboBox3.SelectedIndex = 0 Then
             index.Typ = 0
