@@ -57,9 +57,9 @@ Public Class frmPåminnelser
             sökstr = sökstr.Replace("'", "''")
             strsql = "SELECT Medboende.[Hyresgäst-ID], Hyresgäster.Namn AS HGNamn, Avtal.[Avtals-ID], Avtal.Avtalsnr, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn, Avier.[Avi-ID], Avier.Avinummer, Avier.Period, Avier.[From], Påminnelser.[Påminnelse-ID], Påminnelser.SkapadNär, Påminnelser.fil"
             strsql += " FROM ((Medboende INNER JOIN ((Avtal INNER JOIN Avier ON Avtal.[Avtals-ID] = Avier.[Avtals-ID]) INNER JOIN Påminnelser ON Avier.[Avi-ID] = Påminnelser.[Avi-ID]) ON Medboende.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]"
-            ' The three Like tests are joined with And, so a row is listed only when the tenant
-            ' name, the object name and the notice number all match the same pattern.
-            strsql &= " WHERE(((Hyresgäster.Namn) Like '" & sökstr & "') And ((hyresobjekt.Namn) Like '" & sökstr & "') And ((Avier.Avinummer) Like '" & sökstr & "'))"
+            ' The three Like tests are joined with Or, so a row is listed when the tenant
+            ' name, the object name or the notice number matches the pattern.
+            strsql &= " WHERE(((Hyresgäster.Namn) Like '" & sökstr & "') Or ((hyresobjekt.Namn) Like '" & sökstr & "') Or ((Avier.Avinummer) Like '" & sökstr & "'))"
             strsql &= " ORDER BY Avier.[From], Påminnelser.SkapadNär;"
 
         Else
@@ -109,7 +109,7 @@ Public Class frmPåminnelser
             sökstr = sökstr.Replace("'", "''")
             strsql = "SELECT Medboende.[Hyresgäst-ID], Hyresgäster.Namn AS HGNamn, Avtal.[Avtals-ID], Avtal.Avtalsnr, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn, Avier.[Avi-ID], Avier.Avinummer, Avier.Period, Avier.[From], Krav.[Krav-ID], Krav.SkapadNär, Krav.fil"
             strsql += " FROM ((Medboende INNER JOIN ((Avtal INNER JOIN Avier ON Avtal.[Avtals-ID] = Avier.[Avtals-ID]) INNER JOIN Krav ON Avier.[Avi-ID] = Krav.[Avi-ID]) ON Medboende.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]"
-            strsql &= " WHERE(((Hyresgäster.Namn) Like '" & sökstr & "') And ((hyresobjekt.Namn) Like '" & sökstr & "') And ((Avier.Avinummer) Like '" & sökstr & "'))"
+            strsql &= " WHERE(((Hyresgäster.Namn) Like '" & sökstr & "') Or ((hyresobjekt.Namn) Like '" & sökstr & "') Or ((Avier.Avinummer) Like '" & sökstr & "'))"
             strsql &= " ORDER BY Avier.[From], Krav.SkapadNär;"
         Else
             Exit Sub
