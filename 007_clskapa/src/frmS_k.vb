@@ -19,7 +19,7 @@ Public Class frmSök
 
     Private Sub btnFindNext_Click(sender As System.Object, e As System.EventArgs) Handles btnFindNext.Click
         ' After a failed search laststop is -1, so the next click starts again from the top.
-        If Not laststop > 0 Then laststop = 0
+        If Not laststop > 0 OrElse laststop > caller.RichTextBox1.TextLength Then laststop = 0
         laststop = caller.RichTextBox1.Find(txtFindThis.Text, laststop, getOptions)
         If laststop = -1 Then
             MsgBox("Sökningen är klar.", MsgBoxStyle.OkOnly, "Klar")
