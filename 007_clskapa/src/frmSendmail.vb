@@ -74,6 +74,7 @@ Public Class frmSendmail
 
         If harIkryssadMottagare = False Then
             MsgBox("Det finns inga ikryssade mottagare.", MsgBoxStyle.Critical, "Fel")
+            Me.DialogResult = Windows.Forms.DialogResult.None
             Me.ComboTree1.Focus()
             Exit Sub
         End If
@@ -157,7 +158,7 @@ Public Class frmSendmail
             styrMed.namn = nyeposMottagare.namn
             styrMed.epost = nyeposMottagare.epost
             For Each x As DevComponents.AdvTree.Node In Me.ComboTree1.Nodes
-                If x.Text.IndexOf(styrMed.epost) > -1 Then
+                If x.Text = styrMed.epost Then
                     MsgBox("Mottagaren finns redan i listan.", MsgBoxStyle.Exclamation, "Fel")
                     Exit Sub
                 End If
