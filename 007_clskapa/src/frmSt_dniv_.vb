@@ -27,7 +27,7 @@ Public Class frmStödnivå
             Button1.Enabled = True
             ' Index 0 ends the level rather than starting one, so the label says so when
             ' hg.stödnivå is set and its b is above zero.
-            If hg.stödnivå IsNot Nothing Then
+            If hg IsNot Nothing AndAlso hg.stödnivå IsNot Nothing Then
                 If hg.stödnivå.b > 0 Then
                     Label10.Text = "Stödnivå upphör:"
                 End If
