@@ -503,9 +503,11 @@ Public Class frmWebönskemål
                     ll.FullRowSelect = True
                     ll.View = View.List
                     If ifält.label = "Område" Then
-                        For Each o As område In omrcoll
-                            ll.Items.Add(o.Namn)
-                        Next
+                        If omrcoll IsNot Nothing Then
+                            For Each o As område In omrcoll
+                                ll.Items.Add(o.Namn)
+                            Next
+                        End If
                     ElseIf ifält.label = "Kö" Then
                         If omrcoll IsNot Nothing Then
                             For Each o As område In omrcoll
@@ -513,9 +515,11 @@ Public Class frmWebönskemål
                             Next
                         End If
                     ElseIf ifält.label = "Rum/Typ" Then
-                        For Each t As Typ In typcoll
-                            ll.Items.Add(t.Namn)
-                        Next
+                        If typcoll IsNot Nothing Then
+                            For Each t As Typ In typcoll
+                                ll.Items.Add(t.Namn)
+                            Next
+                        End If
                     End If
                     ll.Tag = ifält
                     ll.Left = xstart2
@@ -1080,11 +1084,10 @@ Public Class frmWebönskemål
         Else
             str = txtval.Split(";")
             For Each s As String In str
-                ' Each entry is split at every ':' and only the first two pieces are used. A saved
-                ' value that itself holds a ':' comes back cut at that colon, so "Note:at 10:30"
-                ' restores as "at 10". Button1_Click escapes neither ';' nor ':', so either
-                ' character in user input changes how the string reads back.
-                str2 = s.Split(":")
+                ' Each entry is split at its first ':' only, so a saved value that itself holds a
+                ' ':' comes back whole, and "Note:at 10:30" restores as "at 10:30". Button1_Click
+                ' escapes neither ';' nor ':', so a ';' in user input changes how the string reads back.
+                str2 = s.Split(New Char() {":"c}, 2)
                 For Each ctrl As Windows.Forms.Control In Panel3.Controls
                     If ctrl.Name = "Textbox" Then
                         If ctrl.Tag IsNot Nothing Then
