@@ -233,7 +233,7 @@ Public Class hyresgäst
 
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
         Dim sSQL As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Try
             If HyresgästID > 0 Then
                 sSQL = "SELECT * FROM Hyresgäster WHERE [Hyresgäst-ID] = " & HyresgästID & ";"
@@ -291,6 +291,7 @@ Public Class hyresgäst
                 rs.Fields("skyddadidentitet").Value = skyddadidentitet
                 rs.Fields("Låstav").Value = 0
                 rs.Fields("motpart").Value = Me.motpart
+                rs.Fields("valtspråk").Value = valtspråk
                 rs.Fields("hgportal_användarnamn").Value = hgportal_användarnamn
                 rs.Fields("hgportal_lösenord").Value = hgportal_lösenord
                 rs.Fields("hgportal_upplagd").Value = hgportal_upplagd
@@ -299,21 +300,22 @@ Public Class hyresgäst
                 rs.Fields("bgcinvoice_efakturaidentitet").Value = bgcinvoice_efakturaidentitet
                 If Not Me.bgcinvoice_intermediator Is Nothing Then rs.Fields("Inter-ID").Value = Me.bgcinvoice_intermediator.id
                 rs.Update()
-                rs.MoveLast()
                 HyresgästID = CLng(rs.Fields("Hyresgäst-ID").Value)
                 rs.Close()
                 rs = Nothing
                 Save = True
             End If
         Catch ex As Exception
+            StängRecordset(rs)
             Save = False
         End Try
     End Function
     Public Sub Refresh(ByVal conn As ADODB.Connection)
         Dim sSQL As String = ""
+        Dim rs As ADODB.Recordset = Nothing
         Try
             sSQL = "SELECT * FROM Hyresgäster WHERE [Hyresgäst-ID] = " & HyresgästID & ";"
-            Dim rs As ADODB.Recordset = New ADODB.Recordset
+            rs = New ADODB.Recordset
             rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If rs.EOF = False Then
                 Me.gln = CStr(rs.Fields("gln").Value)
@@ -335,7 +337,17 @@ Public Class hyresgäst
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            StängRecordset(rs)
+            Throw
         End Try
+    End Sub
+
+    Private Sub StängRecordset(ByVal rs As ADODB.Recordset)
+        If rs Is Nothing Then Return
+        If CInt(rs.State) = CInt(ADODB.ObjectStateEnum.adStateOpen) Then
+            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        End If
     End Sub
 
     Public Sub Unlock(ByVal conn As ADODB.Connection)
