@@ -514,10 +514,9 @@ Public Class hyresobjekt
                 rs.Fields("SenastÄndradAv").Value = Me.senaständradav
                 rs.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                 rs.Update()
-                ' After Update the recordset is moved to its last row and the key is read from
-                ' there. The log entry and the share-ratio row below both need this new ID, so
+                ' After Update the new row stays the current record and the key is read from
+                ' it. The log entry and the share-ratio row below both need this new ID, so
                 ' they must stay after this step.
-                rs.MoveLast()
                 Me.HyresobjektID = rs.Fields("Hyresobjekt-ID").Value
                 rs.Close()
                 rs = Nothing
@@ -552,18 +551,22 @@ Public Class hyresobjekt
         Catch ex As Exception
             ' An error at any step returns False, even when the unit row was already inserted or
             ' updated before the failure.
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
             Return False
 
         End Try
     End Function
     Public Sub Refresh(ByVal conn As ADODB.Connection)
         Dim strSql As String = ""
+        Dim rs As ADODB.Recordset = Nothing
         Try
 
 
             strSql = "SELECT * FROM Hyresobjekt WHERE [Hyresobjekt-ID] = " & HyresobjektID & ";"
 
-            Dim rs As ADODB.Recordset
 
             rs = New ADODB.Recordset
             rs.Open(strSql, conn, 2, 3)
@@ -605,7 +608,9 @@ Public Class hyresobjekt
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                rs.Close()
+            End If
 
         End Try
 
