@@ -136,6 +136,7 @@ Public Class sidfot
             End If
             rs.Close()
             rs = Nothing
+            Return True
         End If
 
     End Function
