@@ -35,6 +35,7 @@ Public Class stadsdel
             Dim strsql As String = "SELECT * FROM Stadsdelar WHERE [Stadsdel-ID] = " & id & ";"
             Dim rs As New ADODB.Recordset
             rs.Open(strsql, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            Try
             If rs.EOF = False Then
                 rs.Fields("Namn").Value = namn
                 rs.Fields("direktör").Value = direktör
@@ -56,7 +57,10 @@ Public Class stadsdel
                 rs.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
                 rs.Update()
             End If
-            rs.Close()
+            Finally
+                If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End Try
         Else
 
             Dim strsql As String = "SELECT * FROM Stadsdelar;"
@@ -87,6 +91,7 @@ Public Class stadsdel
             rs1.Update()
             rs1.Close()
         End If
+        Return True
     End Function
 
     ''' <summary>
