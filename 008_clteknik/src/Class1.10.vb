@@ -598,6 +598,8 @@ Partial Public Class Class1
                 rs.Fields("Låstav").Value = 0
                 rs.Update()
             End If
+            rs.Close()
+            rs = Nothing
             Return Nothing
         End If
     End Function
