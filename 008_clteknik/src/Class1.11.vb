@@ -152,10 +152,10 @@ Partial Public Class Class1
                     RS.Fields("Skapadav").Value = 0
                 End If
                 RS.Update()
-                ' The new identity is read from the last row of the reopened recordset, which is
-                ' taken to be the row just added.
-                RS.MoveLast()
-                nybes.id = RS.Fields("Bes-ID").Value
+                ' The new identity is read as the last identity inserted on this connection.
+                Dim RSid As Recordset = Conn.Execute("SELECT @@IDENTITY;", RecordsAffected)
+                nybes.id = RSid.Fields(0).Value
+                RSid.Close()
                 RS.Close()
                 RS = Nothing
             Else
@@ -332,6 +332,7 @@ Partial Public Class Class1
                     End If
                 End If
 
+                frm.Dispose()
                 Return nybes
             Catch ex As Exception
                 ' After the rollback the function falls through and the caller gets Nothing.
@@ -348,6 +349,7 @@ Partial Public Class Class1
                 Me.Conn.Execute("DELETE FROM Besiktningsrum WHERE [Bes-ID] = " & nybes.id, RecordsAffected)
                 Me.Conn.Execute("DELETE FROM Besbilder WHERE [Bes-ID] = " & nybes.id, RecordsAffected)
                 Me.Conn.Execute("DELETE FROM Besiktningsrumsdelar WHERE [Bes-ID] = " & nybes.id, RecordsAffected)
+                Me.Conn.Execute("DELETE FROM Besiktningsutrustning WHERE [Bes-ID] = " & nybes.id, RecordsAffected)
                 'TA bort eventuella brev o.s.v
                 ssql = "SELECT * FROM Åtgärder WHERE [Bes-ID]=" & nybes.id & ";"
                 Dim rsa As New Recordset
@@ -360,9 +362,10 @@ Partial Public Class Class1
                 rsa = Nothing
                 Me.Conn.Execute("DELETE FROM Åtgärder WHERE [Bes-ID] = " & nybes.id, RecordsAffected)
             End If
+            frm.Dispose()
             Return Nothing
         End If
-        frm = Nothing
+        frm.Dispose()
 
     End Function
 
