@@ -207,27 +207,31 @@ Partial Public Class Class1
                         sqlstr = "SELECT * FROM Besiktningsrum;"
                         Dim rs As New Recordset
                         rs.Open(sqlstr, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-                        rs.AddNew()
-                        rs.Fields("Bes-ID").Value = bes.id
-                        rs.Fields("Rum-ID").Value = rum.rumstyp.id
-                        ' Column 2 holds the rating text. Any text other than these three leaves
-                        ' utlåtande unset.
-                        If nod.Cells(2).Text = "1 - Bra" Then rs.Fields("utlåtande").Value = 1
-                        If nod.Cells(2).Text = "2 - Godkänt" Then rs.Fields("utlåtande").Value = 2
-                        If nod.Cells(2).Text = "3 - Dåligt" Then rs.Fields("utlåtande").Value = 3
+                        Try
+                            rs.AddNew()
+                            rs.Fields("Bes-ID").Value = bes.id
+                            rs.Fields("Rum-ID").Value = rum.rumstyp.id
+                            ' Column 2 holds the rating text. Any text other than these three
+                            ' leaves utlåtande unset.
+                            If nod.Cells(2).Text = "1 - Bra" Then rs.Fields("utlåtande").Value = 1
+                            If nod.Cells(2).Text = "2 - Godkänt" Then rs.Fields("utlåtande").Value = 2
+                            If nod.Cells(2).Text = "3 - Dåligt" Then rs.Fields("utlåtande").Value = 3
 
-                        besrum.besid = bes.id
-                        besrum.rum = rum.rumstyp
-                        besrum.sistautlåtande = Nothing
-                        besrum.nyttutlåtande = rs.Fields("utlåtande").Value
-                        besrum.notering = rs.Fields("notering").Value
-                        ' Column 3 of the node is the note for this room.
-                        rs.Fields("notering").Value = nod.Cells(3).Text
-                        rs.Fields("SistaBesrum-ID").Value = 0
-                        rs.Update()
-                        rs.MoveLast()
-                        besrum.id = rs.Fields("Besrum-ID").Value
-                        rs.Close()
+                            besrum.besid = bes.id
+                            besrum.rum = rum.rumstyp
+                            besrum.sistautlåtande = Nothing
+                            besrum.nyttutlåtande = rs.Fields("utlåtande").Value
+                            besrum.notering = nod.Cells(3).Text
+                            ' Column 3 of the node is the note for this room.
+                            rs.Fields("notering").Value = nod.Cells(3).Text
+                            rs.Fields("SistaBesrum-ID").Value = 0
+                            rs.Update()
+                            rs.MoveLast()
+                            besrum.id = rs.Fields("Besrum-ID").Value
+                        Finally
+                            If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+                            rs.Close()
+                        End Try
                         rs = Nothing
                         bes.besrum.Add(besrum)
 
@@ -250,7 +254,7 @@ Partial Public Class Class1
                         besrumsdel.rum = rumdel.rum
                         besrumsdel.sistautlåtande = Nothing
                         besrumsdel.nyttutlåtande = rs.Fields("utlåtande").Value
-                        besrumsdel.notering = rs.Fields("notering").Value
+                        besrumsdel.notering = nod.Cells(3).Text
                         rs.Fields("notering").Value = nod.Cells(3).Text
                         rs.Fields("SistaBesrumsdel-ID").Value = 0
                         rs.Update()
@@ -266,17 +270,17 @@ Partial Public Class Class1
                         rs.Open(sqlstr, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                         rs.AddNew()
                         rs.Fields("Bes-ID").Value = bes.id
-                        rs.Fields("Rum-ID").Value = besutr.rum.id
-                        rs.Fields("Utrustning-ID").Value = besutr.utrustning.id
+                        rs.Fields("Rum-ID").Value = utr.rum.id
+                        rs.Fields("Utrustning-ID").Value = utr.utrustning.id
                         If nod.Cells(2).Text = "1 - Bra" Then rs.Fields("utlåtande").Value = 1
                         If nod.Cells(2).Text = "2 - Godkänt" Then rs.Fields("utlåtande").Value = 2
                         If nod.Cells(2).Text = "3 - Dåligt" Then rs.Fields("utlåtande").Value = 3
 
-                        besrumsdel.besid = bes.id
-                        besrumsdel.rum = besutr.rum
-                        besrumsdel.sistautlåtande = Nothing
-                        besrumsdel.nyttutlåtande = rs.Fields("utlåtande").Value
-                        besrumsdel.notering = rs.Fields("notering").Value
+                        besutr.besid = bes.id
+                        besutr.rum = utr.rum
+                        besutr.sistautlåtande = Nothing
+                        besutr.nyttutlåtande = rs.Fields("utlåtande").Value
+                        besutr.notering = nod.Cells(3).Text
                         rs.Fields("notering").Value = nod.Cells(3).Text
                         rs.Fields("SistaBesutr-ID").Value = 0
                         rs.Update()
@@ -324,6 +328,7 @@ Partial Public Class Class1
                 Conn.CommitTrans()
                 ' This is the only path that returns the inspection, and it happens after the
                 ' commit.
+                frm.Dispose()
                 Return bes
             Catch ex As Exception
                 ' After the rollback, execution falls through to the end and the function returns
@@ -359,8 +364,9 @@ Partial Public Class Class1
                 rs.Close()
                 rs = Nothing
             End If
+            frm.Dispose()
             Return Nothing
         End If
-        frm = Nothing
+        frm.Dispose()
     End Function
 End Class
