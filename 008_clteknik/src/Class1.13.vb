@@ -269,10 +269,9 @@ Partial Public Class Class1
                         blreco.Fields("Skapadav").Value = 0
 
                         blreco.Update()
-                        ' After Update the id is read from the last row of the recordset. This
-                        ' assumes the new row is last.
-                        blreco.MoveLast()
-                        bl.id = blreco.Fields("Bild-ID").Value
+                        ' After Update the generated id is read from the same connection, so it
+                        ' belongs to the row just inserted.
+                        bl.id = CInt(connobj.Execute("SELECT @@IDENTITY").Fields(0).Value)
                         blreco.Close()
                         blreco = Nothing
                     End If
@@ -288,6 +287,7 @@ Partial Public Class Class1
             End If
 
 
+            frm.Dispose()
             Return bes
         Else
             ' Cancelling clears Låstav only in multi-user mode, matching the lock check above.
@@ -302,6 +302,7 @@ Partial Public Class Class1
                 reco.Close()
                 reco = Nothing
             End If
+            frm.Dispose()
             Return Nothing
         End If
     End Function
