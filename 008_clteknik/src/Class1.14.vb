@@ -178,7 +178,8 @@ Partial Public Class Class1
                     If f2.CheckBox4.Checked = True Then
                         fel.extracheckboxtext = f2.CheckBox4.Text
                         fel.extracheckbox = True
-
+                        rs1("extracheckboxtext").Value = fel.extracheckboxtext
+                        rs1("extracheckbox").Value = -1
                     End If
                 End If
                 rs1.Update()
@@ -225,7 +226,6 @@ Partial Public Class Class1
                         rs2("Skapad").Value = DateTime.Now.ToShortDateString
                         rs2("Skapadav").Value = 0
                         rs2.Update()
-                        rs2.MoveLast()
                         b1.id = rs2("Bild-ID").Value
                         rs2.Close()
                     End If
@@ -256,8 +256,12 @@ Partial Public Class Class1
             End If
 
             ' The tenant is offered an e-mail only when the completion date was empty before the
-            ' edit, is set now, and an address exists.
-            If utförd = "" And fel.utförd <> "" And fel.epost <> "" Then
+            ' edit, is set now, and an address exists. It is sent in the name of the owner of the
+            ' rental object's property, or of the report's own property when it has no rental
+            ' object.
+            Dim felfast As cl_skapa.Fastighet = fel.fast
+            If Not fel.hyresobjekt Is Nothing Then felfast = fel.hyresobjekt.Fastighet
+            If utförd = "" And fel.utförd <> "" And fel.epost <> "" And Not felfast Is Nothing Then
                 If MsgBox("Hyresgästen har angivit en e-postadress." & nl & nl & "Skall det skickas ett meddelande till hyresgästen?", MsgBoxStyle.Question +
                           MsgBoxStyle.YesNo, "Skicka e-post") = MsgBoxResult.Yes Then
 
@@ -280,9 +284,9 @@ Partial Public Class Class1
                         ' today on gets the "will be done" text, and an earlier date gets "is
                         ' done".
                         If fel.utförd >= DateAndTime.Now.ToShortDateString Then
-                            cl.SendEmailDirect("", "Felanmälan utförd", styr.epost, fel.hyresobjekt.Fastighet.Ägare.Namn, fel.hyresobjekt.Fastighet.Ägare.Epost, "Er felanmälan kommer utföras " & fel.utförd & "." & nl & nl & fel.beskrivning, True, True)
+                            cl.SendEmailDirect("", "Felanmälan utförd", styr.epost, felfast.Ägare.Namn, felfast.Ägare.Epost, "Er felanmälan kommer utföras " & fel.utförd & "." & nl & nl & fel.beskrivning, True, True)
                         Else
-                            cl.SendEmailDirect("", "Felanmälan utförd", styr.epost, fel.hyresobjekt.Fastighet.Ägare.Namn, fel.hyresobjekt.Fastighet.Ägare.Epost, "Er felanmälan är nu utförd." & nl & nl & fel.beskrivning, True, True)
+                            cl.SendEmailDirect("", "Felanmälan utförd", styr.epost, felfast.Ägare.Namn, felfast.Ägare.Epost, "Er felanmälan är nu utförd." & nl & nl & fel.beskrivning, True, True)
                         End If
 
                     Else
