@@ -93,8 +93,7 @@ Partial Public Class Class1
             Loop
             rs.Close()
             rs = Nothing
-            ' With no addresses on file, nothing is selected, and the address cast on save has
-            ' nothing to use.
+            ' With no addresses on file, nothing is selected, and Adress-ID 0 is stored on save.
             If f.ComboBox3.Items.Count > 0 Then
                 f.ComboBox3.SelectedIndex = 0
             End If
@@ -299,12 +298,14 @@ Partial Public Class Class1
                     ' Saving always clears Låstav.
                     rs.Fields("Låstav").Value = 0
 
-                    ' Only one responsible column is written. An external contact wins when both
-                    ' are set.
+                    ' The chosen responsible column gets the ID and the other is cleared. An
+                    ' external contact wins when both are set.
                     If Not f.fel.Ansvarig_Extern Is Nothing Then
                         rs.Fields("Ansvarig_Extern").Value = f.fel.Ansvarig_Extern.ID
+                        rs.Fields("Ansvarig_Användare").Value = 0
                     ElseIf Not f.fel.Ansvarig_User Is Nothing Then
                         rs.Fields("Ansvarig_Användare").Value = f.fel.Ansvarig_User.ID
+                        rs.Fields("Ansvarig_Extern").Value = 0
 
                     End If
                     rs.Fields("extracheckboxtext").Value = ""
@@ -315,6 +316,8 @@ Partial Public Class Class1
                         If f.CheckBox4.Checked = True Then
                             returfel.extracheckboxtext = f.CheckBox4.Text
                             returfel.extracheckbox = True
+                            rs.Fields("extracheckboxtext").Value = f.CheckBox4.Text
+                            rs.Fields("extracheckbox").Value = True
                         End If
                     End If
 
@@ -323,6 +326,9 @@ Partial Public Class Class1
                     rs = Nothing
 
 
+                Else
+                    rs.Close()
+                    rs = Nothing
                 End If
 
 
@@ -333,15 +339,19 @@ Partial Public Class Class1
                 rs.Open(s, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
 
-                ' Unit reports store Adress-ID 0. Property reports take it from the picker and
-                ' need an address selected.
+                ' Unit reports store Adress-ID 0. Property reports take it from the picker, or
+                ' store 0 when no address is selected.
                 If Not f.fel.hyresobjekt Is Nothing Then
                     rs.Fields("Hyresobjekt-ID").Value = f.fel.hyresobjekt.HyresobjektID
                     rs.Fields("Adress-ID").Value = 0
 
                 ElseIf Not f.fel.fast Is Nothing Then
                     rs.Fields("Fastighets-ID").Value = f.fel.fast.ID
-                    rs.Fields("Adress-ID").Value = CType(f.ComboBox3.SelectedItem, cl_skapa.Fastighetsadress).AdressID
+                    If Not f.ComboBox3.SelectedItem Is Nothing Then
+                        rs.Fields("Adress-ID").Value = CType(f.ComboBox3.SelectedItem, cl_skapa.Fastighetsadress).AdressID
+                    Else
+                        rs.Fields("Adress-ID").Value = 0
+                    End If
 
                 End If
 
@@ -379,9 +389,8 @@ Partial Public Class Class1
 
                 rs.Update()
 
-                ' The new Fel-ID is only readable after Update. It is taken from the last row of
-                ' the recordset.
-                rs.MoveLast()
+                ' The new Fel-ID is only readable after Update. It is taken from the newly added
+                ' row, which stays current after Update.
                 f.fel.felid = rs.Fields("Fel-ID").Value
                 ' The running number is set equal to Fel-ID, so it needs a second Update once the
                 ' ID is known. For example, Fel-ID 57 gives Löpnr 57.
@@ -604,9 +613,13 @@ Partial Public Class Class1
                 myu.id = rs.Fields("Utrustning-ID").Value
                 myu.Namn = rs.Fields("Namn").Value
                 myu.beskrivning = rs.Fields("Beskrivning").Value
+                rs.Close()
+                rs = Nothing
                 f = Nothing
                 Return myu
             Else
+                rs.Close()
+                rs = Nothing
                 MsgBox("Det finns redan en utrustning med detta namn.", MsgBoxStyle.Exclamation, "Utrustning finns redan")
                 f = Nothing
                 Return Nothing
