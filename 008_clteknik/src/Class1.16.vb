@@ -80,6 +80,7 @@ Partial Public Class Class1
             rh = New rondhändelsetyp(reco.Fields("Namn").Value, reco.Fields("Rondhändelsetyp-ID").Value)
             rh.skapadnär = reco.Fields("SkapadNär").Value
             rh.skapadav = progsetting.CurrentUser
+            reco.Close()
             Return rh
 
         Else
@@ -122,7 +123,7 @@ Partial Public Class Class1
     
     ''' <summary>
     ''' Renames a key type after checking that no other key type already has the name. Returns
-    ''' Nothing on cancel or on a duplicate name.
+    ''' Nothing on cancel, on a duplicate name, or when saving fails.
     ''' </summary>
     Public Function Change_Nyckeltyp(nt As nyckeltyp) As nyckeltyp
         Dim frm As New frmAddRum
@@ -147,9 +148,13 @@ Partial Public Class Class1
                 reco.Close()
                 Return Nothing
             Else
+                reco.Close()
                 nt.namn = frm.MaxBox1.Text.Trim
-                nt.Save(Conn)
-                Return nt
+                If nt.Save(Conn) Then
+                    Return nt
+                Else
+                    Return Nothing
+                End If
             End If
         Else
             Return Nothing
@@ -186,6 +191,7 @@ Partial Public Class Class1
                 ' only after Update has run.
                 reco.Fields("Namn").Value = frm.MaxBox1.Text.Trim
                 reco.Update()
+                reco.Close()
                 rum.Namn = frm.MaxBox1.Text.Trim
                 Return rum
             End If
@@ -219,6 +225,7 @@ Partial Public Class Class1
                 reco.Open(sel, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 reco.Fields("Namn").Value = frm.MaxBox1.Text.Trim
                 reco.Update()
+                reco.Close()
                 rum.Namn = frm.MaxBox1.Text.Trim
                 Return rum
             End If
@@ -257,7 +264,9 @@ Partial Public Class Class1
                 reco.Fields("Namn").Value = frm.MaxBox1.Text.Trim
                 reco.Fields("Beskrivning").Value = frm.MaxBox2.Text.Trim
                 reco.Update()
+                reco.Close()
                 utr.Namn = frm.MaxBox1.Text.Trim
+                utr.beskrivning = frm.MaxBox2.Text.Trim
                 Return utr
             End If
         Else
