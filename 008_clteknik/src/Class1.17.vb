@@ -331,49 +331,50 @@ Partial Public Class Class1
     ''' is selected.
     ''' </summary>
     Public Function Hämtaansvarig(ByVal usercoll As cl_skapa.userColl, ByVal extcoll As cl_skapa.extkontaktColl) As ansvarig
-        Dim dAnsv As New minahyresgäster
-        dAnsv.Text = "Ansvarig"
-        'denhär gjorde stor bredd med hjälp av colontroller.Hyresgästhämtalista
-        dAnsv.Conn = Conn
-        dAnsv.progsetting = progsetting
-        dAnsv.Label1.Text = "Välj ansvarig och klicka på 'Hämta'."
-        dAnsv.Panel1.BackColor = progsetting.col1
-        dAnsv.Panel2.BackColor = progsetting.col1
-        dAnsv.Button1.BackColor = progsetting.col2
-        dAnsv.Button2.Visible = True
-        dAnsv.Button3.Visible = False
-        dAnsv.Button4.Visible = False
-        dAnsv.Button5.BackColor = progsetting.col2
-        dAnsv.ListView1.BackColor = progsetting.col2
-        ' With single selection, SelectedItems(0) below is the only possible choice.
-        dAnsv.ListView1.MultiSelect = False
+        Using dAnsv As New minahyresgäster
+            dAnsv.Text = "Ansvarig"
+            'denhär gjorde stor bredd med hjälp av colontroller.Hyresgästhämtalista
+            dAnsv.Conn = Conn
+            dAnsv.progsetting = progsetting
+            dAnsv.Label1.Text = "Välj ansvarig och klicka på 'Hämta'."
+            dAnsv.Panel1.BackColor = progsetting.col1
+            dAnsv.Panel2.BackColor = progsetting.col1
+            dAnsv.Button1.BackColor = progsetting.col2
+            dAnsv.Button2.Visible = True
+            dAnsv.Button3.Visible = False
+            dAnsv.Button4.Visible = False
+            dAnsv.Button5.BackColor = progsetting.col2
+            dAnsv.ListView1.BackColor = progsetting.col2
+            ' With single selection, SelectedItems(0) below is the only possible choice.
+            dAnsv.ListView1.MultiSelect = False
 
-        ' The columns are set up first, and the two collections must be assigned before
-        ' visaansvariga fills the list.
-        dAnsv.ansvarigcol()
-        dAnsv.usercoll = usercoll
-        dAnsv.extcoll = extcoll
-        dAnsv.visaansvariga()
-        dAnsv.Button5.Visible = True
-        ' Button1 starts 8 pixels right of centre and Button5 ends 8 pixels left of it. For a
-        ' width of 600, Button1.Left is 308 and Button5's right edge is at 292.
-        dAnsv.Button1.Left = dAnsv.Width / 2 + 8
-        dAnsv.Button5.Left = dAnsv.Width / 2 - dAnsv.Button5.Width - 8
+            ' The columns are set up first, and the two collections must be assigned before
+            ' visaansvariga fills the list.
+            dAnsv.ansvarigcol()
+            dAnsv.usercoll = usercoll
+            dAnsv.extcoll = extcoll
+            dAnsv.visaansvariga()
+            dAnsv.Button5.Visible = True
+            ' Button1 starts 8 pixels right of centre and Button5 ends 8 pixels left of it. For a
+            ' width of 600, Button1.Left is 308 and Button5's right edge is at 292.
+            dAnsv.Button1.Left = dAnsv.Width / 2 + 8
+            dAnsv.Button5.Left = dAnsv.Width / 2 - dAnsv.Button5.Width - 8
 
-        'och denna för att det skulle fungera med det
-        If dAnsv.ShowDialog = DialogResult.OK Then
-            If Not dAnsv.ListView1.SelectedItems Is Nothing Then
-                If dAnsv.ListView1.SelectedItems.Count > 0 Then
-                    Return dAnsv.ListView1.SelectedItems(0).Tag
+            'och denna för att det skulle fungera med det
+            If dAnsv.ShowDialog = DialogResult.OK Then
+                If Not dAnsv.ListView1.SelectedItems Is Nothing Then
+                    If dAnsv.ListView1.SelectedItems.Count > 0 Then
+                        Return dAnsv.ListView1.SelectedItems(0).Tag
+                    Else
+                        Return Nothing
+                    End If
                 Else
                     Return Nothing
                 End If
             Else
                 Return Nothing
             End If
-        Else
-            Return Nothing
-        End If
+        End Using
     End Function
 
     ''' <summary>
@@ -530,7 +531,8 @@ Partial Public Class Class1
         'och denna för att det skulle fungera med det
         If dMyHyr.ShowDialog = DialogResult.OK Then
             'Den markerade raden i listview returneras.
-            Return dMyHyr.ListView1.SelectedItems(0).Tag
+            If dMyHyr.ListView1.SelectedItems.Count > 0 Then Return dMyHyr.ListView1.SelectedItems(0).Tag
+            Return Nothing
         Else
             Return Nothing
         End If
@@ -565,7 +567,8 @@ Partial Public Class Class1
         'och denna för att det skulle fungera med det
         If dMyHyr.ShowDialog = DialogResult.OK Then
             'Den markerade raden i listview returneras.
-            Return dMyHyr.ListView1.SelectedItems(0).Tag
+            If dMyHyr.ListView1.SelectedItems.Count > 0 Then Return dMyHyr.ListView1.SelectedItems(0).Tag
+            Return Nothing
         Else
             Return Nothing
         End If
