@@ -166,7 +166,7 @@ Partial Public Class Class1
                                 recHU.Fields("Installerad").Value = RU.installationsdatum
                                 recHU.Fields("Notering").Value = RU.notering
                                 recHU.Fields("Garantiförfaller").Value = RU.garantiförfaller
-                                recHU.Fields("From").Value = ho.From
+                                recHU.Fields("From").Value = RU.from
                                 recHU.Fields("Tom").Value = RU.tom
                                 recHU.Fields("SkapadNär").Value = RU.skapadnär
                                 ' SkapadAv is 0 when the item has no creator.
@@ -194,25 +194,32 @@ Partial Public Class Class1
                                     RU = Nothing
                                 End Try
                                 If Not RU Is Nothing Then
-                                    recHU.AddNew()
-                                    recHU.Fields("Hyresobjekt-ID").Value = ho.HyresobjektID
-                                    ' Equipment under an "OK" root belongs to the rental unit as a
-                                    ' whole, so it is stored with Rum-ID 0 instead of a room.
-                                    recHU.Fields("Rum-ID").Value = 0
-                                    recHU.Fields("Utrustning-ID").Value = RU.utrustning.id
-                                    recHU.Fields("Leverantör").Value = RU.leverantör
-                                    recHU.Fields("Modell").Value = RU.modell
-                                    recHU.Fields("Installerad").Value = RU.installationsdatum
-                                    recHU.Fields("Notering").Value = RU.notering
-                                    recHU.Fields("Garantiförfaller").Value = RU.garantiförfaller
-                                    recHU.Fields("From").Value = ho.From
-                                    recHU.Fields("Tom").Value = RU.tom
-                                    recHU.Fields("SkapadNär").Value = RU.skapadnär
-                                    recHU.Fields("SkapadAv").Value = 0
-                                    If Not RU.skapadav Is Nothing Then
-                                        recHU.Fields("SkapadAv").Value = RU.skapadav.ID
-                                    End If
-                                    recHU.Update()
+                                    ' An item that fails to save is skipped, and the remaining items
+                                    ' are still written.
+                                    Try
+                                        recHU.AddNew()
+                                        recHU.Fields("Hyresobjekt-ID").Value = ho.HyresobjektID
+                                        ' Equipment under an "OK" root belongs to the rental unit
+                                        ' as a whole, so it is stored with Rum-ID 0 instead of a
+                                        ' room.
+                                        recHU.Fields("Rum-ID").Value = 0
+                                        recHU.Fields("Utrustning-ID").Value = RU.utrustning.id
+                                        recHU.Fields("Leverantör").Value = RU.leverantör
+                                        recHU.Fields("Modell").Value = RU.modell
+                                        recHU.Fields("Installerad").Value = RU.installationsdatum
+                                        recHU.Fields("Notering").Value = RU.notering
+                                        recHU.Fields("Garantiförfaller").Value = RU.garantiförfaller
+                                        recHU.Fields("From").Value = RU.from
+                                        recHU.Fields("Tom").Value = RU.tom
+                                        recHU.Fields("SkapadNär").Value = RU.skapadnär
+                                        recHU.Fields("SkapadAv").Value = 0
+                                        If Not RU.skapadav Is Nothing Then
+                                            recHU.Fields("SkapadAv").Value = RU.skapadav.ID
+                                        End If
+                                        recHU.Update()
+                                    Catch ex As Exception
+                                        If recHU.EditMode <> EditModeEnum.adEditNone Then recHU.CancelUpdate()
+                                    End Try
 
                                 End If
                             Next
@@ -223,6 +230,10 @@ Partial Public Class Class1
                 Next
                 recHR.Close()
                 recHR = Nothing
+                recHU.Close()
+                recHU = Nothing
+                recHRD.Close()
+                recHRD = Nothing
             End If
 
             SQL = "SELECT * FROM Fastighetrum;"
@@ -348,8 +359,14 @@ Partial Public Class Class1
             Next
             recFR.Close()
             recFR = Nothing
+            recFU.Close()
+            recFU = Nothing
+            recFRD.Close()
+            recFRD = Nothing
+            frmRU.Dispose()
             Return True
         End If
+        frmRU.Dispose()
         Return False
     End Function
 

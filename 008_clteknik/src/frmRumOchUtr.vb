@@ -76,6 +76,7 @@ Public Class frmRumOchUtr
             ru.installationsdatum = rs.Fields("Installerad").Value & ""
             ru.garantiförfaller = rs.Fields("Garantiförfaller").Value & ""
             ru.notering = rs.Fields("Notering").Value & ""
+            ru.from = rs.Fields("From").Value & ""
             ru.tom = rs.Fields("Tom").Value & ""
             Dim rumnod As DevComponents.AdvTree.Node = FinnRum(träd, rs.Fields("Rum-ID").Value)
             If Not rumnod Is Nothing And Not ru.utrustning Is Nothing Then
@@ -177,6 +178,7 @@ Public Class frmRumOchUtr
         Dim ru As New rumutrustning
         ru.utrustning = u
         ru.rum = rumnod.Tag
+        ru.from = Date.Today.ToShortDateString
         ru.tom = "____-__-__"
         ru.skapadnär = Now.ToString
         If Not progsetting Is Nothing Then ru.skapadav = progsetting.CurrentUser
