@@ -138,7 +138,7 @@ Partial Public Class Class1
 
             ' Fastigheter holds property IDs as comma-separated text, e.g. "12,40,7". Each entry
             ' must parse as a whole number.
-            Dim arr() As String = rs("Fastigheter").Value.ToString.Split(",")
+            Dim arr() As String = rs("Fastigheter").Value.ToString.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
             ' Only second-level nodes, the properties under each owner, are compared. A stored ID
             ' with no node in the tree is left out of choosenfast and is therefore dropped when
@@ -248,6 +248,7 @@ Partial Public Class Class1
 
                 rs2.MoveNext()
             Loop
+            rs2.Close()
 
 
             frm.bilder = bildcoll
@@ -323,8 +324,8 @@ Partial Public Class Class1
                         rs.Fields("SAvtal-ID").Value = id
 
                         ' An id of 0 marks an image added in the dialog that has no Bilder row
-                        ' yet. Its row is created here, and the generated Bild-ID is read after
-                        ' MoveLast, on the expectation that the new row is last.
+                        ' yet. Its row is created here, and the generated Bild-ID is read from
+                        ' the new row, which stays current after Update.
                         If bild.id = 0 Then
                             StrSQL = "SELECT * FROM Bilder;"
                             rs2 = New ADODB.Recordset
@@ -337,7 +338,6 @@ Partial Public Class Class1
                             rs2.Fields("Skapad").Value = Date.Now.ToShortDateString
                             rs2.Fields("Skapadav").Value = 0
                             rs2.Update()
-                            rs2.MoveLast()
 
                             bild.id = rs2.Fields("Bild-ID").Value
 
