@@ -35,18 +35,21 @@ Partial Public Class Class1
         ' If Settings has no row, epostval stays 0 and the SMTP path is used. smtp_default also
         ' stays -1, so default credentials are used, and the port stays empty, so the client's own
         ' port is kept.
-        If mysettingset.EOF = False Then
-            ' These columns must hold non-Null values. The conversion runs outside any Try, so a
-            ' failure here leaves the method before anything is sent.
-            epostval = mysettingset.Fields("epostval").Value
-            smtp_port = mysettingset.Fields("smtp_port").Value
-            smtp_default = mysettingset.Fields("smtp_default").Value
-            smtp_useaut = mysettingset.Fields("smtp_useaut").Value
-            smtp_user = mysettingset.Fields("smtp_user").Value
-            smtp_passw = mysettingset.Fields("smtp_passw").Value
+        Try
+            If mysettingset.EOF = False Then
+                ' These columns must hold non-Null values. A failure in the conversion closes the
+                ' recordset and then leaves the method before anything is sent.
+                epostval = mysettingset.Fields("epostval").Value
+                smtp_port = mysettingset.Fields("smtp_port").Value
+                smtp_default = mysettingset.Fields("smtp_default").Value
+                smtp_useaut = mysettingset.Fields("smtp_useaut").Value
+                smtp_user = mysettingset.Fields("smtp_user").Value
+                smtp_passw = mysettingset.Fields("smtp_passw").Value
 
-        End If
-        mysettingset.Close()
+            End If
+        Finally
+            mysettingset.Close()
+        End Try
         mysettingset = Nothing
 
         extkontakts = New cl_skapa.extkontaktColl
@@ -90,7 +93,7 @@ Partial Public Class Class1
         ' no settings row, uses SMTP.
         If epostval = 1 Then 'outlook
             ' An exception outside the per-recipient Try, such as Outlook failing to start, ends
-            ' the whole Outlook branch with no message.
+            ' the whole Outlook branch with an error message.
             Try
                 Dim strUserEmail As String = ""
                 Dim objOutlook As New Microsoft.Office.Interop.Outlook.Application()
@@ -132,7 +135,7 @@ Partial Public Class Class1
                             ' still appended after it.
                             Try
                                 If Not fel.fast Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -150,7 +153,7 @@ Partial Public Class Class1
                                     End If
 
                                 ElseIf Not fel.hyresobjekt Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -254,7 +257,7 @@ Partial Public Class Class1
                         For Each fel As fel In fel_coll
                             Try
                                 If Not fel.fast Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -269,7 +272,7 @@ Partial Public Class Class1
                                     End If
 
                                 ElseIf Not fel.hyresobjekt Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -324,7 +327,7 @@ Partial Public Class Class1
                 Next
                 objOutlook = Nothing
             Catch ex As Exception
-
+                MsgBox("Ett fel uppstod när e-post skulle skickas." & brytrad & brytrad & ex.Message, MsgBoxStyle.Critical, "Fel")
             End Try
         Else
 
@@ -380,7 +383,7 @@ Partial Public Class Class1
                         For Each fel As fel In fel_coll
                             Try
                                 If Not fel.fast Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -397,7 +400,7 @@ Partial Public Class Class1
                                     End If
 
                                 ElseIf Not fel.hyresobjekt Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -458,6 +461,8 @@ Partial Public Class Class1
                             ServerResponseMessage = ServerResponseMessage & fel_coll.Count & " e-post meddelanden är skickat till " & exkont.Namn & "." & brytrad
                         Catch ex As Exception
                             MsgBox("Kunde inte skicka e-post till: " & strUserEmail & brytrad & brytrad & ex.Message, MsgBoxStyle.Critical, "Fel")
+                        Finally
+                            _sendmail.Dispose()
                         End Try
                     End If
                 Next
@@ -499,14 +504,14 @@ Partial Public Class Class1
                         For Each fel As fel In fel_coll
                             Try
                                 If Not fel.fast Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser fastighet " & fel.fast.Namn & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
                                     MailBody = MailBody & "Telefon " & fel.telefon & brytrad
                                     MailBody = MailBody & "E-post " & fel.epost & brytrad
                                 ElseIf Not fel.hyresobjekt Is Nothing Then
-                                    MailBody = "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
+                                    MailBody = MailBody & "Ny felanmälan - avser hyresobjekt " & fel.hyresobjekt.Namn & ", " & fel.hyresobjekt.Adress.Adress & " " & fel.hyresobjekt.Adress.Ort & brytrad
                                     MailBody = MailBody & brytrad & fel.beskrivning & brytrad & brytrad
                                     MailBody = MailBody & "Anmäld " & fel.skapad & brytrad
                                     MailBody = MailBody & "Anmält av " & fel.namn & brytrad
@@ -550,6 +555,8 @@ Partial Public Class Class1
                             ServerResponseMessage = ServerResponseMessage & fel_coll.Count & " e-post meddelanden är skickat till " & user.Namn & "." & brytrad
                         Catch ex As Exception
                             MsgBox("Kunde inte skicka e-post till: " & strUserEmail & brytrad & brytrad & ex.Message, MsgBoxStyle.Critical, "Fel")
+                        Finally
+                            _sendmail.Dispose()
                         End Try
                     End If
                 Next
