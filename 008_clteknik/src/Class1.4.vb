@@ -181,7 +181,8 @@ Partial Public Class Class1
         Try
             rs = kundcmd.ExecuteReader
         Catch ex As Exception
-            rs = Nothing
+            MsgBox("Det gick inte att kontrollera kundnumret." + nl + nl + ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
+            Return False
         End Try
 
         If rs.HasRows = False Then
@@ -384,7 +385,7 @@ Partial Public Class Class1
                     "Rumsnamn, [Besiktningsstatus-ID], Kommentar, Utförd, [Besiktnings-ID], [Rum-ID]) VALUES (" & _
                                  bes.ho.Fastighet.Ägare.mobilbesiktning_kundid & ", " + _
                                  "@Rumsnamn, " + _
-                                 "0" + ", " + _
+                                 stat.ToString + ", " + _
                                  "@Kommentar, " + _
                                  "0" + _
                                  ", " & newbesid & _
@@ -538,6 +539,8 @@ Partial Public Class Class1
             rs_rum.Close()
             rs_rum = Nothing
         End If
+
+        Return True
 
     End Function
 
