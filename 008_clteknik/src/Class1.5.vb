@@ -57,6 +57,8 @@ Partial Public Class Class1
         tbl = ÖppnaSQLTabell(testconn, StrSql)
         If tbl.HasRows = False Then
             MsgBox("Ni har angivit fel kundnummer eller så finns Ni inte upplagda som kund till garlalioer - Mobil ännu.", MsgBoxStyle.Critical, "Fel")
+            tbl.Close()
+            testconn.Close()
             PubliceraÅtgärdOnline = False
             Exit Function
         End If
@@ -78,6 +80,8 @@ Partial Public Class Class1
 
         If åtgärdären_UppdateradIMobil = True Then
             MsgBox("Åtgärden har blivit uppdaterad på en mobil enhet och kan därför inte publiceras.", MsgBoxStyle.Exclamation, "Åtgärd uppdaterad i Mobilinfo")
+            tbl.Close()
+            testconn.Close()
             PubliceraÅtgärdOnline = False
             Exit Function
         End If
@@ -175,7 +179,7 @@ Partial Public Class Class1
         End If
 
         'Ta bort alla gamla bilder först.
-        UtförSQLUttryck("DELETE FROM Mobilinfo_Bilder WHERE [Kund-ID] = " & progsetting.mobilinfo_kundid & " AND [Åtg-ID]=" & åtgärdid)
+        If åtgärdid > 0 Then UtförSQLUttryck("DELETE FROM Mobilinfo_Bilder WHERE [Kund-ID] = " & progsetting.mobilinfo_kundid & " AND [Åtg-ID]=" & åtgärdid)
 
         If åtg.bilder IsNot Nothing Then
             Dim äg As Fastägare = Nothing
@@ -223,6 +227,8 @@ Partial Public Class Class1
 
         tbl.Close()
         tbl.Dispose()
+        testconn.Close()
+        PubliceraÅtgärdOnline = Publicerad
 
 klar:
         Return PubliceraÅtgärdOnline
@@ -281,6 +287,8 @@ klar:
 
         If tbl.HasRows = False Then
             MsgBox("Ni har angivit fel kundnummer eller så finns Ni inte upplagda som kund till garlalioer - Mobil ännu.", MsgBoxStyle.Critical, "Fel")
+            tbl.Close()
+            testconn.Close()
             PubliceraFelOnline = False
             Exit Function
         End If
@@ -302,6 +310,8 @@ klar:
 
         If felärUppdateradIMobil = True Then
             MsgBox("felanmälan har blivit uppdaterad på en mobil enhet och kan därför inte publiceras.", MsgBoxStyle.Exclamation, "Felanmälan uppdaterad i Mobilinfo")
+            tbl.Close()
+            testconn.Close()
             PubliceraFelOnline = False
             Exit Function
         End If
@@ -438,6 +448,8 @@ klar:
 
         tbl.Close()
         tbl.Dispose()
+        testconn.Close()
+        PubliceraFelOnline = Publicerad
 klar:
         Return PubliceraFelOnline
 
@@ -463,9 +475,6 @@ klar:
         ' Specify the command to be executed.
         ftpRequest.Method = "STOR"
 
-        Dim arrBytes() As Byte
-        arrBytes = System.IO.File.ReadAllBytes(path)
-
         Dim success As Boolean = False
 
         Dim SqlC As SqlClient.SqlConnection = Nothing
@@ -485,22 +494,24 @@ klar:
             ' content being bound to the file stream.
             Dim byteFileContent(intFileContent - 1) As Byte
 
-            Dim readstream As System.IO.Stream = ftpRequest.GetRequestStream()
-            Dim Fs As System.IO.FileStream = fileInfo.OpenRead()
-            ' Read the control file content to the byte array through the file
-            ' stream until there are no more bytes to be read.. 
-            intReadBytes = Fs.Read(byteFileContent, 0, intFileContent)
-            While intReadBytes <> 0
-                readstream.Write(byteFileContent, 0, intReadBytes)
-                intReadBytes = Fs.Read(byteFileContent, 0, intFileContent)
-            End While
-            readstream.Close()
-            readstream.Dispose()
-
-            Fs.Close()
-            Fs.Dispose()
+            ' The local file is opened before the upload starts, so a missing or locked file
+            ' fails here and nothing is sent.
+            Using Fs As System.IO.FileStream = fileInfo.OpenRead()
+                Using readstream As System.IO.Stream = ftpRequest.GetRequestStream()
+                    ' Read the control file content to the byte array through the file
+                    ' stream until there are no more bytes to be read.. 
+                    intReadBytes = Fs.Read(byteFileContent, 0, intFileContent)
+                    While intReadBytes <> 0
+                        readstream.Write(byteFileContent, 0, intReadBytes)
+                        intReadBytes = Fs.Read(byteFileContent, 0, intFileContent)
+                    End While
+                End Using
+            End Using
             success = True
         Catch wEx As System.Net.WebException
+            success = False
+            Return False
+        Catch ioEx As System.IO.IOException
             success = False
             Return False
         End Try
