@@ -494,6 +494,7 @@ Partial Public Class Class1
                                     rs = Nothing
                                 End If
                             End If
+                            rumut.Dispose()
                         ElseIf frm.åtg.kod.regel.rumsdelid > 0 Then
                             Dim rumut As New frmrumutrustning
                             ' This follows the equipment branch but for room parts. There is no
@@ -586,7 +587,7 @@ Partial Public Class Class1
                                     rs.Fields("Modell").Value = newu.modell
                                     rs.Fields("Installerad").Value = newu.installationsdatum
                                     rs.Fields("Notering").Value = newu.notering
-                                    rs.Fields("From").Value = newu.from
+                                    rs.Fields("From").Value = newu.installationsdatum
                                     rs.Fields("Tom").Value = newu.tom
                                     rs.Fields("SkapadNär").Value = newu.skapadnär
                                     rs.Fields("SkapadAv").Value = 0
@@ -598,6 +599,7 @@ Partial Public Class Class1
                                     rs = Nothing
                                 End If
                             End If
+                            rumut.Dispose()
                         End If
 
                     End If
@@ -609,8 +611,10 @@ Partial Public Class Class1
             End If
 
 
-            Return frm.åtg
+            frm.Dispose()
+            Return newåtg
         Else
+            frm.Dispose()
             Return Nothing
         End If
 
