@@ -55,10 +55,8 @@ Partial Public Class Class1
                     RSÅREGEL.Fields("SkapadAv").Value = ÅtgRegel.skapadav.ID
                 End If
                 RSÅREGEL.Update()
-                ' The new rule's ID is read by moving to the last row after Update, so this relies
-                ' on the newly added row coming last in the unordered recordset.
-                RSÅREGEL.MoveLast()
-                ÅtgRegel.id = RSÅREGEL.Fields("Regel-ID").Value
+                ' The new rule's ID is read from the connection's last identity value after Update.
+                ÅtgRegel.id = RSÅREGEL.ActiveConnection.Execute("SELECT @@IDENTITY").Fields(0).Value
                 ' The rule is saved before the code row's own Update so that the code can be
                 ' stored pointing at the rule's new ID.
                 RS.Fields("Regel-ID").Value = ÅtgRegel.id
@@ -67,13 +65,14 @@ Partial Public Class Class1
                 frmaddÅtgKod.åtgkod.regel = ÅtgRegel
             End If
             RS.Update()
-            RS.MoveLast()
-            frmaddÅtgKod.åtgkod.id = RS.Fields("Kod-ID").Value
+            frmaddÅtgKod.åtgkod.id = RS.ActiveConnection.Execute("SELECT @@IDENTITY").Fields(0).Value
             RS.Close()
             RS = Nothing
             Add_Åtgkod = frmaddÅtgKod.åtgkod
+            frmaddÅtgKod.Dispose()
             Exit Function
         End If
+        frmaddÅtgKod.Dispose()
         frmaddÅtgKod = Nothing
         ' A cancelled dialog returns Nothing and writes no row.
         Add_Åtgkod = Nothing
@@ -132,18 +131,19 @@ Partial Public Class Class1
                         RSÅREGEL.Fields("Skapadav").Value = progsetting.CurrentUser.ID
                     End If
                     RSÅREGEL.Update()
-                    RSÅREGEL.MoveLast()
-                    ÅtgRegel.id = RSÅREGEL.Fields("Regel-ID").Value
+                    ÅtgRegel.id = RSÅREGEL.ActiveConnection.Execute("SELECT @@IDENTITY").Fields(0).Value
                     RS.Fields("Regel-ID").Value = ÅtgRegel.id
                     RSÅREGEL.Close()
                     RSÅREGEL = Nothing
                     frmaddÅtgKod.åtgkod.regel = ÅtgRegel
                 End If
+                RS.Fields("Låstav").Value = 0
                 RS.Update()
             End If
             RS.Close()
             RS = Nothing
             Change_Åtgkod = frmaddÅtgKod.åtgkod
+            frmaddÅtgKod.Dispose()
         Else
             ' Cancelling reopens the row only to clear Låstav, which releases the lock on the
             ' record.
@@ -155,6 +155,7 @@ Partial Public Class Class1
                 RS.Update()
             End If
             RS.Close()
+            frmaddÅtgKod.Dispose()
             frmaddÅtgKod = Nothing
             Change_Åtgkod = Nothing
         End If
