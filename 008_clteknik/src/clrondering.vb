@@ -20,8 +20,8 @@ Public Class rondering
 	' metoder
 	Public Function Save(ByVal conn As ADODB.Connection) As Boolean
 		Dim sql As String = ""
+		Dim rs As ADODB.Recordset = Nothing
 		Try
-			Dim rs As ADODB.Recordset
 			If id = 0 Then
 				sql = "SELECT * FROM Rondering;"
 				rs = New ADODB.Recordset
@@ -54,10 +54,11 @@ Public Class rondering
 					rs.Fields("SkapadAv").Value = user.ID
 				End If
 				rs.Update()
-				' Rondering-ID is never set here, so the generated id is read from the last row
-				' after Update.
-				rs.MoveLast()
+				' Rondering-ID is never set here, so the generated id is read from the added row,
+				' which stays current after Update.
 				id = rs.Fields("Rondering-ID").Value
+				rs.Close()
+				rs = Nothing
 				Save = True
 			Else
 				' id is a Long, so only digits are joined into the SQL.
@@ -92,6 +93,7 @@ Public Class rondering
 				Save = True
 			End If
 		Catch ex As Exception
+			StängRecordset(rs)
 			Save = False
 		End Try
 	End Function
@@ -162,9 +164,21 @@ Public Class rondering
 			rs = Nothing
 			Delete = True
 		Catch ex As Exception
+			StängRecordset(rs3)
+			StängRecordset(rs2)
+			StängRecordset(rs)
 			Delete = False
 		End Try
 	End Function
+	Private Shared Sub StängRecordset(ByVal r As ADODB.Recordset)
+		Try
+			If Not r Is Nothing AndAlso r.State <> ObjectStateEnum.adStateClosed Then
+				If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
+				r.Close()
+			End If
+		Catch
+		End Try
+	End Sub
 End Class
 Public Class ronderingcollection
 	Inherits System.Collections.CollectionBase
