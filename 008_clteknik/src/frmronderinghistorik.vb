@@ -79,6 +79,7 @@ Public Class frmronderinghistorik
                         End Try
                     Else
                         'Kunde inte finna dokument.
+                        text = ""
                     End If
                     rs.Close()
                     rs = Nothing
@@ -113,7 +114,7 @@ Public Class frmronderinghistorik
                 rs = New ADODB.Recordset
                 rs.Open(sqlstmt, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rs.EOF Then
-                    filepath = rs.Fields("filpath").Value
+                    filepath = Convert.ToString(rs.Fields("filpath").Value)
                 End If
                 rs.Close()
                 rs = Nothing
