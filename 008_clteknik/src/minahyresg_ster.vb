@@ -367,8 +367,8 @@ Public Class minahyresgäster
 		Dim upps As cl_skapa.Upps = Nothing
         Dim förl As cl_skapa.Förl = Nothing
 
-        ' For equipment, room types and action codes, the edit is skipped when the current user
-        ' lacks the right. With no current user it goes ahead.
+        ' For equipment, room types, room parts and action codes, the edit is skipped when the
+        ' current user lacks the right. With no current user it goes ahead.
         If ListView1.SelectedItems.Count > 0 Then
             If Me.Text = "Utrustning" Then
                 If Not progsetting.CurrentUser Is Nothing Then
@@ -401,6 +401,11 @@ Public Class minahyresgäster
                     visarumstyper(rum)
                 End If
             ElseIf Me.Text = "Rumsdelar" Then
+                If Not progsetting.CurrentUser Is Nothing Then
+                    If progsetting.CurrentUser.rights.AnvändaTF = False Then
+                        Exit Sub
+                    End If
+                End If
                 Dim rumsdel As rumsdel
                 Dim Klass As New Class1
                 rumsdel = CType(Me.ListView1.SelectedItems(0).Tag, rumsdel)
