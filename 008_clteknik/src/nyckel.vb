@@ -174,7 +174,7 @@ Public Class nyckel
     ''' </summary>
     Public Function Save(conn As ADODB.Connection, Optional user As user = Nothing) As Boolean
         Dim strsql As String = ""
-        Dim rsnyckel As ADODB.Recordset
+        Dim rsnyckel As ADODB.Recordset = Nothing
         Try
             ' A positive id updates the existing row. An id of 0 or below always inserts a new
             ' row.
@@ -203,6 +203,7 @@ Public Class nyckel
                         ' was saved.
                         If utlämnadtill IsNot Nothing Then
                             rsnyckel.Fields("utlämnadavid").Value = utlämnadtill.HyresgästID
+                            rsnyckel.Fields("utlämnadavextid").Value = 0
                             rsnyckel.Fields("utlämnadannanpersonnamn").Value = ""
                             rsnyckel.Fields("utlämnadannanpersonnr").Value = ""
                             Me.utlämnadannanpersonnamn = ""
@@ -210,6 +211,7 @@ Public Class nyckel
                             Me.utlämnadtillext = Nothing
                         ElseIf utlämnadtillext IsNot Nothing Then
                             rsnyckel.Fields("utlämnadavextid").Value = utlämnadtillext.ID
+                            rsnyckel.Fields("utlämnadavid").Value = 0
                             rsnyckel.Fields("utlämnadannanpersonnamn").Value = ""
                             rsnyckel.Fields("utlämnadannanpersonnr").Value = ""
                             Me.utlämnadannanpersonnamn = ""
@@ -293,15 +295,16 @@ Public Class nyckel
                 rsnyckel.Fields("Låstav").Value = 0
 
                 rsnyckel.Update()
-                ' The generated ID is read from the last row after Update, so this relies on the
-                ' added row being positioned last.
-                rsnyckel.MoveLast()
-                id = rsnyckel.Fields("Nyckel-ID").Value
+                ' The generated ID is read on this connection after Update.
+                Dim rsid As ADODB.Recordset = conn.Execute("SELECT @@IDENTITY;")
+                id = rsid.Fields(0).Value
+                rsid.Close()
                 rsnyckel.Close()
                 rsnyckel = Nothing
             End If
             Return True
         Catch ex As Exception
+            CloseRs(rsnyckel)
             Return False
         End Try
     End Function
@@ -312,9 +315,10 @@ Public Class nyckel
     ''' </summary>
     Public Function Delete(ByVal conn As ADODB.Connection) As Boolean
         Dim strsql As String = ""
+        Dim rssfiltyp As ADODB.Recordset = Nothing
         Try
             strsql = "SELECT * FROM Nycklar WHERE [Nyckel-ID] = " & id & ";"
-            Dim rssfiltyp = New ADODB.Recordset
+            rssfiltyp = New ADODB.Recordset
             rssfiltyp.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If rssfiltyp.EOF = False Then
                 rssfiltyp.Delete(ADODB.AffectEnum.adAffectCurrent)
@@ -323,10 +327,21 @@ Public Class nyckel
             rssfiltyp = Nothing
             Return True
         Catch ex As Exception
+            CloseRs(rssfiltyp)
             Return False
         End Try
 
     End Function
+
+    Private Shared Sub CloseRs(ByVal rs As ADODB.Recordset)
+        Try
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+    End Sub
 End Class
 ''' <summary>
 ''' Typed list of nyckel over CollectionBase.
