@@ -92,8 +92,7 @@ Public Class nyckeltyp
                     rsntyp.Fields("SkapadNär").Value = Me.skapadnär
                     rsntyp.Fields("LåstAv").Value = 0
                     rsntyp.Update()
-                    ' The generated Nyckeltyp-ID is read from the last row after Update.
-                    rsntyp.MoveLast()
+                    ' The generated Nyckeltyp-ID is read from the new row, which stays current after Update.
                     Me.id = rsntyp.Fields("Nyckeltyp-ID").Value
 
                     rsntyp.Close()
@@ -120,6 +119,11 @@ Public Class nyckeltyp
                 Return True
             End If
         Catch ex As Exception
+            If rsntyp IsNot Nothing AndAlso rsntyp.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rsntyp.EditMode <> ADODB.EditModeEnum.adEditNone Then rsntyp.CancelUpdate()
+                rsntyp.Close()
+            End If
+            rsntyp = Nothing
             Return False
         End Try
     End Function
