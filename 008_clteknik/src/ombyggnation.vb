@@ -75,8 +75,8 @@ Public Class ombyggnation
     ''' False.
     ''' </summary>
     Public Function Save(ByVal conn As ADODB.Connection) As Boolean
+        Dim rsmaterial As ADODB.Recordset = Nothing
         Try
-            Dim rsmaterial As ADODB.Recordset
             Dim strsql As String
             If id = 0 Then
                 strsql = "SELECT * FROM Ombyggnation;"
@@ -92,14 +92,13 @@ Public Class ombyggnation
                 rsmaterial.Fields("SkapadNär").Value = skapadnär
                 rsmaterial.Fields("SkapadAv").Value = skapadav
                 rsmaterial.Update()
-                ' The generated ID is read from the last row after Update.
-                rsmaterial.MoveLast()
+                ' The generated ID is read from the added row, which stays current after Update.
                 id = rsmaterial.Fields("Ombyggnation-ID").Value
                 rsmaterial.Close()
                 rsmaterial = Nothing
 
             Else
-                strsql = "SELECT * FROM Ombyggnationsobjekt WHERE [Ombyggnation-ID]=" & Me.id & ";"
+                strsql = "SELECT * FROM Ombyggnation WHERE [Ombyggnation-ID]=" & Me.id & ";"
                 rsmaterial = New ADODB.Recordset
                 rsmaterial.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rsmaterial.EOF = False Then
@@ -114,6 +113,14 @@ Public Class ombyggnation
             End If
             Return True
         Catch ex As Exception
+            Try
+                If rsmaterial IsNot Nothing AndAlso rsmaterial.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rsmaterial.EditMode <> ADODB.EditModeEnum.adEditNone Then rsmaterial.CancelUpdate()
+                    rsmaterial.Close()
+                End If
+            Catch
+            End Try
+            rsmaterial = Nothing
             Return False
         End Try
     End Function
