@@ -205,9 +205,8 @@ Partial Public Class frmFel
                     For iFält = 1 To counter
                         rubriker = rubriker + ";"
                     Next
-                    ' Substring with one argument keeps only the last character, so rubriker ends
-                    ' as a single ";" whatever counter is.
-                    rubriker = rubriker.Substring(rubriker.Length - 1)
+                    ' The trailing separator is cut, so rubriker holds one empty entry per group.
+                    rubriker = rubriker.Substring(0, rubriker.Length - 1)
                 Else
                     'Kontrollera att vi har rätt antal rubriker.
                     Dim rs2() As String = rubriker.Split(";")
@@ -377,6 +376,8 @@ Partial Public Class frmFel
             rdr = cmd.ExecuteReader()
         Catch ex As Exception
             rdr = Nothing
+            If showerr = True Then MsgBox("Kunde inte etablera kontakt med webbservern.", MsgBoxStyle.Critical, "Fel")
+            Return False
         End Try
 
         If rdr.HasRows = False Then
