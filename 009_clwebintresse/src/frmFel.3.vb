@@ -498,11 +498,12 @@ Partial Public Class frmFel
             'Item to move
             objDragFromItem = arrDragFromItems(i)
 
-            ' Heading rows cannot be moved. Exiting here keeps any items already moved in this
-            ' loop and skips the renumbering below.
+            ' Heading rows cannot be moved. Once items have been moved in this loop, leaving it
+            ' still runs the renumbering below.
             If objDragFromItem.Tag.ToString.Substring(0, 1) = "G" Then
                 MsgBox("Ni kan inte flytta en rubrik.", MsgBoxStyle.Exclamation, "Fel")
-                Exit Sub
+                If i = 0 Then Exit Sub
+                Exit For
             End If
 
             'Position where the item was dropped
@@ -510,7 +511,8 @@ Partial Public Class frmFel
 
             'Skip item if it was dropped on itself
             If intDragToInsert = objDragFromItem.Index Then
-                Exit Sub
+                If i = 0 Then Exit Sub
+                Exit For
             End If
 
             'Calculate insertion point for the item
