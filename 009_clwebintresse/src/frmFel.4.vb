@@ -102,8 +102,8 @@ Partial Public Class frmFel
 
         Next
         Ändradefält = True
-        ' The list is rebuilt from the database in group and position order. When no field is
-        ' visible, the display is not refreshed.
+        ' The list is rebuilt from the database in group and position order, and the display is
+        ' refreshed even when no field is visible.
         fältarr = New ArrayList
         sql = "SELECT * FROM Intressefält WHERE Synlig = -1 ORDER BY Gruppering, Sortering;"
         rs = New ADODB.Recordset
@@ -122,9 +122,7 @@ Partial Public Class frmFel
         End While
         rs.Close()
         rs = Nothing
-        If fältarr.Count > 0 Then
-            VisaExportfält()
-        End If
+        VisaExportfält()
     End Sub
 
 
@@ -244,6 +242,7 @@ Partial Public Class frmFel
                                 Next
                             ElseIf lvi.Tag.ToString.Substring(0, 1) = "G" Then
                                 grupp += 1
+                                lvi.Tag = "G" & grupp
                                 poser = 0
                             End If
                             If Not sorterafält Is Nothing Then
@@ -308,6 +307,7 @@ Partial Public Class frmFel
                 End If
                 progsetting.intresseportal_rubriker = rubrikerstringny
                 progsetting.Save(conn)
+                UtförSQLUttryck("UPDATE garlalio.Intresse_Kunder SET [Rubriker] = @rubriker WHERE (KundID = @kundid)", sqlconn, New SqlParameter("@rubriker", rubrikerstringny), New SqlParameter("@kundid", TextBoxX8.Text.Trim))
                 listitem.Remove()
 
                 poser = 0
@@ -327,6 +327,7 @@ Partial Public Class frmFel
                         Next
                     ElseIf lvi.Tag.ToString.Substring(0, 1) = "G" Then
                         ngruppering += 1
+                        lvi.Tag = "G" & ngruppering
                         poser = 0
                     End If
                     If Not sorterafält Is Nothing Then
