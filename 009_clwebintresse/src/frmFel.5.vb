@@ -132,7 +132,7 @@ Partial Public Class frmFel
             Panel_Texter.Visible = False
 
             ' The server is contacted only when a text differs from the stored setting. The local
-            ' settings below are saved either way.
+            ' settings below are saved unless the web update fails.
             If progsetting.intresseportal_text <> TextBoxX3.Text Or progsetting.intresseportal_svar <> TextBoxX5.Text Then
                 If CheckServer() Then
                     If CheckUser(TextBoxX8.Text.Trim, TextBoxX6.Text.Trim, True) Then
@@ -157,13 +157,20 @@ Partial Public Class frmFel
                         End While
 
 
-                        ' A failing web update is swallowed, so the local save and the success
-                        ' message still follow.
+                        ' A failing web update (UtförSQLUttryck returns False) is reported and the
+                        ' texts stay on this panel, so nothing is saved locally and they can be sent
+                        ' again.
+                        Dim sparade As Boolean = False
                         Try
-                            UtförSQLUttryck("UPDATE garlalio.Intresse_Kunder SET [Välkomsttxt] = '" & tmpTexter.Replace("'", "''") & "' WHERE (KundID = " & CLng(TextBoxX8.Text.Trim) & ")", sqlconn)
-                            UtförSQLUttryck("UPDATE garlalio.Intresse_Kunder SET [Avsluttxt] = '" & tmpSvar.Replace("'", "''") & "' WHERE (KundID = " & CLng(TextBoxX8.Text.Trim) & ")", sqlconn)
+                            sparade = UtförSQLUttryck("UPDATE garlalio.Intresse_Kunder SET [Välkomsttxt] = '" & tmpTexter.Replace("'", "''") & "' WHERE (KundID = " & CLng(TextBoxX8.Text.Trim) & ")", sqlconn) And
+                                UtförSQLUttryck("UPDATE garlalio.Intresse_Kunder SET [Avsluttxt] = '" & tmpSvar.Replace("'", "''") & "' WHERE (KundID = " & CLng(TextBoxX8.Text.Trim) & ")", sqlconn)
                         Catch ex As Exception
                         End Try
+                        If Not sparade Then
+                            MsgBox("Texterna kunde inte sparas på Er 'Intresseanmälan via Internet'." & nl & "Försök igen eller kontakta supporten.", MsgBoxStyle.Critical, "Spara texter")
+                            Panel_Texter.Visible = True
+                            Exit Sub
+                        End If
                     Else
                     End If
                 Else
@@ -297,8 +304,8 @@ Partial Public Class frmFel
                     Next
 
                     ' strTyper starts as "," and gains "ID," for each matched room type, so types
-                    ' 2 and 5 give ",2,5,". It is declared outside the item loop, so it is
-                    ' restarted only when an item has an area (see below).
+                    ' 2 and 5 give ",2,5,". It is restarted for each item, and again when an
+                    ' item has an area (see below).
                     Dim strTyper As String = ","
                     Dim typobj As cl_skapa.Typ = Nothing
                     Dim hg1finns As Boolean = False
@@ -306,9 +313,12 @@ Partial Public Class frmFel
                     Dim tmpid As Long = 0
 
                     For Each intresse In intressearraylist
+                        strTyper = ","
+                        hg1finns = False
+                        hg2finns = False
                         Try
-                            ' An exception anywhere in tenant creation is swallowed. Whatever IDs
-                            ' were set before it then decide below whether a row is still written.
+                            ' An exception anywhere in tenant creation is reported and the item is
+                            ' skipped, so its queue entry stays on the web.
                             Dim hg As cl_skapa.hyresgäst = New cl_skapa.hyresgäst(intresse.hgnamn1)
                             hg.Personnummer = intresse.hgpers1
 
@@ -426,6 +436,9 @@ Partial Public Class frmFel
                             End If
 
                         Catch ex As Exception
+                            MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
+                            StängÖppenRecordset(allarecords)
+                            Continue For
                         End Try
                         ' The main applicant owns the row and the co-applicant goes in
                         ' Medsökande-ID. The co-applicant becomes the Hyresgäst, with
@@ -574,9 +587,10 @@ Partial Public Class frmFel
                                 sqlstr = "DELETE FROM garlalio.Intresse_Kö WHERE [KÖ-ID] = " & intresse.webid & ";"
                                 UtförSQLUttryck(sqlstr, sqlconn)
                             Catch ex As Exception
-                                ' Errors while saving a main applicant are shown here. The
-                                ' co-applicant-only branch below swallows them.
+                                ' Errors while saving a main applicant are shown here, and a
+                                ' recordset left open is closed.
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
+                                StängÖppenRecordset(allarecords)
                             End Try
                         ElseIf intresse.hgid2 > 0 Then
                             Try
@@ -616,10 +630,13 @@ Partial Public Class frmFel
                                         allarecords.Fields("webönskemål").Value = intresse.value
                                         allarecords.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                                         allarecords.Update()
+                                    Else
+                                        hg2finns = False
                                     End If
                                     allarecords.Close()
                                     allarecords = Nothing
-                                Else
+                                End If
+                                If Not hg2finns Then
                                     sqlstr = "SELECT * FROM Sökande;"
                                     allarecords = New Recordset
                                     allarecords.Open(sqlstr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -663,6 +680,8 @@ Partial Public Class frmFel
                                 sqlstr = "DELETE FROM garlalio.Intresse_Kö WHERE [KÖ-ID] = " & intresse.webid & ";"
                                 UtförSQLUttryck(sqlstr, sqlconn)
                             Catch ex As Exception
+                                MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
+                                StängÖppenRecordset(allarecords)
                             End Try
                         End If
                     Next
@@ -696,6 +715,15 @@ Partial Public Class frmFel
             Else
             End If
         End If
+    End Sub
+
+    Private Sub StängÖppenRecordset(ByRef rs As Recordset)
+        If rs Is Nothing Then Exit Sub
+        If (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then
+            If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+        End If
+        rs = Nothing
     End Sub
 
 End Class
