@@ -113,6 +113,7 @@ Partial Public Class frmFel
         SQL = "SELECT * FROM garlalio.Intresse_Kö WHERE KundID = " & kundid & " ORDER BY Datum;"
         anmälningarreader = ÖppnaSQLTabell(sqlconn, SQL)
 
+        Try
         Do While anmälningarreader.Read()
             intresse = New intresseanmälan
             ' These reads are outside the Try, so a failure here is not counted as a bad row and
@@ -161,8 +162,10 @@ Partial Public Class frmFel
                 error_antal = error_antal + 1
             End Try
         Loop
+        Finally
         anmälningarreader.Close()
         anmälningarreader.Dispose()
+        End Try
 
         Return nya
     End Function
