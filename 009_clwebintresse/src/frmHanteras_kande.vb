@@ -206,6 +206,7 @@ Public Class frmHanterasökande
                         f = DirectCast(frm.ComboBoxEx1.SelectedItem, cl_skapa.Fastägare)
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "Fel på avsändare")
+                        frm.Dispose()
                         Return
                     End Try
 
@@ -271,6 +272,7 @@ Public Class frmHanterasökande
 
                     MsgBox("E-post om påminnelse av förfallen intresseanmälan är nu skickad.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Klart")
                 End If
+                frm.Dispose()
                 frm = Nothing
             End If
         End If
