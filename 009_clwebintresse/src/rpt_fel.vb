@@ -11,23 +11,29 @@ Public Class rpt_fel
     Public fältarr As ArrayList = Nothing
 
     Private Sub Detail1_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail1.Format
-        ' Each entry of value must be "field:value" separated by ";"; an entry without ":" throws,
-        ' and text after a second ":" is dropped.
+        ' Each entry of value must be "field:value" separated by ";"; an entry without ":" gives an
+        ' empty value, and the value keeps any further ":".
         Dim arr() As String = intresse.value.Split(";")
         Dim arr2() As String
 
         TextBox1.Text = intresse.webid
         TextBox2.Text = intresse.regdatum
 
+        For Each ctrl As SectionReportModel.TextBox In Detail1.Controls
+            If ctrl.Name.StartsWith("txt-") Then
+                ctrl.Text = ""
+            End If
+        Next
+
         For Each s As String In arr
-            arr2 = s.Split(":")
+            arr2 = s.Split(New Char() {":"c}, 2)
 
             ' Every control in Detail1 must be a TextBox, or this loop throws on the cast.
             For Each ctrl As SectionReportModel.TextBox In Detail1.Controls
                 ' Matches the "txt-" name given in ReportStart; with duplicate field labels only
                 ' the first column is filled.
                 If ctrl.Name = "txt-" & arr2(0) Then
-                    ctrl.Text = arr2(1)
+                    ctrl.Text = If(arr2.Length > 1, arr2(1), "")
                     Exit For
                 End If
             Next
