@@ -154,12 +154,12 @@ Partial Public Class Form1
 
                     ' Index takes precedence over a percent raise, so exactly one Uppräkning row
                     ' is written.
-                    If Not avt.index Is Nothing Then
+                    If Not avt Is Nothing AndAlso Not avt.index Is Nothing Then
                         'index
                         txtrad = txtrad + 1
                         UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
                                         & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Avtalsinformation', " & txtrad & ", 'Uppräkning: ', 'Index (" & avt.index.basår & ")', " & 0 & ")")
-                    ElseIf Not avt.procuppr Is Nothing Then
+                    ElseIf Not avt Is Nothing AndAlso Not avt.procuppr Is Nothing Then
                         'procentuell
                         txtrad = txtrad + 1
                         UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
@@ -545,7 +545,7 @@ Partial Public Class Form1
 
                 ' Co-op rows appear only when both the program setting and the object's category
                 ' have brf set.
-                If progsetting.brf And hobjekt.Kategori.brf Then
+                If progsetting.brf AndAlso Not hobjekt Is Nothing AndAlso hobjekt.Kategori.brf Then
                     'lägger in insats från hyresobjekt
                     txtrad = txtrad + 1
                     UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
@@ -731,6 +731,24 @@ Partial Public Class Form1
                 Dim number As Long = 0
                 Dim datdiff As Integer = 0
                 Dim förseningssnitt As Double = 0
+
+                'beräkna betalningssnitt
+                SQL = "SELECT Avier.[Avtals-ID], Avier.FFDatum, Avier.Fullbetald"
+                SQL = SQL & " FROM Avier WHERE (((Avier.[Avtals-ID])=" & avtid & ") AND ((Avier.Fullbetald)<>'____-__-__'))"
+                SQL = SQL & " ORDER BY Avier.FFDatum;"
+                RS3 = New Recordset
+                RS3.Open(SQL, conn, 2, 3)
+
+                Do While Not RS3.EOF
+                    datdiff = DateDiff(DateInterval.Day, RS3.Fields("FFDatum").Value, RS3.Fields("Fullbetald").Value)
+                    datsum = datsum + datdiff
+                    number = number + 1
+                    RS3.MoveNext()
+                Loop
+
+                RS3.Close()
+                RS3 = Nothing
+
                 ' txtrad is raised before the Try, so the Try row and the Catch row share the same
                 ' Rad and exactly one Betalningssnitt row is written.
                 txtrad = txtrad + 1
@@ -738,7 +756,7 @@ Partial Public Class Form1
                 'lägger in beräknat betalningsdatum utifrån förseningssnitt
                 Try
                     ' Rounds to one decimal: an average of 4.66 days gives Fix(47.1) / 10 = 4.7.
-                    förseningssnitt = (Fix(((datsum / number) * 10) + 0.5)) / 10
+                    If number > 0 Then förseningssnitt = (Fix(((datsum / number) * 10) + 0.5)) / 10
                     UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
                             & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Avi information', " & txtrad & ", 'Betalningssnitt:', '" & förseningssnitt & " dgr', " & -1 & ")")
                 Catch ex As Exception
@@ -753,7 +771,7 @@ Partial Public Class Form1
                 SQL = "SELECT Avier.[Avtals-ID], Count(Påminnelser.[Påminnelse-ID]) AS [AntalförPåminnelse-ID]"
                 SQL = SQL & " FROM Avier LEFT JOIN Påminnelser ON Avier.[Avi-ID] = Påminnelser.[Avi-ID]"
                 SQL = SQL & " GROUP BY Avier.[Avtals-ID]"
-                SQL = SQL & " HAVING (((Avier.[Avtals-ID])=" & avt.ID & "));"
+                SQL = SQL & " HAVING (((Avier.[Avtals-ID])=" & avtid & "));"
 
                 RS3 = New Recordset
                 RS3.Open(SQL, conn, 2, 3)
@@ -777,7 +795,7 @@ Partial Public Class Form1
                 SQL = "SELECT Avier.[Avtals-ID], Count(Krav.[Krav-ID]) AS [AntalförKrav-ID]"
                 SQL = SQL & " FROM Avier LEFT JOIN Krav ON Avier.[Avi-ID] = Krav.[Avi-ID]"
                 SQL = SQL & " GROUP BY Avier.[Avtals-ID]"
-                SQL = SQL & " HAVING (((Avier.[Avtals-ID])=" & avt.ID & "));"
+                SQL = SQL & " HAVING (((Avier.[Avtals-ID])=" & avtid & "));"
 
                 RS3 = New Recordset
                 RS3.Open(SQL, conn, 2, 3)
@@ -863,7 +881,7 @@ Partial Public Class Form1
                 End If
 
                 'lägger in andrahandsuthyrning
-                If Not avt.andrahand Is Nothing Then
+                If Not avt Is Nothing AndAlso Not avt.andrahand Is Nothing Then
 
                     txtrad = txtrad + 1
                     UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
@@ -880,24 +898,6 @@ Partial Public Class Form1
                     txtrad = txtrad + 1
                     UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" _
                                     & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Andrahandsuthyrning', " & txtrad & ", 'T.o.m.:', '" & avt.andrahand.tom & "', " & -1 & ")")
-
-                    'beräkna betalningssnitt
-
-                    SQL = "SELECT Avier.[Avtals-ID], Avier.FFDatum, Avier.Fullbetald"
-                    SQL = SQL & " FROM Avier WHERE (((Avier.[Avtals-ID])=" & avtid & ") AND ((Avier.Fullbetald)<>'____-__-__'))"
-                    SQL = SQL & " ORDER BY Avier.FFDatum;"
-                    RS3 = New Recordset
-                    RS3.Open(SQL, conn, 2, 3)
-
-                    Do While Not RS3.EOF
-                        datdiff = DateDiff(DateInterval.Day, RS3.Fields("FFDatum").Value, RS3.Fields("Fullbetald").Value)
-                        datsum = datsum + datdiff
-                        number = number + 1
-                        RS3.MoveNext()
-                    Loop
-
-                    RS3.Close()
-                    RS3 = Nothing
 
                     'lägg in borgen
                     If Not avt.borgen Is Nothing Then
@@ -949,7 +949,7 @@ Partial Public Class Form1
             End If
 
             'Lägg in ägarandelar om objektet är ett brf
-            If progsetting.brf And hobjekt.Kategori.brf Then
+            If progsetting.brf AndAlso Not hobjekt Is Nothing AndAlso hobjekt.Kategori.brf Then
                 'lägger in ägarandelar för Brf
                 SQL = "SELECT BRFÄgare.[Hyresobjekt-ID], BRFÄgare.[Hyresgäst-ID], BRFÄgare.Andel, BRFÄgare.[From], BRFÄgare.Tom, Hyresgäster.Namn"
                 SQL = SQL & " FROM BRFÄgare INNER JOIN Hyresgäster ON BRFÄgare.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]"
@@ -1027,6 +1027,9 @@ Partial Public Class Form1
             ' The log line carries the object and contract IDs so a failed export can be traced to
             ' its record.
             logg.Add("Export objekt: ID=" & hoid & "/" & avtid & " " & ex.Message.ToString)
+            If Not RS Is Nothing AndAlso RS.State = ObjectStateEnum.adStateOpen Then RS.Close()
+            If Not RS2 Is Nothing AndAlso RS2.State = ObjectStateEnum.adStateOpen Then RS2.Close()
+            If Not RS3 Is Nothing AndAlso RS3.State = ObjectStateEnum.adStateOpen Then RS3.Close()
             AddAvtInfo = False
         End Try
 
