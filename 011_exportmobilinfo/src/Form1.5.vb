@@ -17,17 +17,30 @@ Partial Public Class Form1
         Return Replace("" & värde, "'", "''")
     End Function
 
+    Private Shared Sub StängRecordset(ByVal rs As ADODB.Recordset)
+        Try
+            If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+        Catch
+        End Try
+    End Sub
+
     Private Function AddFastInfo(ByVal ökundid As Long, ByVal kundid As Long, ByVal fastid As Long) As Boolean
         Dim str As String = ""
         ' Rad runs on across every heading, so the order of the sections below fixes the row
         ' order. If the property is not found, numbering starts at the Ytor/Antal rows.
         Dim i As Integer = 0
+        Dim fast As ADODB.Recordset = Nothing
+        Dim adr As ADODB.Recordset = Nothing
+        Dim ytor As ADODB.Recordset = Nothing
+        Dim fler As ADODB.Recordset = Nothing
+        Dim ytoravtal As ADODB.Recordset = Nothing
+        Dim avtal As ADODB.Recordset = Nothing
 
         Try
             str = "SELECT Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.Bankgiro, Fastigheter.Plusgiro, Fastigheter.taxvärde, Fastigheter.taxvärde_byggnad, Fastigheter.taxvärde_mark, Fastigheter.taxvärde_lokaler, Fastigheter.taxvärde_övrigt"
             str = str & " FROM Fastigheter WHERE (((Fastigheter.[Fastighets-ID])=" & fastid & "));"
 
-            Dim fast As New ADODB.Recordset
+            fast = New ADODB.Recordset
             fast.Open(str, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             If Not fast.EOF Then
@@ -43,7 +56,7 @@ Partial Public Class Form1
                 str = str & " FROM FastighetsAdresser WHERE (((FastighetsAdresser.[Fastighets-ID])=" & fastid & "))"
                 str = str & "ORDER BY FastighetsAdresser.[Fastighets-ID];"
 
-                Dim adr As New ADODB.Recordset
+                adr = New ADODB.Recordset
                 adr.Open(str, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 While Not adr.EOF
@@ -82,7 +95,7 @@ Partial Public Class Form1
             str = str & " HAVING (((Fastigheter.[Fastighets-ID])=" & fastid & "))"
             str = str & " ORDER BY Kategorier.KategoriNamn;"
 
-            Dim ytor As New ADODB.Recordset
+            ytor = New ADODB.Recordset
             ytor.Open(str, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             While Not ytor.EOF
@@ -111,8 +124,7 @@ Partial Public Class Form1
             str = str & " WHERE (((Fastigheter.[Fastighets-ID])=" & fastid & ") AND ((Hyresobjekt.Tom)>='" & Now.ToShortDateString & "' Or (Hyresobjekt.Tom)='____-__-__'))"
             str = str & " ORDER BY Kategorier.KategoriNamn;"
 
-            Dim fler As New ADODB.Recordset
-            Dim ytoravtal As ADODB.Recordset
+            fler = New ADODB.Recordset
             fler.Open(str, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
 
@@ -173,7 +185,7 @@ Partial Public Class Form1
             str = str & " HAVING (((Fastigheter.[Fastighets-ID])=" & fastid & "))"
             str = str & " ORDER BY Kategorier.KategoriNamn;"
 
-            Dim avtal As New ADODB.Recordset
+            avtal = New ADODB.Recordset
             avtal.Open(str, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             While Not avtal.EOF
@@ -190,6 +202,12 @@ Partial Public Class Form1
             Return True
 
         Catch ex As Exception
+            StängRecordset(adr)
+            StängRecordset(fast)
+            StängRecordset(ytor)
+            StängRecordset(ytoravtal)
+            StängRecordset(fler)
+            StängRecordset(avtal)
             logg.Add("Export fastighet: ID=" & fastid & ex.Message.ToString)
             Return False
         End Try
