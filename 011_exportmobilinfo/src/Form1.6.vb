@@ -201,6 +201,10 @@ Partial Public Class Form1
             AddÄgInfo = True
         Catch ex As Exception
             ' On failure, rows already inserted for this owner are not removed by this method.
+            If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+            If rsf IsNot Nothing AndAlso (rsf.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rsf.Close()
+            rs = Nothing
+            rsf = Nothing
             logg.Add("Export ägare: ID=" & fastid & ex.Message.ToString)
             AddÄgInfo = False
         End Try
