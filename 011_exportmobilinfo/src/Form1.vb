@@ -141,12 +141,12 @@ Partial Public Class Form1
         If Not progsetting.SQL Then connstr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";"
         conn.ConnectionString = connstr
         Try
-            ' A failed Open is only logged. conn is still set afterwards, so the block below runs,
-            ' and the query's failure there is handled by the outer Catch.
+            ' A failed Open is logged and conn is set to Nothing, so the block below is skipped.
             conn.Open()
             logg.Add(Now.ToShortDateString & " " & Now.ToShortTimeString & " - Databas öppnas")
         Catch ex As Exception
             logg.Add(Now.ToShortDateString & " " & Now.ToShortTimeString & " - Databas gick ej att öppna")
+            conn = Nothing
         End Try
         If conn IsNot Nothing Then
             Try
