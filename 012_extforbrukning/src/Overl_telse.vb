@@ -203,7 +203,7 @@ Partial Public Class frmÖverlåtelse
                 item.SubItems.Add(forb.pris)
                 ' A KodID of 0 means the code is resolved by name. The first matching row is used,
                 ' and when nothing matches the entry keeps 0.
-                If forb.kod.KodID = 0 Then
+                If forb.kod IsNot Nothing AndAlso forb.kod.KodID = 0 Then
                     If progsettings.egenkontoplan Then
                         mysql = "SELECT Tilläggskoder.Namn, Tilläggskoder.Konto, Tilläggskoder.[Kod-ID], Tilläggskoder.[Fastighetsägare-ID]"
                         ' With an own chart of accounts, codes are looked up per property owner,
@@ -299,9 +299,9 @@ Partial Public Class frmÖverlåtelse
                 If ComboBox3.Visible = False Or (ComboBox3.Visible = True And forb.kod Is Nothing) Then
                     ' With hogia set, a code already on the entry is kept and ComboBox1 only fills
                     ' entries that have none.
-                    If hogia = False Or forb.kod Is Nothing Then forb.kod = CType(ComboBox1.SelectedItem, cl_skapa.Koder)
+                    If (hogia = False Or forb.kod Is Nothing) And ComboBox1.SelectedItem IsNot Nothing Then forb.kod = CType(ComboBox1.SelectedItem, cl_skapa.Koder)
                     forb.moms = CheckBox5.Checked
-                    forb.tilläggstext = forb.kod.Namn
+                    If forb.kod IsNot Nothing Then forb.tilläggstext = forb.kod.Namn
                     If CheckBox4.Checked = True And TextBox3.Text.Trim <> "" Then
                         ' The template is expanded per entry, and the raw template is stored so
                         ' the Panel_inl2 step can offer it again next time.
