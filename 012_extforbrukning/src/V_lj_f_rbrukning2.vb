@@ -19,7 +19,7 @@ Partial Public Class frmÖverlåtelse
         Dim avtalsIDLista As New ArrayList
 
         ' Nothing is written unless the user answers Yes.
-        If MsgBox("Ni kommer nu skapa " & forbcoll.Count & " tillägg som avser inläsning av förbrukning." & nl & nl & "Vill Ni fortsätta?", vbQuestion & vbYesNo, "Skapa tillägg") = vbYes Then
+        If MsgBox("Ni kommer nu skapa " & forbcoll.Count & " tillägg som avser inläsning av förbrukning." & nl & nl & "Vill Ni fortsätta?", vbQuestion Or vbYesNo, "Skapa tillägg") = vbYes Then
             For Each tforbruk As cl_skapa.forbrukning In forbcoll
                 tillaggCollection = New cl_skapa.TilläggCollection
                 lvi = New ListViewItem(tforbruk.honamn)
@@ -75,7 +75,6 @@ Partial Public Class frmÖverlåtelse
                         rs2.Update()
                         rs2.Close()
                         rs2 = Nothing
-                        avtalsIDLista.Add(AvtalsID)
 
                         'Börjar skapa tillägg
                         start = DateTimePicker1.Value.ToShortDateString
@@ -109,7 +108,7 @@ Partial Public Class frmÖverlåtelse
                             rs2.Close()
                             rs2 = Nothing
                         ElseIf RadioButton2.Checked Then
-                            start = DateTimePicker1.Value.ToShortDateString
+                            If DateTimePicker1.Value.ToShortDateString >= rs1.Fields("Fromdatum").Value Then start = DateTimePicker1.Value.ToShortDateString
                         End If
 
                         ' The new charge gets the highest existing Ordningstal for the contract
@@ -203,7 +202,7 @@ Partial Public Class frmÖverlåtelse
 
                         rs1.MoveLast()
                         'tillägget till handlingslistan
-                        tillägg = New cl_skapa.tillägg(tforbruk.kod, start, rs2.Fields("Tomdatum").Value, Fix(tforbruk.pris * 12 + 0.5), rs2.Fields("Momssats").Value, "")
+                        tillägg = New cl_skapa.tillägg(tforbruk.kod, start, rs2.Fields("Tomdatum").Value, Fix(tforbruk.pris * 12 / IntegerInput1.Value + 0.5), rs2.Fields("Momssats").Value, "")
                         ' Tomdatum and Tilläggs-ID are read from the updated row, so they must be
                         ' taken before rs2.Close.
                         tillägg.TillID = rs2.Fields("Tilläggs-ID").Value
@@ -273,10 +272,12 @@ Partial Public Class frmÖverlåtelse
                             rs2.Update()
 
                             tillägg = New cl_skapa.tillägg(tforbruk.faskod, start, rs2.Fields("Tomdatum").Value, Fix(tforbruk.fastkostnad * 12 + 0.5), rs2.Fields("Momssats").Value, "")
+                            tillägg.TillID = rs2.Fields("Tilläggs-ID").Value
                             tillägg.AvtalsID = AvtalsID
                             tillägg.Konto = tforbruk.faskod.konto
                             tillägg.årmånad = 1 'Årsbelopp eller månadsbelopp
-                            tillägg.Text = tilläggstext
+                            tillägg.avitext = tforbruk.faskod.Namn
+                            tillägg.Text = tforbruk.faskod.Namn
                             tillaggCollection.Add(tillägg)
                             rs2.Close()
                             rs2 = Nothing
@@ -292,10 +293,13 @@ Partial Public Class frmÖverlåtelse
                             End If
                         End If
                         conn.CommitTrans()
+                        avtalsIDLista.Add(AvtalsID)
                     Catch ex As Exception
                         lvi.SubItems.Add("NEJ")
                         lvi.SubItems.Add(ex.Message)
                         fel += 1
+                        StängRecordset(rs3)
+                        StängRecordset(rs2)
                         conn.RollbackTrans()
                     End Try
                 End If
@@ -322,5 +326,17 @@ Partial Public Class frmÖverlåtelse
             Button_Tillbaka.Enabled = False
             Button_Nästa.Enabled = False
         End If
+    End Sub
+
+    Private Sub StängRecordset(ByRef rs As ADODB.Recordset)
+        If rs Is Nothing Then Return
+        Try
+            If rs.State = ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+        rs = Nothing
     End Sub
 End Class
