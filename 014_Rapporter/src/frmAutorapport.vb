@@ -284,10 +284,12 @@ Public Class frmautoRapport
                 Else
                     MsgBox("Markerade mottagare saknar uppgifter för att kunna få rapporter exporterade till sig." & crlf & _
                            "Ange uppgifter och försök igen.", MsgBoxStyle.Critical, "Fel")
+                    rs.Close()
+                    rs = Nothing
                     Me.Close()
                     Exit Sub
                 End If
-            ElseIf CheckBoxX11.Checked And ListViewEx2.CheckedItems.Count > 0 Then
+            ElseIf CheckBoxX11.Checked Then
                 'E-post mottagare.
                 Dim ep As cl_skapa.epostmottagare = Nothing
                 ' This message does not stop the save; the sender is asked for (Hämtaavsändare), then the recipient loop.
@@ -408,6 +410,12 @@ Public Class frmautoRapport
                         rs.Update()
 
                     Next
+                Else
+                    MsgBox("Markerade mottagare saknar e-postadress." & crlf & _
+                           "Ange uppgifter och försök igen.", MsgBoxStyle.Critical, "Fel")
+                    rs.Close()
+                    rs = Nothing
+                    Exit Sub
                 End If
 
             ElseIf CheckBoxX12.Checked Then
