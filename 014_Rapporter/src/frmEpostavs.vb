@@ -31,7 +31,7 @@ Public Class frmEpostavs
         Dim found As Boolean = False
 
         For Each txt As String In epostmott
-            If txt.ToUpper = TextBoxDropDown1.Text.ToUpper & ":" & TextBoxDropDown2.Text.ToUpper Then
+            If txt.ToUpper = TextBoxDropDown1.Text.Trim.ToUpper & ":" & TextBoxDropDown2.Text.Trim.ToUpper Then
                 found = True
                 Exit For
             End If
