@@ -243,6 +243,7 @@ Public Class reports
 
             autorapp.ShowDialog()
 
+            autorapp.Dispose()
             autorapp = Nothing
             Return True
         Catch ex2 As Exception
@@ -343,6 +344,7 @@ Public Class reports
         ElseIf visa = 1 Then
             PrintExtension.Print(rpt.Document, True, False)
         End If
+        erv.Dispose()
         rpt = Nothing
     End Sub
 
@@ -360,6 +362,7 @@ Public Class reports
         ElseIf visa = 1 Then
             PrintExtension.Print(rpt.Document, True, False)
         End If
+        erv.Dispose()
         rpt = Nothing
         Return Nothing
     End Function
@@ -483,7 +486,7 @@ Public Class reports
             ' still reloaded.
             If läsom = False And Not myHGTable Is Nothing Then
                 If myHGTable.Rows.Count > 0 Then
-                    Return
+                    GoTo LäsHO
                 End If
             End If
             Try
@@ -516,6 +519,7 @@ Public Class reports
             End Try
         End If
 
+LäsHO:
         If vad = 4 Or vad = 0 Then
             Try
                 ' Without a current user, the brf-only filter is not applied and all rental
