@@ -42,8 +42,8 @@ Public Class SelKontroll
                       datum, frånnamn, tillnamn, utdatatyp, 0, kundid, Nothing, Nothing, False, False)
 
 
-        ' These stay empty until a list's popup closes, even when a node is checked from the
-        ' stored selection below.
+        ' These are filled from the checked nodes at the end of Populate and again whenever a
+        ' list's popup closes.
         fastcoll = New cl_skapa.FastCollection
         ägcoll = New cl_skapa.ÄGCollection
 
@@ -108,6 +108,7 @@ Public Class SelKontroll
                 End If
             Next
         ElseIf frånfastid > -2 Then
+            RadioButton2.Checked = True
             For Each citem1 In ComboTree2.Nodes
                 If CType(citem1.Tag, cl_skapa.Fastighet).ID = frånfastid Then
                     citem1.Checked = True
@@ -116,6 +117,9 @@ Public Class SelKontroll
                 End If
             Next
         End If
+
+        ComboTree1_PopupClose(Me, EventArgs.Empty)
+        ComboTree2_PopupClose(Me, EventArgs.Empty)
 
     End Sub
 
