@@ -19,6 +19,7 @@ Public Class SmsSender
             End If
         End If
 
+        frmUser.Dispose()
         frmUser = Nothing
     End Function
 
@@ -49,8 +50,8 @@ Public Class SmsSender
             strXML = strXML & "<send_date>" & Now.ToShortDateString() & "</send_date>"
             strXML = strXML & "<send_time>" & Now.ToShortTimeString() & "</send_time>"
             strXML = strXML & "<udh></udh>"
-            strXML = strXML & "<udmessage>" & message & "</udmessage>"
-            strXML = strXML & "<smssender>" & sender & "</smssender>"
+            strXML = strXML & "<udmessage>" & System.Security.SecurityElement.Escape(message) & "</udmessage>"
+            strXML = strXML & "<smssender>" & System.Security.SecurityElement.Escape(sender) & "</smssender>"
             strXML = strXML & "<deliverystatustype>0</deliverystatustype>"
             strXML = strXML & "<deliverystatusaddress></deliverystatusaddress>"
             strXML = strXML & "<usereplynumber>0</usereplynumber>"
@@ -139,8 +140,9 @@ Public Class SmsSender
             'Abort and release HttpWebRequest object
             objHttpWebRequest = Nothing
 
+            Return True
         Catch ex As Exception
-
+            Return False
         End Try
     End Function
 End Class
