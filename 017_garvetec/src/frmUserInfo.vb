@@ -36,6 +36,7 @@ Public Class frmUserInfo
     End Sub
 
     Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX1.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Close()
     End Sub
 
