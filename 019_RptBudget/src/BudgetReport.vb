@@ -175,7 +175,10 @@ Public Class BudgetReport
 
             rs = New ADODB.Recordset
             rs.Open(datfrom, Conn, 2, 3)
-            If rs.EOF = False Then
+            Dim harrader As Boolean = Not rs.EOF
+            rs.Close()
+            rs = Nothing
+            If harrader = True Then
                 ' The ADODB recordset only tests whether rows exist. The report data is loaded
                 ' separately through OleDb with the same connection string.
                 Dim mysqlconn As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(Conn.ConnectionString)
@@ -356,6 +359,7 @@ Public Class BudgetReport
                             ' contract has several rows.
                             If avtlista.IndexOf(myavt) < 0 Then
                                 avtlista.Add(myavt)
+                                Dim kategoriitem As budgetitem = budgetitem
                                 If myavt.index Is Nothing = False Then
                                     diff = 0
                                     budgetitem = New budgetitem
@@ -437,6 +441,8 @@ Public Class BudgetReport
                                         If exists = True Then budgetcoll.Add(budgetitem)
                                     End If
                                 End If
+                                budgetitem = kategoriitem
+                                exists = False
                             End If
                         End If
                         rs2.MoveNext()
@@ -921,6 +927,10 @@ Public Class BudgetReport
                 Return returstring
             Catch ex As Exception
                 Return "0" & ":" & ex.Message.ToString
+            Finally
+                If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                rs2.Close()
+                rs2 = Nothing
             End Try
         Else
             rs2.Close()
