@@ -10,7 +10,8 @@ Public Class DatabaseCreator
     ''' first.
     ''' </summary>
     Public Function CreateDbs(ByVal server As String, ByVal name As String) As databas
-        Dim x As New frmSQL, y As Forms.DialogResult
+        Dim y As Forms.DialogResult
+        Using x As New frmSQL
         x.BackColor = progsetting.col2
         x.Button1.BackColor = progsetting.col1
         x.Button2.BackColor = progsetting.col1
@@ -29,6 +30,7 @@ Public Class DatabaseCreator
         ElseIf y = DialogResult.Cancel Then
             Return Nothing
         End If
+        End Using
 
         ' Any other dialog result, such as OK, Abort or None, also returns Nothing, the same as
         ' Cancel. Callers must check for Nothing before using the result.
