@@ -223,9 +223,9 @@ Public Class frmMain
                 ProgressTotal.Value = CInt(e.CurrentFile)
             End If
 
-            ' This fires only once, on the first progress event of file 1 after its Begin event,
+            ' This fires only once, on the Begin event of file 1,
             ' while no bytes have been counted yet.
-            If e.CurrentFile = 1 And e.Count = 0 And e.Status <> FtpFileStatus.Begin Then
+            If e.CurrentFile = 1 And e.Count = 0 And e.Status = FtpFileStatus.Begin Then
                 Me.AddLog("Laddar " & e.TotalFiles.ToString() & " filer ...")
             End If
         Catch ex As Exception
