@@ -83,6 +83,7 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
       ' In auto-report mode, the query and selection recorded above are all that is wanted. This
       ' return has to come after those assignments.
       If (progsettings.genereraautorapport = True) Then
+        rs.Close()
         Return Nothing
       End If
 
@@ -99,6 +100,7 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
         rpt.DataSource = datasource
         rpt.DataMember = datasource.Tables(0).TableName
         rpt.Run()
+        rs.Close()
         Return rpt
       Else
         ' visamess is false for unattended runs, so no dialog blocks the caller.
@@ -421,6 +423,11 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                 Return returstr
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If rsKopia.EditMode <> ADODB.EditModeEnum.adEditNone Then
+                    rsKopia.CancelUpdate()
+                End If
+                rsKopia.Close()
             End Try
         Else
             rsKopia.Close()
