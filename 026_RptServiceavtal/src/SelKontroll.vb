@@ -38,7 +38,7 @@ Public Class SelKontroll
         klass1.GetValues(selektion, avt_id, _
         fast_id, sat_id, bilst_id, mydate, myagarnamn, mynummer, myenhet, 0, myagar, Nothing, Nothing, False, False)
         ' Both collections are replaced on every call. fastcoll stays empty until the tree popup
-        ' has been closed once, even when a node is preselected below.
+        ' has been closed once or a node is preselected below.
         fastcoll = New cl_skapa.FastCollection
         ägcoll = New cl_skapa.ÄGCollection
 
@@ -89,6 +89,14 @@ Public Class SelKontroll
         Loop
         myrecord.Close()
         myrecord = Nothing
+        If avt_id > -2 Then
+            For Each myavt As cl_skapa.serviceavtal In Me.ComboBoxEx1.Items
+                If myavt.id = avt_id Then
+                    Me.ComboBoxEx1.SelectedItem = myavt
+                    Exit For
+                End If
+            Next
+        End If
 
         ' Först väljer vi fastighet
         Dim mynod As DevComponents.AdvTree.Node
@@ -99,6 +107,7 @@ Public Class SelKontroll
                 If CType(mynod.Tag, cl_skapa.Fastighet).ID = fast_id Then
                     mynod.Checked = True
                     Me.ComboTree1.SelectedNode = mynod
+                    ComboTree1_PopupClose(Me.ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
