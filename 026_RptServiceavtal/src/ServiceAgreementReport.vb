@@ -258,6 +258,19 @@ Public Class ServiceAgreementReport
                                         psumma_rs.Close()
                                         psumma_rs = Nothing
                                     End If
+                                Else
+                                    fastighetsnamn = ""
+                                    Dim namncmd As New ADODB.Command
+                                    namncmd.ActiveConnection = connobj
+                                    namncmd.CommandText = "SELECT Fastigheter.Fastighetsnamn FROM Fastigheter WHERE Fastigheter.[Fastighets-ID] = ?;"
+                                    namncmd.Parameters.Append(namncmd.CreateParameter("id", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, , CLng(fastid)))
+                                    psumma_rs = New ADODB.Recordset
+                                    psumma_rs.Open(namncmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                                    If psumma_rs.EOF = False Then
+                                        fastighetsnamn = psumma_rs.Fields("Fastighetsnamn").Value
+                                    End If
+                                    psumma_rs.Close()
+                                    psumma_rs = Nothing
                                 End If
                                 If finnsfastighet = True Then
                                     myrow = AOtabell.NewRow
@@ -391,6 +404,8 @@ Public Class ServiceAgreementReport
             ' Every failure above ends here, so callers see only Nothing and cannot tell an error
             ' from an empty result.
             MsgBox("Ett fel uppstod när rapporten skulle skrivas ut.", MsgBoxStyle.Critical, "Skriv ut")
+            If ansluta_rs IsNot Nothing AndAlso ansluta_rs.State <> ObjectStateEnum.adStateClosed Then ansluta_rs.Close()
+            If psumma_rs IsNot Nothing AndAlso psumma_rs.State <> ObjectStateEnum.adStateClosed Then psumma_rs.Close()
             Return Nothing
         End Try
     End Function
@@ -1023,6 +1038,10 @@ Public Class ServiceAgreementReport
                 ' Any exception, including conversion errors in the parameters or dates, returns
                 ' "0:" with its message. The new Datum is not saved.
                 Return "0:" & ex.Message.ToString
+            Finally
+                If paramrs.EditMode <> EditModeEnum.adEditNone Then paramrs.CancelUpdate()
+                paramrs.Close()
+                paramrs = Nothing
             End Try
         Else
             paramrs.Close()
