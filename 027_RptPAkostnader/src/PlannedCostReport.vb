@@ -152,6 +152,8 @@ Public Class PlannedCostReport
         Catch ex As Exception
             If visamess = True Then MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & ex.Message, MsgBoxStyle.Critical, "Skriv ut")
             Return Nothing
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
 
     End Function
@@ -473,7 +475,7 @@ Public Class PlannedCostReport
                     Dim dagid As Integer = CInt(CStr(rs.Fields("intervall").Value).Substring(4, CStr(rs.Fields("intervall").Value).Length - 4))
                     Dim ny As DateTime = rs.Fields("Datum").Value
                     ' -1 gives the first day of next month, 0 the last day of next month, and any
-                    ' other value that day number in next month.
+                    ' other value that day number in next month, or its last day when it has fewer.
                     If dagid = -1 Then
                         ny = ny.AddMonths(1)
                         ny = CDate(ny.ToShortDateString.Substring(0, 8) & "01")
@@ -485,7 +487,7 @@ Public Class PlannedCostReport
                         rs.Fields("Datum").Value = ny.ToShortDateString
                     Else
                         ny = ny.AddMonths(1)
-                        ny = CDate(ny.ToShortDateString.Substring(0, 8) & CStr(dagid))
+                        ny = CDate(ny.ToShortDateString.Substring(0, 8) & CStr(Math.Min(dagid, System.DateTime.DaysInMonth(ny.Year, ny.Month))))
                         rs.Fields("Datum").Value = ny.ToShortDateString
                     End If
 
@@ -496,11 +498,15 @@ Public Class PlannedCostReport
 
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
             End Try
 
         Else
             rs.Close()
             rs = Nothing
+            Return "0:Jobbet " & id & " hittades inte."
 
         End If
 
