@@ -119,21 +119,24 @@ Public Class SelKontroll
         Next aktFastighet
 
         ' An owner in the selection takes precedence over a property, and only one node is preset.
-        ' fastcoll and ägcoll stay empty until a popup closes.
+        ' The matching collection is built from the preset node as if its popup had closed.
         If FnrFrom > -2 Then
             For Each no In ComboTree1.Nodes
                 If CType(no.Tag, Fastägare).ID = FnrFrom Then
                     no.Checked = True
                     ComboTree1.SelectedNode = no
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
 
         ElseIf OnrFrom > -2 Then
+            RadioButton3.Checked = True
             For Each no In ComboTree2.Nodes
                 If CType(no.Tag, Fastighet).ID = OnrFrom Then
                     no.Checked = True
                     ComboTree2.SelectedNode = no
+                    ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
                     Exit For
                 End If
             Next
