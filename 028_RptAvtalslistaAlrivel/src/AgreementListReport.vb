@@ -27,10 +27,12 @@ Public Class AgreementListReport
 
     ''' <summary>
     ''' Returns Nothing both when no rows match and when any exception occurs, so callers cannot
-    ''' tell the two cases apart. A null owner lists every owner with no access filtering.
+    ''' tell the two cases apart. A null owner lists every owner, filtered by access when a
+    ''' current user is set.
     ''' </summary>
     Public Function Print_Avt(ByVal äg As Fastägare, ByVal repdat As Rapportdatum, ByVal avtcol As AvtalCollection) As GrapeCity.ActiveReports.SectionReport
         Dim strSQL As String = ""
+        Dim rs As ADODB.Recordset = Nothing
         Try
             'Här skriver du in din SQL-sträng som kommer att ligga till grund för rapporten
 
@@ -40,9 +42,9 @@ Public Class AgreementListReport
             ' Four variants replace the default query. An owner ID of -1 drops the owner filter. A
             ' current user adds an inner join to AnvÅtkomst and keeps only rows where that user's
             ' Åtkomst is -1, so owners with no access row for the user disappear from the report.
-            If Not äg Is Nothing Then
+            If Not äg Is Nothing OrElse Not progsettings.CurrentUser Is Nothing Then
                 If Not progsettings.CurrentUser Is Nothing Then
-                    If Not äg.ID = -1 Then
+                    If Not äg Is Nothing AndAlso Not äg.ID = -1 Then
                         ' Every variant keeps the same ORDER BY, so rows arrive grouped by owner,
                         ' then property number, then object name.
                         strSQL = "SELECT Fastigheter.[Fastighets-ID], Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.[HyresObjekt-ID], Hyresobjekt.Namn AS HONamn, Hyresobjekt.Storlek, HyresobjektTyper.TypNamn, AnvÅtkomst.[Användar-ID], AnvÅtkomst.Åtkomst"
@@ -72,7 +74,7 @@ Public Class AgreementListReport
 
             ' This recordset only tests whether the query returns rows. The report data is read
             ' again below with the same SQL, so both reads must use strSQL unchanged.
-            Dim rs As New ADODB.Recordset
+            rs = New ADODB.Recordset
             'Här öppnar du din ADODB.Recordset med din SQL-sträng och din anslutning
             rs.Open(strSQL, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
@@ -85,9 +87,8 @@ Public Class AgreementListReport
 
                 Dim myrpt As New Rpt_Alrivel
                 myrpt.Conn = Conn
-                ' The report gets the class property, not the avtcol parameter. The two are the
-                ' same only when called through GetRapport.
-                myrpt.Avtcol = Me.Avtcol
+                ' The report gets the avtcol parameter.
+                myrpt.Avtcol = avtcol
                 myrpt.datum = repdat
                 myrpt.progversion = myver
                 myrpt.DataSource = myds
@@ -107,6 +108,10 @@ Public Class AgreementListReport
                 MsgBox("Ett fel uppstod när rapporten skulle skrivas ut.", MsgBoxStyle.Critical, "Skriv ut")
             End If
             Return Nothing
+        Finally
+            If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                rs.Close()
+            End If
         End Try
 
     End Function
@@ -160,7 +165,7 @@ Public Class AgreementListReport
         Me.Conn = conn
         visamess = showmess
         ' Returns Nothing until GetRapportSelektering has created the control. An empty owner
-        ' selection reaches Print_Avt as Nothing, which means all owners with no access filter.
+        ' selection reaches Print_Avt as Nothing, which means all owners the current user may see.
         If Not myselektering Is Nothing Then
             Return Print_Avt(myselektering.ComboBox1.SelectedItem, myselektering.period, Avtcol)
         Else
