@@ -77,7 +77,7 @@ Public Class RentIndexCalculator
     ''' </summary>
     Public Function LäsKPI() As kpicoll
         Dim sql As String = ""
-        Dim rec As Recordset
+        Dim rec As Recordset = Nothing
         Dim kpi As kpital
         Dim kpic As New kpicoll
 
@@ -134,6 +134,9 @@ Public Class RentIndexCalculator
             rec = Nothing
             Return kpic
         Catch ex As Exception
+            If rec IsNot Nothing AndAlso (rec.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                rec.Close()
+            End If
             Dim nyrad As String = vbCrLf
             MsgBox("Kunde inte läsa in kpi-talen." + nyrad + nyrad + ex.Message, MsgBoxStyle.Critical, "Fel")
             Return Nothing
@@ -402,7 +405,7 @@ Public Class RentIndexCalculator
         If skillnad > 0 Then
             Dim loopen As Integer = 0
             For i As Double = 0.1 To 4.0 Step 0.1
-                If i = skillnad Then
+                If Math.Abs(i - skillnad) < 0.0001 Then
                     frm.ComboBox2.SelectedIndex = loopen
                     Exit For
                 End If
@@ -541,6 +544,9 @@ Public Class RentIndexCalculator
         Dim kp As kpicoll
 
         kp = Me.LäsKPI
+        If kp Is Nothing Then
+            Return 0
+        End If
         For Each kpi As kpital In kp
             If kpi.år >= år Then
                 If månad = "" Then
@@ -724,7 +730,7 @@ Public Class RentIndexCalculator
                 Next
                 Return hyra - basindexen
             End If
-            idxtillår = tillåret
+            If tillåret.Length <= 5 Then idxtillår = tillåret
             'Här måste vi nu se att slutåret och slutmånaden stöts på//
             If idxtillår.Length = 5 Then
                 If idxtillår.Substring(4, 1) = "X" Then
@@ -849,10 +855,22 @@ Public Class RentIndexCalculator
                             jämförindex = påverkandeindex
                             loop1 += 3
                             If loop1 = 4 Then
+                                If kpi.index4 = 0 Or (slutmånad = 1 And idxtillår.Substring(0, 4) = kpi.år) Then
+                                    'Menar då att den uträknade KPI:n inte finns i systemet//
+                                    Return hyra - basindexen
+                                End If
                                 påverkandeindex = kpi.index4
                             ElseIf loop1 = 7 Then
+                                If kpi.index7 = 0 Or (slutmånad = 4 And idxtillår.Substring(0, 4) = kpi.år) Then
+                                    'Menar då att den uträknade KPI:n inte finns i systemet//
+                                    Return hyra - basindexen
+                                End If
                                 påverkandeindex = kpi.index7
                             ElseIf loop1 = 10 Then
+                                If kpi.index10 = 0 Or (slutmånad = 7 And idxtillår.Substring(0, 4) = kpi.år) Then
+                                    'Menar då att den uträknade KPI:n inte finns i systemet//
+                                    Return hyra - basindexen
+                                End If
                                 påverkandeindex = kpi.index10
                             End If
                         End If
