@@ -129,11 +129,11 @@ Public Class frmlogg
         ' the first condition and AND otherwise.
         If Not Me.CheckBox1.Checked Then
             If andra = "" Then
-                ' The bounds are the picker dates written with ToShortDateString, which follows
-                ' the current culture.
-                andra = " WHERE (SkapadNär >= '" & Me.DateTimePicker1.Value.ToShortDateString & "' AND SkapadNär <= '" & Me.DateTimePicker2.Value.ToShortDateString & "')"
+                ' The bounds are the picker dates written as yyyy-MM-dd, and the upper bound is
+                ' the start of the day after the end date.
+                andra = " WHERE (SkapadNär >= '" & Me.DateTimePicker1.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "' AND SkapadNär < '" & Me.DateTimePicker2.Value.Date.AddDays(1).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "')"
             Else
-                andra = andra & " AND (SkapadNär >= '" & Me.DateTimePicker1.Value.ToShortDateString & "' AND SkapadNär <= '" & Me.DateTimePicker2.Value.ToShortDateString & "')"
+                andra = andra & " AND (SkapadNär >= '" & Me.DateTimePicker1.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "' AND SkapadNär < '" & Me.DateTimePicker2.Value.Date.AddDays(1).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "')"
             End If
         End If
 
