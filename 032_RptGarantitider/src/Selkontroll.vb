@@ -95,6 +95,7 @@ Public Class Selkontroll
                     Exit For
                 End If
             Next
+            ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
         ElseIf fknr > -2 Then
             For Each xnod In ComboTree2.Nodes
                 If CType(xnod.Tag, cl_skapa.Fastighet).ID = fknr Then
@@ -103,6 +104,8 @@ Public Class Selkontroll
                     Exit For
                 End If
             Next
+            RadioButton2.Checked = True
+            ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
         End If
         ' Going from -1 to 0 raises SelectedIndexChanged, so sort starts at 0 (Datum).
         ComboBoxEx1.SelectedIndex = 0
