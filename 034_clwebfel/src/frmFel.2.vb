@@ -63,7 +63,7 @@ Partial Public Class frmFel
         Dim kmdr As New SqlCommand(SqlString, sqlconn)
         kmdr.Parameters.AddWithValue("@KundID", TextBoxX1.Text.Trim)
         Dim sdr As SqlDataReader = kmdr.ExecuteReader
-
+        Try
         While sdr.Read
 
             objHO = Nothing
@@ -85,9 +85,12 @@ Partial Public Class frmFel
             End If
 
         End While
+        Finally
         sdr.Close()
         sdr.Dispose()
+        kmdr.Dispose()
         Me.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
@@ -248,7 +251,8 @@ Partial Public Class frmFel
         Dim hyresgäst As hyresgäst = Nothing
 
 
-        Dim hyresgästnr As Long = CLng(TextBoxX1.Text.Trim)
+        Dim hyresgästnr As Long = 0
+        Long.TryParse(TextBoxX1.Text.Trim, hyresgästnr)
 
         Dim Namnfinns As Boolean = False
 
@@ -357,6 +361,7 @@ Partial Public Class frmFel
         Dim lvw As ListViewItem
 
         Dim text As String = ""
+        Dim felatminstonetvärde As Boolean = False
         ListViewEx2.Items.Clear()
 
 
@@ -391,10 +396,14 @@ Partial Public Class frmFel
 
                 ListViewEx2.Items.Add(lvw)
             Catch ex As Exception
-
+                felatminstonetvärde = True
             End Try
 
         Next
+
+        If felatminstonetvärde = True Then
+            MsgBox("Ett fel uppstod när felanmälningarna skulle visas, alla felanmälningar kunde inte visas.", MsgBoxStyle.Critical, "Fel")
+        End If
 
 
     End Sub
