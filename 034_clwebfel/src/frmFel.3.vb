@@ -19,6 +19,7 @@ Partial Public Class frmFel
         ' downloaded are read, oldest first.
         SQL = "SELECT * FROM dinafastighet.Fel_Fel WHERE KundID = " & CLng(Val(TextBoxX1.Text.Trim)) & " AND nedladdad = 0 ORDER BY Datum;"
         reader = ÖppnaSQLTabell(sqlconn, SQL)
+        Try
         Do While reader.Read
 
             avtal = hocoll.GetObjektFromID(reader("HOID"))
@@ -114,8 +115,10 @@ Partial Public Class frmFel
             item.Tag = kontakt
             counter += 1
         Loop
-
-        reader.Close() : reader.Dispose()
+        Finally
+            reader.Close() : reader.Dispose()
+            Me.Cursor = Cursors.Default
+        End Try
 
         If counter > 0 Then
             MsgBox(counter & " nya felanmälningar lästes ner.", MsgBoxStyle.Information, "Klart")
@@ -483,10 +486,8 @@ Partial Public Class frmFel
             ' Only reports whose responsible person has both a name and an email are exported and
             ' sent. The others show a single warning for the whole batch.
             If stymed.epost <> "" And stymed.namn <> "" Then
-                ' The report is added to the send list before the PDF is produced, so it stays in
-                ' felcoll even if the run or export fails.
-                felcoll.Add(fel)
-                skickalista.Add(stymed)
+                ' The report is added to the send list only after the PDF is produced, so it is
+                ' left out of felcoll if the run or export fails.
                 Try
                     expp = New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
                     report4 = New cl_teknik.rpt_fel
@@ -507,8 +508,12 @@ Partial Public Class frmFel
                     ' file.
                     fel.attachment = progsetting.databaspath & "Dokument\" & AttachmentPath
                     expp.Export(report4.Document, progsetting.databaspath & "Dokument\" & AttachmentPath)
+                    felcoll.Add(fel)
+                    skickalista.Add(stymed)
                 Catch ex As Exception
-
+                    Me.Cursor = Cursors.Default
+                    MsgBox("Det gick inte att skapa felanmälan som PDF, den skickas inte." & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
+                    Me.Cursor = Cursors.WaitCursor
                 End Try
 
             Else
