@@ -94,7 +94,7 @@ Partial Public Class frmFel
                                     ho = hocoll.GetObjektFromID(nod3.Tag)
                                     If ho.Fastighet.Ägare.Epost = "" Then
                                         ' Each owner without an email address is listed once.
-                                        If namnstr.IndexOf(ho.Fastighet.Ägare.Namn) < 0 Then
+                                        If (nl & namnstr).IndexOf(nl & ho.Fastighet.Ägare.Namn & nl) < 0 Then
                                             namnstr &= ho.Fastighet.Ägare.Namn & nl
                                         End If
                                     End If
@@ -102,11 +102,13 @@ Partial Public Class frmFel
                                     ' between insert and update.
                                     sqlStr = "SELECT * FROM dinafastighet.Fel_Objekt WHERE KundID = " & WebfelKundID() & " AND HOID = " & nod3.Tag & ";"
                                     dr = ÖppnaSQLTabell(sqlconn, sqlStr)
+                                    Dim finns As Boolean = dr.HasRows
+                                    dr.Close()
                                     ' No row exists yet, so a new one is inserted. The current
                                     ' contract is preferred and the first upcoming contract is the
                                     ' fallback. A unit with neither contract is skipped and not
                                     ' counted.
-                                    If dr.HasRows = False Then
+                                    If finns = False Then
                                         Try
                                             If ho.nuvarandeavtal IsNot Nothing Then
                                                 mobil = ""
@@ -269,6 +271,7 @@ Partial Public Class frmFel
             Dim nr As Integer = 0
             Dim felid As Long = 0
             Dim forihåg As Integer = 0
+            Dim tillagd As Boolean = False
             Me.Cursor = Cursors.WaitCursor
 
             ' felcoll is rebuilt on every import, so receipt emails go only to reports saved in
@@ -293,6 +296,7 @@ Partial Public Class frmFel
                             ' register.
                             If tmpfel.hyresobjekt IsNot Nothing Or tmpfel.fast IsNot Nothing Then
                                 sqlStr = "SELECT * FROM Felanmälningar;"
+                                tillagd = False
                                 tmprs = New ADODB.Recordset
                                 ' ADODB cursor type 2 is adOpenDynamic and lock type 3 is
                                 ' adLockOptimistic, so AddNew and Update can write through this
@@ -349,10 +353,10 @@ Partial Public Class frmFel
                                 End If
 
                                 ' The first Update creates the row so that a Fel-ID exists. That
-                                ' ID is then read from the last row of the recordset and copied
-                                ' into Löpnr, which the second Update saves.
+                                ' ID is then read from the new row, which stays current after the
+                                ' Update, and copied into Löpnr, which the second Update saves.
                                 tmprs.Update()
-                                tmprs.MoveLast()
+                                tillagd = True
                                 ' The web Fel-ID is kept before tmpfel.felid is overwritten with
                                 ' the local one, because the delete below needs the web ID.
                                 Try
@@ -363,13 +367,13 @@ Partial Public Class frmFel
                                 tmpfel.felid = tmprs.Fields("Fel-ID").Value
                                 tmpfel.löpnr = tmpfel.felid
 
-                                felcoll.Add(tmpfel)
-
                                 tmprs.Fields("Löpnr").Value = tmpfel.löpnr
                                 tmprs.Update()
 
                                 tmprs.Close()
                                 tmprs = Nothing
+
+                                felcoll.Add(tmpfel)
                                 counter = counter + 1
                                 ' nr counts reports that have an email address, for the send
                                 ' prompt below.
@@ -389,7 +393,22 @@ Partial Public Class frmFel
                             updatefel = True
                         Catch ex As Exception
                             ' If saving fails, the Tag stays set, so the item stays in the list
-                            ' and its web copy is not deleted.
+                            ' and its web copy is not deleted. A row already added is removed.
+                            Try
+                                If tmprs IsNot Nothing AndAlso tmprs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                                    If tmprs.EditMode <> ADODB.EditModeEnum.adEditNone Then tmprs.CancelUpdate()
+                                    If tillagd Then
+                                        tmpfel.felid = felid
+                                        tmprs.Delete()
+                                    End If
+                                    tmprs.Close()
+                                End If
+                            Catch
+                            End Try
+                            tmprs = Nothing
+                            Me.Cursor = Cursors.Default
+                            MsgBox("Det gick inte att spara felanmälan!" & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Me.Cursor = Cursors.WaitCursor
                             updatefel = False
                         End Try
 
