@@ -73,7 +73,7 @@ Partial Public Class frmFel
     ''' </summary>
     Dim nl As String = (Chr(13) & Chr(10))
 
-    Dim currpanel As Panel = PanelEx3
+    Dim currpanel As Panel
 
     ''' <summary>
     ''' Every control field is Nothing until InitializeComponent runs, so no code before this call
@@ -81,6 +81,7 @@ Partial Public Class frmFel
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        currpanel = PanelEx3
     End Sub
 
 End Class
