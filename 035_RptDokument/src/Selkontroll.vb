@@ -59,6 +59,7 @@ Public Class Selkontroll
 
         oRs = New Recordset
         oRs.Open(sSQL, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic, -1)
+        Try
 
         Do While Not oRs.EOF
 
@@ -80,7 +81,9 @@ Public Class Selkontroll
             oRs.MoveNext()
         Loop
 
-        oRs.Close()
+        Finally
+            oRs.Close()
+        End Try
 
         ' With only "[Alla]" in the list, nothing is selected.
         If ComboBox1.Items.Count > 1 Then
@@ -91,7 +94,7 @@ Public Class Selkontroll
         If (lArendeId > -2) Then
             ' If no item has the id, the first item stays selected.
             For Each objdokumenttyp In ComboBox1.Items
-                If objdokumenttyp.id = iDokumentid Then
+                If objdokumenttyp.id = iDokumenttyp Then
                     ComboBox1.SelectedItem = objdokumenttyp
                     Exit For
                 End If
