@@ -132,7 +132,7 @@ Public Class rep_proc
 
         tillägg.Text = Format(ftillagg, "#,##0") + " kr"
 
-        totalhyran = CDbl(bashyra.Text) + indextillagg + ftillagg
+        totalhyran = If(kopie.procuppr Is Nothing, CDbl(bashyra.Text), CDbl(kopie.procuppr.bashyra)) + indextillagg + ftillagg
         totalhyra.Text = Format(totalhyran, "#,##0") + " kr"
     End Sub
 
