@@ -40,6 +40,9 @@ Public Class MomsReportProvider
         Dim konto As String = ""
         Dim selekt As String = ""
         Dim myds As New DataSet
+        Dim konton As ADODB.Recordset = Nothing
+        Dim rs As ADODB.Recordset = Nothing
+        Dim rs2 As ADODB.Recordset = Nothing
         Try
 
 
@@ -52,7 +55,7 @@ Public Class MomsReportProvider
             ' set, konto is replaced per owner inside the loop. An owner without a row keeps
             ' the value from the previous lookup.
             selekt = "SELECT MO FROM Bokföringskonton;"
-            Dim konton As New ADODB.Recordset
+            konton = New ADODB.Recordset
             ' Cursor type 2 and lock type 3 are adOpenDynamic and adLockOptimistic. Every Open
             ' in this file uses them, which allows AddNew and Update.
             konton.Open(selekt, Conn, 2, 3)
@@ -97,7 +100,7 @@ Public Class MomsReportProvider
                 ' notices dated before the range with Backad = -1 whose Fullbetald lies in the
                 ' range. Dates are pasted in as quoted text, so the comparisons only work if
                 ' the stored and supplied formats sort the same way as text.
-                selekt = selekt & " WHERE (((Avier.[From])>='" & repdat.From & "' And (Avier.[From])<='" & repdat.Tom & "') AND " & where & ") OR (((Avier.[From])>'" & repdat.Tom & "') AND ((Avier.Rest)<>[Avier].[Belopp]) AND " & where & ") OR (((Avier.[From])<'" & repdat.From & "') AND ((Avier.Backad)=-1) AND ((Avier.Fullbetald)>='" & repdat.From & "' And (Avier.Fullbetald)<='" & repdat.Tom & "'))"
+                selekt = selekt & " WHERE (((Avier.[From])>='" & repdat.From & "' And (Avier.[From])<='" & repdat.Tom & "') AND " & where & ") OR (((Avier.[From])>'" & repdat.Tom & "') AND ((Avier.Rest)<>[Avier].[Belopp]) AND " & where & ") OR (((Avier.[From])<'" & repdat.From & "') AND ((Avier.Backad)=-1) AND ((Avier.Fullbetald)>='" & repdat.From & "' And (Avier.Fullbetald)<='" & repdat.Tom & "') AND " & where & ")"
                 selekt = selekt & " ORDER BY Avier.[From], Hyresobjekt.Namn, Avier.[Avi-ID];"
             ElseIf fastcoll Is Nothing = False Then
                 For Each enty2 In fastcoll
@@ -108,7 +111,7 @@ Public Class MomsReportProvider
 
                 selekt = "SELECT Avier.[From], Hyresobjekt.Namn, Avier.[Avi-ID], Hyresobjekt.[HyresObjekt-ID], Hyresgäster.Namn, Avier.Backad, Avier.Tom, Avier.Belopp, Avier.Rest, Avier.Avinummer, Avier.Period, Avier.Fullbetald, Avirader.Belopp2, Avirader.Konto2, Avtal.[Hyresgäst-ID], Fastigheter.[Fastighets-ID], Fastighetsägare.[Fastighetsägare-ID]"
                 selekt = selekt & " FROM (((((Avier INNER JOIN Avirader ON Avier.[Avi-ID] = Avirader.[Avi-ID]) INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]"
-                selekt = selekt & " WHERE (((Avier.[From])>='" & repdat.From & "' And (Avier.[From])<='" & repdat.Tom & "') AND " & where & ") OR (((Avier.[From])>'" & repdat.Tom & "') AND ((Avier.Rest)<>[Avier].[Belopp]) AND " & where & ") OR (((Avier.[From])<'" & repdat.From & "') AND ((Avier.Backad)=-1) AND ((Avier.Fullbetald)>='" & repdat.From & "' And (Avier.Fullbetald)<='" & repdat.Tom & "'))"
+                selekt = selekt & " WHERE (((Avier.[From])>='" & repdat.From & "' And (Avier.[From])<='" & repdat.Tom & "') AND " & where & ") OR (((Avier.[From])>'" & repdat.Tom & "') AND ((Avier.Rest)<>[Avier].[Belopp]) AND " & where & ") OR (((Avier.[From])<'" & repdat.From & "') AND ((Avier.Backad)=-1) AND ((Avier.Fullbetald)>='" & repdat.From & "' And (Avier.Fullbetald)<='" & repdat.Tom & "') AND " & where & ")"
                 selekt = selekt & " ORDER BY Avier.[From], Hyresobjekt.Namn, Avier.[Avi-ID];"
             End If
 
@@ -169,12 +172,12 @@ Public Class MomsReportProvider
             ' processed again in this run, even though the query returns it once per line.
             Dim uteslut As New Collection
 
-            Dim rs As New ADODB.Recordset
+            rs = New ADODB.Recordset
 
             rs.Open(selekt, Conn, 2, 3)
             If rs.EOF = False Then
                 selekt = "SELECT * FROM Momsavier;"
-                Dim rs2 As New ADODB.Recordset
+                rs2 = New ADODB.Recordset
                 rs2.Open(selekt, Conn, 2, 3)
 
                 While rs.EOF = False
@@ -301,6 +304,7 @@ Public Class MomsReportProvider
                             ElseIf rs.Fields("From").Value >= repdat.From And rs.Fields("From").Value <= repdat.Tom And rs.Fields("Fullbetald").Value = "____-__-__" Then
                                 ej = True
                                 bakdelmoms = 0
+                                omsättning = 0
                                 insatt = 0
                                 infattdatum = ""
                                 selekt = "SELECT Avirader.[Avi-ID], Avirader.Datum, Avirader.Belopp1, Avirader.betalning, Avirader.kreditering, Avirader.ångrad"
@@ -597,10 +601,21 @@ Public Class MomsReportProvider
         Catch ex As Exception
             MsgBox("Ett fel uppstod när rapporten skulle skrivas ut.", MsgBoxStyle.Critical, "Skriv ut")
             Return Nothing
+        Finally
+            StängRecordset(konton)
+            StängRecordset(rs2)
+            StängRecordset(rs)
         End Try
 
         Return rap
     End Function
+    Private Sub StängRecordset(ByVal post As ADODB.Recordset)
+        If post Is Nothing = False Then
+            If (post.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                post.Close()
+            End If
+        End If
+    End Sub
     Public Property Conn() As ADODB.Connection Implements Rapporter.RapportData.IRapportData.Conn
         Get
             Return connobj
@@ -753,8 +768,8 @@ Public Class MomsReportProvider
         ' Momsavier yields nothing.
         Dim Prefix As String = "-1:"
         Dim pdfe As New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport
-        ' datumet is today's date at both ends, whatever range is substituted into the saved
-        ' SQL. The branch logic below and the report header use this one-day range.
+        ' datumet starts as today's date at both ends. It is set to the report range once
+        ' that range has been worked out below.
         datumet.From = Now.ToShortDateString
         datumet.Tom = Now.ToShortDateString
 
@@ -796,6 +811,8 @@ Public Class MomsReportProvider
                     fromorg = Now.ToShortDateString.Substring(0, 5) & "01-01"
                     tomorg = CDate(fromorg).AddYears(1).AddDays(-1)
                 End If
+                datumet.From = fromorg
+                datumet.Tom = tomorg
                 ' The replacement is plain text, so every occurrence of the stored from-date
                 ' in the saved SQL changes, including any identical text elsewhere. If
                 ' rappfrom and rapptom hold the same text, this step also changes the to-date
@@ -946,6 +963,7 @@ Public Class MomsReportProvider
                                 ElseIf rs.Fields("From").Value >= datumet.From And rs.Fields("From").Value <= datumet.Tom And rs.Fields("Fullbetald").Value = "____-__-__" Then
                                     ej = True
                                     bakdelmoms = 0
+                                    omsättning = 0
                                     insatt = 0
                                     infattdatum = ""
                                     selekt = "SELECT Avirader.[Avi-ID], Avirader.Datum, Avirader.Belopp1, Avirader.betalning, Avirader.kreditering, Avirader.ångrad"
@@ -1201,6 +1219,11 @@ Public Class MomsReportProvider
                 ' date is written back through it below.
                 rs.Close()
                 rs = Nothing
+                StängRecordset(konton)
+                konton = Nothing
+                If Prefix = "1:" Then
+                    rap = Nothing
+                End If
                 ' For e-mail, the PDF is written next to the executing assembly under the
                 ' report name. Any existing file is deleted first, so that folder must be
                 ' writable.
@@ -1315,6 +1338,8 @@ Public Class MomsReportProvider
                 End If
 
                 ' Reached only after delivery and the date update have succeeded.
+                rs2.Close()
+                rs2 = Nothing
                 Return Prefix
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
