@@ -78,6 +78,7 @@ Public Class SelKontroll
             sq += " FROM Hyresobjekt INNER JOIN HyresobjektTyper ON Hyresobjekt.[HyresobjektTyp-ID] = HyresobjektTyper.[HyresobjektTyp-ID]"
             sq += " ORDER BY Hyresobjekt.Namn;"
         End If
+        ComboBox3.Items.Clear()
         rst = New ADODB.Recordset
         rst.Open(sq, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         While Not rst.EOF
@@ -89,7 +90,7 @@ Public Class SelKontroll
         End While
         rst.Close()
         ' This list has no "[Alla]" entry, so index 0 is the first rental object.
-        If ComboBox3.Items.Count > 1 Then ComboBox3.SelectedIndex = 0
+        If ComboBox3.Items.Count > 0 Then ComboBox3.SelectedIndex = 0
         ' A saved property wins over a saved rental object. Only the combo selection is restored;
         ' the radio buttons keep their state.
         If fastval > -2 Then
