@@ -89,7 +89,10 @@ Public Class TechnicalInfoReportProvider
             ' same SQL. The ADODB connection string must therefore also suit OleDbConnection.
             ' Cursor 2 and lock 3 are adOpenDynamic and adLockOptimistic.
             kollrs.Open(sqlexp, Conn, 2, 3)
-            If kollrs.EOF = False Then
+            Dim harrader As Boolean = (kollrs.EOF = False)
+            kollrs.Close()
+            kollrs = Nothing
+            If harrader = True Then
                 Dim myconnect As System.Data.OleDb.OleDbConnection = New OleDbConnection(Conn.ConnectionString)
                 Dim da As OleDbDataAdapter = New OleDbDataAdapter(sqlexp, myconnect)
                 'skapa rapport 
@@ -324,10 +327,11 @@ Public Class TechnicalInfoReportProvider
                 End If
 
                 If ID_ = 0 Then
+                    Dim mottagarid As Long
                     'få fram rätt avtal/ho att skriva ut
                     For Each avt In Avtcol
                         ' Takes the first contract whose property ID equals the mottagare column.
-                        If avt.Hyresobjekt.Fastighet.ID = autokoll.Fields("mottagare").Value Then
+                        If Long.TryParse(autokoll.Fields("mottagare").Value.ToString(), mottagarid) AndAlso avt.Hyresobjekt.Fastighet.ID = mottagarid Then
                             ho = avt.Hyresobjekt
                             Exit For
                         End If
@@ -481,9 +485,8 @@ Public Class TechnicalInfoReportProvider
                         'vilken dag som helst
                         tempdatum = tempdatum.AddMonths(1)
                         ' A day past the end of the next month, such as 31 in a 30-day month,
-                        ' fails in CDate. That is caught below and returns "0:" without saving
-                        ' Datum.
-                        tempdatum = CDate(tempdatum.ToShortDateString.Substring(0, 8) & dag.ToString)
+                        ' is moved to the last day of that month.
+                        tempdatum = CDate(tempdatum.ToShortDateString.Substring(0, 8) & Math.Min(dag, System.DateTime.DaysInMonth(tempdatum.Year, tempdatum.Month)).ToString)
                         autokoll.Fields("Datum").Value = tempdatum.ToShortDateString
                     End If
                     autokoll.Update()
@@ -491,6 +494,11 @@ Public Class TechnicalInfoReportProvider
                 Return retur
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If autokoll.EditMode <> ADODB.EditModeEnum.adEditNone Then
+                    autokoll.CancelUpdate()
+                End If
+                autokoll.Close()
             End Try
         Else
             autokoll.Close()
