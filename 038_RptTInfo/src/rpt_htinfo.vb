@@ -198,9 +198,9 @@ Public Class rpt_htinfo
                 For Each hg As hyresgäst In myavtgrejs.Hyresgäster
                     Me.TextBox2.Text = Me.TextBox2.Text & hg.Namn & ", "
                 Next
-                ' Drops the trailing ", ". For example, "A, B, " becomes "A, B". This assumes the
-                ' contract has at least one tenant.
-                Me.TextBox2.Text = Me.TextBox2.Text.Substring(0, Me.TextBox2.Text.Length - 2)
+                ' Drops the trailing ", ". For example, "A, B, " becomes "A, B". With no tenants
+                ' the text stays empty.
+                If Me.TextBox2.Text.Length >= 2 Then Me.TextBox2.Text = Me.TextBox2.Text.Substring(0, Me.TextBox2.Text.Length - 2)
             End If
 
             strsql = "SELECT Hyresobjektsrum.[Hyresobjekt-ID], Hyresobjektsrum.[Rum-ID], Rum.Namn"
