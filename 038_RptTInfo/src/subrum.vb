@@ -248,7 +248,7 @@ Public Class subrum
 
 		Dim rs As ADODB.Recordset
 		TempSQL = ""
-		' Cleared first, so a room with no inspection, or any failure below, prints blank instead
+		' Cleared first, so a room with no inspection prints blank instead
 		' of the previous room's verdict.
 		TextBox1.Text = ""
 		Try
@@ -285,6 +285,7 @@ Public Class subrum
 			rs = Nothing
 
 		Catch ex As Exception
+			Throw
 		End Try
 
 	End Sub
