@@ -96,6 +96,7 @@ Public Class SelKontroll
                 If CType(nodde.Tag, cl_skapa.Fastighet).ID = myfastid Then
                     nodde.Checked = True
                     ComboTree1.SelectedNode = nodde
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
