@@ -26,7 +26,7 @@ Public Class TrapplistaReport
     ''' </summary>
     Public Function Print_Trapplista(ByVal fastcoll As cl_skapa.FastCollection, ByVal sorterapå As String, ByVal fallande As Boolean, ByVal katcoll As Collection, ByVal datum As String, ByVal avtcol As cl_skapa.AvtalCollection) As GrapeCity.ActiveReports.SectionReport
         Dim sql As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim selektion As String = ""
         Dim orderby As String = ";"
         Dim rappobjekt As New rep_trappa
@@ -156,6 +156,8 @@ Public Class TrapplistaReport
         Catch ex As Exception
             MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & ex.Message, MsgBoxStyle.Critical, "Skriv ut")
             Return Nothing
+        Finally
+            If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
     End Function
     Public Property Conn() As ADODB.Connection Implements Rapporter.RapportData.IRapportData.Conn
@@ -292,7 +294,7 @@ Public Class TrapplistaReport
         Dim rapp As New rep_trappa
         Dim br As String = Chr(13) + Chr(10)
         Dim sql As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim autorapp As ADODB.Recordset
         Dim ds As New DataSet
         Dim ret As String = "-1:"
@@ -464,6 +466,10 @@ Public Class TrapplistaReport
                 Return ret
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+                If autorapp.EditMode <> ADODB.EditModeEnum.adEditNone Then autorapp.CancelUpdate()
+                autorapp.Close()
             End Try
         Else
             autorapp.Close()
