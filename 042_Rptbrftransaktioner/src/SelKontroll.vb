@@ -103,12 +103,14 @@ Partial Public Class SelKontroll
         ' the whole previous year. In March, for example, it runs from 1 January to 31
         ' December of last year. ToShortDateString formats the dates in the current culture.
         If Now.Month > 9 Then
-            dat_f = CDate(Now.Year & "-" & "01-01").ToShortDateString
-            dat_t = CDate(Now.Year & "-" & "12-31").ToShortDateString
+            If dat_f = "" Then dat_f = CDate(Now.Year & "-" & "01-01").ToShortDateString
+            If dat_t = "" Then dat_t = CDate(Now.Year & "-" & "12-31").ToShortDateString
         Else
-            dat_f = CDate(Now.AddYears(-1).Year & "-" & "01-01").ToShortDateString
-            dat_t = CDate(Now.AddYears(-1).Year & "-" & "12-31").ToShortDateString
+            If dat_f = "" Then dat_f = CDate(Now.AddYears(-1).Year & "-" & "01-01").ToShortDateString
+            If dat_t = "" Then dat_t = CDate(Now.AddYears(-1).Year & "-" & "12-31").ToShortDateString
         End If
+        Me.from.Value = CDate(dat_f)
+        Me.tom.Value = CDate(dat_t)
 
     End Sub
 
