@@ -94,7 +94,7 @@ Partial Public Class SelKontroll
         rs = Nothing
         If fastanr > -2 Then
             For Each anvNode In ComboTree1.Nodes
-                If CType(anvNode.Tag, cl_skapa.Fastägare).ID = fastanr Then
+                If CType(anvNode.Tag, cl_skapa.user).ID = fastanr Then
                     anvNode.Checked = True
                     ComboTree1.SelectedNode = anvNode
                     Exit For
