@@ -127,7 +127,7 @@ Public Class Selkontroll
             Loop
             rst.Close()
             ComboBox3.SelectedIndex = 0
-        ' A saved type wins over a saved category, so only one of the two is restored. With a
+        ' A saved type and a saved category are restored independently. With a
         ' per-owner plan ComboBox4 is empty here, so no category can match.
         If typID > -2 Then
             For Each Hyresobjekttyp In ComboBox3.Items
@@ -136,7 +136,8 @@ Public Class Selkontroll
                     Exit For
                 End If
             Next
-        ElseIf kategoriID > -2 Then
+        End If
+        If kategoriID > -2 Then
             For Each Kategori In ComboBox4.Items
                 If Kategori.KategoriID = kategoriID Then
                     ComboBox4.SelectedItem = Kategori
