@@ -123,7 +123,9 @@ Partial Public Class VacantObjectsReport
             ' separate OleDb connection built from the same connection string. Arguments 2 and 3
             ' are the ADODB dynamic cursor and optimistic lock.
             rs.Open(strSQL, Conn, 2, 3)
-            If Not rs.EOF Then
+            Dim harrader As Boolean = Not rs.EOF
+            rs.Close()
+            If harrader Then
                 Dim adp As New System.Data.OleDb.OleDbDataAdapter(strSQL, New System.Data.OleDb.OleDbConnection(Conn.ConnectionString))
                 adp.Fill(ds)
                 Try
@@ -431,9 +433,8 @@ nästaData2:
                         rsx.Fields("Datum").Value = jmf.ToShortDateString
                     Else
                         jmf = jmf.AddMonths(1)
-                        ' A day past the month's length does not form a date. The exception is
-                        ' caught below and returned as "0:".
-                        jmf = CDate(jmf.ToShortDateString.Substring(0, 8) & nydag.ToString)
+                        ' A day past the month's length is taken as the last day of that month.
+                        jmf = CDate(jmf.ToShortDateString.Substring(0, 8) & Math.Min(nydag, Date.DaysInMonth(jmf.Year, jmf.Month)).ToString)
                         rsx.Fields("Datum").Value = jmf.ToShortDateString
                     End If
                     rsx.Update()
@@ -445,6 +446,9 @@ slut:
             Catch ex As Exception
                 MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & vnr & ex.Message, MsgBoxStyle.Critical, "Skriv ut")
                 Return "0" & ":" & ex.Message.ToString
+            Finally
+                If rsx.EditMode <> ADODB.EditModeEnum.adEditNone Then rsx.CancelUpdate()
+                rsx.Close()
             End Try
         Else
             rsx.Close()
