@@ -1145,7 +1145,7 @@ Public Class DebitListReport
                 ElseIf MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Slut utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(mystartdate), CDate(MyRec.Fields("Tomdatum").Value)) + 1
                     daggrej = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
-                ElseIf (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Hela inom
+                ElseIf (MyRec.Fields("Tomdatum").Value >= myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Hela inom
                     daggrej = MyRec.Fields("belopp").Value / 12
                 Else
                     hyrahela = True
@@ -1259,8 +1259,8 @@ Public Class DebitListReport
     ''' <summary>
     ''' Builds the notice rows for one contract from from to tom, one month window at a time. Rent
     ''' rows merge per rental object and supplements per Tilläggs-ID. Index, percentage and
-    ''' compensation rows merge by their fixed text. Each therefore sums across windows into a
-    ''' single row. from and tom must be yyyy-MM-dd text.
+    ''' compensation rows merge by their fixed text into a single row; index and percentage
+    ''' amounts sum across windows. from and tom must be yyyy-MM-dd text.
     ''' </summary>
     Public Function Aviseratom(ByVal avt As cl_skapa.avtal, ByVal from As String, ByVal tom As String, ByVal para As Integer) As Avisering.aviradColl
         Dim myhyresobjekt As cl_skapa.hyresobjekt
@@ -1301,8 +1301,8 @@ Public Class DebitListReport
             While mystartdate <= tom
                 'Kontrollerar om det finns hyresfria perioder
                 tillgone = False
-                ' Reset for each window; the per-window amounts are still summed into one merged
-                ' compensation row further down.
+                ' Reset for each window; the amount is the same in every window and is set once on
+                ' the merged compensation row further down.
                 hyreskompensation = 0
                 hyresfriadagar = 0
                 ' A free period (gratis) that starts exactly on the window's first day sets
@@ -1324,7 +1324,7 @@ Public Class DebitListReport
                         End If
                         If hyrf.gratis = False Then
                             ' The whole non-free period is priced on every pass through the window
-                            ' loop, so its compensation enters the merged row once per window.
+                            ' loop; the merged compensation row is set to it rather than added to.
                             hyreskompensation = hyreskompensation + Beräknadebiteringförperiod(avt, mydgr, hyrf.from, hyrf.tom)
                         End If
                     Next
@@ -1605,7 +1605,7 @@ Public Class DebitListReport
                                 ' månader", which must equal the text written below.
                                 If avista.tillid = 0 And avista.text = "Tillägg hyresfria månader" Then
                                     hittat = True
-                                    avista.belopp = avista.belopp + raknvardet
+                                    avista.belopp = raknvardet
                                     Exit For
                                 End If
                             Next
@@ -1627,7 +1627,7 @@ Public Class DebitListReport
 
 
                                 ' from and tom record the window in which the compensation row was
-                                ' first created, even when later windows add to it.
+                                ' first created, even when later windows update it.
                                 avirad.from = mystartdate
                                 avirad.tom = myslutdate
                                 If CDate(from).Year = CDate(tom).Year Then
@@ -1759,6 +1759,7 @@ Public Class DebitListReport
             Next
             Aviseratom = myackumulerad
         Catch ex As Exception
+            If Not MyRec Is Nothing AndAlso MyRec.State <> ADODB.ObjectStateEnum.adStateClosed Then MyRec.Close()
             Dim dasvar As String = vbCrLf
             ' On failure the error is shown and the function returns Nothing, so callers that loop
             ' over the result will throw.
