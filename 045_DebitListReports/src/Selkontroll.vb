@@ -91,7 +91,9 @@ Partial Public Class Selkontroll
             ComboTree2.Nodes.Add(Node)
         Next
 
-        ' fastid wins when both are set; at most one tree gets a preselected node.
+        ' GetValues hands the owner id in fastid and the property id in ÄGid (its second and third
+        ' arguments), so fastid is looked up among the owners and ÄGid among the properties. The
+        ' owner wins when both are set; at most one tree gets a preselected node.
         If fastid > -2 Then
 
             For Each Node In ComboTree1.Nodes
@@ -111,6 +113,8 @@ Partial Public Class Selkontroll
             Next
 
         End If
+        ComboTree1_PopupClose(ComboTree1, System.EventArgs.Empty)
+        ComboTree2_PopupClose(ComboTree2, System.EventArgs.Empty)
         Dim c As Integer
         Dim dat As Date
 
