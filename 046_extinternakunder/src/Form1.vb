@@ -171,7 +171,10 @@ Public Class Form1
                         End If
 
                     Catch ex As Exception
-
+                        conn = Nothing
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, "Fel")
+                        Button1.Enabled = False
+                        Button2.Enabled = False
                     End Try
                 Else
                     sok = True
