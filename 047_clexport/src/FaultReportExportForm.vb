@@ -177,6 +177,7 @@ Public Class FaultReportExportForm
 
             Me.Cursor = Cursors.WaitCursor
 
+            Try
             xlSheet = xlWB.Worksheets(1)
             fel = False
             ägEgenutskick = False
@@ -575,13 +576,17 @@ rw:
 
             xlWB.Close()
             xlWB = Nothing
+            Finally
+                If Not xlWB Is Nothing Then xlWB.Close(False)
+                xlWB = Nothing
+                xl1.Quit()
+                xl1 = Nothing
 
-            xl1 = Nothing
-
-            Button_Nästa.Enabled = True
-            Button_Tillbaka.Enabled = True
-            ButtonX1.Enabled = True
-            Me.Cursor = Cursors.Default
+                Button_Nästa.Enabled = True
+                Button_Tillbaka.Enabled = True
+                ButtonX1.Enabled = True
+                Me.Cursor = Cursors.Default
+            End Try
 
             MsgBox("Excel-filen är skapad." & nl & nl & filnamn, MsgBoxStyle.Information, "Klart")
 
@@ -657,7 +662,8 @@ rw:
             PanelEx3.Visible = False
             Panel_Import.Visible = False
             currpanel = Panel_export1
-            PanelEx3.Visible = True
+            Panel_export1.Visible = True
+            Button_Nästa.Enabled = True
         End If
     End Sub
 
@@ -812,7 +818,7 @@ rw:
             nytt_item = New ListViewItem
 
             j = 0
-            ' The Try wraps the whole column loop, so one failing column ends that row. The item
+            ' The Try wraps the whole column loop, so one failing special column ends that row. The item
             ' is still added, with the columns filled so far.
             Try
                 For Each colhead As ColumnHeader In Me.ListViewEx1.Columns
@@ -979,11 +985,16 @@ rw:
                         rs2.Close()
                         rs2 = Nothing
                     Else
-                        If rs.Fields(tempstr(0)).Value Is System.DBNull.Value Then
+                        Try
+                            If rs.Fields(tempstr(0)).Value Is System.DBNull.Value Then
+                                nytt_item.SubItems.Add("")
+                            Else
+                                nytt_item.SubItems.Add(rs.Fields(tempstr(0)).Value)
+                            End If
+                        Catch exc As Exception
+                            ' No such column in the query. An empty cell keeps the row aligned.
                             nytt_item.SubItems.Add("")
-                        Else
-                            nytt_item.SubItems.Add(rs.Fields(tempstr(0)).Value)
-                        End If
+                        End Try
                     End If
                 Next
             Catch ex As Exception
