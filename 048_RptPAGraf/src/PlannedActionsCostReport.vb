@@ -70,7 +70,7 @@ Public Class PlannedActionsCostReport
             ' The second half of the UNION reaches actions that are tied to a Hyresobjekt rather
             ' than directly to the property. UNION also drops rows that come out identical in both
             ' halves.
-            strsql1 = strsql1 & " = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID]) ON Fastigheter.[Fastighets-ID] = PlaneradeÅtgärder.[Fastighets-ID] WHERE ((Fastigheter.[Fastighetsägare-ID])=" & fagaro.ID & ") UNION SELECT Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn,"
+            strsql1 = strsql1 & " = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID]) ON Fastigheter.[Fastighets-ID] = PlaneradeÅtgärder.[Fastighets-ID] WHERE (" & selstr & ") UNION SELECT Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn,"
             strsql1 = strsql1 & " Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, PlaneradeÅtgärder.[Kod-ID], Åtgärdskoder.Namn AS Åtgnamn, PlaneradeÅtgärder.caKostnad, PlaneradeÅtgärder.Senastutförd, PlaneradeÅtgärder.[Intervall-ID], Intervall.Namn, Intervall.månader FROM (Fastigheter"
             strsql1 = strsql1 & " INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN (((PlaneradeÅtgärder INNER JOIN Intervall ON PlaneradeÅtgärder.[Intervall-ID] = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID])"
             strsql1 = strsql1 & " INNER JOIN Hyresobjekt ON PlaneradeÅtgärder.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID] WHERE (" & selstr & ");"
@@ -83,7 +83,7 @@ Public Class PlannedActionsCostReport
             selstr = selstr & ")"
             strsql1 = "SELECT Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, PlaneradeÅtgärder.[Kod-ID], Åtgärdskoder.Namn AS Åtgnamn, PlaneradeÅtgärder.caKostnad, PlaneradeÅtgärder.Senastutförd,"
             strsql1 = strsql1 & " PlaneradeÅtgärder.[Intervall-ID], Intervall.Namn, Intervall.månader FROM (Fastigheter INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN ((PlaneradeÅtgärder INNER JOIN Intervall ON PlaneradeÅtgärder.[Intervall-ID] "
-            strsql1 = strsql1 & " = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID]) ON Fastigheter.[Fastighets-ID] = PlaneradeÅtgärder.[Fastighets-ID] WHERE ((Fastigheter.[Fastighets-ID])=" & fastobj.ID & ") UNION SELECT Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn,"
+            strsql1 = strsql1 & " = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID]) ON Fastigheter.[Fastighets-ID] = PlaneradeÅtgärder.[Fastighets-ID] WHERE (" & selstr & ") UNION SELECT Fastigheter.[Fastighetsägare-ID], Fastighetsägare.Namn,"
             strsql1 = strsql1 & " Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, PlaneradeÅtgärder.[Kod-ID], Åtgärdskoder.Namn AS Åtgnamn, PlaneradeÅtgärder.caKostnad, PlaneradeÅtgärder.Senastutförd, PlaneradeÅtgärder.[Intervall-ID], Intervall.Namn, Intervall.månader FROM (Fastigheter"
             strsql1 = strsql1 & " INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN (((PlaneradeÅtgärder INNER JOIN Intervall ON PlaneradeÅtgärder.[Intervall-ID] = Intervall.[Intervall-ID]) INNER JOIN Åtgärdskoder ON PlaneradeÅtgärder.[Kod-ID] = Åtgärdskoder.[Kod-ID])"
             strsql1 = strsql1 & " INNER JOIN Hyresobjekt ON PlaneradeÅtgärder.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID] WHERE (" & selstr & ");"
@@ -324,7 +324,9 @@ Public Class PlannedActionsCostReport
                 Return Nothing
             End If
         Catch ex As Exception
-            MsgBox("getrapport" & ex.Message)
+            If showmess = True Then
+                MsgBox("getrapport" & ex.Message)
+            End If
             Return Nothing
         End Try
     End Function
@@ -540,7 +542,7 @@ Public Class PlannedActionsCostReport
                         rapp.Run()
                     Catch ex2 As Exception
                         rapp = Nothing
-                        Return False
+                        Return "0:" & ex2.Message.ToString
                     End Try
                 Else
                     errstring = "1:"
@@ -662,8 +664,8 @@ Public Class PlannedActionsCostReport
                     Else
                         månadsdat = månadsdat.AddMonths(1)
                         ' A day that does not exist in the next month, such as 31 in February,
-                        ' makes CDate throw, and the run returns "0:" without updating Datum.
-                        månadsdat = CDate(månadsdat.ToShortDateString.Substring(0, 8) & dagar.ToString)
+                        ' is moved to that month's last day.
+                        månadsdat = CDate(månadsdat.ToShortDateString.Substring(0, 8) & Math.Min(dagar, Date.DaysInMonth(månadsdat.Year, månadsdat.Month)).ToString)
                         rs1.Fields("Datum").Value = månadsdat.ToShortDateString
                     End If
                     rs1.Update()
@@ -672,6 +674,11 @@ Public Class PlannedActionsCostReport
                 Return errstring
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then
+                    rs.Close()
+                End If
+                rs1.Close()
             End Try
         Else
             rs1.Close()
