@@ -356,12 +356,12 @@ Public Class Selkontroll
     End Sub
 
     ''' <summary>
-    ''' Same branch logic as CheckBoxX1_CheckedChanged. The three handlers must stay identical so
-    ''' the options behave like radio buttons whichever one fires.
+    ''' Same branch logic as CheckBoxX1_CheckedChanged, except that a checked CheckBoxX2 takes
+    ''' precedence over CheckBoxX1, so the options behave like radio buttons whichever one fires.
     ''' </summary>
     Private Sub CheckBoxX2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxX2.CheckedChanged
         Me.ComboTree3.Enabled = True
-        If CheckBoxX1.Checked Then
+        If CheckBoxX1.Checked And Not CheckBoxX2.Checked Then
             Me.CheckBoxX2.Checked = False
             Me.ComboTree1.Enabled = True
             Me.ComboTree2.Enabled = False
@@ -414,17 +414,18 @@ Public Class Selkontroll
     End Sub
 
     ''' <summary>
-    ''' Same branch logic as the other two option handlers.
+    ''' Same branch logic as the other two option handlers, except that a checked CheckBoxX3 takes
+    ''' precedence over CheckBoxX1 and CheckBoxX2.
     ''' </summary>
     Private Sub CheckBoxX3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxX3.CheckedChanged
         Me.ComboTree3.Enabled = True
-        If CheckBoxX1.Checked Then
+        If CheckBoxX1.Checked And Not CheckBoxX3.Checked Then
             Me.CheckBoxX2.Checked = False
             Me.CheckBoxX3.Checked = False
             Me.ComboTree5.Enabled = False
             Me.ComboTree1.Enabled = True
             Me.ComboTree2.Enabled = False
-        ElseIf CheckBoxX2.Checked Then
+        ElseIf CheckBoxX2.Checked And Not CheckBoxX3.Checked Then
             Me.CheckBoxX1.Checked = False
             Me.CheckBoxX3.Checked = False
             Me.ComboTree5.Enabled = False
@@ -498,9 +499,8 @@ Public Class Selkontroll
                     Me.ComboTree5.Nodes(0).Checked = False
                     Me.ComboTree5.Nodes(1).Checked = False
                 End If
-                ' The lookup goes through the top-level collection at e.Node.Index. That index is
-                ' the node's position within its own parent.
-                For Each N As DevComponents.AdvTree.Node In ComboTree5.AdvTree.Nodes(e.Node.Index).Nodes
+                ' The children of the picked node itself are checked.
+                For Each N As DevComponents.AdvTree.Node In e.Node.Nodes
                     N.Checked = True
                 Next
             End If
@@ -508,7 +508,7 @@ Public Class Selkontroll
     End Sub
 
     ''' <summary>
-    ''' Unlike ComboTree5, this unchecks only node 0 and checks the children of the picked node
+    ''' Unlike ComboTree5, this unchecks only node 0. It checks the children of the picked node
     ''' itself.
     ''' </summary>
     Private Sub ComboTree3_SelectionChanged(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeNodeEventArgs) Handles ComboTree3.SelectionChanged
