@@ -450,10 +450,9 @@ Public Class TrapplistaReport
                                     Else
                                         ' Any other value is that day of the next month, for
                                         ' example "Dag=15" gives the 15th. A day past the month's
-                                        ' end cannot form a date, so the conversion throws and the
-                                        ' catch returns "0:".
+                                        ' end is taken as the month's last day.
                                         datum = datum.AddMonths(1)
-                                        datum = datum.ToShortDateString.Substring(0, 8) & dag.ToString
+                                        datum = datum.ToShortDateString.Substring(0, 8) & Math.Min(dag, DateTime.DaysInMonth(datum.Year, datum.Month)).ToString
                                         autorapp.Fields("Datum").Value = datum.ToShortDateString
                                     End If
 

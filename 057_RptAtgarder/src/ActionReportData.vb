@@ -549,8 +549,7 @@ Public Class ActionReportData
                     Dim datum As Date = CDate(rsordning.Fields("Datum").Value)
                     ' Dag=-1 means the first day of next month and Dag=0 means its last day. Any
                     ' other n means day n of next month, so Dag=15 on a date in March gives 15
-                    ' April. A day past the end of that month makes CDate throw, and the call then
-                    ' returns "0:" after the report has already gone out.
+                    ' April. A day past the end of that month gives its last day.
                     If dag = -1 Then
                         datum = datum.AddMonths(1)
                         datum = CDate(datum.ToShortDateString.Substring(0, 8) & "01")
@@ -561,7 +560,7 @@ Public Class ActionReportData
                         rsordning.Fields("Datum").Value = datum.ToShortDateString
                     Else
                         datum = datum.AddMonths(1)
-                        datum = CDate(datum.ToShortDateString.Substring(0, 8) & dag.ToString)
+                        datum = CDate(datum.ToShortDateString.Substring(0, 8) & Math.Min(dag, Date.DaysInMonth(datum.Year, datum.Month)).ToString)
                         rsordning.Fields("Datum").Value = datum.ToShortDateString
                     End If
                     rsordning.Update()

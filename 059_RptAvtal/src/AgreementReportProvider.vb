@@ -460,7 +460,7 @@ Public Class AgreementReportProvider
                         rs2.Fields("Datum").Value = datum.ToShortDateString
                     Else
                         datum = datum.AddMonths(1)
-                        datum = CDate(datum.ToShortDateString.Substring(0, 8) & dag.ToString)
+                        datum = CDate(datum.ToShortDateString.Substring(0, 8) & Math.Min(dag, Date.DaysInMonth(datum.Year, datum.Month)).ToString)
                         rs2.Fields("Datum").Value = datum.ToShortDateString
                     End If
                     rs2.Update()

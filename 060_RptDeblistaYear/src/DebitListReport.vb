@@ -496,7 +496,7 @@ Public Class DebitListReport
                         rs2.Fields.Item("Datum").Value = nu.ToShortDateString
                     Else
                         nu = nu.AddMonths(1)
-                        nu = CDate(nu.ToShortDateString.Substring(0, 8) & num.ToString)
+                        nu = CDate(nu.ToShortDateString.Substring(0, 8) & Math.Min(num, Date.DaysInMonth(nu.Year, nu.Month)).ToString)
                         rs2.Fields.Item("Datum").Value = nu.ToShortDateString
                     End If
                     rs2.Update()

@@ -605,7 +605,7 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                     Dim senastedatum As Date = CDate(recset2.Fields("Datum").Value)
                     ' -1 means the first of the next month and 0 the last day of the next month.
                     ' Any other N means day N of the next month, so "Dag=15" gives the 15th. A day
-                    ' that the month does not have makes CDate throw, and the run returns "0:".
+                    ' that the month does not have gives the month's last day.
                     If vilketdatum = -1 Then
                         senastedatum = senastedatum.AddMonths(1)
                         senastedatum = CDate(senastedatum.ToShortDateString.Substring(0, 8) & "01")
@@ -618,7 +618,7 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                         recset2.Fields("Datum").Value = senastedatum.ToShortDateString
                     Else
                         senastedatum = senastedatum.AddMonths(1)
-                        senastedatum = CDate(senastedatum.ToShortDateString.Substring(0, 8) & vilketdatum.ToString)
+                        senastedatum = CDate(senastedatum.ToShortDateString.Substring(0, 8) & Math.Min(vilketdatum, Date.DaysInMonth(senastedatum.Year, senastedatum.Month)).ToString)
                         recset2.Fields("Datum").Value = senastedatum.ToShortDateString
                     End If
                     recset2.Update()

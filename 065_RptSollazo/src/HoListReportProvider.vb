@@ -441,8 +441,7 @@ Public Class HoListReportProvider
                     ' "Dag=" sets the day in the month after Datum: -1 is the first, 0 is the
                     ' last, and any other number is that day. Substring(0, 8) keeps the "yyyy-MM-"
                     ' prefix, so the short date format must start that way. A day the month lacks,
-                    ' such as 31 in a 30-day month, makes CDate throw, and the job returns "0:"
-                    ' with Datum unchanged.
+                    ' such as 31 in a 30-day month, gives the month's last day.
                     Dim datum As Integer = CStr(sqlrec.Fields("intervall").Value).Substring(4, CStr(sqlrec.Fields("intervall").Value).Length - 4)
                     Dim nextdat As Date = sqlrec.Fields("Datum").Value
                     If datum = -1 Then
@@ -457,7 +456,7 @@ Public Class HoListReportProvider
                         sqlrec.Fields("Datum").Value = nextdat.ToShortDateString
                     Else
                         nextdat = nextdat.AddMonths(1)
-                        nextdat = CDate(nextdat.ToShortDateString.Substring(0, 8) & datum.ToString)
+                        nextdat = CDate(nextdat.ToShortDateString.Substring(0, 8) & Math.Min(datum, Date.DaysInMonth(nextdat.Year, nextdat.Month)).ToString)
                         sqlrec.Fields("Datum").Value = nextdat.ToShortDateString
                     End If
                     sqlrec.Update()

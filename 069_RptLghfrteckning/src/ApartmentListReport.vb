@@ -481,9 +481,8 @@ Public Class ApartmentListReport
                     Else
                         tmpdate = tmpdate.AddMonths(1)
                         ' A day number past the end of next month (for example 31 in a 30-day
-                        ' month) makes the conversion fail. The Catch then returns "0:" and Datum
-                        ' is not saved.
-                        tmpdate = CType(tmpdate.ToShortDateString.Substring(0, 8) & myintervall.ToString, Date)
+                        ' month) gives that month's last day.
+                        tmpdate = CType(tmpdate.ToShortDateString.Substring(0, 8) & Math.Min(myintervall, Date.DaysInMonth(tmpdate.Year, tmpdate.Month)).ToString, Date)
                         myautoreader.Fields("Datum").Value = tmpdate.ToShortDateString
 
                     End If

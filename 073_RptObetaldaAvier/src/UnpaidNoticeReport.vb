@@ -505,7 +505,7 @@ Public Class UnpaidNoticeReport
                         rs2.Fields.Item("Datum").Value = datepart.ToShortDateString
                     Else
                         datepart = datepart.AddMonths(1)
-                        datepart = CDate(datepart.ToShortDateString.Substring(0, 8) & nskdag.ToString)
+                        datepart = CDate(datepart.ToShortDateString.Substring(0, 8) & Math.Min(nskdag, Date.DaysInMonth(datepart.Year, datepart.Month)).ToString)
                         rs2.Fields.Item("Datum").Value = datepart.ToShortDateString
                     End If
 

@@ -448,7 +448,7 @@ Public Class ResklistaReport
                         myrs2.Fields("Datum").Value = startdate.ToShortDateString
                     Else
                         startdate = startdate.AddMonths(1)
-                        startdate = CDate(startdate.ToShortDateString.Substring(0, 8) & varnumdays.ToString)
+                        startdate = CDate(startdate.ToShortDateString.Substring(0, 8) & Math.Min(varnumdays, Date.DaysInMonth(startdate.Year, startdate.Month)).ToString)
                         myrs2.Fields("Datum").Value = startdate.ToShortDateString
                     End If
                     myrs2.Update()

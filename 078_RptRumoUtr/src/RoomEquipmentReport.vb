@@ -476,8 +476,7 @@ Public Class RoomEquipmentReport
                 ElseIf CStr(rs.Fields("intervall").Value).Substring(0, 4) = "Dag=" Then
                     ' -1 means the first and 0 the last day of the following month; any other
                     ' value is that day of the following month. A day past the month's end,
-                    ' such as 31 in a 30-day month, makes CDate throw, so the result is "0:"
-                    ' and Datum is not saved.
+                    ' such as 31 in a 30-day month, gives the month's last day.
                     Dim månadag As Integer = CStr(rs.Fields("intervall").Value).Substring(4, CStr(rs.Fields("intervall").Value).Length - 4)
                     Dim dag_ As Date = rs.Fields("Datum").Value
                     If månadag = -1 Then
@@ -494,7 +493,7 @@ Public Class RoomEquipmentReport
                         rs.Fields("Datum").Value = dag_.ToShortDateString
                     Else
                         dag_ = dag_.AddMonths(1)
-                        dag_ = CDate(dag_.ToShortDateString.Substring(0, 8) & månadag.ToString)
+                        dag_ = CDate(dag_.ToShortDateString.Substring(0, 8) & Math.Min(månadag, Date.DaysInMonth(dag_.Year, dag_.Month)).ToString)
                         rs.Fields("Datum").Value = dag_.ToShortDateString
                     End If
                     rs.Update()

@@ -650,9 +650,9 @@ Public Class ApplicantReport
 
                     Else
                         nyttdatum = nyttdatum.AddMonths(1)
-                        ' Dag=N gives day N of the next month. If N is larger than that month has,
-                        ' CDate throws and the outer catch returns "0:" without updating the row.
-                        nyttdatum = CDate(nyttdatum.ToShortDateString.Substring(0, 8) & antaldagar.ToString)
+                        ' Dag=N gives day N of the next month, or its last day if N is larger than
+                        ' that month has.
+                        nyttdatum = CDate(nyttdatum.ToShortDateString.Substring(0, 8) & Math.Min(antaldagar, Date.DaysInMonth(nyttdatum.Year, nyttdatum.Month)).ToString)
                         rs2.Fields("Datum").Value = nyttdatum.ToShortDateString
                     End If
                     rs2.Update()

@@ -499,7 +499,7 @@ Public Class MovementListReport
                     Else
                         ' kör en viss dag varje månad
                         uppdat = uppdat.AddMonths(1)
-                        uppdat = CDate(uppdat.ToShortDateString.Substring(0, 8) & antaldagar.ToString)
+                        uppdat = CDate(uppdat.ToShortDateString.Substring(0, 8) & Math.Min(antaldagar, Date.DaysInMonth(uppdat.Year, uppdat.Month)).ToString)
                         Rs2.Fields("Datum").Value = uppdat.ToShortDateString
 
                     End If
