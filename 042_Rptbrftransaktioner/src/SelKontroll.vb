@@ -36,8 +36,8 @@ Partial Public Class SelKontroll
         Dim flagga1 As Boolean = False, flagga2 As Boolean = False
         Dim nod As DevComponents.AdvTree.Node
         myenh.GetValues(selektion, vemid, fastid, tkonto, belagd, datum, dat_f, dat_t, endast_ej_betalda, org_nr, namn, coll1, coll2, flagga1, flagga2)
-        ' Fresh collections drop the previous selection. They stay empty until a popup closes,
-        ' even when a saved selection is checked below.
+        ' Fresh collections drop the previous selection. A saved selection checked below fills
+        ' them as if its popup had closed.
         fastcoll = New cl_skapa.FastCollection
         ägcoll = New cl_skapa.ÄGCollection
         ComboTree1.Nodes.Clear()
@@ -87,6 +87,7 @@ Partial Public Class SelKontroll
                 If CType(nod.Tag, cl_skapa.Fastägare).ID = vemid Then
                     nod.Checked = True
                     ComboTree1.SelectedNode = nod
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
@@ -95,6 +96,7 @@ Partial Public Class SelKontroll
                 If CType(nod.Tag, cl_skapa.Fastighet).ID = fastid Then
                     nod.Checked = True
                     ComboTree2.SelectedNode = nod
+                    ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
                     Exit For
                 End If
             Next

@@ -56,8 +56,8 @@ Partial Public Class SelKontroll
         Dim nykontosida As Boolean 'används ej
         cl.GetValues(selektion, fastanr, namn, orgnr, obj, rep2, typ, slutdat, utsker, 0, _
         fastbet, totof, totut, valdaKonton, nykontosida)
-        ' anvcoll starts out empty. It stays empty until the popup closes, however the nodes are
-        ' checked.
+        ' anvcoll starts out empty. A saved user checked below fills it as if the popup had closed;
+        ' otherwise it stays empty until the popup closes.
         anvcoll = New cl_skapa.userColl
         ComboTree1.Nodes.Clear()
         Dim anvNode As DevComponents.AdvTree.Node
@@ -97,6 +97,7 @@ Partial Public Class SelKontroll
                 If CType(anvNode.Tag, cl_skapa.user).ID = fastanr Then
                     anvNode.Checked = True
                     ComboTree1.SelectedNode = anvNode
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
