@@ -316,8 +316,7 @@ Partial Public Class Class1
                             RS1.Fields("Skapad").Value = DateTime.Now.ToShortDateString
                             RS1.Fields("Skapadav").Value = 0
                             RS1.Update()
-                            RS1.MoveLast()
-                            bild.id = RS1.Fields("Bild-ID").Value
+                            bild.id = Me.connobj.Execute("SELECT @@IDENTITY;", RecordsAffected).Fields(0).Value
                             RS1.Close()
                         End If
                         RS.Fields("Bild-ID").Value = bild.id

@@ -314,10 +314,9 @@ Partial Public Class Class1
                             ' the current user is.
                             rs1.Fields("Skapadav").Value = 0
                             rs1.Update()
-                            rs1.MoveLast()
                             ' The new id is written back to the picture object, so a later save
                             ' links the existing Bilder row instead of inserting it again.
-                            bild.id = rs1.Fields("Bild-ID").Value
+                            bild.id = connobj.Execute("SELECT @@IDENTITY;").Fields(0).Value
                             rs1.Close()
                         End If
                         rs.Fields("Bild-ID").Value = bild.id

@@ -429,8 +429,7 @@ Partial Public Class Class1
                         ' Images stored here are recorded with Skapadav 0, whoever is logged in.
                         rs2.Fields("Skapadav").Value = 0
                         rs2.Update()
-                        rs2.MoveLast()
-                        bil.id = rs2.Fields("Bild-ID").Value
+                        bil.id = connobj.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         rs2.Close()
                         rs2 = Nothing
                     End If

@@ -383,8 +383,7 @@ Partial Public Class Class1
                             lrs.Fields("Skapad").Value = Date.Now.ToShortDateString
                             lrs.Fields("Skapadav").Value = 0
                             lrs.Update()
-                            lrs.MoveLast()
-                            bld.id = lrs.Fields("Bild-ID").Value
+                            bld.id = connobj.Execute("SELECT @@IDENTITY;").Fields(0).Value
                             lrs.Close()
                             lrs = Nothing
                         End If
