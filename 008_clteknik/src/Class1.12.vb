@@ -129,10 +129,9 @@ Partial Public Class Class1
                 End If
 
                 rs.Update()
-                ' The new row's Bes-ID is read back after Update and MoveLast, and every child
-                ' table below is keyed by it.
-                rs.MoveLast()
-                bes.id = rs.Fields("Bes-ID").Value
+                ' The new row's Bes-ID is read as the last identity added on this connection, and
+                ' every child table below is keyed by it.
+                bes.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                 rs.Close()
                 rs = Nothing
             Else
