@@ -328,25 +328,31 @@ Partial Public Class Class1
 
                             If Not RU Is Nothing Then
 
-                                recFU.AddNew()
-                                recFU.Fields("Fastighet-ID").Value = fast.ID
-                                ' Equipment under an "OK" root belongs to the property as a whole
-                                ' and is stored with Rum-ID 0.
-                                recFU.Fields("Rum-ID").Value = 0
-                                recFU.Fields("Utrustning-ID").Value = RU.utrustning.id
-                                recFU.Fields("Leverantör").Value = RU.leverantör
-                                recFU.Fields("Modell").Value = RU.modell
-                                recFU.Fields("Installerad").Value = RU.installationsdatum
-                                recFU.Fields("Notering").Value = RU.notering
-                                recFU.Fields("Garantiförfaller").Value = RU.garantiförfaller
-                                recFU.Fields("From").Value = RU.from
-                                recFU.Fields("Tom").Value = RU.tom
-                                recFU.Fields("SkapadNär").Value = RU.skapadnär
-                                recFU.Fields("SkapadAv").Value = 0
-                                If Not RU.skapadav Is Nothing Then
-                                    recFU.Fields("SkapadAv").Value = RU.skapadav.ID
-                                End If
-                                recFU.Update()
+                                ' An item that fails to save is skipped, and the remaining items are
+                                ' still written.
+                                Try
+                                    recFU.AddNew()
+                                    recFU.Fields("Fastighet-ID").Value = fast.ID
+                                    ' Equipment under an "OK" root belongs to the property as a whole
+                                    ' and is stored with Rum-ID 0.
+                                    recFU.Fields("Rum-ID").Value = 0
+                                    recFU.Fields("Utrustning-ID").Value = RU.utrustning.id
+                                    recFU.Fields("Leverantör").Value = RU.leverantör
+                                    recFU.Fields("Modell").Value = RU.modell
+                                    recFU.Fields("Installerad").Value = RU.installationsdatum
+                                    recFU.Fields("Notering").Value = RU.notering
+                                    recFU.Fields("Garantiförfaller").Value = RU.garantiförfaller
+                                    recFU.Fields("From").Value = RU.from
+                                    recFU.Fields("Tom").Value = RU.tom
+                                    recFU.Fields("SkapadNär").Value = RU.skapadnär
+                                    recFU.Fields("SkapadAv").Value = 0
+                                    If Not RU.skapadav Is Nothing Then
+                                        recFU.Fields("SkapadAv").Value = RU.skapadav.ID
+                                    End If
+                                    recFU.Update()
+                                Catch ex As Exception
+                                    If recFU.EditMode <> EditModeEnum.adEditNone Then recFU.CancelUpdate()
+                                End Try
 
 
                             End If
