@@ -779,6 +779,19 @@ Public Class ServiceAgreementReport
                                         kundrs.Close()
                                         kundrs = Nothing
                                     End If
+                                Else
+                                    fastighetsnamn = ""
+                                    Dim namncmd As New ADODB.Command
+                                    namncmd.ActiveConnection = conn
+                                    namncmd.CommandText = "SELECT Fastigheter.Fastighetsnamn FROM Fastigheter WHERE Fastigheter.[Fastighets-ID] = ?;"
+                                    namncmd.Parameters.Append(namncmd.CreateParameter("id", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, , CLng(fastid)))
+                                    kundrs = New ADODB.Recordset
+                                    kundrs.Open(namncmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                                    If kundrs.EOF = False Then
+                                        fastighetsnamn = kundrs.Fields("Fastighetsnamn").Value
+                                    End If
+                                    kundrs.Close()
+                                    kundrs = Nothing
                                 End If
                                 If finnsfastighet = True Then
                                     myrow = AOtabell.NewRow
