@@ -907,7 +907,7 @@ Public Class BudgetReport
                     Dim dd As Date = rs2.Fields("Datum").Value
                     ' -1 gives the 1st of the next month and 0 its last day. Any other number
                     ' gives that day of the next month, e.g. Dag=15 gives the 15th. A day past
-                    ' the month's end throws and ends the run with "0:".
+                    ' the month's end gives the month's last day.
                     If mm = -1 Then
                         dd = dd.AddMonths(1)
                         dd = CDate(dd.ToShortDateString.Substring(0, 8) & "01")
@@ -918,7 +918,7 @@ Public Class BudgetReport
                         rs2.Fields("Datum").Value = dd.ToShortDateString
                     Else
                         dd = dd.AddMonths(1)
-                        dd = CDate(dd.ToShortDateString.Substring(0, 8) & mm.ToString)
+                        dd = CDate(dd.ToShortDateString.Substring(0, 8) & Math.Min(mm, Date.DaysInMonth(dd.Year, dd.Month)).ToString)
                         rs2.Fields("Datum").Value = dd.ToShortDateString
                     End If
 
