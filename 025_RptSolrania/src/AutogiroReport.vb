@@ -414,8 +414,8 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                         'angiven dag, addera en månad och sätt datum till angiven dag i månaden
                         curdate = curdate.AddMonths(1)
                         ' A day that the month does not have, such as Dag=31 in a 30-day month,
-                        ' makes the conversion throw. That is returned as "0:".
-                        curdate = CType(curdate.ToShortDateString.Substring(0, 8) & x.ToString, Date)
+                        ' gives the month's last day.
+                        curdate = CType(curdate.ToShortDateString.Substring(0, 8) & Math.Min(x, Date.DaysInMonth(curdate.Year, curdate.Month)).ToString, Date)
                         rsKopia.Fields("Datum").Value = curdate.ToShortDateString
                     End If
                     rsKopia.Update()
