@@ -1022,9 +1022,8 @@ Public Class ServiceAgreementReport
                     ' Dag=-1 means the first day of the month after Datum, Dag=0 its last day, and
                     ' any other N means day N of that month. Example: a January Datum with Dag=0
                     ' gives the 28th or 29th of February from DaysInMonth. A day the month lacks,
-                    ' such as 31 for April, makes CDate throw, so the run returns "0:" and Datum
-                    ' is not saved. The step is always one month from the stored Datum, whatever
-                    ' today is.
+                    ' such as 31 for April, gives the month's last day. The step is always one
+                    ' month from the stored Datum, whatever today is.
                     Dim antadagar As Integer = CStr(paramrs.Fields("intervall").Value).Substring(4, CStr(paramrs.Fields("intervall").Value).Length - 4)
                     Dim nesta_datum As Date = paramrs.Fields("Datum").Value
                     If antadagar = -1 Then
@@ -1040,7 +1039,7 @@ Public Class ServiceAgreementReport
                     Else
                         'på givet datum nästa månad
                         nesta_datum = nesta_datum.AddMonths(1)
-                        nesta_datum = CDate(nesta_datum.ToShortDateString.Substring(0, 8) & antadagar.ToString)
+                        nesta_datum = CDate(nesta_datum.ToShortDateString.Substring(0, 8) & Math.Min(antadagar, DateTime.DaysInMonth(nesta_datum.Year, nesta_datum.Month)).ToString)
                         paramrs.Fields("Datum").Value = nesta_datum.ToShortDateString
                     End If
                     paramrs.Update()
