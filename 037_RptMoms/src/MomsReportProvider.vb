@@ -1329,9 +1329,8 @@ Public Class MomsReportProvider
                         rs2("Datum").Value = nuvarandedatum.ToShortDateString
                     Else
                         nuvarandedatum = nuvarandedatum.AddMonths(1)
-                        ' A day number beyond the length of the next month makes CDate throw,
-                        ' which the Catch returns as "0:".
-                        nuvarandedatum = CDate(nuvarandedatum.ToShortDateString.Substring(0, 8) & dagen.ToString)
+                        ' A day number beyond the length of the next month gives its last day.
+                        nuvarandedatum = CDate(nuvarandedatum.ToShortDateString.Substring(0, 8) & Math.Min(dagen, Date.DaysInMonth(nuvarandedatum.Year, nuvarandedatum.Month)).ToString)
                         rs2("Datum").Value = nuvarandedatum.ToShortDateString
                     End If
                     rs2.Update()
