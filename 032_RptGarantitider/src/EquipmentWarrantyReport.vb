@@ -454,7 +454,7 @@ Public Class EquipmentWarrantyReport
                     ' Dag=-1 moves to the first day of the next month and Dag=0 to its last day.
                     ' Any other value picks that day number in the next month. Substring(0, 8)
                     ' expects the date text to start with year and month, as in "yyyy-MM-". A day
-                    ' number the month lacks makes CDate throw, and the run is reported as "0:".
+                    ' number the month lacks gives the month's last day.
                     If dagnr = -1 Then
                         mydate = mydate.AddMonths(1)
                         mydate = CDate(mydate.ToShortDateString.Substring(0, 8) & "01")
@@ -465,7 +465,7 @@ Public Class EquipmentWarrantyReport
                         myReader2.Fields("Datum").Value = mydate.ToShortDateString
                     Else
                         mydate = mydate.AddMonths(1)
-                        mydate = CDate(mydate.ToShortDateString.Substring(0, 8) & dagnr.ToString)
+                        mydate = CDate(mydate.ToShortDateString.Substring(0, 8) & Math.Min(dagnr, DateTime.DaysInMonth(mydate.Year, mydate.Month)).ToString)
                         myReader2.Fields("Datum").Value = mydate.ToShortDateString
                     End If
                     myReader2.Update()
