@@ -219,8 +219,9 @@ Partial Public Class Class1
                     rs.AddNew()
                     rs.Fields("Åtg-ID").Value = åt.ID
                     ' ID 0 marks a picture not yet in Bilder. It is inserted and its Bild-ID read
-                    ' back after MoveLast. Setting bi.ID lets the link row below, and any later
-                    ' save of the same action, reuse the picture instead of inserting it again.
+                    ' from the new row, which stays current after Update. Setting bi.ID lets the
+                    ' link row below, and any later save of the same action, reuse the picture
+                    ' instead of inserting it again.
                     If bi.ID = 0 Then
                         sql = "SELECT * FROM Bilder;"
                         Dim rs2a As ADODB.Recordset
@@ -237,7 +238,6 @@ Partial Public Class Class1
                         End If
                         rs2a.Update()
 
-                        rs2a.MoveLast()
                         bi.ID = rs2a.Fields("Bild-ID").Value
                         rs2a.Close()
                         rs2a = Nothing

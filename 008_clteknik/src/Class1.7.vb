@@ -345,7 +345,6 @@ Partial Public Class Class1
                         rs.Fields("Skapad").Value = System.DateTime.Now.ToShortDateString
                         rs.Fields("Skapadav").Value = 0
                         rs.Update()
-                        rs.MoveLast()
                         b.id = rs.Fields("Bild-ID").Value
                         rs.Close()
                         rs = Nothing

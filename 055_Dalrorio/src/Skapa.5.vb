@@ -180,8 +180,6 @@ Partial Public Class Skapa
                                 End If
 
                                 rs2.Update()
-                                rs2.MoveLast()
-
                                 ' This Bild-ID links the picture to the action in Åtgbilder.
                                 bildid = rs2.Fields("Bild-ID").Value
                                 rs2.Close()
@@ -358,8 +356,6 @@ Partial Public Class Skapa
                             End If
 
                             rs2.Update()
-                            rs2.MoveLast()
-
                             bildid = rs2.Fields("Bild-ID").Value
                             rs2.Close()
                             rs2 = Nothing
@@ -557,8 +553,6 @@ Partial Public Class Skapa
                                 End If
 
                                 rs2.Update()
-                                rs2.MoveLast()
-
                                 bildid = rs2.Fields("Bild-ID").Value
                                 rs2.Close()
                                 rs2 = Nothing
@@ -721,8 +715,6 @@ Partial Public Class Skapa
                             End If
 
                             rs2.Update()
-                            rs2.MoveLast()
-
                             bildid = rs2.Fields("Bild-ID").Value
                             rs2.Close()
                             rs2 = Nothing

@@ -572,8 +572,6 @@ Partial Public Class frm_inställningar
                                                 rsTemp.Fields("Bild").Value = drD.Item("bildnamn")
 
                                                 rsTemp.Update()
-                                                rsTemp.MoveLast()
-
                                                 benbildid = rsTemp.Fields("Bild-ID").Value
 
                                                 rsTemp.Close()
