@@ -160,7 +160,7 @@ Partial Public Class Form1
 
                         'Här kollar vi först vilket eller vilka hyresobjekt som avtalet gäller för
 
-                        fastig = rs("Fastigheter").Value.ToString.Split(",")
+                        fastig = rs("Fastigheter").Value.ToString.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
                         fastigheten = ""
 

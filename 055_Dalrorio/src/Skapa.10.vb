@@ -143,7 +143,7 @@ Partial Public Class Skapa
             katrs = New ADODB.Recordset
             katrs.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While katrs.EOF = False
-                Dim fastar() As String = CStr(katrs.Fields("Fastigheter").Value).Split(","c)
+                Dim fastar() As String = CStr(katrs.Fields("Fastigheter").Value).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 sqlstr = "SELECT [Fastighets-ID] FROM Fastigheter WHERE [Fastighetsägare-ID] = " & fastid & ";"
                 fastrs = New ADODB.Recordset
                 fastrs.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)

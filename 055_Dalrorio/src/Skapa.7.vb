@@ -170,11 +170,11 @@ Partial Public Class Skapa
 
 
                         ' Fastigheter holds property ids separated by commas, and the For Each
-                        ' converts each element to Long. An empty field or a non-numeric entry
-                        ' fails that conversion outside the inner Try. Control then jumps to the
-                        ' section's outer Catch, and no further service contracts are exported in
-                        ' this run.
-                        uppsägningsdatum = rs.Fields("Fastigheter").Value.ToString.Split(",")
+                        ' converts each element to Long. An empty field gives no element. A
+                        ' non-numeric entry fails that conversion outside the inner Try. Control
+                        ' then jumps to the section's outer Catch, and no further service
+                        ' contracts are exported in this run.
+                        uppsägningsdatum = rs.Fields("Fastigheter").Value.ToString.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
                         fastighetsnamn = ""
 

@@ -119,7 +119,7 @@ Partial Public Class minahyresgäster
                     ' Fastigheter holds property IDs separated by commas. IDs that resolve to
                     ' Nothing are dropped, so the agreement still shows with the properties that
                     ' were found.
-                    fastar = CStr(rs.Fields("Fastigheter").Value).Split(","c)
+                    fastar = CStr(rs.Fields("Fastigheter").Value).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
                     For Each fastel As String In fastar
 
