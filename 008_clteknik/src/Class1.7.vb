@@ -294,9 +294,7 @@ Partial Public Class Class1
             rs1.Fields("LåstAv").Value = 0
             rs1.Update()
 
-            ' The new Åtg-ID is read after moving to the last row, so the row just added must be
-            ' the last one in the recordset.
-            rs1.MoveLast()
+            ' The new Åtg-ID is read from the row just added, which stays current after Update.
             newåtg = frm.åtg
             frm.åtg.id = rs1.Fields("Åtg-ID").Value
             frm.åtg.kod = newåtg.kod

@@ -352,9 +352,8 @@ Partial Public Class Class1
             rs.Fields("SenastÄndradAv").Value = 0
             If progsetting.CurrentUser IsNot Nothing Then rs.Fields("SenastÄndradAv").Value = progsetting.CurrentUser.ID
             rs.Update()
-            ' The new row's autonumber Savtal-ID is read after moving to the last record, so this
-            ' relies on the new row coming last.
-            rs.MoveLast()
+            ' The new row's autonumber Savtal-ID is read from the row itself, which stays current
+            ' after Update.
             savtalid = rs.Fields("Savtal-ID").Value
             rs.Close()
             rs = Nothing
