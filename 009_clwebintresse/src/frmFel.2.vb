@@ -324,9 +324,8 @@ Partial Public Class frmFel
             Dim st As Boolean = False
             Dim strConn As String = ""
             Dim val As hyresgäst = Nothing
-            ' Assigning the text to a Long throws for a non-numeric customer number. This happens
-            ' before the Try.
-            Dim oid As Long = TextBoxX8.Text.Trim
+            Dim oid As Long = 0
+            Long.TryParse(TextBoxX8.Text.Trim, oid)
             Dim rsFelet As Boolean = False
             Dim cmd As SqlCommand = Nothing
             Dim rdr As SqlDataReader = Nothing
