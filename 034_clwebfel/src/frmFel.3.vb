@@ -451,12 +451,12 @@ Partial Public Class frmFel
                 If Not fel.fast Is Nothing Then
                     If fel.fast.Ägare.Epost = "" Then
                         ' IndexOf keeps each owner name in the list only once.
-                        If nl2.IndexOf(fel.fast.Ägare.Namn) < 0 Then nl2 &= fel.fast.Ägare.Namn & nl
+                        If (nl & nl2).IndexOf(nl & fel.fast.Ägare.Namn & nl) < 0 Then nl2 &= fel.fast.Ägare.Namn & nl
 
                     End If
                 ElseIf Not fel.hyresobjekt Is Nothing Then
                     If fel.hyresobjekt.Fastighet.Ägare.Epost = "" Then
-                        If nl2.IndexOf(fel.hyresobjekt.Fastighet.Ägare.Namn) < 0 Then nl2 &= fel.hyresobjekt.Fastighet.Ägare.Namn & nl
+                        If (nl & nl2).IndexOf(nl & fel.hyresobjekt.Fastighet.Ägare.Namn & nl) < 0 Then nl2 &= fel.hyresobjekt.Fastighet.Ägare.Namn & nl
                     End If
                 End If
             Next
