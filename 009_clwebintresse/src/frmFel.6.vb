@@ -222,6 +222,7 @@ Partial Public Class frmFel
             rv.arvMain.Document = frm.Document
             rv.arvMain.ReportViewer.Zoom = -1
             rv.ShowDialog()
+            rv.Dispose()
             rv = Nothing
             frm = Nothing
         End If
@@ -376,6 +377,7 @@ Partial Public Class frmFel
         rv.arvMain.Document = frm.Document
         rv.arvMain.ReportViewer.Zoom = -1
         rv.ShowDialog()
+        rv.Dispose()
         rv = Nothing
         frm = Nothing
     End Sub
