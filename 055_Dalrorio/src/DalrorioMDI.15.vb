@@ -64,11 +64,10 @@ Partial Public Class DalrorioMDI
                             Rs_Global.Fields("KategoriNamn").Value = HOCK.Kategori.Namn
                             Rs_Global.Fields("Konto").Value = HOCK.Kategori.Konto
                             Rs_Global.Update()
-                            ' After Update, the generated ID is read from the last row. A later
-                            ' unit with the same category name then finds this row through the
-                            ' lookup instead of adding another.
-                            Rs_Global.MoveLast()
-                            HOCK.Kategori.KategoriID = Rs_Global.Fields("Kategori-ID").Value
+                            ' After Update, the generated ID is read as the connection's last
+                            ' identity. A later unit with the same category name then finds this
+                            ' row through the lookup instead of adding another.
+                            HOCK.Kategori.KategoriID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         End If
                         Rs_Global.Close()
                         Rs_Global = Nothing
@@ -88,8 +87,7 @@ Partial Public Class DalrorioMDI
                             Rs_Global.AddNew()
                             Rs_Global.Fields("TypNamn").Value = HOCK.Typ.Namn
                             Rs_Global.Update()
-                            Rs_Global.MoveLast()
-                            HOCK.Typ.TypID = Rs_Global.Fields("HyresobjektTyp-ID").Value
+                            HOCK.Typ.TypID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         End If
                         Rs_Global.Close()
                         Rs_Global = Nothing
@@ -120,8 +118,7 @@ Partial Public Class DalrorioMDI
                                 Rs_Global.Fields("Namn").Value = HOCK.nuvarandeavtal.Förl.Namn
                                 Rs_Global.Fields("Månader").Value = HOCK.nuvarandeavtal.Förl.Månader
                                 Rs_Global.Update()
-                                Rs_Global.MoveLast()
-                                HOCK.nuvarandeavtal.Förl.ID = Rs_Global.Fields("Förlängnings-ID").Value
+                                HOCK.nuvarandeavtal.Förl.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                             End If
                             Rs_Global.Close()
                             Rs_Global = Nothing
@@ -143,8 +140,7 @@ Partial Public Class DalrorioMDI
                                 Rs_Global.Fields("Namn").Value = HOCK.nuvarandeavtal.Upps.Namn
                                 Rs_Global.Fields("Månader").Value = HOCK.nuvarandeavtal.Upps.Månader
                                 Rs_Global.Update()
-                                Rs_Global.MoveLast()
-                                HOCK.nuvarandeavtal.Upps.ID = Rs_Global.Fields("Uppsägnings-ID").Value
+                                HOCK.nuvarandeavtal.Upps.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                             End If
                             Rs_Global.Close()
                             Rs_Global = Nothing
@@ -266,10 +262,9 @@ Partial Public Class DalrorioMDI
                                 Rs_Global.Fields("Nytt-ID").Value = 0
                                 Rs_Global.Fields("Textpåavi").Value = ARARA.avitext
                                 Rs_Global.Update()
-                                ' The generated Avtalsrad-ID is read from the last row after
-                                ' Update and stored back on ARARA.
-                                Rs_Global.MoveLast()
-                                ARARA.ID = Rs_Global.Fields("Avtalsrad-ID").Value
+                                ' The generated Avtalsrad-ID is read as the connection's last
+                                ' identity after Update and stored back on ARARA.
+                                ARARA.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 Rs_Global.Close()
                                 Rs_Global = Nothing
                             Next
@@ -304,8 +299,7 @@ Partial Public Class DalrorioMDI
                                     rs_global2.Fields("Namn").Value = TILLLL.Kod.Namn
                                     rs_global2.Fields("Konto").Value = TILLLL.Kod.konto
                                     rs_global2.Update()
-                                    rs_global2.MoveLast()
-                                    TILLLL.Kod.KodID = rs_global2.Fields("Kod-ID").Value
+                                    TILLLL.Kod.KodID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 End If
                                 ' Rs_Global2 is closed before the pending Tillägg row is filled in
                                 ' and updated.
@@ -327,10 +321,9 @@ Partial Public Class DalrorioMDI
                                 Rs_Global.Fields("årmånad").Value = TILLLL.årmånad
                                 Rs_Global.Fields("period").Value = 12
                                 Rs_Global.Update()
-                                Rs_Global.MoveLast()
-                                ' The generated Tilläggs-ID is read from the last row after
-                                ' Update.
-                                TILLLL.TillID = Rs_Global.Fields("Tilläggs-ID").Value
+                                ' The generated Tilläggs-ID is read as the connection's last
+                                ' identity after Update.
+                                TILLLL.TillID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 Rs_Global.Close()
                                 Rs_Global = Nothing
                             Next
@@ -357,8 +350,7 @@ Partial Public Class DalrorioMDI
                                     Rs_Global.Fields("Namn").Value = AVTAL.Förl.Namn
                                     Rs_Global.Fields("Månader").Value = AVTAL.Förl.Månader
                                     Rs_Global.Update()
-                                    Rs_Global.MoveLast()
-                                    AVTAL.Förl.ID = Rs_Global.Fields("Förlängnings-ID").Value
+                                    AVTAL.Förl.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 End If
                                 Rs_Global.Close()
                                 Rs_Global = Nothing
@@ -378,8 +370,7 @@ Partial Public Class DalrorioMDI
                                     Rs_Global.Fields("Namn").Value = AVTAL.Upps.Namn
                                     Rs_Global.Fields("Månader").Value = AVTAL.Upps.Månader
                                     Rs_Global.Update()
-                                    Rs_Global.MoveLast()
-                                    AVTAL.Upps.ID = Rs_Global.Fields("Uppsägnings-ID").Value
+                                    AVTAL.Upps.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 End If
                                 Rs_Global.Close()
                                 Rs_Global = Nothing
@@ -488,8 +479,7 @@ Partial Public Class DalrorioMDI
                                     Rs_Global.Fields("Nytt-ID").Value = 0
                                     Rs_Global.Fields("Textpåavi").Value = ARARA.avitext
                                     Rs_Global.Update()
-                                    Rs_Global.MoveLast()
-                                    ARARA.ID = Rs_Global.Fields("Avtalsrad-ID").Value
+                                    ARARA.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                     Rs_Global.Close()
                                     Rs_Global = Nothing
                                 Next
@@ -518,8 +508,7 @@ Partial Public Class DalrorioMDI
                                         rs_global2.Fields("Namn").Value = TILLLL.Kod.Namn
                                         rs_global2.Fields("Konto").Value = TILLLL.Kod.konto
                                         rs_global2.Update()
-                                        rs_global2.MoveLast()
-                                        TILLLL.Kod.KodID = rs_global2.Fields("Kod-ID").Value
+                                        TILLLL.Kod.KodID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                     End If
                                     rs_global2.Close()
                                     rs_global2 = Nothing
@@ -537,8 +526,7 @@ Partial Public Class DalrorioMDI
                                     Rs_Global.Fields("årmånad").Value = TILLLL.årmånad
                                     Rs_Global.Fields("period").Value = 12
                                     Rs_Global.Update()
-                                    Rs_Global.MoveLast()
-                                    TILLLL.TillID = Rs_Global.Fields("Tilläggs-ID").Value
+                                    TILLLL.TillID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                                     Rs_Global.Close()
                                     Rs_Global = Nothing
                                 Next

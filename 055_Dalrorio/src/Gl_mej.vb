@@ -343,11 +343,10 @@ Partial Public Class frmGlömej
                                         rs2.Fields("Journal").Value = 0
                                         rs2.Fields("Journalfil").Value = ""
                                         rs2.Update()
-                                        ' The new Deprad-ID is read from the last record after
-                                        ' Update. It is kept in dprl so the stamping step can find
-                                        ' the row.
-                                        rs2.MoveLast()
-                                        deprid = rs2.Fields("Deprad-ID").Value
+                                        ' The new Deprad-ID is read as the connection's last
+                                        ' identity after Update. It is kept in dprl so the stamping
+                                        ' step can find the row.
+                                        deprid = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                                         dprl.Add(deprid)
                                         rs2.Close()
                                         rs2 = Nothing

@@ -85,12 +85,10 @@ Partial Public Class LäsDatabas
                     rs.Fields("Namn").Value = u.Namn
                     rs.Fields("Månader").Value = u.Månader
                     rs.Update()
-                    ' The new identity value is read after MoveLast. This relies on the row just
-                    ' added being the last one in the unfiltered recordset.
-                    rs.MoveLast()
+                    ' The new row's ID is read as the connection's last identity.
                     ' The period ID is kept on the object. Contracts still look their period up
                     ' again by name further down.
-                    u.ID = rs.Fields("Uppsägnings-ID").Value
+                    u.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                     rs.Close()
                 End If
             Next
@@ -108,8 +106,7 @@ Partial Public Class LäsDatabas
                     rs.Fields("Namn").Value = ut.Namn
                     rs.Fields("Månader").Value = ut.Månader
                     rs.Update()
-                    rs.MoveLast()
-                    ut.ID = rs.Fields("Förlängnings-ID").Value
+                    ut.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                     rs.Close()
                 End If
             Next
@@ -182,15 +179,14 @@ Partial Public Class LäsDatabas
                     rs.Fields("Telefax").Value = hg.fax
                     rs.Fields("Anteckningar").Value = hg.anteckning
                     rs.Update()
-                    ' After MoveLast the row's Hyresgäst-ID is read below as the direct-debit
-                    ' tenant.
-                    rs.MoveLast()
+                    ' The new row's Hyresgäst-ID, the connection's last identity, is read below as
+                    ' the direct-debit tenant.
                     If hg.autogiro IsNot Nothing Then
                         sql = "SELECT * FROM Autogiro;"
                         rs2 = New ADODB.Recordset
                         rs2.Open(sql, cn, 2, 3)
                         rs2.AddNew()
-                        rs2.Fields("Hyresgäst-ID").Value = rs.Fields("Hyresgäst-ID").Value
+                        rs2.Fields("Hyresgäst-ID").Value = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         ' A clearing number longer than 4 digits carries the start of the account
                         ' number. The first 4 digits stay as clearing and the rest is put in front
                         ' of the account. Example: clearing "83271234" with account "567" becomes
@@ -367,8 +363,7 @@ Partial Public Class LäsDatabas
                             rs2.Fields("Ort").Value = adr.Ort
                             rs2.Fields("Kommun").Value = adr.Kommun
                             rs2.Update()
-                            rs2.MoveLast()
-                            adr.AdressID = rs2.Fields("Adress-ID").Value
+                            adr.AdressID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         End If
                     Next
                     rs2.Close()
@@ -432,8 +427,7 @@ Partial Public Class LäsDatabas
                         rs2.AddNew()
                         rs2.Fields("TypNamn").Value = obj.Typ.Namn
                         rs2.Update()
-                        rs2.MoveLast()
-                        obj.Typ.TypID = rs2.Fields("HyresobjektTyp-ID").Value
+                        obj.Typ.TypID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         rs.Fields("HyresobjektTyp-ID").Value = obj.Typ.TypID
                         rs2.Close()
                     End If
@@ -452,7 +446,6 @@ Partial Public Class LäsDatabas
                         Next
                     End If
                     rs.Update()
-                    rs.MoveLast()
                     If obj.Kategori.brf = True Then
                         indexstr = obj.andelstal
                         indexstr = indexstr.Replace(",", ".")
@@ -460,7 +453,7 @@ Partial Public Class LäsDatabas
                     End If
                     ' Contracts use HyresobjektID to link to this unit, so it must be set before
                     ' the contract step.
-                    obj.HyresobjektID = rs.Fields("Hyresobjekt-ID").Value
+                    obj.HyresobjektID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                 Else
                     obj.HyresobjektID = rs.Fields("Hyresobjekt-ID").Value
                 End If
@@ -554,10 +547,9 @@ Partial Public Class LäsDatabas
                     rs.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
                     rs.Fields("Aviadress").Value = avt.Aviadress
                     rs.Update()
-                    rs.MoveLast()
                     ' avt.ID now holds the new database ID, and every child row below links to it.
-                    objID = rs.Fields("Avtals-ID").Value
-                    avt.ID = rs.Fields("Avtals-ID").Value
+                    objID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
+                    avt.ID = objID
                     sql = "SELECT * FROM Avtalsrader;"
                     rs2 = New ADODB.Recordset
                     rs2.Open(sql, cn, 2, 3)
@@ -740,8 +732,7 @@ Partial Public Class LäsDatabas
                             rs2.Fields("Ort").Value = avt.borgen.borgensman1.Adress.Ort
                             rs2.Fields("Telefon").Value = avt.borgen.borgensman1.Hemtelefon
                             rs2.Update()
-                            rs2.MoveLast()
-                            bm1ID = rs2.Fields("Borgensman-ID").Value
+                            bm1ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         End If
                         If avt.borgen.borgensman2 IsNot Nothing Then
                             rs2.AddNew()
@@ -752,8 +743,7 @@ Partial Public Class LäsDatabas
                             rs2.Fields("Ort").Value = avt.borgen.borgensman2.Adress.Ort
                             rs2.Fields("Telefon").Value = avt.borgen.borgensman2.Hemtelefon
                             rs2.Update()
-                            rs2.MoveLast()
-                            bm2ID = rs2.Fields("Borgensman-ID").Value
+                            bm2ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                         End If
                         rs2.Close()
                         rs2 = Nothing

@@ -146,20 +146,20 @@ Partial Public Class Skapa
         If progsetting.CurrentUser IsNot Nothing Then
             rs.Fields("Skapadav").Value = progsetting.CurrentUser.ID
         End If
-        ' After Update the row holds its assigned Hyresgäst-ID. MoveLast keeps it current so the
-        ' log, the tenant object and the address link below can read that ID.
+        ' After Update the new row stays current for the tenant object and the address link
+        ' below; its Hyresgäst-ID is the connection's last identity, read before the log adds a row.
         rs.Update()
-        rs.MoveLast()
+        Dim hgid As Long = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
 
         If progsetting.loggfunktion = True Then
             Dim auto As New cl_skapa.Class1
             auto.Conn = conn
-            auto.AddLogg("Skapade Hyresgäst", "Hyresgäst", rs.Fields("Hyresgäst-ID").Value, "Skapade hyresgäst", progsetting.CurrentUser, "", HG_Namn.Text)
+            auto.AddLogg("Skapade Hyresgäst", "Hyresgäst", hgid, "Skapade hyresgäst", progsetting.CurrentUser, "", HG_Namn.Text)
         End If
         ' The tenant object is filled from the saved field values rather than the controls, so it
         ' matches the stored row.
         con = New cl_skapa.hyresgäst(rs.Fields("Namn").Value)
-        con.HyresgästID = rs.Fields("Hyresgäst-ID").Value
+        con.HyresgästID = hgid
         con.Personnummer = rs.Fields("Personnummer").Value
         con.hgportal_kod = portalkod
         con.attention = rs.Fields("Attention").Value
@@ -265,8 +265,7 @@ Partial Public Class Skapa
             rs2.Fields("Postnr").Value = hgadress.Postnr
             rs2.Fields("Ort").Value = hgadress.Ort
             rs2.Update()
-            rs2.MoveLast()
-            hgadress.AdressID = rs2.Fields("Adress-ID").Value
+            hgadress.AdressID = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
             con.Adress = hgadress
             ' The tenant recordset must still be open here to write Adress-ID back. That is why it
             ' is closed only after this block.

@@ -313,10 +313,9 @@ Partial Public Class Skapa
                     rs.Fields("Låstav").Value = 0
                     rs.Update()
                     ' The new row's Löpnr is copied from its generated Fel-ID, so the row is saved
-                    ' once to get the ID, reached again with MoveLast and saved a second time. The
-                    ' copy relies on the new row being the last record in the recordset.
-                    rs.MoveLast()
-                    rs.Fields("Löpnr").Value = rs.Fields("Fel-ID").Value
+                    ' once to get the ID, read as the connection's last identity, and saved a
+                    ' second time while it stays current.
+                    rs.Fields("Löpnr").Value = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                     rs.Update()
                 Next
                 rs.Close()

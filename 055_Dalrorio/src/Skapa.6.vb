@@ -205,11 +205,9 @@ Partial Public Class Skapa
                     adotemp1.Fields("betalamedefaktura").Value = True
                 End If
             End If
-            ' The new Avtals-ID is read back after MoveLast, which relies on the added row being
-            ' the last one in this recordset.
+            ' The new Avtals-ID is read back as the connection's last identity.
             adotemp1.Update()
-            adotemp1.MoveLast()
-            aktavtalid = adotemp1.Fields("Avtals-ID").Value
+            aktavtalid = tmpconn.Execute("SELECT @@IDENTITY").Fields(0).Value
             adotemp1.Close()
             adotemp1 = Nothing
             ' From here on the guard at the top treats this contract as saved.

@@ -54,11 +54,9 @@ Partial Public Class frmÄndrahyra
                             rst2.Fields("Momssats").Value = rst.Fields("Momssats").Value
                             rst2.Fields("Textpåavi").Value = rst.Fields("Textpåavi").Value
                             rst2.Update()
-                            ' Nytt-ID on the old row takes the Avtalsrad-ID read after MoveLast,
-                            ' linking the closed row to the row that continues it.
-                            rst2.MoveLast()
-
-                            rst.Fields("Nytt-ID").Value = rst2.Fields("Avtalsrad-ID").Value
+                            ' Nytt-ID on the old row takes the new Avtalsrad-ID, the connection's last
+                            ' identity, linking the closed row to the row that continues it.
+                            rst.Fields("Nytt-ID").Value = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
 
                             ' The old row now ends the day before the new amount starts, so a
                             ' change starting on the 1st closes the old row on the last day of the

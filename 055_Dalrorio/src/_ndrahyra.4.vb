@@ -94,11 +94,9 @@ Partial Public Class frmÄndrahyra
 
                                 Avtalsrader_del2.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
                                 Avtalsrader_del2.Update()
-                                ' Reading the new row's ID this way relies on the added row being
-                                ' last in this recordset.
-                                Avtalsrader_del2.MoveLast()
-                                ' Nytt-ID links the shortened row to the row that continues it.
-                                Avtalsrader.Fields("Nytt-ID").Value = Avtalsrader_del2.Fields("Avtalsrad-ID").Value
+                                ' Nytt-ID links the shortened row to the row that continues it, whose ID is
+                                ' the connection's last identity.
+                                Avtalsrader.Fields("Nytt-ID").Value = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                                 ' The old row ends the day before the change date, so the two rows
                                 ' never overlap. A change on the 1st ends the old row on the last
                                 ' day of the previous month.

@@ -329,12 +329,11 @@ Partial Public Class frmBetalningar
                             myrs.Fields("Journal").Value = 0
                             myrs.Fields("Journalfil").Value = ""
 
-                            ' The new row's Deprad-ID is read after MoveLast. The value is kept in
-                            ' depid so that the journal stamp at the end can find this exact row
-                            ' again.
+                            ' The new row's Deprad-ID is read as the connection's last identity. The
+                            ' value is kept in depid so that the journal stamp at the end can find
+                            ' this exact row again.
                             myrs.Update()
-                            myrs.MoveLast()
-                            depid = myrs.Fields("Deprad-ID").Value
+                            depid = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                             myrs.Close()
                             myrs = Nothing
 

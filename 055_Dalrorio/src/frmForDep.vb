@@ -427,10 +427,9 @@ Public Class frmForDep
                             rs.Fields("Journalfil").Value = ""
                             rs.Update()
 
-                            ' The ID of the row just added is read from the last record and
-                            ' collected for the journal marking below.
-                            rs.MoveLast()
-                            depradid = rs.Fields("Deprad-ID").Value
+                            ' The ID of the row just added is read as the connection's last identity
+                            ' and collected for the journal marking below.
+                            depradid = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                             'Lägger till i depositionsjournal.
                             Dim depjournalarray As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
                             depjournalarray.Add(depradid)

@@ -37,8 +37,7 @@ Partial Public Class frm_inställningar
         rst.Fields("Meddelandefrån").Value = objAdr.Meddelandefrån
         rst.Fields("utloggningstid").Value = objAdr.utloggningstid
         rst.Update()
-        rst.MoveLast()
-        objAdr.ID = rst.Fields("Användar-ID").Value
+        objAdr.ID = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
         rst.Close()
         rst = Nothing
 

@@ -508,14 +508,12 @@ Partial Public Class frm_minaobjekt
                                                     End If
                                                     rs2.Fields("SenastÄndradNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
                                                     rs2.Update()
-                                                    ' The ID of the new row is read from the last record
-                                                    ' after the update.
-                                                    rs2.MoveLast()
-
+                                                    ' The ID of the new row is read as the connection's last
+                                                    ' identity after the update.
                                                     ' This links the old row to its follow-up. It is the
                                                     ' link that the Nytt-ID check above finds on a later
                                                     ' attempt.
-                                                    rs.Fields("Nytt-ID").Value = rs2.Fields("Avtalsrad-ID").Value
+                                                    rs.Fields("Nytt-ID").Value = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                                                     ' This one Update also saves the shortened Tomdatum
                                                     ' and the change stamps set on the old row earlier.
                                                     rs.Update()

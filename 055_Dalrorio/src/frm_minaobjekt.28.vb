@@ -215,8 +215,7 @@ Partial Public Class frm_minaobjekt
         rs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString
         rs.Fields("SkapadAv").Value = If(progsetting.CurrentUser Is Nothing, 0, progsetting.CurrentUser.ID)
         rs.Update()
-        rs.MoveLast()
-        t.TillID = rs.Fields("Tilläggs-ID").Value
+        t.TillID = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
         rs.Close()
         If avt.Tillägg Is Nothing Then avt.Tillägg = New TilläggCollection
         avt.Tillägg.Add(t)

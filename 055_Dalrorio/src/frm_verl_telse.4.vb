@@ -190,10 +190,8 @@ Partial Public Class frmÖverlåtelse
                 recset.Fields("SenastÄndradAv").Value = 0
                 If Not progsetting.CurrentUser Is Nothing Then recset.Fields("SenastÄndradAv").Value = progsetting.CurrentUser.ID
                 recset.Update()
-                ' The new Avtals-ID is read from the last row of the unsorted recordset, taken to
-                ' be the row just added.
-                recset.MoveLast()
-                nyttavtalsid = recset.Fields("Avtals-ID").Value
+                ' The new Avtals-ID is read as the connection's last identity.
+                nyttavtalsid = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
                 recset.Close()
                 recset = Nothing
 

@@ -359,10 +359,9 @@ Partial Public Class minahyresgäster
                         If progsetting.CurrentUser IsNot Nothing Then tillägg.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
 
                         tillägg.Update()
-                        tillägg.MoveLast()
-                        ' Tilläggs-ID is read back after Update so the object added to
-                        ' avtal.Tillägg carries the stored row's id.
-                        avtaltillägg.TillID = tillägg.Fields("Tilläggs-ID").Value
+                        ' Tilläggs-ID is read back after Update, as the connection's last identity, so
+                        ' the object added to avtal.Tillägg carries the stored row's id.
+                        avtaltillägg.TillID = connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                         tillägg.Close()
                         tillägg = Nothing
                         avtal.Tillägg.Add(avtaltillägg)

@@ -410,10 +410,9 @@ Partial Public Class minahyresgäster
                         rs.Fields("Fastighetsägare-ID").Value = curräg.ID
                         rs.Fields("kst").Value = kontot.kst
                         rs.Update()
-                        ' The new konto-ID is read from the row reached by MoveLast after the
+                        ' The new konto-ID is read as the connection's last identity after the
                         ' Update.
-                        rs.MoveLast()
-                        kontot.id = rs.Fields("konto-ID").Value
+                        kontot.id = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                         rs.Close()
                         'Läs fastighetsägarens kontoplan
                         curräg.kontoplan = curräg.kontoplan.Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
@@ -437,8 +436,7 @@ Partial Public Class minahyresgäster
                         rs.Fields("Fastighetsägare-ID").Value = 0
                         rs.Fields("kst").Value = kontot.kst
                         rs.Update()
-                        rs.MoveLast()
-                        kontot.id = rs.Fields("konto-ID").Value
+                        kontot.id = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                         rs.Close()
                         'Läs om kontoplanen
                         DalrorioMDI.LäsKontoplan()
@@ -547,10 +545,10 @@ Partial Public Class minahyresgäster
                         rs.Fields("SkapadAv").Value = DalrorioMDI.progsetting.CurrentUser.ID
                     End If
                     rs.Update()
-                    ' The row's Tilläggs-ID is read back after MoveLast. It is copied to the
-                    ' in-memory fee before that fee joins avt.Tillägg, so both carry the same ID.
-                    rs.MoveLast()
-                    aviavgift.TillID = rs.Fields("Tilläggs-ID").Value
+                    ' The row's Tilläggs-ID is read back as the connection's last identity. It is
+                    ' copied to the in-memory fee before that fee joins avt.Tillägg, so both carry
+                    ' the same ID.
+                    aviavgift.TillID = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                     rs.Close()
                     rs = Nothing
                     avt.Tillägg.Add(aviavgift)
