@@ -671,8 +671,7 @@ Partial Public Class NoticeService
                                 rs.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
                             End If
                             rs.Update()
-                            rs.MoveLast()
-                            tilll.TillID = rs.Fields("Tilläggs-ID").Value
+                            tilll.TillID = DbConnection.Execute("SELECT @@IDENTITY").Fields(0).Value
                             rs.Close()
                             rs = Nothing
                         End If

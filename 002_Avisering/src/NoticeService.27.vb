@@ -137,10 +137,9 @@ Partial Public Class NoticeService
 					rs("batch").Value = batchnr
 					rs("depositionsavi").Value = tmpavi.depositionsavi
 					rs.Update()
-					' The generated Avi-ID is read from the last record. The co-notice link, the
-					' AJ1 row and the rounding queries all depend on it.
-					rs.MoveLast()
-					tmpavi.id = rs("Avi-ID").Value
+					' The generated Avi-ID is read as the connection's last identity. The co-notice
+					' link, the AJ1 row and the rounding queries all depend on it.
+					tmpavi.id = myconn.Execute("SELECT @@IDENTITY").Fields(0).Value
 
 					If progsetting.loggfunktion = True Then
 						_cl_skapa.Conn = myconn
@@ -847,8 +846,7 @@ Partial Public Class NoticeService
 					rs("depositionsavi").Value = tmpavi.depositionsavi
 					rs("batch").Value = batchnr
 					rs.Update()
-					rs.MoveLast()
-					tmpavi.id = rs("Avi-ID").Value
+					tmpavi.id = myconn.Execute("SELECT @@IDENTITY").Fields(0).Value
 
 					If progsetting.loggfunktion = True Then
 						_cl_skapa.Conn = myconn

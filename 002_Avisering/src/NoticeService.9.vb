@@ -425,11 +425,9 @@ Partial Public Class NoticeService
                             rstaviupdate.Fields("Journal").Value = 0
                             rstaviupdate.Fields("Journalfil").Value = ""
                             rstaviupdate.Update()
-                            ' After Update the new row's Deprad-ID is read from the last row of
-                            ' the recordset.
-                            rstaviupdate.MoveLast()
-
-                            depraddid = rstaviupdate.Fields("Deprad-ID").Value
+                            ' After Update the new row's Deprad-ID is read as the connection's last
+                            ' identity.
+                            depraddid = DbConnection.Execute("SELECT @@IDENTITY").Fields(0).Value
                             rstaviupdate.Close()
 
                             rstaviupdate = Nothing 'aviuppdatering
