@@ -80,8 +80,7 @@ Public Class fel
             End If
             rs.Update()
             If felid = 0 Then
-                rs.MoveLast()
-                felid = rs.Fields("Fel-ID").Value
+                felid = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
                 If löpnr = 0 Then löpnr = felid
                 rs.Fields("Löpnr").Value = löpnr
                 rs.Update()

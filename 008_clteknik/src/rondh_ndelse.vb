@@ -41,8 +41,7 @@ Public Class rondhändelse
             rs.Fields("utförd").Value = utförd
             rs.Update()
             If id = 0 Then
-                rs.MoveLast()
-                id = rs.Fields("Rondhändelse-ID").Value
+                id = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
             End If
             rs.Close()
             Return True
