@@ -170,9 +170,9 @@ Public Class pantbrev
                 myrs.Fields("SkapadNär").Value = Now.Date.ToShortDateString & " " & Now.ToShortTimeString.ToString
                 myrs.Fields("SkapadAv").Value = Me.skapadav
                 myrs.Update()
-                ' Reads back the new Pantbrev-ID so the document rows below can link to it.
-                myrs.MoveLast()
-                Me.id = myrs.Fields("Pantbrev-ID").Value
+                ' Reads back the new Pantbrev-ID, the connection's last identity, so the document
+                ' rows below can link to it.
+                Me.id = conn.Execute("SELECT @@IDENTITY").Fields(0).Value
                 Finally
                     If myrs.EditMode <> ADODB.EditModeEnum.adEditNone Then myrs.CancelUpdate()
                     myrs.Close()
