@@ -130,9 +130,9 @@ Partial Public Class Skapa
                             rs.Fields("Resekostnad").Value = 0
 
                             rs.Update()
-                            ' The new row's generated Åtg-ID is read after MoveLast. It is used to
-                            ' link the pictures and is written back to Mobilinfo_Åtgärder.
-                            rs.MoveLast()
+                            ' The new row's generated Åtg-ID is read from the row itself, which stays
+                            ' current after Update. It is used to link the pictures and is written back
+                            ' to Mobilinfo_Åtgärder.
 
                             åtgid = rs.Fields("Åtg-ID").Value
                             rs.Close()
@@ -494,7 +494,6 @@ Partial Public Class Skapa
 
 
                             rs.Update()
-                            rs.MoveLast()
 
                             ' The new row's generated Fel-ID is used for Löpnr, the picture links
                             ' and the Mobilinfo write-back.
