@@ -91,7 +91,7 @@ Public Class ApplicantReport
                         ' makes dec(1) throw and ends the whole export in the outer catch.
                         onskemal = CStr(rs.Fields("webönskemål").Value).Split(";")
                         For Each onsk As String In onskemal
-                            dec = onsk.Split(":")
+                            dec = onsk.Split(New Char() {":"c}, 2)
                             ' "KÖ" and "OMRÅDE" both feed ko, so either key is matched against the
                             ' selected areas.
                             If dec(0).ToUpper = "KÖ" Then
@@ -196,7 +196,7 @@ Public Class ApplicantReport
                                 colnr += 1
                             End If
                             For Each onsk As String In onskemal
-                                dec = onsk.Split(":")
+                                dec = onsk.Split(New Char() {":"c}, 2)
                                 wsk.Cells(radnr, colnr) = dec(1)
                                 colnr += 1
                             Next
