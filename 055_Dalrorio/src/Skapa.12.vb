@@ -78,9 +78,9 @@ Partial Public Class Skapa
                     If item IsNot Nothing Then
                         passar = True
                         For Each intressefält In lista
-                            ' Each wish is a "label:value" pair, and only the first two parts are
-                            ' used, so a value that itself contains ":" is cut off.
-                            temp = intressefält.label.Split(":"c)
+                            ' Each wish is a "label:value" pair, split at its first ":" only, so a
+                            ' value that itself contains ":" is kept whole.
+                            temp = intressefält.label.Split(New Char() {":"c}, 2)
                             If temp(0) = "Önskemål" Then
                                 Dim kat1 As Kategori = DalrorioMDI.Database_kategorier.GetObjektFromNamn(temp(1))
                                 ' A category name that is not found leaves this wish unchecked
@@ -456,7 +456,7 @@ Partial Public Class Skapa
                         If sökande2.webönskemål <> "" Then
                             intressestr = sökande2.webönskemål.Split(";"c)
                             For Each str2 As String In intressestr
-                                str = str2.Split(":"c)
+                                str = str2.Split(New Char() {":"c}, 2)
                                 fælt = 0
                                 hittat = False
                                 ' fælt ends as the index of the column whose header equals the
