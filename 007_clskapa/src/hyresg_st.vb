@@ -342,14 +342,6 @@ Public Class hyresgäst
         End Try
     End Sub
 
-    Private Sub StängRecordset(ByVal rs As ADODB.Recordset)
-        If rs Is Nothing Then Return
-        If CInt(rs.State) = CInt(ADODB.ObjectStateEnum.adStateOpen) Then
-            If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-            rs.Close()
-        End If
-    End Sub
-
     Public Sub Unlock(ByVal conn As ADODB.Connection)
         Dim sSQL As String = ""
         Try

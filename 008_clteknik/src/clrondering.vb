@@ -170,15 +170,6 @@ Public Class rondering
 			Delete = False
 		End Try
 	End Function
-	Private Shared Sub StängRecordset(ByVal r As ADODB.Recordset)
-		Try
-			If Not r Is Nothing AndAlso r.State <> ObjectStateEnum.adStateClosed Then
-				If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
-				r.Close()
-			End If
-		Catch
-		End Try
-	End Sub
 End Class
 Public Class ronderingcollection
 	Inherits System.Collections.CollectionBase

@@ -304,7 +304,7 @@ Public Class nyckel
             End If
             Return True
         Catch ex As Exception
-            CloseRs(rsnyckel)
+            StängRecordset(rsnyckel)
             Return False
         End Try
     End Function
@@ -327,21 +327,11 @@ Public Class nyckel
             rssfiltyp = Nothing
             Return True
         Catch ex As Exception
-            CloseRs(rssfiltyp)
+            StängRecordset(rssfiltyp)
             Return False
         End Try
 
     End Function
-
-    Private Shared Sub CloseRs(ByVal rs As ADODB.Recordset)
-        Try
-            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-            End If
-        Catch
-        End Try
-    End Sub
 End Class
 ''' <summary>
 ''' Typed list of nyckel over CollectionBase.

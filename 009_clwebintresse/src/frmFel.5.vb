@@ -437,7 +437,7 @@ Partial Public Class frmFel
 
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
-                            StängÖppenRecordset(allarecords)
+                            cl_skapa.StängRecordset(allarecords)
                             Continue For
                         End Try
                         ' The main applicant owns the row and the co-applicant goes in
@@ -590,7 +590,7 @@ Partial Public Class frmFel
                                 ' Errors while saving a main applicant are shown here, and a
                                 ' recordset left open is closed.
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
-                                StängÖppenRecordset(allarecords)
+                                cl_skapa.StängRecordset(allarecords)
                             End Try
                         ElseIf intresse.hgid2 > 0 Then
                             Try
@@ -681,7 +681,7 @@ Partial Public Class frmFel
                                 UtförSQLUttryck(sqlstr, sqlconn)
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Spara sökande")
-                                StängÖppenRecordset(allarecords)
+                                cl_skapa.StängRecordset(allarecords)
                             End Try
                         End If
                     Next
@@ -715,15 +715,6 @@ Partial Public Class frmFel
             Else
             End If
         End If
-    End Sub
-
-    Private Sub StängÖppenRecordset(ByRef rs As Recordset)
-        If rs Is Nothing Then Exit Sub
-        If (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then
-            If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
-            rs.Close()
-        End If
-        rs = Nothing
     End Sub
 
 End Class

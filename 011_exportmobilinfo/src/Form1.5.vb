@@ -17,13 +17,6 @@ Partial Public Class Form1
         Return Replace("" & värde, "'", "''")
     End Function
 
-    Private Shared Sub StängRecordset(ByVal rs As ADODB.Recordset)
-        Try
-            If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
-        Catch
-        End Try
-    End Sub
-
     Private Function AddFastInfo(ByVal ökundid As Long, ByVal kundid As Long, ByVal fastid As Long) As Boolean
         Dim str As String = ""
         ' Rad runs on across every heading, so the order of the sections below fixes the row
@@ -202,12 +195,12 @@ Partial Public Class Form1
             Return True
 
         Catch ex As Exception
-            StängRecordset(adr)
-            StängRecordset(fast)
-            StängRecordset(ytor)
-            StängRecordset(ytoravtal)
-            StängRecordset(fler)
-            StängRecordset(avtal)
+            cl_skapa.StängRecordset(adr)
+            cl_skapa.StängRecordset(fast)
+            cl_skapa.StängRecordset(ytor)
+            cl_skapa.StängRecordset(ytoravtal)
+            cl_skapa.StängRecordset(fler)
+            cl_skapa.StängRecordset(avtal)
             logg.Add("Export fastighet: ID=" & fastid & ex.Message.ToString)
             Return False
         End Try

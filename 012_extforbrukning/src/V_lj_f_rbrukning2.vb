@@ -298,8 +298,8 @@ Partial Public Class frmÖverlåtelse
                         lvi.SubItems.Add("NEJ")
                         lvi.SubItems.Add(ex.Message)
                         fel += 1
-                        StängRecordset(rs3)
-                        StängRecordset(rs2)
+                        cl_skapa.StängRecordset(rs3)
+                        cl_skapa.StängRecordset(rs2)
                         conn.RollbackTrans()
                     End Try
                 End If
@@ -326,17 +326,5 @@ Partial Public Class frmÖverlåtelse
             Button_Tillbaka.Enabled = False
             Button_Nästa.Enabled = False
         End If
-    End Sub
-
-    Private Sub StängRecordset(ByRef rs As ADODB.Recordset)
-        If rs Is Nothing Then Return
-        Try
-            If rs.State = ObjectStateEnum.adStateOpen Then
-                If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-            End If
-        Catch
-        End Try
-        rs = Nothing
     End Sub
 End Class

@@ -609,13 +609,6 @@ Public Class MomsReportProvider
 
         Return rap
     End Function
-    Private Sub StängRecordset(ByVal post As ADODB.Recordset)
-        If post Is Nothing = False Then
-            If (post.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
-                post.Close()
-            End If
-        End If
-    End Sub
     Public Property Conn() As ADODB.Connection Implements Rapporter.RapportData.IRapportData.Conn
         Get
             Return connobj
