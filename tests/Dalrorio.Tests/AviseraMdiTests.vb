@@ -341,6 +341,35 @@ Public Class AviseraMdiTests
         Assert.Equal({"Anna Ordförande"}, mottagare.ToArray())
         Assert.True(File.Exists(Path.Combine(mapp, "Dokument", "Brev.doc")))
     End Sub
+    ' Register > Fastighetsägare, a BRF owner, Ändra, Yttre fond: the Summa row under the fund's entries is no entry,
+    ' so choosing it leaves Ändra off and a click on it does nothing.
+    <Fact>
+    Public Sub Brf_yttre_fondens_summarad_ändras_inte()
+        Starta(brf:=True)
+        Dim ändra As Boolean = True
+        Dim klar As Boolean = False
+        Using svar As New StartDialogsvar(Function(reg As Form)
+                                              If Not TypeOf reg Is minahyresgäster Then Return False
+                                              CType(StartHelper.Medlem(reg, "ListView1"), ListView).Items(0).Selected = True
+                                              Modal(Of cl_skapa.frmBRF)(Sub() Knapp(reg, "Button3").PerformClick(),
+                                                                        Sub(brf)
+                                                                            Dim flikar As TabControl = CType(StartHelper.Medlem(brf, "TabControl1"), TabControl)
+                                                                            flikar.SelectedTab = flikar.TabPages.Cast(Of TabPage).First(Function(t) t.Text = "Yttre fond")
+                                                                            Dim fond As ListView = CType(StartHelper.Medlem(brf, "ListView3"), ListView)
+                                                                            fond.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Summa:").Selected = True
+                                                                            ändra = Knapp(brf, "Btn_ändraytt").Enabled
+                                                                            Knapp(brf, "Btn_ändraytt").PerformClick()
+                                                                        End Sub)
+                                              reg.Close()
+                                              klar = True
+                                              Return True
+                                          End Function)
+            DalrorioMDI.VisaRegister("Fastighetsägare")
+        End Using
+        Assert.True(klar)
+        Assert.False(ändra)
+    End Sub
+
     ' With vacancy booking on (bokaouthyrt), the start records the month's vacant rental object (a month of its
     ' yearly rent); Kom ihåg > EJ journalförd reskontra > Outhyrt writes the vacancy journal and books the period.
     <Fact>

@@ -88,6 +88,19 @@ Public Class MenyerInstallningarTests
         Return öppnad
     End Function
 
+    ''' <summary>Clicks the menu item and returns the form it opened, left open.</summary>
+    Private Function ÖppnaVia(ByVal meny As String) As Form
+        Dim före As New List(Of Form)
+        For Each f As Form In Application.OpenForms
+            före.Add(f)
+        Next
+        CType(M(mdi, meny), MenuItem).PerformClick()
+        For Each f As Form In Application.OpenForms
+            If Not före.Contains(f) Then Return f
+        Next
+        Return Nothing
+    End Function
+
     <Fact>
     Public Sub Varje_meny_öppnar_sin_skärm()
         Starta(1)
@@ -235,6 +248,31 @@ Public Class MenyerInstallningarTests
         Assert.False(CType(M(mdi, "But_Avisering"), ToolStripItem).Enabled)
     End Sub
 
+    ' Register > Åtgärdskoder, logged in: a code is added, then changed and saved; the change leaves it
+    ' unlocked for other users.
+    <Fact>
+    Public Sub Ändrad_åtgärdskod_lämnas_olåst()
+        Starta(2)
+        Dim kod As Func(Of String, String, Func(Of Form, Boolean)) =
+            Function(namn As String, beskrivning As String) MdiTest.Dialog(Of cl_teknik.frmAddÅtgKod)(Sub(d)
+                                                                                                  d.Controls.Find("MaxBox1", True)(0).Text = namn
+                                                                                                  d.Controls.Find("MaxBox2", True)(0).Text = beskrivning
+                                                                                              End Sub, "Button2")
+        MdiTest.IDialog(Of cl_teknik.minahyresgäster)(Sub() CType(M(mdi, "TF_Koder"), MenuItem).PerformClick(),
+            Sub(f)
+                Using svar As New StartDialogsvar(kod("Byte av filter", "Ventilation"))
+                    Klicka(f, "Button2")
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+                Using svar As New StartDialogsvar(kod("Byte av filter", "Ventilation, FTX"))
+                    Klicka(f, "Button3")
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Assert.Equal("Ventilation, FTX", CStr(MdiTest.Värde("SELECT Beskrivning FROM Åtgärdskoder WHERE Namn = 'Byte av filter'")))
+        Assert.Equal(0L, CLng(MdiTest.Värde("SELECT LåstAv FROM Åtgärdskoder WHERE Namn = 'Byte av filter'")))
+    End Sub
+
     <Fact>
     Public Sub Verktygsfönstrets_knappar_öppnar_sina_skärmar()
         Starta(1)
@@ -252,5 +290,88 @@ Public Class MenyerInstallningarTests
         Next
         fönster.Close()
         Assert.Empty(fel)
+    End Sub
+
+    ' Historik (031): a period that ends today shows the rows logged today.
+    <Fact>
+    Public Sub Historik_till_och_med_idag_visar_dagens_rader()
+        Starta(1)
+        Dim logg As New cl_skapa.Class1 With {.Conn = DalrorioMDI.connobj}
+        logg.AddLogg("Ändrade Bankgiro", "Fastighetsägare", 1, "Ändrade bankgiro", Nothing, "111-1111", "222-2222")
+        Dim f As Form = ÖppnaVia("Menu_Historik")
+        Try
+            CType(M(f, "DateTimePicker2"), DateTimePicker).Value = Today
+            Klicka(f, "Button2")
+            Dim grid As FlexCell.Grid = CType(M(f, "Grid1"), FlexCell.Grid)
+            Dim aktioner As New List(Of String)
+            For r As Integer = 1 To grid.Rows - 1
+                aktioner.Add(grid.Cell(r, 1).Text)
+            Next
+            Assert.Contains("Ändrade bankgiro", aktioner)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' Inläsning av förbrukningsdata (012): with "separate avi" and a start date picked before the contract starts,
+    ' the surcharge starts on the contract's first day.
+    <Fact>
+    Public Sub Förbrukning_med_tilläggsavi_börjar_inte_före_avtalet()
+        Starta(1)
+        Dim fast As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsnummer", "0001", "Fastighetsnamn", "Eken", "Fastighetsägare-ID", 1)
+        Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Namn", "Lgh 1001", "Fastighets-ID", fast)
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Anna Andersson")
+        Dim avtal As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresgäst-ID", hg, "Hyresobjekt-ID", ho, "Fromdatum", "2026-07-01", "Tomdatum", "____-__-__")
+        StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Värme", "Konto", "3020")
+        Dim fil As String = Path.Combine(mapp, "förbrukning.txt")
+        File.WriteAllText(fil, "Lgh 1001;2026-06-01;1000;2026-08-31;1250;1,20;kWh" & vbCrLf, New Text.UTF8Encoding(False))
+        Using svar As New FormDriver
+            Dim f As Form = ÖppnaVia("menu_inläsning")
+            Try
+                Klicka(f, "Button_Nästa")
+                CallByName(f, "Läsinfil", CallType.Method, fil)
+                Dim koder As ComboBox = CType(M(f, "ComboBox1"), ComboBox)
+                For Each kod As cl_skapa.Koder In koder.Items
+                    If kod.Namn = "Värme" Then koder.SelectedItem = kod
+                Next
+                CType(M(f, "RadioButton2"), RadioButton).Checked = True
+                CType(M(f, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 6, 1)
+                For i As Integer = 1 To 4
+                    Klicka(f, "Button_Nästa")
+                Next
+                Assert.Contains("Tillägg för förbrukning skapades för 1 objekt.", svar.Texts)
+            Finally
+                f.Close()
+            End Try
+        End Using
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Fromdatum FROM Tillägg WHERE [Avtals-ID]=" & avtal, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("2026-07-01", CStr(rs.Fields("Fromdatum").Value))
+        rs.Close()
+    End Sub
+
+    ' Export till Excel (047): Back from the preview shows the field list again.
+    <Fact>
+    Public Sub Export_tillbaka_från_förhandsvisningen_visar_fältlistan()
+        Starta(1)
+        StartHelper.NyRad("Exportfält", "Fält-ID", "Uppslagstabell", "Fastighetsägare", "Namn", "Fastighetsägare", "Fältnamn", "ÄGnamn", "Grupp", "Fastighetsägare")
+        Dim nästa As Func(Of Form, Boolean) = Function(f)
+                                                   Klicka(f, "Button_Nästa")
+                                                   Return True
+                                               End Function
+        Dim synligt As String = ""
+        Using svar As New FormDriver("FaultReportExportForm", Nothing, nästa, nästa,
+                Function(f)
+                    Klicka(f, "Button_Tillbaka")
+                    Return True
+                End Function,
+                Function(f)
+                    synligt = String.Join(",", New String() {"PanelEx3", "Panel_export1", "Panel_Import"}.Where(Function(p) CType(M(f, p), Control).Visible))
+                    Return True
+                End Function)
+            CType(M(mdi, "menu_exporttillexcel"), MenuItem).PerformClick()
+            Assert.Null(svar.Failure)
+        End Using
+        Assert.Equal("Panel_export1", synligt)
     End Sub
 End Class

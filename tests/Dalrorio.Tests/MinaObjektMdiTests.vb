@@ -310,6 +310,26 @@ Public Class MinaObjektMdiTests
         Assert.Equal(New String() {"Städning"}, rader)
     End Sub
 
+    ' A service agreement saved with no property (Fastigheter "") is listed in Register > Serviceavtal and
+    ' opens for a change.
+    <Fact>
+    Public Sub Serviceavtal_utan_fastighet_listas_och_öppnas_för_ändring()
+        Dim bank As Long = CLng(Värde("SELECT [Kontakt-ID] FROM Externakontakter"))
+        StartHelper.NyRad("Serviceavtal", "Savtal-ID", "Avtalstyp", "Fönstertvätt", "Kontakt-ID", bank, "Fastigheter", "", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "UppsägningsTid-ID", 1, "FörlängningsTid-ID", 1, "Belopp", 800)
+        Dim typ As String = Nothing
+        IDialog(Of minahyresgäster)(Sub() M(Of MenuItem)(mdi, "Menu_serviceavtal").PerformClick(),
+            Sub(f)
+                Dim träd As DevComponents.AdvTree.AdvTree = M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree1")
+                Dim nod As DevComponents.AdvTree.Node = träd.Nodes.Cast(Of DevComponents.AdvTree.Node).Single(Function(n) n.Text = "Fönstertvätt")
+                f.GetType.GetMethod("AdvTree1_NodeMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {träd, New DevComponents.AdvTree.TreeNodeMouseEventArgs(nod, MouseButtons.Left, 1, 0, 0)})
+                Using svar As New StartDialogsvar(Dialog(Of cl_teknik.frmAddServiceavtal)(Sub(d) typ = K(Of Control)(d, "TextBox1").Text, "Button2"))
+                    M(Of Button)(f, "Button3").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+        Assert.Equal("Fönstertvätt", typ)
+    End Sub
+
     ' A saved pledge is listed in Pantsättning, a new one is added beside it, and the first is deleted.
     <Fact>
     Public Sub Pantsättning_listar_och_tar_bort_sparad_pant()
@@ -352,6 +372,37 @@ Public Class MinaObjektMdiTests
             End Sub)
         Assert.Single(mottagare)
         Assert.Contains(CStr(Värde("SELECT epost FROM Hyresgäster WHERE Namn = 'Eva Hyresgäst'")), mottagare(0))
+    End Sub
+
+    ' Register > Hyresgäster, e-post, the recipient unticked before Skicka: the form says there is none and stays
+    ' open (it does not close as sent).
+    <Fact>
+    Public Sub Epost_utan_ikryssad_mottagare_stängs_inte_som_skickad()
+        Dim resultat As DialogResult = DialogResult.OK
+        Dim visade As New List(Of String)
+        IDialog(Of minahyresgäster)(Sub() DalrorioMDI.VisaRegister("Hyresgäster"),
+            Sub(f)
+                Dim grid As DataGridView = M(Of DataGridView)(f, "DataGridViewX1")
+                grid.ClearSelection()
+                grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "Eva Hyresgäst").Selected = True
+                ' A form closed as sent with no recipient ends in a second "Fel" message: answered too.
+                Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Fel", "OK"), StartDialogsvar.Meddelande("Fel", "OK"))
+                    IDialog(Of cl_skapa.frmSendmail)(Sub() M(Of Button)(f, "Button7").PerformClick(),
+                        Sub(ms)
+                            M(Of Control)(ms, "txtFrom").Text = "forvaltning@test.se"
+                            M(Of Control)(ms, "txtFromDisplayName").Text = "Förvaltningen"
+                            M(Of Control)(ms, "txtSubject").Text = "Information"
+                            For Each n As DevComponents.AdvTree.Node In M(Of DevComponents.DotNetBar.Controls.ComboTree)(ms, "ComboTree1").Nodes
+                                n.Checked = False
+                            Next
+                            M(Of Button)(ms, "Button3").PerformClick()
+                            resultat = ms.DialogResult
+                        End Sub)
+                    visade.AddRange(svar.Visade)
+                End Using
+            End Sub)
+        Assert.Equal(DialogResult.None, resultat)
+        Assert.Equal({"MessageBoxForm:Fel"}, visade.ToArray())
     End Sub
 
     ' With a BRF licence an object's share is changed from its edit dialog, and BRF history shows the owners of a date.

@@ -207,6 +207,42 @@ Public Class RapporterMdiTests
         Assert.Empty(fel)
     End Sub
 
+    <Fact>
+    Public Sub Rapporter_Budget_AddsEveryRowOfAContractWithAnIncreaseToItsCategory()
+        ' A second row on A-1 (1 000 a month) and a percentage increase of 0 %, as Skapa saves them; Uppdatera databas reads them in.
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", 1, "Belopp", 12000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        StartHelper.NyRad("Procentuppräkning", "Proc-ID", "Avtals-ID", 1, "Procent", 0, "Datum", "2020-01-01", "Bashyra", 96000, "Basår", "2020")
+        Del(Of MenuItem)(mdi, "Refresh_dbs").PerformClick()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Budgetrapport")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree2", "Kvarnen 1, Kvarnen")
+        CType(sel.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = #1/1/2025#
+        Dim text As String = Spara(frm)
+        ' Both rows of the let object over the year, and the vacant object's rent as not let.
+        Assert.Matches("Bostad\s+108[  ]000,00\s+0,00\s+84[  ]000,00", text)
+        Assert.Single(System.Text.RegularExpressions.Regex.Matches(text, "Procentuellt tillägg\s+0,00").Cast(Of Object)())
+    End Sub
+
+    <Fact>
+    Public Sub Rapporter_Budget_AppliesAQuarterlyIndexFromTheQuarterAfterItsFigure()
+        ' KPI 100 through 2024 and 110 in 2025; A-1 gets a quarterly index (Typ 1) on 12 000 from January 2024, as Skapa saves
+        ' it; Uppdatera databas reads them in.
+        StartHelper.NyRad("KPI", "", "År", "2024", "Index1", 100, "Index4", 100, "Index7", 100, "Index10", 100)
+        StartHelper.NyRad("KPI", "", "År", "2025", "Index1", 110, "Index4", 110, "Index7", 110, "Index10", 110)
+        StartHelper.NyRad("Indexuppräkning", "", "Avtals-ID", 1, "Typ", 1, "Basår", "2024", "Basmånad", 1, "Bashyra", 12000, "Procent", 100,
+                          "From", "2020-01-01", "Tom", "____-__-__", "Tillårochmånad", "")
+        Del(Of MenuItem)(mdi, "Refresh_dbs").PerformClick()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Budgetrapport")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree2", "Kvarnen 1, Kvarnen")
+        CType(sel.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = #1/1/2025#
+        Dim text As String = Spara(frm)
+        ' 10 % on 12 000 a year is 100 a month, from April (January-March still take 2024's last quarter): 9 months.
+        Assert.Matches("Index tillägg\s+900,00", text)
+    End Sub
+
     ' ---- Print with no printer set up leaves a print file ----
 
     <Fact>
@@ -304,6 +340,37 @@ Public Class RapporterMdiTests
         Assert.Contains("Olle Inflyttare", PdfText(Path.Combine(Pluginmapp("RptUtflInfl"), "In-_Avflyttningslista.pdf")))
     End Sub
 
+    ' Skapa automatisk rapport by e-mail, the recipient unticked on the last page: nothing is scheduled, and the
+    ' wizard does not say that it was saved.
+    <Fact>
+    Public Sub Autorapport_PerEpost_UtanMarkeradMottagare_SparasInte()
+        DalrorioMDI.progsetting.autorapporter = True
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Debiteringslista (Specifik)")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        Dim användare As New Timer With {.Interval = 50}
+        Using svar As New DialogAnswerer
+            AddHandler användare.Tick, Sub()
+                                          For Each f As Form In Application.OpenForms.OfType(Of Rapporter.frmautoRapport)().ToList()
+                                              ' On the last page (Skicka/spara) the user unticks the recipient.
+                                              If Del(Of Object)(f, "currentpanel") Is Del(Of Object)(f, "Panel_4") Then
+                                                  For Each rad As ListViewItem In Del(Of ListView)(f, "ListViewEx2").Items
+                                                      rad.Checked = False
+                                                  Next
+                                              End If
+                                              If svar.Seen.Contains("Fel") AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(m) m.Modal AndAlso m IsNot f) Then f.Close()
+                                          Next
+                                      End Sub
+            användare.Start()
+            Del(Of Button)(frm, "Button6").PerformClick()
+            användare.Stop()
+            Assert.DoesNotContain("Klart", svar.Seen)
+            Assert.Contains("Fel", svar.Seen)
+        End Using
+        Assert.Null(Värde("SELECT Rapport FROM AutoGenRapporter"))
+    End Sub
+
     <Fact>
     Public Sub Rapportagent_FindsTheBrfObjektlista_AndPrintsThePeriodItComputed()
         DalrorioMDI.progsetting.autorapporter = True
@@ -331,13 +398,75 @@ Public Class RapporterMdiTests
                         PdfText(Path.Combine(Pluginmapp("RptPAkostnader"), "Kostnader för planerade åtgärder.pdf")))
     End Sub
 
+    <Fact>
+    Public Sub Rapporter_Serviceavtal_PerAgreement_ShowsThePropertysName()
+        Dim kontakt As Long = StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Hissbolaget AB", "kontaktperson", "Kalle Hiss")
+        Dim förl As Long = StartHelper.NyRad("Förlängning", "Förlängnings-ID", "Namn", "1 år", "Månader", 12)
+        Dim upps As Long = StartHelper.NyRad("Uppsägning", "Uppsägnings-ID", "Namn", "3 mån", "Månader", 3)
+        StartHelper.NyRad("Serviceavtal", "Savtal-ID", "Avtalstyp", "Hisservice", "Fastigheter", "1", "Fromdatum", "2024-01-01", "Tomdatum", "2025-12-31",
+                          "Belopp", 12000, "Beloppstyp", "per år", "Kontakt-ID", kontakt, "FörlängningsTid-ID", förl, "UppsägningsTid-ID", upps)
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Serviceavtal")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Dim avtal As DevComponents.DotNetBar.Controls.ComboBoxEx = CType(sel.Controls.Find("ComboBoxEx1", True)(0), DevComponents.DotNetBar.Controls.ComboBoxEx)
+        avtal.SelectedIndex = avtal.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = "Hisservice")
+        Dim text As String = Spara(frm)
+        Assert.Matches("Kvarnen\s+Hisservice\s+2024-01-01", text)
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_ADayPastTheNextMonthsEnd_MovesTheRunDateToThatMonthsLastDay()
+        DalrorioMDI.progsetting.autorapporter = True
+        StartHelper.NyRad("Åtgärdskoder", "", "Kod-ID", 7, "Namn", "Målning")
+        StartHelper.NyRad("PlaneradeÅtgärder", "", "Fastighets-ID", 1, "Kod-ID", 7, "Intervall-ID", 5, "caKostnad", 5000, "Senastutförd", "2024-03-10")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Kostnader för planerade åtgärder")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        Schemalägg(frm)
+        ' Day 31 of each month, as frmAutorapport stores it; last due on a 31 January, so the next run falls in February.
+        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET intervall = 'Dag=31'")
+        Dim år As Integer = Today.Year - 1
+        Dim logg As List(Of String) = Nothing
+        KörAgenten(False, logg, False, år & "-01-31")
+        Assert.Contains("Kostnader för planerade åtgärder: rapporten är uttagen.", logg)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Datum FROM AutoGenRapporter", DalrorioMDI.connobj, 2, 3)
+        Dim nästa As String = CStr(rs.Fields("Datum").Value)
+        rs.Close()
+        Assert.Equal(New Date(år, 2, Date.DaysInMonth(år, 2)).ToString("yyyy-MM-dd"), nästa)
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_Momsrapport_TakesTheNoticesOfTheScheduledMonth()
+        DalrorioMDI.progsetting.autorapporter = True
+        ' An unpaid notice of this month with its VAT on the VAT account (2610) of Bokföringskonton.
+        Dim första As New Date(Today.Year, Today.Month, 1)
+        Dim avi As Long = StartHelper.NyRad("Avier", "Avi-ID", "Avtals-ID", 1, "Avinummer", "7001", "From", första.ToString("yyyy-MM-dd"), "Tom", första.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd"),
+                                            "Belopp", 12500, "Rest", 12500, "Fullbetald", "____-__-__", "Period", "Denna månad", "Backad", 0)
+        StartHelper.NyRad("Avirader", "", "Avi-ID", avi, "Konto1", "3012", "Belopp1", 10000, "Konto2", "2610", "Belopp2", 2500, "Datum", första.ToString("yyyy-MM-dd"))
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Momsrapport")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        ' The period of the notices the schedule is made on (the selection starts on last month).
+        CType(sel.Controls.Find("dtFrom", True)(0), DevComponents.Editors.DateTimeAdv.DateTimeInput).Value = första
+        CType(sel.Controls.Find("dtTom", True)(0), DevComponents.Editors.DateTimeAdv.DateTimeInput).Value = första.AddMonths(1).AddDays(-1)
+        Schemalägg(frm)
+        Dim logg As List(Of String) = Nothing
+        KörAgenten(False, logg)
+        Assert.Contains("Momsrapport: rapporten är uttagen.", logg)
+        Dim text As String = PdfText(Path.Combine(Pluginmapp("RptMoms"), "Momsrapport.pdf"))
+        Assert.Contains("Period: " & första.ToString("yyyy-MM-dd") & " - " & första.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd"), text)
+        Assert.Matches("7001\s+Denna månad[^\n]*2[  ]500,00", text)
+    End Sub
+
     ''' <summary>
     ''' The scheduled reports made due, the mail server of the settings a local sink, the report agent run behind its
     ''' licence check (the settings a key gives, with technical management as the MDI's, brf and the managers' portal as asked) on the program's database; returns the number of PDFs
     ''' mailed and the agent's log.
     ''' </summary>
-    Friend Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String), Optional ByVal portal As Boolean = False) As Integer
-        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "'")
+    Friend Function KörAgenten(ByVal brf As Boolean, ByRef logg As List(Of String), Optional ByVal portal As Boolean = False, Optional ByVal datum As String = Nothing) As Integer
+        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET Datum = '" & If(datum, Today.AddDays(-1).ToString("yyyy-MM-dd")) & "'")
         Dim port As Integer = LedigPort()
         StartHelper.NyRad("Settings", "", "smtp", "127.0.0.1", "smtp_port", port, "smtp_default", 0, "egnarapporter", "")
         Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})

@@ -185,6 +185,36 @@ Public Class ReportPluginTests1
         Assert.DoesNotContain("Lgh 1001", text)
     End Sub
 
+    ' A schedule made from the report (its query as GetRapport leaves it for the wizard) on day 31 of each month, run by
+    ' the report agent (056) runs it after 31 January: the next run is the last day of February.
+    <Fact>
+    Public Sub Lediga_objekt_scheduled_on_day_31_moves_to_the_last_day_of_a_short_month()
+        Dim rd = Plugin("RptLedigaobjekt.dll")
+        Dim sel = rd.GetRapportSelektering(conn, "")
+        CType(Del(sel, "RadioButton2"), RadioButton).Checked = True
+        Sätt(sel, "fastcoll", Fastigheter())
+        prog.genereraautorapport = True
+        rd.GetRapport(conn, False)
+        prog.genereraautorapport = False
+        conn.Execute("INSERT INTO AutoGenRapporter (Rapport, ersätt, visningsnamn, Datum, Tid, intervall, parametrar, rappdatum, rappfrom, rapptom, rappsql, dagar, månader, SkapadAv, Media, mottagare, mapp) " &
+                     "VALUES ('Lediga objekt', 0, '', '2025-01-31', '06:00', 'Dag=31', '', '', '', '', '" & prog.genereraautorapport_sql.Replace("'", "''") & "', 0, 0, 0, 'skriv', '', '')")
+        Dim svar As String
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
+        Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", Path.Combine(dir, "print"))
+        Try
+            Using dialoger As New DialogAnswerer
+                svar = rd.PrintRapport(conn, "1", "", "", "", "")
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
+        End Try
+        Assert.Equal("-1:", svar)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT Datum FROM AutoGenRapporter", conn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("2025-02-28", CStr(rs.Fields("Datum").Value))
+        rs.Close()
+    End Sub
+
     <Fact>
     Public Sub Budget_sums_twelve_months_of_agreement_rows_and_the_rent_of_what_is_not_let()
         Dim rd = Plugin("RptBudget.dll")

@@ -31,8 +31,11 @@ Public Class TekniskForvaltningTests
         StartHelper.NyRad("KPI", "", "År", "2019", "Index10", 400)
         StartHelper.NyRad("KPI", "", "År", "2020", "Index10", 412)
         Dim kod As Long = StartHelper.NyRad("Åtgärdskoder", "Regel-ID", "Namn", "Byte av filter", "Beskrivning", "Ventilation")
-        ' The settings row as the settings dialog saves it: mail by SMTP (server set by Sink), the residents' portal's manager number.
-        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp_default", 0, "boendeportal_användarnamn", "5", "boendeportal_lösenord", "hemligt")
+        StartHelper.NyRad("Utrustning", "Utrustning-ID", "Namn", "Diskmaskin", "Beskrivning", "Inbyggd")
+        ' The settings row as the settings dialog saves it: mail by SMTP (server set by Sink), the residents' portal's manager number,
+        ' the web fault form's extra check box.
+        StartHelper.NyRad("Settings", "", "epostval", 0, "smtp_default", 0, "boendeportal_användarnamn", "5", "boendeportal_lösenord", "hemligt",
+                          "webfel_extracheckbox", -1, "webfel_extracheckboxtext", "Huvudnyckel får användas")
         StartHelper.NyRad("PlaneradeÅtgärder", "", "Planåtg-ID", 1, "Hyresobjekt-ID", ho, "Kod-ID", kod, "Intervall-ID", 5, "caKostnad", 1200, "Senastutförd", "2024-05-01", "Notering", "Filter FTX")
         mdi = StartHelper.StartaPå(sökväg)
     End Sub
@@ -193,6 +196,62 @@ Public Class TekniskForvaltningTests
         Assert.Equal("Kök", CStr(Värde("SELECT Rum.Namn FROM Besiktningsrum INNER JOIN Rum ON Besiktningsrum.[Rum-ID] = Rum.[Rum-ID] WHERE [Bes-ID] = " & besid)))
     End Sub
 
+    ' A fault on the object's property, chosen in the fault form (which offers no address for it
+    ' there), is stored on the property.
+    <Fact>
+    Public Sub Felanmälan_på_objektets_fastighet_sparas()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Using svar As New StartDialogsvar(Dialog(Of cl_teknik.frmFel)(Sub(f)
+                                                                          K(Of ComboBox)(f, "ComboBox1").SelectedIndex = 1
+                                                                          K(Of Control)(f, "MaxBox6").Text = "Trasig port"
+                                                                      End Sub, "Button1"))
+            M(Of MenuItem)(mo, "Skapa_Felanmälan").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(CLng(Värde("SELECT [Fastighets-ID] FROM Fastigheter")), CLng(Värde("SELECT [Fastighets-ID] FROM Felanmälningar WHERE Beskrivning = 'Trasig port'")))
+    End Sub
+
+    ' A stored fault changed with the extra check box ticked keeps the tick and its text in its row.
+    <Fact>
+    Public Sub Ändrad_felanmälan_sparar_extrarutan()
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        M(Of Button)(mo, "Button33").PerformClick()
+        M(Of ListView)(mo, "ListView9").Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = "Trasigt fönster").Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of cl_teknik.frmFel)(Sub(f) K(Of CheckBox)(f, "CheckBox4").Checked = True, "Button1"))
+            M(Of Button)(mo, "Button26").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("Huvudnyckel får användas", CStr(Värde("SELECT extracheckboxtext FROM Felanmälningar WHERE Beskrivning = 'Trasigt fönster'")))
+        Assert.NotEqual(0L, CLng(Värde("SELECT extracheckbox FROM Felanmälningar WHERE Beskrivning = 'Trasigt fönster'")))
+    End Sub
+
+    ' A room added through Rum & utrustning rewrites the object's rows: the equipment already
+    ' there keeps its own start date (From), not the object's.
+    <Fact>
+    Public Sub Rum_och_utrustning_behåller_utrustningens_startdatum()
+        Dim ho As Long = CLng(Värde("SELECT [HyresObjekt-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 2001'"))
+        Dim kök As Long = CLng(Värde("SELECT [Rum-ID] FROM Rum WHERE Namn = 'Kök'"))
+        StartHelper.NyRad("Hyresobjektsrum", "", "Hyresobjekt-ID", ho, "Rum-ID", kök)
+        StartHelper.NyRad("Hyresobjektsutrustning", "", "Hyresobjekt-ID", ho, "Rum-ID", kök, "Utrustning-ID", CLng(Värde("SELECT [Utrustning-ID] FROM Utrustning WHERE Namn = 'Diskmaskin'")),
+                          "Modell", "SMV 4", "Installerad", "2021-05-01", "From", "2021-05-01", "Tom", "____-__-__")
+        Dim mo As frm_minaobjekt = MinaObjekt("TF")
+        Dim rummet As Func(Of Form, Boolean) = Function(f As Form)
+                                                   ' Once the dialog has read the object's rooms.
+                                                   If Not TypeOf f Is cl_teknik.frmRumOchUtr OrElse Not f.Visible OrElse M(Of DevComponents.AdvTree.AdvTree)(f, "AdvTree3").Nodes.Count = 0 Then Return False
+                                                   Using svar As New StartDialogsvar(Välj("Lägg till rum", "Hall"))
+                                                       K(Of Button)(f, "Add_Rum").PerformClick()
+                                                   End Using
+                                                   K(Of Button)(f, "Button1").PerformClick()
+                                                   Return True
+                                               End Function
+        Using svar As New StartDialogsvar(rummet)
+            M(Of Button)(mo, "Button21").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(2L, CLng(Värde("SELECT COUNT(*) FROM Hyresobjektsrum")))
+        Assert.Equal("2021-05-01", CStr(Värde("SELECT [From] FROM Hyresobjektsutrustning WHERE Modell = 'SMV 4'")))
+    End Sub
+
     ' Visa planerade åtgärder lists the object's planned actions.
     <Fact>
     Public Sub Planerat_underhåll_listar_objektets_rader()
@@ -280,6 +339,27 @@ Public Class TekniskForvaltningTests
         Assert.Equal("2019", DalrorioMDI.Database_avtalcoll.GetObjektFromID(mo.CurrentAVTID).index.basår)
         Dim rader As List(Of String) = M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToList
         Assert.True(rader.Select(Function(r) r.Replace(ChrW(160), " ")).Contains("|Index tillägg (Bostad)|2021-01-01|2021-12-31|2 880 kr/år|Nej"), String.Join(" / ", rader))
+    End Sub
+
+    ' Verktyg > Indexräknare, quarterly from 2020 Okt: 2021's January index (400) is below the base (412), so
+    ' its new rent stays at the base rent; April's index is not out yet, so April is listed as missing.
+    <Fact>
+    Public Sub Indexräknaren_kvartalsvis_visar_golvad_hyra_och_saknat_kvartal()
+        StartHelper.NyRad("KPI", "", "År", "2021", "Index1", 400)
+        Dim rader As New List(Of String)
+        IDialog(Of cl_skapa.frmIndex)(Sub() M(Of MenuItem)(mdi, "Menu_Indexräknare").PerformClick(),
+            Sub(f)
+                K(Of ComboBox)(f, "ComboBox3").SelectedIndex = 1
+                Dim bas As ComboBox = K(Of ComboBox)(f, "ComboBox1")
+                bas.SelectedItem = bas.Items.Cast(Of Object).First(Function(o) o.ToString.StartsWith("2020 Okt"))
+                K(Of Control)(f, "TextBox1").Text = "96000"
+                K(Of Control)(f, "TextBox2").Text = "100"
+                K(Of Button)(f, "Button1").PerformClick()
+                For Each i As ListViewItem In K(Of ListView)(f, "ListView1").Items
+                    rader.Add(String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+                Next
+            End Sub)
+        Assert.Equal(New List(Of String) From {"2020|Okt|412|96000", "2021|Jan|400|96000", "2021|April|Saknas"}, rader)
     End Sub
 
     ' The association card saves its changes and closes; its export reaches the residents'
