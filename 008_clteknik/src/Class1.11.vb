@@ -244,8 +244,7 @@ Partial Public Class Class1
                         RS.Fields("notering").Value = rum.notering
                         RS.Fields("SistaBesrum-ID").Value = 0
                         RS.Update()
-                        RS.MoveLast()
-                        rum.id = RS.Fields("Besrum-ID").Value
+                        rum.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         RS.Close()
                         RS = Nothing
                         nybes.besrum.Add(rum)
@@ -263,8 +262,7 @@ Partial Public Class Class1
                         RS.Fields("notering").Value = delen.notering
                         RS.Fields("SistaBesrumsdel-ID").Value = 0
                         RS.Update()
-                        RS.MoveLast()
-                        delen.id = RS.Fields("Besrumsdel-ID").Value
+                        delen.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         RS.Close()
                         RS = Nothing
                         nybes.besrumsdelar.Add(delen)
@@ -282,8 +280,7 @@ Partial Public Class Class1
                         RS.Fields("notering").Value = utr.notering
                         RS.Fields("SistaBesutr-ID").Value = 0
                         RS.Update()
-                        RS.MoveLast()
-                        utr.id = RS.Fields("Besutr-ID").Value
+                        utr.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         RS.Close()
                         RS = Nothing
                         nybes.besutrustning.Add(utr)

@@ -225,8 +225,7 @@ Partial Public Class Class1
                             rs.Fields("notering").Value = nod.Cells(3).Text
                             rs.Fields("SistaBesrum-ID").Value = 0
                             rs.Update()
-                            rs.MoveLast()
-                            besrum.id = rs.Fields("Besrum-ID").Value
+                            besrum.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         Finally
                             If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
                             rs.Close()
@@ -257,8 +256,7 @@ Partial Public Class Class1
                         rs.Fields("notering").Value = nod.Cells(3).Text
                         rs.Fields("SistaBesrumsdel-ID").Value = 0
                         rs.Update()
-                        rs.MoveLast()
-                        besrumsdel.id = rs.Fields("Besrumsdel-ID").Value
+                        besrumsdel.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         rs.Close()
                         rs = Nothing
                         bes.besrumsdelar.Add(besrumsdel)
@@ -283,8 +281,7 @@ Partial Public Class Class1
                         rs.Fields("notering").Value = nod.Cells(3).Text
                         rs.Fields("SistaBesutr-ID").Value = 0
                         rs.Update()
-                        rs.MoveLast()
-                        besutr.id = rs.Fields("Besutr-ID").Value
+                        besutr.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                         rs.Close()
                         rs = Nothing
                         bes.besutrustning.Add(besutr)

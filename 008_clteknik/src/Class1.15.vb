@@ -606,10 +606,9 @@ Partial Public Class Class1
                 rs.Fields("Beskrivning").Value = f.MaxBox2.Text.Trim
                 rs.Update()
 
-                ' The new Utrustning-ID is read from the last row after Update.
-                rs.MoveLast()
+                ' The new Utrustning-ID is read as the connection's last identity after Update.
                 Dim myu As New utrustning
-                myu.id = rs.Fields("Utrustning-ID").Value
+                myu.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
                 myu.Namn = rs.Fields("Namn").Value
                 myu.beskrivning = rs.Fields("Beskrivning").Value
                 rs.Close()
@@ -656,10 +655,9 @@ Partial Public Class Class1
             rs.Fields("Namn").Value = f.MaxBox1.Text.Trim
             rs.Update()
 
-            ' The Rum-ID is read back from the last row after Update.
-            rs.MoveLast()
+            ' The Rum-ID is read as the connection's last identity after Update.
             Dim myu As New rum
-            myu.id = rs.Fields("Rum-ID").Value
+            myu.id = Conn.Execute("SELECT @@IDENTITY;").Fields(0).Value
             myu.Namn = rs.Fields("Namn").Value
 
             rs.Close()

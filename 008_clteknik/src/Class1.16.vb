@@ -31,10 +31,9 @@ Partial Public Class Class1
                 reco.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
             End If
             reco.Update()
-            reco.MoveLast()
             rum = New rumsdel
-            ' The ID is read back from the recordset after Update, so the returned object carries
-            ' the key the database assigned.
+            ' The ID is read back from the added row, which stays current after Update, so the
+            ' returned object carries the key the database assigned.
             rum.id = reco.Fields("Rumsdel-ID").Value
             rum.Namn = reco.Fields("Namn").Value
             rum.skapadnär = reco.Fields("SkapadNär").Value
@@ -75,7 +74,6 @@ Partial Public Class Class1
                 reco.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
             End If
             reco.Update()
-            reco.MoveLast()
             ' The event type is built from the stored name and the ID the database assigned.
             rh = New rondhändelsetyp(reco.Fields("Namn").Value, reco.Fields("Rondhändelsetyp-ID").Value)
             rh.skapadnär = reco.Fields("SkapadNär").Value
