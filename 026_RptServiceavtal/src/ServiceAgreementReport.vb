@@ -259,18 +259,7 @@ Public Class ServiceAgreementReport
                                         psumma_rs = Nothing
                                     End If
                                 Else
-                                    fastighetsnamn = ""
-                                    Dim namncmd As New ADODB.Command
-                                    namncmd.ActiveConnection = connobj
-                                    namncmd.CommandText = "SELECT Fastigheter.Fastighetsnamn FROM Fastigheter WHERE Fastigheter.[Fastighets-ID] = ?;"
-                                    namncmd.Parameters.Append(namncmd.CreateParameter("id", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, , CLng(fastid)))
-                                    psumma_rs = New ADODB.Recordset
-                                    psumma_rs.Open(namncmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-                                    If psumma_rs.EOF = False Then
-                                        fastighetsnamn = psumma_rs.Fields("Fastighetsnamn").Value
-                                    End If
-                                    psumma_rs.Close()
-                                    psumma_rs = Nothing
+                                    fastighetsnamn = Fastighetsnamnet(connobj, CLng(fastid))
                                 End If
                                 If finnsfastighet = True Then
                                     myrow = AOtabell.NewRow
@@ -426,6 +415,19 @@ Public Class ServiceAgreementReport
     ''' The control is created and populated only on the first call. Later calls return the same
     ''' instance, and their selektion is not applied.
     ''' </summary>
+    ''' <summary>The name of the property with the given id, or "" when there is none.</summary>
+    Private Shared Function Fastighetsnamnet(ByVal conn As ADODB.Connection, ByVal fastid As Long) As String
+        Dim namncmd As New ADODB.Command
+        namncmd.ActiveConnection = conn
+        namncmd.CommandText = "SELECT Fastigheter.Fastighetsnamn FROM Fastigheter WHERE Fastigheter.[Fastighets-ID] = ?;"
+        namncmd.Parameters.Append(namncmd.CreateParameter("id", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, , fastid))
+        Dim rs As New ADODB.Recordset
+        rs.Open(namncmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Fastighetsnamnet = ""
+        If rs.EOF = False Then Fastighetsnamnet = rs.Fields("Fastighetsnamn").Value
+        rs.Close()
+    End Function
+
     Public Function GetRapportSelektering(connection As ADODB.Connection, Optional selektion As String = "") As Control Implements Rapporter.RapportData.IRapportData.GetRapportSelektering
         Conn = connection
         'här visas formen för urval av innehållet  
@@ -780,18 +782,7 @@ Public Class ServiceAgreementReport
                                         kundrs = Nothing
                                     End If
                                 Else
-                                    fastighetsnamn = ""
-                                    Dim namncmd As New ADODB.Command
-                                    namncmd.ActiveConnection = conn
-                                    namncmd.CommandText = "SELECT Fastigheter.Fastighetsnamn FROM Fastigheter WHERE Fastigheter.[Fastighets-ID] = ?;"
-                                    namncmd.Parameters.Append(namncmd.CreateParameter("id", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, , CLng(fastid)))
-                                    kundrs = New ADODB.Recordset
-                                    kundrs.Open(namncmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-                                    If kundrs.EOF = False Then
-                                        fastighetsnamn = kundrs.Fields("Fastighetsnamn").Value
-                                    End If
-                                    kundrs.Close()
-                                    kundrs = Nothing
+                                    fastighetsnamn = Fastighetsnamnet(conn, CLng(fastid))
                                 End If
                                 If finnsfastighet = True Then
                                     myrow = AOtabell.NewRow
