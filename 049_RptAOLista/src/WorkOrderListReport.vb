@@ -510,8 +510,12 @@ Public Class WorkOrderListReport
                             ao.anmältav = rst1.Fields("Namn").Value
                             ' For measures, the anmältav columns carry the tenant's name and
                             ' phones rather than the person who reported the item.
-                            ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
-                            ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            If rst1.Fields("Telefon_hem").Value IsNot System.DBNull.Value Then
+                                ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
+                            End If
+                            If rst1.Fields("Mobil").Value IsNot System.DBNull.Value Then
+                                ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            End If
                         End If
                         rst1.Close()
                         rst1 = Nothing
@@ -1084,8 +1088,12 @@ Public Class WorkOrderListReport
                         rst1.Open(sqlstring, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If rst1.EOF = False Then
                             ao.anmältav = rst1.Fields("Namn").Value
-                            ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
-                            ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            If rst1.Fields("Telefon_hem").Value IsNot System.DBNull.Value Then
+                                ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
+                            End If
+                            If rst1.Fields("Mobil").Value IsNot System.DBNull.Value Then
+                                ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            End If
                         End If
                         rst1.Close()
                         rst1 = Nothing
@@ -1637,8 +1645,12 @@ Public Class WorkOrderListReport
                         rst1.Open(sqlstring, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If rst1.EOF = False Then
                             ao.anmältav = rst1.Fields("Namn").Value
-                            ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
-                            ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            If rst1.Fields("Telefon_hem").Value IsNot System.DBNull.Value Then
+                                ao.anmältavtelefon = rst1.Fields("Telefon_hem").Value
+                            End If
+                            If rst1.Fields("Mobil").Value IsNot System.DBNull.Value Then
+                                ao.anmältavmobil = rst1.Fields("Mobil").Value
+                            End If
                         End If
                         rst1.Close()
                         rst1 = Nothing
@@ -1977,6 +1989,12 @@ Public Class WorkOrderListReport
             ' appends ex.Message directly to the text, and the method returns Nothing.
             If visamess Then
                 MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & ex.Message, MsgBoxStyle.Critical, "Skriv ut")
+            End If
+            If rst1 IsNot Nothing AndAlso (rst1.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                rst1.Close()
+            End If
+            If rst IsNot Nothing AndAlso (rst.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                rst.Close()
             End If
             Return Nothing
         End Try
