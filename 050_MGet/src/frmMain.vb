@@ -42,9 +42,6 @@ Partial Public Class frmMain
         If Not CheckSettings() Then Exit Sub
         If Not GetLocalRoot() Then Exit Sub
 
-        ' Lägg till egenskaper
-        SetProperties()
-
         Me.Text = APP_NAME & " [ Kopplar upp ... ]"
         ' None keeps the form open while the download runs.
         Me.DialogResult = Windows.Forms.DialogResult.None
@@ -53,6 +50,9 @@ Partial Public Class frmMain
 
             ' Rensa utmatningen
             ClearLog()
+
+            ' Lägg till egenskaper
+            SetProperties()
 
             ' Logga in om nödvändigt
             AddLog("Kopplar ...")
