@@ -58,8 +58,8 @@ Partial Public Class ContractDocumentFiller
         Dim ho As cl_skapa.hyresobjekt = Nothing
         Dim lk As cl_skapa.extkontakt = Nothing
 
-        ' A failure while opening the template is only shown. Execution continues, and the later
-        ' blocks work with whatever was set before the error.
+        ' A failure while opening the template is shown and False is returned. Other failures here
+        ' are only shown, and the later blocks work with whatever was set before the error.
         Try
 
             aspoyg.SetLicense("Aspose.Words.lic")
@@ -84,6 +84,7 @@ Partial Public Class ContractDocumentFiller
 
         Catch ex As Exception
             MsgBox("Ett fel uppstod: " & ex.Message, MsgBoxStyle.Critical, "Fel när mall öppnas")
+            If dok Is Nothing Then Return False
         End Try
 
         ' Each Try group stops at its first failing replacement and swallows the error. The
@@ -309,13 +310,13 @@ Partial Public Class ContractDocumentFiller
                     avdel = avt.Aviadress.Trim
 
                     ind1 = 1
-                    ' Two CRLFs in a row make IndexOf return 0. That ends the loop and puts the
-                    ' whole remainder, line breaks included, into the current placeholder.
-                    Do While ind1 > 0
+                    ' Two CRLFs in a row make IndexOf return 0. That fills the current placeholder
+                    ' with an empty line and the loop goes on with the remainder.
+                    Do While ind1 >= 0
 
                         ind1 = avdel.IndexOf(vbCrLf)
 
-                        If ind1 > 0 Then
+                        If ind1 >= 0 Then
 
                             rad = avdel.Substring(0, ind1)
 
@@ -389,20 +390,22 @@ Partial Public Class ContractDocumentFiller
                         If RS.Fields("OrgBelopp").Value Is DBNull.Value = False Then
 
                             ' The original amount is filled only when the column is not NULL.
-                            ' Belopp below is filled without that check.
+                            ' Belopp below is filled under the same check.
                             dok.Range.Replace("_AvtDepositionUrsprBelopp_", RS.Fields("OrgBelopp").Value, False, False)
                         End If
 
 
-                        dok.Range.Replace("_AvtDepositionBelopp_", RS.Fields("Belopp").Value, False, False)
+                        If RS.Fields("Belopp").Value Is DBNull.Value = False Then
+                            dok.Range.Replace("_AvtDepositionBelopp_", RS.Fields("Belopp").Value, False, False)
+                        End If
 
                         ' The two literal empty-date forms print "Ej Inbetald" instead of a date.
-                        If RS.Fields("Inbetald").Value <> "____-__-__" And RS.Fields("Inbetald").Value <> "    -  -" And RS.Fields("Inbetald").Value Is DBNull.Value = False Then
+                        If RS.Fields("Inbetald").Value Is DBNull.Value = False AndAlso RS.Fields("Inbetald").Value <> "____-__-__" AndAlso RS.Fields("Inbetald").Value <> "    -  -" Then
                             dok.Range.Replace("_AvtDepositionInbetald_", RS.Fields("Inbetald").Value, False, False)
                         Else
                             dok.Range.Replace("_AvtDepositionInbetald_", "Ej Inbetald", False, False)
                         End If
-                        If RS.Fields("återbetaldnär").Value <> "____-__-__" And RS.Fields("återbetaldnär").Value <> "    -  -" And RS.Fields("återbetaldnär").Value Is DBNull.Value = False Then
+                        If RS.Fields("återbetaldnär").Value Is DBNull.Value = False AndAlso RS.Fields("återbetaldnär").Value <> "____-__-__" AndAlso RS.Fields("återbetaldnär").Value <> "    -  -" Then
                             dok.Range.Replace("_AvtDepositionÅterbetald_", RS.Fields("återbetaldnär").Value, False, False)
                         Else
                             dok.Range.Replace("_AvtDepositionÅterbetald_", "Ej återbetald", False, False)
@@ -437,9 +440,10 @@ Partial Public Class ContractDocumentFiller
 
         Catch ex As Exception
             MsgBox("Ett fel uppstod: " & ex.Message, MsgBoxStyle.Critical, "Fel när brev skapas")
+            Return False
         End Try
-        ' True is returned on every path. Errors are only reported through message boxes, so
-        ' callers cannot tell from the result whether the document was filled.
+        ' True is returned once the document has been filled and saved. A failure in that block
+        ' is reported through a message box and returns False.
         Return True
     End Function
 End Class
