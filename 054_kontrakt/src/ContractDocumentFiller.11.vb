@@ -130,9 +130,11 @@ Partial Public Class ContractDocumentFiller
                     If äg.styrelse IsNot Nothing Then
                         If hg IsNot Nothing Then
                             txt = txt.Replace("_Sty_namn_", hg.Namn)
-                            txt = txt.Replace("_Sty_adress_", hg.Adress.Adress)
-                            txt = txt.Replace("_Sty_postnr_", hg.Adress.Postnr)
-                            txt = txt.Replace("_Sty_ort_", hg.Adress.Ort)
+                            If hg.Adress IsNot Nothing Then
+                                txt = txt.Replace("_Sty_adress_", hg.Adress.Adress)
+                                txt = txt.Replace("_Sty_postnr_", hg.Adress.Postnr)
+                                txt = txt.Replace("_Sty_ort_", hg.Adress.Ort)
+                            End If
                             txt = txt.Replace("_Sty_epost_", hg.epost)
                             txt = txt.Replace("_Sty_uppgift_", hg.uppgift)
                             txt = txt.Replace("_Sty_telefon_", hg.Hemtelefon)
