@@ -221,7 +221,7 @@ Partial Public Class ContractDocumentFiller
             ' TextBox8 and TextBox9 hold one line per unit for name, rent and area. Each line ends
             ' with a newline so the columns line up.
             myrptbil.TextBox7.Text = avt.Hyresobjekt.Namn & myhårt
-            myrptbil.TextBox8.Text = ""
+            myrptbil.TextBox8.Text = myhårt
             myrptbil.TextBox9.Text = CStr(avt.Hyresobjekt.Storlek) & myhårt
             kvmlopp += avt.Hyresobjekt.Storlek
 
@@ -233,7 +233,7 @@ Partial Public Class ContractDocumentFiller
                     hora += mra.Belopp
                     ' This assigns rather than appends because it is the main unit's line, and the
                     ' jointly billed units below append. If no row is current, nothing is added
-                    ' for this unit and TextBox8 gets no line for it.
+                    ' for this unit and its TextBox8 line stays empty.
                     myrptbil.TextBox8.Text = Format(mra.Belopp, "#,##0") & myhårt
                     Exit For
                 End If
@@ -272,15 +272,17 @@ Partial Public Class ContractDocumentFiller
                         kvmlopp += avttill.Hyresobjekt.Storlek
                         myrptbil.TextBox9.Text = myrptbil.TextBox9.Text & CStr(avttill.Hyresobjekt.Storlek) & myhårt
 
+                        Dim hyrarad As String = myhårt
                         For Each mra As avtalsrad In avttill.Rader
                             If mra.From <= Now.ToShortDateString And (mra.Tom > Now.ToShortDateString Or mra.Tom = "____-__-__") Then
 
                                 hora += mra.Belopp
-                                myrptbil.TextBox8.Text = myrptbil.TextBox8.Text & Format(mra.Belopp, "#,##0") & myhårt
+                                hyrarad = Format(mra.Belopp, "#,##0") & myhårt
                                 Exit For
                             End If
 
                         Next
+                        myrptbil.TextBox8.Text = myrptbil.TextBox8.Text & hyrarad
 
                     End If
                     RecordsetTillägg.MoveNext()
@@ -309,6 +311,9 @@ Partial Public Class ContractDocumentFiller
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Fel när hyresobjektsuppgifterna skulle skrivas")
             report = Nothing
+            If RecordsetTillägg Is Nothing = False Then
+                If (RecordsetTillägg.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then RecordsetTillägg.Close()
+            End If
             Return False
         End Try
 
