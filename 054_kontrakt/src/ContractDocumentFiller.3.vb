@@ -9,6 +9,7 @@ Partial Public Class ContractDocumentFiller
     Public Function ProcessXML(file As String) As cl_skapa.avtal
 
         Dim start As New cl_skapa.avtal
+        Dim xmlr As Xml.XmlTextReader = Nothing
 
         Try
             Dim KeyData As String = ""
@@ -16,7 +17,7 @@ Partial Public Class ContractDocumentFiller
             Dim currentData As String = ""
             Dim templateName As String = ""
 
-            Dim xmlr As New Xml.XmlTextReader(file)
+            xmlr = New Xml.XmlTextReader(file)
             ' Without a resolver, external DTDs and entities are not fetched while reading.
             xmlr.XmlResolver = Nothing
             ' Whitespace-only nodes are never returned, so each loop pass lands on markup, not
@@ -328,6 +329,12 @@ Partial Public Class ContractDocumentFiller
         Catch ex As System.Exception
 
             Throw ex
+
+        Finally
+
+            If xmlr IsNot Nothing Then
+                xmlr.Close()
+            End If
 
         End Try
 
