@@ -86,7 +86,7 @@ Partial Public Class ContractDocumentFiller
 			
 			' Cancelling the print dialog skips printing only. The file is already saved and the
 			' record is still written.
-			If pd.ShowDialog = Windows.Forms.DialogResult.OK Then
+			If skrivut AndAlso pd.ShowDialog = Windows.Forms.DialogResult.OK Then
 				
 				If MsgBox("Har Er skrivare duplex funktionalitet?" & radb & "(Skriva på båda sidorna)", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Duplex") = MsgBoxResult.Yes Then
 					ws.PrintOutEx(ActivePrinter:=pd.PrinterSettings.PrinterName)
@@ -105,6 +105,7 @@ Partial Public Class ContractDocumentFiller
 			wb.Close()
 			
 			wb = Nothing
+			xlapp.Quit()
 			xlapp = Nothing
 			
 			sqlStr = "SELECT * FROM Dokument;"
@@ -136,6 +137,8 @@ Partial Public Class ContractDocumentFiller
 		Catch ex As System.Exception
 			' Any failure after the template opens returns False. If it happens after SaveAs, the
 			' saved file stays on disk without a Dokument record.
+			If wb IsNot Nothing Then wb.Close(False)
+			If xlapp IsNot Nothing Then xlapp.Quit()
 			SkrivZENLARELLokalExcel = False
 		End Try
 		
@@ -178,8 +181,11 @@ Partial Public Class ContractDocumentFiller
 			rng = ws.Range("L11")
 			rng.Value2 = ho.Hyra
 			
-			rng = ws.Range("A11")
+			rng = ws.Range("M11")
 			rng.Value2 = ho.Storlek
+			
+			rng = ws.Range("A11")
+			rng.Value2 = ho.Namn
 			
 			rng = ws.Range("A18")
 			' A proposal has no start date, so the cell the contract fills with From is blanked.
@@ -226,6 +232,7 @@ Partial Public Class ContractDocumentFiller
 			wb.Close()
 			
 			wb = Nothing
+			xlapp.Quit()
 			xlapp = Nothing
 			
 			sqlStr = "SELECT * FROM Dokument;"
@@ -251,6 +258,8 @@ Partial Public Class ContractDocumentFiller
 			SkrivZENLARELLokalExcelFörslag = True
 			
 		Catch ex As System.Exception
+			If wb IsNot Nothing Then wb.Close(False)
+			If xlapp IsNot Nothing Then xlapp.Quit()
 			SkrivZENLARELLokalExcelFörslag = False
 		End Try
 		
