@@ -106,6 +106,8 @@ Partial Public Class ContractDocumentFiller
             rs = Nothing
             Return True
         Catch ex As Exception
+            If exWb IsNot Nothing Then exWb.Close(False)
+            If skapaexcel IsNot Nothing Then skapaexcel.Quit()
             Return False
         End Try
     End Function
@@ -187,6 +189,8 @@ Partial Public Class ContractDocumentFiller
 
             Return True
         Catch ex As Exception
+            If exWb IsNot Nothing Then exWb.Close(False)
+            If skapaexcel IsNot Nothing Then skapaexcel.Quit()
             Return False
         End Try
 
@@ -264,6 +268,8 @@ Partial Public Class ContractDocumentFiller
             rs = Nothing
             Return True
         Catch ex As Exception
+            If exWb IsNot Nothing Then exWb.Close(False)
+            If skapaexcel IsNot Nothing Then skapaexcel.Quit()
             Return False
         End Try
 
