@@ -55,9 +55,8 @@ Partial Public Class ContractDocumentFiller
                 HOnamn = hsbrst.Fields("HONamn").Value
                 HGNamn = hsbrst.Fields("Namn").Value
                 Dok = New Aspose.Words.Document(MyODBCPath & "\Mallar\Förfrvillkupps.doc")
-                ' Any failing Replace, such as a null field value, is swallowed here. Placeholders
-                ' after the failing one stay as they are, and the document is still saved and
-                ' printed.
+                ' Any failing Replace, such as a null field value, is reported here and the row is
+                ' skipped without saving, printing or recording the letter.
                 Try
                     ' The two Boolean arguments are match-case and match-whole-word, so
                     ' placeholders must match case exactly but may sit inside longer text.
@@ -67,7 +66,7 @@ Partial Public Class ContractDocumentFiller
                     res = Dok.Range.Replace("[HANDLÄGGAREFAX]", hsbrst.Fields("ÄGfax").Value, True, False)
                     res = Dok.Range.Replace("[HANDLÄGGAREEPOST]", hsbrst.Fields("ÄGepost").Value, True, False)
                     res = Dok.Range.Replace("[FÖRENINGSNAMN]", hsbrst.Fields("Fastighetsnamn").Value, True, False)
-                    res = Dok.Range.Replace("[VILLKORSDATUM]", villkorsdatum, True, False)
+                    res = Dok.Range.Replace("[VILLKORSDATUM]", hsbrst.Fields("Villkorsdatum").Value, True, False)
                     ' AddMonths keeps the day but clamps it to the target month's length, so the
                     ' 31st moved back into a 30-day month becomes the 30th.
                     res = Dok.Range.Replace("[SENASTUPPSDATUM]", CDate(hsbrst.Fields("Tomdatum").Value).AddMonths(CInt(hsbrst.Fields("Månader").Value) * -1).ToShortDateString.ToString, True, False)
@@ -79,6 +78,9 @@ Partial Public Class ContractDocumentFiller
 
 
                 Catch exc As Exception
+                    MsgBox(exc.Message, MsgBoxStyle.Critical, "Fel")
+                    hsbrst.MoveNext()
+                    Continue While
                 End Try
                 resp = 1
 
@@ -87,7 +89,7 @@ Partial Public Class ContractDocumentFiller
                 While System.IO.File.Exists(MyODBCPath & "\Dokument\brev" & resp & ".doc")
                     resp = resp + 1
                 End While
-                Dok.Save(MyODBCPath & "brev" & resp & ".doc")
+                Dok.Save(MyODBCPath & "\Dokument\brev" & resp & ".doc")
 
                 docviewer = New Aspose.Words.Viewer.DocumentRenderer(Dok)
                 docviewer.Print()
@@ -114,7 +116,7 @@ Partial Public Class ContractDocumentFiller
                 aRst.Fields("Beskrivning").Value = "Villkorsändring i avtal"
                 aRst.Fields("mallnamn").Value = "Brev"
                 aRst.Fields("filnamn").Value = "brev" & resp & ".doc"
-                aRst.Fields("filpath").Value = MyODBCPath & "brev" & resp & ".doc"
+                aRst.Fields("filpath").Value = MyODBCPath & "\Dokument\brev" & resp & ".doc"
                 aRst.Fields("Avtals-ID").Value = hsbrst.Fields("Avtals-ID").Value
                 aRst.Fields("Hyresgäst-ID").Value = hsbrst.Fields("Hyresgäst-ID").Value
                 aRst.Fields("Hyresobjekt-ID").Value = 0
@@ -131,6 +133,7 @@ Partial Public Class ContractDocumentFiller
         End While
         hsbrst.Close()
         hsbrst = Nothing
+        Return True
 
 
     End Function
@@ -145,11 +148,11 @@ Partial Public Class ContractDocumentFiller
 
         resp = g.ShowDialog
         If resp = MsgBoxResult.Retry Then
-            Return "0:" & resp
+            Return resp
         ElseIf resp = MsgBoxResult.Ignore Then
-            Return "0:" & resp
+            Return resp
         Else
-            Return "0:" & resp
+            Return resp
         End If
     End Function
 
@@ -409,8 +412,8 @@ Partial Public Class ContractDocumentFiller
     ''' <summary>
     ''' Copies the template into Dokument under the first free name among Brev.doc, Brev2.doc,
     ''' Brev3.doc and so on (never Brev1.doc). Returns the new path after recording it, "FEL-" plus
-    ''' the message on a database error, and "" when ps is absent or ReplaceBRFText fails. The copy
-    ''' is left on disk in every case.
+    ''' the message on a database error, and "" when ReplaceBRFText or the ordinary replacement
+    ''' fails. The copy is left on disk in every case.
     ''' </summary>
     Public Function WriteLetter(ByVal mall As String, besk As String, ho As cl_skapa.hyresobjekt, avt As cl_skapa.avtal, fråga As Boolean, Optional ps As cl_skapa.pantskuld = Nothing) As String
         Dim strFilename As String = ""
@@ -460,7 +463,7 @@ Partial Public Class ContractDocumentFiller
                     If fråga Then
                         If MsgBox("Vill Ni öppna dokumentet?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Öppna") = MsgBoxResult.Yes Then
                             Process.Start(strFilename)
-                            Return True
+                            Return strFilename
                         End If
                     End If
                     Return strFilename
@@ -468,9 +471,9 @@ Partial Public Class ContractDocumentFiller
                 Catch ex As Exception
                     Return "FEL-" & ex.Message.ToString
                 End Try
+            Else
+                Return ""
             End If
-        Else
-            Return ""
         End If
 
         Dim fel As Boolean = False
@@ -504,7 +507,7 @@ Partial Public Class ContractDocumentFiller
                 If fråga Then
                     If MsgBox("Vill Ni öppna dokumentet?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Öppna") = MsgBoxResult.Yes Then
                         Process.Start(strFilename)
-                        Return True
+                        Return strFilename
                     End If
                 End If
                 Return strFilename
