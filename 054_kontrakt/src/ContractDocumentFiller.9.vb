@@ -296,8 +296,8 @@ Partial Public Class ContractDocumentFiller
                 If avt.borgen IsNot Nothing Then
                     If avt.borgen.borgensman1 IsNot Nothing Then
                         doc.Range.Replace("_AvtBorgensman1_", avt.borgen.borgensman1.Namn, False, False)
-                        doc.Range.Replace("_AvtBorgensman1Adress_", avt.borgen.borgensman1.Adress.Adress, False, False)
                         If avt.borgen.borgensman1.Adress IsNot Nothing Then
+                            doc.Range.Replace("_AvtBorgensman1Adress_", avt.borgen.borgensman1.Adress.Adress, False, False)
                             doc.Range.Replace("_AvtBorgensman1Postnr_", avt.borgen.borgensman1.Adress.Postnr, False, False)
                             doc.Range.Replace("_AvtBorgensman1Ort_", avt.borgen.borgensman1.Adress.Ort, False, False)
                             doc.Range.Replace("_AvtBorgensman1Telefon_", avt.borgen.borgensman1.Hemtelefon, False, False)
@@ -354,16 +354,16 @@ Partial Public Class ContractDocumentFiller
                         End If
                         doc.Range.Replace("_AvtDepositionBelopp_", rs.Fields("Belopp").Value, False, False)
                         ' Either empty-date mask counts as not paid, as does a DB null.
-                        If rs.Fields("Inbetald").Value <> "____-__-__" And
-                            rs.Fields("Inbetald").Value <> "    -  -" And
-                            rs.Fields("Inbetald").Value IsNot DBNull.Value Then
+                        If rs.Fields("Inbetald").Value IsNot DBNull.Value AndAlso
+                            rs.Fields("Inbetald").Value <> "____-__-__" AndAlso
+                            rs.Fields("Inbetald").Value <> "    -  -" Then
                             doc.Range.Replace("_AvtDepositionInbetald_", rs.Fields("Inbetald").Value, False, False)
                         Else
                             doc.Range.Replace("_AvtDepositionInbetald_", "Ej Inbetald", False, False)
                         End If
-                        If rs.Fields("återbetaldnär").Value <> "____-__-__" And
-                            rs.Fields("återbetaldnär").Value <> "    -  -" And
-                            rs.Fields("återbetaldnär").Value IsNot DBNull.Value Then
+                        If rs.Fields("återbetaldnär").Value IsNot DBNull.Value AndAlso
+                            rs.Fields("återbetaldnär").Value <> "____-__-__" AndAlso
+                            rs.Fields("återbetaldnär").Value <> "    -  -" Then
                             doc.Range.Replace("_AvtDepositionÅterbetald_", rs.Fields("återbetaldnär").Value, False, False)
                         Else
                             doc.Range.Replace("_AvtDepositionÅterbetald_", "Ej återbetald", False, False)
@@ -411,8 +411,9 @@ Partial Public Class ContractDocumentFiller
             doc = Nothing
         Catch ex As Exception
             MsgBox("Ett fel uppstod: " & ex.Message, MsgBoxStyle.Critical, "Fel när brev skapas")
+            Return False
         End Try
-        ' The offer to open is made even when filling or saving failed, and the result is always
+        ' The offer to open is made only when filling and saving succeeded, and the result is then
         ' True.
         If öppna Then
             If MsgBox("Vill Ni öppna brevet?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Öppna") =
