@@ -85,7 +85,7 @@ Public Class frmVäljKontrakt
 
     Private Sub ListBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.Click
         Button2.Enabled = True
-        If myhg Is Nothing Or myho Is Nothing Or ListBox1.SelectedIndex < 0 Then Button2.Enabled = False
+        If myhg Is Nothing Or myho Is Nothing Or ListBox1.SelectedIndex < 0 Or TextBoxX1.Text.Trim = "" Then Button2.Enabled = False
 
 
     End Sub
@@ -257,7 +257,7 @@ Public Class frmVäljKontrakt
             myhg = ComboBox1.SelectedItem
         End If
         Button2.Enabled = True
-        If myhg Is Nothing Or myho Is Nothing Or ListBox1.SelectedIndex < 0 Then Button2.Enabled = False
+        If myhg Is Nothing Or myho Is Nothing Or ListBox1.SelectedIndex < 0 Or TextBoxX1.Text.Trim = "" Then Button2.Enabled = False
     End Sub
     Private Sub TextBoxX1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX1.TextChanged
         myhg = Nothing
