@@ -127,6 +127,7 @@ Partial Module API
             Return Nothing
         End If
         nyavi = New avi
+        Try
         ' This lookup always loads the full contract. It has no läsavtal option.
         nyavi.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
 
@@ -136,8 +137,8 @@ Partial Module API
 
         nyavi.hyresobjekt = DalrorioMDI.Database_hocoll.GetObjektFromID(CLng(rs.Fields("Hyresobjekt-ID").Value))
 
-        ' Unlike the ID lookup, this is not inside a Try, so a missing unit or address throws
-        ' to the caller.
+        ' Unlike the ID lookup, the exception is not dropped here, so a missing unit or address
+        ' throws to the caller.
         nyavi.hyresgäst.Adress = New HG_Adress(nyavi.hyresobjekt.Adress.Adress, nyavi.hyresobjekt.Adress.Postnr, nyavi.hyresobjekt.Adress.Ort, nyavi.hyresgäst)
 
         nyavi.from = CStr(rs.Fields("From").Value)
@@ -164,6 +165,10 @@ Partial Module API
         nyavi.samaviseradmedavi = Nothing : If rs.Fields("Samaviseradmed").Value <> 0 Then nyavi.samaviseradmedavi = API_Avier_GetObjektFromID(CLng(rs.Fields("Samaviseradmed").Value))
         nyavi.harsamaviseradavier = False
         nyavi.journal = CStr(rs.Fields("Journal").Value)
+        Catch
+            rs.Close()
+            Throw
+        End Try
         rs.Close()
         rs = Nothing
 
@@ -197,6 +202,7 @@ Partial Module API
             Return Nothing
         End If
         nyavi = New avi
+        Try
         nyavi.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
 
         nyavi.id = CLng(rs.Fields("Avi-ID").Value)
@@ -205,7 +211,7 @@ Partial Module API
 
         nyavi.hyresobjekt = DalrorioMDI.Database_hocoll.GetObjektFromID(CLng(rs.Fields("Hyresobjekt-ID").Value))
 
-        ' Not inside a Try either, so a missing unit or address throws here, as in the
+        ' Not dropped here either, so a missing unit or address throws here, as in the
         ' reference lookup.
         nyavi.hyresgäst.Adress = New HG_Adress(nyavi.hyresobjekt.Adress.Adress, nyavi.hyresobjekt.Adress.Postnr, nyavi.hyresobjekt.Adress.Ort, nyavi.hyresgäst)
 
@@ -233,6 +239,10 @@ Partial Module API
         nyavi.samaviseradmedavi = Nothing : If rs.Fields("Samaviseradmed").Value <> 0 Then nyavi.samaviseradmedavi = API_Avier_GetObjektFromID(CLng(rs.Fields("Samaviseradmed").Value))
         nyavi.harsamaviseradavier = False
         nyavi.journal = CStr(rs.Fields("Journal").Value)
+        Catch
+            rs.Close()
+            Throw
+        End Try
         rs.Close()
         rs = Nothing
 
