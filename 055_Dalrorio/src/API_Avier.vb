@@ -239,10 +239,11 @@ Partial Module API
 
                 ' Kontrollerar om det finns fler avier för samma avtals id och period
                 Dim SamavtalsradAviobjekt As avi
-                ' Looks up the stored notice for this lease, batch and start date, ignoring
-                ' supplement notices. When there is none, the period produces no notice.
+                ' Looks up the stored notice for this lease, batch and start date. Supplement
+                ' notices are ignored unless the requested notice is one, which is then looked up
+                ' itself. When there is none, the period produces no notice.
                 sql = "SELECT Avier.[Avtals-ID], Avier.[From], Avier.Tom, Avier.[Avi-ID]"
-                sql = sql & " FROM Avier WHERE (((Avier.[Avtals-ID])=" & AviAvtalHO.avtid & ") AND ((Avier.batch)=" & varSamAviObjekt.batch & ") AND ((Avier.[From])='" & avDatum & "') AND ((Avier.Tilläggsavi)=0));"
+                sql = sql & " FROM Avier WHERE (((Avier.[Avtals-ID])=" & AviAvtalHO.avtid & ") AND ((Avier.batch)=" & varSamAviObjekt.batch & ") AND ((Avier.[From])='" & avDatum & "') AND " & If(varSamAviObjekt.Tilläggsavi, "((Avier.[Avi-ID])=" & varSamAviObjekt.id & ")", "((Avier.Tilläggsavi)=0)") & ");"
 
                 rs2 = New ADODB.Recordset
                 rs2.Open(sql, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -730,40 +731,32 @@ Partial Module API
                                             If avstartdatum <> "" Then
                                                 If CDate(hyresfrihet.from).Year >= CDate(avstartdatum).Year Then
                                                     ' antalhyresfria counts periods that lie inside
-                                                    ' avDatum's calendar year. It also counts recurring
-                                                    ' periods that fall inside that year once moved one
-                                                    ' year forward.
+                                                    ' avDatum's calendar year. A recurring one from an
+                                                    ' earlier year is not counted, as the notice run
+                                                    ' bills its month.
                                                     If (hyresfrihet.from >= avDatum.Year & "-01-01" And hyresfrihet.tom <= avDatum.Year & "-12-31") Then
                                                         antalhyresfria = antalhyresfria + 1
-                                                    Else
-                                                        If hyresfrihet.återkommande = True And (CDate(hyresfrihet.from).AddYears(1).ToShortDateString.ToString >= avDatum.Year & "-01-01" And CDate(hyresfrihet.tom).AddYears(1).ToShortDateString.ToString <= avDatum.Year & "-12-31") Then
-                                                            antalhyresfria = antalhyresfria + 1
-                                                        End If
                                                     End If
                                                     ' A rent-free period starting exactly on avDatum
                                                     ' makes this whole period rent-free.
                                                     If avDatum.ToShortDateString = CDate(hyresfrihet.from).ToShortDateString Then
                                                         hyrfri = True
                                                     End If
-                                                    ' A rent-free period that is charged (not gratis)
-                                                    ' adds its value to bestadebiteringförperiod. That
-                                                    ' sum is later spread over the year's other notices.
-                                                    If hyresfrihet.gratis = False Then
+                                                    ' A rent-free period in avDatum's year that is charged
+                                                    ' (not gratis) adds its value to bestadebiteringförperiod.
+                                                    ' That sum is later spread over the year's other notices.
+                                                    If hyresfrihet.gratis = False And CDate(hyresfrihet.from).Year = avDatum.Year Then
                                                         bestadebiteringförperiod = bestadebiteringförperiod + Beräknadebiteringförperiod(Avtalet, daggar, hyresfrihet.from, hyresfrihet.tom)
                                                     End If
                                                 End If
                                             Else
                                                 If (hyresfrihet.from >= avDatum.Year & "-01-01" And hyresfrihet.tom <= avDatum.Year & "-12-31") Then
                                                     antalhyresfria = antalhyresfria + 1
-                                                Else
-                                                    If hyresfrihet.återkommande = True And (CDate(hyresfrihet.from).AddYears(1).ToShortDateString.ToString >= avDatum.Year & "-01-01" And CDate(hyresfrihet.tom).AddYears(1).ToShortDateString.ToString <= avDatum.Year & "-12-31") Then
-                                                        antalhyresfria = antalhyresfria + 1
-                                                    End If
                                                 End If
                                                 If avDatum.ToShortDateString = CDate(hyresfrihet.from).ToShortDateString Then
                                                     hyrfri = True
                                                 End If
-                                                If hyresfrihet.gratis = False Then
+                                                If hyresfrihet.gratis = False And CDate(hyresfrihet.from).Year = avDatum.Year Then
                                                     bestadebiteringförperiod = bestadebiteringförperiod + Beräknadebiteringförperiod(Avtalet, daggar, hyresfrihet.from, hyresfrihet.tom)
                                                 End If
                                             End If
@@ -1019,9 +1012,9 @@ Partial Module API
                                     avirad.momssats = 0
                                     If rs.Fields("Momssats").Value > 0 Then
                                         avirad.momssats = rs.Fields("Momssats").Value
-                                        avirad.moms = inde * (rs.Fields("Momssats").Value / 100)
+                                        avirad.moms = avirad.moms + inde * (rs.Fields("Momssats").Value / 100)
                                     End If
-                                    avirad.belopp = inde
+                                    avirad.belopp = avirad.belopp + inde
                                     avirad.tom = rs.Fields("Tomdatum").Value
                                     If DalrorioMDI.progsetting.visaavidatum = True Then
                                         avirad.text = avirad.text & datumtext
