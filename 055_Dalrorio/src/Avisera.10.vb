@@ -127,7 +127,7 @@ Partial Public Class Avisera
 
                     ' löpnr is reset each month, so the first row of every month starts a
                     ' fresh notice with a new number.
-                    löpnr = 0 : anr = 0 : Svar = False
+                    löpnr = 0 : anr = 0 : Svar = False : avi = Nothing
 
                     ' d4 is the day after the due date and d5 one month later minus a day. A
                     ' due date of 2024-02-29 gives d4 2024-03-01 and d5 2024-03-31. Quarterly
@@ -1022,6 +1022,8 @@ Partial Public Class Avisera
                                     ' text, the header is dropped and the message left empty.
                                     If avi.avimeddelande = "Registerkoder: " Then
                                         avi.avimeddelande = ""
+                                    ElseIf avi.avimeddelande.EndsWith(nyrad & "Registerkoder: ") Then
+                                        avi.avimeddelande = aviaktuell.avitext
                                     ElseIf avi.avimeddelande.IndexOf("Registerkoder:") > -1 Then
                                         ' The trailing ", " after the last co-tenant is
                                         ' removed.
@@ -1396,6 +1398,7 @@ Partial Public Class Avisera
                         ' The percentage increase is prorated by the contract's own From/Tom,
                         ' not by procuppr dates. Its tom is set to the raise date.
                         If avtcol.procuppr IsNot Nothing Then
+                            komAvi = False
                             avirad = New avirad
                             avirad.aviseringsrad = True
                             avirad.aviid = ALöpnr
@@ -1922,9 +1925,10 @@ Partial Public Class Avisera
                     End If
 
                 Next
-' Target of GoTo from the non-monthly branches. Landing here moves straight to the next contract
-' in aviavtcoll.
+' Target of GoTo from the non-monthly branches. Landing here closes any open rent-row recordset
+' and moves to the next contract in aviavtcoll.
 hoppa:
+            If aRS IsNot Nothing Then aRS.Close() : aRS = Nothing
             Next
 
             Dim först As Boolean = True
@@ -2077,7 +2081,7 @@ hoppa:
                                     Do
                                         ' When the matching notice is last in the list, the
                                         ' moved notice is appended at the end.
-                                        If solo.IndexOf(akko) + sortering = solo.Count - 1 Then
+                                        If solo.IndexOf(akko) + sortering = solo.Count Then
 
                                             solo.Add(av)
                                             chunk.Remove(av)
@@ -2120,6 +2124,9 @@ hoppa:
                                         End If
 
                                         If främ = True And remember = False Then
+                                            solo.Add(av)
+                                            chunk.Remove(av)
+                                            remember = True
                                             Exit Do
                                         End If
 
