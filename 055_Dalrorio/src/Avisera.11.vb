@@ -125,8 +125,8 @@ Partial Public Class Avisera
                     End If
                 Next
                 ' The reverse direction, with this contract as Avtals-ID2, is only searched in a
-                ' pass that found no forward link anywhere.
-                If Not medsamaviserad Then
+                ' pass that added no object through a forward link.
+                If Not nyttobjekt Then
                     nyttobjekt = False
                     For Each ho As cl_skapa.hyresobjekt In aviho
                         For Each period As Avisering.avimånad In MyAviBatch.månader ' månaderna vi ska avisera
@@ -274,15 +274,15 @@ Partial Public Class Avisera
                                         ' then scaled by days covered over days in the month.
                                         ' Example: belopp 3000, Månader 3, index starting on the
                                         ' 11th of a 30-day month: 3000 / 3 × 20 / 30 = 666.67.
-                                        avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                        avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                                     ElseIf avtal.index.from > datumfrom.ToShortDateString And avtal.index.from < datumtom.ToShortDateString And (avtal.index.tom > datumtom.ToShortDateString Or avtal.index.tom = "____-__-__") Then
                                         antaldagar = DateDiff(DateInterval.Day, CDate(avtal.index.from), datumtom) + 1
-                                        avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                        avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                                     ElseIf avtal.index.tom > datumfrom.ToShortDateString And avtal.index.tom < datumtom.ToShortDateString And avtal.index.tom <> "____-__-__" And avtal.index.from <= datumfrom.ToShortDateString Then
                                         antaldagar = DateDiff(DateInterval.Day, datumfrom, CDate(avtal.index.tom)) + 1
-                                        avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                        avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                                     ElseIf (avtal.index.tom >= datumtom.ToShortDateString Or avtal.index.tom = "____-__-__") And avtal.index.from <= datumfrom.ToShortDateString Then
-                                        avitotbelopp = belopp / rs.Fields("Månader").Value
+                                        avitotbelopp = belopp / avtal.månader
                                     Else
                                         nyavi = False
                                         If Not avtal.kommandeindex Is Nothing And (avtal.Tom > datumfrom.ToShortDateString Or avtal.Tom = "____-___-__") Then
@@ -290,15 +290,15 @@ Partial Public Class Avisera
                                             belopp = class1Indexuppr.Räknauttillägg(avtal.kommandeindex, datumtom.ToShortDateString)
                                             If avtal.kommandeindex.from > datumfrom.ToShortDateString And avtal.kommandeindex.from < datumtom.ToShortDateString And avtal.kommandeindex.tom > datumfrom.ToShortDateString And avtal.kommandeindex.tom < datumtom.ToShortDateString And avtal.kommandeindex.tom <> "____-__-__" Then
                                                 antaldagar = DateDiff(DateInterval.Day, CDate(avtal.kommandeindex.from), CDate(avtal.kommandeindex.tom)) + 1
-                                                avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                                avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                                             ElseIf avtal.kommandeindex.from > datumfrom.ToShortDateString And avtal.kommandeindex.from < datumtom.ToShortDateString And (avtal.kommandeindex.tom > datumtom.ToShortDateString Or avtal.kommandeindex.tom = "____-__-__") Then
                                                 antaldagar = DateDiff(DateInterval.Day, CDate(avtal.kommandeindex.from), datumtom) + 1
-                                                avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                                avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                                             ElseIf avtal.kommandeindex.tom > datumfrom.ToShortDateString And avtal.kommandeindex.tom < datumtom.ToShortDateString And avtal.kommandeindex.tom <> "____-__-__" And avtal.kommandeindex.from <= datumfrom.ToShortDateString Then
                                                 antaldagar = DateDiff(DateInterval.Day, datumfrom, CDate(avtal.kommandeindex.tom)) + 1
-                                                avitotbelopp = belopp / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
-                                            ElseIf (avtal.kommandeindex.tom > datumtom.ToShortDateString Or avtal.kommandeindex.tom = "____-__-__") And avtal.kommandeindex.from <= datumfrom.ToShortDateString Then
-                                                avitotbelopp = belopp / rs.Fields("Månader").Value
+                                                avitotbelopp = belopp / avtal.månader * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
+                                            ElseIf (avtal.kommandeindex.tom >= datumtom.ToShortDateString Or avtal.kommandeindex.tom = "____-__-__") And avtal.kommandeindex.from <= datumfrom.ToShortDateString Then
+                                                avitotbelopp = belopp / avtal.månader
                                             Else
                                                 nyavi = True
                                             End If
@@ -364,6 +364,27 @@ Partial Public Class Avisera
                                         avirad.månad = ""
                                         avirader.Add(avirad)
                                     End If
+                                End If
+
+                                If medåretbelopp > 0 Then
+                                    belopp = medåretbelopp
+                                    avirad = New Avisering.avirad
+                                    avirad.aviseringsrad = True
+                                    avirad.aviid = aviekvo
+                                    avirad.ordning = 0
+                                    avirad.tillid = 0
+                                    avirad.hoid = avtal.Hyresobjekt.HyresobjektID
+                                    avirad.belopp = belopp / (12 - medåret)
+                                    avirad.momssats = avirow.momssats
+                                    If avirad.momssats > 0 Then
+                                        avirad.moms = avirad.belopp * (avirad.momssats / 100)
+                                    End If
+                                    avirad.text = "Tillägg hyresfria månader"
+                                    avirad.konto = avirow.konto
+                                    avirad.from = datumfrom
+                                    avirad.tom = datumtom
+                                    avirad.månad = ""
+                                    avirader.Add(avirad)
                                 End If
 
                                 ' Tillägg fields appear in the WHERE clause, so the LEFT JOIN
@@ -643,9 +664,9 @@ Partial Public Class Avisera
                                 End If
                                 For Each rad As Avisering.avirad In avirader
                                     ' VAT is recomputed from the still unrounded amount and
-                                    ' rounded with +0.5 and Fix. Example: 666.67 at 25 gives
+                                    ' rounded half away from zero with ±0.5 and Fix. Example: 666.67 at 25 gives
                                     ' 166.67, which becomes 167.
-                                    If rad.momssats > 0 Then rad.moms = Fix(rad.belopp * rad.momssats / 100 + 0.5)
+                                    If rad.momssats > 0 Then rad.moms = Fix(rad.belopp * rad.momssats / 100 + If(rad.belopp < 0, -0.5, 0.5))
                                 Next
                             End If
                             avtalid = rs.Fields("Avtals-ID").Value
@@ -787,6 +808,7 @@ Partial Public Class Avisera
                                         avi.tom = avi.avtal.Tom
                                     End If
                                 Else
+                                    rs.Close()
                                     Exit For
                                 End If
 
@@ -806,6 +828,7 @@ Partial Public Class Avisera
                                         avi.tom = avi.avtal.Tom
                                     End If
                                 Else
+                                    rs.Close()
                                     Exit For
                                 End If
 
@@ -890,6 +913,8 @@ Partial Public Class Avisera
                                 ' heading is removed.
                                 If avi.avimeddelande = "Registerkoder: " Then
                                     avi.avimeddelande = ""
+                                ElseIf avi.avimeddelande.EndsWith(nyrad & "Registerkoder: ") Then
+                                    avi.avimeddelande = avi.avimeddelande.Substring(0, avi.avimeddelande.Length - (nyrad & "Registerkoder: ").Length)
                                 ElseIf avi.avimeddelande.IndexOf("Registerkoder:") > -1 Then
                                     ' Removes the ", " after the last listed name before the
                                     ' registration line is added.
@@ -926,6 +951,7 @@ Partial Public Class Avisera
                                     Else
                                         OK.Add(avi)
                                     End If
+                                    rs.Close()
                                     Exit For
 
                                 ElseIf avtal.Avisätt.Namn = "Halvårsvis" Then
@@ -945,6 +971,7 @@ Partial Public Class Avisera
                                     Else
                                         OK.Add(avi)
                                     End If
+                                    rs.Close()
                                     Exit For
 
                                 ElseIf avtal.Avisätt.Namn = "Årsvis" Then
@@ -964,6 +991,7 @@ Partial Public Class Avisera
                                     Else
                                         OK.Add(avi)
                                     End If
+                                    rs.Close()
                                     Exit For
                                 End If
 
@@ -1034,7 +1062,7 @@ Partial Public Class Avisera
                             antaldagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1
                             avitotbelopp = rs.Fields("Belopp").Value / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                             text2 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
-                        ElseIf rs.Fields("Fromdatum").Value > datumfrom.ToShortDateString And rs.Fields("Fromdatum").Value < datumtom.ToShortDateString And (rs.Fields("Tomdatum").Value > datumtom.ToShortDateString Or rs.Fields("Tomdatum").Value = "____-__-__") Then
+                        ElseIf rs.Fields("Fromdatum").Value > datumfrom.ToShortDateString And rs.Fields("Fromdatum").Value < datumtom.ToShortDateString And (rs.Fields("Tomdatum").Value >= datumtom.ToShortDateString Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                             antaldagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), datumtom) + 1
                             avitotbelopp = rs.Fields("Belopp").Value / rs.Fields("Månader").Value * (antaldagar / Val(datumtom.ToShortDateString.Substring(8, 2)))
                             text2 = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
@@ -1087,6 +1115,7 @@ Partial Public Class Avisera
                     ' The index line needs the contract to run past the month's start or to be
                     ' open-ended.
                     If Not avtal.index Is Nothing And (avtal.Tom > datumfrom.ToShortDateString Or avtal.Tom = "____-___-__") Then
+                        nyavi = False
                         avirad = New Avisering.avirad
                         avirad.aviseringsrad = True
                         avirad.aviid = aviekvo
@@ -1162,6 +1191,7 @@ Partial Public Class Avisera
 
                     'kolla om det finns procentuellt tillägg
                     If Not avtal.procuppr Is Nothing Then
+                        nyavi = False
                         avirad = New Avisering.avirad
                         avirad.aviseringsrad = True
                         avirad.aviid = aviekvo
