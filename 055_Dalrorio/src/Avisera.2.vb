@@ -232,7 +232,10 @@ Partial Public Class Avisera
             rs = New ADODB.Recordset
             rs.Open(sqlsträng, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
-            If rs.EOF = False Then
+            Dim finns As Boolean = (rs.EOF = False)
+            rs.Close()
+            rs = Nothing
+            If finns Then
                 Return True
             Else
                 Return False
@@ -439,6 +442,8 @@ Partial Public Class Avisera
                                                 rs2 = Nothing
                                             Catch ex As Exception
                                                 MsgBox("Fel när sista aviseringsperiod skulle kontrolleras." & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                                If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
+                                                rs2 = Nothing
                                             End Try
                                             ' Cleared so that the first joint unit, if it has no
                                             ' contract, does not pick up the primary unit's
@@ -510,6 +515,10 @@ Partial Public Class Avisera
                                                 ' objID, whether it belongs to the primary or a
                                                 ' joint contract.
                                                 MsgBox("Fel när samavisering skulle kontrolleras. [Avtals ID:" & objID & "]" & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                                If rs1 IsNot Nothing AndAlso rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
+                                                rs1 = Nothing
+                                                If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
+                                                rs2 = Nothing
                                             End Try
                                         Else
                                             bottennod.Text = bottennod.Text & " [Outhyrd] Ej aviserad tidigare"
