@@ -62,11 +62,11 @@ Partial Public Class Avisera
             'Tar reda pa om det är samme användaren som ställt den låst
             Try
                 ' The holder is the ID at the start of the list. This compares as many leading
-                ' characters as the current ID has. For example, list "5,7," and user 5 give "5,"
+                ' characters as the current ID and its comma have. For example, list "5,7," and user 5 give "5,"
                 ' on both sides, so the function returns True without queueing. If the list is
-                ' shorter than the ID, Substring throws and the empty catch sends the user down
+                ' shorter than the ID and its comma, Substring throws and the empty catch sends the user down
                 ' the queue path.
-                If Not test5.Substring(0, progsetting.CurrentUser.ID.ToString.Length) & "," = progsetting.CurrentUser.ID & "," Then
+                If Not test5.Substring(0, progsetting.CurrentUser.ID.ToString.Length + 1) = progsetting.CurrentUser.ID & "," Then
                     'det är inteken själv som har ställt spärren.
                 Else
                     'det är en själv som har ställt avin låst.
@@ -130,7 +130,8 @@ Partial Public Class Avisera
                 test5 = myrs.Fields("Avilåst").Value
 
                 ' Removes only the first "ID," found, so the other queued users keep their order.
-                test5 = test5.Remove(test5.IndexOf(CStr(progsetting.CurrentUser.ID.ToString.Trim & ",")), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
+                Dim posi As Integer = ("," & test5).IndexOf("," & CStr(progsetting.CurrentUser.ID.ToString.Trim & ","))
+                If posi >= 0 Then test5 = test5.Remove(posi, progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
 
 
                 myrs.Fields("Avilåst").Value = test5
@@ -181,6 +182,7 @@ Partial Public Class Avisera
         Dim wrdApp As Object 'introduces a variable of type Object
 
         wrdApp = CreateObject("Word.Application")
+        Try
 
         ListView7.Items.Clear()
         Me.Cursor = Cursors.WaitCursor
@@ -358,10 +360,12 @@ Partial Public Class Avisera
             End While
         End If
 
+        Finally
         ' Word is closed whether or not anything was printed.
         wrdApp.quit()
         wrdApp = Nothing
         Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>
