@@ -41,6 +41,8 @@ Partial Public Class Avisera
         ' Money left to hand out. It falls with every invoice and is copied back into
         ' aktfors.belopp after each one.
         Dim rest As Double = aktfors.belopp
+        Dim startbelopp As Double = aktfors.belopp
+        Dim klart As Boolean = False
         Dim sql As String = ""
         Dim rs2 As ADODB.Recordset = Nothing
         Dim rs As ADODB.Recordset
@@ -274,15 +276,15 @@ Partial Public Class Avisera
                         For Each samavi As Avisering.sambetalning In ctrl.samavier
                             rs2.AddNew()
                             rs2.Fields("Avi-ID").Value = samavi.avi.id
-                            rs2.Fields("Datum").Value = inb.datum
+                            rs2.Fields("Datum").Value = ctrl.betaldatum
                             rs2.Fields("Belopp1").Value = samavi.belopp
-                            rs2.Fields("Konto1").Value = inb.betsätt.konto
-                            rs2.Fields("Kst1").Value = inb.avi.hyresobjekt.Fastighet.Kst
-                            rs2.Fields("Kostb1").Value = inb.avi.hyresobjekt.Fastighet.Ägare.Kostb
+                            rs2.Fields("Konto1").Value = ctrl.betsätt.konto
+                            rs2.Fields("Kst1").Value = samavi.avi.hyresobjekt.Fastighet.Kst
+                            rs2.Fields("Kostb1").Value = samavi.avi.hyresobjekt.Fastighet.Ägare.Kostb
                             rs2.Fields("Belopp2").Value = samavi.belopp
                             rs2.Fields("Konto2").Value = DalrorioMDI.Database_bokfkonton.HF
-                            rs2.Fields("Kst2").Value = inb.avi.hyresobjekt.Fastighet.Kst
-                            rs2.Fields("Kostb2").Value = inb.avi.hyresobjekt.Fastighet.Ägare.Kostb
+                            rs2.Fields("Kst2").Value = samavi.avi.hyresobjekt.Fastighet.Kst
+                            rs2.Fields("Kostb2").Value = samavi.avi.hyresobjekt.Fastighet.Ägare.Kostb
                             rs2.Fields("Skapad").Value = DateTime.Now.ToLongDateString
                             rs2.Fields("Notering").Value = inb.notering
                             rs2.Fields("betalning").Value = 1
@@ -307,8 +309,8 @@ Partial Public Class Avisera
                             samavi.avi.rest = samavi.avi.rest - samavi.belopp
                             rest = rest - samavi.belopp
                             If rs.Fields("Rest").Value <= 0 Then
-                                rs.Fields("Fullbetald").Value = inb.datum
-                                samavi.avi.fullbetald = inb.datum
+                                rs.Fields("Fullbetald").Value = ctrl.betaldatum
+                                samavi.avi.fullbetald = ctrl.betaldatum
 
                             Else
                                 rs.Fields("Fullbetald").Value = "____-__-__"
@@ -322,9 +324,13 @@ Partial Public Class Avisera
                         Next
                         rs2.Close()
                         rs2 = Nothing
+                    Else
+                        rs2.Close()
+                        rs2 = Nothing
                     End If
                 Next
                 DalrorioMDI.connobj.CommitTrans()
+                klart = True
                 ' The SIE export runs only when both SIE and direct journal writing are enabled,
                 ' and the data is shown only if saving succeeds.
                 If DalrorioMDI.progsetting.AnvändSIE And DalrorioMDI.progsetting.skrivjournalerdirekt Then
@@ -333,6 +339,16 @@ Partial Public Class Avisera
                     End If
                 End If
             Catch
+                If Not klart Then
+                    DalrorioMDI.connobj.RollbackTrans()
+                End If
+                If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then
+                        rs2.CancelUpdate()
+                    End If
+                    rs2.Close()
+                End If
+                rs2 = Nothing
             End Try
 
 
@@ -345,11 +361,18 @@ Partial Public Class Avisera
 
         End If
 
+        If Not klart Then
+            aktfors.belopp = startbelopp
+        End If
         ' A prepayment that reached zero was already saved inside the loop, so this saves one that
         ' still has money left.
         If aktfors.belopp <> 0 Then
             aktfors.Save(DalrorioMDI.connobj)
             aktfors.avt.forskott = aktfors
+        End If
+        If Not klart Then
+            MsgBox("Förskottet kunde inte kvittas mot valda avier.", MsgBoxStyle.Exclamation, "Fel")
+            Exit Sub
         End If
         ' Yes clears the current prepayment and returns to the first panel to pick another. No
         ' closes the form.
