@@ -35,6 +35,10 @@ Partial Public Class Avisera
                     ' With owner rates on, each item uses its property owner's setting instead of
                     ' the global one.
                     nt = A.hyresobjekt.Fastighet.Ägare.dröj
+                    If nt Is Nothing Then
+                        antal -= 1
+                        Continue For
+                    End If
                 End If
                 ' The amount posted is the one shown in the penalty column, already rounded to
                 ' whole kronor by the display format.
@@ -55,7 +59,7 @@ Partial Public Class Avisera
                         tomdat = fromdat.ToShortDateString
                     End If
                     If tomdat = "" Then
-                        If fromdat.Day > 15 Then
+                        If DateTime.Now.Day > 15 Then
                             fromdat = DateTime.Now.AddMonths(2)
                         Else
                             fromdat = DateTime.Now.AddMonths(1)
@@ -75,7 +79,7 @@ Partial Public Class Avisera
                     rs = New ADODB.Recordset
                     rs.Open(sql, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                     If rs.EOF = False Then
-                        If fromdat.Day > 15 Then
+                        If DateTime.Now.Day > 15 Then
                             fromdat = DateTime.Now.AddMonths(2)
                         Else
                             fromdat = DateTime.Now.AddMonths(1)
@@ -182,7 +186,7 @@ Partial Public Class Avisera
                 drör = CDbl(rs.Fields("Belopp").Value)
                 eavi.dmrtext = ""
                 ' The explanation text is kept on the avi and saved with the charge as dmrtext.
-                If DalrorioMDI.progsetting.dröj.visatext = True Then
+                If DalrorioMDI.progsetting.dröj IsNot Nothing AndAlso DalrorioMDI.progsetting.dröj.visatext = True Then
                     dr = "Dröjsmålsdebiteringen beräknas enligt följande:" & nl
                     dr = dr & "Inbetalt belopp multipliceras med dröjsmålsräntan (" & CStr(DalrorioMDI.progsetting.dröj.ränta) & "%)." & nl
                     dr = dr & "Summan multipliceras med antal dagar, som betalningen var försenad, dividerat med årets dagar."
@@ -208,7 +212,7 @@ Partial Public Class Avisera
                     End If
                     item.SubItems.Add(Format(bel9, "##,##0") & " kr")
                 Catch ex As Exception
-
+                    item.SubItems.Add("")
                 End Try
                 item.SubItems.Add(rs.Fields("Dagar").Value)
                 item.Tag = eavi
@@ -238,10 +242,12 @@ Partial Public Class Avisera
                 rs = New ADODB.Recordset
                 rs.Open(sql, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 If rs.EOF = False Then
-                    ' Always uses the global rate and minimum, even when owner rates are enabled.
-                    bel9 = (rs.Fields("Dagar").Value / 365) * rs.Fields("Belopp").Value * (DalrorioMDI.progsetting.dröj.ränta / 100)
-                    If bel9 < DalrorioMDI.progsetting.dröj.minbelopp Then
-                        bel9 = DalrorioMDI.progsetting.dröj.minbelopp
+                    ' Uses the property owner's rate and minimum when owner rates are enabled.
+                    Dim d As dmr = DalrorioMDI.progsetting.dröj
+                    If DalrorioMDI.progsetting.egenkontoplan = True Then d = eavi.hyresobjekt.Fastighet.Ägare.dröj
+                    bel9 = (rs.Fields("Dagar").Value / 365) * rs.Fields("Belopp").Value * (d.ränta / 100)
+                    If bel9 < d.minbelopp Then
+                        bel9 = d.minbelopp
                     End If
                     item.SubItems(3).Text = Format(bel9, "##,##0") & " kr"
                 End If
