@@ -139,6 +139,8 @@ Partial Public Class Avisera
                                     ' covered by the host's notice.
                                     MySingleAviBatch.avier.Remove(mySamavi)
                                     ejkvarvarandesamavisering = False
+                                    myrek.Close()
+                                    myrek = Nothing
                                     Exit For
                                 End If
 
@@ -461,6 +463,8 @@ Partial Public Class Avisera
                                 myavi.harsamaviseradavier = True
                                 MySingleAviBatch.avier.Remove(mySamavi)
                                 ejkvarvarandesamavisering = False
+                                myrek.Close()
+                                myrek = Nothing
                                 Exit For
                             End If
                             myrek.MoveNext()
