@@ -177,12 +177,12 @@ Partial Public Class Avisera
                     ' collection changes while it is being enumerated. With n marked notices this
                     ' takes n+1 passes. The backslash is cut off before removal, so the shared
                     ' object keeps its original period and from. A period that was empty becomes
-                    ' "\" with the mark at index 0, and that notice is not removed.
+                    ' "\" with the mark at index 0, and that notice is removed as well.
                     Do
                         her = True
 
                         For Each t1 As avi In mytarr.avier
-                            If t1.period.IndexOf("\") > 0 Then
+                            If t1.period.IndexOf("\") >= 0 Then
                                 t1.period = t1.period.Substring(0, t1.period.Length - 1)
                                 t1.from = t1.from.Substring(0, t1.from.Length - 1)
 
@@ -528,7 +528,7 @@ Partial Public Class Avisera
                     her = True
 
                     For Each t1 As avi In mytarr.avier
-                        If t1.period.IndexOf("\") > 0 Then
+                        If t1.period.IndexOf("\") >= 0 Then
                             t1.period = t1.period.Substring(0, t1.period.Length - 1)
                             t1.from = t1.from.Substring(0, t1.from.Length - 1)
 
@@ -856,7 +856,7 @@ Partial Public Class Avisera
                     her = True
 
                     For Each t1 As avi In mytarr.avier
-                        If t1.period.IndexOf("\") > 0 Then
+                        If t1.period.IndexOf("\") >= 0 Then
                             t1.period = t1.period.Substring(0, t1.period.Length - 1)
                             t1.from = t1.from.Substring(0, t1.from.Length - 1)
 
