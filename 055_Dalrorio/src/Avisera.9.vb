@@ -413,6 +413,7 @@ Partial Public Class Avisera
         Q3.Checked = False
         Q2.Checked = False
         Q1.Checked = False
+        If CurrentPanel Is Panel_Avi2 Then Kollamånader(Nothing)
     End Sub
 
     ''' <summary>
@@ -663,6 +664,7 @@ Partial Public Class Avisera
             rs1.Close()
             rs1 = Nothing
         Catch ex As Exception
+            If rs1 IsNot Nothing AndAlso rs1.State = ObjectStateEnum.adStateOpen Then rs1.Close()
             MsgBox("Avi för deposition avseende " & avt.Hyresgäster(0).Namn & " och objekt " & avt.Hyresobjekt.Namn & ", " & avt.Hyresobjekt.Typ.Namn & " gick inte att skapa.", MsgBoxStyle.Critical, "Fel")
             Avi = Nothing
         End Try
