@@ -52,6 +52,7 @@ Partial Public Class Avisera
         Panel_Norjsö.Visible = False
         Panel_Out1.Visible = False
         Panel_Out2.Visible = False
+        Panel_Brev4.Visible = False
 
         ' ButtonX5 is only made visible again by the letter steps.
         ButtonX5.Visible = False
@@ -386,6 +387,7 @@ Partial Public Class Avisera
                     sqlstr = sqlstr & " ORDER BY Hyresobjekt.Namn;"
                 End If
 
+                ListView9.Items.Clear()
                 Dim rs As New Recordset
                 rs.Open(sqlstr, connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 Dim tforskott As cl_skapa.forskott
@@ -500,6 +502,7 @@ Partial Public Class Avisera
                 Exit Sub
             End If
             Dim lvi As ListViewItem
+            ListView8.Items.Clear()
             For Each s As cl_skapa.styrelsemedlem In brevhgcoll
                 lvi = ListView8.Items.Add(s.namn)
                 lvi.Tag = s
