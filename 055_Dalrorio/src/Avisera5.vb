@@ -67,7 +67,7 @@ Partial Public Class Avisera
             ffrom = from
             ' ftom is one month after from, minus a day; starting from the 1st, this is the last
             ' day of that month. Date values assigned to these strings take the current culture's
-            ' date text. Every string comparison and Substring(8, 2) below relies on that text
+            ' date text. Every string comparison below relies on that text
             ' being yyyy-mm-dd.
             ftom = CDate(from).AddMonths(1).AddDays(-1)
             ' Each pass covers a full month-long window. ftom is not clipped to tom, so when tom
@@ -202,26 +202,25 @@ Partial Public Class Avisera
                                 If rs.Fields("Fromdatum").Value > ffrom And rs.Fields("Fromdatum").Value < ftom And _
                                     rs.Fields("Tomdatum").Value > ffrom And rs.Fields("Tomdatum").Value <= ftom And rs.Fields("Tomdatum").Value <> "____-__-__" Then
                                     ' Belopp is divided by avt.månader to get one month, then
-                                    ' scaled by the covered days over the day number of ftom. That
-                                    ' day number equals the month length only when the window
-                                    ' starts on the 1st. Example: Belopp 3000, månader 3, a row
+                                    ' scaled by the covered days over the window's length in
+                                    ' days. Example: Belopp 3000, månader 3, a row
                                     ' from day 11 to day 30 of a 30-day month gives dagdiff 20, so
                                     ' 1000 * 20 / 30 = 666.67.
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1)
-                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
 
                                     periodtext = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
 
                                 ElseIf rs.Fields("Fromdatum").Value > ffrom And rs.Fields("Fromdatum").Value < ftom And
                                     (rs.Fields("Tomdatum").Value > ftom Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(ftom)) + 1)
-                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     periodtext = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
 
                                 ElseIf rs.Fields("Tomdatum").Value > ffrom And rs.Fields("Tomdatum").Value < ftom And rs.Fields("Tomdatum").Value <> "____-__-__" _
                                       And rs.Fields("Fromdatum").Value <= ffrom Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(rs.Fields("Tomdatum").Value)) + 1)
-                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
 
                                     periodtext = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
 
@@ -296,7 +295,7 @@ Partial Public Class Avisera
                             If rs.Fields("Fromdatum").Value > ffrom And rs.Fields("Fromdatum").Value < ftom And _
                                 rs.Fields("Tomdatum").Value > ffrom And rs.Fields("Tomdatum").Value <= ftom And rs.Fields("Tomdatum").Value <> "____-__-__" Then
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(rs.Fields("Tomdatum").Value)) + 1)
-                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
 
                                 periodtext = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
 
@@ -304,14 +303,14 @@ Partial Public Class Avisera
                             ElseIf rs.Fields("Fromdatum").Value > ffrom And rs.Fields("Fromdatum").Value < ftom And
                                         (rs.Fields("Tomdatum").Value > ftom Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(ftom)) + 1)
-                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 periodtext = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
 
                             ElseIf rs.Fields("Tomdatum").Value > ffrom And rs.Fields("Tomdatum").Value < ftom And rs.Fields("Tomdatum").Value <> "____-__-__" _
                                       And rs.Fields("Fromdatum").Value <= ffrom Then
 
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(rs.Fields("Tomdatum").Value)) + 1)
-                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                periodbelopp = (rs.Fields("Belopp").Value / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 periodtext = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
 
                             ElseIf (rs.Fields("Tomdatum").Value >= ftom Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= ffrom Then
@@ -347,6 +346,7 @@ Partial Public Class Avisera
                     rs = Nothing
                     'index
                     If Not avt.index Is Nothing And avt.From <= ffrom.ToString And (avt.Tom > ffrom.ToString Or avt.Tom = "____-___-__") Then
+                        tillå = False
                         avi = New Avisering.avirad
                         avi.aviid = 0
                         avi.ordning = 0
@@ -368,13 +368,13 @@ Partial Public Class Avisera
                         månadsbelopp = dfidx.Räknauttillägg(avt.index, ftom)
                         If avt.index.from > ffrom.ToString And avt.index.from < ftom.ToString And (totext > ffrom.ToString And totext <= ftom.ToString And totext <> "____-__-__") Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(totext)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf avt.index.from > ffrom.ToString And avt.index.from < ftom.ToString And (totext > ftom.ToString Or totext = "____-__-__") Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(ftom)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf totext > ffrom.ToString And totext < ftom.ToString And totext <> "____-__-__" And avt.index.from <= ffrom.ToString Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(totext)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf (totext >= ftom.ToString Or totext = "____-__-__") And avt.index.from <= ffrom.ToString Then
                             periodbelopp = (månadsbelopp / avt.månader)
                         Else
@@ -387,13 +387,13 @@ Partial Public Class Avisera
                                 månadsbelopp = dfidx.Räknauttillägg(avt.kommandeindex, ftom)
                                 If avt.kommandeindex.from > ffrom.ToString And avt.kommandeindex.from < ftom.ToString And ((avt.kommandeindex.tom > ffrom.ToString And avt.kommandeindex.tom <= ftom.ToString) And avt.kommandeindex.tom <> "____-__-__") Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1)
-                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 ElseIf avt.kommandeindex.from > ffrom.ToString And avt.kommandeindex.from < ftom.ToString And (avt.kommandeindex.tom > ftom.ToString Or avt.kommandeindex.tom = "____-__-__") Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(ftom)) + 1)
-                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 ElseIf avt.kommandeindex.tom > ffrom.ToString And avt.kommandeindex.tom < ftom.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= ffrom.ToString Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(avt.kommandeindex.tom)) + 1)
-                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                    periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 ElseIf (avt.kommandeindex.tom >= ftom.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= ffrom.ToString Then
                                     periodbelopp = (månadsbelopp / avt.månader)
                                 Else
@@ -442,6 +442,7 @@ Partial Public Class Avisera
                     End If
                     'procent
                     If Not avt.procuppr Is Nothing And avt.From <= ffrom.ToString And (avt.Tom > ffrom.ToString Or avt.Tom = "____-___-__") Then
+                        tillå = False
                         avi = New Avisering.avirad
                         avi.aviid = 0
                         avi.ordning = 0
@@ -455,13 +456,13 @@ Partial Public Class Avisera
                         ' and end dates.
                         If avt.From > ffrom.ToString And avt.From < ftom.ToString And (avt.Tom > ffrom.ToString And avt.Tom <= ftom.ToString And avt.Tom <> "____-__-__") Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf avt.From > ffrom.ToString And avt.From < ftom.ToString And (avt.Tom > ftom.ToString Or avt.Tom = "____-__-__") Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(avt.From), CDate(ftom)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf avt.Tom > ffrom.ToString And avt.Tom < ftom.ToString And avt.Tom <> "____-__-__" And avt.From <= ffrom.ToString Then
                             dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(avt.Tom)) + 1)
-                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                            periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                         ElseIf (avt.Tom >= ftom.ToString Or avt.Tom = "____-__-__") And avt.From <= ffrom.ToString Then
                             periodbelopp = (månadsbelopp / avt.månader)
                         Else
@@ -615,17 +616,17 @@ Partial Public Class Avisera
                                     ' Add-ons divide by their own period field instead of
                                     ' avt.månader; the day-based scaling is the same as for rent
                                     ' rows.
-                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     periodtext = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
                                 ElseIf rs.Fields("TillFrom").Value > ffrom And rs.Fields("TillFrom").Value < ftom And
                                     (rs.Fields("TillTom").Value > ftom Or rs.Fields("TillTom").Value = "____-__-__") Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(ftom)) + 1)
-                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     periodtext = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
                                 ElseIf rs.Fields("TillTom").Value > ffrom And rs.Fields("TillTom").Value < ftom And rs.Fields("TillTom").Value <> "____-__-__" _
                                       And rs.Fields("TillFrom").Value <= ffrom Then
                                     dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(rs.Fields("TillTom").Value)) + 1)
-                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                    månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     periodtext = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
                                 ElseIf (rs.Fields("TillTom").Value >= ftom Or rs.Fields("TillTom").Value = "____-__-__") And rs.Fields("TillFrom").Value <= ffrom Then
                                     månadsbelopp = (rs.Fields("Tillbelopp").Value / rs.Fields("period").Value)
@@ -682,7 +683,7 @@ Partial Public Class Avisera
                             If rs.Fields("TillFrom").Value > ffrom And rs.Fields("TillFrom").Value < ftom And rs.Fields("TillTom").Value > ffrom And
                                 rs.Fields("TillTom").Value <= ftom And rs.Fields("TillTom").Value <> "____-__-__" Then
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(rs.Fields("TillTom").Value)) + 1)
-                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 periodtext = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
 
                                 avi.radfrom = rs.Fields("TillFrom").Value
@@ -690,7 +691,7 @@ Partial Public Class Avisera
                             ElseIf rs.Fields("TillFrom").Value > ffrom And rs.Fields("TillFrom").Value < ftom And (rs.Fields("TillTom").Value > ftom Or
                                 rs.Fields("TillTom").Value = "____-__-__") Then
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(ftom)) + 1)
-                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 periodtext = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
 
                                 avi.radfrom = rs.Fields("TillFrom").Value
@@ -698,7 +699,7 @@ Partial Public Class Avisera
                             ElseIf rs.Fields("TillTom").Value > ffrom And rs.Fields("TillTom").Value < ftom And
                                 rs.Fields("TillTom").Value <> "____-__-__" And rs.Fields("TillFrom").Value <= ffrom Then
                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(rs.Fields("TillTom").Value)) + 1)
-                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / Val(ftom.Substring(8, 2)))
+                                månadsbelopp = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                 periodtext = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
 
                                 avi.radfrom = rs.Fields("TillFrom").Value
@@ -921,13 +922,13 @@ Partial Public Class Avisera
                                     månadsbelopp = dfidx.Räknauttillägg(till.index, ftom)
                                     If till.index.from > ffrom.ToString And till.index.from < ftom.ToString And (till.index.tom > ffrom.ToString And till.index.tom <= ftom.ToString And till.index.tom <> "____-__-__") Then
                                         dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(till.index.from), CDate(till.index.tom)) + 1)
-                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     ElseIf till.index.from > ffrom.ToString And till.index.from < ftom.ToString And (till.index.tom > ftom.ToString Or till.index.tom = "____-__-__") Then
                                         dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(till.index.from), CDate(ftom)) + 1)
-                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     ElseIf till.index.tom > ffrom.ToString And till.index.tom < ftom.ToString And till.index.tom <> "____-__-__" And till.index.from <= ffrom.ToString Then
                                         dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(till.index.tom)) + 1)
-                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                        periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                     ElseIf (till.index.tom >= ftom.ToString Or till.index.tom = "____-__-__") And till.index.from <= ffrom.ToString Then
                                         periodbelopp = (månadsbelopp / avt.månader)
                                     Else
@@ -937,13 +938,13 @@ Partial Public Class Avisera
                                             månadsbelopp = dfidx.Räknauttillägg(till.kommandeindex, ftom)
                                             If till.kommandeindex.from > ffrom.ToString And till.kommandeindex.from < ftom.ToString And ((till.kommandeindex.tom > ffrom.ToString And till.kommandeindex.tom <= ftom.ToString) And till.kommandeindex.tom <> "____-__-__") Then
                                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(till.kommandeindex.from), CDate(till.kommandeindex.tom)) + 1)
-                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                             ElseIf till.kommandeindex.from > ffrom.ToString And till.kommandeindex.from < ftom.ToString And (till.kommandeindex.tom > ftom.ToString Or till.kommandeindex.tom = "____-__-__") Then
                                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(till.kommandeindex.from), CDate(ftom)) + 1)
-                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                             ElseIf till.kommandeindex.tom > ffrom.ToString And till.kommandeindex.tom < ftom.ToString And till.kommandeindex.tom <> "____-__-__" And till.kommandeindex.from <= ffrom.ToString Then
                                                 dagdiff = CInt(DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(till.kommandeindex.tom)) + 1)
-                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / Val(ftom.ToString.Substring(8, 2)))
+                                                periodbelopp = (månadsbelopp / avt.månader) * (dagdiff / (DateAndTime.DateDiff(DateInterval.Day, CDate(ffrom), CDate(ftom)) + 1))
                                             ElseIf (till.kommandeindex.tom >= ftom.ToString Or till.kommandeindex.tom = "____-__-__") And till.kommandeindex.from <= ffrom.ToString Then
                                                 periodbelopp = (månadsbelopp / avt.månader)
                                             Else
@@ -986,6 +987,7 @@ Partial Public Class Avisera
                                     End If
                                 End If
                             End If
+                            rIndexuppräkning.Close()
                         End If
                         rs.MoveNext()
                     End While
@@ -1044,6 +1046,7 @@ Partial Public Class Avisera
             ' Any failure shows a message, and the function then ends without a Return, so it
             ' yields Nothing. Callers get Nothing rather than a partly filled collection.
             Dim crlf As String = vbCrLf
+            If Not rs Is Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
             rs = Nothing
             rs2 = Nothing
             MsgBox("Fel vid beräkning av avier." & crlf & crlf & _
