@@ -51,7 +51,8 @@ Partial Public Class BGAvi
         Me.Label12.Text = mycl.Översätt("Avisering", Me.Label12.Text, curravi.hyresgäst.valtspråk, Me.Label12.Text)
         Me.Label18.Text = mycl.Översätt("Avisering", Me.Label18.Text, curravi.hyresgäst.valtspråk, Me.Label18.Text)
         Me.Label20.Text = mycl.Översätt("Avisering", Me.Label20.Text, curravi.hyresgäst.valtspråk, Me.Label20.Text)
-        ' Clears any logo left from an earlier page when no logo is loaded this time.
+        ' Clears any logo left from an earlier page when no logo is loaded this time. It is not
+        ' disposed: the pages already laid out still draw it.
         Me.Picture.Image = Nothing
         ' 1 shows the owner's name, 2 the owner's logo, and any other value neither.
         If DalrorioMDI.progsetting.header = 1 Then
@@ -62,7 +63,10 @@ Partial Public Class BGAvi
                 ' A missing logo file leaves the header blank. Only a load error falls back to the
                 ' owner's name.
                 If System.IO.File.Exists(DalrorioMDI.progsetting.databaspath & "Dokument\" & curravi.hyresobjekt.Fastighet.Ägare.logotype) Then
-                    Me.Picture.Image = Image.FromFile(DalrorioMDI.progsetting.databaspath & "Dokument\" & curravi.hyresobjekt.Fastighet.Ägare.logotype)
+                    ' A copy, so the logo file is not kept open.
+                    Using img As Image = Image.FromFile(DalrorioMDI.progsetting.databaspath & "Dokument\" & curravi.hyresobjekt.Fastighet.Ägare.logotype)
+                        Me.Picture.Image = New Bitmap(img)
+                    End Using
                     Picture.Visible = True
                 End If
             Catch ex As Exception
