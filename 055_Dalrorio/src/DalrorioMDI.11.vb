@@ -84,7 +84,9 @@ Partial Public Class DalrorioMDI
                         aä.fortnoxtoken = rs.Fields("fortnoxtoken").Value
                     End If
 
-                    aä.ändraagffdatum = rs.Fields("ändraagffdatum").Value
+                    If Not rs.Fields("ändraagffdatum").Value Is DBNull.Value Then
+                        aä.ändraagffdatum = rs.Fields("ändraagffdatum").Value
+                    End If
 
                     aä.visaAGmedd = rs.Fields("visaAGmedd").Value
                     aä.visainteAGkonto = rs.Fields("visainteAGkonto").Value
@@ -280,7 +282,7 @@ Partial Public Class DalrorioMDI
                             aä.överlåtelseavgift = rs2.Fields("överlåtelseavgift").Value
                             aä.pantsättningsavgift = rs2.Fields("pantsättningsavgift").Value
                             aä.ekonomiskplan = rs2.Fields("ekonomiskplan").Value
-                            If rs2.Fields("brfjournaler").Value IsNot Nothing Then
+                            If Not rs2.Fields("brfjournaler").Value Is DBNull.Value Then
                                 aä.brfjournaler = rs2.Fields("brfjournaler").Value
                             End If
                             If Not rs2.Fields("visaIFtext").Value Is DBNull.Value Then
@@ -305,11 +307,11 @@ Partial Public Class DalrorioMDI
                             ' the load.
                             aä.inrefondavstyp = rs2.Fields("inrefondavstyp").Value
                             aä.inrefondavsvärde = rs2.Fields("inrefondavsvärde").Value
-                            If rs2.Fields("ekförvaltare-ID").Value IsNot Nothing Then
+                            If Not rs2.Fields("ekförvaltare-ID").Value Is DBNull.Value Then
                                 aä.ekförvaltare = Database_extkontcoll.GetObjektFromID(rs2.Fields("ekförvaltare-ID").Value)
                             End If
 
-                            If rs2.Fields("tekförvaltare-ID").Value IsNot Nothing Then
+                            If Not rs2.Fields("tekförvaltare-ID").Value Is DBNull.Value Then
                                 aä.tekförvaltare = Database_extkontcoll.GetObjektFromID(rs2.Fields("tekförvaltare-ID").Value)
                             End If
 
@@ -574,7 +576,9 @@ Partial Public Class DalrorioMDI
                     ' The owner is looked up in the owner collection loaded above and is flagged
                     ' as a portal customer.
                     kundportal.fastighetsägare = Database_ägarecoll.GetObjektFromID(rs.Fields("Fastighetsägare-ID").Value)
-                    kundportal.fastighetsägare.ärportalkund = True
+                    If kundportal.fastighetsägare IsNot Nothing Then
+                        kundportal.fastighetsägare.ärportalkund = True
+                    End If
                     kundportal.katalog = rs.Fields("Katalog").Value
                     kundportal.username = rs.Fields("username").Value
                     kundportal.password = rs.Fields("password").Value
@@ -594,10 +598,10 @@ Partial Public Class DalrorioMDI
 
                 If progsetting.company = "Exempelbolaget Norr AB" Then
 
-                    sqlexc = "SELECT AnvÅtkomstFastighet.[Användar-ID], AnvÅtkomstFastighet.Åtkomst, FastighetsAdresser.*"
-                    sqlexc = sqlexc & " FROM (FastighetsAdresser INNER JOIN Fastigheter ON FastighetsAdresser.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN AnvÅtkomstFastighet ON Fastigheter.[Fastighets-ID] = AnvÅtkomstFastighet.[Fastighets-ID]"
+                    sqlexc = "SELECT Fastighetsägare.Namn, Fastigheter.*, AnvÅtkomstFastighet.[Användar-ID], AnvÅtkomstFastighet.Åtkomst"
+                    sqlexc = sqlexc & " FROM (Fastigheter INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN AnvÅtkomstFastighet ON Fastigheter.[Fastighets-ID] = AnvÅtkomstFastighet.[Fastighets-ID]"
                     sqlexc = sqlexc & " WHERE (((AnvÅtkomstFastighet.[Användar-ID])=" & progsetting.CurrentUser.ID & ") AND ((AnvÅtkomstFastighet.Åtkomst)=-1))"
-                    sqlexc = sqlexc & " ORDER BY FastighetsAdresser.[Fastighets-ID], FastighetsAdresser.Postnr, FastighetsAdresser.Ort, FastighetsAdresser.Gata;"
+                    sqlexc = sqlexc & " ORDER BY Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn;"
                 Else
                     ' Per-owner access: every property of an owner the user may see is included.
                     If progsetting.CurrentUser IsNot Nothing Then
@@ -787,6 +791,10 @@ Partial Public Class DalrorioMDI
             ' Every error ends here. It is shown to the user and not rethrown, so the caller
             ' cannot tell that loading stopped partway.
             MsgBox("Kunde inte läsa in fastigheterna från databasen." & rad & rad & "Starta om programmet så att databasen kan läsas in igen." & rad & rad & "Felbeskrivning: " & ex.Message, vbCritical, "Fel")
+            If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then
+                rs2.Close()
+            End If
+            rs2 = Nothing
         End Try
 
 
