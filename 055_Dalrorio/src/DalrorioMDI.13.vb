@@ -58,6 +58,7 @@ Partial Public Class DalrorioMDI
 
                     ' A failure on one unit shows a message and the export continues with the next
                     ' unit.
+                    Dim objektöppnat As Boolean = False
                     Try
                         'läs in all fields i recordset
                         'gör kategoriobjekt
@@ -113,6 +114,7 @@ Partial Public Class DalrorioMDI
                         ' districts. The last three are written after the main loop because they
                         ' are gathered while scanning the units.
                         myWriter.WriteLine("  <objects>")
+                        objektöppnat = True
                         myWriter.WriteLine("    <id>" & XmlText(rs.Fields("id").Value) & "</id>")
                         myWriter.WriteLine("    <extid>" & rs.Fields("HyresObjekt-ID").Value & "</extid>")
 
@@ -134,8 +136,8 @@ Partial Public Class DalrorioMDI
                         rs2 = New ADODB.Recordset
                         rs2.Open(sqlstr, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If Not rs2.EOF Then
-                            ' Only the first contract by Fromdatum is collected for the resident
-                            ' and contract sections, whether or not it is current.
+                            ' The first contract by Fromdatum is collected for the resident and
+                            ' contract sections, unless a current contract below takes its place.
                             avtalsid = rs2.Fields("Avtals-ID").Value
                             While Not rs2.EOF
                                 ' A contract counts as current when it has started and either ends
@@ -146,6 +148,7 @@ Partial Public Class DalrorioMDI
                                 If rs2.Fields("Fromdatum").Value <= Now.ToShortDateString And _
                                     (rs2.Fields("Tomdatum").Value >= Now.ToShortDateString Or rs2.Fields("Tomdatum").Value = "____-__-__") Then
                                     avtalråde = True
+                                    avtalsid = rs2.Fields("Avtals-ID").Value
                                     ' Uppsagt = -1 is a true Yes/No value. A terminated contract
                                     ' makes the unit available from the day after Tomdatum, so an
                                     ' end on the 31st gives the 1st of the next month.
@@ -158,6 +161,8 @@ Partial Public Class DalrorioMDI
                                             ' value is exported instead of failing the unit.
                                             sluttillvar = rs2.Fields("Tomdatum").Value
                                         End Try
+                                    Else
+                                        sluttillvar = ""
                                     End If
                                 Else
                                     ' A contract that starts after today also marks the unit as
@@ -172,6 +177,8 @@ Partial Public Class DalrorioMDI
                                                 sluttillvar = rs2.Fields("Tomdatum").Value
                                             End Try
 
+                                        Else
+                                            sluttillvar = ""
                                         End If
                                     End If
                                 End If
@@ -205,8 +212,8 @@ Partial Public Class DalrorioMDI
                             myWriter.WriteLine("    <datemovein>" & XmlText(sluttillvar) & "</datemovein>")
                             myWriter.WriteLine("    <dateavailable>" & XmlText(sluttillvar) & "</dateavailable>")
                         Else
-                            ' Once a terminated contract has set sluttillvar, later contracts in
-                            ' the loop do not reset it, so the unit is reported AVAILABLE.
+                            ' sluttillvar is set when the last matching contract is terminated,
+                            ' and the unit is then reported AVAILABLE.
                             If sluttillvar <> "" Then
                                 myWriter.WriteLine("    <state>AVAILABLE</state>")
                                 myWriter.WriteLine("    <objecttype>" & rs.Fields("objecttype").Value & "</objecttype>")
@@ -251,6 +258,11 @@ Partial Public Class DalrorioMDI
                         myWriter.WriteLine("  </objects>")
 
                     Catch ex As Exception
+                        If rs2 IsNot Nothing Then
+                            If rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
+                            rs2 = Nothing
+                        End If
+                        If objektöppnat Then myWriter.WriteLine("  </objects>")
                         MsgBox("Fel uppstod. " & ex.Message, MsgBoxStyle.Critical, "Export av objekt")
                     End Try
 
@@ -273,7 +285,7 @@ Partial Public Class DalrorioMDI
                 sqlstr = "SELECT Medboende.[Avtals-ID], Hyresgäster.[Hyresgäst-ID], Hyresgäster.Namn, Hyresgäster.Personnummer, FastighetsAdresser.Gata, FastighetsAdresser.Postnr, FastighetsAdresser.Ort, Hyresgäster.Telefon_hem, Hyresgäster.Telefon_arbete, Hyresgäster.Mobil, Hyresgäster.epost"
                 ' The address comes from the unit of the tenant's contract, not from a tenant
                 ' address field.
-                sqlstr &= " FROM (((Medboende INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Avtal ON Hyresgäster.[Hyresgäst-ID] = Avtal.[Hyresgäst-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN FastighetsAdresser ON Hyresobjekt.[Adress-ID] = FastighetsAdresser.[Adress-ID]"
+                sqlstr &= " FROM (((Medboende INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Avtal ON Medboende.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN FastighetsAdresser ON Hyresobjekt.[Adress-ID] = FastighetsAdresser.[Adress-ID]"
                 sqlstr = sqlstr & " WHERE (((Medboende.[Avtals-ID])=" & avtid & "))"
                 sqlstr &= " ORDER BY Hyresgäster.[Hyresgäst-ID];"
                 rs2 = New ADODB.Recordset
@@ -332,6 +344,8 @@ Partial Public Class DalrorioMDI
                     End If
                     rs2.MoveNext()
                 End While
+                rs2.Close()
+                rs2 = Nothing
 
             Next
 
@@ -339,7 +353,7 @@ Partial Public Class DalrorioMDI
             For Each avtid As Long In avtalsidcol
 
                 sqlstr = "SELECT Medboende.[Avtals-ID], Medboende.Huvudperson, Medboende.PåAvi, Hyresgäster.[Hyresgäst-ID], Hyresobjekt.Namn, Avtal.Fromdatum"
-                sqlstr &= " FROM ((Medboende INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Avtal ON Hyresgäster.[Hyresgäst-ID] = Avtal.[Hyresgäst-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]"
+                sqlstr &= " FROM ((Medboende INNER JOIN Hyresgäster ON Medboende.[Hyresgäst-ID] = Hyresgäster.[Hyresgäst-ID]) INNER JOIN Avtal ON Medboende.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]"
                 sqlstr = sqlstr & " WHERE (((Medboende.[Avtals-ID])=" & avtid & "))"
                 ' Rows are sorted by Huvudperson. The contract header takes Avtals-ID, Fromdatum
                 ' and the unit name from the first row only.
