@@ -142,9 +142,7 @@ Partial Public Class DalrorioMDI
                         If q = progsetting.CurrentUser.ID.ToString Then
                             q = ""
                         Else
-                            Do Until q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") < 0
-                                q = q.Remove(q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
-                            Loop
+                            q = String.Join(",", Array.FindAll(q.Split(","c), Function(s) s.Trim <> progsetting.CurrentUser.ID.ToString.Trim))
                         End If
                         rs.Fields("Avilåst").Value = q
 
@@ -155,9 +153,7 @@ Partial Public Class DalrorioMDI
                         If q = progsetting.CurrentUser.ID.ToString Then
                             q = ""
                         Else
-                            Do Until q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") < 0
-                                q = q.Remove(q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
-                            Loop
+                            q = String.Join(",", Array.FindAll(q.Split(","c), Function(s) s.Trim <> progsetting.CurrentUser.ID.ToString.Trim))
                         End If
                         rs.Fields("InbetalningLåst").Value = q
                     Catch ex As Exception
@@ -168,9 +164,7 @@ Partial Public Class DalrorioMDI
                         If q = progsetting.CurrentUser.ID.ToString Then
                             q = ""
                         Else
-                            Do Until q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") < 0
-                                q = q.Remove(q.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
-                            Loop
+                            q = String.Join(",", Array.FindAll(q.Split(","c), Function(s) s.Trim <> progsetting.CurrentUser.ID.ToString.Trim))
                         End If
                         rs.Fields("HöjningLåst").Value = q
                     Catch ex As Exception
@@ -248,6 +242,7 @@ Partial Public Class DalrorioMDI
                                         command1.ExecuteNonQuery()
                                         command1 = Nothing
                                     Catch ex As Exception
+                                        MsgBox("Användarkontot kunde inte loggas ut." & radbrytning & ex.Message, MsgBoxStyle.Exclamation, "Logga ut användare")
                                     End Try
                                 Else
                                     sqlstr = "SELECT * FROM Användare WHERE [Användar-ID] = " & userny.ID & ";"
