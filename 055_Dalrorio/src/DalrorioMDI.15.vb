@@ -26,6 +26,7 @@ Partial Public Class DalrorioMDI
         ' Nothing below runs in a transaction and there is no error handling. If any step throws,
         ' every row written before it stays in the database and the rest of the copy is skipped.
         cn.Open()
+        Try
 
         ' Each owner is saved before the properties matched to it.
         For Each ÄRA As cl_skapa.Fastägare In Database_ägarecoll
@@ -305,6 +306,7 @@ Partial Public Class DalrorioMDI
                                 ' and updated.
                                 rs_global2.Close()
                                 rs_global2 = Nothing
+                                Rs_Global.Fields("Kod-ID").Value = TILLLL.Kod.KodID
                                 Rs_Global.Fields("Text").Value = TILLLL.Text
                                 Rs_Global.Fields("Konto").Value = TILLLL.Konto
                                 Rs_Global.Fields("Fromdatum").Value = TILLLL.From
@@ -512,6 +514,7 @@ Partial Public Class DalrorioMDI
                                     End If
                                     rs_global2.Close()
                                     rs_global2 = Nothing
+                                    Rs_Global.Fields("Kod-ID").Value = TILLLL.Kod.KodID
                                     Rs_Global.Fields("Text").Value = TILLLL.Text
                                     Rs_Global.Fields("Konto").Value = TILLLL.Konto
                                     Rs_Global.Fields("Fromdatum").Value = TILLLL.From
@@ -536,6 +539,9 @@ Partial Public Class DalrorioMDI
                 End If
             Next
         Next
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
 
