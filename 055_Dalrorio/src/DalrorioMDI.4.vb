@@ -610,7 +610,7 @@ Partial Public Class DalrorioMDI
         'Avsluta
         '
         Me.Avsluta.Index = 0
-        Me.Avsluta.Shortcut = System.Windows.Forms.Shortcut.CtrlX
+        Me.Avsluta.Shortcut = System.Windows.Forms.Shortcut.None
         Me.Avsluta.Text = "Avsluta"
         '
         'Menu_Visa
