@@ -240,6 +240,7 @@ Partial Public Class DalrorioMDI
         ' Newest reports come first. Database_felcoll keeps this order.
         strsql = strsql & " ORDER BY Felanmälningar.Skapad DESC;"
         sqlobj = ÖppnaSQLTabell(sqlconnobj, strsql)
+        Try
         Do While sqlobj.Read()
             tempfel = New cl_teknik.fel
             tempfel.felid = sqlobj("Fel-ID")
@@ -248,13 +249,15 @@ Partial Public Class DalrorioMDI
             tempfel.extracheckboxtext = ""
             If Not sqlobj("Extracheckboxtext") Is DBNull.Value Then tempfel.extracheckboxtext = sqlobj("Extracheckboxtext")
             tempfel.beskrivning = sqlobj("Beskrivning")
-            tempfel.epost = sqlobj("epost")
+            tempfel.epost = ""
+            If Not sqlobj("epost") Is DBNull.Value Then tempfel.epost = sqlobj("epost")
             tempfel.villhaepost = sqlobj("villhaepost")
             tempfel.mobil = sqlobj("Mobil")
             tempfel.namn = sqlobj("Namn")
             tempfel.telefon = sqlobj("Telefon")
             tempfel.skapad = sqlobj("Skapad")
-            tempfel.utförd = sqlobj("Utförd")
+            tempfel.utförd = ""
+            If Not sqlobj("Utförd") Is DBNull.Value Then tempfel.utförd = sqlobj("Utförd")
             tempfel.avslutad = sqlobj("Avslutad")
             tempfel.hyresobjekt = Nothing
             tempfel.fast = Nothing
@@ -276,12 +279,15 @@ Partial Public Class DalrorioMDI
                 ' The outer reader is still open at this point. SqlClient allows a second open
                 ' reader on one connection only when MultipleActiveResultSets is enabled.
                 sqlobjbild = ÖppnaSQLTabell(sqlconnobj, strsql)
+                Try
                 Do While sqlobjbild.Read
                     tempbild = Database_bildcoll.GetObjektFromID(sqlobjbild("Bild-ID"))
                     If Not (tempbild Is Nothing) Then bildcoll.Add(tempbild)
                 Loop
+                Finally
                 sqlobjbild.Close()
                 sqlobjbild.Dispose()
+                End Try
                 tempfel.bilder = bildcoll
                 tempfel.åtgärder = New cl_teknik.ÅtgColl
                 For Each åtg As cl_teknik.Åtg In Database_åtgärdscoll
@@ -292,8 +298,10 @@ Partial Public Class DalrorioMDI
                 felcollection.Add(tempfel)
             End If
         Loop
+        Finally
         sqlobj.Close()
         sqlobj.Dispose()
+        End Try
         ' The shared list is swapped in only after every report has loaded, so readers never see a
         ' half-built list.
         Database_felcoll = felcollection
