@@ -28,10 +28,10 @@ Partial Public Class frm_minaobjekt
         valtår = ComboBox1.SelectedItem
         ListView3.Items.Clear()
         ' A positive setting is a number of years. The cutoff is today minus that many years as a
-        ' short date string, compared as text with Avier.[From] in the [Alla] queries. Zero or
+        ' yyyy-MM-dd string, compared as text with Avier.[From] in the [Alla] queries. Zero or
         ' less leaves Avidat2 empty and turns the age limit off.
         If progsetting.läsejingamlaavier > 0 Then
-            Avidat2 = Now.AddYears(-1 * progsetting.läsejingamlaavier).ToShortDateString
+            Avidat2 = Now.AddYears(-1 * progsetting.läsejingamlaavier).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
         End If
         ' The year is matched as text on [From], from YYYY-01-01 to YYYY-12-31, with single quotes
         ' doubled inside the literal.
@@ -444,6 +444,16 @@ Partial Public Class frm_minaobjekt
 
             rs.MoveNext()
         Loop
+        If hgid <> 0 Then
+            itm = ListView3.Items.Add("")
+            itm.Font = tjockfont
+            itm.SubItems.Add("")
+            itm.SubItems.Add("")
+            itm.SubItems.Add("")
+            itm.SubItems.Add(Format(GrTotbelopp, "##,##0") & " kr")
+            itm.SubItems.Add("")
+            itm.SubItems.Add(Format(GrTotrest, "##,##0") & " kr")
+        End If
 
 
         rs.Close()
