@@ -165,6 +165,7 @@ Partial Public Class frmGlömej
                                     ' just changed it. återbetaldnär and Belopp for the new ledger
                                     ' row come from this fresh read, not from the first one.
                                     cmd = "SELECT * FROM Deposition WHERE [Deposition-ID] = " & deposid & ";"
+                                    rs.Close()
                                     rs = New ADODB.Recordset
                                     rs.Open(cmd, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                                     If rs.EOF = False Then
@@ -353,7 +354,7 @@ Partial Public Class frmGlömej
                                         ' The avis are reloaded and the contract is shown so the
                                         ' main view matches the new row.
                                         DalrorioMDI.LäsAvier(av, Nothing)
-                                        DalrorioMDI.frmMinaObjekt.VisaAvtal(av.ID)
+                                        If Not DalrorioMDI.frmMinaObjekt Is Nothing Then DalrorioMDI.frmMinaObjekt.VisaAvtal(av.ID)
 
                                         ' dprl holds exactly the one new row here, so journaling
                                         ' runs whenever direct journaling is enabled.
@@ -436,6 +437,7 @@ Partial Public Class frmGlömej
 
                                             'om avtalsdelen är klar med 0 i belopp skall återbetaldnär läggas in...
                                             cmd = "SELECT * FROM Deposition WHERE [Deposition-ID] = " & deposid & ";"
+                                            rs.Close()
                                             rs = New ADODB.Recordset
                                             rs.Open(cmd, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                                             If rs.EOF = False Then
@@ -524,7 +526,7 @@ Partial Public Class frmGlömej
                         Else
                             MsgBox("Depositionen är redan återbetald", MsgBoxStyle.Information, "Deposition")
                         End If
-                        rs.Close()
+                        If Not rs Is Nothing Then rs.Close()
                         rs = Nothing
                     Else
                         If TreeView1.SelectedNode.Parent.Text.IndexOf("Nyheter") = 0 Then
@@ -719,8 +721,8 @@ Partial Public Class frmGlömej
                             ' Tag holds the action, and Change_Åtgärd returns the edited one.
                             a = TreeView1.SelectedNode.Tag
                             a = d.Change_Åtgärd(a, tmp)
-                            TreeView1.SelectedNode.Text = a.beskrivning
                             If Not a Is Nothing Then
+                                TreeView1.SelectedNode.Text = a.beskrivning
                                 DalrorioMDI.Läsbilder()
                                 DalrorioMDI.LäsÅtgärder()
                                 If a.utförd = True Then
@@ -1431,11 +1433,11 @@ Partial Public Class frmGlömej
                                         filuts.Add(retur)
                                     End If
                                 Next
-                                ' Fewer than ten failures are listed one per line. Above ten, a
+                                ' Fewer than ten failures are listed one per line. From ten on, a
                                 ' short message asks to check the template instead.
                                 If errcount > 0 And errcount < 10 Then
                                     MsgBox("Fel uppstod när brev skulle skapas." & rad & rad & errinfoall, MsgBoxStyle.Exclamation, "Fel")
-                                ElseIf errcount > 10 Then
+                                ElseIf errcount >= 10 Then
                                     MsgBox("Fel uppstod när breven skulle skapas." & rad & "Kontrollera mallen och försök igen.", MsgBoxStyle.Exclamation, "Fel")
                                 End If
                                 If filuts.Count > 0 Then
@@ -1510,6 +1512,7 @@ Partial Public Class frmGlömej
                             Catch ex As Exception
                                 Cursor = System.Windows.Forms.Cursors.Default
                                 err = True
+                                MsgBox("Kunde inte ansluta till boendeportalen." & rad & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Fel")
                             End Try
                             If err = False Then
                                 For Each item As ListViewItem In frm.ListView1.Items
@@ -1546,6 +1549,7 @@ Partial Public Class frmGlömej
                                         ' portal row from being listed as updated again.
                                         cmd2.CommandText = "UPDATE Boendeportal_Hyresgäster SET UppdateradAvHG = 0, UppdateradAvHGNär = '' WHERE HGID = " & hgid
                                         retur_int = cmd2.ExecuteNonQuery()
+                                        cmd2.Dispose()
                                     End If
                                 Next
                                 ' ds10 counts tenants updated locally and ds12 counts failed
@@ -1556,6 +1560,7 @@ Partial Public Class frmGlömej
                                     MsgBox("Informationen om de boende har uppdaterats. ( " & ds10 & " st)" & API.API_NL & ds12 & " kunde inte uppdateras. Dessa ligger kvar på boendeportalen som ej uppdaterade.", MsgBoxStyle.Information, "Klart")
                                 End If
                             End If
+                            If Not db_bp Is Nothing Then db_bp.Dispose()
                         End If
                         frm = Nothing
                         'slut uppdateringsavsnitten
@@ -1871,7 +1876,7 @@ Partial Public Class frmGlömej
                             End If
                             rs.Close()
                             rs = Nothing
-
+                            Exit For
                         Next
                     ElseIf TreeView1.SelectedNode.Text.Substring(0, 9) = "Inre fond" Then
                         Dim frm As New frmÖverlåtelse
