@@ -179,6 +179,8 @@ Partial Public Class frm_inställningar
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
             err = True
+            If Not KundCn Is Nothing Then KundCn.Dispose()
+            MessageBox.Show("Kunde inte ansluta till boendeportalen. Inställningen sparades inte." & vbCrLf & ex.Message)
             Exit Sub
         End Try
 
@@ -199,13 +201,15 @@ Partial Public Class frm_inställningar
             rs.Dispose()
         Catch ex As Exception
             err = True
+            If Not rs Is Nothing AndAlso Not rs.IsClosed Then rs.Close()
+            MessageBox.Show("Kunde inte kontrollera förvaltaruppgifterna. Inställningen sparades inte." & vbCrLf & ex.Message)
         End Try
 
         If err = False Then
             Dim kundid As Long = 0
             Dim SQLKundCmd As SqlClient.SqlCommand
             Dim recs As Integer = 0
-            kundid = ListView3.SelectedItems(0).SubItems(3).Text
+            kundid = CLng(Conversion.Val(ListView3.SelectedItems(0).SubItems(5).Text))
 
             'kolla om mappningen finns
             sql = "SELECT * FROM Boendeportal_Kunder WHERE [Kund-ID] = " & kundid & " AND FörvID = " & förvid & ";"
@@ -221,6 +225,7 @@ Partial Public Class frm_inställningar
 
         End If
 
+        KundCn.Dispose()
 
     End Sub
     Sub VisaBoendeportalKunder()
