@@ -10,18 +10,20 @@ Partial Public Class LäsDatabas
     ''' The first query asks whether the current user, or user 0 when nobody is logged in, already
     ''' has rows. If the user has rows, only a fixed list of named columns is checked and any
     ''' missing ones are added. If the user has none, the full default set is inserted for that user
-    ''' alone. Every exception is caught and dropped, so a failing statement ends the remaining
-    ''' steps silently, and rows already inserted stay in the table.
+    ''' alone. Every exception is caught and shown to the user, so a failing statement ends the
+    ''' remaining steps, and rows already inserted stay in the table.
     ''' </summary>
     Private Sub FylliMOfält(ByVal Sql As Boolean)
         Dim sqldelstr As String = ""
         Dim EDBrs As ADODB.Recordset = Nothing
+        Dim MOpers_rs As ADODB.Recordset = Nothing
+        Dim sqlMOfält_rs As SqlDataReader = Nothing
+        Dim sqlMOpers_rs As SqlDataReader = Nothing
 
         ' False selects the older database through ADODB. True selects SQL Server, where the
         ' existence checks use SqlDataReader.
         If Sql = False Then
             Try
-                Dim MOpers_rs As ADODB.Recordset
                 Dim mostr As String = ""
 
                 ' With no logged-in user the check uses Användar-ID 0, the same ID the top-up code
@@ -296,7 +298,7 @@ Partial Public Class LäsDatabas
                     MOpers_rs = Nothing
 
                     ' The outer recordset is closed only after all lookups and inserts. If any
-                    ' statement above throws, the Catch skips this close.
+                    ' statement above throws, the Catch closes it instead.
                     EDBrs.Close()
                     EDBrs = Nothing
 
@@ -385,6 +387,9 @@ Partial Public Class LäsDatabas
                 End If
 
             Catch ex As System.Exception
+                If MOpers_rs IsNot Nothing AndAlso MOpers_rs.State = ADODB.ObjectStateEnum.adStateOpen Then MOpers_rs.Close()
+                If EDBrs IsNot Nothing AndAlso EDBrs.State = ADODB.ObjectStateEnum.adStateOpen Then EDBrs.Close()
+                MessageBox.Show(ex.Message)
             End Try
         Else
             ' This follows the same steps as the branch above: check the current user, then either
@@ -392,8 +397,6 @@ Partial Public Class LäsDatabas
             ' the values differ.
             Try
                 Dim mostr As String = ""
-                Dim sqlMOfält_rs As SqlDataReader
-                Dim sqlMOpers_rs As SqlDataReader
 
                 ' With no logged-in user the check uses Användar-ID 0, matching prognamn below.
                 If DalrorioMDI.progsetting.CurrentUser Is Nothing Then
@@ -701,7 +704,7 @@ Partial Public Class LäsDatabas
                     sqlMOpers_rs.Dispose()
 
                     ' The outer reader is closed only after every lookup in this branch. An
-                    ' exception in any lookup or insert skips this close.
+                    ' exception in any lookup or insert makes the Catch close it instead.
                     sqlMOfält_rs.Close()
                     sqlMOfält_rs.Dispose()
                 Else
@@ -777,6 +780,9 @@ Partial Public Class LäsDatabas
                     sqlMOfält_rs.Dispose()
                 End If
             Catch ex As System.Exception
+                If sqlMOpers_rs IsNot Nothing AndAlso Not sqlMOpers_rs.IsClosed Then sqlMOpers_rs.Close()
+                If sqlMOfält_rs IsNot Nothing AndAlso Not sqlMOfält_rs.IsClosed Then sqlMOfält_rs.Close()
+                MessageBox.Show(ex.Message)
             End Try
         End If
     End Sub
