@@ -65,7 +65,7 @@ Partial Public Class LäsDatabas
             ' Lease fields, ten rows in the common list. Counting all groups, this branch writes
             ' 13 + 7 + 11 + 10 = 41 rows, or 43 for the landlord below.
             connobj.Execute("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtalsnr', 'Avtalsnr', 'Avtal', '')")
-            connobj.Execute("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Aviseringsintervall', 'Fromdatum', 'Avtal', '')")
+            connobj.Execute("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Aviseringsintervall', 'Avisätt', 'Avtal', '')")
             connobj.Execute("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtal fr.o.m.', 'Fromdatum', 'Avtal', '')")
             connobj.Execute("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtal t.o.m.', 'Tomdatum', 'Avtal', '')")
             ' From here several Fältnamn values equal their Namn, spaces, the slash and the ² sign
@@ -118,7 +118,7 @@ Partial Public Class LäsDatabas
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Hyresobjekt', 'Ort', 'HOOrt', 'Hyresobjekt', '')")
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Hyresobjekt', 'Kommun', 'HOKommun', 'Hyresobjekt', '')")
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtalsnr', 'Avtalsnr', 'Avtal', '')")
-            UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Aviseringsintervall', 'Fromdatum', 'Avtal', '')")
+            UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Aviseringsintervall', 'Avisätt', 'Avtal', '')")
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtal fr.o.m.', 'Fromdatum', 'Avtal', '')")
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Avtal t.o.m.', 'Tomdatum', 'Avtal', '')")
             UtförSQLUttryck("INSERT INTO ExportFält ([Uppslagstabell], [Namn], [Fältnamn], [Grupp], [Beskrivning]) VALUES ('Avtal', 'Annan aviadress', 'Annan aviadress', 'Avtal', '')")
