@@ -71,14 +71,14 @@ Partial Public Class PGAvi2
         If curravi.hyresobjekt.Kategori.brf Then
 
             Label20.Text = "Boende:"
-            Label20.Text = mycl.Översätt("Avisering", Label20.Text, curravi.hyresgäst.valtspråk, Label20.Text) & ":"
+            Label20.Text = mycl.Översätt("Avisering", Label20.Text, curravi.hyresgäst.valtspråk, Label20.Text.TrimEnd(":"c)) & ":"
 
-            ' Keeps the heading only when it is exactly "Tilläggsavi". Any other heading becomes
+            ' Keeps the page header's heading for a supplementary notice. Any other heading becomes
             ' "Avgiftsavi" before translation.
-            If Label.Text <> "Tilläggsavi" Then
+            If Not curravi.Tilläggsavi Then
                 Label.Text = "Avgiftsavi"
+                Label.Text = mycl.Översätt("Avisering", Label.Text, curravi.hyresgäst.valtspråk, Label.Text)
             End If
-            Label.Text = mycl.Översätt("Avisering", Label.Text, curravi.hyresgäst.valtspråk, Label.Text)
 
             Dim summainf As Double = 0
             If curravi.hyresobjekt.Fastighet.Ägare.visaIFpåavin Then
@@ -274,7 +274,7 @@ Partial Public Class PGAvi2
                 ' differs from bel + moms. For example, a total of 10,000 with rest 4,000 prints
                 ' 6,000 as already paid and 4,000 to pay.
                 If curravi.rest > 0 And curravi.rest <> bel + moms Then
-                    Avibelopp.Text = Avibelopp.Text & mycl.Översätt("Avisering", "Redan inbetalt", curravi.hyresgäst.valtspråk, "Redan inbetalt") & ": " & Format(bel + moms - curravi.rest, "") & " kr" & row
+                    Avibelopp.Text = Avibelopp.Text & mycl.Översätt("Avisering", "Redan inbetalt", curravi.hyresgäst.valtspråk, "Redan inbetalt") & ": " & Format(bel + moms - curravi.rest, "##,##0") & " kr" & row
                     Avibelopp.Text = Avibelopp.Text & row & row & mycl.Översätt("Avisering", "Att betala", curravi.hyresgäst.valtspråk, "Att betala") & ": " & Format(curravi.rest, "##,##0") & " kr"
                 Else
                     Avibelopp.Text = Avibelopp.Text & row & row & mycl.Översätt("Avisering", "Att betala", curravi.hyresgäst.valtspråk, "Att betala") & ": " & Format(bel + moms, "##,##0") & " kr"
@@ -405,7 +405,8 @@ Partial Public Class PGAvi2
             End If
             done = True
         Catch ex As Exception
-            done = True
+            done = False
+            Throw
         End Try
 
     End Sub
@@ -494,6 +495,7 @@ Partial Public Class PGAvi2
         Label18.Text = mycl.Översätt("Avisering", Label18.Text, curravi.hyresgäst.valtspråk, Label18.Text)
         Label20.Text = mycl.Översätt("Avisering", Label20.Text, curravi.hyresgäst.valtspråk, Label20.Text)
 
+        ' Not disposed: the pages already laid out still draw it.
         Picture.Image = Nothing
 
         ' header 1 prints the owner name. header 2 shows the logo from the database folder's
@@ -507,8 +509,10 @@ Partial Public Class PGAvi2
                 Dim sökfil As String = DalrorioMDI.progsetting.databaspath & "Dokument\" & curravi.hyresobjekt.Fastighet.Ägare.logotype
 
                 If System.IO.File.Exists(sökfil) Then
-                    ' Image.FromFile keeps the file open for as long as the image is alive.
-                    Picture.Image = Image.FromFile(sökfil)
+                    ' Image.FromFile keeps the file open for as long as the image is alive, so a copy is kept.
+                    Using img As Image = Image.FromFile(sökfil)
+                        Picture.Image = New Bitmap(img)
+                    End Using
                     Picture.Visible = True
                 End If
             Catch ex As Exception
