@@ -119,7 +119,7 @@ Partial Public Class Skapa
                                 ' trimmed, so a space after a comma makes that entry fail to
                                 ' match.
                                 Dim tstr As String() = temp(1).Split(","c)
-                                If tstr.Length > 0 Then
+                                If temp(1) <> "" Then
                                     Dim ok As Boolean = False
                                     For Each s As String In tstr
                                         If s = loho.Typ.Namn Then
