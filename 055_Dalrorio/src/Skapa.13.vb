@@ -94,10 +94,10 @@ Partial Public Class Skapa
         rs.Fields("Inter-ID").Value = 0
         rs.Fields("bgcinvoice_sekelsiffra").Value = 19
         ' When ComboBox14 is hidden the century digit stays 19. Otherwise index 0 gives 19 and
-        ' index 1 gives 20. With no selection (index -1) it gives 18.
+        ' index 1 gives 20. With no selection (index -1) it stays 19.
         If ComboBox14.Visible Then
             Try
-                rs.Fields("bgcinvoice_sekelsiffra").Value = CType(ComboBox14.SelectedIndex + 19, Integer)
+                If ComboBox14.SelectedIndex >= 0 Then rs.Fields("bgcinvoice_sekelsiffra").Value = CType(ComboBox14.SelectedIndex + 19, Integer)
             Catch ex As Exception
                 rs.Fields("bgcinvoice_sekelsiffra").Value = 19
             End Try
@@ -171,8 +171,8 @@ Partial Public Class Skapa
 
         con.bgcinvoice_efakturabank = Nothing
         Try
-            ' Unlike the stored field, this ignores whether ComboBox14 is visible.
-            con.bgcinvoice_sekelsiffra = ComboBox14.SelectedIndex + 19
+            ' Taken from the stored field, so it follows the same visibility and selection rules.
+            con.bgcinvoice_sekelsiffra = rs.Fields("bgcinvoice_sekelsiffra").Value
         Catch ex As Exception
             con.bgcinvoice_sekelsiffra = 19
         End Try
