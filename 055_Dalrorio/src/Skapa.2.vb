@@ -1200,8 +1200,8 @@ Partial Public Class Skapa
                 ' gives index 0 and 10 months gives index 2, so månader must keep 12 minus månader
                 ' inside the item count.
                 ComboBox6.SelectedIndex = 12 - AktivtAvtal.månader
-                Avt_Avisätt.Items.Add(New cl_skapa.Avisätt("Halvårsvis", 1))
-                Avt_Avisätt.Items.Add(New cl_skapa.Avisätt("Årsvis", 3))
+                Avt_Avisätt.Items.Add(New cl_skapa.Avisätt("Halvårsvis", 6))
+                Avt_Avisätt.Items.Add(New cl_skapa.Avisätt("Årsvis", 12))
 
             End If
 
