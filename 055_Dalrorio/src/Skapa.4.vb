@@ -183,6 +183,7 @@ Partial Public Class Skapa
             Dim ho As hyresobjekt
             Dim strSQL As String = ""
             Dim rs As Recordset = Nothing
+            Dim felho As Integer = 0
             For Each n As TreeNode In TreeView3.Nodes
                 For Each fn As TreeNode In n.Nodes
                     For Each hn As TreeNode In fn.Nodes
@@ -195,18 +196,28 @@ Partial Public Class Skapa
                             connobj.Execute("UPDATE Hyresobjekt SET exporteratillmobilinfo = " & CInt(hn.Checked) & " WHERE ([Hyresobjekt-ID] = " & ho.HyresobjektID & ")")
                             ho.exporteratillmobilinfo = hn.Checked
                         Catch ex As Exception
+                            felho = felho + 1
                             Continue For
                         End Try
                     Next
                 Next
             Next
-            MsgBox("De objekt som skall exporteras är sparade." & NL & "Tidpunkt för exporten kommer ske enligt de inställningar Ni gjort i Er Exportagent.", MsgBoxStyle.Information, "Klart")
+            If felho > 0 Then
+                MsgBox(CStr(felho) & " objekt kunde inte sparas.", MsgBoxStyle.Critical, "Fel")
+            Else
+                MsgBox("De objekt som skall exporteras är sparade." & NL & "Tidpunkt för exporten kommer ske enligt de inställningar Ni gjort i Er Exportagent.", MsgBoxStyle.Information, "Klart")
+            End If
         ElseIf CurrentPanel Is Panel_mob3 Then
             Sparamobilåtgärder()
         ElseIf CurrentPanel Is Panel_mob4 Then
             progsetting.publiceraalltid = CheckBox43.Checked
-            ' CLng throws on non-numeric text, and then none of these settings are saved.
-            progsetting.mobilinfo_kundid = CLng(TextBox18.Text.Trim)
+            ' Non-numeric text stops here with a message, and then none of these settings are saved.
+            Try
+                progsetting.mobilinfo_kundid = CLng(TextBox18.Text.Trim)
+            Catch ex As Exception
+                MsgBox("Kund-ID måste vara ett giltigt nummer.", MsgBoxStyle.Exclamation, "Fel")
+                Exit Sub
+            End Try
             progsetting.mobilinfo_användarnamn = TextBox20.Text.Trim
             progsetting.mobilinfo_lösenord = TextBox19.Text.Trim
             progsetting.Save(connobj)
