@@ -138,6 +138,16 @@ Partial Public Class Skapa
                             rs.Close()
                             rs = Nothing
 
+                            ' This clears the mobile flags and stores the Dalrorio action id in
+                            ' Åtgärds-ID, which links the mobile row to the saved action. It runs
+                            ' before the pictures, so a failing picture cannot bring the action
+                            ' back as new on the next sync.
+                            If UtförSQLUttryck("UPDATE Mobilinfo_Åtgärder " & _
+                                        "SET UppdateradIMobil = 0, SkapadFrånMobil = 0, " & _
+                                        "[Åtgärds-ID]=" & åtgid & " " & _
+                                        "WHERE ([Åtg-ID] = " & åtg.frånmobilid & ")") Then
+                            End If
+
                             'Lyckad synkronisering!
                             itm.ForeColor = Color.Green
 
@@ -155,11 +165,12 @@ Partial Public Class Skapa
                                     fastägare = åtg.FA.Ägare
                                 End If
 
-                                ' The Bilder and Åtgbilder rows below are written whatever Getfile
-                                ' returns.
+                                ' The Bilder and Åtgbilder rows below are written only when Getfile
+                                ' succeeds.
                                 If Getfile(fastägare, oneÅtgärdcolimages, False) Then
                                 Else
                                     'skrivande fel visas i getfile
+                                    Continue For
                                 End If
 
                                 sqlstr = "SELECT * FROM Bilder;"
@@ -246,15 +257,6 @@ Partial Public Class Skapa
 
                         End If
 
-
-                        ' This clears the mobile flags and stores the Dalrorio action id in
-                        ' Åtgärds-ID, which links the mobile row to the saved action.
-                        If UtförSQLUttryck("UPDATE Mobilinfo_Åtgärder " & _
-                                        "SET UppdateradIMobil = 0, SkapadFrånMobil = 0, " & _
-                                        "[Åtgärds-ID]=" & åtgid & " " & _
-                                        "WHERE ([Åtg-ID] = " & åtg.frånmobilid & ")") Then
-                        End If
-
                     Catch ex As Exception
                         'Misslyckad synkronisering!
                         itm.ForeColor = Color.Red
@@ -339,6 +341,7 @@ Partial Public Class Skapa
                             If Getfile(fastägare, oneÅtgärdcolimages, False) Then
                             Else
                                 'skrivande fel visas i getfile
+                                Continue For
                             End If
 
                             sqlstr = "SELECT * FROM Bilder;"
@@ -411,6 +414,7 @@ Partial Public Class Skapa
                     Catch ex As Exception
                         'Misslyckad synkronisering!
                         itm.ForeColor = Color.Red
+                        StängRecordset(rs)
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                         MsgBox("Det gick inte att spara åtgärden." & NL & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
                     End Try
@@ -513,6 +517,14 @@ Partial Public Class Skapa
                             Catch ex As Exception
                             End Try
 
+                            ' This clears the mobile flags and stores felid in Felanmälan-ID, which
+                            ' links the mobile report to the Dalrorio report, before the pictures.
+                            If UtförSQLUttryck("UPDATE Mobilinfo_Felanmälningar " & _
+                                        "SET UppdateradIMobil = 0, SkapadFrånMobilinfo = 0, " & _
+                                        "[Felanmälan-ID]=" & felid & " " & _
+                                        "WHERE ([Fel-ID] = " & fel.frånmobilid & ")") Then
+                            End If
+
                             'Lyckad synkronisering!
                             itm.ForeColor = Color.Green
 
@@ -530,10 +542,11 @@ Partial Public Class Skapa
                                 End If
 
 
-                                ' The picture rows below are written whatever Getfile returns.
+                                ' The picture rows below are written only when Getfile succeeds.
                                 If Getfile(fastägare, onefelcolimages, False) Then
                                 Else
                                     'skrivande fel visas i getfile
+                                    Continue For
                                 End If
 
 
@@ -608,15 +621,6 @@ Partial Public Class Skapa
                             If UtförSQLUttryck("DELETE Mobilinfo_Felanmälningar " & _
                                 "WHERE ([Fel-ID] = " & fel.frånmobilid & ")") Then
                             End If
-                        End If
-
-
-                        ' This clears the mobile flags and stores felid in Felanmälan-ID, which
-                        ' links the mobile report to the Dalrorio report.
-                        If UtförSQLUttryck("UPDATE Mobilinfo_Felanmälningar " & _
-                                        "SET UppdateradIMobil = 0, SkapadFrånMobilinfo = 0, " & _
-                                        "[Felanmälan-ID]=" & felid & " " & _
-                                        "WHERE ([Fel-ID] = " & fel.frånmobilid & ")") Then
                         End If
 
                     Catch ex As Exception
@@ -697,6 +701,7 @@ Partial Public Class Skapa
                             If Getfile(fastägare, onefelcolimages, False) Then
                             Else
                                 'skrivande fel visas i getfile
+                                Continue For
                             End If
 
                             sqlstr = "SELECT * FROM Bilder;"
@@ -773,6 +778,7 @@ Partial Public Class Skapa
                     Catch ex As Exception
                         'Misslyckad synkronisering!
                         itm.ForeColor = Color.Red
+                        StängRecordset(rs)
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                         MsgBox("Det gick inte att spara åtgärden." & NL & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
                     End Try
@@ -795,6 +801,14 @@ Partial Public Class Skapa
             End If
         Next
 
+    End Sub
+
+    Private Sub StängRecordset(ByRef r As ADODB.Recordset)
+        Try
+            If Not r Is Nothing AndAlso r.State = ObjectStateEnum.adStateOpen Then r.Close()
+        Catch ex As Exception
+        End Try
+        r = Nothing
     End Sub
 
 End Class
