@@ -234,7 +234,20 @@ Partial Public Class Skapa
             adotemp2 = Nothing
 
         Catch ex As Exception
+            If Not adotemp1 Is Nothing Then
+                If adotemp1.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If adotemp1.EditMode <> ADODB.EditModeEnum.adEditNone Then adotemp1.CancelUpdate()
+                    adotemp1.Close()
+                End If
+                adotemp1 = Nothing
+            End If
+            Me.Cursor = Cursors.Default
             MsgBox("Fel när avtalet skulle sparas." & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
+            If aktavtalid > 0 Then
+                TaBortAvtalsrader("Avtal", aktavtalid)
+                TaBortAvtalsrader("Medboende", aktavtalid)
+                AktivtAvtal.ID = 0
+            End If
             SparaAvtal = 0
             Exit Function
         End Try
@@ -267,8 +280,10 @@ Partial Public Class Skapa
             End If
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox("Fel när depositionen skulle sparas." & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
             connobj.Execute("DELETE FROM Avtal WHERE ([Avtals-ID] = " & aktavtalid & ")")
+            AktivtAvtal.ID = 0
             SparaAvtal = 0
             Exit Function
         End Try
@@ -508,8 +523,9 @@ Partial Public Class Skapa
 
         Catch ex As Exception
             ' Rows are deleted by Avtals-ID in Avtal, Avtalsrader, Tillägg, Indexuppräkning,
-            ' Medgivande and Medboende. A table newly written above needs its own delete here to
+            ' Medgivande, Medboende and Hyresfritt. A table newly written above needs its own delete here to
             ' be rolled back.
+            Me.Cursor = Cursors.Default
             MsgBox("Fel när avtalsrader skulle sparas." & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
             connobj.Execute("DELETE FROM Avtal WHERE ([Avtals-ID] = " & aktavtalid & ")")
             connobj.Execute("DELETE FROM Avtalsrader WHERE ([Avtals-ID] = " & aktavtalid & ")")
@@ -517,6 +533,8 @@ Partial Public Class Skapa
             connobj.Execute("DELETE FROM Indexuppräkning WHERE ([Avtals-ID] = " & aktavtalid & ")")
             connobj.Execute("DELETE FROM Medgivande WHERE ([Avtals-ID] = " & aktavtalid & ")")
             connobj.Execute("DELETE FROM Medboende WHERE ([Avtals-ID] = " & aktavtalid & ")")
+            TaBortAvtalsrader("Hyresfritt", aktavtalid)
+            AktivtAvtal.ID = 0
             SparaAvtal = 0
             Exit Function
         End Try
@@ -526,5 +544,13 @@ Partial Public Class Skapa
         SparaAvtal = -1
     End Function
 
+    ''' <summary>Deletes a table's rows of the contract avtalsid (a save that failed part way).</summary>
+    Private Sub TaBortAvtalsrader(ByVal tabell As String, ByVal avtalsid As Long)
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = connobj
+        cmd.CommandText = "DELETE FROM " & tabell & " WHERE ([Avtals-ID] = ?)"
+        cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , avtalsid))
+        cmd.Execute()
+    End Sub
 
 End Class
