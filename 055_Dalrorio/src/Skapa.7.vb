@@ -7,7 +7,7 @@ Partial Public Class Skapa
     ''' The export runs in a fixed order. It checks the customer, asks for confirmation and deletes
     ''' earlier rows. Then come the reminder sections: service contracts, unreturned deposits,
     ''' invoices in collection, and distrained objects when brf is set. Last come the checked
-    ''' objects in the tree. Each reminder section has its own Try with an empty Catch, so a failure
+    ''' objects in the tree. Each reminder section has its own Try, so a failure
     ''' ends only that section, and rows it already inserted stay in place.
     ''' </summary>
     Private Sub Exporteraobjekttillmobil()
@@ -31,6 +31,7 @@ Partial Public Class Skapa
         ' method. Rad therefore orders all Mobilinfo_KIH rows of one export, and each section
         ' continues numbering where the previous one stopped.
         Dim poängnr As Long = 0
+        Dim exportfel As Boolean = False
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -49,6 +50,7 @@ Partial Public Class Skapa
                 MsgBox("Ni har angivit fel kundnummer eller så finns Ni inte upplagda som kund till draleto - Mobil ännu.", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, "Fel")
                 MySQLTabel.Close()
                 MySQLTabel.Dispose()
+                testconn.Close()
                 Exit Sub
             End If
 
@@ -74,6 +76,7 @@ Partial Public Class Skapa
                 MsgBox("Ni har angivit fel kundnummer eller så finns Ni inte upplagda som kund till draleto - Mobil ännu.", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, "Fel")
                 MySQLTabel.Close()
                 MySQLTabel.Dispose()
+                testconn.Close()
                 Exit Sub
             End If
 
@@ -91,7 +94,11 @@ Partial Public Class Skapa
 
 
         'Fråga om exporteringen ska genomföras
-        If MsgBox("Ni kommer nu exportera markerade objekt till draleto - mobil info." & NL & NL & "Vill Ni fortsätta?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Exportera") = MsgBoxResult.No Then Exit Sub
+        If MsgBox("Ni kommer nu exportera markerade objekt till draleto - mobil info." & NL & NL & "Vill Ni fortsätta?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Exportera") = MsgBoxResult.No Then
+            Me.Cursor = Cursors.Default
+            testconn.Close()
+            Exit Sub
+        End If
 
         'Rensa tabellerna
         If progsetting.mobilinfo_förvaltare Then
@@ -393,6 +400,10 @@ Partial Public Class Skapa
             rs = Nothing
 
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            rs = Nothing
+            exportfel = True
+            MsgBox("Fel när serviceavtal skulle exporteras." & NL & NL & ex.Message, MsgBoxStyle.Critical, "fel")
         End Try
 
         Try
@@ -409,7 +420,7 @@ Partial Public Class Skapa
 
             While rs.EOF = False
 
-                ägarid = Database_fastcoll.getobjektfromid(CLng(rs.Fields("Fastighetsägare-ID").Value)).Ägare.mobilinfo_kundid
+                ägarid = If(IsDBNull(rs.Fields("mobilinfo_kundid").Value), 0, CLng(rs.Fields("mobilinfo_kundid").Value))
 
                 ' The ägarid rule is the same as for service contracts: the looked-up owner id in
                 ' förvaltare mode, otherwise the own customer id.
@@ -1073,6 +1084,7 @@ Partial Public Class Skapa
 
         Catch ex As Exception
 
+            exportfel = True
             ' fast and objekt hold the last values assigned anywhere in this method. A failure
             ' before the first checked object node may therefore name the last distrained object
             ' from the section above.
@@ -1108,8 +1120,8 @@ Partial Public Class Skapa
         Label163.Refresh()
 
         ' This is also reached after the Catch above has shown an error, because that handler does
-        ' not leave the method.
-        MsgBox("Urvalet av fastigheter och objekt finns nu tillgängligt för Era mobila enheter.", MsgBoxStyle.Information, "Klart")
+        ' not leave the method, so the message is shown only when no error was reported.
+        If Not exportfel Then MsgBox("Urvalet av fastigheter och objekt finns nu tillgängligt för Era mobila enheter.", MsgBoxStyle.Information, "Klart")
 
         Label175.Text = ""
         Label175.Visible = False
