@@ -22,7 +22,7 @@ Partial Public Class Skapa
         ' Rad therefore reflects the order in which sections are written here, not the section
         ' they belong to.
         Dim i As Integer = 0
-        Dim rs, rs1, rs2 As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing, rs1 As ADODB.Recordset = Nothing, rs2 As ADODB.Recordset = Nothing
         Dim objVakans As vakans
         Dim Medb As Microsoft.VisualBasic.Collection
         Dim reals As New cl_skapa.Class1, overskrift As String = ""
@@ -226,7 +226,7 @@ Partial Public Class Skapa
                 Dim sp_blankrad As Boolean = False
                 Dim lngGammalLangivareID As Long = 0
 
-                strSQL = "SELECT Pantbrev.[Hyresobjekt-ID], Pantbrev.nr, Pantbrev.[From], Pantbrev.Tom, Externakontakter.Namn"
+                strSQL = "SELECT Pantbrev.[Hyresobjekt-ID], Pantbrev.nr, Pantbrev.[From], Pantbrev.Tom, Externakontakter.Namn, Externakontakter.[Kontakt-ID]"
                 strSQL = strSQL & " FROM Pantbrev INNER JOIN Externakontakter ON Pantbrev.[Långivare-ID] = Externakontakter.[Kontakt-ID]"
                 strSQL = strSQL & " WHERE (((Pantbrev.[Hyresobjekt-ID])=" & hoid & ") AND (Pantbrev.Tom >= '" & Now.ToShortDateString & "' OR Pantbrev.Tom = '____-__-__'))"
                 ' Ordering by lender name and then Kontakt-ID keeps each lender's pledges
@@ -252,13 +252,14 @@ Partial Public Class Skapa
                         If lngGammalLangivareID <> rs2.Fields("Kontakt-ID").Value Then
                             i = i + 1
                             UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Pantsättning', " & i & ", 'Långivare', '" & AvtInfoSqlText(rs2.Fields("Namn").Value) & "', " & 0 & ")")
+                            lngGammalLangivareID = rs2.Fields("Kontakt-ID").Value
                         End If
 
                         i = i + 1
                         UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Pantsättning', " & i & ", 'Nr', '" & AvtInfoSqlText(rs2.Fields("nr").Value) & "', " & 0 & ")")
 
                         i = i + 1
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Pantsättning', " & i & ", 'Pants.datum', '" & AvtInfoSqlText(rs2.Fields("datum").Value) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Pantsättning', " & i & ", 'Pants.datum', '" & AvtInfoSqlText(rs2.Fields("From").Value) & "', " & 0 & ")")
                     End If
 
                     rs2.MoveNext()
@@ -504,11 +505,13 @@ Partial Public Class Skapa
                 rs2.Close()
                 rs2 = Nothing
 
-                i = i + 1
-                ' This is the average number of days from due date to full payment, rounded half
-                ' up to one decimal. Example: three notices paid 2, 0 and 5 days late give 7 / 3 =
-                ' 2.333; Fix(23.33 + 0.5) / 10 = 2.3.
-                UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Obetalda avier', " & i & ", 'Betalninssnitt:', '" & Fix(lngDagarSencrus / lngAviserNaratigast * 10 + 0.5) / 10 & "', " & -1 & ")")
+                If lngAviserNaratigast > 0 Then
+                    i = i + 1
+                    ' This is the average number of days from due date to full payment, rounded half
+                    ' up to one decimal. Example: three notices paid 2, 0 and 5 days late give 7 / 3 =
+                    ' 2.333; Fix(23.33 + 0.5) / 10 = 2.3.
+                    UtförSQLUttryck("INSERT INTO Mobilinfo_Avtal ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Obetalda avier', " & i & ", 'Betalninssnitt:', '" & Fix(lngDagarSencrus / lngAviserNaratigast * 10 + 0.5) / 10 & "', " & -1 & ")")
+                End If
 
                 Dim strDatumnu As String = ""
 
@@ -553,9 +556,9 @@ Partial Public Class Skapa
                 ' Namn comes from the LEFT JOIN and is DBNull when the action has no code.
                 If Not rs1.Fields("Namn").Value Is System.DBNull.Value Then
 
-                    UtförSQLUttryck("INSERT INTO Mobilinfo_Fastighetinfo ([ÖverKund-ID], [Kund-ID], [Fastighets-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Åtgärder', " & i & ", '" & AvtInfoSqlText(rs1.Fields("Namn").Value) & "', '" & AvtInfoSqlText(rs1.Fields("Datum").Value) & "', " & 0 & ")")
+                    UtförSQLUttryck("INSERT INTO Mobilinfo_Fastighetinfo ([ÖverKund-ID], [Kund-ID], [Fastighets-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", 'Åtgärder', " & i & ", '" & AvtInfoSqlText(rs1.Fields("Namn").Value) & "', '" & AvtInfoSqlText(rs1.Fields("Datum").Value) & "', " & 0 & ")")
                 Else
-                    UtförSQLUttryck("INSERT INTO Mobilinfo_Fastighetinfo ([ÖverKund-ID], [Kund-ID], [Fastighets-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", " & avtid & ", 'Åtgärder', " & i & ", '" & AvtInfoSqlText(rs1.Fields("Beskrivning").Value) & "', '" & AvtInfoSqlText(rs1.Fields("Datum").Value) & "', " & 0 & ")")
+                    UtförSQLUttryck("INSERT INTO Mobilinfo_Fastighetinfo ([ÖverKund-ID], [Kund-ID], [Fastighets-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & hoid & ", 'Åtgärder', " & i & ", '" & AvtInfoSqlText(rs1.Fields("Beskrivning").Value) & "', '" & AvtInfoSqlText(rs1.Fields("Datum").Value) & "', " & 0 & ")")
                 End If
                 rs1.MoveNext()
             End While
@@ -569,6 +572,9 @@ Partial Public Class Skapa
             ' The exception is not rethrown. The caller sees only False, and sections after the
             ' failing one are not written.
             fel = ex
+            AvtInfoStängRs(rs)
+            AvtInfoStängRs(rs1)
+            AvtInfoStängRs(rs2)
             Return False
 
         End Try
@@ -583,6 +589,10 @@ Partial Public Class Skapa
         If IsDBNull(värde) Then Return ""
         Return Replace(CStr(värde), "'", "''")
     End Function
+
+    Private Shared Sub AvtInfoStängRs(ByVal r As ADODB.Recordset)
+        If r IsNot Nothing AndAlso r.State <> 0 Then r.Close()
+    End Sub
 
 
 End Class
