@@ -163,6 +163,10 @@ Partial Public Class Skapa
 
             AddFastInfo = True
         Catch ex As Exception
+            If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+            If Not rst Is Nothing AndAlso (rst.State And ObjectStateEnum.adStateOpen) <> 0 Then rst.Close()
+            rs = Nothing
+            rst = Nothing
             AddFastInfo = False
         End Try
     End Function
