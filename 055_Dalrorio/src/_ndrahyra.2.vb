@@ -75,9 +75,9 @@ Partial Public Class frmÄndrahyra
                         Dim belopp#
                         Dim hostorlek As Double
                         Dim hyresändring As cl_skapa.Hyresändring
-                        ' A null Avtals-ID means the unit has no agreement, so the unit's own Hyra
-                        ' is the base amount.
-                        If avtrader.Fields.Item("Avtals-ID").Value Is System.DBNull.Value = False Then
+                        ' A null Avtals-ID or Avtalsrad-ID means the unit has no agreement row, so
+                        ' the unit's own Hyra is the base amount.
+                        If avtrader.Fields.Item("Avtals-ID").Value Is System.DBNull.Value = False AndAlso avtrader.Fields.Item("Avtalsrad-ID").Value Is System.DBNull.Value = False Then
                             debitering = DalrorioMDI.Database_avtalcoll.GetObjektFromID(CLng(avtrader.Fields.Item("Avtals-ID").Value))
 
                             ' If the agreement is not found in the loaded collection, the row is
@@ -118,7 +118,7 @@ Partial Public Class frmÄndrahyra
                                 ' '____-__-__' open-end marker. If invoicing already runs past
                                 ' this row's end, the row is handled as having no agreement. The
                                 ' ids become 0 and the row shows "Avtal saknas".
-                                If datum.ToShortDateString > avtrader.Fields.Item("Tomdatum").Value And avtrader.Fields.Item("Tomdatum").Value <> "____-__-__" Then
+                                If avtrader.Fields.Item("Tomdatum").Value Is System.DBNull.Value = False AndAlso (datum.ToShortDateString > avtrader.Fields.Item("Tomdatum").Value And avtrader.Fields.Item("Tomdatum").Value <> "____-__-__") Then
                                     debitering = Nothing
                                     hyresändring.avtal = 0
                                     hyresändring.debid = 0
