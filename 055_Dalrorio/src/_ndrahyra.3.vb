@@ -53,6 +53,11 @@ Partial Public Class frmÄndrahyra
                             rst2.Fields("Moms").Value = hyr.belopp * (rst.Fields("Momssats").Value / 100)
                             rst2.Fields("Momssats").Value = rst.Fields("Momssats").Value
                             rst2.Fields("Textpåavi").Value = rst.Fields("Textpåavi").Value
+                            rst2.Fields("SkapadAv").Value = 0
+                            If Not progsetting.CurrentUser Is Nothing Then
+                                rst2.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
+                            End If
+                            rst2.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                             rst2.Update()
                             ' Nytt-ID on the old row takes the new Avtalsrad-ID, the connection's last
                             ' identity, linking the closed row to the row that continues it.
@@ -63,11 +68,6 @@ Partial Public Class frmÄndrahyra
                             ' previous month and the two periods do not overlap.
                             rst.Fields("Tomdatum").Value = CDate(hyr.from).AddDays(-1)
 
-                            rst.Fields("SkapadAv").Value = 0
-                            If Not progsetting.CurrentUser Is Nothing Then
-                                rst.Fields("SkapadAv").Value = progsetting.CurrentUser.ID
-                            End If
-                            rst.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                             rst.Fields("SenastÄndradAv").Value = 0
                             If Not progsetting.CurrentUser Is Nothing Then
                                 rst.Fields("SenastÄndradAv").Value = progsetting.CurrentUser.ID
@@ -138,6 +138,7 @@ Partial Public Class frmÄndrahyra
             Me.Cursor = Cursors.WaitCursor
 
             connobj.BeginTrans()
+            Dim committed As Boolean = False
             Try
 
                 For Each lvi As ListViewItem In ListView25.Items
@@ -171,6 +172,7 @@ Partial Public Class frmÄndrahyra
 
                 ' Commit before reloading so that LäsAvtal reads the changed dates.
                 connobj.CommitTrans()
+                committed = True
                 ' Läs om alla avtal som nu är uppräknade i minneslistan
                 For Each i As Long In avtalslista
                     LäsAvtal(i)
@@ -181,8 +183,12 @@ Partial Public Class frmÄndrahyra
                 Me.Close()
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
-                MsgBox("Ett fel uppstod när uppräkningen skulle ske." & NL & NL & "Ingen uppräkning utfördes.", MsgBoxStyle.Critical, "Fel")
-                connobj.RollbackTrans()
+                If committed Then
+                    MsgBox("Uppräkningen är utförd, men ett fel uppstod när avtalen skulle läsas om." & NL & NL & ex.Message, MsgBoxStyle.Critical, "Fel")
+                Else
+                    MsgBox("Ett fel uppstod när uppräkningen skulle ske." & NL & NL & "Ingen uppräkning utfördes.", MsgBoxStyle.Critical, "Fel")
+                    connobj.RollbackTrans()
+                End If
             End Try
         End If
     End Sub
@@ -200,6 +206,7 @@ Partial Public Class frmÄndrahyra
             connobj.BeginTrans()
             For Each lv As ListViewItem In ListView19.Items
                 Dim fo As cl_skapa.fördobj = lv.Tag
+                Dim rs As ADODB.Recordset = Nothing
                 Try
                     ' Rows without a from-date get no addition.
                     If lv.SubItems(5).Text <> "" Then
@@ -211,7 +218,7 @@ Partial Public Class frmÄndrahyra
                         SQL = SQL & " From Tillägg"
                         SQL = SQL & " WHERE (((Tillägg.[Avtals-ID])=" & fo.avt.ID & "))"
                         SQL = SQL & " ORDER BY Tillägg.Ordningstal DESC;"
-                        Dim rs As ADODB.Recordset = New ADODB.Recordset
+                        rs = New ADODB.Recordset
                         rs.Open(SQL, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If Not rs.EOF Then
                             N = rs.Fields("Ordningstal").Value + 1
@@ -259,6 +266,10 @@ Partial Public Class frmÄndrahyra
                         G += 1
                     End If
                 Catch ex As Exception
+                    If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                        If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                        rs.Close()
+                    End If
                     connobj.RollbackTrans()
                     Me.Cursor = Cursors.Default
                     MsgBox("Ett fel uppstod när beloppet skulle fördelas och tillägg skulle skapas." & NL & NL & ex.Message & NL & NL & "Inga tillägg skapades.", MsgBoxStyle.Critical, "Fel")
