@@ -14,6 +14,7 @@ Partial Public Class frmÄndrahyra
         Dim momsprocent As Double = 0
 
         Dim deblist As New ArrayList
+        Dim antalFel As Integer = 0
 
         If MsgBox("Ni kommer nu utföra retroaktiv hyresförändring på " & hyrcoll.Count & " objekt/avtal." & NL & NL & _
                "Fortsätt?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Utför hyresförändring") = MsgBoxResult.Yes Then
@@ -25,7 +26,7 @@ Partial Public Class frmÄndrahyra
             For Each tp As cl_skapa.RetHyresförändring In hyrcoll
                 If tp.debid > 0 Then
                     Try
-
+                        Dim nyHyra As Boolean = False
 
                         connobj.BeginTrans()     'transaktionsstart
 
@@ -119,9 +120,9 @@ Partial Public Class frmÄndrahyra
 
                                 If Hyresobjekt.EOF = False Then
                                     Hyresobjekt.Fields("Hyra").Value = tp.belopp
-                                    ' The in-memory object is changed too, so open views show the
-                                    ' new rent without a reload.
-                                    Database_hocoll.GetObjektFromID(tp.ho.HyresobjektID).Hyra = tp.belopp
+                                    ' The in-memory object is changed too after the commit, so open
+                                    ' views show the new rent without a reload.
+                                    nyHyra = True
                                     Hyresobjekt.Update()
                                 End If
                                 Hyresobjekt.Close()
@@ -210,10 +211,12 @@ Partial Public Class frmÄndrahyra
                         deblist.Add(tp.avtal.ID)
 
                         connobj.CommitTrans()     ' Transactionsslut
+                        If nyHyra Then Database_hocoll.GetObjektFromID(tp.ho.HyresobjektID).Hyra = tp.belopp
                     Catch ex As Exception
-                        ' Everything written for this lease is undone. No message is shown, and
+                        ' Everything written for this lease is undone. The failure is counted, and
                         ' the loop carries on with the next entry.
                         connobj.RollbackTrans()     ' Transactionsslut
+                        antalFel += 1
                     End Try
                 ElseIf tp.ho IsNot Nothing Then
                     If CheckBox8.Checked = True Then
@@ -240,7 +243,11 @@ Partial Public Class frmÄndrahyra
             Next
             Cursor = Cursors.Default
 
-            MsgBox("Hyresförändringen är utförd", MsgBoxStyle.Information, "Klar")
+            If antalFel > 0 Then
+                MsgBox("Hyresförändringen kunde inte utföras för " & antalFel & " objekt/avtal.", MsgBoxStyle.Exclamation, "Klar")
+            Else
+                MsgBox("Hyresförändringen är utförd", MsgBoxStyle.Information, "Klar")
+            End If
 
             If DalrorioMDI.frmMinaObjekt IsNot Nothing Then
 
