@@ -49,7 +49,7 @@ Partial Public Class frmÄndrahyra
         End If
         ' ListView15 and hyrcoll are already cleared at this point, so stopping here leaves both
         ' empty.
-        If månader = 0 Then
+        If månader <= 0 Then
             MsgBox("Det måste vara minst en månad mellan datumen.", MsgBoxStyle.Exclamation, "Fel")
             CurrentPanel = Panel_Ret2
             Exit Sub
@@ -60,6 +60,7 @@ Partial Public Class frmÄndrahyra
 
 
         ' Items without a Tag are skipped. The Tag must hold a hyresobjekt.
+        Try
         For Each lvi In ListView13.CheckedItems ' För varje objekt
             If Not lvi.Tag Is Nothing Then
                 ' This is recounted for every unit because the invoiced-date branch further down
@@ -122,12 +123,17 @@ Partial Public Class frmÄndrahyra
                 rs.Open(SQL, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do While Not rs.EOF
                     hyrförändring = Nothing
+                    If DateTimePicker2.Value.Year > DateTimePicker1.Value.Year Then
+                        månader = 12 + (DateTimePicker2.Value.Month) - (DateTimePicker1.Value.Month)
+                    Else
+                        månader = DateTimePicker2.Value.Month - DateTimePicker1.Value.Month
+                    End If
                     If Not rs.Fields("Avtals-ID").Value Is DBNull.Value Then
                         Avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(rs.Fields("Avtals-ID").Value)
                         ' hojavtal records the answer to the question below. 0 means not yet
                         ' asked, 1 means raise future leases, 2 means do not. It is declared
                         ' outside the unit loop, so the question is asked at most once per run.
-                        If Not Avtal Is Nothing And Not hojavtal = 2 Then
+                        If Not Avtal Is Nothing Then
                             If Avtal.From > Now.ToShortDateString Then
                                 If hojavtal = 0 Then
                                     If MsgBox("Vill Ni att kommande avtal skall höjas med motsvarande höjning?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Höj kommande avtal") = MsgBoxResult.Yes Then
@@ -280,7 +286,7 @@ Partial Public Class frmÄndrahyra
                                     If DateTimePicker1.Value.ToShortDateString < Avtal.From Then
                                         lvi.SubItems.Add("Avtal börjar gälla " & Avtal.From)
                                         hyrförändring.fördbelopp = 0
-                                        lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
+                                        If oförändrad <> 0 Then lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
                                         hyrförändring.belopp = oförändrad
                                     ElseIf hyrförändring.from > Avtal.Tom And Avtal.Tom <> "____-__-__" Then
                                         lvi.SubItems.Add("Avtal uppsagt " & Avtal.Tom)
@@ -329,7 +335,7 @@ Partial Public Class frmÄndrahyra
                                         lvi.SubItems.Add("Avtal börjar gälla " & Avtal.From)
                                         hyrförändring.fördbelopp = 0
                                         hyrförändring.belopp = oförändrad
-                                        lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
+                                        If oförändrad <> 0 Then lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
                                     ElseIf hyrförändring.from > Avtal.Tom And Avtal.Tom <> "____-__-__" Then
                                         lvi.SubItems.Add("Avtal uppsagt " & Avtal.Tom)
                                         lvi.ForeColor = Color.Red
@@ -375,7 +381,7 @@ Partial Public Class frmÄndrahyra
                                     If DateTimePicker1.Value.ToShortDateString < Avtal.From Then
                                         lvi.SubItems.Add("Avtal börjar gälla " & Avtal.From)
                                         hyrförändring.fördbelopp = 0
-                                        lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
+                                        If oförändrad <> 0 Then lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
                                         hyrförändring.belopp = oförändrad
                                     ElseIf hyrförändring.from > Avtal.Tom And Avtal.Tom <> "____-__-__" Then
                                         lvi.SubItems.Add("Avtal uppsagt " & Avtal.Tom)
@@ -427,7 +433,7 @@ Partial Public Class frmÄndrahyra
                                     If DateTimePicker1.Value.ToShortDateString < Avtal.From Then
                                         lvi.SubItems.Add("Avtal börjar gälla " & Avtal.From)
                                         hyrförändring.fördbelopp = 0
-                                        lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
+                                        If oförändrad <> 0 Then lvi.SubItems(3).Text = Format(0, "##,##0") & " kr"
                                         hyrförändring.belopp = oförändrad
                                     ElseIf hyrförändring.from > Avtal.Tom And Avtal.Tom <> "____-__-__" Then
                                         lvi.SubItems.Add("Avtal uppsagt " & Avtal.Tom)
@@ -476,7 +482,10 @@ Partial Public Class frmÄndrahyra
                 rs = Nothing
             End If
         Next
-        Me.Cursor = Cursors.Default
+        Finally
+            If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            Me.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
