@@ -99,7 +99,7 @@ Public Class bgocrkort
             End If
 
             If Not curravi.depositionsavi Then
-                bgocr_Label224.Visible = True
+                bgocr_Label224.Visible = period.Visible
                 period.Text = curravi.period
             Else
                 bgocr_Label224.Visible = False
@@ -184,7 +184,7 @@ Public Class bgocrkort
                     customerno = avibelopp & customerno
                 Else
                     customerno = " 00   " & clcheck.HämtaChecksiffra(-1 * avibelopp) & customerno
-                    customerno = "-" & avibelopp & customerno
+                    customerno = "-" & (-1 * avibelopp) & customerno
                 End If
             End If
             ' The OCR line is built right to left with padding to 29, 46 and then 74 characters,
