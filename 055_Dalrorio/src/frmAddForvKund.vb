@@ -119,18 +119,19 @@ Public Class frmAddForvKund
                     pk.Save(DalrorioMDI.connobj)
                     sqlstr = "SELECT * FROM Portal_Användare WHERE [UserID] = @UserID AND KundID = @KundID AND Användarnamn = @Anvandarnamn;"
                     dr = ÖppnaSQLTabell(testconn, sqlstr, New SqlParameter("@UserID", pk.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer), New SqlParameter("@Anvandarnamn", pk.username))
-                    If dr.HasRows Then
-                        UtförSQLUttryck("UPDATE Portal_Användare SET [Lösenord] = @Losenord, [Förnamn] = @Fornamn, [Efternamn] = @Efternamn" & _
+                    Dim finns As Boolean = dr IsNot Nothing AndAlso dr.HasRows
+                    If dr IsNot Nothing Then dr.Close()
+                    If dr Is Nothing OrElse (finns AndAlso Not UtförSQLUttryck("UPDATE Portal_Användare SET [Lösenord] = @Losenord, [Förnamn] = @Fornamn, [Efternamn] = @Efternamn" & _
                                         ", [tabortfiler] = @tabortfiler, [kanattestera] = @kanattestera" & _
                                         ", [tabortnyheter] = @tabortnyheter WHERE (Användarnamn = @Anvandarnamn" & _
                                         " AND UserID = @UserID AND KundID = @KundID)", testconn, _
                                         New SqlParameter("@Losenord", pk.password), New SqlParameter("@Fornamn", pk.förnamn), New SqlParameter("@Efternamn", pk.efternamn), _
                                         New SqlParameter("@tabortfiler", CInt(pk.tabortdokument)), New SqlParameter("@kanattestera", CInt(pk.attestera)), _
                                         New SqlParameter("@tabortnyheter", CInt(pk.tabortnyhet)), New SqlParameter("@Anvandarnamn", pk.username), _
-                                        New SqlParameter("@UserID", pk.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer))
+                                        New SqlParameter("@UserID", pk.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer))) Then
+                        MsgBox("Fel uppstod när användaren skulle uppdateras på Er portal.", MsgBoxStyle.Critical, "Fel")
                     End If
-                    dr.Close()
-                    dr.Dispose()
+                    If dr IsNot Nothing Then dr.Dispose()
                 End If
                 upd = True
                 Exit For
@@ -143,7 +144,11 @@ Public Class frmAddForvKund
             DalrorioMDI.Database_Portalkunder.Add(myuser)
             sqlstr = "SELECT * FROM Portal_Användare WHERE [UserID] = @UserID AND KundID = @KundID AND Användarnamn = @Anvandarnamn;"
             dr = ÖppnaSQLTabell(testconn, sqlstr, New SqlParameter("@UserID", myuser.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer), New SqlParameter("@Anvandarnamn", myuser.username))
-            If Not dr.HasRows Then
+            Dim finnsRad As Boolean = dr IsNot Nothing AndAlso dr.HasRows
+            If dr IsNot Nothing Then dr.Close()
+            If dr Is Nothing Then
+                MsgBox("Fel uppstod när användaren skulle sparas på Er portal.", MsgBoxStyle.Critical, "Fel")
+            ElseIf Not finnsRad Then
                 If Not UtförSQLUttryck("INSERT INTO Portal_Användare (UserID, KundID, Användarnamn, Lösenord, Namn, Förnamn, Efternamn, Upplagd, tabortfiler, tabortnyheter, kanattestera) VALUES (@UserID, @KundID, " & _
                                   "@Anvandarnamn, @Losenord, @Namn, @Fornamn, @Efternamn, @Upplagd, @tabortfiler, @tabortnyheter, @kanattestera)", testconn, _
                                   New SqlParameter("@UserID", myuser.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer), _
@@ -153,13 +158,16 @@ Public Class frmAddForvKund
                     MsgBox("Fel uppstod när användaren skulle sparas på Er portal.", MsgBoxStyle.Critical, "Fel")
                 End If
             Else
-                UtförSQLUttryck("UPDATE Portal_Användare SET [Lösenord] = @Losenord, [Namn] = @Namn, [tabortfiler] = @tabortfiler, [tabortnyheter] = @tabortnyheter WHERE (Användarnamn = @Anvandarnamn AND UserID = @UserID AND KundID = @KundID)", testconn, _
+                If Not UtförSQLUttryck("UPDATE Portal_Användare SET [Lösenord] = @Losenord, [Namn] = @Namn, [Förnamn] = @Fornamn, [Efternamn] = @Efternamn, [tabortfiler] = @tabortfiler, [tabortnyheter] = @tabortnyheter, [kanattestera] = @kanattestera WHERE (Användarnamn = @Anvandarnamn AND UserID = @UserID AND KundID = @KundID)", testconn, _
                                 New SqlParameter("@Losenord", myuser.password), New SqlParameter("@Namn", myuser.fastighetsägare.Namn), _
+                                New SqlParameter("@Fornamn", myuser.förnamn), New SqlParameter("@Efternamn", myuser.efternamn), New SqlParameter("@kanattestera", CInt(myuser.attestera)), _
                                 New SqlParameter("@tabortfiler", CInt(myuser.tabortdokument)), New SqlParameter("@tabortnyheter", CInt(myuser.tabortnyhet)), _
-                                New SqlParameter("@Anvandarnamn", myuser.username), New SqlParameter("@UserID", myuser.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer))
+                                New SqlParameter("@Anvandarnamn", myuser.username), New SqlParameter("@UserID", myuser.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer)) Then
+                    MsgBox("Fel uppstod när användaren skulle uppdateras på Er portal.", MsgBoxStyle.Critical, "Fel")
+                End If
             End If
-            dr.Close()
-            dr.Dispose()
+            If dr IsNot Nothing Then dr.Close()
+            If dr IsNot Nothing Then dr.Dispose()
             TextBox2.Text = ""
             TextBox3.Text = ""
             TextBox6.Text = ""
@@ -284,9 +292,11 @@ Public Class frmAddForvKund
         pk = Button4.Tag
         If Not pk Is Nothing Then
             pk.Delete(DalrorioMDI.connobj)
-            UtförSQLUttryck("DELETE Portal_Användare WHERE (Användarnamn = @Anvandarnamn AND Lösenord = @Losenord AND UserID = @UserID AND KundID = @KundID)", testconn, _
-                            New SqlParameter("@Anvandarnamn", pk.username), New SqlParameter("@Losenord", pk.password), _
-                            New SqlParameter("@UserID", pk.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer))
+            If Not UtförSQLUttryck("DELETE Portal_Användare WHERE (Användarnamn = @Anvandarnamn AND UserID = @UserID AND KundID = @KundID)", testconn, _
+                            New SqlParameter("@Anvandarnamn", pk.username), _
+                            New SqlParameter("@UserID", pk.fastighetsägare.ID), New SqlParameter("@KundID", DalrorioMDI.progsetting.portalkundnummer)) Then
+                MsgBox("Fel uppstod när användaren skulle tas bort från Er portal.", MsgBoxStyle.Critical, "Fel")
+            End If
             ListView1.Items.Clear()
             For Each tmppk As cl_skapa.portalkund In DalrorioMDI.Database_Portalkunder
                 If tmppk.fastighetsägare.ID = currpk.fastighetsägare.ID Then
