@@ -57,7 +57,7 @@ Public Class frmBGMAX
                 If bg.avifunnen = True And bg.inbetalt <> 0 Then
                     ' Only the first row is used. Ordering by From makes that the oldest earlier
                     ' invoice whose remainder covers this invoice's amount.
-                    sql = "SELECT * FROM Avier WHERE [Avi-ID] <> " & bg.avi.id & " AND [Avtals-ID]=" & bg.avi.avtal.ID & " AND Avier.[From] < '" & bg.avi.from & "' AND Rest >= " & bg.avi.belopp & " ORDER BY Avier.[From];"
+                    sql = "SELECT * FROM Avier WHERE [Avi-ID] <> " & bg.avi.id & " AND [Avtals-ID]=" & bg.avi.avtal.ID & " AND Avier.[From] < '" & bg.avi.from & "' AND Rest >= " & bg.avi.belopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ORDER BY Avier.[From];"
                     rs = New ADODB.Recordset
                     rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     If rs.EOF = False Then
@@ -140,8 +140,10 @@ Public Class frmBGMAX
                     Next
                 Next
             End If
+            oldocraviform.Dispose()
             oldocraviform = Nothing
         End If
+        If Not oldocraviform Is Nothing Then oldocraviform.Dispose()
 
         For Each bg As Avisering.bgmaxbetalning In bgmaxcoll
             ' Records the invoice as it stands after the first pass. This happens before the check
@@ -150,7 +152,7 @@ Public Class frmBGMAX
             'nedanstående kontrollerar att en avi innan vi lade in kollen för ocr som en extra kontroll av inbetalning föredrog
             If bg.redanbetald = True Then
                 'kolla om det finns en annan obetald avi som är lika med eller större än detta beloppet
-                sql = "SELECT * FROM Avier WHERE [Avi-ID] <> " & bg.avi.id & " AND [Avtals-ID]=" & bg.avi.avtal.ID & " AND Avier.[From] <> '" & bg.avi.from & "' AND Rest >= " & bg.avi.belopp & " ORDER BY Avier.[From];"
+                sql = "SELECT * FROM Avier WHERE [Avi-ID] <> " & bg.avi.id & " AND [Avtals-ID]=" & bg.avi.avtal.ID & " AND Avier.[From] <> '" & bg.avi.from & "' AND Rest >= " & bg.avi.belopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ORDER BY Avier.[From];"
                 rs = New ADODB.Recordset
                 rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do While rs.EOF = False
@@ -299,6 +301,7 @@ Public Class frmBGMAX
         valdbgmax = selectedbgmax
         If valdbgmax Is Nothing Then
             MsgBox("Ni måste markera en avi.", MsgBoxStyle.Critical, "Fel")
+            frmsök.Dispose()
             Exit Sub
         End If
         '<* Revizion 040701
@@ -331,6 +334,7 @@ Public Class frmBGMAX
                     ListView1.SelectedItems(0).ForeColor = Color.Black
                 End If
             End If
+            frmsök.Dispose()
             frmsök = Nothing
         ElseIf valdbgmax.avicoll.Count = 0 Then
             frmsök.Text = "Välj avi som betalningen avser"
@@ -386,7 +390,7 @@ Public Class frmBGMAX
             ElseIf valdbgmax.inbetalt > 0 Then
                 frmsök.Label1.Text = "Sökning har skett på avibeloppet " & valdbgmax.inbetalt & "."
                 ' Finds invoices whose remainder equals the paid amount exactly.
-                sql = "SELECT Avier.[Avi-ID], Avier.Rest, Avier.Avinummer FROM Avier WHERE (Avier.Rest = " & valdbgmax.inbetalt & ");"
+                sql = "SELECT Avier.[Avi-ID], Avier.Rest, Avier.Avinummer FROM Avier WHERE (Avier.Rest = " & valdbgmax.inbetalt.ToString(System.Globalization.CultureInfo.InvariantCulture) & ");"
                 rs = New ADODB.Recordset
                 rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do While rs.EOF = False
@@ -413,8 +417,10 @@ Public Class frmBGMAX
                     ListView1.SelectedItems(0).ForeColor = Color.Black
                 End If
             End If
+            frmsök.Dispose()
             frmsök = Nothing
         End If
+        If Not frmsök Is Nothing Then frmsök.Dispose()
     End Sub
     Private Sub frmBGMAX_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Centres Button1 and Button3 with a 40 px gap between them. For example, at width 792:
