@@ -44,6 +44,7 @@ Partial Public Class frmBetalningar
 
         Dim bgmaxbetalningar As New ArrayList
         Dim myavi As avi = Nothing
+        Try
         Registrerafil(bgmaxfil)
 
         Do
@@ -277,7 +278,9 @@ Partial Public Class frmBetalningar
                                 bg20.avifunnen = True
                             End If
                         Else
-                            myavi = API.API_Avier_GetObjektFromNr(bg20.ref.Substring(0, bg20.ref.Length - 2))
+                            If bg20.ref.Length >= 2 Then
+                                myavi = API.API_Avier_GetObjektFromNr(bg20.ref.Substring(0, bg20.ref.Length - 2))
+                            End If
                             If Not myavi Is Nothing Then
                                 bg20.betalningsavsändare.Namn = myavi.hyresgäst.Namn
                                 bg20.betalningsavsändare.Orgnummer = myavi.hyresgäst.Personnummer
@@ -393,7 +396,9 @@ Partial Public Class frmBetalningar
             End If
 
         Loop Until tegenrad Is Nothing
+        Finally
         bgmaxfilestream.Close()
+        End Try
 
         If bgmaxbetalningar.Count > 0 Then
             ' The payments are posted only when this returns True.
