@@ -34,6 +34,7 @@ Partial Public Class frmBetalningar
         ' the wrong type.
         Registrerafil(bgmaxfil)
 
+        Try
         Do
             radnr += 1
             rad = sr.ReadLine()
@@ -137,7 +138,7 @@ Partial Public Class frmBetalningar
                                 mybetpost.redanbetald = True
                             End If
                         End If
-                    Else
+                    ElseIf mybetpost.ref.Length >= 2 Then
                         tempavi = API.API_Avier_GetObjektFromNr(mybetpost.ref.Substring(0, mybetpost.ref.Length - 2))
                         If Not tempavi Is Nothing Then
                             mybetpost.betalningsavsändare.Namn = tempavi.hyresgäst.Namn
@@ -301,7 +302,9 @@ Partial Public Class frmBetalningar
                 mybetpostcoll = New Collection
             End If
         Loop Until rad Is Nothing
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
         If myarray.Count > 0 Then
             ' Payments are applied only if the user accepts them in the review.
@@ -355,6 +358,7 @@ Partial Public Class frmBetalningar
                 End If
 
                 Dim lptfg As betalning
+                Dim senast As betalning = Nothing
                 Dim mybetsätt As cl_skapa.betalningssätt
 
                 Dim myint As Integer = 1
@@ -385,6 +389,7 @@ Partial Public Class frmBetalningar
                                         End If
                                     ElseIf aryareader.inbetalt > location.rest Then
                                         trueval = False
+                                        myrest = aryareader.inbetalt
                                         If Not aryareader.totalinavicoll Is Nothing Then
                                             If aryareader.totalinavicoll.Count > 0 Then
                                                 myrest = aryareader.inbetalt - location.rest
@@ -395,6 +400,7 @@ Partial Public Class frmBetalningar
                                                         For Each lptfg In mybetcoll
                                                             If åpt.nr = lptfg.avi.nr Then
                                                                 trueval = True
+                                                                senast = lptfg
                                                                 If myrest < lptfg.rest Then
                                                                     lptfg.inbetalt = lptfg.inbetalt + myrest
                                                                     myrest = 0
@@ -408,8 +414,8 @@ Partial Public Class frmBetalningar
                                                                         lptfg.datum = aryareader.datum
                                                                     End If
                                                                 ElseIf myrest > lptfg.rest Then
+                                                                    myrest = myrest - lptfg.rest
                                                                     lptfg.inbetalt = lptfg.inbetalt + lptfg.rest
-                                                                    myrest = myrest - lptfg.inbetalt
                                                                     If lptfg.inbetalt <> 0 Then
                                                                         lptfg.datum = aryareader.datum
                                                                     End If
@@ -418,19 +424,19 @@ Partial Public Class frmBetalningar
                                                             End If
                                                         Next
                                                     Next
-                                                    ' Any amount still left is added to lptfg, the
-                                                    ' betalning the inner loop last stopped on.
-                                                    If myrest > 0 Then
-                                                        lptfg.inbetalt = lptfg.inbetalt + myrest
+                                                    ' When a listed invoice matched, any amount still left is added to the
+                                                    ' last betalning that matched.
+                                                    If myrest > 0 AndAlso trueval Then
+                                                        senast.inbetalt = senast.inbetalt + myrest
                                                     End If
                                                 End If
                                             End If
                                         End If
                                         ' trueval stays False when there are no listed invoices or
-                                        ' none of them is in mybetcoll. The whole payment is then
-                                        ' added on top of location.inbetalt.
+                                        ' none of them is in mybetcoll. The part of the payment not yet
+                                        ' applied is then added on top of location.inbetalt.
                                         If trueval = False Then
-                                            location.inbetalt = location.inbetalt + aryareader.inbetalt
+                                            location.inbetalt = location.inbetalt + myrest
                                             If location.inbetalt <> 0 Then
                                                 location.datum = aryareader.datum
                                             End If
@@ -468,6 +474,7 @@ Partial Public Class frmBetalningar
         Dim myagmedd As Collection = New Collection
         Dim frmagmedd As frmAGmedd = New frmAGmedd
 
+        Try
         Do
             rad = sr.ReadLine()
             If rad Is Nothing Then Exit Do
@@ -495,7 +502,9 @@ Partial Public Class frmBetalningar
                 myagmedd.Add(myagmedg)
             End If
         Loop Until rad Is Nothing
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
         frmagmedd.BackColor = DalrorioMDI.progsetting.col1
         frmagmedd.Button1.BackColor = DalrorioMDI.progsetting.col2
         For Each grejj As agmedg In myagmedd
@@ -535,6 +544,7 @@ Partial Public Class frmBetalningar
         Dim bank As String = "0"
         Dim frmagmedd As frmAGmedd = New frmAGmedd
 
+        Try
         Do
             rad = sr.ReadLine()
             If rad Is Nothing Then Exit Do
@@ -600,7 +610,9 @@ Partial Public Class frmBetalningar
                 If Not myagmedg Is Nothing Then myagmedd.Add(myagmedg)
             End If
         Loop Until rad Is Nothing
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
         frmagmedd.Text = "Nya medgivanden via internetbank"
         frmagmedd.BackColor = DalrorioMDI.progsetting.col1
         frmagmedd.Button1.BackColor = DalrorioMDI.progsetting.col2
