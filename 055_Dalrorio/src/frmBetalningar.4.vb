@@ -266,22 +266,27 @@ Partial Public Class frmBetalningar
         Dim counter As String = "0"
 
         Dim form2 As New frmAGmedd
+        Dim posttyp As String = ""
+        Try
         Do
             txt = sr.ReadLine
             If txt Is Nothing Then
                 Exit Do
             End If
+            If txt.Length < 2 Then
+                Continue Do
+            End If
 
             Ag = New Avisering.agmedg
-            ' Every line needs at least two characters: these record-type checks sit outside any
-            ' Try, so a shorter line raises out of the method before the dialog is shown.
+            ' Lines shorter than two characters are passed over before these record-type checks.
             If txt.Substring(0, 2) = "15" Then
-                Ag.postnr = "Betalningspost för inbetalningar"
+                posttyp = "Betalningspost för inbetalningar"
             ElseIf txt.Substring(0, 2) = "16" Then
-                Ag.postnr = "Betalningspost för utbetalningar"
+                posttyp = "Betalningspost för utbetalningar"
             ElseIf txt.Substring(0, 2) = "17" Then
-                Ag.postnr = "Betalningspost för återbetalningar"
+                posttyp = "Betalningspost för återbetalningar"
             End If
+            Ag.postnr = posttyp
 
             If txt.Substring(0, 2) = "82" Then
                 Try
@@ -429,7 +434,9 @@ Partial Public Class frmBetalningar
             End If
 
         Loop While Not txt Is Nothing
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
         form2.Text = "Betalningsspecifikation och redovisning av stoppade betalningar i täckningskontroll"
         form2.BackColor = DalrorioMDI.progsetting.col1
@@ -439,9 +446,9 @@ Partial Public Class frmBetalningar
             ' The file holds the amount in öre as 12 digits, so dividing by 100 gives kronor:
             ' "000000012550" becomes 125.5. This changes Ag itself, once per record, while the
             ' list is built.
-            Ag.belopp = Ag.belopp / 100
+            If IsNumeric(Ag.belopp) Then Ag.belopp = Ag.belopp / 100
             ' Leading zeros are removed for display: "0000000000012345" becomes "12345".
-            Do While Ag.betnr.Substring(0, 1) = "0"
+            Do While Ag.betnr IsNot Nothing AndAlso Ag.betnr.Length > 1 AndAlso Ag.betnr.Substring(0, 1) = "0"
                 Ag.betnr = Ag.betnr.Substring(1, Ag.betnr.Length - 1)
             Loop
             form2.ListView1.Items.Add(Ag.postnr & ", " & "Betalarnr: " & Ag.betnr & " Belopp: " & Ag.belopp.ToString & ", betalnigskod: " & Ag.betalningskod)
@@ -476,6 +483,9 @@ Partial Public Class frmBetalningar
             txt = sr.ReadLine
             If txt Is Nothing Then
                 Exit Do
+            End If
+            If txt.Length < 2 Then
+                Continue Do
             End If
 
             If txt.Substring(0, 2) = "32" Then
