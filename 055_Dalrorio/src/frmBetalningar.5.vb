@@ -33,8 +33,8 @@ Partial Public Class frmBetalningar
         Try
             'lista alla avier
             sql = "SELECT Avier.[Avi-ID], Avier.Samaviseradmed, Avier.Avinummer, Avier.OCR, Avier.Period, Avier.[From], Avier.Tom, Avier.Belopp, " &
-                "Avier.Rest, IIF(Fråga4.SummaförBelopp IS NULL,0,Fråga4.SummaförBelopp) AS SummaförBelopp, " &
-                "IIF(Fråga4.SummaförRest IS NUll,0,Fråga4.SummaförRest) AS SummaförRest, Avier.FFDatum, Avier.betsätt, Avier.Fullbetald, " &
+                "Avier.Rest, Fråga4.SummaförBelopp AS SummaförBelopp, " &
+                "Fråga4.SummaförRest AS SummaförRest, Avier.FFDatum, Avier.betsätt, Avier.Fullbetald, " &
                 "Avier.Backad, Avier.Tilläggsavi, Avier.depositionsavi, Avier.anståndsdatum, Avier.annatffdatum, Hyresgäster.[Hyresgäst-ID], Hyresgäster.Personnummer, " &
                 "Hyresgäster.Namn AS HGNamn, Avtal.[HyresObjekt-ID]"
             sql &= " FROM ((Avier INNER JOIN Avtal ON Avier.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresgäster ON Avtal.[Hyresgäst-ID] = " &
@@ -253,6 +253,7 @@ Partial Public Class frmBetalningar
             ' The cursor is reset here too, so a failed read does not leave the wait cursor
             ' showing.
             Me.Cursor = Cursors.Default
+            If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Fel när avier skulle läsas in")
         End Try
     End Sub
