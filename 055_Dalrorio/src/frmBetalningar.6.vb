@@ -20,6 +20,7 @@ Partial Public Class frmBetalningar
         Dim enter As String = vbNewLine
         Dim journalfil As String = ""
         Dim coll1 As New Collection
+        Dim depbelopp As New System.Collections.Generic.Dictionary(Of betalning, Double)
         Dim dmr As cl_skapa.dmr = Nothing
         Dim depcoll As Collection = Nothing
         ' Cancel until a question is actually asked, so inkasso marks are cleared only after an
@@ -82,7 +83,7 @@ Partial Public Class frmBetalningar
             If progsetting.stegversion > 1 Then
                 For Each bet As betalning In mybetcoll
                     If bet.avi IsNot Nothing Then
-                        If bet.avi.inkasso = 1 And bet.inbetalt > 0 Then
+                        If bet.avi.inkasso = 1 And bet.inbetalt > 0 And svar = Windows.Forms.DialogResult.Cancel Then
 
                             svar = MsgBox("Det finns avier som är markerade för inkasso." & enter & _
                                    "Skall dessa markeringar tas bort?" & enter & enter & _
@@ -546,9 +547,10 @@ Partial Public Class frmBetalningar
                             depositionsinbetalning.Harsamaviseradeavier = betalning.avi.harsamaviseradavier
                             depositionsinbetalning.samavier = betalning.samavier
                             depositionsutskrift.Add(depositionsinbetalning)
-                            ' The amount is cleared once the deposit is booked. The late-fee step
-                            ' below reads Belopp from this same field, so a deposit invoice in
-                            ' coll1 would record 0.
+                            ' The amount is cleared once the deposit is booked. It is kept in
+                            ' depbelopp first, so the late-fee step below still records it for a
+                            ' deposit invoice in coll1.
+                            depbelopp(betalning) = betalning.inbetalt
                             betalning.inbetalt = 0
                         Else
                             Dim avi As New ctrl_Betalning
@@ -854,7 +856,7 @@ Partial Public Class frmBetalningar
                         If newRS.Fields("Dagar").Value < 0 Then
                             newRS.Fields("Dagar").Value = newRS.Fields("Dagar").Value * -1
                         End If
-                        newRS.Fields("Belopp").Value = bet.inbetalt
+                        newRS.Fields("Belopp").Value = bet.inbetalt + If(depbelopp.ContainsKey(bet), depbelopp(bet), 0)
                         newRS.Update()
                     End If
                     newRS.Close()
