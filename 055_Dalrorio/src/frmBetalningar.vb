@@ -59,6 +59,8 @@ Partial Public Class frmBetalningar
             End If
         Catch ex As Exception
             boolBGOK = False
+        Finally
+            file.Close()
         End Try
 
         ' This loop runs once; Exit Do skips the parsing when the file is rejected. Execution then
@@ -99,10 +101,11 @@ Partial Public Class frmBetalningar
                                         ' unmatched reference still shows in the list.
                                         objbetalning.avifunnen = False
                                         objbetalning.redanbetald = False
+                                        objbetalning.ref = ""
                                         Try
                                             ' The creditor reference is preferred over the
                                             ' referred document number. If both are missing, the
-                                            ' error is swallowed and ref keeps its previous value.
+                                            ' error is swallowed and ref stays empty.
                                             If strd.CdtrRefInf IsNot Nothing Then
                                                 objbetalning.ref = strd.CdtrRefInf.Ref
                                             ElseIf strd.RfrdDocInf.Nb IsNot Nothing Then
