@@ -346,13 +346,15 @@ Public Class frmEpostavisering
                                 For Each nod3 As TreeNode In nod2.Nodes
                                     If nod3.Checked = True Then
                                         epost = nod3.Tag
-                                        ' Only the first EpostAvier row with this Avi-ID is
-                                        ' removed for each ticked notice. This runs only after
-                                        ' Send returned without an exception, so unsent groups
-                                        ' stay queued.
+                                        ' This runs only after Send returned without an
+                                        ' exception, so unsent groups stay queued.
                                         str = "SELECT * FROM EpostAvier WHERE [Avi-ID]=" & epost.avi.id & ";"
                                         rs = New ADODB.Recordset
                                         rs.Open(str, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                                        ' A notice and its reminder share the Avi-ID: the row of this notice's type goes.
+                                        Do While rs.EOF = False AndAlso rs.Fields("Typ").Value & "" <> epost.typ
+                                            rs.MoveNext()
+                                        Loop
                                         If rs.EOF = False Then
                                             rs.Delete()
                                         End If
@@ -441,10 +443,10 @@ Public Class frmEpostavisering
                                     Catch ex As Exception
                                         MsgBox(ex.Message)
                                         ' Clearing the recipients skips the send for this group so
-                                        ' its queue rows stay. A later ticked notice in the same
-                                        ' group can add addresses back, and then the message goes
-                                        ' without this file.
+                                        ' its queue rows stay. Later ticked notices in the same
+                                        ' group are not read, so no addresses are added back.
                                         tempto = ""
+                                        Exit For
                                     End Try
 
                                 End If
@@ -454,12 +456,6 @@ Public Class frmEpostavisering
                             If tempto.Substring(0, 1) = "," Then
                                 tempto = tempto.Substring(1, tempto.Length - 1)
                             End If
-                            ' epost is still the last ticked notice of the group, so From and
-                            ' Reply-To come from that notice's property owner.
-                            objMapiSession.From = New Net.Mail.MailAddress(epost.avi.avtal.Hyresobjekt.Fastighet.Ägare.Epost)
-                            objMapiSession.ReplyTo = New Net.Mail.MailAddress(epost.avi.avtal.Hyresobjekt.Fastighet.Ägare.Epost)
-                            ' To.Add accepts the whole comma-separated list at once.
-                            objMapiSession.To.Add(tempto)
                             Try
                                 ' This subject always uses the rent-notice wording, whatever the
                                 ' category.
@@ -490,6 +486,12 @@ Public Class frmEpostavisering
                             smtp.EnableSsl = smtpssl
 
                             Try
+                                ' epost is still the last ticked notice of the group, so From and
+                                ' Reply-To come from that notice's property owner.
+                                objMapiSession.From = New Net.Mail.MailAddress(epost.avi.avtal.Hyresobjekt.Fastighet.Ägare.Epost)
+                                objMapiSession.ReplyTo = New Net.Mail.MailAddress(epost.avi.avtal.Hyresobjekt.Fastighet.Ägare.Epost)
+                                ' To.Add accepts the whole comma-separated list at once.
+                                objMapiSession.To.Add(tempto)
 
                                 smtp.Send(objMapiSession)
 
@@ -502,6 +504,10 @@ Public Class frmEpostavisering
                                         str = "SELECT * FROM EpostAvier WHERE [Avi-ID]=" & epost.avi.id & ";"
                                         rs = New ADODB.Recordset
                                         rs.Open(str, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                                        ' A notice and its reminder share the Avi-ID: the row of this notice's type goes.
+                                        Do While rs.EOF = False AndAlso rs.Fields("Typ").Value & "" <> epost.typ
+                                            rs.MoveNext()
+                                        Loop
                                         If rs.EOF = False Then
                                             rs.Delete()
                                         End If
@@ -516,6 +522,7 @@ Public Class frmEpostavisering
                                 Me.Cursor = Cursors.WaitCursor
                             End Try
                         End If
+                        If objMapiSession IsNot Nothing Then objMapiSession.Dispose()
 
                     End If
                 End If
@@ -585,6 +592,10 @@ Public Class frmEpostavisering
                         str = "SELECT * FROM EpostAvier WHERE [Avi-ID]=" & epost.avi.id & ";"
                         rs = New ADODB.Recordset
                         rs.Open(str, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                        ' A notice and its reminder share the Avi-ID: the row of this notice's type goes.
+                        Do While rs.EOF = False AndAlso rs.Fields("Typ").Value & "" <> epost.typ
+                            rs.MoveNext()
+                        Loop
                         If rs.EOF = False Then
                             rs.Delete()
                         End If
