@@ -190,6 +190,7 @@ Partial Public Class frmForvaltarportalen
 
             End If
         Catch ex As Exception
+            testconn = Nothing
             Me.Cursor = Cursors.Default
             MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
             Exit Sub
@@ -237,6 +238,10 @@ Partial Public Class frmForvaltarportalen
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            If dr IsNot Nothing Then
+                dr.Close()
+                dr.Dispose()
+            End If
             Me.Cursor = Cursors.Default
             MsgBox("Det gick inte spara fastighetsägaren på portalen." & nl & ex.Message & nl & nl & "Försök igen senare.", MsgBoxStyle.Information, "Fel")
 
