@@ -35,6 +35,7 @@ Partial Public Class frmForvaltarportalen
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information, "Fel")
+            Add_Edit.Dispose()
             Exit Sub
         End Try
 
@@ -50,7 +51,7 @@ Partial Public Class frmForvaltarportalen
 
 
         For Each portalkund In Database_Portalkunder
-            If userlist.IndexOf(portalkund.fastighetsägare.ID & ",") < 0 Then
+            If userlist.IndexOf("," & portalkund.fastighetsägare.ID & ",") < 0 Then
                 lvItem = Add_Edit.ListView1.Items.Add(portalkund.fastighetsägare.Namn)
                 lvItem.Checked = False
                 lvItem.Tag = portalkund
@@ -120,12 +121,14 @@ Partial Public Class frmForvaltarportalen
             Visalänkar()
 
         End If
+        Add_Edit.Dispose()
     End Sub
 
     Private Sub Button22_Click(sender As System.Object, e As System.EventArgs) Handles Button22.Click
         Dim LänkID As Long = 0
         Dim sSökFil As String = ""
         Dim vDatx As Recordset = Nothing
+        Dim allOk As Boolean = True
         If ListView3.SelectedItems.Count > 0 Then
             If MsgBox("Vill Ni verkligen ta bort markerad länk från portalen?", MsgBoxStyle.Question + vbYesNo, "Ta bort") = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
@@ -147,11 +150,12 @@ Partial Public Class frmForvaltarportalen
 
                     If Not UtförSQLUttryck("DELETE FROM Portal_Filer WHERE [ID] = " & LänkID, testconn) Then
                         MsgBox("Kunde inte radera länken från Er portal.", MsgBoxStyle.Critical, "Fel")
+                        allOk = False
                     End If
                     Me.Cursor = Cursors.Default
 
                 Next
-                MsgBox("Markerade länkar är nu borttagna.", MsgBoxStyle.Information, "Klart")
+                If allOk Then MsgBox("Markerade länkar är nu borttagna.", MsgBoxStyle.Information, "Klart")
 
                 Visalänkar()
 
