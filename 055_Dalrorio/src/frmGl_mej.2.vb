@@ -245,8 +245,8 @@ Partial Public Class frmGlömej
         If progsetting.boendeportal = True And progsetting.boendeportal_användarnamn <> "" Then
             ' The outer Try shows the message of any error in the portal check, and the tree
             ' build then goes on.
+            Dim myConn As SqlConnection = Nothing
             Try
-                Dim myConn As SqlConnection
                 Dim myRdr As SqlDataReader = Nothing
                 Dim fel As Boolean = False
                 Dim fastid As Int64 = 0
@@ -328,6 +328,10 @@ Partial Public Class frmGlömej
 
                 MsgBox("Fel när boendeportal skulle kontroleras." & API.API_NL & API.API_NL & exvb.Message.ToString, MsgBoxStyle.Critical Or MsgBoxStyle.ApplicationModal, "Fel")
 
+            Finally
+                If myConn IsNot Nothing Then
+                    myConn.Dispose()
+                End If
             End Try
         End If
 
@@ -479,10 +483,10 @@ Partial Public Class frmGlömej
             rs.MoveNext()
         End While
         rs.Close()
-        ' After the loop the last category node is attached. Unlike the check inside the loop,
-        ' this one does not require the node to have children. If the query returns no rows,
+        ' After the loop the last category node is attached. As inside the loop, it is
+        ' attached only when it has children. If the query returns no rows,
         ' kategorinod stays Nothing and nothing is added.
-        If kategorinod IsNot Nothing Then
+        If kategorinod IsNot Nothing AndAlso kategorinod.Nodes.Count > 0 Then
             uppsnode.Nodes.Add(kategorinod)
         End If
         ' The count covers contracts across all categories.
@@ -572,7 +576,7 @@ Partial Public Class frmGlömej
             ' A row whose rental object or tenant cannot be found throws before Add. That row
             ' is neither listed nor counted, and the loop moves on to the next row.
             Try
-
+                testnode = Nothing
                 testnode = New TreeNode(Database_hocoll.GetObjektFromID(rs.Fields("Hyresobjekt-ID").Value).Namn & " fr.o.m " & rs.Fields("Fromdatum").Value & ", " & Database_hgcoll.GetObjektFromID(rs.Fields("Hyresgäst-ID").Value).Namn)
 
                 testnode.Tag = "a" & rs.Fields("Avtals-ID").Value
@@ -583,7 +587,7 @@ Partial Public Class frmGlömej
                 uppsnode.ImageIndex = 1
                 uppsnode.SelectedImageIndex = 1
             Catch ex As Exception
-                testnode.Text = "FEL - " & testnode.Text
+                If testnode IsNot Nothing Then testnode.Text = "FEL - " & testnode.Text
             End Try
             rs.MoveNext()
         Loop
@@ -658,6 +662,7 @@ Partial Public Class frmGlömej
 
             Do While rs.EOF = False
                 Try
+                    testnode = Nothing
                     aobj = Database_avtalcoll.GetObjektFromID(rs.Fields("Avtals-ID").Value)
                     If aobj IsNot Nothing Then
 
@@ -677,7 +682,7 @@ Partial Public Class frmGlömej
                         End If
                     End If
                 Catch ex As Exception
-                    testnode.Text = "FEL - " & testnode.Text
+                    If testnode IsNot Nothing Then testnode.Text = "FEL - " & testnode.Text
                 End Try
                 rs.MoveNext()
             Loop
@@ -719,10 +724,10 @@ Partial Public Class frmGlömej
                             'Hantera att fastigheterna i avtal ligger som nummer i ett fält
                             Dim fastighetsarray() As String
                             ' Fastigheter holds property IDs separated by commas, for example
-                            ' "12,15". Each piece is converted to Int64 through the For Each
-                            ' loop variable, which sits outside the Try. A piece that is not a
-                            ' number therefore throws out of Visa instead of being skipped.
-                            fastighetsarray = rs.Fields("Fastigheter").Value.ToString.Split(",")
+                            ' "12,15". Pieces that are not numbers, such as the empty piece
+                            ' after a trailing comma, are dropped here. Each remaining piece is
+                            ' converted to Int64 through the For Each loop variable.
+                            fastighetsarray = Array.FindAll(rs.Fields("Fastigheter").Value.ToString.Split(","), Function(s) IsNumeric(s))
                             fastigheter = ""
                             For Each I As Int64 In fastighetsarray
                                 Try
