@@ -68,7 +68,7 @@ Partial Module API
                     ' Substring(8, 2) reads the day from a yyyy-MM-dd string, so the divisor is
                     ' the day number of the period's last date.
                     dagar = ((rs.Fields("Belopp").Value / avt.månader) * (dagarxtot / Val(dleto.Substring(8, 2))))
-                ElseIf (rs.Fields("Fromdatum").Value > dfrom And rs.Fields("Fromdatum").Value < dleto) And (rs.Fields("Tomdatum").Value > dleto Or rs.Fields("Tomdatum").Value = "____-__-__") Then
+                ElseIf (rs.Fields("Fromdatum").Value > dfrom And rs.Fields("Fromdatum").Value <= dleto) And (rs.Fields("Tomdatum").Value >= dleto Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                     dagarxtot = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(dleto)) + 1
                     dagar = ((rs.Fields("Belopp").Value / avt.månader) * (dagarxtot / Val(dleto.Substring(8, 2))))
                 ElseIf (rs.Fields("Tomdatum").Value > dfrom And rs.Fields("Tomdatum").Value < dleto And rs.Fields("Tomdatum").Value <> "____-__-__") And rs.Fields("Fromdatum").Value <= dfrom Then
@@ -96,6 +96,7 @@ Partial Module API
             ' KPI values are loaded before Räknauttillägg uses them.
             cyvovel.LäsKPI()
             är = cyvovel.Räknauttillägg(avt.index, "")
+            tilläggexcluded = False
             If avt.index.from > dfrom.ToString() And avt.index.from < dleto.ToString() And (avt.index.tom > dfrom.ToString() And avt.index.tom <= dleto.ToString() And avt.index.tom <> "____-__-__") Then
                 dagarxtot = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 dagar = ((är / avt.månader) * (dagarxtot / Val(dleto.ToString().Substring(8, 2))))
@@ -138,6 +139,7 @@ Partial Module API
             Dim cyvovel As New cyvovel.Class1
             cyvovel.conn = DalrorioMDI.connobj
             är = cyvovel.Räknautprocenttillägg(avt, Now.ToShortDateString)
+            tilläggexcluded = False
             If avt.From > dfrom.ToString() And avt.From < dleto.ToString() And (avt.Tom > dfrom.ToString() And avt.Tom <= dleto.ToString() And avt.Tom <> "____-__-__") Then
                 dagarxtot = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
                 dagar = ((är / avt.månader) * (dagarxtot / Val(dleto.ToString().Substring(8, 2))))
