@@ -1139,7 +1139,7 @@ Public Class DebitListReport
                     ' Rent Belopp is divided by 12 here, not by avt.månader as in Detail_Format.
                     ' Example: 12000 / 12 * (10 / 31) gives about 322.58.
                     daggrej = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
-                ElseIf MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value < myslutdate And (MyRec.Fields("Tomdatum").Value > myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") Then 'Början utanför
+                ElseIf MyRec.Fields("Fromdatum").Value > mystartdate And MyRec.Fields("Fromdatum").Value <= myslutdate And (MyRec.Fields("Tomdatum").Value >= myslutdate Or MyRec.Fields("Tomdatum").Value = "____-__-__") Then 'Början utanför
                     hyresdagar = DateDiff(DateInterval.Day, CDate(MyRec.Fields("Fromdatum").Value), CDate(myslutdate)) + 1
                     daggrej = (MyRec.Fields("Belopp").Value / 12) * (hyresdagar / Val(myslutdate.Substring(8, 2)))
                 ElseIf MyRec.Fields("Tomdatum").Value > mystartdate And MyRec.Fields("Tomdatum").Value <= myslutdate And MyRec.Fields("Tomdatum").Value <> "____-__-__" And MyRec.Fields("Fromdatum").Value <= mystartdate Then 'Slut utanför
@@ -1166,6 +1166,7 @@ Public Class DebitListReport
             myclassindex.conn = Conn
             myclassindex.LäsKPI()
             ut = myclassindex.Räknauttillägg(avt.index, "")
+            hyrahela = False
             If avt.index.from > mystartdate.ToString And avt.index.from < myslutdate.ToString And (avt.index.tom > mystartdate.ToString And avt.index.tom <= myslutdate.ToString And avt.index.tom <> "____-__-__") Then ' hela innan
                 hyresdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
                 daggrej = (ut / 12) * (hyresdagar / Val(myslutdate.ToString.Substring(8, 2)))
