@@ -15,6 +15,8 @@ Partial Module API
 
             ' The server's reply, or the error below, is shown to the user in a message box.
             MsgBox(response.StatusDescription)
+            response.Close()
+            Return True
         Catch ex As Exception
             MsgBox(ex.ToString())
 
@@ -42,8 +44,8 @@ Partial Module API
         Catch ex As WebException
             Dim ftp_response As FtpWebResponse = ex.Response
 
-            ' 550 gives False. Any other FTP error still ends in True.
-            If ftp_response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
+            ' 550, or no reply at all, gives False. Any other FTP error still ends in True.
+            If ftp_response Is Nothing OrElse ftp_response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
                 Return False
             End If
         End Try
@@ -90,7 +92,7 @@ Partial Module API
             Dim ftpResponse As FtpWebResponse = ex.Response
             ' A 550 reply means no such directory. Any other FTP error makes the caller handle an
             ' exception instead of getting False.
-            If ftpResponse.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then ' 550
+            If ftpResponse IsNot Nothing AndAlso ftpResponse.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then ' 550
                 ' FTP Error 550 => directory doesn't exist.
                 Return False
             Else
@@ -142,10 +144,12 @@ Partial Module API
                 Dim nydate As Date = rs1.Fields("Avitom").Value
                 Dim nydate2 As Date = nydate.AddDays(1)
                 LastAviDate = nydate2.ToShortDateString
+                rs1.Close()
                 Exit Function
             End If
         Else
             LastAviDate = ""
+            rs1.Close()
             Exit Function
         End If
 
@@ -191,6 +195,7 @@ Partial Module API
             kund_sträng = rs.Fields("boendeportal_användarnamn").Value
             user_sträng = rs.Fields("boendeportal_lösenord").Value
         Else
+            rs.Close()
             Exit Sub
         End If
 
@@ -283,7 +288,7 @@ Partial Module API
                         avimeddelande = rs.Fields("avimeddelande").Value
                     End If
                     Dim cmd = sqlconn.CreateCommand
-                    cmd.CommandText = "INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, bgpg) VALUES (@kundid, " & rs.Fields("Avi-ID").Value & ", @avinummer, @period, @from, @tom, " & rs.Fields("Belopp").Value & ", " & rs.Fields("Rest").Value & ", @ffdatum, @fullbetald, @ocr, @avimeddelande, " &
+                    cmd.CommandText = "INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, bgpg) VALUES (@kundid, " & rs.Fields("Avi-ID").Value & ", @avinummer, @period, @from, @tom, " & Convert.ToString(rs.Fields("Belopp").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(rs.Fields("Rest").Value, System.Globalization.CultureInfo.InvariantCulture) & ", @ffdatum, @fullbetald, @ocr, @avimeddelande, " &
                         avtalidPORTAL & ", '" & betsätt & "')"
                     cmd.Parameters.AddWithValue("@kundid", kund_sträng)
                     cmd.Parameters.AddWithValue("@avinummer", FältText(rs.Fields("Avinummer").Value))
@@ -373,6 +378,7 @@ Partial Module API
             End If
 
         End If
+        sqlconn.Close()
     End Sub
     ''' <summary>
     ''' Sums Rest over every invoice grouped under id. Returns 0 when there are none.
