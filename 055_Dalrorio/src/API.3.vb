@@ -347,7 +347,7 @@ Partial Module API
                                 Do While Not rs2.EOF
                                     If Not runsql Then
                                         cmd = sqlconn.CreateCommand
-                                        cmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & aviid2 & ", @text, " & rs2.Fields("Belopp2").Value & ", @kundid)"
+                                        cmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & aviid2 & ", @text, " & Convert.ToString(rs2.Fields("Belopp2").Value, System.Globalization.CultureInfo.InvariantCulture) & ", @kundid)"
                                         cmd.Parameters.AddWithValue("@text", rs2.Fields("radtext").Value)
                                         cmd.Parameters.AddWithValue("@kundid", kund_sträng)
                                         rresult = cmd.ExecuteNonQuery()

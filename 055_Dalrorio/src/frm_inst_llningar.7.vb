@@ -626,7 +626,7 @@ Partial Public Class frm_inställningar
 
                                         'skriver in aviinfo som standardtext
                                         gensqlcmd = gensql.CreateCommand
-                                        gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, bgpg, bgpgnr) VALUES (" & gensqlkundid & ", " & ors4.Fields("Avi-ID").Value & ", @avinummer, @period, @from, @tom, " & ors4.Fields("Belopp").Value & ", " & ors4.Fields("Rest").Value & ", @ffdatum, @fullbetald, @ocr, @avimeddelande, " & apid & ", @bgpg, @bgpgnr)"
+                                        gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avier ([Kund-ID], [Avi-ID], Avinummer, Period, [From], Tom, Belopp, Rest, FFDatum, Fullbetald, OCR, avimeddelande, AvtalID, bgpg, bgpgnr) VALUES (" & gensqlkundid & ", " & ors4.Fields("Avi-ID").Value & ", @avinummer, @period, @from, @tom, " & Convert.ToString(ors4.Fields("Belopp").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(ors4.Fields("Rest").Value, System.Globalization.CultureInfo.InvariantCulture) & ", @ffdatum, @fullbetald, @ocr, @avimeddelande, " & apid & ", @bgpg, @bgpgnr)"
                                         LäggTillTextparameter(gensqlcmd, "@avinummer", ors4.Fields("Avinummer").Value)
                                         LäggTillTextparameter(gensqlcmd, "@period", ors4.Fields("Period").Value)
                                         LäggTillTextparameter(gensqlcmd, "@from", ors4.Fields("From").Value)
@@ -665,7 +665,7 @@ Partial Public Class frm_inställningar
 
                                                     If Not exporteraaviinfo Then
                                                         gensqlcmd = gensql.CreateCommand
-                                                        gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & gensqlavoid & ", @text, " & ors5.Fields("Belopp2").Value & ", " & gensqlkundid & ")"
+                                                        gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & gensqlavoid & ", @text, " & Convert.ToString(ors5.Fields("Belopp2").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & gensqlkundid & ")"
                                                         LäggTillTextparameter(gensqlcmd, "@text", ors5.Fields("radtext").Value)
                                                         i = gensqlcmd.ExecuteNonQuery()
                                                     End If
@@ -689,7 +689,7 @@ Partial Public Class frm_inställningar
                                                         For Each enrad As Avisering.avirad In ebört.avirader
 
                                                             gensqlcmd = gensql.CreateCommand
-                                                            gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & gensqlavoid & ", @text, " & enrad.belopp & ", " & gensqlkundid & ")"
+                                                            gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avirader (AviID, Text, Belopp, [Kund-ID]) VALUES (" & gensqlavoid & ", @text, " & enrad.belopp.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & gensqlkundid & ")"
                                                             LäggTillTextparameter(gensqlcmd, "@text", enrad.text)
                                                             i = gensqlcmd.ExecuteNonQuery()
 
