@@ -85,21 +85,17 @@ Partial Module API
                                 ' it are ignored.
                                 If CDate(hyresfriperiod.from).Year >= CDate(start).Year Then
                                     ' A period counts once when it lies wholly in psok's calendar
-                                    ' year. A recurring one also counts when, shifted one year
-                                    ' ahead, it lies in that year.
+                                    ' year. A recurring one from an earlier year is not counted, as
+                                    ' the notice run bills its month.
                                     If (hyresfriperiod.from >= CDate(psok).Year & "-01-01" And hyresfriperiod.tom <= CDate(psok).Year & "-12-31") Then
                                         hyresfria = hyresfria + 1
-                                    Else
-                                        If hyresfriperiod.återkommande = True And (CDate(hyresfriperiod.from).AddYears(1).ToShortDateString.ToString >= CDate(psok).Year & "-01-01" And CDate(hyresfriperiod.tom).AddYears(1).ToShortDateString.ToString <= CDate(psok).Year & "-12-31") Then
-                                            hyresfria = hyresfria + 1
-                                        End If
                                     End If
                                     ' börjar hyresperioden löpa psok.datum? 
                                     If CDate(psok).ToShortDateString = CDate(hyresfriperiod.from).ToShortDateString And hyresfriperiod.gratis = True Then börjat = True
 
-                                    If Not hyresfriperiod.gratis Then
-                                        ' Non-gratis periods add their whole charge for every
-                                        ' period in the list. The sum is spread over the year at
+                                    If Not hyresfriperiod.gratis And CDate(hyresfriperiod.from).Year = CDate(psok).Year Then
+                                        ' Non-gratis periods starting in psok's year add their whole
+                                        ' charge. The sum is spread over the year at
                                         ' the rent-free step and reset each month.
                                         hyresfriabelopp = hyresfriabelopp + Beräknadebiteringförperiod(avt, Nothing, hyresfriperiod.from, hyresfriperiod.tom)
                                     End If
@@ -108,15 +104,11 @@ Partial Module API
 
                                 If (hyresfriperiod.from >= CDate(psok).Year & "-01-01" And hyresfriperiod.tom <= CDate(psok).Year & "-12-31") Then
                                     hyresfria = hyresfria + 1
-                                Else
-                                    If hyresfriperiod.återkommande = True And (CDate(hyresfriperiod.from).AddYears(1).ToShortDateString.ToString >= CDate(psok).Year & "-01-01" And CDate(hyresfriperiod.tom).AddYears(1).ToShortDateString.ToString <= CDate(psok).Year & "-12-31") Then
-                                        hyresfria = hyresfria + 1
-                                    End If
                                 End If
                                 ' börjar hyresperioden löpa psok.datum? 
                                 If CDate(psok).ToShortDateString = CDate(hyresfriperiod.from).ToShortDateString And hyresfriperiod.gratis = True Then börjat = True
 
-                                If Not hyresfriperiod.gratis Then
+                                If Not hyresfriperiod.gratis And CDate(hyresfriperiod.from).Year = CDate(psok).Year Then
                                     hyresfriabelopp = hyresfriabelopp + Beräknadebiteringförperiod(avt, Nothing, hyresfriperiod.from, hyresfriperiod.tom)
                                 End If
                             End If
