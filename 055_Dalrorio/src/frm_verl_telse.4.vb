@@ -924,8 +924,8 @@ Partial Public Class frmÖverlåtelse
                                     recset = New ADODB.Recordset
                                     recset.Open(sql, connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                                     tst = CStr(recset.Fields("Avilåst").Value)
-                                    If tst.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") >= 0 Then
-                                        tst = tst.Remove(tst.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
+                                    If ("," & tst).IndexOf("," & progsetting.CurrentUser.ID.ToString.Trim & ",") >= 0 Then
+                                        tst = tst.Remove(("," & tst).IndexOf("," & progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
                                         recset.Fields("Avilåst").Value = tst
 
                                     End If
