@@ -58,10 +58,10 @@ Partial Module API
         Try
             psok = from
             ' sen is one day before the same day next month. When from is the 1st, that is the
-            ' month's last day, and sen.Substring(8, 2) below is then the month's day count.
+            ' month's last day; psok..sen is the window whose length in days prorates below.
             sen = CDate(from).AddMonths(1).AddDays(-1)
 
-            ' Dates are compared as text throughout, and Substring(8, 2) reads the day. Both rely
+            ' Dates are compared as text throughout. That relies
             ' on dates being formatted as yyyy-MM-dd by the current culture.
             While psok <= tom 'varje månad som avisering ska tas ut måste gås igenom
                 börjat = False
@@ -159,18 +159,18 @@ Partial Module API
                                 If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value <= sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
                                     löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value) + 1
                                     ' A part-month charges the monthly share for the days covered,
-                                    ' divided by the day number of sen. Example: Belopp 3000,
-                                    ' avt.månader 1, a row from day 11 of a window ending on day
+                                    ' divided by the window's length in days. Example: Belopp 3000,
+                                    ' avt.månader 1, a row from day 11 of a 30-day window ending on day
                                     ' 30 gives löpdagar 20 and fm = 3000 * 20 / 30 = 2000.
-                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
                                 ElseIf rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > sen Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                                     löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(sen)) + 1
-                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
                                 ElseIf rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= psok Then ' tomdatum
                                     löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("Tomdatum").Value)) + 1
-                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
                                 ElseIf (rs.Fields("Tomdatum").Value >= sen Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= psok Then ' tomdatum
                                     ' When the row covers the whole window, the full monthly share
@@ -243,15 +243,15 @@ Partial Module API
                             ts1 = ""
                             If rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value <= sen And rs.Fields("Tomdatum").Value <> "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, rs.Fields("Fromdatum").Value, rs.Fields("Tomdatum").Value) + 1
-                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (" & rs.Fields("Fromdatum").Value & " till " & rs.Fields("Tomdatum").Value & ")"
                             ElseIf rs.Fields("Fromdatum").Value > psok And rs.Fields("Fromdatum").Value < sen And (rs.Fields("Tomdatum").Value > sen Or rs.Fields("Tomdatum").Value = "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("Fromdatum").Value), CDate(sen)) + 1
-                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (fr.o.m. " & rs.Fields("Fromdatum").Value & ")"
                             ElseIf rs.Fields("Tomdatum").Value > psok And rs.Fields("Tomdatum").Value < sen And rs.Fields("Tomdatum").Value <> "____-__-__" And rs.Fields("Fromdatum").Value <= psok Then
                                 löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("Tomdatum").Value)) + 1
-                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                mo = (rs.Fields("Belopp").Value / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (t.o.m. " & rs.Fields("Tomdatum").Value & ")"
                             ElseIf (rs.Fields("Tomdatum").Value >= sen Or rs.Fields("Tomdatum").Value = "____-__-__") And rs.Fields("Fromdatum").Value <= psok Then
                                 mo = (rs.Fields("belopp").Value / avt.månader) ' fast pris
@@ -286,6 +286,7 @@ Partial Module API
                     'hämta ett index per avtal, högsta
                     ' Hyresavtal med index har ett index som skrivs ut. Dock inte vid start av avtal. Då fixas indexet var för sig.
                     If avt.index IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
+                        slutat = False
                         aviges = New avisering.avirad
                         aviges.aviid = 0
                         aviges.ordning = 0
@@ -301,13 +302,13 @@ Partial Module API
                         'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                         If avt.index.from > psok.ToString And avt.index.from < sen.ToString And avt.index.tom > psok.ToString And avt.index.tom <= sen.ToString And avt.index.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
                             löpdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(avt.index.tom)) + 1
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf avt.index.from > psok.ToString And avt.index.from < sen.ToString And (avt.index.tom > sen.ToString Or avt.index.tom = "____-__-__") Then ' eller slutar aldrig?
                             löpdagar = DateDiff(DateInterval.Day, CDate(avt.index.from), CDate(sen)) + 1
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf avt.index.tom > psok.ToString And avt.index.tom < sen.ToString And avt.index.tom <> "____-__-__" And avt.index.from <= psok.ToString Then
                             löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.index.tom)) + 1 ' slutar sista dagarna av denna månad?
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf (avt.index.tom >= sen.ToString Or avt.index.tom = "____-__-__") And avt.index.from <= psok.ToString Then ' slutar aldrig?
                             mo = (fm / avt.månader)
                         Else
@@ -320,13 +321,13 @@ Partial Module API
                                 'börjar indexperioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                                 If avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom <= sen.ToString And avt.kommandeindex.tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
                                     löpdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(avt.kommandeindex.tom)) + 1
-                                    mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ElseIf avt.kommandeindex.from > psok.ToString And avt.kommandeindex.from < sen.ToString And (avt.kommandeindex.tom > sen.ToString Or avt.kommandeindex.tom = "____-__-__") Then ' eller slutar aldrig?
                                     löpdagar = DateDiff(DateInterval.Day, CDate(avt.kommandeindex.from), CDate(sen)) + 1
-                                    mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ElseIf avt.kommandeindex.tom > psok.ToString And avt.kommandeindex.tom < sen.ToString And avt.kommandeindex.tom <> "____-__-__" And avt.kommandeindex.from <= psok.ToString Then
                                     löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.kommandeindex.tom)) + 1 ' slutar sista dagarna av denna månad?
-                                    mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ElseIf (avt.kommandeindex.tom >= sen.ToString Or avt.kommandeindex.tom = "____-__-__") And avt.kommandeindex.from <= psok.ToString Then ' slutar aldrig?
                                     mo = (fm / avt.månader)
                                 Else
@@ -384,6 +385,7 @@ Partial Module API
 
                     'hyresprocent
                     If avt.procuppr IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
+                        slutat = False
                         aviges = New avisering.avirad
                         aviges.aviid = 0
                         aviges.ordning = 0
@@ -398,13 +400,13 @@ Partial Module API
                         'börjar perioden löpa under sista dagarna av den månad som aviseras eller under första av nästa månad?
                         If avt.From > psok.ToString And avt.From < sen.ToString And avt.Tom > psok.ToString And avt.Tom < sen.ToString And avt.Tom <> "____-__-__" Then ' och slutar innan avtalet är slut?
                             löpdagar = DateDiff(DateInterval.Day, CDate(avt.From), CDate(avt.Tom)) + 1
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf avt.From > psok.ToString And avt.From < sen.ToString And (avt.Tom > sen.ToString Or avt.Tom = "____-__-__") Then ' eller slutar aldrig?
                             löpdagar = DateDiff(DateInterval.Day, CDate(avt.From), CDate(sen)) + 1
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf avt.Tom > psok.ToString And avt.Tom < sen.ToString And avt.Tom <> "____-__-__" And avt.From <= psok.ToString Then
                             löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(avt.Tom)) + 1 ' slutar sista dagarna av denna månad?
-                            mo = (fm / avt.månader) * (löpdagar / Val(sen.ToString.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                            mo = (fm / avt.månader) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                         ElseIf (avt.Tom >= sen.ToString Or avt.Tom = "____-__-__") And avt.From <= psok.ToString Then ' slutar aldrig?
                             mo = (fm / avt.månader)
                         Else
@@ -537,15 +539,15 @@ Partial Module API
                                     löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, rs.Fields("TillTom").Value) + 1
                                     ' Supplements are divided by their own period field, not by
                                     ' avt.månader.
-                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
                                 ElseIf rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > sen Or rs.Fields("TillTom").Value = "____-__-__") Then
                                     löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(sen)) + 1
-                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
                                 ElseIf rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__" And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
                                     löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("TillTom").Value)) + 1
-                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                    fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                     ts1 = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
                                 ElseIf (rs.Fields("TillTom").Value >= sen Or rs.Fields("TillTom").Value = "____-__-__") And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
                                     fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value)
@@ -586,20 +588,20 @@ Partial Module API
                             ' Detta är tillägget som skall skrivas ut.
                             If rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value <= sen And rs.Fields("TillTom").Value <> "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, rs.Fields("TillFrom").Value, rs.Fields("TillTom").Value) + 1
-                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (" & rs.Fields("TillFrom").Value & " till " & rs.Fields("TillTom").Value & ")"
                                 aviges.radfrom = rs.Fields("TillFrom").Value
                                 aviges.radtom = rs.Fields("TillTom").Value
                             ElseIf rs.Fields("TillFrom").Value > psok And rs.Fields("TillFrom").Value < sen And (rs.Fields("TillTom").Value > sen Or rs.Fields("TillTom").Value = "____-__-__") Then
                                 löpdagar = DateDiff(DateInterval.Day, CDate(rs.Fields("TillFrom").Value), CDate(sen)) + 1
-                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (fr.o.m. " & rs.Fields("TillFrom").Value & ")"
                                 aviges.radfrom = rs.Fields("TillFrom").Value
                                 aviges.radtom = rs.Fields("TillTom").Value
 
                             ElseIf rs.Fields("TillTom").Value > psok And rs.Fields("TillTom").Value < sen And rs.Fields("TillTom").Value <> "____-__-__" And rs.Fields("TillFrom").Value <= psok Then ' tomdatum
                                 löpdagar = DateDiff(DateInterval.Day, CDate(psok), CDate(rs.Fields("TillTom").Value)) + 1
-                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / Val(sen.Substring(8, 2))) ' delar med antalet dagar denna månaden
+                                fm = (rs.Fields("TillBelopp").Value / rs.Fields("period").Value) * (löpdagar / (DateDiff(DateInterval.Day, CDate(psok), CDate(sen)) + 1)) ' delar med antalet dagar denna månaden
                                 ts1 = " (t.o.m. " & rs.Fields("TillTom").Value & ")"
                                 aviges.radfrom = rs.Fields("TillFrom").Value
                                 aviges.radtom = rs.Fields("TillTom").Value
