@@ -1590,7 +1590,7 @@ Partial Public Class Avisera
                                 byttgrön = True
 
                                 For Each tavi As Avisering.avi In MyAviBatch.avier      '2019-05-16
-                                    If tavi.period.IndexOf("\") > 0 Then        '2019-05-16
+                                    If tavi.period.IndexOf("\") >= 0 Then        '2019-05-16
                                         tavi.period = tavi.period.Substring(0, tavi.period.Length - 1)
                                         tavi.from = tavi.from.Substring(0, tavi.from.Length - 1)        '2019-05-16
                                         MyAviBatch.avier.Remove(tavi)
