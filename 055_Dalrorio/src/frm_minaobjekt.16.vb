@@ -125,6 +125,7 @@ Partial Public Class frm_minaobjekt
                                     huvud1.harsamaviseradavier = True
                                     filtreraAvierColl.avier.Remove(bg1)  ' hela denna if med detta remove är helt okej eftersom den avier som har.samaviseradmedavier = itself tas bort, s bara för en itterering tas bort.
                                     ok1 = False
+                                    r1.Close()
                                     GoTo klar1
                                 End If
                                 r1.MoveNext()
@@ -176,6 +177,7 @@ klar1:
                                     huvud1.harsamaviseradavier = True
                                     filtreraAvierColl.avier.Remove(bg1)  ' hela denna if med detta remove är helt okej eftersom den avier som har.samaviseradmedavier = itself tas bort, s bara för en itterering tas bort.
                                     ok1 = False
+                                    r1.Close()
                                     GoTo klar2
                                 End If
                                 r1.MoveNext()
@@ -393,6 +395,7 @@ klar2:
                                 huvud1.harsamaviseradavier = True
                                 filtreraAvierColl.avier.Remove(bg1)  ' hela denna if med detta remove är helt okej eftersom den avier som har.samaviseradmedavier = itself tas bort, s bara för en itterering tas bort.
                                 ok1 = False
+                                r1.Close()
                                 GoTo klar3
                             End If
                             r1.MoveNext()
