@@ -272,7 +272,6 @@ Partial Public Class frmÄndrahyra
                 ' A cleared Tag marks this row as done. The cleanup after the loop relies on it.
                 lvi.Tag = Nothing
                 DalrorioMDI.connobj.CommitTrans()
-                DalrorioMDI.LäsAvtal(hyresobj.ID)
             Catch ex As Exception
                 ' Only this row is rolled back and reported. The loop then goes on with the next
                 ' row.
@@ -283,6 +282,8 @@ Partial Public Class frmÄndrahyra
                 "Tillägg/avdrag för " & lvi.Text & " skapades inte.", MsgBoxStyle.Critical, "Fel")
                 Me.Cursor = Cursors.WaitCursor
             End Try
+            ' The contract is reloaded only after a commit.
+            If lvi.Tag Is Nothing Then DalrorioMDI.LäsAvtal(hyresobj.ID)
         Next
         Me.Cursor = Cursors.Default
         ' After any failure, every row with a cleared Tag is removed. Only failed rows remain, and
@@ -426,7 +427,6 @@ Partial Public Class frmÄndrahyra
                 ' A cleared Tag marks the contract as done for the cleanup below.
                 lvi.Tag = Nothing
                 DalrorioMDI.connobj.CommitTrans()
-                DalrorioMDI.LäsAvtal(hyresobj.ID)
                 Me.Cursor = Cursors.Default
             Catch ex As Exception
                 DalrorioMDI.connobj.RollbackTrans()
@@ -436,6 +436,7 @@ Partial Public Class frmÄndrahyra
                        "Tillägg/avdrag för " & lvi.Text & " skapades inte.", MsgBoxStyle.Critical, "Fel")
                 Exit For
             End Try
+            DalrorioMDI.LäsAvtal(hyresobj.ID)
         Next
         Me.Cursor = Cursors.Default
         ' Removes the contracts that were committed, restarting the scan after each removal.
