@@ -88,6 +88,7 @@ Partial Public Class Avisera
             ' The contract index increase is prorated with the same four cases as the rent rows,
             ' using the index's own from and tom.
             index_utfall = [class].Räknauttillägg(avt.index, "")
+            fårbrytas = False
 
             'hyresmånaden i sin helhet
             If avt.index.from > fromStr.ToString And avt.index.from < tomStr.ToString And avt.index.tom > fromStr.ToString And avt.index.tom <= tomStr.ToString And avt.index.tom <> "____-__-__" Then
@@ -150,6 +151,7 @@ Partial Public Class Avisera
             ' The percentage increase is prorated over the contract's own From and Tom, not a
             ' separate increase period. It is computed with tomStr as the reference date.
             index_utfall = clprocuppr.Räknautprocenttillägg(avt, tomStr)
+            fårbrytas = False
 
             'hyresmånaden i sin helhet
             If avt.From > fromStr.ToString And avt.From < tomStr.ToString And avt.Tom > fromStr.ToString And avt.Tom <= tomStr.ToString And avt.Tom <> "____-__-__" Then
@@ -338,6 +340,8 @@ Partial Public Class Avisera
                             End If
                         End If
                     End If
+                    rsUpp.Close()
+                    rsUpp = Nothing
                 End If
 
 
