@@ -320,7 +320,7 @@ Public Class BudgetReport
                             ' period. Dates are yyyy-mm-dd text, so string comparison orders
                             ' them. A row starting exactly on fr can only match the last two
                             ' cases. A row matching none of the cases adds 0.
-                            If rs2.Fields("Fromdatum").Value > fr And rs2.Fields("Fromdatum").Value < tm And rs2.Fields("Tomdatum").Value > fr And rs2.Fields("Tomdatum").Value < tm And rs2.Fields("Tomdatum").Value <> "____-__-__" Then
+                            If rs2.Fields("Fromdatum").Value > fr And rs2.Fields("Fromdatum").Value < tm And rs2.Fields("Tomdatum").Value > fr And rs2.Fields("Tomdatum").Value <= tm And rs2.Fields("Tomdatum").Value <> "____-__-__" Then
                                 mm = DateDiff(DateInterval.Day, CDate(rs2.Fields("Fromdatum").Value), CDate(rs2.Fields("Tomdatum").Value)) + 1
                                 ' Belopp covers Månader months. The monthly share is scaled by
                                 ' the days covered over tm's day of month. Example: Belopp
