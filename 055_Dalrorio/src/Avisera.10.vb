@@ -679,6 +679,7 @@ Partial Public Class Avisera
                                                 End If
 
                                             End If
+                                            rstm.Close()
 
                                         End If
 
@@ -1858,6 +1859,7 @@ Partial Public Class Avisera
                                     End If
 
                                 End If
+                                rstm.Close()
 
                             End If
 

@@ -642,6 +642,7 @@ Partial Public Class Avisera
                                                 End If
                                             End If
                                         End If
+                                        indexref.Close()
                                     End If
 
                                     rs2.MoveNext()
@@ -1487,6 +1488,7 @@ Partial Public Class Avisera
                                     End If
                                 End If
                             End If
+                            indexref.Close()
                         End If
 
                         rs2.MoveNext()
