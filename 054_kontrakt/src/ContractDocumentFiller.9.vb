@@ -259,14 +259,13 @@ Partial Public Class ContractDocumentFiller
                 End If
                 ' Each CRLF-separated line of the billing address goes to _AvtAviadress1_,
                 ' _AvtAviadress2_ and so on, e.g. three lines fill 1 to 3 and leave rc at 3. A
-                ' blank line inside the text gives IndexOf 0, so the rest, breaks included, lands
-                ' in one placeholder.
+                ' blank line inside the text fills its placeholder with an empty line.
                 If avt.Aviadress <> "" Then
                     aviSatt = avt.Aviadress.Trim
                     ij = 1
-                    While ij > 0
+                    While ij >= 0
                         ij = aviSatt.IndexOf(vbCrLf)
-                        If ij > 0 Then
+                        If ij >= 0 Then
                             rh = aviSatt.Substring(0, ij)
                             doc.Range.Replace("_AvtAviadress" & rc & "_", rh, False, False)
                             aviSatt = aviSatt.Substring(ij + 2, aviSatt.Length - (ij + 2))
