@@ -351,7 +351,9 @@ Partial Public Class ContractDocumentFiller
                         If rs.Fields("OrgBelopp").Value IsNot System.DBNull.Value Then
                             doc.Range.Replace("_AvtDepositionUrsprBelopp_", rs.Fields("OrgBelopp").Value, False, False)
                         End If
-                        doc.Range.Replace("_AvtDepositionBelopp_", rs.Fields("Belopp").Value, False, False)
+                        If rs.Fields("Belopp").Value IsNot System.DBNull.Value Then
+                            doc.Range.Replace("_AvtDepositionBelopp_", rs.Fields("Belopp").Value, False, False)
+                        End If
                         ' Either empty-date mask counts as not paid, as does a DB null.
                         If rs.Fields("Inbetald").Value IsNot DBNull.Value AndAlso
                             rs.Fields("Inbetald").Value <> "____-__-__" AndAlso
