@@ -157,13 +157,12 @@ Partial Public Class ContractDocumentFiller
 
                     ' Each CRLF-separated line of the notice address fills the next numbered
                     ' placeholder. For example, "A" CRLF "B" CRLF "C" fills _AvtAviadress1_ to
-                    ' _AvtAviadress3_ and leaves count at 3. A break found at index 0, as after an
-                    ' empty line, is not split. The remaining text, line breaks included, goes
-                    ' into the current placeholder.
+                    ' _AvtAviadress3_ and leaves count at 3. An empty line fills its placeholder
+                    ' with an empty line.
                     pp = 1
-                    While pp > 0
+                    While pp >= 0
                         pp = avitext.IndexOf(vbCrLf)
-                        If pp > 0 Then
+                        If pp >= 0 Then
                             avitext2 = avitext.Substring(0, pp)
 
                             txt = txt.Replace("_AvtAviadress" & count & "_", avitext2)
