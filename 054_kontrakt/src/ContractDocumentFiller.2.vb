@@ -572,12 +572,12 @@ Partial Public Class ContractDocumentFiller
                         docText = Ersätttext(docText, "_AvtDepositionBelopp_", r.Fields("Belopp").Value)
                         ' "____-__-__" and "    -  -" count as an empty date, and both are shown
                         ' as not paid.
-                        If r.Fields("Inbetald").Value <> "____-__-__" And r.Fields("Inbetald").Value <> "    -  -" And Not r.Fields("Inbetald").Value Is System.DBNull.Value Then
+                        If Not r.Fields("Inbetald").Value Is System.DBNull.Value AndAlso r.Fields("Inbetald").Value <> "____-__-__" AndAlso r.Fields("Inbetald").Value <> "    -  -" Then
                             docText = Ersätttext(docText, "_AvtDepositionInbetald_", r.Fields("Inbetald").Value)
                         Else
                             docText = Ersätttext(docText, "_AvtDepositionInbetald_", "Ej Inbetald")
                         End If
-                        If r.Fields("återbetaldnär").Value <> "____-__-__" And r.Fields("återbetaldnär").Value <> "    -  -" And Not r.Fields("återbetaldnär").Value Is System.DBNull.Value Then
+                        If Not r.Fields("återbetaldnär").Value Is System.DBNull.Value AndAlso r.Fields("återbetaldnär").Value <> "____-__-__" AndAlso r.Fields("återbetaldnär").Value <> "    -  -" Then
                             docText = Ersätttext(docText, "_AvtDepositionÅterbetald_", r.Fields("återbetaldnär").Value)
                         Else
                             docText = Ersätttext(docText, "_AvtDepositionÅterbetald_", "Ej återbetald")
