@@ -213,9 +213,11 @@ Partial Public Class ContractDocumentFiller
                         ' be non-null for them to be filled.
                         If hg IsNot Nothing Then
                             doc.Range.Replace("_Sty_namn_", hg.Namn, False, False)
-                            doc.Range.Replace("_Sty_adress_", hg.Adress.Adress, False, False)
-                            doc.Range.Replace("_Sty_postnr_", hg.Adress.Postnr, False, False)
-                            doc.Range.Replace("_Sty_ort_", hg.Adress.Ort, False, False)
+                            If hg.Adress IsNot Nothing Then
+                                doc.Range.Replace("_Sty_adress_", hg.Adress.Adress, False, False)
+                                doc.Range.Replace("_Sty_postnr_", hg.Adress.Postnr, False, False)
+                                doc.Range.Replace("_Sty_ort_", hg.Adress.Ort, False, False)
+                            End If
                             doc.Range.Replace("_Sty_epost_", hg.epost, False, False)
                             doc.Range.Replace("_Sty_uppgift_", hg.uppgift, False, False)
                             doc.Range.Replace("_Sty_telefon_", hg.Hemtelefon, False, False)
