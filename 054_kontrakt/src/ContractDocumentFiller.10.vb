@@ -128,9 +128,11 @@ Partial Public Class ContractDocumentFiller
                 dok.Range.Replace("_HGNamn_", hg.Namn, False, False)
                 dok.Range.Replace("_HGAttention_", hg.attention, False, False)
                 dok.Range.Replace("_HGPersonnummer_", hg.Personnummer, False, False)
-                dok.Range.Replace("_HGAdress_", hg.Adress.Adress, False, False)
-                dok.Range.Replace("_HGPostnr_", hg.Adress.Postnr, False, False)
-                dok.Range.Replace("_HGOrt_", hg.Adress.Ort, False, False)
+                If hg.Adress IsNot Nothing Then
+                    dok.Range.Replace("_HGAdress_", hg.Adress.Adress, False, False)
+                    dok.Range.Replace("_HGPostnr_", hg.Adress.Postnr, False, False)
+                    dok.Range.Replace("_HGOrt_", hg.Adress.Ort, False, False)
+                End If
                 dok.Range.Replace("_HGArbtelefon_", hg.Arbetstelefon, False, False)
                 dok.Range.Replace("_HGEpost_", hg.epost, False, False)
                 dok.Range.Replace("_HGFax_", hg.fax, False, False)
@@ -278,9 +280,11 @@ Partial Public Class ContractDocumentFiller
 
                         If hg Is Nothing = False Then
                             dok.Range.Replace("_Sty_namn_", hg.Namn, False, False)
-                            dok.Range.Replace("_Sty_adress_", hg.Adress.Adress, False, False)
-                            dok.Range.Replace("_Sty_postnr_", hg.Adress.Postnr, False, False)
-                            dok.Range.Replace("_Sty_ort_", hg.Adress.Ort, False, False)
+                            If hg.Adress IsNot Nothing Then
+                                dok.Range.Replace("_Sty_adress_", hg.Adress.Adress, False, False)
+                                dok.Range.Replace("_Sty_postnr_", hg.Adress.Postnr, False, False)
+                                dok.Range.Replace("_Sty_ort_", hg.Adress.Ort, False, False)
+                            End If
                             dok.Range.Replace("_Sty_epost_", hg.epost, False, False)
                             dok.Range.Replace("_Sty_uppgift_", hg.uppgift, False, False)
                             dok.Range.Replace("_Sty_telefon_", hg.Hemtelefon, False, False)
