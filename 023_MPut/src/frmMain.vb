@@ -63,15 +63,16 @@ Public Class frmMain
         'Check all properties are set and usable
         If Not CheckSettings() Then Return
 
-        'Set the properties
-        SetProperties()
-
         'Display that it's connecting
         Me.Text = "draleto supportkonsol [ Hämtar fillista ... ]"
 
         'Upload and show the results
         Try
             ClearLog()
+
+            'Set the properties
+            SetProperties()
+
             AddLog("Hämtar fillista ...")
             Results = Ftp1.Put( _
                 DartSampleUtils.GetPath(txtWildcard.Text), _
