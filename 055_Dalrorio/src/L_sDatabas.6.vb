@@ -69,6 +69,8 @@ Partial Public Class LäsDatabas
                     rs.Fields("TypNamn").Value = typ.Namn
                     rs.Update()
                     rs.Close()
+                Else
+                    rs.Close()
                 End If
             Next
             ''' Importera uppsägningstider
@@ -90,6 +92,8 @@ Partial Public Class LäsDatabas
                     ' again by name further down.
                     u.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
                     rs.Close()
+                Else
+                    rs.Close()
                 End If
             Next
             ''' Importera förlängningstider
@@ -107,6 +111,8 @@ Partial Public Class LäsDatabas
                     rs.Fields("Månader").Value = ut.Månader
                     rs.Update()
                     ut.ID = cn.Execute("SELECT @@IDENTITY").Fields(0).Value
+                    rs.Close()
+                Else
                     rs.Close()
                 End If
             Next
@@ -126,13 +132,13 @@ Partial Public Class LäsDatabas
                     ' A seller ID of 0 marks a first grant with no earlier owner. The transfer and
                     ' the buyer's ownership are written, and there is no seller row to close.
                     If rs.Fields("Säljare-ID").Value = 0 Then
-                        cn.Execute("INSERT INTO BRFTransaktioner ([Hyresobjekt-ID], [Säljare-ID], [Köpare-ID], [Datum], [Andel], [Belopp], [Upplavgift], [Arv], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Säljare-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", '" & rs.Fields("Upplåtelsedatum").Value & "', " & rs.Fields("Andel").Value & ", " & rs.Fields("Köpesumma").Value & ", " & rs.Fields("ÖverlåtelseAvgift").Value & ", " & rs.Fields("GåvaArv").Value & ", '" & rs.Fields("SkapadNär").Value & "')")
+                        cn.Execute("INSERT INTO BRFTransaktioner ([Hyresobjekt-ID], [Säljare-ID], [Köpare-ID], [Datum], [Andel], [Belopp], [Upplavgift], [Arv], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Säljare-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", '" & rs.Fields("Upplåtelsedatum").Value & "', " & SqlTal(rs.Fields("Andel").Value) & ", " & SqlTal(rs.Fields("Köpesumma").Value) & ", " & SqlTal(rs.Fields("ÖverlåtelseAvgift").Value) & ", " & rs.Fields("GåvaArv").Value & ", '" & rs.Fields("SkapadNär").Value & "')")
                         ' The To-date placeholder '____-__-__' marks the buyer's ownership as
                         ' still open.
-                        cn.Execute("INSERT INTO BRFÄgare ([Hyresobjekt-ID], [Hyresgäst-ID], [Andel], [From], [Tom], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", " & rs.Fields("Andel").Value & ", '" & rs.Fields("Upplåtelsedatum").Value & "', '____-__-__', '" & rs.Fields("SkapadNär").Value & "')")
+                        cn.Execute("INSERT INTO BRFÄgare ([Hyresobjekt-ID], [Hyresgäst-ID], [Andel], [From], [Tom], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", " & SqlTal(rs.Fields("Andel").Value) & ", '" & rs.Fields("Upplåtelsedatum").Value & "', '____-__-__', '" & rs.Fields("SkapadNär").Value & "')")
                     Else
-                        cn.Execute("INSERT INTO BRFTransaktioner ([Hyresobjekt-ID], [Säljare-ID], [Köpare-ID], [Datum], [Andel], [Belopp], [Upplavgift], [Arv], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Säljare-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", '" & rs.Fields("Upplåtelsedatum").Value & "', " & rs.Fields("Andel").Value & ", " & rs.Fields("Köpesumma").Value & ", " & rs.Fields("ÖverlåtelseAvgift").Value & ", " & rs.Fields("GåvaArv").Value & ", '" & rs.Fields("SkapadNär").Value & "')")
-                        cn.Execute("INSERT INTO BRFÄgare ([Hyresobjekt-ID], [Hyresgäst-ID], [Andel], [From], [Tom], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", " & rs.Fields("Andel").Value & ", '" & rs.Fields("Upplåtelsedatum").Value & "', '____-__-__', '" & rs.Fields("SkapadNär").Value & "')")
+                        cn.Execute("INSERT INTO BRFTransaktioner ([Hyresobjekt-ID], [Säljare-ID], [Köpare-ID], [Datum], [Andel], [Belopp], [Upplavgift], [Arv], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Säljare-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", '" & rs.Fields("Upplåtelsedatum").Value & "', " & SqlTal(rs.Fields("Andel").Value) & ", " & SqlTal(rs.Fields("Köpesumma").Value) & ", " & SqlTal(rs.Fields("ÖverlåtelseAvgift").Value) & ", " & rs.Fields("GåvaArv").Value & ", '" & rs.Fields("SkapadNär").Value & "')")
+                        cn.Execute("INSERT INTO BRFÄgare ([Hyresobjekt-ID], [Hyresgäst-ID], [Andel], [From], [Tom], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value * -1 & ", " & rs.Fields("Köpare-ID").Value * -1 & ", " & SqlTal(rs.Fields("Andel").Value) & ", '" & rs.Fields("Upplåtelsedatum").Value & "', '____-__-__', '" & rs.Fields("SkapadNär").Value & "')")
                         ' The seller is looked up with "=-" so the match uses the same negated IDs
                         ' written above. Sorting on From descending puts the seller's latest
                         ' ownership first.
@@ -156,6 +162,7 @@ Partial Public Class LäsDatabas
             rs = Nothing
             Catch ex As Exception
                 MsgBox("Fel BRFTransaktioner", MsgBoxStyle.Critical, "Fel")
+                Throw
             End Try
 
             ' One recordset stays open for every tenant insert. Tenants are added without checking
@@ -251,6 +258,7 @@ Partial Public Class LäsDatabas
                 Else
                     ä.ID = rs.Fields("Fastighetsägare-ID").Value
                 End If
+                rs.Close()
                 ' Capital contributions are added for every owner in the collection, whether the
                 ' owner row was new or existing.
                 If ä.kapitaltillskott IsNot Nothing Then
@@ -269,7 +277,6 @@ Partial Public Class LäsDatabas
                     rs2 = Nothing
                 End If
             Next
-            rs.Close()
             rs = Nothing
             ' The chart of accounts, codes and categories are copied once per owner. Each lookup
             ' is limited to that owner, so every owner gets its own rows. Ones already present for
@@ -324,6 +331,8 @@ Partial Public Class LäsDatabas
                         rs.Fields("Brf").Value = kat.brf
                         rs.Fields("Fastighetsägare-ID").Value = ä.ID
                         rs.Update()
+                        rs.Close()
+                    Else
                         rs.Close()
                     End If
                 Next
@@ -457,8 +466,8 @@ Partial Public Class LäsDatabas
                 Else
                     obj.HyresobjektID = rs.Fields("Hyresobjekt-ID").Value
                 End If
+                rs.Close()
             Next
-            rs.Close()
             rs = Nothing
 
             ''' Skapa avtal, avtalsrader, tillägg, borgensmän
@@ -483,12 +492,13 @@ Partial Public Class LäsDatabas
                     sql = "SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = '" & Replace(avt.Hyresgäster(0).Namn, "'", "''") & "' AND Personnummer = '" & Replace(avt.Hyresgäster(0).Personnummer, "'", "''") & "';"
                     rs2 = New ADODB.Recordset
                     rs2.Open(sql, cn, 2, 3)
+                    hgID = 0
                     If rs2.EOF = False Then
                         hgID = rs2.Fields("Hyresgäst-ID").Value
                     End If
                     rs2.Close()
                     rs2 = Nothing
-                    ' When the lookup finds nothing, hgID keeps the value it had from earlier.
+                    ' When the lookup finds nothing, hgID is 0.
                     rs.Fields("Hyresgäst-ID").Value = hgID
                     HGnamn = avt.Hyresgäster(0).Namn
                     rs.Fields("Hyresobjekt-ID").Value = avt.Hyresobjekt.HyresobjektID
@@ -779,12 +789,19 @@ Partial Public Class LäsDatabas
             cn.CommitTrans()
             MsgBox("Importen av databasen är nu klar.", MsgBoxStyle.Information, "Klart")
         Catch ex As Exception
-            ' This catches failures outside the BRF and contract blocks and rolls back the whole
-            ' transaction.
+            ' This catches failures outside the contract block, a BRF failure included, and rolls
+            ' back the whole transaction.
             cn.RollbackTrans()
             MsgBox("Följande fel uppstod vid importen av databasen." & CRLF & CRLF & ex.Message & CRLF & CRLF & "HG: " & HGnamn & ", OBJ: " & Objektnamn, MsgBoxStyle.Critical, "Fel " & infosträng)
+        Finally
+            cn.Close()
         End Try
 
     End Sub
+
+    ''' <summary>A number as SQL text, with a decimal point whatever the culture.</summary>
+    Private Function SqlTal(ByVal värde As Object) As String
+        Return Convert.ToString(värde, System.Globalization.CultureInfo.InvariantCulture)
+    End Function
 
 End Class
