@@ -143,7 +143,7 @@ Partial Public Class Skapa
             katrs = New ADODB.Recordset
             katrs.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While katrs.EOF = False
-                Dim fastar() As String = CStr(katrs.Fields("Fastigheter").Value).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim fastar() As String = (katrs.Fields("Fastigheter").Value & "").Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 sqlstr = "SELECT [Fastighets-ID] FROM Fastigheter WHERE [Fastighetsägare-ID] = " & fastid & ";"
                 fastrs = New ADODB.Recordset
                 fastrs.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -179,6 +179,8 @@ Partial Public Class Skapa
 
             AddÄgInfo = True
         Catch ex As Exception
+            If Not fastrs Is Nothing AndAlso (fastrs.State And ObjectStateEnum.adStateOpen) <> 0 Then fastrs.Close()
+            If Not katrs Is Nothing AndAlso (katrs.State And ObjectStateEnum.adStateOpen) <> 0 Then katrs.Close()
             AddÄgInfo = False
         End Try
     End Function
