@@ -23,13 +23,13 @@ Partial Public Class frmSetting
 		Dim sqlstr As String = ""
 		Dim MOFältRS As Recordset = Nothing
 		Dim MOFältRSMDI As Recordset = Nothing
-		Dim MOfält As SqlDataReader
-		Dim MOfältMDI As SqlDataReader
+		Dim MOfält As SqlDataReader = Nothing
+		Dim MOfältMDI As SqlDataReader = Nothing
 		Dim AndNamn As String = ""
 		Dim eéfält As String = ""
 		Dim user As cl_skapa.user
 		If Not Sql Then
-			' Any exception is swallowed and the method just returns. Inserts already executed
+			' Any exception closes the open recordsets and is shown. Inserts already executed
 			' stay in the table, because nothing in this method rolls them back.
 			Try
 
@@ -249,11 +249,13 @@ Partial Public Class frmSetting
 				MOFältRS = Nothing
 
 			Catch ex As Exception
-
+				If MOFältRSMDI IsNot Nothing AndAlso MOFältRSMDI.State = ObjectStateEnum.adStateOpen Then MOFältRSMDI.Close()
+				If MOFältRS IsNot Nothing AndAlso MOFältRS.State = ObjectStateEnum.adStateOpen Then MOFältRS.Close()
+				MessageBox.Show(ex.Message)
 			End Try
 		Else
-			' As in the ADO branch, any exception ends the method quietly, and rows written before
-			' it stay.
+			' As in the ADO branch, any exception closes the open readers and is shown, and rows
+			' written before it stay.
 			Try
 				'först går vi igenom egna
 				If DalrorioMDI.progsetting.CurrentUser Is Nothing Then
@@ -511,7 +513,9 @@ Partial Public Class frmSetting
 				MOfält.Close()
 				MOfält.Dispose()
 			Catch ex As Exception
-
+				If MOfältMDI IsNot Nothing AndAlso Not MOfältMDI.IsClosed Then MOfältMDI.Close()
+				If MOfält IsNot Nothing AndAlso Not MOfält.IsClosed Then MOfält.Close()
+				MessageBox.Show(ex.Message)
 			End Try
 		End If
 
