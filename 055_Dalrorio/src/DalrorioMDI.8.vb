@@ -341,7 +341,7 @@ Partial Public Class DalrorioMDI
                     egare.ekonomiskplan = rs2.Fields("ekonomiskplan").Value
                     egare.överlåtelseavgift = rs2.Fields("överlåtelseavgift").Value
                     egare.pantsättningsavgift = rs2.Fields("pantsättningsavgift").Value
-                    If rs2.Fields("brfjournaler").Value IsNot Nothing Then
+                    If rs2.Fields("brfjournaler").Value IsNot System.DBNull.Value Then
                         egare.brfjournaler = rs2.Fields("brfjournaler").Value
                     End If
                     If rs2.Fields("visaIFtext").Value IsNot System.DBNull.Value Then
@@ -364,10 +364,10 @@ Partial Public Class DalrorioMDI
                     End If
                     egare.inrefondavstyp = rs2.Fields("inrefondavstyp").Value
                     egare.inrefondavsvärde = rs2.Fields("inrefondavsvärde").Value
-                    If rs2.Fields("ekförvaltare-ID").Value IsNot Nothing Then
+                    If rs2.Fields("ekförvaltare-ID").Value IsNot System.DBNull.Value Then
                         egare.ekförvaltare = Database_extkontcoll.GetObjektFromID(rs2.Fields("ekförvaltare-ID").Value)
                     End If
-                    If rs2.Fields("tekförvaltare-ID").Value IsNot Nothing Then
+                    If rs2.Fields("tekförvaltare-ID").Value IsNot System.DBNull.Value Then
                         egare.tekförvaltare = Database_extkontcoll.GetObjektFromID(rs2.Fields("tekförvaltare-ID").Value)
                     End If
                     ' The info path falls back to the program's database path when the row gives
