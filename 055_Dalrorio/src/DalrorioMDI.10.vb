@@ -471,8 +471,8 @@ Partial Public Class DalrorioMDI
                         ä.ekonomiskplan = rs2.Fields("ekonomiskplan").Value
                         ä.överlåtelseavgift = rs2.Fields("överlåtelseavgift").Value
                         ä.pantsättningsavgift = rs2.Fields("pantsättningsavgift").Value
-                        ' Only a value of Nothing skips this assignment.
-                        If Not rs2.Fields("brfjournaler").Value Is Nothing Then
+                        ' A NULL column skips this assignment.
+                        If Not rs2.Fields("brfjournaler").Value Is System.DBNull.Value Then
                             ä.brfjournaler = rs2.Fields("brfjournaler").Value
                         End If
 
@@ -506,11 +506,11 @@ Partial Public Class DalrorioMDI
 
                         ' The external manager is looked up by ID in Database_extkontcoll, so that
                         ' collection must be loaded first.
-                        If Not rs2.Fields("ekförvaltare-ID").Value Is Nothing Then
+                        If Not rs2.Fields("ekförvaltare-ID").Value Is System.DBNull.Value Then
                             ä.ekförvaltare = Database_extkontcoll.GetObjektFromID(CLng(rs2.Fields("ekförvaltare-ID").Value))
                         End If
 
-                        If Not rs2.Fields("tekförvaltare-ID").Value Is Nothing Then
+                        If Not rs2.Fields("tekförvaltare-ID").Value Is System.DBNull.Value Then
                             ä.tekförvaltare = Database_extkontcoll.GetObjektFromID(CLng(rs2.Fields("tekförvaltare-ID").Value))
                         End If
 
