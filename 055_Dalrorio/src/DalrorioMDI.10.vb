@@ -814,7 +814,7 @@ Partial Public Class DalrorioMDI
             ' The owner is looked up in ägcoll, so the owners must be read first. The owner found is
             ' flagged as a portal customer.
             pk.fastighetsägare = ägcoll.GetObjektFromID(CLng(rs.Fields("Fastighetsägare-ID").Value))
-            pk.fastighetsägare.ärportalkund = True
+            If pk.fastighetsägare IsNot Nothing Then pk.fastighetsägare.ärportalkund = True
 
             pk.katalog = rs.Fields("Katalog").Value
             pk.username = rs.Fields("username").Value
