@@ -489,8 +489,8 @@ Partial Public Class Avisera
                     ' The lock field is a list of user IDs, each followed by a comma. Example:
                     ' "3,12,7," for user 12 becomes "3,7,". The first record of Settings is read
                     ' directly, so Settings must have a row and the field must not be null.
-                    If tempstr.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ",") >= 0 Then
-                        tempstr = tempstr.Remove(tempstr.IndexOf(progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
+                    If ("," & tempstr).IndexOf("," & progsetting.CurrentUser.ID.ToString.Trim & ",") >= 0 Then
+                        tempstr = tempstr.Remove(("," & tempstr).IndexOf("," & progsetting.CurrentUser.ID.ToString.Trim & ","), progsetting.CurrentUser.ID.ToString.Trim.Length + 1)
                         rs2.Fields("InbetalningLåst").Value = tempstr
                     End If
 
