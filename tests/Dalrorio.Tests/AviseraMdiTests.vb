@@ -193,6 +193,26 @@ Public Class AviseraMdiTests
         Assert.Contains("8792,00", belopp)
     End Sub
 
+    ' An agreement whose index has ended (no coming index) and that has a percentage increase: the increase is billed,
+    ' also in what a rent-free period that is not free adds to the other months.
+    <Fact>
+    Public Sub Procentuellt_tillägg_efter_avslutat_index_aviseras()
+        Starta()
+        StartHelper.NyRad("Indexuppräkning", "", "Avtals-ID", avt1, "Bashyra", 96000, "Basår", "2025", "Procent", 100, "From", "2026-01-01", "Tom", "2026-06-30")
+        ' 10 % a year on 12 000 from last year: 1 200 more a year in January's year, 100 a month.
+        StartHelper.NyRad("Procentuppräkning", "Proc-ID", "Avtals-ID", avt1, "Procent", 10, "Datum", Januari.Year - 1 & "-01-01", "Basår", CStr(Januari.Year - 1), "Bashyra", 12000)
+        StartHelper.NyRad("Hyresfritt", "", "Avtals-ID", avt1, "Period", "Mars", "Återkommande", 0, "Gratis", 0, "From", Januari.Year & "-03-01", "Tom", Januari.Year & "-03-31")
+        Omstart()
+        Dim belopp As New List(Of String)
+        Avisering(Januari, Sub(f)
+                               For Each i As ListViewItem In CType(StartHelper.Medlem(f, "ListView1"), ListView).Items
+                                   belopp.Add(i.SubItems(3).Text)
+                               Next
+                           End Sub)
+        ' 8000 + 100, and March's 8000 + 100 spread over the other 11 months: 736.
+        Assert.Contains("8836,00", belopp)
+    End Sub
+
     ' After a restart the tenant who takes notices by e-mail (as the tenant dialog saved it) gets the notice
     ' through frmEpostavisering in the SMTP sink of the settings.
     <Fact>
@@ -223,6 +243,27 @@ Public Class AviseraMdiTests
                 sink.Kill()
             End Try
         End Using
+    End Sub
+
+    ' Kom ihåg > E-postavier som EJ skickats with Eva's notice and a reminder of it queued: only the reminder ticked,
+    ' Ta bort removes the reminder's row and the notice stays queued.
+    <Fact>
+    Public Sub Epostavier_Ta_bort_på_påminnelsen_lämnar_avin_i_kön()
+        Starta()
+        Avisering(Januari, Sub(f) Spara(f), Utskrift(False), Function(f As Form)
+                                                                   If Not TypeOf f Is frmEpostavisering OrElse Not f.Visible Then Return False
+                                                                   f.Close()
+                                                                   Return True
+                                                               End Function)
+        ' The reminder's row as the reminder screen stores it.
+        StartHelper.NyRad("EpostAvier", "", "Avi-ID", CLng(Värde("SELECT [Avi-ID] FROM EpostAvier")), "Fil", CStr(Värde("SELECT Fil FROM EpostAvier")), "Typ", "P")
+        Modal(Of frmEpostavisering)(KomihågNod("E-postavier"), Sub(f)
+                                                                 For Each n As TreeNode In K(Of TreeView)(f, "TreeView1").Nodes(0).Nodes
+                                                                     n.Checked = n.Text.StartsWith("Påminnelse")
+                                                                 Next
+                                                                 Knapp(f, "Button3").PerformClick()
+                                                             End Sub, StartDialogsvar.Meddelande("Ta bort", "Yes"))
+        Assert.Equal("A", CStr(Värde("SELECT GROUP_CONCAT(Typ) FROM EpostAvier")))
     End Sub
     ''' <summary>Kom ihåg (toolbar), its node starting with nod double-clicked: the Avisera it opens is run by kör.</summary>
     Friend Function Komihåg(ByVal nod As String, ByVal kör As Action(Of Avisera), ByVal ParamArray steg() As Func(Of Form, Boolean)) As List(Of String)
@@ -449,6 +490,22 @@ Public Class AviseraMdiTests
         Assert.Contains("Att betala 6 200,00 kr", text)
     End Sub
 
+    ' A rent change in mid-January (the old rent row ends on the 15th, the new one starts on the 16th): the reprint
+    ' (Verktyg > Skriv ut avier) bills both parts of the month, as the notice run did.
+    <Fact>
+    Public Sub Skriv_ut_avier_tar_med_båda_hyresraderna_vid_hyresändring_mitt_i_månaden()
+        Starta(epost:=False)
+        Dim år As Integer = Januari.Year
+        DalrorioMDI.connobj.Execute("UPDATE Avtalsrader SET Tomdatum = '" & år & "-01-15' WHERE [Avtals-ID] = " & avt1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 120000, "Fromdatum", år & "-01-16", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+        Omstart()
+        Avisering(Januari, Sub(f) Spara(f))
+        Dim visade As New List(Of String)
+        Dim text As String = SkrivUtAvier(Januari, visade)
+        ' 96000 / 12 * 15 / 31 + 120000 / 12 * 16 / 31 = 3870.97 + 5161.29 = 9032 (the notice's whole kronor).
+        Assert.True(text.Contains("Hyra 9 032,00 kr"), text & " | " & String.Join("; ", visade))
+    End Sub
+
     ' Both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
     ' it says so and prints nothing.
     <Fact>
@@ -505,5 +562,44 @@ Public Class AviseraMdiTests
         Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & aviid)))
         Assert.Equal(Today.ToString("yyyy-MM-dd"), CStr(Värde("SELECT Fullbetald FROM Avier WHERE [Avi-ID] = " & aviid)))
         Assert.Equal(6200.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avtals-ID] = " & avt2)))
+    End Sub
+
+    ' A month ticked, then the year changed: the tick went with the old year, so Nästa waits for a month of the new one.
+    <Fact>
+    Public Sub Byte_av_år_efter_vald_månad_väntar_på_ny_månad()
+        Starta()
+        Dim nästa As Boolean = True
+        Modal(Of Avisera)(Sub() CType(StartHelper.Medlem(mdi, "But_Avisering"), ToolStripButton).PerformClick(),
+            Sub(f)
+                Knapp(f, "Button_Nästa").PerformClick()
+                M(Of ComboBox)(f, "AviÅr").SelectedItem = CStr(Januari.Year)
+                M(Of CheckBox)(f, "M1").Checked = True
+                f.GetType.GetMethod("M1_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {M(Of CheckBox)(f, "M1"), EventArgs.Empty})
+                Assert.True(Knapp(f, "Button_Nästa").Enabled)
+                M(Of ComboBox)(f, "AviÅr").SelectedItem = CStr(Januari.Year - 1)
+                nästa = Knapp(f, "Button_Nästa").Enabled
+            End Sub)
+        Assert.False(nästa)
+    End Sub
+
+    ' Settings per owner, and the owner with no late-payment setting of its own (the global one as the settings
+    ' dialog saves it): Kom ihåg > Dröjsmålsdebitering, the late payment ticked, Nästa. The run ends without a
+    ' charge it can't work out, and the late payment stays to be charged.
+    <Fact>
+    Public Sub Dröjsmålsdebitering_per_ägare_utan_ägarens_inställning()
+        Starta(epost:=False)
+        Avisering(Januari, Sub(f) Spara(f), Utskrift(False))
+        Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Dröjsmålsränta", "Konto", "3590")
+        StartHelper.NyRad("Dröjsmålsinställningar", "", "Fastighetsägare-ID", 0, "Använd", -1, "Ränta", 8, "Minbelopp", 10, "Kod-ID", kod)
+        StartHelper.NyRad("Dröjsmålsdebitering", "", "Avi-ID", CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1)), "Belopp", 8000, "Dagar", 30)
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET egenkontoplan = -1")
+        Omstart()
+        Dim visade As List(Of String) = Komihåg("Det finns 1 dröjsmålsdebiteringar", Sub(f)
+                                                                                      M(Of ListView)(f, "ListView3").Items(0).Checked = True
+                                                                                      Knapp(f, "Button_Nästa").PerformClick()
+                                                                                      Assert.False(f.Visible)
+                                                                                  End Sub)
+        Assert.True(CInt(Värde("SELECT COUNT(*) FROM Tillägg WHERE [Avtals-ID] = " & avt1)) = 0, String.Join("; ", visade))
+        Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Dröjsmålsdebitering")))
     End Sub
 End Class

@@ -173,6 +173,30 @@ Public Class DalrorioRegisterTests
         Assert.Equal(New List(Of String) From {"Lgh 1002"}, Rader(mo))
     End Sub
 
+    ' Skapa > Avtal with half-yearly notices: the period carries 6 months, so the contract is
+    ' noticed from its start date (Aviserafrom), as half-yearly and yearly contracts are.
+    <Fact>
+    Public Sub Skapa_avtal_med_halvårsavisering_aviseras_från_startdagen()
+        IMeny("Skapa_Avtal", Sub(f As Skapa)
+            Klick(f, "Button_Nästa")
+            K(Of ListView)(f, "ListView2").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Lgh 1002").Selected = True
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button8")
+            K(Of Control)(f, "HG_Namn").Text = "Olle Ny"
+            K(Of Control)(f, "HG_Persnr").Text = "19900101-1234"
+            Klick(f, "Button7")
+            Klick(f, "Button_Nästa")
+            Dim avi As ComboBox = M(Of ComboBox)(f, "Avt_Avisätt")
+            avi.SelectedItem = avi.Items.Cast(Of Object).First(Function(a) a.ToString = "Halvårsvis")
+            Klick(f, "Button_Nästa")
+            Klick(f, "Button_Nästa")
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtal sparat", "No"))
+                Klick(f, "Button_Nästa")
+            End Using
+        End Sub)
+        Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avtal WHERE Avisätt = 'Halvårsvis' AND Aviserafrom = Fromdatum")))
+    End Sub
+
     <Fact>
     Public Sub Skapa_avtal_får_procentuppräkning_från_procentdialogen()
         DalrorioMDI.progsetting.harindex = True

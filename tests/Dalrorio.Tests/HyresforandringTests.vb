@@ -184,6 +184,34 @@ Public Class HyresforandringTests
         Knapp(f, "Button_Nästa").PerformClick()
         Assert.Equal({"Lgh 1001", "Lgh 1002"}, Lista(f, "ListView8").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
     End Sub
+
+    ' A retroactive change with the first contract not yet begun: No to raising coming contracts still changes the current one.
+    <Fact>
+    Public Sub Retroaktiv_hyresförändring_utan_kommande_avtal_ändrar_gällande()
+        Dim fram As String = Now.AddYears(1).ToString("yyyy-MM-01")
+        Starta(Sub(i)
+                   If i > 0 Then Exit Sub
+                   Rad("Tilläggskoder", "Kod-ID", "Namn", "Retroaktiv hyra", "Konto", "3011")
+                   For Each tabell As String In {"Avtal", "Avtalsrader"}
+                       DalrorioMDI.connobj.Execute("UPDATE " & tabell & " SET Fromdatum = '" & fram & "' WHERE [Avtals-ID] = " & avtid(0))
+                   Next
+               End Sub)
+        Dim f As frmÄndrahyra = Hyresförändring("Button7")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Lista(f, "ListView13").Items.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Checked = True)
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "RadioButton6"), RadioButton).PerformClick()
+        CType(StartHelper.Medlem(f, "MaxBox2"), Control).Text = "1200"
+        CType(StartHelper.Medlem(f, "DateTimePicker1"), DateTimePicker).Value = CDate("2026-03-01")
+        CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker).Value = CDate("2026-07-01")
+        CType(StartHelper.Medlem(f, "MaxBox3"), Control).Text = "1"
+        Dim koder As ComboBox = CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox)
+        koder.SelectedItem = koder.Items.Cast(Of cl_skapa.Koder).Single(Function(k) k.Namn = "Retroaktiv hyra")
+        Utför(f, StartDialogsvar.Meddelande("Höj kommande avtal", "No"))
+        Assert.Equal({"Lgh 1002"}, Lista(f, "ListView15").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        Utför(f, StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
+        Assert.Equal(121200.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid(1) & " AND Fromdatum = '2026-07-01'")))
+    End Sub
     ''' <summary>frmÖverlåtelse as its caller opens it, on the given step (the guide's step when the guide is on).</summary>
     Private Shared Function Överlåtelse(ByVal f As frmÖverlåtelse, ByVal steg As String, ByVal guidesteg As String) As frmÖverlåtelse
         Dim start As Panel = CType(StartHelper.Medlem(f, If(DalrorioMDI.progsetting.visaguide, guidesteg, steg)), Panel)

@@ -272,6 +272,29 @@ Public Class InbetalningarUppsagningTests
         Assert.True(Rester().All(Function(r) r = 0), String.Join("; ", svar.Visade))
     End Sub
 
+    ' Total-IN: February's notice paid, then 10 000 kr to January's notice with a reference record (30) naming February's:
+    ' January is credited the 10 000 once.
+    <Fact>
+    Public Sub TotalIN_överbetalning_med_betald_referensavi_krediteras_en_gång()
+        Starta()
+        Dim ocr() As String = TvåAvier()
+        For Each poster As String() In {New String() {"20" & ocr(1).PadRight(35) & "800000".PadLeft(15, "0"c)},
+                                        New String() {"20" & ocr(0).PadRight(35) & "1000000".PadLeft(15, "0"c), "30" & ocr(1)}}
+            Dim fil As String = Path.Combine(mapp, "totin.txt")
+            File.WriteAllLines(fil, {"00TOTALIN", "10" & "".PadRight(36) & "001" & "20260204"}.Concat(poster).Concat({"90"}).Select(AddressOf Rad80))
+            Dim svar As New StartDialogsvar(Function(f As Form) TypeOf f Is frmBGMAX AndAlso StartDialogsvar.Klicka(f, "Betala"), StartDialogsvar.Meddelande("Inbetalningar", "Yes"))
+            Dim b As New frmBetalningar
+            b.Show()
+            Application.DoEvents()
+            b.LäsInFil(2, fil)
+            b.SparaInb()
+            svar.Dispose()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            b.Dispose()
+        Next
+        Assert.Equal({-2000.0, 0.0}, Rester())
+    End Sub
+
     ' Visa > Inbetalningar, an amount typed in a notice's row of the grid, then Spara.
     <Fact>
     Public Sub Inbetalning_skriven_i_listan_sparas()

@@ -18,6 +18,30 @@ Public Class KomihagSokandeTests
         MyBase.Dispose()
     End Sub
 
+    ' For the company that has it, Kom ihåg > "Skapa xml-fil för export": Eva's contract has Kalle as co-resident,
+    ' who holds no contract of his own; the file lists him as a resident and on Eva's contract.
+    <Fact>
+    Public Sub Xml_exporten_tar_med_medboende()
+        a.Starta()
+        Dim eva As Long = CLng(Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = 'Eva Hyresgäst'"))
+        Dim olle As Long = CLng(Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster WHERE Namn = 'Olle Hyresgäst'"))
+        Dim kalle As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Kalle Medboende", "Personnummer", "19900101-0000")
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", a.avt1, "Hyresgäst-ID", eva, "Huvudperson", 1, "PåAvi", 1)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", a.avt1, "Hyresgäst-ID", kalle, "Huvudperson", 0, "PåAvi", 0)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", a.avt2, "Hyresgäst-ID", olle, "Huvudperson", 1, "PåAvi", 1)
+        DalrorioMDI.progsetting.company = "Företaget AB"
+        Dim fil As String = IO.Path.Combine(mapp, "export.xml")
+        Dim export As Action = a.KomihågNod("Skapa xml-fil för export")
+        Using svar As New StartDialogsvar(AviseringsfilerTests.Filval(fil))
+            export()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim dok As Xml.Linq.XDocument = Xml.Linq.XDocument.Load(fil)
+        Assert.Equal({eva, olle, kalle}.OrderBy(Function(i) i), dok.Root.Elements("residents").Select(Function(r) CLng(r.Element("id").Value)).OrderBy(Function(i) i))
+        Dim avtal As Xml.Linq.XElement = dok.Root.Elements("contracts").Single(Function(c) CLng(c.Element("id").Value) = a.avt1)
+        Assert.Equal({eva, kalle}, avtal.Elements("conresidents").Select(Function(r) CLng(r.Element("residentid").Value)).OrderBy(Function(i) i))
+    End Sub
+
     ' A user logged out after 15 idle minutes; after 8 minutes (the program's minute timer ticked 8 times) a
     ' click on the toolbar starts the count again.
     <Fact>

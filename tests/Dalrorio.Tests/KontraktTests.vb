@@ -139,6 +139,45 @@ Public Class KontraktTests
         End Using
     End Sub
 
+    ' A letter template in Dokument with one paragraph per line; after filling, its paragraphs' text.
+    Private Function Brevmall(namn As String, ParamArray rader As String()) As String
+        Dim mall As String = Path.Combine(mapp, "Dokument", namn)
+        Using paket = WordprocessingDocument.Create(mall, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+            paket.AddMainDocumentPart().Document = New W.Document(New W.Body(rader.Select(Function(r) New W.Paragraph(New W.Run(New W.Text(r))))))
+        End Using
+        Return mall
+    End Function
+
+    Private Shared Function Stycken(fil As String) As String()
+        Using doc = WordprocessingDocument.Open(fil, False)
+            Return doc.MainDocumentPart.Document.Body.Elements(Of W.Paragraph)().Select(Function(p) p.InnerText).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ReplaceText_BorgensmanUtanAdress_BrevetFyllsOchSparas()
+        ' A guarantor stored with a name only is read with no address (cl_skapa's borgen loading).
+        avtal.borgen = New cl_skapa.borgen With {.borgensman1 = New cl_skapa.hyresgäst("Bo Borgen")}
+        Dim mall As String = Brevmall("Borgen.doc", "Borgensman _AvtBorgensman1_", "Avtal _AvtNr_")
+        Using svar As New Dialogsvar
+            Assert.True(New kontrakt.ContractDocumentFiller With {.progsetting = prog, .Conn = conn}.ReplaceText(mall, avtal, Nothing, Nothing, Nothing, Nothing, False))
+            Assert.True(svar.Sett.Count = 0, String.Join("|", svar.Sett))
+        End Using
+        Assert.Equal({"Borgensman Bo Borgen", "Avtal 1001"}, Stycken(mall))
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceBRFText_AviadressMedTomRad_VarjeRadISinPlatshållare()
+        avtal.Aviadress = "Box 1" & vbCrLf & vbCrLf & "123 45 Eksta"
+        avtal.Hyresgäster(0).Adress = New cl_skapa.HG_Adress("Ekvägen 1", "123 45", "Eksta", avtal.Hyresgäster(0))
+        Dim mall As String = Brevmall("Pant.doc", "_AvtAviadress1_", "_AvtAviadress2_", "_AvtAviadress3_", "Pantbrev [Pantnr]")
+        Dim ps As New cl_skapa.pantskuld With {.avt = avtal, .ho = avtal.Hyresobjekt, .pantnr = "P-1", .period = "2026-02"}
+        Using svar As New Dialogsvar
+            Assert.True(New kontrakt.ContractDocumentFiller With {.progsetting = prog, .Conn = conn}.ReplaceBRFText(mall, ps))
+        End Using
+        Assert.Equal({"Box 1", "", "123 45 Eksta", "Pantbrev P-1"}, Stycken(mall))
+    End Sub
+
     <Fact>
     Public Sub VäljKontrakt_Pluginlistan_HållerKontraktet_OchHopparÖverEnTrasigDll()
         Dim mp As String = Path.Combine(mapp, "plugins")

@@ -374,4 +374,40 @@ Public Class MenyerInstallningarTests
         End Using
         Assert.Equal("Panel_export1", synligt)
     End Sub
+
+    ' Export till Excel (047) with the fields the start writes (LäsDatabas): the column
+    ' Aviseringsintervall holds the contract's notice period.
+    <Fact>
+    Public Sub Export_aviseringsintervall_visar_avtalets_avisering()
+        Starta(1)
+        Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", MdiTest.Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"), "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen")
+        Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1")
+        Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+        StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Avtalsnr", "A-1", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Kvartalsvis")
+        Dim fil As String = Path.Combine(mapp, "export.xls")
+        ' The file name is typed before the fields are chosen, so the last step can start at once.
+        Using svar As New FormDriver("FaultReportExportForm", Nothing,
+                Function(f)
+                    CType(M(f, "TextBoxX1"), Control).Text = fil
+                    Klicka(f, "Button_Nästa")
+                    Return True
+                End Function,
+                Function(f)
+                    For Each i As ListViewItem In CType(M(f, "ListViewEx3"), ListView).Items
+                        i.Checked = (i.Text = "Aviseringsintervall")
+                    Next
+                    Klicka(f, "Button_Nästa")
+                    Return True
+                End Function,
+                Function(f)
+                    Klicka(f, "Button_Nästa")
+                    Return True
+                End Function)
+            CType(M(mdi, "menu_exporttillexcel"), MenuItem).PerformClick()
+            Assert.Null(svar.Failure)
+        End Using
+        Dim ns As Xml.Linq.XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+        Dim rader = Xml.Linq.XDocument.Load(fil).Descendants(ns + "Row").Select(Function(r) String.Join("|", r.Elements(ns + "Cell").Select(Function(c) c.Value))).ToArray()
+        Assert.Equal({"Aviseringsintervall", "Kvartalsvis"}, rader)
+    End Sub
 End Class

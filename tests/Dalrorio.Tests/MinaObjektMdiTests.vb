@@ -159,6 +159,26 @@ Public Class MinaObjektMdiTests
         Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avirader WHERE Datum = ''")))
     End Sub
 
+    ' A notice paid in full is listed under Betalda/Krediterade/Backade, its tenant's rows closed by a subtotal row.
+    <Fact>
+    Public Sub Betald_avi_får_delsumma_under_betalda()
+        Avisera(1)
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Avirader(mo)(0).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBetalaavi)(Sub(d)
+                                                                              M(Of ComboBox)(d, "ComboBox1").SelectedIndex = 0
+                                                                              M(Of Control)(d, "MaxBox2").Text = "8000"
+                                                                          End Sub, "Button1"))
+            M(Of Button)(mo, "BetalaAvi").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Dim betald As ListViewItem = Avirader(mo).Single
+        Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(betald.Tag))))
+        Dim sista As ListViewItem = M(Of ListView)(mo, "ListView3").Items.Cast(Of ListViewItem).Last
+        Assert.True(sista.Tag Is Nothing AndAlso sista.SubItems.Count > 4, sista.Text)
+        Assert.Equal(betald.SubItems(4).Text, sista.SubItems(4).Text)
+    End Sub
+
     ' Skriv kontrakt (and Hyresfria mån.) can be pressed for a let object's agreement, not for a vacant object;
     ' pressing it offers the contract choice (the plug-in folder is the program's own, beside Dalrorio.exe).
     <Fact>

@@ -244,6 +244,32 @@ Public Class StartTests
         Assert.Equal(-1, CInt(Värde("SELECT inloggad FROM Användare WHERE [User] = 'anna'")))
     End Sub
 
+    ' Anna (user 2) logs out and in again while Olle (user 12) holds the notice, payment and uplift locks,
+    ' kept as the program queues them ("12,"): Olle's locks stay as they were.
+    <Fact>
+    Public Sub Utloggning_lämnar_en_annan_användares_lås()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        StartHelper.NyRad("Användare", "Användar-ID", "Användar-ID", 2, "Namn", "Anna", "User", "anna", "Password", "hemligt")
+        StartHelper.NyRad("Användare", "Användar-ID", "Användar-ID", 12, "Namn", "Olle", "User", "olle", "Password", "pw")
+        DalrorioMDI.connobj.Close()
+        StartHelper.GiltigLicens(2)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("anna", "hemligt"))
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        If CInt(Värde("SELECT COUNT(*) FROM Settings")) = 0 Then StartHelper.NyRad("Settings", "", "avilåst", "")
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET Avilåst = '12,', InbetalningLåst = '12,', HöjningLåst = '12,'")
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Logga ut", "Yes"), StartDialogsvar.Logga("anna", "hemligt"))
+            CType(StartHelper.Medlem(mdi, "ButtonItem20"), DevComponents.DotNetBar.BaseItem).RaiseClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        For Each lås As String In {"Avilåst", "InbetalningLåst", "HöjningLåst"}
+            Assert.Equal("12,", CStr(Värde("SELECT " & lås & " FROM Settings")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub Ägarregistret_har_en_rubrik_för_varje_kolumn_och_hjälpen_visas()
         Bestånd()
