@@ -342,12 +342,7 @@ Partial Public Class Avisera
                 If Not klart Then
                     DalrorioMDI.connobj.RollbackTrans()
                 End If
-                If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then
-                        rs2.CancelUpdate()
-                    End If
-                    rs2.Close()
-                End If
+                cl_skapa.StängRecordset(rs2)
                 rs2 = Nothing
             End Try
 

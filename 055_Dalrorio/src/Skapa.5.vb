@@ -414,7 +414,7 @@ Partial Public Class Skapa
                     Catch ex As Exception
                         'Misslyckad synkronisering!
                         itm.ForeColor = Color.Red
-                        StängRecordset(rs)
+                        cl_skapa.StängRecordset(rs)
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                         MsgBox("Det gick inte att spara åtgärden." & NL & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
                     End Try
@@ -778,7 +778,7 @@ Partial Public Class Skapa
                     Catch ex As Exception
                         'Misslyckad synkronisering!
                         itm.ForeColor = Color.Red
-                        StängRecordset(rs)
+                        cl_skapa.StängRecordset(rs)
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                         MsgBox("Det gick inte att spara åtgärden." & NL & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
                     End Try
@@ -801,14 +801,6 @@ Partial Public Class Skapa
             End If
         Next
 
-    End Sub
-
-    Private Sub StängRecordset(ByRef r As ADODB.Recordset)
-        Try
-            If Not r Is Nothing AndAlso r.State = ObjectStateEnum.adStateOpen Then r.Close()
-        Catch ex As Exception
-        End Try
-        r = Nothing
     End Sub
 
 End Class

@@ -234,13 +234,8 @@ Partial Public Class Skapa
             adotemp2 = Nothing
 
         Catch ex As Exception
-            If Not adotemp1 Is Nothing Then
-                If adotemp1.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If adotemp1.EditMode <> ADODB.EditModeEnum.adEditNone Then adotemp1.CancelUpdate()
-                    adotemp1.Close()
-                End If
-                adotemp1 = Nothing
-            End If
+            cl_skapa.StängRecordset(adotemp1)
+            adotemp1 = Nothing
             Me.Cursor = Cursors.Default
             MsgBox("Fel när avtalet skulle sparas." & NL & ex.Message.ToString, MsgBoxStyle.Critical, "Fel")
             If aktavtalid > 0 Then

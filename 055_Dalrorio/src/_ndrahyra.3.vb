@@ -266,10 +266,7 @@ Partial Public Class frmÄndrahyra
                         G += 1
                     End If
                 Catch ex As Exception
-                    If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                        If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                        rs.Close()
-                    End If
+                    cl_skapa.StängRecordset(rs)
                     connobj.RollbackTrans()
                     Me.Cursor = Cursors.Default
                     MsgBox("Ett fel uppstod när beloppet skulle fördelas och tillägg skulle skapas." & NL & NL & ex.Message & NL & NL & "Inga tillägg skapades.", MsgBoxStyle.Critical, "Fel")
