@@ -26,6 +26,9 @@ Namespace Microsoft.Office.Interop.Excel
             _workbooks = New Workbooks(Me)
         End Sub
 
+        ''' <summary>Whether Excel asks before it closes or overwrites; no dialog is shown here.</summary>
+        Public Property DisplayAlerts As Boolean = True
+
         Public ReadOnly Property Workbooks As Workbooks Implements _Application.Workbooks
             Get
                 Return _workbooks
@@ -39,6 +42,11 @@ Namespace Microsoft.Office.Interop.Excel
             Next
         End Sub
     End Class
+
+    ''' <summary>The file format SaveAs is given; this stand-in writes by the file's extension.</summary>
+    Public Enum XlFileFormat
+        xlExcel8 = 56
+    End Enum
 
     ''' <summary>The class name the callers also use for New.</summary>
     Public Class ApplicationClass
