@@ -160,6 +160,7 @@ Partial Public Class frmGlömej
                         RSnyheter.Open(sammanst, DalrorioMDI.connobj, 2, 3)
 
                         RSnyheter.AddNew()
+                        RSnyheter("Nyheter-ID").Value = SQLDR("Nyheter-ID")
                         RSnyheter("Användar-ID").Value = nuID
                         RSnyheter("Datum").Value = SQLDR("Datum")
                         ' Stored as unread.
@@ -178,7 +179,11 @@ Partial Public Class frmGlömej
             SQLDR.Close()
             SQLDR.Dispose()
 
+            Return antal
+
         Catch ex As Exception
+        Finally
+            If Not SQLMC Is Nothing Then SQLMC.Dispose()
         End Try
     End Function
 #End If
@@ -226,6 +231,7 @@ Partial Public Class frmGlömej
             If SQLDRHY.HasRows = False Then
                 SQLDRHY.Close()
                 SQLDRHY.Dispose()
+                SQLMCHY.Dispose()
                 Return "Felaktigt kundnummer angivet."
             End If
 
@@ -241,6 +247,7 @@ Partial Public Class frmGlömej
             If SQLDRHY.HasRows = False Then
                 SQLDRHY.Close()
                 SQLDRHY.Dispose()
+                SQLMCHY.Dispose()
                 Return "Felaktigt kundnummer och/eller lösenord angivet."
             End If
 
@@ -248,6 +255,7 @@ Partial Public Class frmGlömej
             SQLDRHY.Dispose()
 
         Catch ex As Exception
+            SQLMCHY.Dispose()
             Return ""
         End Try
 
@@ -304,12 +312,16 @@ Partial Public Class frmGlömej
                     RTHyresgäster = Nothing
 
                 Catch ex As Exception
+                    SQLDRHY.Close()
+                    If Not RTHyresgäster Is Nothing AndAlso RTHyresgäster.State <> 0 Then RTHyresgäster.Close()
+                    SQLMCHY.Dispose()
                     Return ""
                 End Try
             Loop
         End If
         SQLDRHY.Close()
         SQLDRHY.Dispose()
+        SQLMCHY.Dispose()
     End Function
 
     ''' <summary>
