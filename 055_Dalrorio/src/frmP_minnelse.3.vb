@@ -394,6 +394,7 @@ Partial Public Class frmPåminnelse
                     SQL = SQL & " FROM Avtal INNER JOIN Avier ON Avtal.[Avtals-ID] = Avier.[Avtals-ID]"
                     SQL = SQL & " WHERE (((Avtal.[Avtals-ID])=" & krav.kravavi.avtal.ID & ") AND ((Avier.Backad)=0)) ORDER BY Avier.Tom DESC;"
                     Dim rs2 As New ADODB.Recordset
+                    fdate = Now.ToShortDateString
                     rs2.Open(SQL, myconn, 2, 3)
                     If rs2.EOF = False Then
                         fdate = rs2("Tom").Value
