@@ -415,7 +415,7 @@ Partial Public Class frmPåminnelse
                                     myrs.Fields("Tomdatum").Value = ittitill.Tom
 
                                     myrs.Fields("Momssats").Value = ittitill.Procent
-                                    myrs.Fields("Ordningstal").Value = ordnr + 1
+                                    myrs.Fields("Ordningstal").Value = ordnr
                                     myrs.Fields("Engångsbelopp").Value = -1
                                     myrs.Fields("SkapadNär").Value = Now.ToShortDateString & " " & Now.ToShortTimeString.ToString
                                     myrs.Fields("SkapadAv").Value = 0
@@ -436,6 +436,9 @@ Partial Public Class frmPåminnelse
 
 
             Catch ex As Exception
+                If adorst.EditMode = EditModeEnum.adEditAdd Then
+                    adorst.CancelUpdate()
+                End If
                 MsgBox("Påminnelsen avseende hyresavi " & påmin.påmav.nr & " kunde inte sparas i databasen p.g.a ett skrivfel." & kr & kr & "Felbeskrivning:" & kr & kr & ex.Message, MsgBoxStyle.Critical, "Fel")
             End Try
         Next
