@@ -9,7 +9,7 @@ Partial Public Class frmUppsägning
         ComboBox2.Items.Clear()
         ' One company setting grants access per property through AnvÅtkomstFastighet; all others
         ' grant it per property owner through AnvÅtkomst.
-        If DalrorioMDI.progsetting.company = "Exempelbostäder AB" Then
+        If DalrorioMDI.progsetting.company = "Exempelbostäder AB" AndAlso DalrorioMDI.progsetting.CurrentUser IsNot Nothing Then
             strsql = "SELECT Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.[Fastighetsägare-ID], AnvÅtkomstFastighet.[Användar-ID], AnvÅtkomstFastighet.Åtkomst"
             strsql = strsql & " FROM Fastigheter INNER JOIN AnvÅtkomstFastighet ON Fastigheter.[Fastighets-ID] = AnvÅtkomstFastighet.[Fastighets-ID]"
             strsql = strsql & " WHERE (((AnvÅtkomstFastighet.[Användar-ID])=" & DalrorioMDI.progsetting.CurrentUser.ID & ") AND ((AnvÅtkomstFastighet.Åtkomst)=-1))"
