@@ -68,12 +68,12 @@ Partial Public Class frmUppsägning
             ' The earliest split date is the day after the upcoming contract's end, otherwise the
             ' day after the current contract's end. For a vacant object, it is the day after From.
             If Uppdelningsobjekt.kommandeavtal.Count > 0 Then
-                DateTimePicker3.Value = CDate(Uppdelningsobjekt.kommandeavtal(0).Tom).AddDays(1)
                 DateTimePicker3.MinDate = CDate(Uppdelningsobjekt.kommandeavtal(0).Tom).AddDays(1)
+                DateTimePicker3.Value = CDate(Uppdelningsobjekt.kommandeavtal(0).Tom).AddDays(1)
                 Label26.Text = "Kommande avtal är uppsagt fr.o.m. " & CDate(Uppdelningsobjekt.kommandeavtal(0).Tom).ToShortDateString & " och kan ersättas tidigast " & CDate(Uppdelningsobjekt.kommandeavtal(0).Tom).AddDays(1).ToShortDateString & "."
             ElseIf Uppdelningsobjekt.nuvarandeavtal IsNot Nothing Then
-                DateTimePicker3.Value = CDate(Uppdelningsobjekt.nuvarandeavtal.Tom).AddDays(1)
                 DateTimePicker3.MinDate = CDate(Uppdelningsobjekt.nuvarandeavtal.Tom).AddDays(1)
+                DateTimePicker3.Value = CDate(Uppdelningsobjekt.nuvarandeavtal.Tom).AddDays(1)
                 Label26.Text = "Nuvarande avtal är uppsagt fr.o.m. " & CDate(Uppdelningsobjekt.nuvarandeavtal.Tom).ToShortDateString & " och kan ersättas tidigast " & CDate(Uppdelningsobjekt.nuvarandeavtal.Tom).AddDays(1).ToShortDateString & "."
             Else
                 DateTimePicker3.MinDate = CDate(Uppdelningsobjekt.From).AddDays(1)
@@ -216,8 +216,8 @@ Partial Public Class frmUppsägning
             ' The label and the picker both use the same day-after-latest-end date.
             Label40.Text = "Avtalen för ovanstående objekt sträcker sig t.o.m " & hyresobjektMaxDatum.ToShortDateString & " och kan ersättas tidigast " & hyresobjektMaxDatum.AddDays(1).ToShortDateString & "."
             Label40.Visible = True
-            DateTimePicker4.Value = hyresobjektMaxDatum.AddDays(1)
             DateTimePicker4.MinDate = hyresobjektMaxDatum.AddDays(1)
+            DateTimePicker4.Value = hyresobjektMaxDatum.AddDays(1)
             Button_Tillbaka.Enabled = True
             Button_Nästa.Enabled = False
             ' A merge needs at least two source objects and a chosen replacement object before
