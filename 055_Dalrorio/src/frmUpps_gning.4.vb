@@ -26,7 +26,11 @@ Partial Public Class frmUppsägning
                 Me.CurrentPanel = Panel_Lok3
             End If
         ElseIf CurrentPanel Is Panel_Lok1 Then
-            ' This throws if no item is selected in ListView1.
+            ' An item must be selected in ListView1 before going on.
+            If ListView1.SelectedItems.Count = 0 Then
+                MsgBox("Välj ett hyresobjekt att dela upp.", MsgBoxStyle.Exclamation, "Fel")
+                Exit Sub
+            End If
             Uppdelningsobjekt = ListView1.SelectedItems(0).Tag
 
             ' A "tom" of "____-__-__" marks an object with no end date; any other value means it
