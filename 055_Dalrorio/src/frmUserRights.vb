@@ -249,6 +249,7 @@ Public Class frmUserRights
         Dim ref2 As Recordset
 
         us = CType(ComboBox1.SelectedItem, user)
+        If us Is Nothing Then Exit Sub
         If DalrorioMDI.progsetting.company = "ObriMex" Then
             Dim nod As DevComponents.AdvTree.Node
             Dim nod2 As DevComponents.AdvTree.Node
@@ -346,6 +347,7 @@ Public Class frmUserRights
         Dim ref2 As Recordset
 
         us = CType(ComboBox1.SelectedItem, user)
+        If us Is Nothing Then Exit Sub
         ' Read-only mode sets baraläs to -1; the per-function checks in ListView2 are not saved in
         ' this branch.
         If CheckBox1.Checked = True Then
@@ -433,13 +435,13 @@ Public Class frmUserRights
 
     ''' <summary>
     ''' Checking a node copies its state to the property nodes one level down. The copy follows
-    ''' SelectedNode, not the node in the event args.
+    ''' the node in the event args, not SelectedNode.
     ''' </summary>
     Private Sub AdvTree1_AfterCheck(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeCellEventArgs) Handles AdvTree1.AfterCheck
-        If AdvTree1.SelectedNode IsNot Nothing Then
+        If e.Cell.Parent IsNot Nothing Then
             Dim nod As DevComponents.AdvTree.Node
-            For Each nod In AdvTree1.SelectedNode.Nodes
-                nod.Checked = AdvTree1.SelectedNode.Checked
+            For Each nod In e.Cell.Parent.Nodes
+                nod.Checked = e.Cell.Parent.Checked
             Next
         End If
     End Sub
