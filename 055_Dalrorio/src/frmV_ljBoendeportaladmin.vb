@@ -73,10 +73,10 @@ Public Class frmVäljBoendeportaladmin
                     ' kinds.
                     lvitem.Tag = rs("Hyresgäst-ID").ToString().Trim() & "," & rs("HGID").ToString.Trim
                     lvitem.SubItems.Add("xxxxxx-xxxx")
-                    lvitem.SubItems.Add(rs("Telefon_hem"))
-                    lvitem.SubItems.Add(rs("Telefon_arbete"))
-                    lvitem.SubItems.Add(rs("Mobil"))
-                    lvitem.SubItems.Add(rs("epost"))
+                    lvitem.SubItems.Add(rs("Telefon_hem").ToString())
+                    lvitem.SubItems.Add(rs("Telefon_arbete").ToString())
+                    lvitem.SubItems.Add(rs("Mobil").ToString())
+                    lvitem.SubItems.Add(rs("epost").ToString())
                     lvitem.Checked = True
                     ListView1.Items.Add(lvitem)
                 End While
@@ -84,6 +84,8 @@ Public Class frmVäljBoendeportaladmin
                 rs.Dispose()
             End If
         End If
+
+        If cnsql IsNot Nothing Then cnsql.Dispose()
 
     End Sub
 
