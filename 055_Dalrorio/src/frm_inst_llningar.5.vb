@@ -278,8 +278,8 @@ Partial Public Class frm_inställningar
                     arec = Nothing
                 End If
                 connobj.Close()
-                progsetting.databaspath = OpenFileDialog1.FileName.Substring(0, OpenFileDialog1.FileName.Length - 9)
-                SaveSetting("Dalrorio", "Databas", "databassökväg", progsetting.databaspath & "df_db.mdb")
+                progsetting.databaspath = Path.GetDirectoryName(OpenFileDialog1.FileName) & Path.DirectorySeparatorChar
+                SaveSetting("Dalrorio", "Databas", "databassökväg", OpenFileDialog1.FileName)
                 MsgBox("En ny databasen är utpekad och dinafastigheter måste nu stängas ner för att kopplingen mot den nya databasen skall träda i kraft." & nl & "Starta sedan om dinafastigheter", MsgBoxStyle.Information, "Starta om")
                 End
             End If
