@@ -148,6 +148,7 @@ Partial Public Class frm_inställningar
 
                 Next
 
+                If sqlwhere = "WHERE" Then frmanm = Nothing : Exit Sub
                 sqlwhere &= ")"
                 ''''''''''''''''''''''''''''''''''''''''''''''''''
 
@@ -196,7 +197,7 @@ Partial Public Class frm_inställningar
                         sql = "SELECT Fastighetsägare.[Fastighetsägare-ID], Fastigheter.Bankgiro, Medgivande.[Hyresgäst-ID], Medgivande.[Avtals-ID], Medgivande.Aktion, Medgivande.sekel"
                         sql &= " FROM (((Medgivande INNER JOIN Avtal ON Medgivande.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Hyresobjekt ON Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]"
                         sql &= sqlwhere
-                        sql &= " ORDER BY Fastighetsägare.[Fastighetsägare-ID];"
+                        sql &= " ORDER BY Fastighetsägare.[Fastighetsägare-ID], Fastigheter.Bankgiro;"
 
                         rs = New ADODB.Recordset
                         rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -400,6 +401,7 @@ Partial Public Class frm_inställningar
 
                                         rs2.Close() : rs2 = Nothing
 
+                                        If clearing <> "" Then
                                         sw.Write("03") 'Posttyp
                                         sw.Write(bankgirono) '10 siffror
                                         sw.Write(betnr) '16 siffror (hyreobjekt)
@@ -419,6 +421,7 @@ Partial Public Class frm_inställningar
                                         rs2.Close() : rs2 = Nothing
                                         sw.Write("  ")
                                         sw.WriteLine("  ") '(bankgirot blir förvirrade vid "uppenbara radbrytningar, fyller på med två slumpmässiga bokstäver)
+                                        End If
                                     End If
                                 End If
 
@@ -493,6 +496,7 @@ Partial Public Class frm_inställningar
                     End If
 
                 End If
+                sw.Close()
 
             End If
             frmanm = Nothing
