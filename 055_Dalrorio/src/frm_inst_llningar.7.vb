@@ -30,9 +30,11 @@ Partial Public Class frm_inställningar
             Cursor = Cursors.Default
             gensqlused = True
             MsgBox("Kommunikationen fungerade inte.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Fel")
+            gensql.Dispose()
             Exit Sub
         End Try
 
+        Try
         Try
             gensqlstr = "SELECT * FROM Boendeportal_Förvaltare WHERE [Förvaltarenummer] = @forvnr AND Lösenord = @losen;"
             Dim loginkmd As SqlCommand = gensql.CreateCommand
@@ -254,7 +256,7 @@ Partial Public Class frm_inställningar
                         Dim gensqlvs As Integer = 0
                         Dim gensqlhgpersonnr As String = ""
 
-                        gensqlstr = "SELECT Avtal.[Avtals-ID], Avtal.Avtalsnr, Hyresgäster.[Hyresgäst-ID], Hyresgäster.skyddadidentitet, Hyresgäster.Namn AS HGNamn, Hyresgäster.Namn AS HGNamn, Hyresgäster.Personnummer, Hyresgäster.Attention, Hyresgäster.Telefon_hem, Hyresgäster.Telefon_arbete, Hyresgäster.Mobil, Hyresgäster.epost, Hyresgäster.Telefax, Hyresobjekt.Namn AS HONamn, Kategorier.KategoriNamn, Kategorier.Brf, HyresobjektTyper.TypNamn, Avtal.Fromdatum, Avtal.Tomdatum, Uppsägning.Namn AS UppsNamn, Förlängning.Namn AS FörlNamn, Avtal.Uppsagt, Avtal.UppsagtDatum, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.[Fastighets-ID], Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn"
+                        gensqlstr = "SELECT Avtal.[Avtals-ID], Avtal.Avtalsnr, Avtal.[Hyresobjekt-ID], Hyresgäster.[Hyresgäst-ID], Hyresgäster.skyddadidentitet, Hyresgäster.Namn AS HGNamn, Hyresgäster.Namn AS HGNamn, Hyresgäster.Personnummer, Hyresgäster.Attention, Hyresgäster.Telefon_hem, Hyresgäster.Telefon_arbete, Hyresgäster.Mobil, Hyresgäster.epost, Hyresgäster.Telefax, Hyresobjekt.Namn AS HONamn, Kategorier.KategoriNamn, Kategorier.Brf, HyresobjektTyper.TypNamn, Avtal.Fromdatum, Avtal.Tomdatum, Uppsägning.Namn AS UppsNamn, Förlängning.Namn AS FörlNamn, Avtal.Uppsagt, Avtal.UppsagtDatum, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Fastigheter.[Fastighets-ID], Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn"
                         gensqlstr = gensqlstr & " FROM (((((((Hyresgäster INNER JOIN Medboende ON Hyresgäster.[Hyresgäst-ID] = Medboende.[Hyresgäst-ID]) INNER JOIN (Avtal INNER JOIN Hyresobjekt On Avtal.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) ON Medboende.[Avtals-ID] = Avtal.[Avtals-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]) INNER JOIN HyresobjektTyper ON Hyresobjekt.[HyresobjektTyp-ID] = HyresobjektTyper.[HyresobjektTyp-ID]) INNER JOIN Förlängning ON Avtal.[FörlängningsTid-ID] = Förlängning.[Förlängnings-ID]) INNER JOIN Uppsägning ON Avtal.[UppsägningsTid-ID] = Uppsägning.[Uppsägnings-ID]) INNER JOIN Fastigheter ON (Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) And (Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID])) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]"
                         gensqlstr = gensqlstr & " WHERE (Fastighetsägare.[Fastighetsägare-ID] = " & lvi.Tag & " AND (Avtal.Tomdatum >= '" & Now.ToShortDateString & "' OR Avtal.Tomdatum = '____-__-__')) ORDER BY Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.Namn"
 
@@ -314,7 +316,7 @@ Partial Public Class frm_inställningar
                                         Do While ors4.EOF = False
 
                                             gensqlcmd = gensql.CreateCommand
-                                            gensqlcmd.CommandText = "INSERT INTO Boendeportal_Förbrukning ([Kund-ID], [Avtals-ID], HONamn, fromdatum, tomdatum, fromvärde, tomvärde, förbrukning, apris, Pris, enhet, [Hyresobjekt-ID]) VALUES (" & gensqlkundid & ", " & ors3.Fields("Avtals-ID").Value & ", @honamn, @fromdatum, @tomdatum, " & ors4.Fields("fromvärde").Value & ", " & ors4.Fields("tomvärde").Value & ", " & ors4.Fields("förbrukning").Value & ", " & ors4.Fields("apris").Value & ", " & ors4.Fields("Pris").Value & ", @enhet, " & ors3.Fields("Hyresobjekt-ID").Value & ")"
+                                            gensqlcmd.CommandText = "INSERT INTO Boendeportal_Förbrukning ([Kund-ID], [Avtals-ID], HONamn, fromdatum, tomdatum, fromvärde, tomvärde, förbrukning, apris, Pris, enhet, [Hyresobjekt-ID]) VALUES (" & gensqlkundid & ", " & ors3.Fields("Avtals-ID").Value & ", @honamn, @fromdatum, @tomdatum, " & Convert.ToString(ors4.Fields("fromvärde").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(ors4.Fields("tomvärde").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(ors4.Fields("förbrukning").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(ors4.Fields("apris").Value, System.Globalization.CultureInfo.InvariantCulture) & ", " & Convert.ToString(ors4.Fields("Pris").Value, System.Globalization.CultureInfo.InvariantCulture) & ", @enhet, " & ors3.Fields("Hyresobjekt-ID").Value & ")"
                                             LäggTillTextparameter(gensqlcmd, "@honamn", ors3.Fields("HONamn").Value)
                                             LäggTillTextparameter(gensqlcmd, "@fromdatum", ors4.Fields("Fromdatum").Value)
                                             LäggTillTextparameter(gensqlcmd, "@tomdatum", ors4.Fields("Tomdatum").Value)
@@ -327,6 +329,7 @@ Partial Public Class frm_inställningar
                                         ors4.Close()
                                         ors4 = Nothing
                                     Catch ex As Exception
+                                        MsgBox("Kunde inte exportera förbrukning." & API.API_NL & ex.Message.ToString, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fel")
                                     End Try
 
 
@@ -742,7 +745,7 @@ Partial Public Class frm_inställningar
                     gensqlreader.Close()
                     gensqlreader.Dispose()
 
-                    gensqladm.Label1.Text = gensqladmlvi.Text
+                    If Not gensqladmlvi Is Nothing Then gensqladm.Label1.Text = gensqladmlvi.Text
                     gensqladm.Button1.Visible = True
 
                     If gensqladm.ShowDialog = DialogResult.OK Then
@@ -792,12 +795,16 @@ Partial Public Class frm_inställningar
                         Next
                     End If
 
+                    gensqladm.Dispose()
                     gensqladm = Nothing
                 End If
             Next
 
             MsgBox("Export till boendeportal klar", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Klart")
         End If
+        Finally
+            gensql.Dispose()
+        End Try
     End Sub
 
     Private Shared Sub LäggTillTextparameter(kmd As SqlCommand, namn As String, värde As Object)
