@@ -179,6 +179,7 @@ Partial Public Class frm_inställningar
                                             Else
 
                                                 rumid = rsTemp.Fields("Rum-ID").Value
+                                                rsTemp.Close()
 
                                                 sSQL = "SELECT * FROM Besiktningsrum WHERE [Rum-ID] = " & rumid & " AND [Bes-ID] = " & dr.Item("Bes-ID") & ";"
                                                 rsTemp = New Recordset()
@@ -195,7 +196,7 @@ Partial Public Class frm_inställningar
                                                 rsTemp = Nothing
 
                                             End If
-                                            rsTemp.Close()
+                                            If rsTemp IsNot Nothing Then rsTemp.Close()
                                             rsTemp = Nothing
 
                                         Else
@@ -310,7 +311,7 @@ Partial Public Class frm_inställningar
                                                     If rsTemp.EOF = True Then
 
                                                         DalrorioMDI.connobj.Execute("INSERT INTO Besiktningsutrustning ([Bes-ID], [Utrustning-ID], [Rum-ID], utlåtande, notering, [SistaBesutr-ID]) VALUES (" & _
-                                                                        dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", 0, '', 0)")
+                                                                        dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", " & nUtlåtande & ", '" & sText & "', 0)")
 
                                                     Else
 
@@ -354,7 +355,7 @@ Partial Public Class frm_inställningar
                                                     If rsTemp.EOF = True Then
 
                                                         DalrorioMDI.connobj.Execute("INSERT INTO Besiktningsrumsdelar ([Bes-ID], [Rumsdel-ID], [Rum-ID], utlåtande, notering, [SistaBesutr-ID]) VALUES (" & _
-                                                                        dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", " & nUtlåtande & ", '', 0)")
+                                                                        dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", " & nUtlåtande & ", '" & sText & "', 0)")
 
                                                     Else
 
@@ -510,6 +511,7 @@ Partial Public Class frm_inställningar
 
                                             End If
                                         Catch ex As Exception
+                                            MsgBox("En rumsdel kunde inte sparas." + API_NL + API_NL + ex.Message, MsgBoxStyle.Information, "Fel")
                                         End Try
 
                                     Loop
@@ -591,7 +593,8 @@ Partial Public Class frm_inställningar
                                                     Dim b As Boolean = Getfile(drD.Item("bildnamn"), rs.Fields("mobilbesiktning_kundid").Value, bensökväg)
                                                     If b = True Then
                                                     Else
-
+                                                        DalrorioMDI.connobj.Execute("DELETE FROM BesiktningsrumBilder WHERE [Bild-ID] = " & benbildid)
+                                                        DalrorioMDI.connobj.Execute("DELETE FROM Bilder WHERE [Bild-ID] = " & benbildid)
                                                     End If
 
                                                 End If
@@ -642,6 +645,8 @@ Partial Public Class frm_inställningar
         Loop
         rs.Close()
         rs = Nothing
+        kon.Close()
+        kon.Dispose()
 
 #End Region ' Allt klart - nu hämtas besiktningar
 
@@ -656,6 +661,7 @@ Partial Public Class frm_inställningar
 
 #End Region ' Avslutning
 
+        HämtaMobilBesiktningar = True
         Exit Function
 
     End Function
