@@ -268,11 +268,16 @@ Partial Public Class frm_minaobjekt
 
         Dim newitem As ListViewItem
         Dim callvw As ListViewItem
+        Try
         Do While myrecordset.EOF = False
             newitem = New ListViewItem
             newitem.Checked = False
             newitem.Tag = ""
-            newitem.Text = myrecordset.Fields("Medbnamn").Value
+            If myrecordset.Fields("Medbnamn").Value Is System.DBNull.Value Then
+                newitem.Text = myrecordset.Fields("Namn").Value
+            Else
+                newitem.Text = myrecordset.Fields("Medbnamn").Value
+            End If
 
             'namn + kön
             If Not myrecordset.Fields("Persnr").Value Is System.DBNull.Value And DalrorioMDI.progsetting.visakön = True Then
@@ -288,10 +293,10 @@ Partial Public Class frm_minaobjekt
                 newitem.SubItems.Add("NU")
 
                 ' The main person always shows "Ja". Others show "Ja" only when PåAvi is 1.
-                If myrecordset.Fields("Huvudperson").Value = 1 Then
+                If myrecordset.Fields("Huvudperson").Value Is System.DBNull.Value OrElse myrecordset.Fields("Huvudperson").Value = 1 Then
                     newitem.SubItems.Add("Ja")
                 Else
-                    If Not myrecordset.Fields("PåAvi").Value Is Nothing Then
+                    If Not myrecordset.Fields("PåAvi").Value Is System.DBNull.Value Then
                         If myrecordset.Fields("PåAvi").Value = 1 Then
                             newitem.SubItems.Add("Ja")
                         Else
@@ -334,10 +339,10 @@ Partial Public Class frm_minaobjekt
                     newitem.SubItems.Add(myrecordset.Fields("Fromdatum").Value)
                     newitem.Font = kursiv
 
-                    If myrecordset.Fields("Huvudperson").Value = 1 Then
+                    If myrecordset.Fields("Huvudperson").Value Is System.DBNull.Value OrElse myrecordset.Fields("Huvudperson").Value = 1 Then
                         newitem.SubItems.Add("Ja")
                     Else
-                        If Not myrecordset.Fields("PåAvi").Value Is Nothing Then
+                        If Not myrecordset.Fields("PåAvi").Value Is System.DBNull.Value Then
                             If myrecordset.Fields("PåAvi").Value = 1 Then
                                 newitem.SubItems.Add("Ja")
                             Else
@@ -357,10 +362,10 @@ Partial Public Class frm_minaobjekt
                     newitem.SubItems.Add(myrecordset.Fields("Fromdatum").Value)
                     newitem.Font = kursiv
 
-                    If myrecordset.Fields("Huvudperson").Value = 1 Then
+                    If myrecordset.Fields("Huvudperson").Value Is System.DBNull.Value OrElse myrecordset.Fields("Huvudperson").Value = 1 Then
                         newitem.SubItems.Add("Ja")
                     Else
-                        If Not myrecordset.Fields("PåAvi").Value Is Nothing Then
+                        If Not myrecordset.Fields("PåAvi").Value Is System.DBNull.Value Then
                             If myrecordset.Fields("PåAvi").Value = 1 Then
                                 newitem.SubItems.Add("Ja")
                             Else
@@ -376,8 +381,9 @@ Partial Public Class frm_minaobjekt
             End If
             myrecordset.MoveNext()
         Loop
-
+        Finally
         myrecordset.Close()
+        End Try
         myrecordset = Nothing
 
         If kontraktcollection.Count > 0 Then
@@ -744,16 +750,19 @@ Partial Public Class frm_minaobjekt
                             indexslut = eindex
                             månad += 3
                             If månad = 4 Then
+                                If I.index4 = 0 Then Return icollection
                                 eindex = I.index4
                                 lvi.SubItems.Add("April")
                                 lvi.SubItems.Add(I.index4.ToString)
 
                             ElseIf månad = 7 Then
+                                If I.index7 = 0 Then Return icollection
                                 eindex = I.index7
                                 lvi.SubItems.Add("Juli")
                                 lvi.SubItems.Add(I.index7.ToString)
 
                             ElseIf månad = 10 Then
+                                If I.index10 = 0 Then Return icollection
                                 eindex = I.index10
                                 lvi.SubItems.Add("Okt")
                                 lvi.SubItems.Add(I.index10.ToString)
