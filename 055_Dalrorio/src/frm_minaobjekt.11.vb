@@ -187,7 +187,7 @@ Partial Public Class frm_minaobjekt
                         lvi.SubItems.Add("Procentuell uppräkning")
                         lvi.SubItems.Add(kommandeIndex)
                         lvi.SubItems.Add(tmpitem.Text & "-12-31")
-                        Dim differens As Double
+                        Dim differens As Double = 0
                         Try
                             ' The increase is the yearly rent after uplift minus the base rent.
                             ' For example, 105 000 - 100 000 gives 5 000 kr/år. A cell that can't
@@ -257,6 +257,7 @@ Partial Public Class frm_minaobjekt
                         lvi.SubItems.Add("Index tillägg (" & huvudtext & ")")
                         lvi.SubItems.Add(kommandeIndex)
                         lvi.SubItems.Add(tmpitem.Text & "-12-31")
+                        diffvärdet = 0
                         Try
                             ' The added amount is the indexed yearly rent minus the indexed share
                             ' of the base rent, rounded half up. For example, base 100 000 at 80%
@@ -539,7 +540,7 @@ Partial Public Class frm_minaobjekt
                         lvi.Tag = "in" & rs.Fields("Tilläggs-ID").Value
                         lvi.SubItems.Add("Index tillägg (" & tillbeskrivn & ")")
                         lvi.SubItems.Add(rs2.Fields("From").Value)
-                        lvi.SubItems.Add(rs2.Fields("Tom").Value)
+                        lvi.SubItems.Add(ik.tom)
 
                         Dim index As New cyvovel.Class1
                         ' The connection and settings must be set, and KPI read, before
@@ -630,6 +631,8 @@ Partial Public Class frm_minaobjekt
 
 
                     End If
+                    rs2.Close()
+                    rs2 = Nothing
 
                 End If
 
@@ -692,6 +695,8 @@ Partial Public Class frm_minaobjekt
 
         Catch ex As Exception
             ' Any failure ends the display with a message. Rows already added stay in the list.
+            If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+            If Not rs2 Is Nothing AndAlso rs2.State = ObjectStateEnum.adStateOpen Then rs2.Close()
             MsgBox("Ett fel uppstod när avtalet skulle visas." & nl & nl & _
                    "Fel beskrivning:" & nl & _
                    ex.Message, MsgBoxStyle.Critical, "Fel")
