@@ -151,6 +151,8 @@ Partial Public Class frm_minaobjekt
                         VisaAvtal(avtalsid)
                     End If
                     ' The method is left whichever answer is given.
+                    rs.Close()
+                    rs = Nothing
                     Exit Sub
                 Else
                     rs.Close()
@@ -360,6 +362,8 @@ Partial Public Class frm_minaobjekt
                                    "Försök ändra raden istället.", MsgBoxStyle.Exclamation, "Går ej ta bort")
                             Testrs.Close()
                             Testrs = Nothing
+                            rs.Close()
+                            rs = Nothing
 
                             Exit Sub
                         End If
@@ -377,6 +381,8 @@ Partial Public Class frm_minaobjekt
                             ' is allowed.
                             If Avilast > rs.Fields("Fromdatum").Value Then
                                 MsgBox("Raden går ej ta bort då avtalet är aviserat in i perioden.", MsgBoxStyle.Information, "Ta bort")
+                                rs.Close()
+                                rs = Nothing
                                 Exit Sub
                             End If
                         End If
@@ -423,7 +429,7 @@ Partial Public Class frm_minaobjekt
                             rs = Nothing
 
                             strSQL = "SELECT Tomdatum FROM Avtalsrader"
-                            strSQL = strSQL & " WHERE Tomdatum  < '" & Replace(Senasteavtalsrad1, "'", "''") & "'AND [Avtals-ID] = " & avtalsid & ";"
+                            strSQL = strSQL & " WHERE Tomdatum  < '" & Replace(Senasteavtalsrad1, "'", "''") & "'AND [Avtals-ID] = " & avtalsid & " ORDER BY Tomdatum DESC;"
                             rs = New ADODB.Recordset
                             rs.Open(strSQL, connobj, 2, 3)
                             If Not rs.EOF Then
