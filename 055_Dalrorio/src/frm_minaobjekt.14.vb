@@ -279,8 +279,15 @@ Partial Public Class frm_minaobjekt
                 ' A duplicate name means nothing is saved. curHO is reloaded from the database so
                 ' the rejected edit is thrown away.
                 If Not rs.EOF Then
-                    rs.Fields("Låstav").Value = 0
-                    rs.Update()
+                    rs.Close()
+                    rs = New ADODB.Recordset
+                    rs.Open("SELECT * FROM Hyresobjekt WHERE [Hyresobjekt-ID] = " & curHO.HyresobjektID & ";", connobj, 2, 3)
+                    If Not rs.EOF Then
+                        rs.Fields("Låstav").Value = 0
+                        rs.Update()
+                    End If
+                    rs.Close()
+                    rs = Nothing
                     MsgBox("Det finns ett hyresobjekt med detta namn." & nl & "Ni får välj ett annat." & nl & "Ingen ändring utfördes.", MsgBoxStyle.Critical, "Ändra hyresobjekt")
                     curHO.Refresh(connobj)
                 Else
@@ -487,7 +494,7 @@ Partial Public Class frm_minaobjekt
                                                     rs2.Fields("Tomdatum").Value = tille2.Tom
                                                     rs2.Fields("Belopp").Value = tille2.Belopp
                                                     If tille2.Procent > 0 Then
-                                                        rs2.Fields("Moms").Value = Fix((tille2.Procent / 100 * rs.Fields("Belopp").Value) + 0.5)
+                                                        rs2.Fields("Moms").Value = Fix((tille2.Procent / 100 * tille2.Belopp) + 0.5)
                                                     Else
                                                         rs2.Fields("Moms").Value = 0
                                                     End If
