@@ -146,7 +146,7 @@ Partial Public Class frm_minaobjekt
                             rs.MoveNext()
                         Loop
                     Else
-                        hgc.Add(DalrorioMDI.Database_hgcoll.GetObjektFromID(rs.Fields("Hyresgäst-ID").Value))
+                        hgc.Add(DalrorioMDI.Database_hgcoll.GetObjektFromID(nyhgid))
                         hgc(0).Adress.Adress = avtal.Hyresobjekt.Adress.Adress
                         hgc(0).Adress.Postnr = avtal.Hyresobjekt.Adress.Postnr
                         hgc(0).Adress.Ort = avtal.Hyresobjekt.Adress.Ort
