@@ -33,6 +33,7 @@ Partial Public Class frm_minaobjekt
                 frmÖverlåtelse.StartPanel = frmÖverlåtelse.Panel_brf
             End If
             frmÖverlåtelse.ShowDialog()
+            frmÖverlåtelse.Dispose()
             frmÖverlåtelse = Nothing
         Else
             frmUppsägning.AktivtObjekt = ho
@@ -49,6 +50,7 @@ Partial Public Class frm_minaobjekt
                 frmUppsägning.StartPanel = frmUppsägning.Panel_Avt
             End If
             frmUppsägning.ShowDialog()
+            frmUppsägning.Dispose()
             frmUppsägning = Nothing
             avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtal.ID)
             If ho.kommandeavtal.Count > 0 Then
@@ -184,6 +186,7 @@ Partial Public Class frm_minaobjekt
         Dim rs As ADODB.Recordset
         Dim fel As cl_teknik.fel
         Dim coll As New cl_teknik.FelCollection
+        Try
         line = objReader.ReadLine
         Do Until line Is Nothing
             If line.Trim = "" Then
@@ -222,7 +225,9 @@ Partial Public Class frm_minaobjekt
             End If
             line = objReader.ReadLine
         Loop
-        objReader.Close()
+        Finally
+            objReader.Close()
+        End Try
         If coll.Count > 0 Then
             Dim Class1 As New cl_teknik.Class1
             Class1.progsetting = DalrorioMDI.progsetting
@@ -233,10 +238,10 @@ Partial Public Class frm_minaobjekt
                 If coll2.Count > 0 Then
                     sql = "SELECT * From Felanmälningar;"
                     rs = New ADODB.RecordsetClass
+                    rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     For Each fel In coll2
                         rs.AddNew()
-                        rs.Fields("Fastighets-ID").Value = fel.fast.ID
-                        rs.Fields("Hyresobjekt-ID").Value = fel.hyresobjekt.HyresobjektID
+                        If fel.hyresobjekt IsNot Nothing Then rs.Fields("Hyresobjekt-ID").Value = fel.hyresobjekt.HyresobjektID
                         rs.Fields("Beskrivning").Value = fel.beskrivning
                         rs.Fields("Fastighets-ID").Value = 0
                         rs.Fields("Fastighets-ID").Value = 0
@@ -245,12 +250,14 @@ Partial Public Class frm_minaobjekt
                         rs.Fields("Fastighets-ID").Value = 0
                         rs.Fields("Fastighets-ID").Value = 0
                         rs.Fields("Fastighets-ID").Value = 0
+                        If fel.fast IsNot Nothing Then rs.Fields("Fastighets-ID").Value = fel.fast.ID
                         rs.Update()
                     Next fel
                     rs.Close()
                 End If
             End If
         End If
+        Return True
     End Function
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         Dim nyckeln As String
