@@ -45,6 +45,8 @@ Partial Public Class frm_minaobjekt
             MsgBox("För att kunna skapa en besiktning, måste det finnas rum upplagda på hyresobjektet." & nl & nl & _
                    "Ni kan lägga upp rum via knappen 'Rum och utrustning' eller så kan Ni" & nl & _
                    "lägga upp rum och utrustning på via Register-Inställningar-Teknisk förvaltning.", MsgBoxStyle.Information, "Besiktning")
+            rs.Close()
+            rs = Nothing
             Exit Sub
         End If
         rs.Close()
@@ -198,22 +200,23 @@ Partial Public Class frm_minaobjekt
 
                             ' HGkost <> 0 lets negative costs through. The total can therefore be
                             ' zero or negative even though the grouped sum above was positive.
+                            Dim skapaAvi As Boolean = True
                             If tillsumma > 0 Then
                                 If MsgBox("Ni kommer nu skapa " & mytillläggcoll.Count & " tillägg på avtalet och en tilläggsavi" & nl & _
                                     tillpåstr & nl & nl & _
                                     "Skapa tillägg?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Skapa tilläggsavi") = MsgBoxResult.No Then
-                                    ' Leaving here, or at the negative-amount exit below, also
-                                    ' skips adding the actions and inspection to the shared
-                                    ' collections and printing the report.
-                                    Exit Sub
+                                    ' Answering No here, or a negative amount below, skips the
+                                    ' supplementary invoice and charges. The inspection is still
+                                    ' stored in the shared collections and the report printed.
+                                    skapaAvi = False
                                 End If
                             Else
                                 MsgBox("Ni kan inte skapa en tilläggsavi med ett negativt belopp.", MsgBoxStyle.Critical, "Skapa tilläggsavi")
-                                Exit Sub
+                                skapaAvi = False
                             End If
 
                             'Till sist: Skapa avin:
-                            If TilläggsaviserAvtal(myavtal, mytillläggcoll, True, "Tilläggsavi") = -1 Then
+                            If skapaAvi AndAlso TilläggsaviserAvtal(myavtal, mytillläggcoll, True, "Tilläggsavi") = -1 Then
 
                                 'skapa tillägg
                                 Dim cnt As Integer = 0
