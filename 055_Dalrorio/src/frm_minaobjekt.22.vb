@@ -87,6 +87,9 @@ Partial Public Class frm_minaobjekt
                     End If
 
 
+                    rs.Close()
+                    rs = Nothing
+
                     rep.SkrivRapport(rptFel, DalrorioMDI.progsetting.felanmälanrubrik, 0)
 
                     rptFel = Nothing
@@ -487,6 +490,8 @@ Partial Public Class frm_minaobjekt
                                 fcl.progsetting = DalrorioMDI.progsetting
                                 resultat = fcl.send_förvaltarportal_dokument(newdok, Currentägare.ID)
                                 If resultat.IndexOf("Uppladdningen lyckades") = -1 Then
+                                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                                    MsgBox("Dokumentet kunde inte skickas till " & Currentägare.Namn & ".", MsgBoxStyle.Exclamation, "Fel")
                                 End If
 
 
