@@ -303,8 +303,8 @@ Partial Public Class frm_minaobjekt
         End If
         inst.accessKey = progsetting.eavtal_accountkey
         inst.accountId = progsetting.eavtal_accountid
-        ' These fields are read before the dialog is shown, so they take the values set up to this
-        ' point, not any later edits.
+        ' These fields are read before the dialog is shown and read again after OK, so edits made
+        ' in the dialog are used.
         inst.expireIn = frmskeavt.TextBox4.Text
         inst.name = frmskeavt.TextBox6.Text
         inst.type = "FREE_TEXT"
@@ -315,8 +315,12 @@ Partial Public Class frm_minaobjekt
         attlist.Add(att)
 
         If frmskeavt.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            company.firstName = frmskeavt.TextBox8.Text.Trim
-            company.lastName = frmskeavt.TextBox7.Text.Trim
+            inst.expireIn = frmskeavt.TextBox4.Text
+            inst.name = frmskeavt.TextBox6.Text
+            If company Is Nothing = False Then
+                company.firstName = frmskeavt.TextBox8.Text.Trim
+                company.lastName = frmskeavt.TextBox7.Text.Trim
+            End If
             ' The recipients are rebuilt from the dialog's list, so the list as left in the dialog
             ' decides who receives the document.
             parties.privates = New List(Of eavt35.Hyresgäst)
@@ -339,6 +343,7 @@ Partial Public Class frm_minaobjekt
                 MsgBox(url, MsgBoxStyle.Exclamation, "meddelande")
             End If
         End If
+        frmskeavt.Dispose()
         Me.Cursor = Cursors.Default
 
     End Sub
