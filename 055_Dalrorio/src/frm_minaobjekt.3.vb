@@ -38,7 +38,7 @@ Partial Public Class frm_minaobjekt
         If ho IsNot Nothing Then
             ' Rows 0 and 1 are never examined. The search starts at row 2.
             For i = 2 To Grid1.Rows - 1
-                If Grid1.Cell(i, 1).Tag.IndexOf("H" & ho.HyresobjektID) >= 0 Then
+                If Grid1.Cell(i, 1).Tag = "H" & ho.HyresobjektID OrElse Grid1.Cell(i, 1).Tag.EndsWith(",H" & ho.HyresobjektID) Then
                     ' pos is -1 for a plain "H<id>" tag. It is used only in the branch where the
                     ' tag contains a comma.
                     pos = Grid1.Cell(i, 1).Tag.IndexOf(",")
@@ -159,11 +159,12 @@ Partial Public Class frm_minaobjekt
                         rs.Open(text, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                         ' Each MOfält record names one field. Names are matched as exact strings,
                         ' so a renamed field fills no column but still takes one when visible.
+                        Try
                         Do While Not rs.EOF
                             If rs.Fields("Visa").Value = True Then
                                 If rs.Fields("Namn").Value = "Hyresobjekt" Or rs.Fields("Namn").Value = "Hyresobjektsnamn" Then
                                     Grid1.Cell(i, n).Text = ho.Namn
-                                    Grid1.Cell(i, 1).Locked = True
+                                    Grid1.Cell(i, n).Locked = True
                                 ElseIf rs.Fields("Namn").Value = "Nuv. hyresgäst" Then
                                     hyresg = ""
                                     If ho.nuvarandeavtal IsNot Nothing Then
@@ -518,13 +519,18 @@ Partial Public Class frm_minaobjekt
                                     End If
                                 ElseIf rs.Fields("Namn").Value = "E-post avis." Then
                                     If ho.nuvarandeavtal IsNot Nothing Then
-                                        If ho.nuvarandeavtal.Hyresgäster(0).Skickaavipåepost Then
-                                            Grid1.Cell(i, n).Text = "Ja"
-                                            Grid1.Cell(i, n).Locked = True
-                                        Else
+                                        Try
+                                            If ho.nuvarandeavtal.Hyresgäster(0).Skickaavipåepost Then
+                                                Grid1.Cell(i, n).Text = "Ja"
+                                                Grid1.Cell(i, n).Locked = True
+                                            Else
+                                                Grid1.Cell(i, n).Text = ""
+                                                Grid1.Cell(i, n).Locked = True
+                                            End If
+                                        Catch ex As Exception
                                             Grid1.Cell(i, n).Text = ""
                                             Grid1.Cell(i, n).Locked = True
-                                        End If
+                                        End Try
                                     Else
                                         Grid1.Cell(i, n).Text = ""
                                         Grid1.Cell(i, n).Locked = True
@@ -696,9 +702,10 @@ Partial Public Class frm_minaobjekt
                             End If
                             rs.MoveNext()
                         Loop
-
+                        Finally
                         rs.Close()
                         rs = Nothing
+                        End Try
                     End If
 
 
