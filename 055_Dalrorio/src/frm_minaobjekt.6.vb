@@ -73,9 +73,9 @@ Partial Public Class frm_minaobjekt
                                 If RS.Fields("Visa").Value = True Then
                                     If RS.Fields("Namn").Value = "Hyresobjekt" Then
                                         Grid1.Cell(antalrader, col).Text = ho.Namn
-                                        ' This locks column 1, not col. When Hyresobjekt is not
-                                        ' the first visible field, its own cell is left unlocked.
-                                        Grid1.Cell(antalrader, 1).Locked = True
+                                        ' This locks the Hyresobjekt cell itself, whichever
+                                        ' column it sits in.
+                                        Grid1.Cell(antalrader, col).Locked = True
                                     ElseIf RS.Fields("Namn").Value = "Nuv. hyresgäst" Then
                                         hyresgäst = "Outhyrt"
                                         Grid1.Cell(antalrader, col).Text = hyresgäst
@@ -108,8 +108,8 @@ Partial Public Class frm_minaobjekt
                                             Grid1.Cell(antalrader, col).Locked = True
                                         End If
                                     ElseIf RS.Fields("Namn").Value = "Andelstal" Then
+                                        Dim rs1 As ADODB.Recordset = Nothing
                                         Try
-                                            Dim rs1 As ADODB.Recordset
                                             sqlstr = "SELECT Värde FROM Andelstal"
                                             ' Picks the share value valid today: Fromdatum on or
                                             ' before today, and Tomdatum on or after today or
@@ -129,6 +129,8 @@ Partial Public Class frm_minaobjekt
                                             rs1.Close()
                                             rs1 = Nothing
                                         Catch ex As Exception
+                                            If rs1 IsNot Nothing AndAlso rs1.State = ObjectStateEnum.adStateOpen Then rs1.Close()
+                                            rs1 = Nothing
                                             ' On a failed lookup the cell is blanked instead of
                                             ' stopping the row.
                                             Grid1.Cell(antalrader, col).Text = ""
@@ -257,6 +259,8 @@ Partial Public Class frm_minaobjekt
                             RS.Close()
                             RS = Nothing
                         Catch ex As Exception
+                            If RS IsNot Nothing AndAlso RS.State = ObjectStateEnum.adStateOpen Then RS.Close()
+                            RS = Nothing
                         End Try
                     End If
                 End If
