@@ -100,7 +100,7 @@ Partial Public Class frm_minaobjekt
 
                                     If rstfält.Fields("Namn").Value = "Hyresobjekt" Then
                                         Grid1.Cell(antalrader, col).Text = ho.Namn
-                                        Grid1.Cell(antalrader, 1).Locked = True
+                                        Grid1.Cell(antalrader, col).Locked = True
 
                                     ElseIf rstfält.Fields("Namn").Value = "Nuv. hyresgäst" Then
                                         ' Units in this list have no current tenant.
@@ -314,6 +314,9 @@ Partial Public Class frm_minaobjekt
                             rstfält.Close()
                             rstfält = Nothing
                         Catch ex As Exception
+                            If rstfält IsNot Nothing AndAlso rstfält.State = ADODB.ObjectStateEnum.adStateOpen Then
+                                rstfält.Close()
+                            End If
                         End Try
 
                     End If
