@@ -201,10 +201,10 @@ Partial Public Class frm_minaobjekt
                             Next
                         End If
                         ' This matches the search against the amount of the first contract row
-                        ' written as text. Item(0) expects the current contract to hold at
-                        ' least one row. The test runs even when visa is already True, which
+                        ' written as text. A current contract with no rows skips this test.
+                        ' The test runs even when visa is already True, which
                         ' cannot change the outcome.
-                        If CStr(ho.nuvarandeavtal.Rader.Item(0).belopp).ToUpper.IndexOf(searchstr) >= 0 And Not CheckBox2.Checked And Not CheckBox3.Checked And Not CheckBox8.Checked Then
+                        If ho.nuvarandeavtal.Rader.Count > 0 AndAlso CStr(ho.nuvarandeavtal.Rader.Item(0).belopp).ToUpper.IndexOf(searchstr) >= 0 And Not CheckBox2.Checked And Not CheckBox3.Checked And Not CheckBox8.Checked Then
                             visa = True
                         End If
                     End If
@@ -321,8 +321,8 @@ Partial Public Class frm_minaobjekt
                     If visa Then
                         ' Any exception while building the row is swallowed. The row already
                         ' added to the grid stays in place, possibly only partly filled, and
-                        ' still counts in antalrader. Recordsets open at that moment are not
-                        ' closed here.
+                        ' still counts in antalrader. The settings recordset and dataset2 are
+                        ' closed in the Catch if they are still open.
                         Try
                             ' Cells are written at row antalrader after the increment, so on
                             ' entry the caller's count must be one below Grid1.Rows, with one
@@ -433,9 +433,8 @@ Partial Public Class frm_minaobjekt
                                             If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                                                 For Each hg In ho.nuvarandeavtal.Hyresgäster
                                                     ' The red mark for a protected identity is set on
-                                                    ' column 2, not on tempnr, so it lands on column 2
-                                                    ' wherever the tenant column is placed.
-                                                    If hg.skyddadidentitet = -1 Then Grid1.Cell(antalrader, 2).ForeColor = Drawing.Color.Red
+                                                    ' the tenant column, tempnr.
+                                                    If hg.skyddadidentitet = -1 Then Grid1.Cell(antalrader, tempnr).ForeColor = Drawing.Color.Red
                                                     nuvhyresgäst = hg.namn
                                                     hyresgästlista = hyresgästlista + nuvhyresgäst + ", "
                                                 Next
@@ -1054,7 +1053,7 @@ Partial Public Class frm_minaobjekt
                                                         hyresgästlista = ""
                                                         If ho.kommandeavtal.Item(0).Hyresgäster IsNot Nothing Then
                                                             For Each hg In ho.kommandeavtal.Item(0).Hyresgäster
-                                                                If hg.skyddadidentitet = -1 Then Grid1.Cell(antalrader, 2).ForeColor = Drawing.Color.Red
+                                                                If hg.skyddadidentitet = -1 Then Grid1.Cell(antalrader, tempnr).ForeColor = Drawing.Color.Red
                                                                 nuvhyresgäst = hg.namn
                                                                 hyresgästlista = hyresgästlista + nuvhyresgäst + ", "
                                                             Next
@@ -1261,14 +1260,14 @@ Partial Public Class frm_minaobjekt
                                                         Grid1.Cell(antalrader, tempnr).Text = Format(Fix(moms + 0.5), "##,##0") & " kr"
                                                         Grid1.Cell(antalrader, tempnr).Locked = True
                                                     ElseIf dataset2.Fields("Namn").Value = "Tot. hyra år" Then
-                                                        Grid1.Cell(antalrader, tempnr).Text = Format(hyra + indextillägg + tilläggtot, "##,##0") & " kr"
+                                                        Grid1.Cell(antalrader, tempnr).Text = Format(hyra + indextillägg + procentuelltillägg + tilläggtot, "##,##0") & " kr"
                                                         Grid1.Cell(antalrader, tempnr).Locked = True
                                                     ElseIf dataset2.Fields("Namn").Value = "Tot. hyra månad" Then
-                                                        Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((hyra + indextillägg + tilläggtot) / ho.kommandeavtal.Item(0).månader) + 0.5), "##,##0") & " kr"
+                                                        Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((hyra + indextillägg + procentuelltillägg + tilläggtot) / ho.kommandeavtal.Item(0).månader) + 0.5), "##,##0") & " kr"
                                                         Grid1.Cell(antalrader, tempnr).Locked = True
                                                     ElseIf dataset2.Fields("Namn").Value = "Tot. hyra år/m²" Then
-                                                        If ho.Storlek > 0 And hyra + indextillägg + tilläggtot > 0 Then
-                                                            Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((hyra + indextillägg + tilläggtot) / ho.Storlek) + 0.5), "##,##0") & " kr"
+                                                        If ho.Storlek > 0 And hyra + indextillägg + procentuelltillägg + tilläggtot > 0 Then
+                                                            Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((hyra + indextillägg + procentuelltillägg + tilläggtot) / ho.Storlek) + 0.5), "##,##0") & " kr"
                                                         Else
                                                             Grid1.Cell(antalrader, tempnr).Text = Format(0, "##,##0") & " kr"
                                                         End If
@@ -1411,7 +1410,7 @@ Partial Public Class frm_minaobjekt
                                                     ElseIf dataset2.Fields("Namn").Value = "Förfallna avier, tidigare avtal" Then
                                                         'förfallna avier tidigare avtal på lgh
                                                         Try
-                                                            sqlstr = "SELECT Avtal.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
+                                                            sqlstr = "SELECT Sum(Avier.Rest) AS SummaförRest"
                                                             sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
                                                             sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & ho.kommandeavtal.Item(0).ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & searchdate & "'))"
                                                             sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
@@ -1433,7 +1432,7 @@ Partial Public Class frm_minaobjekt
                                                             Grid1.Cell(antalrader, tempnr).Locked = True
                                                         Catch ex As Exception
 
-                                                            sqlstr = "SELECT Avtal.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
+                                                            sqlstr = "SELECT Sum(Avier.Rest) AS SummaförRest"
                                                             sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
                                                             sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & ho.kommandeavtal.Item(0).ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & searchdate & "'))"
                                                             sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
@@ -1625,7 +1624,7 @@ Partial Public Class frm_minaobjekt
                                                     Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((ho.Hyra + indextillägg + tilläggtot) / 12) + 0.5), "##,##0") & " kr"
                                                     Grid1.Cell(antalrader, tempnr).Locked = True
                                                 ElseIf rs.Fields("Namn").Value = "Tot. hyra år/m²" Then
-                                                    If ho.Storlek > 0 And hyra + indextillägg + tilläggtot > 0 Then
+                                                    If ho.Storlek > 0 And ho.Hyra + indextillägg + tilläggtot > 0 Then
                                                         Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((ho.Hyra + indextillägg + tilläggtot) / ho.Storlek) + 0.5), "##,##0") & " kr"
                                                     Else
                                                         Grid1.Cell(antalrader, tempnr).Text = Format(0, "##,##0") & " kr"
@@ -1677,6 +1676,7 @@ Partial Public Class frm_minaobjekt
                                         dataset2 = New ADODB.Recordset
                                         dataset2.Open(sqlstr, connobj, 2, 3)
 
+                                        tempnr = 1
                                         Do While dataset2.EOF = False
                                             If dataset2.Fields("Visa").Value = True Then
                                                 If dataset2.Fields("Namn").Value = "Hyresobjekt" Then
@@ -1796,7 +1796,7 @@ Partial Public Class frm_minaobjekt
                                                     Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((ho.Hyra + indextillägg + tilläggtot) / 12) + 0.5), "##,##0") & " kr"
                                                     Grid1.Cell(antalrader, tempnr).Locked = True
                                                 ElseIf dataset2.Fields("Namn").Value = "Tot. hyra år/m²" Then
-                                                    If ho.Storlek > 0 And hyra + indextillägg + tilläggtot > 0 Then
+                                                    If ho.Storlek > 0 And ho.Hyra + indextillägg + tilläggtot > 0 Then
                                                         Grid1.Cell(antalrader, tempnr).Text = Format(Fix(((ho.Hyra + indextillägg + tilläggtot) / ho.Storlek) + 0.5), "##,##0") & " kr"
                                                     Else
                                                         Grid1.Cell(antalrader, tempnr).Text = Format(0, "##,##0") & " kr"
@@ -1818,6 +1818,7 @@ Partial Public Class frm_minaobjekt
 
                                                 'sätt in taget
                                                 Grid1.Cell(antalrader, 1).Tag = "H" & ho.HyresobjektID
+                                                tempnr = tempnr + 1
                                             End If
                                             dataset2.MoveNext()
                                         Loop
@@ -1842,7 +1843,8 @@ Partial Public Class frm_minaobjekt
                             '----------------------------------
 
                         Catch ex As Exception
-
+                            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+                            If dataset2 IsNot Nothing AndAlso dataset2.State = ObjectStateEnum.adStateOpen Then dataset2.Close()
                         End Try
 
                     End If
