@@ -372,21 +372,22 @@ Partial Public Class frmÄndrahyra
                                 If CDate(till.Tom).AddDays(1).Month <> CDate(till.Tom).Month Then
                                     NästkommandeMånadVariabel = True
                                 End If
-                                ' Do...Loop Until runs at least once. The end date always moves at
-                                ' least one month, even if it already lies on or after the start
-                                ' date.
-                                Do
-                                    till.Tom = CDate(till.Tom).AddMonths(1).ToShortDateString.ToString
-                                Loop Until till.Tom >= lvi.SubItems(5).Text
-                                rs.Fields("Tomdatum").Value = till.Tom
+                                ' Do Until tests first. An end date already on or after the start
+                                ' date is kept as it is. A copy is stepped so that till keeps its
+                                ' own end date for the next contract.
+                                Dim nyTom As String = till.Tom
+                                Do Until nyTom >= lvi.SubItems(5).Text
+                                    nyTom = CDate(nyTom).AddMonths(1).ToShortDateString.ToString
+                                Loop
+                                rs.Fields("Tomdatum").Value = nyTom
                                 If NästkommandeMånadVariabel = True Then
                                     ' AddMonths clips the day. For example, 31 plus one month
                                     ' gives 28 in February, and later steps stay on the 28th. This
                                     ' loop moves such a date forward to its month's last day.
-                                    Do Until CDate(till.Tom).AddDays(1).Month <> CDate(till.Tom).Month
-                                        till.Tom = CDate(till.Tom).AddDays(1).ToShortDateString.ToString
+                                    Do Until CDate(nyTom).AddDays(1).Month <> CDate(nyTom).Month
+                                        nyTom = CDate(nyTom).AddDays(1).ToShortDateString.ToString
                                     Loop
-                                    rs.Fields("Tomdatum").Value = till.Tom
+                                    rs.Fields("Tomdatum").Value = nyTom
                                 End If
                             Else
                                 rs.Fields("Tomdatum").Value = till.Tom
