@@ -426,6 +426,8 @@ Partial Public Class frmÖverlåtelse
                 newnode.Tag = DalrorioMDI.Database_hocoll.GetObjektFromID(rs.Fields("HyresObjekt-ID").Value)
                 rs.MoveNext()
             Loop
+            rs.Close()
+            rs = Nothing
         End If
     End Sub
     ''' <summary>
@@ -461,13 +463,6 @@ Partial Public Class frmÖverlåtelse
         rs = New ADODB.Recordset
         rs.Open(sql, DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Do While rs.EOF = False
-            lvi = ListView4.Items.Add(rs.Fields("Bolag").Value)
-            lvi.SubItems.Add(rs.Fields("Datum").Value)
-            lvi.SubItems.Add(rs.Fields("debet").Value)
-            lvi.SubItems.Add(Format(rs.Fields("SumOfBelopp").Value, "##,##0"))
-            lvi.SubItems.Add(rs.Fields("kredit").Value)
-            lvi.SubItems.Add(Format(rs.Fields("SumOfBelopp").Value, "##,##0"))
-            summa += rs.Fields("SumOfBelopp").Value
             If Bolag <> rs.Fields("Bolag").Value And Bolag <> "" Then
                 lvi = ListView4.Items.Add("")
                 lvi.SubItems.Add("")
@@ -475,10 +470,26 @@ Partial Public Class frmÖverlåtelse
                 lvi.SubItems.Add(Format(summa, "##,##0"))
                 lvi.SubItems.Add("")
                 lvi.SubItems.Add(Format(summa, "##,##0"))
+                summa = 0
             End If
+            lvi = ListView4.Items.Add(rs.Fields("Bolag").Value)
+            lvi.SubItems.Add(rs.Fields("Datum").Value)
+            lvi.SubItems.Add(rs.Fields("debet").Value)
+            lvi.SubItems.Add(Format(rs.Fields("SumOfBelopp").Value, "##,##0"))
+            lvi.SubItems.Add(rs.Fields("kredit").Value)
+            lvi.SubItems.Add(Format(rs.Fields("SumOfBelopp").Value, "##,##0"))
+            summa += rs.Fields("SumOfBelopp").Value
             Bolag = rs.Fields("Bolag").Value
             rs.MoveNext()
         Loop
+        If Bolag <> "" Then
+            lvi = ListView4.Items.Add("")
+            lvi.SubItems.Add("")
+            lvi.SubItems.Add("")
+            lvi.SubItems.Add(Format(summa, "##,##0"))
+            lvi.SubItems.Add("")
+            lvi.SubItems.Add(Format(summa, "##,##0"))
+        End If
         rs.Close()
         rs = Nothing
     End Sub
