@@ -32,6 +32,16 @@ Partial Public Class frmÖverlåtelse
         rs = New ADODB.Recordset
         rs.Open(strSQL, connobj, 2, 3)
         Do While rs.EOF = False
+            ' Lägg in datum och summeringen
+            If nuvbolag <> rs.Fields("Bolag").Value And nuvbolag <> "" Then
+                litem = ListView6.Items.Add("")
+                litem.SubItems.Add("")
+                litem.SubItems.Add("")
+                litem.SubItems.Add(Format(sumbelopp, "##,##0"))
+                litem.SubItems.Add("")
+                litem.SubItems.Add(Format(sumbelopp, "##,##0"))
+                sumbelopp = 0
+            End If
             litem = ListView6.Items.Add(rs.Fields("Bolag").Value)
             litem.SubItems.Add(rs.Fields("Datum").Value)
             litem.SubItems.Add(rs.Fields("debet").Value)
@@ -42,18 +52,17 @@ Partial Public Class frmÖverlåtelse
             litem.SubItems.Add(Format(rs.Fields("SumOfBelopp").Value, "##,##0"))
             ' summera hela beloppet 
             sumbelopp += rs.Fields("SumOfBelopp").Value
-            ' Lägg in datum och summeringen
-            If nuvbolag <> rs.Fields("Bolag").Value And nuvbolag <> "" Then
-                litem = ListView6.Items.Add("")
-                litem.SubItems.Add("")
-                litem.SubItems.Add("")
-                litem.SubItems.Add(Format(sumbelopp, "##,##0"))
-                litem.SubItems.Add("")
-                litem.SubItems.Add(Format(sumbelopp, "##,##0"))
-            End If
             nuvbolag = rs.Fields("Bolag").Value
             rs.MoveNext()
         Loop
+        If nuvbolag <> "" Then
+            litem = ListView6.Items.Add("")
+            litem.SubItems.Add("")
+            litem.SubItems.Add("")
+            litem.SubItems.Add(Format(sumbelopp, "##,##0"))
+            litem.SubItems.Add("")
+            litem.SubItems.Add(Format(sumbelopp, "##,##0"))
+        End If
         rs.Close()
         rs = Nothing
 
@@ -309,6 +318,10 @@ Partial Public Class frmÖverlåtelse
             Next
             connobj.CommitTrans()
         Catch ex As Exception
+            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+            If rs3.EditMode <> ADODB.EditModeEnum.adEditNone Then rs3.CancelUpdate()
+            rs2.Close()
+            rs3.Close()
             connobj.RollbackTrans()
             MsgBox("Ett fel uppstod när konverteringen skulle göras. Inget sparades." & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
             Exit Sub
