@@ -15,6 +15,7 @@ Partial Public Class frmÖverlåtelse
     Function Sparaöverlåtelse() As Boolean
         Dim sql As String = ""
         Dim recset, recset2 As ADODB.Recordset
+        Dim recs3 As ADODB.Recordset = Nothing
         Dim conn As ADODB.Connection = connobj
         Dim nyttavtalsid As Long
         Dim aktyes As Boolean = False
@@ -420,7 +421,6 @@ Partial Public Class frmÖverlåtelse
             'Köparen kommer till BRFÄgare, Avisummorna och Säljarens sparas ut
             Dim köp As cl_brf.köpare
             Dim andel As Double = 0
-            Dim recs3 As ADODB.Recordset = Nothing
 
             sql = "SELECT * FROM BRFÄgare;"
             recset2 = New ADODB.Recordset
@@ -428,6 +428,7 @@ Partial Public Class frmÖverlåtelse
 
             For Each köp In nuvförsäljning.köpare
                 If köp.köperandel > 0 Then
+                    andel = 0
                     ' A buyer who already owns a share got a row starting on DateTimePicker1's
                     ' date in the seller loop above, either as a remainder or as an unchanged
                     ' reopened share. The bought share is added to that row rather than opening a
@@ -811,7 +812,7 @@ Partial Public Class frmÖverlåtelse
                             Exit Function
                         Else
                             If avdat.AvtalFrom > aktmaxavi Then
-                                aktmaxavi = aktavt.From
+                                aktmaxavi = avdat.AvtalFrom
                             End If
                         End If
                         skapa.Conn = connobj
@@ -948,12 +949,27 @@ Partial Public Class frmÖverlåtelse
             Me.Close()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            StängRecordset(recset)
+            StängRecordset(recset2)
+            StängRecordset(recs3)
             MsgBox("Överlåtelsen kunde inte sparas." & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
             Exit Function
+        Finally
+            If Not Me.IsDisposed Then Me.Cursor = Cursors.Default
         End Try
 
 
     End Function
+
+    Private Sub StängRecordset(ByVal rs As ADODB.Recordset)
+        Try
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+    End Sub
 
 
 End Class
