@@ -334,7 +334,7 @@ Partial Public Class frmÖverlåtelse
     Private Sub TextBox3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged
         Button2.Enabled = False
         If TextBox3.Text.Trim = "" Then Exit Sub
-        If TextBox3.Text.Trim = "" Then
+        If TextBox3.Text.Trim <> "" Then
             Try
                 Dim x As Double
 
@@ -343,7 +343,7 @@ Partial Public Class frmÖverlåtelse
                     Exit Sub
                 End If
                 If valdägare Is Nothing = False Then
-                    If x > valdägare.säljandel Then
+                    If x > valdägare.andel Then
                         TextBox3.Text = valdägare.säljandel
                         Exit Sub
 
