@@ -71,6 +71,8 @@ Partial Public Class minahyresgäster
                 koll.Open(SQL, connobj, 2, 3)
                 If Not koll.EOF Then
                     MsgBox("Det finns boende som har denna bank kopplad till sig." & vbNewLine & "Den går därför inte att ta bort.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Ta bort")
+                    koll.Close()
+                    koll = Nothing
                 Else
                     'ta bort banken
                     koll.Close()
@@ -569,6 +571,8 @@ Partial Public Class minahyresgäster
                             If kolla.EOF = False Then
                                 MsgBox("Kontot Ni vill ändra används i befintlig reskontra." & vbNewLine & _
                                        "I stället för att ändra, lägg till ett nytt konto.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Ändra konto")
+                                kolla.Close()
+                                kolla = Nothing
                                 Exit Sub
                             End If
                             kolla.Close()
@@ -711,6 +715,8 @@ Partial Public Class minahyresgäster
                             If kolla.EOF = False Then
                                 MsgBox("Kontot Ni vill ändra används i befintlig reskontra." & vbNewLine & _
                                        "I stället för att ändra, lägg till ett nytt konto.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Ändra konto")
+                                kolla.Close()
+                                kolla = Nothing
                                 Exit Sub
                             End If
                             kolla.Close()
