@@ -199,12 +199,12 @@ Partial Public Class minahyresgäster
 
                     If MsgBox("Vill Ni verkligen ta bort " & hgobj.namn & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Ta bort") = MsgBoxResult.Yes Then
                         rs.Delete(ADODB.AffectEnum.adAffectCurrent)
+                        MsgBox("Motparten är borttagen.", MsgBoxStyle.Information, "Klart")
                     End If
                 End If
                 rs.Close()
                 rs = Nothing
                 visahg(Nothing)
-                MsgBox("Motparten är borttagen.", MsgBoxStyle.Information, "Klart")
             End If
 
         ElseIf Text = "Serviceavtal" And TabControl1.SelectedTab Is TabItem1 Then
@@ -325,6 +325,7 @@ Partial Public Class minahyresgäster
                     rs.Close()
                     rs = Nothing
                     sd.Delete(DalrorioMDI.connobj)
+                    visastadsdel(0)
                     Exit Sub
                 End If
 
@@ -552,7 +553,7 @@ Partial Public Class minahyresgäster
                             If Not rs3.Fields.Item("Område").Value Is DBNull.Value Then
                                 Dim aa() As String = CStr(rs3.Fields.Item("Område").Value).Split(",")
                                 For Each ss As String In aa
-                                    If ss = CStr(omr.Id) Then
+                                    If ss = CStr(omr.Id) OrElse ss = "" Then
                                     Else
                                         str &= ss & ","
                                     End If
@@ -570,6 +571,7 @@ Partial Public Class minahyresgäster
                             ' side are deleted. Otherwise a row would still point at it as parent
                             ' or child.
                             sql = "SELECT * FROM Områdestruktur WHERE [Område-ID1] = " & omr.Id & " OR [Område-ID2] = " & omr.Id & ";"
+                            rs.Close()
                             rs = New ADODB.Recordset
                             rs.Open(sql, DalrorioMDI.connobj, 2, 3)
                             Do Until rs.EOF = True
