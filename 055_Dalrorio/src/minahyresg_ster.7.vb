@@ -144,6 +144,7 @@ Partial Public Class minahyresgäster
                     DalrorioMDI.Database_kontoplan.Läsomkontoplan(DalrorioMDI.connobj, 0)
                 End If
             End If
+            vfr.Dispose()
         End If
 
     End Sub
