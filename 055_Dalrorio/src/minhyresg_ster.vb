@@ -281,6 +281,7 @@ Partial Public Class minahyresgäster
         Dim vbIndex As Boolean
         Dim lID As Integer
         Dim tabce As Integer
+        Dim sr As System.IO.StreamReader = Nothing
 
         Try
             vbIndex = False
@@ -288,7 +289,7 @@ Partial Public Class minahyresgäster
             Dim kp As cl_skapa.kpital
             Dim kpc As New cl_skapa.kpicoll
 
-            Dim sr As New System.IO.StreamReader(fil)
+            sr = New System.IO.StreamReader(fil)
             Do
                 sLine = sr.ReadLine
 
@@ -514,6 +515,7 @@ Partial Public Class minahyresgäster
 
             Return True
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             Return False
         End Try
 
@@ -524,6 +526,7 @@ Partial Public Class minahyresgäster
     ''' Läs2, this returns True even when no year was parsed.
     ''' </summary>
     Private Function Läs3(fil As String) As Boolean
+        Dim sr As System.IO.StreamReader = Nothing
         Try
             Dim vbIndex As Boolean
 
@@ -533,7 +536,7 @@ Partial Public Class minahyresgäster
             Dim kp As cl_skapa.kpital = Nothing
             Dim kpc As New cl_skapa.kpicoll
 
-            Dim sr As New System.IO.StreamReader(fil)
+            sr = New System.IO.StreamReader(fil)
             Dim sLine As String
             Do
                 sLine = sr.ReadLine
@@ -659,6 +662,7 @@ Partial Public Class minahyresgäster
 
                         Next
 
+                        If kp IsNot Nothing Then kpc.Add(kp)
 
                         Exit Do
                     End If
@@ -713,6 +717,7 @@ Partial Public Class minahyresgäster
 
             Return True
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             Return False
         End Try
 
