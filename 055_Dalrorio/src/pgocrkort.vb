@@ -73,7 +73,7 @@ Public Class pgocrkort
         Me.pgocr_Label71.Text = mycl.Översätt("Avisering", Me.pgocr_Label71.Text, Me.curravi.hyresgäst.valtspråk, Me.pgocr_Label71.Text) & ":"
         Me.pgocr_Label72.Text = mycl.Översätt("Avisering", Me.pgocr_Label72.Text, Me.curravi.hyresgäst.valtspråk, Me.pgocr_Label72.Text) & ":"
 
-        ' Any exception ends filling silently, and fields already set keep their values.
+        ' Any exception ends filling and is passed on to the caller.
         Try
             Dim rad As avirad
             If Not Me.curravi.avirader Is Nothing Then
@@ -177,6 +177,7 @@ Public Class pgocrkort
                 ' Reminders overwrite the invoice's OCR reference, built from the invoice number,
                 ' before it is placed in the line.
                 If Me.Påminnelsebelopp > 0 Then Me.curravi.ocr = tuff.SkapaOCRnr(Me.curravi.nr)
+                summa = Math.Round(summa, 0, MidpointRounding.AwayFromZero)
                 strRad = " 00   " & tuff.HämtaChecksiffra(summa) & strRad
                 strRad = summa & strRad
             End If
@@ -202,7 +203,7 @@ Public Class pgocrkort
                 Me.Postgiro.Text = Me.curravi.hyresobjekt.Fastighet.plusgiro
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 End Class
