@@ -279,6 +279,7 @@
                     haendelse = "Backad"
                 Else
 
+                    If rs.Fields("betalning").Value = 1 Or rs.Fields("kreditering").Value = 1 Then backad = False
                     If rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 And aviserad Then
                         haendelse = "Avisering"
                     ElseIf backad Then
@@ -318,6 +319,7 @@
 
             ElseIf rs.Fields("Konto1").Value <> hfkonto And rs.Fields("Konto1").Value <> "" Then
 
+                If rs.Fields("betalning").Value = 1 Or rs.Fields("kreditering").Value = 1 Then backad = False
                 If rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 And aviserad Then
                     haendelse = "Avisering"
                 ElseIf backad Then
