@@ -127,7 +127,7 @@ Public Class ActionReportData
                 End If
                 SQLString += " ORDER BY Fastigheter.[Fastighetsägare-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.Namn, Åtgärder.Datum;"
             ElseIf Not ho Is Nothing Then
-                ' A rental unit with id -1 leaves SQLString empty.
+                ' A rental unit with id -1 counts as no selection.
                 If Not ho.HyresobjektID = -1 Then
                     ' This SELECT leaves out the property and owner columns and is ordered only by
                     ' unit name and date.
@@ -144,6 +144,9 @@ Public Class ActionReportData
                         SQLString += ")"
                     End If
                     SQLString += " ORDER BY Hyresobjekt.Namn, Åtgärder.Datum;"
+                Else
+                    MsgBox("Inget urval gjordes och ingen rapport kan visas.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Fel")
+                    Return Nothing
                 End If
             Else
                 MsgBox("Inget urval gjordes och ingen rapport kan visas.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Fel")
@@ -193,8 +196,9 @@ Public Class ActionReportData
                 Dim myconn As New OleDb.OleDbConnection([Conn].ConnectionString)
                 Dim ds As New OleDb.OleDbDataAdapter(SQLString, myconn)
                 ds.Fill(myds)
-                ' An error while setting report properties is shown to the user, but Run is still
-                ' called afterwards.
+                myRecordSet.Close()
+                ' An error while setting report properties is shown to the user, and no report is
+                ' returned.
                 Try
                     Rapport.Conn = Conn
                     Rapport.visa = visa
@@ -208,10 +212,12 @@ Public Class ActionReportData
                     Rapport.DataMember = myds.Tables(0).TableName
                 Catch ex As Exception
                     MsgBox("Ett fel uppstod när rapporten skulle skrivas." & crtext & crtext & ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Fel")
+                    Return Nothing
                 End Try
                 Rapport.Run()
                 Return Rapport
             Else
+                myRecordSet.Close()
                 MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Skriv ut")
                 Return Nothing
             End If
@@ -569,6 +575,11 @@ Public Class ActionReportData
                 Return retur
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If Not rsordning.EditMode = ADODB.EditModeEnum.adEditNone Then
+                    rsordning.CancelUpdate()
+                End If
+                rsordning.Close()
             End Try
         Else
             rsordning.Close()
