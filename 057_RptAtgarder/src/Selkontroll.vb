@@ -51,7 +51,7 @@ Partial Public Class Selkontroll
         ' Index 0 is "[Alla]" from the designer item list.
         ComboBox5.SelectedIndex = 0
         ' Left empty here. In this class only PopupClose refills these collections from the
-        ' checked nodes, so a restored check alone does not add to them.
+        ' checked nodes, so a restored owner check runs the owner PopupClose handler below.
         fastcoll = New cl_skapa.FastCollection
         ägcoll = New cl_skapa.ÄGCollection
         ComboTree1.Nodes.Clear()
@@ -105,7 +105,7 @@ Partial Public Class Selkontroll
                 ComboBox3.Items.Add(ho)
             Next
         Next
-        If ComboBox3.Items.Count > 1 Then ComboBox3.SelectedIndex = 0
+        If ComboBox3.Items.Count > 0 Then ComboBox3.SelectedIndex = 0
 
         ' The codes' [Alla] node starts checked, unlike the owner and property [Alla] nodes.
         Dim åtkod As New cl_skapa.planåtgkod("[Alla]", 0)
@@ -152,10 +152,12 @@ Partial Public Class Selkontroll
                 If CType(trnode.Tag, cl_skapa.Fastägare).ID = valdägid Then
                     trnode.Checked = True
                     ComboTree1.SelectedNode = trnode
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
         ElseIf valdfastid > -2 Then
+            RadioButton2.Checked = True
             For Each trnode In ComboTree2.Nodes
                 If CType(trnode.Tag, cl_skapa.Fastighet).ID = valdfastid Then
                     trnode.Checked = True
@@ -164,6 +166,7 @@ Partial Public Class Selkontroll
                 End If
             Next
         ElseIf valdhoid > -2 Then
+            RadioButton3.Checked = True
             For Each ho In ComboBox3.Items
                 If ho.HyresobjektID = valdhoid Then
                     ComboBox3.SelectedItem = ho
