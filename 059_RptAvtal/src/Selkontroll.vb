@@ -55,7 +55,7 @@ Public Class Selkontroll
         rapDat.Tom = mytom
         period = rapDat
         ' Both collections start empty on each fill and stay empty until the user closes the
-        ' matching popup.
+        ' matching popup or a saved choice is restored.
         fastcoll = New FastCollection
         ägcoll = New ÄGCollection
 
@@ -63,7 +63,7 @@ Public Class Selkontroll
         ComboTree2.Nodes.Clear()
 
         ' Keeps the popup open while boxes are ticked so several can be checked. The collections
-        ' are rebuilt only when the popup closes.
+        ' are rebuilt when the popup closes.
         ComboTree1.SelectionClosesPopup = False
         ComboTree2.SelectionClosesPopup = False
         ''ÄGARE/////////////////////////////////////////////////////////////////////
@@ -124,12 +124,12 @@ Public Class Selkontroll
 
         ComboBox1.SelectedIndex = 0
 
-        If ComboBox3.Items.Count > 1 Then ComboBox3.SelectedIndex = 0
+        If ComboBox3.Items.Count > 0 Then ComboBox3.SelectedIndex = 0
         ' shedate is today's short date unless a saved date was read. Setting the picker to a
         ' different day fires ValueChanged, which replaces the today-only period set above.
         DateTimePicker1.Value = CType(shedate, Date)
         ' Only one choice is restored, checked in the order owner, property, tenant. Setting the
-        ' check does not fill ägcoll or fastcoll.
+        ' check also fills ägcoll or fastcoll.
         If ÄGID > -2 Then
             For Each itm In ComboTree1.Nodes
                 ' Every node's Tag holds a Fastägare, including "[Alla]", so a saved ID of -1
@@ -140,8 +140,10 @@ Public Class Selkontroll
                     Exit For
                 End If
             Next
+            ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
 
         ElseIf fastid > -2 Then
+            RadioButton2.Checked = True
             For Each itm In ComboTree2.Nodes
                 If CType(itm.Tag, cl_skapa.Fastighet).ID = fastid Then
 
@@ -151,8 +153,10 @@ Public Class Selkontroll
 
                 End If
             Next
+            ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
 
         ElseIf Hyresgästid > -2 Then
+            RadioButton3.Checked = True
             For Each hres In ComboBox3.Items
                 If hres.HyresgästID = Hyresgästid Then
                     ComboBox3.SelectedItem = hres
