@@ -93,6 +93,8 @@ Partial Public Class avtrep
         Me.TextBox8.Text = ""
         Me.TextBox9.Text = ""
         Me.TextBox11.Text = ""
+        Me.TextBox7.Text = ""
+        Me.TextBox31.Text = ""
         ' TextBox14 holds the rental object id for this detail row. CLng throws if the text is
         ' empty or not numeric.
         hyresobja = CLng(Me.TextBox14.Text)
@@ -478,6 +480,7 @@ Partial Public Class avtrep
 
 
             End If
+            myc.Close()
         End If
     End Sub
 
