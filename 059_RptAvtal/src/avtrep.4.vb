@@ -17,6 +17,7 @@ Partial Public Class avtrep
                     ömtext = CType(debcoll(q), debitem).Text : omoms = CType(debcoll(q), debitem).Vat : ömoutsum = CType(debcoll(q), debitem).outhyrt : ömsum = CType(debcoll(q), debitem).Sum
                     CType(debcoll(q), debitem).Text = CType(debcoll(q + 1), debitem).Text : CType(debcoll(q), debitem).Vat = CType(debcoll(q + 1), debitem).Vat : CType(debcoll(q), debitem).outhyrt = CType(debcoll(q + 1), debitem).outhyrt : CType(debcoll(q), debitem).Sum = CType(debcoll(q + 1), debitem).Sum
                     CType(debcoll(q + 1), debitem).Text = ömtext : CType(debcoll(q + 1), debitem).Vat = omoms : CType(debcoll(q + 1), debitem).outhyrt = ömoutsum : CType(debcoll(q + 1), debitem).Sum = ömsum : sortera = False
+                    Byt(CType(debcoll(q), debitem).Code, CType(debcoll(q + 1), debitem).Code)
                 End If
             Next
         Loop Until sortera = True
@@ -88,6 +89,10 @@ Partial Public Class avtrep
         ' The owner-level collection and sums are kept, so only this property's lines are cleared
         ' for the next group.
         debcoll = New Collection
+    End Sub
+
+    Private Shared Sub Byt(Of T)(ByRef a As T, ByRef b As T)
+        Dim c As T = a : a = b : b = c
     End Sub
 
 End Class
