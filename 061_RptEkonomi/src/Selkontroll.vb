@@ -84,7 +84,7 @@ Public Class Selkontroll
         ' period from both pickers. The assignment of rapdat to period below replaces that result.
         DateTimePicker1.Value = CStr(Now.Year) + "-" + "01-01"
 
-        mydate = myfrom : Me.myfrom = myfrom : Me.mytom = myfrom
+        mydate = myfrom : Me.myfrom = myfrom : Me.mytom = If(montitle <> String.Empty, montitle, myfrom)
         rapdat.From = Me.myfrom : rapdat.Tom = Me.mytom
         period = rapdat
         fastcoll = New cl_skapa.FastCollection : ägcoll = New cl_skapa.ÄGCollection
