@@ -230,8 +230,11 @@ Public Class FaultReport
             ' from a separate OleDb DataSet that uses the same connection string.
             mykont = New ADODB.Recordset
             mykont.Open(strsql, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            Dim harrader As Boolean = Not mykont.EOF
+            mykont.Close()
+            mykont = Nothing
 
-            If Not mykont.EOF Then
+            If harrader Then
                 Dim myconn As New OleDb.OleDbConnection(Conn.ConnectionString)
 
                 Dim mycomm As New OleDb.OleDbDataAdapter(strsql, myconn)
@@ -628,6 +631,10 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                 Return returstr
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If recset2.EditMode <> ADODB.EditModeEnum.adEditNone Then recset2.CancelUpdate()
+                recset2.Close()
+                recset2 = Nothing
             End Try
         Else
             recset2.Close()
