@@ -115,7 +115,7 @@ Public Class SelKontroll
             rst.MoveNext()
         Loop
         rst.Close()
-        If ComboBox3.Items.Count > 1 Then ComboBox3.SelectedIndex = 0
+        If ComboBox3.Items.Count > 0 Then ComboBox3.SelectedIndex = 0
 
         ' Only one saved choice is restored, in this order of precedence: owner, then property,
         ' then rental object. This matches the one-of-three radio buttons.
