@@ -128,6 +128,7 @@ Public Class SelKontroll
                 If CType(node.Tag, Fastägare).ID = markerad_ägare Then
                     node.Checked = True
                     Me.ComboTree1.SelectedNode = node
+                    ComboTree1_PopupClose(Me.ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
@@ -136,6 +137,7 @@ Public Class SelKontroll
                 If CType(node.Tag, Fastighet).ID = markerad_fastighet Then
                     node.Checked = True
                     Me.ComboTree2.SelectedNode = node
+                    ComboTree2_PopupClose(Me.ComboTree2, EventArgs.Empty)
                     Exit For
                 End If
             Next
