@@ -121,6 +121,14 @@ Public Class HG_Lista
                         rs = New ADODB.Recordset
                         rs.Open(sq, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         If rs.EOF Then
+                            rs.Close()
+                            Dim cmd As New ADODB.Command
+                            cmd.ActiveConnection = Conn
+                            cmd.CommandText = "SELECT Hyresobjekt.låst_då_hg_bor_kvar FROM Hyresobjekt WHERE Hyresobjekt.[HyresObjekt-ID]=?;"
+                            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, hoid))
+                            rs = New ADODB.Recordset
+                            rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                            If Not rs.EOF Then grace = CBool(rs.Fields("låst_då_hg_bor_kvar").Value)
                         Else
                             myavt = AvtColl.GetObjektFromID(CLng(rs.Fields("Avtals-ID").Value))
                             grace = CBool(rs.Fields("låst_då_hg_bor_kvar").Value)
