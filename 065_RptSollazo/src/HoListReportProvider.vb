@@ -120,6 +120,7 @@ Public Class HoListReportProvider
             rec.Open(strsel, Conn, 2, 3)
 
             If rec.EOF = False Then
+                rec.Close()
                 'Fyll dataset
                 Dim objConn As New System.Data.OleDb.OleDbConnection(Conn.ConnectionString)
                 Dim MyCommand2 As New System.Data.OleDb.OleDbDataAdapter(strsel, objConn)
@@ -135,6 +136,7 @@ Public Class HoListReportProvider
                 myrep.Run()
                 Return myrep
             Else
+                rec.Close()
                 ' visamess is False when GetRapport is called with showmess False, which keeps
                 ' unattended runs free of dialogs.
                 If visamess Then _
@@ -465,6 +467,10 @@ Public Class HoListReportProvider
                 Return strreturn
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If sqlrec.EditMode <> ADODB.EditModeEnum.adEditNone Then sqlrec.CancelUpdate()
+                sqlrec.Close()
+                sqlrec = Nothing
             End Try
         Else
             sqlrec.Close()
