@@ -101,7 +101,7 @@ Public Class SelKontroll
             rst.MoveNext()
         End While
         rst.Close()
-        If ComboBox3.Items.Count > 1 Then
+        If ComboBox3.Items.Count > 0 Then
             ComboBox3.SelectedIndex = 0
         End If
         If AgarID > -2 Then
@@ -113,7 +113,7 @@ Public Class SelKontroll
                     Exit For
                 End If
             Next
-        ElseIf UppsagningID > -2 Then
+        ElseIf HyresobjektID > -2 Then
             For Each ho As cl_skapa.hyresobjekt In ComboBox3.Items
                 If ho.HyresobjektID = HyresobjektID Then
                     ComboBox3.SelectedItem = ho
