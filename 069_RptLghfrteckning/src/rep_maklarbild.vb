@@ -195,6 +195,8 @@ Public Class rep_maklarbild
                 TextBox16.Text = TextBox16.Text.Substring(0, TextBox16.Text.Length - 2)
             End If
         Catch ex As Exception
+            If Not c2rs Is Nothing AndAlso c2rs.State <> ADODB.ObjectStateEnum.adStateClosed Then c2rs.Close()
+            If Not RS Is Nothing AndAlso RS.State <> ADODB.ObjectStateEnum.adStateClosed Then RS.Close()
 
         End Try
 
