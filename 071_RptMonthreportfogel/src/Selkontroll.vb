@@ -76,8 +76,8 @@ Public Class Selkontroll
         Me.period = period
 
         kategori = Nothing
-        ' fastcoll starts empty even though the property list's [Alla] is checked. It is filled
-        ' only when that popup closes.
+        ' fastcoll starts empty here. It is filled from the property list once its nodes are
+        ' built, and again when that popup closes.
         fastcoll = New FastCollection
         ägcoll = New ÄGCollection
 
@@ -185,6 +185,7 @@ Public Class Selkontroll
                 End If
             Next
         ElseIf fastighetID > -2 Then
+            ComboTree2.Nodes(0).Checked = False
             For Each node1 In ComboTree2.Nodes
                 If CType(node1.Tag, Fastighet).ID = fastighetID Then
                     node1.Checked = True
@@ -194,6 +195,8 @@ Public Class Selkontroll
 
             Next
         End If
+        ComboTree1_PopupClose(Nothing, System.EventArgs.Empty)
+        ComboTree2_PopupClose(Nothing, System.EventArgs.Empty)
         ComboTree3.SelectedIndex = 0
     End Sub
 
