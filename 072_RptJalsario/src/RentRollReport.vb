@@ -586,6 +586,7 @@ Public Class RentRollReport
                     cell.Value2 = Format(Fix(rabatt / summasummatotuthyrt + 0.5), "##,##0")
                     rs.MoveNext()
                 Loop
+                rs.Close()
 
                 Dim saveFileDialog1 As System.Windows.Forms.SaveFileDialog = New System.Windows.Forms.SaveFileDialog()
 
@@ -597,11 +598,11 @@ Public Class RentRollReport
                 ' If the dialog is cancelled, nothing is written to disk before the workbook is
                 ' closed.
                 If saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    ws.SaveAs(saveFileDialog1.FileName)
+                    ws.SaveAs(saveFileDialog1.FileName, Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8)
                 End If
 
                 ws = Nothing
-                wb.Close()
+                wb.Close(False)
                 wb = Nothing
                 ' Quitting ends the Excel instance started for this report. It is reached only
                 ' after the loop finishes without an exception.
@@ -619,6 +620,14 @@ Public Class RentRollReport
         Catch ex As Exception
             ' Any failure in the query, the index calculation or Excel ends here with Nothing. A
             ' message is shown only when visamess is set.
+            If Not wb Is Nothing Then
+                wb.Close(False)
+                wb = Nothing
+            End If
+            If Not xlApp Is Nothing Then
+                xlApp.Quit()
+                xlApp = Nothing
+            End If
             If visamess Then
                 MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & cr & cr & "Beskrivning: " & ex.Message, MsgBoxStyle.Critical, "Skriv ut")
             End If
