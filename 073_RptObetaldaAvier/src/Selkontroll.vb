@@ -34,6 +34,7 @@ Public Class Selkontroll
         ägcoll = New ÄGCollection
         Me.ComboTree1.Nodes.Clear()
         Me.ComboTree2.Nodes.Clear()
+        Me.ComboBox3.Items.Clear()
         ' Keeps the popup open so that several nodes can be checked in one go.
         ComboTree1.SelectionClosesPopup = False
         ComboTree2.SelectionClosesPopup = False
@@ -85,7 +86,7 @@ Public Class Selkontroll
             rs.MoveNext()
         Loop
         rs.Close()
-        If Me.ComboBox3.Items.Count > 1 Then Me.ComboBox3.SelectedIndex = 0
+        If Me.ComboBox3.Items.Count > 0 Then Me.ComboBox3.SelectedIndex = 0
 
         ' Only one preset is applied: an owner wins over a property, and a property wins over a
         ' tenant.
@@ -96,10 +97,11 @@ Public Class Selkontroll
                 ' the implicit cast holds for each one.
                 fastägare = nod.Tag
                 If fastägare.ID = fasID Then
-                    ' Checking a node here does not fill ägcoll or fastcoll. Only the PopupClose
-                    ' handlers do that, so both stay empty until the user closes a popup.
+                    ' Checking a node here does not fill ägcoll by itself, so the PopupClose
+                    ' handler is run to fill it from the checked node.
                     nod.Checked = True
                     ComboTree1.SelectedNode = nod
+                    ComboTree1_PopupClose(ComboTree1, System.EventArgs.Empty)
                     Exit For
                 End If
             Next
@@ -110,6 +112,7 @@ Public Class Selkontroll
                 If fastighet.ID = fastID Then
                     nod.Checked = True
                     ComboTree2.SelectedNode = nod
+                    ComboTree2_PopupClose(ComboTree2, System.EventArgs.Empty)
                     Exit For
                 End If
             Next
