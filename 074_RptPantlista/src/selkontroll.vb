@@ -82,6 +82,7 @@ Public Class Selkontroll
 
                 End If
             Next
+            ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
         End If
 
 
