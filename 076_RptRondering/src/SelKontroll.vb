@@ -155,8 +155,8 @@ Public Class SelKontroll
                 End If
             Next
         End If
-        Dim plåtg As cl_skapa.planåtgkod
-        If thePlanåtg < -2 Then
+        Dim plåtg As cl_teknik.rondhändelsetyp
+        If thePlanåtg > -2 Then
             For Each plåtg In ComboBox3.Items
                 If plåtg.id = thePlanåtg Then
                     Me.ComboBox3.SelectedItem = plåtg
