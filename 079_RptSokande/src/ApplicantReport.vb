@@ -37,6 +37,7 @@ Public Class ApplicantReport
         Dim typ As cl_skapa.Typ
         Dim ds As New DataSet
         Dim aravgift As New ArrayList
+        Dim excelapp As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
             Dim katstr As String = "("
             ' The Excel export filters only on area and type. It always returns Nothing, because
@@ -44,6 +45,7 @@ Public Class ApplicantReport
             If progsettings.intresseportal Then
                 'Intresseportalen - generera Excel-fil
                 Dim MyApp As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.ApplicationClass()
+                excelapp = MyApp
                 Dim visarpost As Boolean = False
                 Dim wbk As Microsoft.Office.Interop.Excel.Workbook = Nothing
                 Dim wsk As Microsoft.Office.Interop.Excel.Worksheet = Nothing
@@ -87,6 +89,8 @@ Public Class ApplicantReport
                 If Not rs.EOF Then
                     While Not rs.EOF
                         visarpost = True
+                        ko = ""
+                        omnss = ""
                         ' Each wish entry must look like "KEY:value". An entry without a colon
                         ' makes dec(1) throw and ends the whole export in the outer catch.
                         onskemal = CStr(rs.Fields("webönskemål").Value).Split(";")
@@ -287,6 +291,8 @@ Public Class ApplicantReport
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rs.EOF Then
+                    rs.Close()
+                    rs = Nothing
                     Dim MyConnToAccess As New System.Data.OleDb.OleDbConnection(Conn.ConnectionString)
                     Dim MyCommandToAccess As New System.Data.OleDb.OleDbDataAdapter(sqlstr, MyConnToAccess)
                     MyCommandToAccess.Fill(ds)
@@ -310,12 +316,25 @@ Public Class ApplicantReport
                     rpt.Run()
                     Return rpt
                 Else
+                    rs.Close()
+                    rs = Nothing
                     MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information, "Skriv ut")
                     Return Nothing
                 End If
             End If
         Catch Myexc As Exception
             MsgBox("Ett fel uppstod när rapporten skulle skrivas ut." & Myexc.Message, MsgBoxStyle.Critical, "Skriv ut")
+            If Not excelapp Is Nothing Then
+                Try
+                    excelapp.DisplayAlerts = False
+                    excelapp.Quit()
+                Catch ex As Exception
+                End Try
+                Try
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(excelapp)
+                Catch ex As Exception
+                End Try
+            End If
             Return Nothing
         End Try
     End Function
@@ -501,8 +520,8 @@ Public Class ApplicantReport
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rs.EOF Then
-                    ' Fill or Run errors are swallowed, and rpt stays set, so the output step
-                    ' below still runs and the result stays "-1:".
+                    ' A Fill or Run error returns "0:" with the message, and the schedule date
+                    ' is not moved.
                     Try
                         Dim MyConnToAccess As New System.Data.OleDb.OleDbConnection(connection.ConnectionString)
                         Dim MyCommandToAccess As New System.Data.OleDb.OleDbDataAdapter(sqlstr, MyConnToAccess)
@@ -517,7 +536,9 @@ Public Class ApplicantReport
                         rpt.DataMember = ds.Tables(0).TableName
                         rpt.Run()
                     Catch ex As Exception
-
+                        rs.Close()
+                        rs = Nothing
+                        Return "0:" & ex.Message.ToString
                     End Try
                 Else
                     rpt = Nothing
@@ -605,7 +626,7 @@ Public Class ApplicantReport
                         versaldat = 9
                     End If
                 Catch ex As Exception
-
+                    Return "0:" & ex.Message.ToString
                 End Try
                 'flytta datum framåt med antal dagar
                 If rs2.Fields("intervall").Value = "Dagligen" Then
@@ -661,6 +682,13 @@ Public Class ApplicantReport
 
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                Try
+                    If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                    rs2.Close()
+                Catch exc As Exception
+                End Try
+                rs2 = Nothing
             End Try
         Else
             rs2.Close()
