@@ -54,7 +54,7 @@ Partial Public Class DalrorioMDI
                     sökväg = SkapaNyDatabas(sökväg)
                     If sökväg = "" Then Exit Sub
                 End If
-                progsetting.databaspath = sökväg.Substring(0, sökväg.Length - 9)
+                progsetting.databaspath = sökväg.Substring(0, sökväg.LastIndexOfAny("\/".ToCharArray()) + 1)
                 connstr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";"
             End If
             conn = New ADODB.Connection

@@ -319,10 +319,8 @@ Partial Public Class LäsDatabas
 
         dbsesökväg = GetSetting("Dalrorio", "Databas", "databassökväg", "")
         If progsetting.SQL = False Then
-            ' Drops the last 9 characters of the stored database path to get its folder, so a
-            ' 20-character path keeps its first 11. An unset or shorter path makes Substring throw
-            ' here, outside any Try.
-            progsetting.databaspath = dbsesökväg.Substring(0, dbsesökväg.Length - 9)
+            ' The folder of the stored database path, with its trailing separator (\ or /).
+            progsetting.databaspath = dbsesökväg.Substring(0, dbsesökväg.LastIndexOfAny("\/".ToCharArray()) + 1)
         Else
             ' In SQL mode the data folder comes from its own setting and is also stored as the
             ' main folder.
