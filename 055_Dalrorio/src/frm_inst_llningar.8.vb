@@ -403,7 +403,7 @@ Partial Public Class frm_inställningar
                                                         If rsTemp.EOF = True Then
 
                                                             DalrorioMDI.connobj.Execute("INSERT INTO Besiktningsutrustning ([Bes-ID], [Utrustning-ID], [Rum-ID], utlåtande, notering, [SistaBesutr-ID]) VALUES (" & _
-                                                                            dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", 0, '" & sText & "', 0)")
+                                                                            dr.Item("Bes-ID") & ", " & rTyp & ", " & rumid & ", " & nUtlåtande & ", '" & sText & "', 0)")
 
                                                         Else
 
