@@ -72,7 +72,7 @@ Public Class bgocrkort
             bgocr_Label224.Visible = False
             period.Visible = False
         End If
-        ' Any exception is swallowed, so the fields keep whatever was filled before the failure.
+        ' Any exception ends filling and is passed on to the caller.
         Try
             If curravi.avirader IsNot Nothing Then
                 For Each currad In curravi.avirader
@@ -178,6 +178,7 @@ Public Class bgocrkort
                 End If
 
                 ' The line reads: amount, " 00   ", check digit, then the bankgiro part.
+                avibelopp = Math.Round(avibelopp, 0, MidpointRounding.AwayFromZero)
                 If avibelopp >= 0 Then
                     'SET om belopp
                     customerno = " 00   " & clcheck.HämtaChecksiffra(avibelopp) & customerno
@@ -212,6 +213,7 @@ Public Class bgocrkort
                 Bankgiro.Text = curravi.hyresobjekt.Fastighet.bankgiro
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
