@@ -75,10 +75,10 @@ Partial Public Class NoticeService
                     Avisering = True
                     it.SubItems.Add("Avisering")
                 ElseIf rs.Fields("Konto2").Value = bokf.HF And Avisering Then
+                    If rs.Fields("betalning").Value = 1 Or rs.Fields("kreditering").Value = 1 Then Backad = False
                     If rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 Then
-                        ' HF on the credit side with no flags marks the notice as backed. From
-                        ' then on, later rows stop at the Backad branch before any payment branch
-                        ' is tried.
+                        ' HF on the credit side with no flags marks the notice as backed. Later
+                        ' rows read Backad until a payment or credit row changes the text.
                         Backad = True
                         Avisering = False
                         it.SubItems.Add("Backad")
@@ -111,6 +111,7 @@ Partial Public Class NoticeService
                         Avisering = False
                     End If
                 ElseIf konto1Text <> bokf.HF And konto1Text <> "" Then
+                    If rs.Fields("betalning").Value = 1 Or rs.Fields("kreditering").Value = 1 Then Backad = False
                     If rs.Fields("betalning").Value = 0 And rs.Fields("kreditering").Value = 0 And rs.Fields("ångrad").Value = 0 And rs.Fields("återbetald").Value = 0 And Avisering Then
                         it.SubItems.Add("Avisering")
                     ElseIf Backad Then
