@@ -103,7 +103,8 @@ Partial Public Class minahyresgäster
                         cmdIns.Parameters.Append(cmdIns.CreateParameter("ID", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, CStr(bank.id)))
                         cmdIns.Execute()
                     Catch ex As Exception
-
+                        MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Lägg till E-fakturabank")
+                        Exit Sub
                     End Try
                     visaBanker()
                     ' The bank list is rebuilt from the table, ordered by Namn. Note the mapping:
@@ -183,6 +184,8 @@ Partial Public Class minahyresgäster
 
 
             skapa2.ShowDialog()
+            skapa2.Timer1.Enabled = False
+            skapa2.Dispose()
             skapa2 = Nothing
 
             visafastäg()
