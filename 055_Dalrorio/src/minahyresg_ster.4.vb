@@ -199,6 +199,7 @@ Partial Public Class minahyresgäster
 
 
             skapa2.ShowDialog()
+            skapa2.Dispose()
             skapa2 = Nothing
 
             ' The cursor is reset after the Fastigheter dialog closes. The Fastighetsägare branch
@@ -334,6 +335,7 @@ Partial Public Class minahyresgäster
             ' Called whether or not the dialog created a tenant.
             visahg(skapa2.SkapadHyresgäst)
 
+            skapa2.Dispose()
             skapa2 = Nothing
 
         ElseIf Me.Text = "Typer" Then
