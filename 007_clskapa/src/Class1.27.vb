@@ -95,9 +95,11 @@ Partial Public Class Class1
                         End If
                     End If
                 Next
+                frm.Dispose()
                 Return True
 
             Else
+                frm.Dispose()
                 Return False
             End If
         Else
