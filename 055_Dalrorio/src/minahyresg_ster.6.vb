@@ -31,12 +31,13 @@ Partial Public Class minahyresgäster
         Dim iK As String
         Dim tna, tna2, tna3 As Integer
         Dim fhw As Integer = 1
+        Dim sr As StreamReader = Nothing
         Try
 
 
             Dim Hittadkpitabell As Boolean = False
             Dim kpier As New kpicoll
-            Dim sr As StreamReader = New StreamReader(fil)
+            sr = New StreamReader(fil)
 
             Do
                 rad1 = sr.ReadLine()
@@ -312,6 +313,7 @@ Partial Public Class minahyresgäster
 
         Catch ex As Exception
             ' Any exception returns False. Records saved before the exception stay saved.
+            If sr IsNot Nothing Then sr.Close()
             Return False
 
         End Try
