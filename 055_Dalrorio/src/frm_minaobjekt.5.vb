@@ -110,7 +110,7 @@ Partial Public Class frm_minaobjekt
                 If rs.Fields("Namn").Value = "Hyresobjekt" Or rs.Fields("Namn").Value = "Hyresobjektsnamn" Then
                     'Hyresobjekt
                     Grid1.Cell(antalrader, kc).Text = ho.Namn
-                    Grid1.Cell(antalrader, 1).Locked = True
+                    Grid1.Cell(antalrader, kc).Locked = True
 
                 ElseIf rs.Fields("Namn").Value = "Nuv. hyresgäst" Then
                     'Hyresgäst

@@ -424,10 +424,7 @@ Partial Public Class frm_minaobjekt
                                         ' show the unit name.
                                         If rs.Fields("Namn").Value = "Hyresobjekt" Or rs.Fields("Namn").Value = "Hyresobjektsnamn" Then
                                             Grid1.Cell(antalrader, tempnr).Text = ho.Namn
-                                            ' Only the lock targets column 1. The text goes to
-                                            ' tempnr, so the two match only when the name is the
-                                            ' first visible setting.
-                                            Grid1.Cell(antalrader, 1).Locked = True
+                                            Grid1.Cell(antalrader, tempnr).Locked = True
                                         ElseIf rs.Fields("Namn").Value = "Nuv. hyresgäst" Then
                                             hyresgästlista = ""
                                             If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
