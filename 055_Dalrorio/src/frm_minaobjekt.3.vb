@@ -174,11 +174,10 @@ Partial Public Class frm_minaobjekt
 
 
                                             For Each hyr In ho.nuvarandeavtal.Hyresgäster
-                                                ' Any tenant with skyddadidentitet = -1 turns column
-                                                ' 2 red, wherever the tenant field sits. This code
-                                                ' never resets the colour.
+                                                ' Any tenant with skyddadidentitet = -1 turns the
+                                                ' tenant cell red. This code never resets the colour.
                                                 If hyr.skyddadidentitet = -1 Then
-                                                    Grid1.Cell(i, 2).ForeColor = Drawing.Color.Red
+                                                    Grid1.Cell(i, n).ForeColor = Drawing.Color.Red
                                                 End If
 
                                                 telnr = hyr.Namn

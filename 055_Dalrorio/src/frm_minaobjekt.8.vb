@@ -212,10 +212,9 @@ Partial Public Class frm_minaobjekt
 										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											For Each hyresgasten In hyresobjekt.nuvarandeavtal.Hyresgäster
 												If hyresgasten.skyddadidentitet = -1 Then
-													' The red marker for protected identity always goes
-													' to column 2, even when the tenant field sits in
-													' another column.
-													Grid1.Cell(antalrader, 2).ForeColor = Color.Red
+													' The red marker for protected identity goes on the
+													' tenant cell.
+													Grid1.Cell(antalrader, radnr).ForeColor = Color.Red
 												End If
 												hgnamn = hyresgasten.Namn
 												hgnamn2 &= hgnamn & ", "
