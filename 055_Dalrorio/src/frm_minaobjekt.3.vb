@@ -352,6 +352,7 @@ Partial Public Class frm_minaobjekt
                                         rs2.Close()
                                         rs2 = Nothing
                                     Catch ex As Exception
+                                        If rs2 IsNot Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
                                         Grid1.Cell(i, n).Text = ""
                                         Grid1.Cell(i, n).Locked = True
                                     End Try

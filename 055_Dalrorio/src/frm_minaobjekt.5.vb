@@ -310,6 +310,7 @@ Partial Public Class frm_minaobjekt
                         rs3.Close()
                         rs3 = Nothing
                     Catch ex As Exception
+                        If rs3 IsNot Nothing AndAlso rs3.State = ADODB.ObjectStateEnum.adStateOpen Then rs3.Close()
                         Grid1.Cell(antalrader, kc).Text = ""
                         Grid1.Cell(antalrader, kc).Locked = True
                     End Try

@@ -134,6 +134,7 @@ Partial Public Class frm_minaobjekt
                                         Grid1.Cell(antalrader, col).Locked = True
 
                                     ElseIf rstfält.Fields("Namn").Value = "Andelstal" Then
+                                        Dim rstAndelstal As ADODB.Recordset = Nothing
                                         Try
                                             sqlstr = "SELECT Värde FROM Andelstal"
                                             ' Only a share value that is valid today is taken. A
@@ -142,7 +143,6 @@ Partial Public Class frm_minaobjekt
 
                                             sqlstr &= ";"
 
-                                            Dim rstAndelstal As ADODB.Recordset
                                             rstAndelstal = New ADODB.Recordset
                                             rstAndelstal.Open(sqlstr, DalrorioMDI.connobj, 2, 3)
 
@@ -156,6 +156,7 @@ Partial Public Class frm_minaobjekt
                                             rstAndelstal.Close()
                                             rstAndelstal = Nothing
                                         Catch ex As Exception
+                                            If rstAndelstal IsNot Nothing AndAlso rstAndelstal.State = ADODB.ObjectStateEnum.adStateOpen Then rstAndelstal.Close()
                                             ' If the lookup fails, the cell is blank and locked,
                                             ' and the rest of the row is still filled.
                                             Grid1.Cell(antalrader, col).Text = ""

@@ -343,6 +343,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Text = hyresobjekt.Storlek
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Andelstal" Then
+										Dim andelstalet2 As ADODB.Recordset = Nothing
 										Try
 
 											sqlstr = "SELECT Värde FROM Andelstal"
@@ -354,7 +355,7 @@ Partial Public Class frm_minaobjekt
 											sqlstr = sqlstr & " WHERE (((Andelstal.[Hyresobjekt-ID])=" & hyresobjekt.HyresobjektID & ") AND ((Andelstal.[Fromdatum])<='" & DateTime.Now.ToShortDateString.ToString & "') AND ((Andelstal.Tomdatum)>='" & DateTime.Now.ToShortDateString.ToString & "' Or (Andelstal.Tomdatum)='____-__-__'))"
 											sqlstr = sqlstr & ";"
 
-											Dim andelstalet2 As New ADODB.Recordset
+											andelstalet2 = New ADODB.Recordset
 											andelstalet2.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
 											If andelstalet2.EOF = False Then
@@ -365,6 +366,7 @@ Partial Public Class frm_minaobjekt
 											andelstalet2.Close()
 											andelstalet2 = Nothing
 										Catch ex As Exception
+											If andelstalet2 IsNot Nothing AndAlso andelstalet2.State = ADODB.ObjectStateEnum.adStateOpen Then andelstalet2.Close()
 											Grid1.Cell(antalrader, radnr).Text = ""
 											Grid1.Cell(antalrader, radnr).Locked = True
 										End Try

@@ -610,6 +610,7 @@ Partial Public Class frm_minaobjekt
                                                 dataset2 = Nothing
 
                                             Catch ex As Exception
+                                                If dataset2 IsNot Nothing AndAlso dataset2.State = ADODB.ObjectStateEnum.adStateOpen Then dataset2.Close()
                                                 Grid1.Cell(antalrader, tempnr).Text = ""
                                                 Grid1.Cell(antalrader, tempnr).Locked = True
 
@@ -1188,6 +1189,7 @@ Partial Public Class frm_minaobjekt
                                                             dataset3 = Nothing
 
                                                         Catch ex As Exception
+                                                            If dataset3 IsNot Nothing AndAlso dataset3.State = ADODB.ObjectStateEnum.adStateOpen Then dataset3.Close()
                                                             Grid1.Cell(antalrader, tempnr).Text = ""
                                                             Grid1.Cell(antalrader, tempnr).Locked = True
 
@@ -1542,6 +1544,7 @@ Partial Public Class frm_minaobjekt
                                                         dataset2 = Nothing
 
                                                     Catch ex As Exception
+                                                        If dataset2 IsNot Nothing AndAlso dataset2.State = ADODB.ObjectStateEnum.adStateOpen Then dataset2.Close()
                                                         Grid1.Cell(antalrader, tempnr).Text = ""
                                                         Grid1.Cell(antalrader, tempnr).Locked = True
 
@@ -1718,6 +1721,7 @@ Partial Public Class frm_minaobjekt
                                                         dataset3 = Nothing
 
                                                     Catch ex As Exception
+                                                        If dataset3 IsNot Nothing AndAlso dataset3.State = ADODB.ObjectStateEnum.adStateOpen Then dataset3.Close()
                                                         Grid1.Cell(antalrader, tempnr).Text = ""
                                                         Grid1.Cell(antalrader, tempnr).Locked = True
 
