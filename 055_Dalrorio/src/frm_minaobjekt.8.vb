@@ -692,7 +692,7 @@ Partial Public Class frm_minaobjekt
 							rs.Close()
 							rs = Nothing
 						Catch ex As Exception
-
+							If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
 						End Try
 
 					End If
