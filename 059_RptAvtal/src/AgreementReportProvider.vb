@@ -123,7 +123,10 @@ Public Class AgreementReportProvider
             ' The ADODB recordset only tests whether any rows exist; the report data is loaded
             ' separately through OleDb.
             rs.Open(sqlstr, Conn, 2, 3)
-            If rs.EOF = False Then
+            Dim harrader As Boolean = Not rs.EOF
+            rs.Close()
+            rs = Nothing
+            If harrader Then
                 Dim dbconn As OleDb.OleDbConnection = New OleDb.OleDbConnection(Conn.ConnectionString)
                 Dim adp As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(sqlstr, dbconn)
                 adp.Fill(ds)
@@ -468,6 +471,10 @@ Public Class AgreementReportProvider
                 Return skickadepost
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                rs2.Close()
+                rs2 = Nothing
             End Try
         Else
             rs2.Close()
