@@ -153,6 +153,7 @@ Public Class DebitListReport
 
                 Return rpt
             Else
+                rs.Close()
                 MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Skriv ut")
                 Return Nothing
             End If
@@ -356,17 +357,17 @@ Public Class DebitListReport
                 rd.From = testfrom
                 rd.Tom = testtom
 
-                ' The saved SQL holds the period bounds as literal text, so every copy of the
-                ' stored bound is replaced with the recomputed one before the query runs.
+                ' The saved SQL holds the period bounds as literal text, so every comparison
+                ' against a stored bound is rewritten with the recomputed one before the query runs.
                 If testfrom <> rs2.Fields.Item("rappfrom").Value Then
-                    Do While sqlstr.IndexOf(CStr(rs2.Fields.Item("rappfrom").Value)) <> -1
-                        sqlstr = sqlstr.Replace(CStr(rs2.Fields.Item("rappfrom").Value), testfrom)
+                    Do While sqlstr.IndexOf(">='" & CStr(rs2.Fields.Item("rappfrom").Value) & "'") <> -1
+                        sqlstr = sqlstr.Replace(">='" & CStr(rs2.Fields.Item("rappfrom").Value) & "'", ">='" & testfrom & "'")
                     Loop
                 End If
 
                 If testtom <> rs2.Fields.Item("rapptom").Value Then
-                    Do While sqlstr.IndexOf(CStr(rs2.Fields.Item("rapptom").Value)) <> -1
-                        sqlstr = sqlstr.Replace(CStr(rs2.Fields.Item("rapptom").Value), testtom)
+                    Do While sqlstr.IndexOf("<='" & CStr(rs2.Fields.Item("rapptom").Value) & "'") <> -1
+                        sqlstr = sqlstr.Replace("<='" & CStr(rs2.Fields.Item("rapptom").Value) & "'", "<='" & testtom & "'")
                     Loop
                 End If
 
@@ -507,6 +508,10 @@ Public Class DebitListReport
                 ' Any exception leaves the schedule date unchanged and reports "0:" with the
                 ' message.
                 Return "0:" & ex.Message.ToString
+            Finally
+                If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                rs2.Close()
+                rs2 = Nothing
             End Try
         Else
             rs2.Close()
