@@ -51,7 +51,7 @@ Partial Public Class Selkontroll
         ' Index 0 is "[Alla]" from the designer item list.
         ComboBox5.SelectedIndex = 0
         ' Left empty here. In this class only PopupClose refills these collections from the
-        ' checked nodes, so a restored owner check runs the owner PopupClose handler below.
+        ' checked nodes, so a restored owner or property check runs its PopupClose handler below.
         fastcoll = New cl_skapa.FastCollection
         ägcoll = New cl_skapa.ÄGCollection
         ComboTree1.Nodes.Clear()
@@ -162,6 +162,7 @@ Partial Public Class Selkontroll
                 If CType(trnode.Tag, cl_skapa.Fastighet).ID = valdfastid Then
                     trnode.Checked = True
                     ComboTree2.SelectedNode = trnode
+                    ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
                     Exit For
                 End If
             Next
