@@ -50,7 +50,7 @@ Public Class SelKontroll
         ComboTree1.Nodes.Clear()
         ComboTree2.Nodes.Clear()
         ' The popup stays open so several boxes can be ticked in one go. fastcoll and ägcoll are
-        ' rebuilt only when the popup closes.
+        ' rebuilt when the popup closes or a saved choice is restored.
         ComboTree1.SelectionClosesPopup = False
         ComboTree2.SelectionClosesPopup = False
 
@@ -126,18 +126,22 @@ Public Class SelKontroll
                 If DirectCast(n.Tag, cl_skapa.Fastägare).ID = haid Then
                     n.Checked = True
                     ComboTree1.SelectedNode = n
+                    ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
                     Exit For
                 End If
             Next
         ElseIf fid > -2 Then
+            RadioButton2.Checked = True
             For Each n In ComboTree2.Nodes
                 If DirectCast(n.Tag, cl_skapa.Fastighet).ID = fid Then
                     n.Checked = True
                     ComboTree2.SelectedNode = n
+                    ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
                     Exit For
                 End If
             Next
         ElseIf hoid > -2 Then
+            RadioButton3.Checked = True
             For Each h As cl_skapa.hyresobjekt In ComboBox3.Items
                 If h.HyresobjektID = hoid Then
                     ComboBox3.SelectedItem = h
