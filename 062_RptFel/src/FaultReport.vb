@@ -476,13 +476,13 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                 ' The saved SQL holds the old period as literal text in both halves of any UNION.
                 ' Every occurrence is replaced so that both halves filter on the new period.
                 If newfrom <> CStr(recset2.Fields("rappfrom").Value) Then
-                    Do While selektstr.IndexOf(CStr(recset2.Fields("rappfrom").Value)) <> -1
-                        selektstr = selektstr.Replace(CStr(recset2.Fields("rappfrom").Value), newfrom)
+                    Do While selektstr.IndexOf(">='" & CStr(recset2.Fields("rappfrom").Value) & "'") <> -1
+                        selektstr = selektstr.Replace(">='" & CStr(recset2.Fields("rappfrom").Value) & "'", ">='" & newfrom & "'")
                     Loop
                 End If
                 If newtom <> CStr(recset2.Fields("rapptom").Value) Then
-                    Do While selektstr.IndexOf(CStr(recset2.Fields("rapptom").Value)) <> -1
-                        selektstr = selektstr.Replace(CStr(recset2.Fields("rapptom").Value), newtom)
+                    Do While selektstr.IndexOf("<='" & CStr(recset2.Fields("rapptom").Value) & "'") <> -1
+                        selektstr = selektstr.Replace("<='" & CStr(recset2.Fields("rapptom").Value) & "'", "<='" & newtom & "'")
                     Loop
 
                 End If
