@@ -429,17 +429,17 @@ Public Class ActionReportData
 
 
                 ' The stored SQL has the original from and to dates written into it as literals.
-                ' Every occurrence is swapped for the recomputed date, and the swap is skipped
-                ' when the date is unchanged.
+                ' Every comparison with them is swapped for the recomputed date, and the swap is
+                ' skipped when the date is unchanged.
                 If Not rapportfrom = CStr(rsordning.Fields("rappfrom").Value) Then
-                    Do While Not sqlstring.IndexOf(rsordning.Fields("rappfrom").Value) = -1
-                        sqlstring = sqlstring.Replace(rsordning.Fields("rappfrom").Value, rapportfrom)
+                    Do While Not sqlstring.IndexOf(">= '" & rsordning.Fields("rappfrom").Value & "'") = -1
+                        sqlstring = sqlstring.Replace(">= '" & rsordning.Fields("rappfrom").Value & "'", ">= '" & rapportfrom & "'")
                     Loop
                 End If
 
                 If Not rapporttom = CStr(rsordning.Fields("rapptom").Value) Then
-                    Do While Not sqlstring.IndexOf(rsordning.Fields("rapptom").Value) = -1
-                        sqlstring = sqlstring.Replace(rsordning.Fields("rapptom").Value, rapporttom)
+                    Do While Not sqlstring.IndexOf("<= '" & rsordning.Fields("rapptom").Value & "'") = -1
+                        sqlstring = sqlstring.Replace("<= '" & rsordning.Fields("rapptom").Value & "'", "<= '" & rapporttom & "'")
                     Loop
                 End If
 
