@@ -250,8 +250,8 @@ Public Class FaultReport
 
                 Catch ex As Exception
                     MsgBox("Ett fel uppstod när rapporten skulle skrivas." & radhopp & radhopp & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fel")
+                    Return Nothing
                 End Try
-                ' The report still runs after a binding error, once the message has been shown.
                 myreport.Run()
                 Return myreport
             Else
