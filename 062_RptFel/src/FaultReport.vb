@@ -165,7 +165,7 @@ Public Class FaultReport
                 strsql &= " ORDER BY ÄGNamn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Felanmälningar.Skapad, Felanmälningar.Utförd, User_Namn, Ext_Namn;"
             ElseIf ho IsNot Nothing Then
                 ' A single rental unit needs no UNION, since property-level faults have no unit.
-                ' An ID of -1 adds no SQL, so strsql stays empty.
+                ' An ID of -1 counts as no selection.
                 If ho.HyresobjektID <> -1 Then
                     strsql = "SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn AS ÄGNamn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Hyresobjekt.[HyresObjekt-ID] AS FelHOID, Felanmälningar.[Fel-ID], Felanmälningar.Skapad, Hyresobjekt.Namn AS HONamn, Felanmälningar.Beskrivning, Felanmälningar.Namn AS Anmäldav, Felanmälningar.Telefon, Felanmälningar.Mobil, Felanmälningar.epost, Felanmälningar.Utförd, Felanmälningar.Löpnr, Användare.Namn AS User_Namn, Externakontakter.Namn AS Ext_Namn"
                     strsql &= " FROM ((((Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID] = Fastigheter.[Fastighetsägare-ID]) INNER JOIN Hyresobjekt ON Fastigheter.[Fastighets-ID] = Hyresobjekt.[Fastighets-ID]) INNER JOIN Felanmälningar ON Hyresobjekt.[HyresObjekt-ID] = Felanmälningar.[Hyresobjekt-ID]) LEFT JOIN Användare ON Felanmälningar.Ansvarig_Användare = Användare.[Användar-ID]) LEFT JOIN Externakontakter ON Felanmälningar.Ansvarig_Extern = Externakontakter.[Kontakt-ID]"
@@ -187,6 +187,9 @@ Public Class FaultReport
 
                     strsql &= " ORDER BY Fastighetsägare.Namn, Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn, Felanmälningar.Skapad, Felanmälningar.Utförd, Användare.Namn, Externakontakter.Namn, Hyresobjekt.Namn;"
 
+                Else
+                    MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information, "Skriv ut")
+                    Return Nothing
                 End If
             Else
                 MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information, "Skriv ut")
