@@ -513,6 +513,7 @@ Partial Public Class avtrep
                     CType(debcolläg(index + 1), debitem).Vat = tempdub
                     CType(debcolläg(index + 1), debitem).outhyrt = tempoutdouble
                     CType(debcolläg(index + 1), debitem).Sum = tempdouble
+                    Byt(CType(debcolläg(index), debitem).Code, CType(debcolläg(index + 1), debitem).Code)
                     sorted = False
                 End If
             Next
