@@ -165,6 +165,7 @@ Public Class UnpaidNoticeReport
             Dim utg As New ADODB.Recordset
             utg.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If utg.EOF = False Then
+                utg.Close()
 
 
                 Dim oleConnection As New OleDbConnection(Conn.ConnectionString)
@@ -183,6 +184,7 @@ Public Class UnpaidNoticeReport
                 rptsum.Run()
                 Return rptsum
             Else
+                utg.Close()
                 MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information, "Skriv ut")
                 Print_Avt = Nothing
                 Exit Function
@@ -479,6 +481,7 @@ Public Class UnpaidNoticeReport
                     Dim vecka As Integer = rs2.Fields.Item("intervall").Value.ToString.Substring(6, rs2.Fields.Item("intervall").Value.ToString.Length - 6)
 
                     Dim datepart As Date = CDate(rs2.Fields.Item("Datum").Value)
+                    If datepart < Now.Date Then datepart = Now.Date
 
                     For I As Integer = 1 To 7
                         If datepart.AddDays(I).DayOfWeek = vecka Then
@@ -520,6 +523,10 @@ Public Class UnpaidNoticeReport
                 ' before rs2.Update is reached, so no new Datum is saved.
                 Return "0:" & ex.Message.ToString
 
+            Finally
+                If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
+                rs2.Close()
+                rs2 = Nothing
             End Try
 
         Else
