@@ -130,6 +130,8 @@ Public Class ResklistaReport
         Catch ex As Exception
             MsgBox("Ett fel uppstod när rapporten skulle skrivas ut.", 16, "Skriv ut")
             Return Nothing
+        Finally
+            If Not myrs Is Nothing AndAlso myrs.State <> ADODB.ObjectStateEnum.adStateClosed Then myrs.Close()
         End Try
 
 
@@ -192,15 +194,16 @@ Public Class ResklistaReport
             ElseIf myselektering.RadioButton3.Checked Then 'hyresgäster
                 ' A tenant already set through the property wins over the combo box selection. A
                 ' selected item that is not a hyresgäst leaves it Nothing.
-                If hyresgäst Is Nothing And Not myselektering.ComboBox3.SelectedItem Is Nothing Then
+                Dim valdhg As hyresgäst = hyresgäst
+                If valdhg Is Nothing And Not myselektering.ComboBox3.SelectedItem Is Nothing Then
                     Try
-                        hyresgäst = CType(myselektering.ComboBox3.SelectedItem, hyresgäst)
+                        valdhg = CType(myselektering.ComboBox3.SelectedItem, hyresgäst)
                     Catch ex As Exception
-                        hyresgäst = Nothing
+                        valdhg = Nothing
                     End Try
                 End If
 
-                Return Print_Resklista(Nothing, Nothing, hyresgäst, myselektering.period, Avtcol, myselektering.CheckBox1.Checked, myselektering.CheckBox2.Checked)
+                Return Print_Resklista(Nothing, Nothing, valdhg, myselektering.period, Avtcol, myselektering.CheckBox1.Checked, myselektering.CheckBox2.Checked)
             Else ''hyresgästkontrakt
                 Return Nothing
             End If
@@ -458,6 +461,10 @@ Public Class ResklistaReport
                 ' Any exception before Update leaves Datum unchanged and returns "0:" with the
                 ' message.
                 Return "0:" & ex.Message.ToString
+            Finally
+                If myrs2.EditMode <> ADODB.EditModeEnum.adEditNone Then myrs2.CancelUpdate()
+                myrs2.Close()
+                myrs2 = Nothing
             End Try
         Else
             ' When no row has this Auto-ID, the function returns Nothing.
