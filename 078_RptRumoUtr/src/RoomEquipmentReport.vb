@@ -146,6 +146,7 @@ Public Class RoomEquipmentReport
             ' OleDb with the same SQL and connection string.
             ds.Open(sqlexp, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If Not ds.EOF Then
+                ds.Close()
                 Dim oleconn As New OleDb.OleDbConnection(Conn.ConnectionString)
                 Dim da As New OleDb.OleDbDataAdapter(sqlexp, oleconn)
                 da.Fill(mydset)
@@ -175,6 +176,7 @@ Public Class RoomEquipmentReport
                 Return rapp
 
             Else
+                ds.Close()
                 If visamess Then MsgBox("Det finns inget att skriva ut för angivna kriterier.", MsgBoxStyle.Information, "Skriv ut")
 
                 Return Nothing
@@ -505,6 +507,10 @@ Public Class RoomEquipmentReport
 
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If Not rs2 Is Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
             End Try
         Else
             rs.Close()
