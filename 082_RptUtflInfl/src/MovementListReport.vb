@@ -20,7 +20,7 @@ Public Class MovementListReport
 
     Public Function Print_Resklista(ByVal ägcoll As cl_skapa.ÄGCollection, ByVal fastcoll As cl_skapa.FastCollection, ByVal visa As Integer, ByVal repdat As Rapporter.Rapportdatum, ByVal visaejuppsagda As Boolean, ByVal avtcol As cl_skapa.AvtalCollection) As GrapeCity.ActiveReports.SectionReport
         ' bestämmer 1=alla, 2=alla endast in- , 3=alla endast utfl
-        Dim Rs As ADODB.Recordset
+        Dim Rs As ADODB.Recordset = Nothing
         Dim Report As New rpt_infutf
         Dim selstring As String = ""
 
@@ -174,6 +174,8 @@ Public Class MovementListReport
 
             Return Nothing
 
+        Finally
+            If Rs IsNot Nothing AndAlso Rs.State <> ObjectStateEnum.adStateClosed Then Rs.Close()
         End Try
 
     End Function
@@ -321,7 +323,7 @@ Public Class MovementListReport
         Dim progstring As String = vbCrLf
         Dim sqlstring As String = ""
 
-        Dim Rs, Rs2 As ADODB.Recordset
+        Dim Rs As ADODB.Recordset = Nothing, Rs2 As ADODB.Recordset
         Dim ds As New DataSet
         Dim visa As Integer = 0 ' bestämmer 1=alla, 2=alla endast in- , 3=alla endast utfl
         Dim ret As String = "-1:"
@@ -509,6 +511,10 @@ Public Class MovementListReport
 
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
+            Finally
+                If Rs IsNot Nothing AndAlso Rs.State <> ObjectStateEnum.adStateClosed Then Rs.Close()
+                If Rs2.EditMode <> EditModeEnum.adEditNone Then Rs2.CancelUpdate()
+                Rs2.Close()
             End Try
         Else
             Rs2.Close()
