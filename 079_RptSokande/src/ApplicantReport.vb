@@ -224,12 +224,12 @@ Public Class ApplicantReport
                 savessendlg.Title = "Spara fil som"
                 savessendlg.FileName = "*.xls"
                 If savessendlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    wsk.SaveAs(savessendlg.FileName)
+                    wsk.SaveAs(savessendlg.FileName, Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8)
                     MsgBox("Filen är sparad." & crlf & savessendlg.FileName, MsgBoxStyle.Information, "Klar")
                 End If
                 ' Excel is quit before the COM objects are released. The release calls may fail
                 ' after Quit, which is why each one sits in its own Try.
-                wbk.Close()
+                wbk.Close(False)
                 MyApp.Quit()
                 Try
                     System.Runtime.InteropServices.Marshal.ReleaseComObject(MyApp)
