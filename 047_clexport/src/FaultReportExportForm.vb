@@ -571,7 +571,7 @@ rw:
 
             ' The file is saved only after every row is written. Nothing reaches the file if the
             ' loop fails earlier.
-            xlSheet.SaveAs(filnamn)
+            xlSheet.SaveAs(filnamn, Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8)
             xlSheet = Nothing
 
             xlWB.Close()
