@@ -895,9 +895,10 @@ Public Class BudgetReport
                 ElseIf CStr(rs2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' The number after "Vecka=" is compared with DayOfWeek, 0 for Sunday
                     ' through 6 for Saturday. Datum moves to the next such weekday 1 to 7 days
-                    ' after the stored date, not after today.
+                    ' after the stored date, or after today if that date is past.
                     Dim mm As Integer = CStr(rs2.Fields("intervall").Value).Substring(6, CStr(rs2.Fields("intervall").Value).Length - 6)
                     Dim dd As Date = rs2.Fields("Datum").Value
+                    If dd < Now.Date Then dd = Now.Date
                     For i As Integer = 1 To 7
                         If dd.AddDays(i).DayOfWeek = mm Then rs2.Fields("Datum").Value = dd.AddDays(i).ToShortDateString
                     Next

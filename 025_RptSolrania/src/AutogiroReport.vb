@@ -383,6 +383,7 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                 ElseIf CStr(rsKopia.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim x As Integer = CStr(rsKopia.Fields("intervall").Value).Substring(6, CStr(rsKopia.Fields("intervall").Value).Length - 6)
                     Dim curdate As Date = CType(rsKopia.Fields("Datum").Value, Date)
+                    If curdate < Now.Date Then curdate = Now.Date
                     For i As Integer = 1 To 7
                         ' x is compared with DayOfWeek, which runs from 0 (Sunday) to 6
                         ' (Saturday). Exactly one of the next 7 days after Datum matches, so Datum

@@ -997,12 +997,13 @@ Public Class ServiceAgreementReport
                 ElseIf CStr(paramrs.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' The number after Vecka= is compared with DayOfWeek, so 0 is Sunday and 6 is
                     ' Saturday. Exactly one t from 1 to 7 matches, giving the next such weekday
-                    ' strictly after the stored Datum, not after today. With Datum on a Monday,
+                    ' strictly after the stored Datum, or after today if Datum is past. With Datum on a Monday,
                     ' Vecka=3 gives the Wednesday two days later and Vecka=1 the Monday seven days
                     ' later. A number outside 0 to 6 matches nothing, and Datum keeps its value.
                     Dim antadagar As Integer = CStr(paramrs.Fields("intervall").Value).Substring(6, CStr(paramrs.Fields("intervall").Value).Length - 6)
 
                     Dim datÄ As Date = paramrs.Fields("Datum").Value
+                    If datÄ < Now.Date Then datÄ = Now.Date
                     For t As Integer = 1 To 7
                         If datÄ.AddDays(t).DayOfWeek = antadagar Then
                             paramrs.Fields("Datum").Value = datÄ.AddDays(t).ToShortDateString

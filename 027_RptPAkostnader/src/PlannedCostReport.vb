@@ -462,6 +462,7 @@ Public Class PlannedCostReport
                 ElseIf CStr(rs.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim vec As Integer = CInt(CStr(rs.Fields("intervall").Value).Substring(6, CStr(rs.Fields("intervall").Value).Length - 6))
                     Dim ny As DateTime = rs.Fields("Datum").Value
+                    If ny < Now.Date Then ny = Now.Date
                     ' Checks the next seven days for the weekday vec (DayOfWeek numbering, Sunday
                     ' is 0). Exactly one of them matches, so the date always moves forward by one
                     ' to seven days.

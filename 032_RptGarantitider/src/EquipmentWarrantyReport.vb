@@ -439,9 +439,10 @@ Public Class EquipmentWarrantyReport
                 ElseIf CStr(myReader2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim vecknr As Int32 = CStr(CStr(myReader2.Fields("intervall").Value).Substring(6, CStr(myReader2.Fields("intervall").Value).Length - 6))
                     Dim mydate As DateTime = CDate(myReader2.Fields("Datum").Value)
+                    If mydate < Now.Date Then mydate = Now.Date
                     ' Vecka=N takes N as a DayOfWeek number, where 0 is Sunday. Exactly one of the
                     ' next seven days has that weekday, so the date moves to the next such day
-                    ' after the stored date, not necessarily after today.
+                    ' after the stored date, or after today if the stored date is past.
                     For i As Integer = 1 To 7
                         If mydate.AddDays(i).DayOfWeek = vecknr Then
                             myReader2.Fields("Datum").Value = mydate.AddDays(i).ToShortDateString

@@ -1297,6 +1297,7 @@ Public Class MomsReportProvider
                     ' 0–6 leaves Datum unchanged.
                     Dim dagen As Integer = CStr(rs2("intervall").Value).Substring(6, CStr(rs2("intervall").Value).Length - 6)
                     Dim nuvarandedatum As Date = CDate(rs2("Datum").Value)
+                    If nuvarandedatum < Now.Date Then nuvarandedatum = Now.Date
 
                     For t = 1 To 7
                         If CInt(nuvarandedatum.AddDays(t).DayOfWeek) = dagen Then

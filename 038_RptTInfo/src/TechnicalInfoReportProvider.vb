@@ -456,6 +456,7 @@ Public Class TechnicalInfoReportProvider
                     'varje fredag eller lördag etc
                     Dim dag As Integer = CStr(autokoll.Fields("intervall").Value).Substring(6, CStr(autokoll.Fields("intervall").Value).Length - 6)
                     Dim tempdatum As Date = autokoll.Fields("Datum").Value
+                    If tempdatum < Now.Date Then tempdatum = Now.Date
                     Dim i As Integer = 1
                     'hitta nästa angivna veckodag efter angivet datum
                     For i = 1 To 7

@@ -422,6 +422,7 @@ Public Class TrapplistaReport
                             Dim vecka As Integer = CStr(autorapp.Fields("intervall").Value).Substring(6, CStr(autorapp.Fields("intervall").Value).Length - 6)
                             Dim datum As Date
                             datum = autorapp.Fields("Datum").Value
+                            If datum < Now.Date Then datum = Now.Date
                             For a As Integer = 1 To 7
                                 If datum.AddDays(a).DayOfWeek = vecka Then
                                     autorapp.Fields("Datum").Value = datum.AddDays(a).ToShortDateString

@@ -408,10 +408,11 @@ nästaData2:
                     End If
                 ElseIf rsx.Fields("intervall").Value.IndexOf("Vecka=") > -1 Then
                     ' N is compared with DayOfWeek, where 0 is Sunday and 6 is Saturday. Datum
-                    ' moves to the next such weekday 1 to 7 days ahead, once, without comparing to
-                    ' today. An N outside 0 to 6 matches nothing, so Datum is saved unchanged.
+                    ' moves to the next such weekday 1 to 7 days ahead, once, counted from today if
+                    ' Datum is past. An N outside 0 to 6 matches nothing, so Datum is saved unchanged.
                     Dim nydag As Integer = CInt(rsx.Fields("intervall").Value.Substring(6, rsx.Fields("intervall").Value.Length - 6))
                     Dim jmf As Date = CDate(rsx.Fields("Datum").Value)
+                    If jmf < Now.Date Then jmf = Now.Date
                     For ax As Integer = 1 To 7
                         If jmf.AddDays(ax).DayOfWeek = nydag Then rsx.Fields("Datum").Value = jmf.AddDays(ax).ToShortDateString
                     Next

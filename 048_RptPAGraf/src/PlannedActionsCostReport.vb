@@ -629,9 +629,10 @@ Public Class PlannedActionsCostReport
                 ElseIf CStr(rs1.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' N is compared with DayOfWeek, where Sunday is 0 and Saturday is 6. Of the
                     ' seven days after Datum exactly one matches, so the next such weekday is
-                    ' chosen once, without checking it against today.
+                    ' chosen once, counted from today if Datum is past.
                     Dim dagar As Integer = CInt(CStr(rs1.Fields("intervall").Value).Substring(6, CStr(rs1.Fields("intervall").Value).Length - 6))
                     Dim måndat As Date = CDate(rs1.Fields("Datum").Value)
+                    If måndat < Now.Date Then måndat = Now.Date
                     For i1 As Integer = 1 To 7
                         If måndat.AddDays(i1).DayOfWeek = dagar Then
                             'addera

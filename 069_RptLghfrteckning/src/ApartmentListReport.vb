@@ -445,9 +445,10 @@ Public Class ApartmentListReport
                     Dim myvecka As Integer = CType(CType(myautoreader.Fields("intervall").Value, String).Substring(6, CType(myautoreader.Fields("intervall").Value, String).Length - 6), Integer)
 
                     Dim tmpdate As Date = CType(myautoreader.Fields("Datum").Value, Date)
+                    If tmpdate < Now.Date Then tmpdate = Now.Date
 
                     ' Seven consecutive days cover each weekday exactly once, so exactly one f
-                    ' matches. Datum moves to the next day after its own value, not after today,
+                    ' matches. Datum moves to the next day after its own value, or after today if later,
                     ' that falls on DayOfWeek myvecka (0 = Sunday to 6 = Saturday).
                     For f As Integer = 1 To 7
                         If tmpdate.AddDays(f).DayOfWeek = myvecka Then

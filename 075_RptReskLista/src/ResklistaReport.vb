@@ -421,10 +421,10 @@ Public Class ResklistaReport
                 ElseIf CStr(myrs2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' "Vecka=N" compares N with DayOfWeek, where Sunday is 0 and Saturday is 6.
                     ' Only one of the next seven days matches, so Datum lands 1 to 7 days after
-                    ' its stored value. Unlike the branches above, it moves only one step, not
-                    ' past today.
+                    ' its stored value, or after today if that value is past.
                     Dim varnumdays As Integer = CStr(myrs2.Fields("intervall").Value).Substring(6, CStr(myrs2.Fields("intervall").Value).Length - 6)
                     Dim startdate As Date = CDate(myrs2.Fields("Datum").Value)
+                    If startdate < Now.Date Then startdate = Now.Date
                     For i As Integer = 1 To 7
                         If startdate.AddDays(i).DayOfWeek = varnumdays Then
                             myrs2.Fields("Datum").Value = startdate.AddDays(i).ToShortDateString

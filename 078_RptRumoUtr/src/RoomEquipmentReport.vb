@@ -463,10 +463,11 @@ Public Class RoomEquipmentReport
                 ElseIf CStr(rs.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' The number is a DayOfWeek value, 0 for Sunday to 6 for Saturday. Exactly
                     ' one of the next seven days matches it. "Vecka=1" from a Wednesday gives
-                    ' the Monday five days later. It counts from the stored Datum, not from
-                    ' today.
+                    ' the Monday five days later. It counts from the stored Datum, or from
+                    ' today if Datum is past.
                     Dim ukedag As Integer = CStr(rs.Fields("intervall").Value).Substring(6, CStr(rs.Fields("intervall").Value).Length - 6)
                     Dim dag_ As Date = rs.Fields("Datum").Value
+                    If dag_ < Now.Date Then dag_ = Now.Date
                     For j As Integer = 1 To 7
                         If dag_.AddDays(j).DayOfWeek = ukedag Then
                             rs.Fields("Datum").Value = dag_.AddDays(j).ToShortDateString

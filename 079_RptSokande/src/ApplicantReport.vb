@@ -646,6 +646,7 @@ Public Class ApplicantReport
                     'Utifrån veckodagar
                     Dim antaldagar As Integer = CInt(CStr(rs2.Fields("intervall").Value).Substring(6, CStr(rs2.Fields("intervall").Value).Length - 6))
                     Dim grunddatum As Date = rs2.Fields("Datum").Value
+                    If grunddatum < Now.Date Then grunddatum = Now.Date
                     For i = 1 To 7 '1 - 7
                         If grunddatum.AddDays(i).DayOfWeek = antaldagar Then rs2.Fields("Datum").Value = grunddatum.AddDays(i).ToShortDateString
                     Next

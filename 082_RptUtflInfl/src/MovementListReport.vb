@@ -477,6 +477,7 @@ Public Class MovementListReport
                 ElseIf CStr(Rs2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim antaldagar As Integer = CInt(CStr(Rs2.Fields("intervall").Value).Substring(6, CStr(Rs2.Fields("intervall").Value).Length - 6))
                     Dim uppdat As Date = CDate(Rs2.Fields("Datum").Value)
+                    If uppdat < Now.Date Then uppdat = Now.Date
 
                     For i As Integer = 1 To 7
                         If CInt(uppdat.AddDays(i).DayOfWeek) = antaldagar Then
