@@ -113,6 +113,7 @@ Public Class SelKontroll
                     Exit For
                 End If
             Next
+            ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
         ElseIf HyresobjektID > -2 Then
             For Each ho As cl_skapa.hyresobjekt In ComboBox3.Items
                 If ho.HyresobjektID = HyresobjektID Then

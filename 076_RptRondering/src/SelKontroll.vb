@@ -37,8 +37,8 @@ Public Class SelKontroll
 
     ''' <summary>
     ''' Rebuilds both trees and the event list from progsettings and the database, then restores the
-    ''' saved choice in selektion. ägcoll and fastcoll are reset to empty here. They are filled only
-    ''' when a popup closes, so a restored check is not in them until then.
+    ''' saved choice in selektion. ägcoll and fastcoll are reset to empty here, and filled from a
+    ''' restored check or when a popup closes.
     ''' </summary>
     Public Sub Populate(ByVal conn As ADODB.Connection, ByVal selektion As String)
         Dim enhet As cl_skapa.Class1 = New cl_skapa.Class1
@@ -146,6 +146,7 @@ Public Class SelKontroll
                     Exit For
                 End If
             Next
+            ComboTree1_PopupClose(ComboTree1, EventArgs.Empty)
         ElseIf theato > -2 Then
             For Each myNode In ComboTree2.Nodes
                 If CType(myNode.Tag, Fastighet).ID = theato Then
@@ -154,6 +155,7 @@ Public Class SelKontroll
                     Exit For
                 End If
             Next
+            ComboTree2_PopupClose(ComboTree2, EventArgs.Empty)
         End If
         Dim plåtg As cl_teknik.rondhändelsetyp
         If thePlanåtg > -2 Then
