@@ -539,10 +539,11 @@ Public Class ActionReportData
                     rsordning.Update()
                 ElseIf CStr(rsordning.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' The number after "Vecka=" is compared with DayOfWeek, so 0 is Sunday and 6
-                    ' is Saturday. Exactly one of the next seven days matches. This branch moves
-                    ' one step from the stored date and does not compare with today.
+                    ' is Saturday. Exactly one of the next seven days matches, counted from the
+                    ' stored date, or from today if that date is past.
                     Dim veckodag As Integer = CStr(rsordning.Fields("intervall").Value).Substring(6, CStr(rsordning.Fields("intervall").Value).Length - 6)
                     Dim datum As Date = rsordning.Fields("Datum").Value
+                    If datum < Now.Date Then datum = Now.Date
                     Dim forskjutning As Integer = 1
                     For forskjutning = 1 To 7
                         If datum.AddDays(forskjutning).DayOfWeek = veckodag Then

@@ -437,10 +437,12 @@ Public Class AgreementReportProvider
                     rs2.Update()
                 ElseIf CStr(rs2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     ' N is compared with DayOfWeek, where 0 is Sunday. Exactly one of the seven
-                    ' days after the stored date has that weekday, so Datum becomes that day. For
-                    ' example, "Vecka=1" gives the first Monday after the stored date.
+                    ' days after the stored date, or after today if that date is past, has that
+                    ' weekday, so Datum becomes that day. For example, "Vecka=1" gives the first
+                    ' Monday after the stored date.
                     Dim veckodag As Integer = CStr(rs2.Fields("intervall").Value).Substring(6, CStr(rs2.Fields("intervall").Value).Length - 6)
                     Dim datum As Date = rs2.Fields("Datum").Value
+                    If datum < Now.Date Then datum = Now.Date
                     Dim räknare As Integer
                     For räknare = 1 To 7
                         If datum.AddDays(räknare).DayOfWeek = veckodag Then

@@ -476,6 +476,7 @@ Public Class DebitListReport
                 ElseIf CStr(rs2.Fields.Item("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim num As Integer = CInt(CStr(rs2.Fields.Item("intervall").Value).Substring(6, CStr(rs2.Fields.Item("intervall").Value).Length - 6))
                     Dim nu As Date = CDate(rs2.Fields.Item("Datum").Value)
+                    If nu < Now.Date Then nu = Now.Date
                     For x As Integer = 1 To 7
                         If CInt(nu.AddDays(x).DayOfWeek) = num Then
                             rs2.Fields.Item("Datum").Value = nu.AddDays(x).ToShortDateString

@@ -597,9 +597,9 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                 ElseIf CStr(recset2.Fields("intervall").Value).IndexOf("Vecka=") > -1 Then
                     Dim veckodag As Integer = CStr(recset2.Fields("intervall").Value).Substring(6, CStr(recset2.Fields("intervall").Value).Length - 6)
                     Dim senastedatum As Date = CDate(recset2.Fields("Datum").Value)
+                    If senastedatum < Now.Date Then senastedatum = Now.Date
                     ' Any seven consecutive days contain each weekday exactly once, so one of the
-                    ' next seven days always matches. This steps from the stored date, not from
-                    ' today, so it moves at most one week per run.
+                    ' next seven days always matches.
                     For i As Integer = 1 To 7
                         If senastedatum.AddDays(i).DayOfWeek = veckodag Then
                             recset2.Fields("Datum").Value = senastedatum.AddDays(i).ToShortDateString

@@ -433,6 +433,7 @@ Public Class HoListReportProvider
                     ' weekday moves it one week ahead.
                     Dim veckodag As Integer = CStr(sqlrec.Fields("intervall").Value).Substring(6, CStr(sqlrec.Fields("intervall").Value).Length - 6)
                     Dim nextdat As Date = sqlrec.Fields("Datum").Value
+                    If nextdat < Now.Date Then nextdat = Now.Date
                     For i As Integer = 1 To 7
                         If CInt(nextdat.AddDays(i).DayOfWeek) = veckodag Then
                             sqlrec.Fields("Datum").Value = nextdat.AddDays(i).ToShortDateString
