@@ -229,7 +229,7 @@ Partial Public Class minahyresgäster
         Tom()
         Dim rs As Recordset = Läs("SELECT * FROM Stadsdelar ORDER BY Namn")
         While Not rs.EOF
-            Dim s As New stadsdel(CLng(rs.Fields(0).Value), rs.Fields("Namn").Value & "")
+            Dim s As New stadsdel(CLng(rs.Fields("Stadsdel-ID").Value), rs.Fields("Namn").Value & "")
             s.adress = rs.Fields("Adress").Value & ""
             s.postnr = rs.Fields("Postnr").Value & ""
             s.ort = rs.Fields("Stad").Value & ""
