@@ -316,8 +316,8 @@ Partial Public Class frmUppsägning
                 ' invoiced end and cannot be set earlier. Otherwise the invoiced end is only the
                 ' lower limit.
                 If rs.Fields("Tom").Value >= utgsttidigast.ToShortDateString.ToString Then
-                    DateTimePicker2.Value = CDate(rs.Fields("Tom").Value)
                     DateTimePicker2.MinDate = CDate(rs.Fields("Tom").Value)
+                    DateTimePicker2.Value = CDate(rs.Fields("Tom").Value)
                     Label15.Visible = True
                 ElseIf rs.Fields("Tom").Value <= utgsttidigast.ToShortDateString.ToString Then
                     DateTimePicker2.MinDate = CDate(rs.Fields("Tom").Value)
