@@ -735,7 +735,7 @@ Partial Public Class frm_inställningar
                         gensqladmlvi = gensqladm.ListView1.Items.Add(gensqlreader("Namn"))
                         gensqladmlvi.Tag = gensqlreader("HGID")
                         gensqladmlvi.SubItems.Add("xxxxxx-xxxx")
-                        gensqladmlvi.SubItems.Add(gensqlreader("epost"))
+                        gensqladmlvi.SubItems.Add(gensqlreader("epost").ToString())
 
                         If gensqlreader("Admin") = -1 Then
                             gensqladmlvi.Checked = True
