@@ -301,6 +301,7 @@ Partial Public Class frmPåminnelse
                         strsql &= " WHERE (((Avtal.[Avtals-ID])=" & påmin.påmav.avtal.ID & ") AND ((Avier.Backad)=0)) ORDER BY Avier.Tom DESC;"
                         Dim myrs As ADODB.Recordset
                         myrs = New ADODB.Recordset
+                        senesttomdatum = Now.ToShortDateString
                         myrs.Open(strsql, myconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                         If Not myrs.EOF Then
                             senesttomdatum = myrs.Fields("Tom").Value
