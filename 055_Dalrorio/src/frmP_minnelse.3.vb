@@ -449,6 +449,9 @@ Partial Public Class frmPåminnelse
                     DalrorioMDI.Database_avtalcoll.GetObjektFromID(krav.kravavi.avtal.ID).harpåm = True
                 End If
             Catch ex As Exception
+                If rs.EditMode = ADODB.EditModeEnum.adEditAdd Then
+                    rs.CancelUpdate()
+                End If
                 MsgBox("Kravet avseende hyresavi " & krav.kravavi.nr & " kunde inte sparas i databasen p.g.a ett skrivfel." & felmedd & felmedd & "Felbeskrivning:" & felmedd & felmedd & ex.Message, MsgBoxStyle.Critical, "Fel")
             End Try
         Next
