@@ -132,4 +132,26 @@ Public Class AutogiroAvtalTests
         Assert.Equal("ag", CStr(Värde("SELECT bgpg FROM Avtal")))
         Assert.Equal(eva, CLng(Värde("SELECT SOLRANIA FROM Avtal")))
     End Sub
+
+    ' A contract stored without co-resident rows (its tenant only in Avtal) is saved from Mina objekt > Avtalsinformation.
+    <Fact>
+    Public Sub Avtalsinformation_sparas_för_avtal_utan_medboende()
+        DalrorioMDI.connobj.Execute("DELETE FROM Medboende")
+        Assert.True(CBool(StartHelper.Anropa(mdi, "LäsInDatabas")))
+        Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, "Avtal")
+        Application.DoEvents()
+        Using svar As New StartDialogsvar(Function(f As Form)
+                                              If Not TypeOf f Is frmKontInfo OrElse Not f.Visible Then Return False
+                                              M(Of TextBox)(f, "TextBox1").Text = "2"
+                                              M(Of Button)(f, "Button1").PerformClick()
+                                              Return True
+                                          End Function)
+            Klick(mo, "Button8")
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal("2", CStr(Värde("SELECT Avtalsnr FROM Avtal")))
+        Assert.Equal(eva, CLng(Värde("SELECT [Hyresgäst-ID] FROM Avtal")))
+    End Sub
 End Class

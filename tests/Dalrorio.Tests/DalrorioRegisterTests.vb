@@ -552,4 +552,59 @@ Public Class DalrorioRegisterTests
         Assert.Null(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
         Assert.Equal(0, DalrorioMDI.Database_avtalcoll.Count)
     End Sub
+
+    ''' <summary>Register > Motpart, Ta bort answered No: the counterparty stays and no message says it was removed.</summary>
+    <Fact>
+    Public Sub Registret_motpart_nej_till_ta_bort_säger_inte_att_den_är_borttagen()
+        Dim visade As String() = Nothing
+        IRegister("Motpart", Sub(f)
+                                 Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                 Using svar As New StartDialogsvar(Dialog(Of Form)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Bostadsrättsföreningen", "Button1"))
+                                     Klick(f, "Button2")
+                                 End Using
+                                 lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Bostadsrättsföreningen").Selected = True
+                                 Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "No"))
+                                     Klick(f, "Button4")
+                                     visade = svar.Visade.ToArray
+                                 End Using
+                             End Sub)
+        Assert.Equal(New String() {"MessageBoxForm:Ta bort"}, visade)
+        Assert.NotNull(Värde("SELECT Namn FROM Motpart WHERE Namn = 'Bostadsrättsföreningen'"))
+    End Sub
+
+    ''' <summary>Register > Område: two areas removed one after the other leave an applicant's area list with the one left and no empty entries.</summary>
+    <Fact>
+    Public Sub Registret_område_tar_bort_två_områden_ur_sökandes_områdeslista()
+        Dim ids As New List(Of Long)
+        For Each namn As String In {"Norra", "Södra", "Västra"}
+            ids.Add(NyRad("Område", "Område-ID", "Namn", namn))
+        Next
+        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Område", "Personnummer", "19900101-0000")
+        NyRad("Sökande", "Sökande-ID", "Hyresgäst-ID", hg, "Inlagd", "2021-01-01", "Tom", "____-__-__", "Kategori-ID", 1, "Typer", "3", "Område", String.Join(",", ids))
+        DalrorioMDI.LäsOmråde()
+        IRegister("Område", Sub(f)
+                                Dim träd As TreeView = K(Of TreeView)(f, "TreeView1")
+                                For Each namn As String In {"Norra", "Södra"}
+                                    Dim nod As TreeNode = träd.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = namn)
+                                    Dim mitt As New Drawing.Point(nod.Bounds.X + nod.Bounds.Width \ 2, nod.Bounds.Y + nod.Bounds.Height \ 2)
+                                    f.GetType.GetMethod("TreeView1_MouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {träd, New MouseEventArgs(MouseButtons.Left, 1, mitt.X, mitt.Y, 0)})
+                                    Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Klart", "OK"))
+                                        Klick(f, "Button4")
+                                        Assert.Equal(0, svar.Kvar)
+                                    End Using
+                                Next
+                            End Sub)
+        Assert.Equal(ids(2) & ",", CStr(Värde("SELECT Område FROM Sökande WHERE [Hyresgäst-ID] = " & hg)))
+    End Sub
+
+    ''' <summary>Register > Stadsdelsförvaltningar lists a stored district under its own ID.</summary>
+    <Fact>
+    Public Sub Registret_stadsdelar_listar_en_sparad_stadsdel()
+        Dim id As Long = NyRad("Stadsdelar", "Stadsdel-ID", "Namn", "Centrum", "Adress", "Storgatan 1")
+        IRegister("Stadsdelsförvaltningar", Sub(f)
+                                                Dim rad As ListViewItem = K(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Single()
+                                                Assert.Equal("Centrum", rad.Text)
+                                                Assert.Equal(id, CType(rad.Tag, cl_skapa.stadsdel).id)
+                                            End Sub)
+    End Sub
 End Class

@@ -482,6 +482,47 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' The same update for a tenant who left the work phone and mobile empty on the portal (NULL
+    ' there): the tenant is listed and the given details are copied.
+    <Fact>
+    Public Sub Komihåg_uppdaterar_boende_utan_telefon_från_boendeportalen()
+        Dim sqlport As Integer = LedigPort()
+        Dim sql As Process = SqlServerStandIn(sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_DATAHOST", "127.0.0.1," & sqlport)
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            Dim anna As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Anna Ek", "epost", "anna@gammal.se", "Mobil", "")
+            StartHelper.NyRad("Settings", "", "boendeportal_användarnamn", "501", "boendeportal_lösenord", "hemligt")
+            DalrorioMDI.connobj.Close()
+            Utför("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=Boendeportal", "CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(20), Lösenord nvarchar(20))",
+                                                                                              "CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, FörvID int)",
+                                                                                              "CREATE TABLE Boendeportal_Hyresgäster (HGID int, [Kund-ID] int, [Hyresgäst-ID] int, Namn nvarchar(50), Personnummer nvarchar(13), Attention nvarchar(50), Telefon_hem nvarchar(20), Telefon_arbete nvarchar(20), Mobil nvarchar(20), epost nvarchar(50), Telefax nvarchar(20), UppdateradAvHG int, UppdateradAvHGNär nvarchar(20))",
+                                                                                              "INSERT INTO Boendeportal_Förvaltare VALUES (3, '501', 'hemligt')",
+                                                                                              "INSERT INTO Boendeportal_Kunder VALUES (10, 3)",
+                                                                                              "INSERT INTO Boendeportal_Hyresgäster VALUES (900, 10, " & anna & ", 'Anna Ek', '', '', '08-111', NULL, NULL, 'anna@ny.se', '', -1, '2026-11-30')")
+            Starta(Sub(p) p.boendeportal = True)
+            Dim f As frmGlömej
+            Using svar As New StartDialogsvar()
+                CType(StartHelper.Medlem(mdi, "But_Komihåg"), ToolStripButton).PerformClick()
+                f = Application.OpenForms.OfType(Of frmGlömej)().First()
+            End Using
+            Dim träd As TreeView = CType(StartHelper.Medlem(f, "TreeView1"), TreeView)
+            träd.SelectedNode = träd.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Uppdaterade uppgifter från boende" AndAlso n.ImageIndex = 0)
+            Dim listade As New List(Of String)
+            Using svar As New StartDialogsvar(
+                    Dialog(Of frmVäljBoendeportaladmin)(Sub(w) listade.AddRange(CType(StartHelper.Medlem(w, "ListView1"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)), "Stäng"),
+                    StartDialogsvar.Meddelande("Klart", "OK"))
+                f.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {träd, EventArgs.Empty})
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Assert.Equal({"Anna Ek"}, listade)
+            Assert.Equal("anna@ny.se 08-111 ", Värden("SELECT epost, Telefon_hem, Mobil FROM Hyresgäster"))
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_DATAHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
     ' Mobil information > Hämta från mobilen: the action made on a phone for this customer on the
     ' mobile data server (DALRORIO_MOBILHOST, the SQL Server stand-in) is listed, Nästa saves it
     ' in Åtgärder on its object and clears its flags on the server, linking the saved action.

@@ -212,6 +212,31 @@ Public Class HyresforandringTests
         Utför(f, StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
         Assert.Equal(121200.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid(1) & " AND Fromdatum = '2026-07-01'")))
     End Sub
+    ' Tillägg/avdrag: a supplement to 2026-12-31 on both contracts, the first noticed through February: each keeps that end date.
+    <Fact>
+    Public Sub Tillägg_med_slutdatum_behåller_det_på_varje_avtal()
+        Starta(Sub(i) If i = 0 Then Rad("Tilläggskoder", "Kod-ID", "Namn", "Parkering", "Konto", "3015"))
+        TvåAvier()
+        Dim f As frmÄndrahyra = Hyresförändring("Button5")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Lista(f, "ListView8").Items.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Checked = True)
+        Knapp(f, "Button_Nästa").PerformClick()
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddTillägg)(Sub(d)
+                                                                          K(Of ComboBox)(d, "Kod").SelectedIndex = 0
+                                                                          K(Of Control)(d, "Belopp").Text = "1200"
+                                                                          K(Of CheckBox)(d, "CheckBox1").Checked = False
+                                                                          K(Of DateTimePicker)(d, "Tom").Value = CDate("2026-12-31")
+                                                                      End Sub, "Button1"))
+            Knapp(f, "AddAvtTill").PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Equal({"2026-03-01", "2026-01-01"}, Lista(f, "ListView10").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(5).Text).ToArray())
+        Utför(f, StartDialogsvar.Meddelande("Skapa tillägg/avdrag", "Yes"), StartDialogsvar.Meddelande("Skapa tillägg/avdrag", "OK"))
+        For Each id As Long In avtid
+            Assert.Equal("2026-12-31", CStr(Värde("SELECT Tomdatum FROM Tillägg WHERE [Avtals-ID] = " & id)))
+        Next
+    End Sub
     ''' <summary>frmÖverlåtelse as its caller opens it, on the given step (the guide's step when the guide is on).</summary>
     Private Shared Function Överlåtelse(ByVal f As frmÖverlåtelse, ByVal steg As String, ByVal guidesteg As String) As frmÖverlåtelse
         Dim start As Panel = CType(StartHelper.Medlem(f, If(DalrorioMDI.progsetting.visaguide, guidesteg, steg)), Panel)
@@ -294,6 +319,97 @@ Public Class HyresforandringTests
         Assert.Equal(1, CInt(Värde("SELECT PåAvi FROM Medboende WHERE [Hyresgäst-ID] = " & köpare & " AND [Avtals-ID] = " & nytt)))
         Dim ns As New Avisering.Class1 With {.conn = DalrorioMDI.connobj, .progsetting = DalrorioMDI.progsetting}
         Assert.Equal("Karl Köpare", ns.GetAviadress(DalrorioMDI.Database_avtalcoll.GetObjektFromID(nytt)))
+    End Sub
+
+    ' The fund postings of all associations listed before their journals: each association's rows end with its own subtotal.
+    <Fact>
+    Public Sub Fondunderlag_summeras_per_förening()
+        Starta(Sub(i)
+                   If i > 0 Then Exit Sub
+                   DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET Bolag = '1' WHERE [Fastighetsägare-ID] = " & äg)
+                   Dim äg2 As Long = Rad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Två", "Orgnummer", "769000-0002", "Bankgiro", "5050-1063", "Adress", "Box 2", "Postnr", "111 11", "Ort", "Staden", "Brf", -1, "Bolag", "2")
+                   Dim fa2 As Long = Rad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg2, "Fastighetsnummer", "2", "Fastighetsnamn", "Kvarnen 2", "Bankgiro", "5050-1063", "Kst", "20")
+                   Dim adr2 As Long = Rad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa2, "Gata", "Storgatan 2", "Postnr", "111 22", "Ort", "Staden")
+                   Dim ho2 As Long = Rad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa2, "Adress-ID", adr2, "Namn", "Lgh 2001", "Kategori-ID", 6, "HyresobjektTyp-ID", 3,
+                                         "Storlek", 60, "Hyra", 60000, "From", "2025-01-01", "Tom", "____-__-__")
+                   Rad("Yttrefond", "YF-ID", "Fastighetsägare-ID", äg, "Datum", "2026-03-01", "Belopp", 10000, "Beskrivning", "Fasad", "debet", "2091", "kredit", "2092", "Journal", 0)
+                   Rad("Yttrefond", "YF-ID", "Fastighetsägare-ID", äg2, "Datum", "2026-04-01", "Belopp", 4000, "Beskrivning", "Tak", "debet", "2091", "kredit", "2092", "Journal", 0)
+                   Rad("Inrefond", "IF-ID", "Fastighetsägare-ID", äg, "Avtals-ID", avtid(0), "Hyresobjekt-ID", hoid(0), "Datum", "2026-03-01", "Belopp", 2000, "Beskrivning", "Kök", "debet", "2093", "kredit", "2094", "Journal", 0)
+                   Rad("Inrefond", "IF-ID", "Fastighetsägare-ID", äg2, "Hyresobjekt-ID", ho2, "Datum", "2026-04-01", "Belopp", 500, "Beskrivning", "Bad", "debet", "2093", "kredit", "2094", "Journal", 0)
+               End Sub, brf:=True)
+        For Each fond As String In {"ytfj", "infj"}
+            Dim f As frmÖverlåtelse = Överlåtelse(New frmÖverlåtelse, "Panel_" & fond, "Panel_" & fond & "1")
+            CType(StartHelper.Medlem(f, If(fond = "ytfj", "ComboBox2", "ComboBox1")), ComboBox).SelectedIndex = 0
+            Knapp(f, "Button_Nästa").PerformClick()
+            Dim rader As ListViewItem() = Lista(f, If(fond = "ytfj", "ListView6", "ListView4")).Items.Cast(Of ListViewItem).ToArray()
+            Dim summor As String() = If(fond = "ytfj", {"10 000", "4 000"}, {"2 000", "500"})
+            Assert.Equal({"1", "", "2", ""}, rader.Select(Function(r) r.Text).ToArray())
+            Assert.Equal({summor(0), summor(0), summor(1), summor(1)}, rader.Select(Function(r) Text(r, 3)).ToArray())
+            f.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>The transfer of the first cooperative flat on its step of sellers (as the transfer test above opens it).</summary>
+    Private Function Säljare() As frmÖverlåtelse
+        Dim avtal As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid(0))
+        Dim f As New frmÖverlåtelse With {.AktivtObjekt = avtal.Hyresobjekt, .AktivtAvtal = avtal, .conn = DalrorioMDI.connobj}
+        Överlåtelse(f, "Panel_brf", "Panel_brf1")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Return f
+    End Function
+
+    ' A seller's share typed in the transfer: with a letter in it (5O) Button2 stays off; 50 turns it on and is taken.
+    <Fact>
+    Public Sub Överlåtelse_säljandel_tas_bara_som_tal()
+        Starta(brf:=True)
+        Dim f As frmÖverlåtelse = Säljare()
+        Lista(f, "ListView8").Items(0).Selected = True
+        Dim andel As TextBox = CType(StartHelper.Medlem(f, "TextBox3"), TextBox)
+        andel.Text = "5O"
+        Assert.False(Knapp(f, "Button2").Enabled)
+        andel.Text = "50"
+        Assert.True(Knapp(f, "Button2").Enabled)
+        Knapp(f, "Button2").PerformClick()
+        Assert.Equal("50", Text(Lista(f, "ListView8").Items(0), 2))
+    End Sub
+
+    ' One owner of a flat held 50/50 sells her half, 25 to the other owner and 25 to a new buyer: each holds what they bought.
+    <Fact>
+    Public Sub Överlåtelse_till_två_köpare_ger_var_och_en_sin_andel()
+        Dim delägare, köpare As Long
+        Starta(Sub(i)
+                   If i > 0 Then Exit Sub
+                   DalrorioMDI.connobj.Execute("UPDATE BRFÄgare SET Andel = 50 WHERE [Hyresobjekt-ID] = " & hoid(0))
+                   delägare = Rad("Hyresgäster", "Hyresgäst-ID", "Namn", "Anna Delägare", "Personnummer", "19750101-0000")
+                   Rad("BRFÄgare", "", "Hyresobjekt-ID", hoid(0), "Hyresgäst-ID", delägare, "Andel", 50, "From", "2026-01-01", "Tom", "____-__-__")
+                   köpare = Rad("Hyresgäster", "Hyresgäst-ID", "Namn", "Karl Köpare", "Personnummer", "19800101-0000")
+               End Sub, brf:=True)
+        Dim f As frmÖverlåtelse = Säljare()
+        Lista(f, "ListView8").Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Eva Hyresgäst").Selected = True
+        CType(StartHelper.Medlem(f, "TextBox3"), TextBox).Text = "50"
+        Knapp(f, "Button2").PerformClick()
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "DateTimePicker1"), DateTimePicker).Value = CDate("2026-07-01")
+        CType(StartHelper.Medlem(f, "TextBox1"), TextBox).Text = "750000"
+        Knapp(f, "Button_Nästa").PerformClick()
+        For Each namn As String In {"Anna Delägare", "Karl Köpare"}
+            Using svar As New StartDialogsvar(Function(d As Form)
+                                                  If Not TypeOf d Is cl_skapa.Sök Then Return False
+                                                  Lista(d, "ListView1").Items.Cast(Of ListViewItem).Single(Function(i) i.Text = namn).Selected = True
+                                                  Return StartDialogsvar.Klicka(d, "OK")
+                                              End Function,
+                                              Function(d As Form)
+                                                  If Not TypeOf d Is cl_brf.frmAngeköpare Then Return False
+                                                  CType(StartHelper.Medlem(d, "NumericUpDown1"), NumericUpDown).Value = 25
+                                                  Return StartDialogsvar.Klicka(d, "OK")
+                                              End Function)
+                Knapp(f, "Button5").PerformClick()
+                Assert.Equal(0, svar.Kvar)
+            End Using
+        Next
+        Utför(f, StartDialogsvar.Meddelande("Klart", "OK"))
+        Assert.Equal(75.0, CDbl(Värde("SELECT Andel FROM BRFÄgare WHERE [Hyresgäst-ID] = " & delägare & " AND Tom = '____-__-__'")))
+        Assert.Equal(25.0, CDbl(Värde("SELECT Andel FROM BRFÄgare WHERE [Hyresgäst-ID] = " & köpare & " AND Tom = '____-__-__'")))
     End Sub
     ''' <summary>Skapa's object step as the rebuild opens it: a new object of the given name and size saved.</summary>
     Private Shared Function NyttObjekt(ByVal namn As String, ByVal storlek As String) As Func(Of Form, Boolean)

@@ -790,4 +790,50 @@ Public Class InbetalningarUppsagningTests
         DalrorioMDI.connobj.Execute("UPDATE Settings SET Avilåst = '" & jag & ",'")
         Assert.Equal(0, Deposition(StartDialogsvar.Meddelande("Konto saknas", "OK")).Kvar)
     End Sub
+    ' Förändring av lokalytor, Dela upp: back from the split step to pick another object whose
+    ' earliest replacement date lies before the one shown first (a terminated coming contract, then
+    ' a terminated current one); the step shows that object's earliest date.
+    <Fact>
+    Public Sub Uppdelning_tillbaka_till_objekt_med_tidigare_ersättningsdatum()
+        Dim dag As Func(Of Integer, String) = Function(n) Date.Today.AddDays(n).ToString("yyyy-MM-dd")
+        Starta(mer:=Sub()
+                        Dim fa As Long = CLng(Värde("SELECT [Fastighets-ID] FROM Fastigheter"))
+                        Dim hg As Long = CLng(Värde("SELECT [Hyresgäst-ID] FROM Hyresgäster"))
+                        Dim adr As Long = CLng(Värde("SELECT [Adress-ID] FROM FastighetsAdresser"))
+                        For Each o In {New String() {"Lok A", "2025-01-01", dag(200)}, New String() {"Lok B", dag(30), dag(100)}, New String() {"Lok C", "2025-01-01", dag(60)}}
+                            Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", o(0), "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Storlek", 40, "From", "2020-01-01", "Tom", "____-__-__")
+                            Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", o(0), "Fromdatum", o(1), "Tomdatum", o(2), "Avisätt", "Månadsvis", "Aviserafrom", o(1), "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Uppsagt", -1, "UppsagtDatum", "2025-06-30")
+                            NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 12000, "Fromdatum", o(1), "Tomdatum", o(2), "Textpåavi", "Hyra", "Momssats", 0, "Moms", 0)
+                        Next
+                    End Sub)
+        Dim visat As New List(Of String)
+        MdiTest.IDialog(Of frmUppsägning)(Sub() CType(StartHelper.Medlem(mdi, "Uppdelningytor"), MenuItem).PerformClick(),
+            Sub(u)
+                Knapp(u, "Button3").PerformClick()
+                Knapp(u, "Button_Nästa").PerformClick()
+                CType(StartHelper.Medlem(u, "ComboBox1"), ComboBox).SelectedIndex = 0
+                Dim lista As ListView = CType(StartHelper.Medlem(u, "ListView1"), ListView)
+                For Each namn As String In {"Lok A", "Lok B", "Lok C"}
+                    For Each rad As ListViewItem In lista.Items
+                        rad.Selected = (rad.Text = namn)
+                    Next
+                    Knapp(u, "Button_Nästa").PerformClick()
+                    Assert.Same(StartHelper.Medlem(u, "Panel_Lok2"), u.CurrentPanel)
+                    visat.Add(CType(StartHelper.Medlem(u, "DateTimePicker3"), DateTimePicker).Value.ToString("yyyy-MM-dd"))
+                    Knapp(u, "Button_Tillbaka").PerformClick()
+                Next
+            End Sub)
+        Assert.Equal({dag(201), dag(101), dag(61)}, visat)
+    End Sub
+    ' For the company whose access goes per property, with nobody logged in (one user, no log-in):
+    ' Förändring av lokalytor opens with every property to choose from.
+    <Fact>
+    Public Sub Lokalytor_per_fastighet_utan_inloggad_visar_fastigheterna()
+        Starta()
+        DalrorioMDI.progsetting.company = "Exempelbostäder AB"
+        Dim fastigheter As New List(Of String)
+        MdiTest.IDialog(Of frmUppsägning)(Sub() CType(StartHelper.Medlem(mdi, "Uppdelningytor"), MenuItem).PerformClick(),
+            Sub(u) fastigheter.AddRange(CType(StartHelper.Medlem(u, "ComboBox1"), ComboBox).Items.Cast(Of Object).Select(Function(i) i.ToString)))
+        Assert.Equal(1, fastigheter.Count)
+    End Sub
 End Class

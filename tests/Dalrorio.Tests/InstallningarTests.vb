@@ -58,8 +58,9 @@ Public Class InstallningarTests
     End Sub
 
     ''' <summary>The program started (behind the licence check) on the test database, admin logged in.</summary>
-    Private Sub Starta()
+    Private Sub Starta(Optional ByVal företag As String = Nothing)
         Licens()
+        If företag IsNot Nothing Then DalrorioMDI.progsetting.company = företag
         If sökväg Is Nothing Then
             sökväg = StartHelper.NyDatabas(mapp)
             DalrorioMDI.connobj = New ADODB.Connection
@@ -277,6 +278,35 @@ Public Class InstallningarTests
         Assert.Equal(-1, CInt(rs.Fields("Åtkomst").Value))
         rs.Close()
     End Sub
+    ' For the company whose rights go per property (ObriMex), ticking the second owner in
+    ' frmUserRights ticks its properties, and Spara gives the user those properties.
+    <Fact>
+    Public Sub Rättigheter_per_fastighet_följer_ägarens_bock()
+        Starta("ObriMex")
+        Dim äg As Long = StartHelper.NyRad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Västra AB", "Orgnummer", "556000-0002")
+        Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", "7", "Fastighetsnamn", "Eken 7")
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              Sida(f, "Användare")
+                                              CType(M(f, "Button9"), Button).PerformClick()
+                                              Välj(f, "olle")
+                                              CType(M(f, "Button20"), Button).PerformClick()
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Användardialog("Olle", "olle"),
+                Steg("frmUserRights", Sub(f)
+                                          Dim träd As DevComponents.AdvTree.AdvTree = CType(M(f, "AdvTree1"), DevComponents.AdvTree.AdvTree)
+                                          träd.Nodes.Cast(Of DevComponents.AdvTree.Node)().Single(Function(n) n.Text = "Västra AB").Checked = True
+                                          CType(M(f, "Button2"), Button).PerformClick()
+                                          CType(M(f, "Button1"), Button).PerformClick()
+                                      End Sub),
+                StartDialogsvar.Meddelande("Klart", "OK"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Assert.Equal(-1, CInt(Värde("SELECT AnvÅtkomstFastighet.Åtkomst FROM AnvÅtkomstFastighet INNER JOIN Användare ON AnvÅtkomstFastighet.[Användar-ID] = Användare.[Användar-ID] WHERE Användare.[User] = 'olle' AND AnvÅtkomstFastighet.[Fastighets-ID] = " & fa)))
+    End Sub
     <Fact>
     Public Sub OCR_marginaler_sparas_och_läses_vid_nästa_start()
         Starta()
@@ -411,6 +441,63 @@ Public Class InstallningarTests
         Assert.Equal(Date.Now.ToShortDateString, CStr(Värde("SELECT Makuleringskickat FROM Autogiro WHERE [Hyresgäst-ID] = " & hg)))
         Assert.Equal(Date.Now.ToShortDateString, CStr(Värde("SELECT Medgivandeskickat FROM Autogiro WHERE [Hyresgäst-ID] = " & hg2)))
         Assert.Null(Värde("SELECT Aktion FROM Medgivande"))
+    End Sub
+
+    ' One owner, two properties with bankgiros of their own, pending rows in the order Kvarnen 1, Kvarnen 2, Kvarnen 1, and
+    ' a cancellation for a tenant with no autogiro data left: one header per bankgiro with that bankgiro's records under
+    ' it, and no record for the tenant without data; every line 80 characters.
+    <Fact>
+    Public Sub Autogiro_medgivandefilen_har_en_huvudpost_per_bankgiro_och_inga_tomma_poster()
+        Starta()
+        Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
+        Dim bg As String() = {"5050-1055", "5050-2055", "5050-1055", "5050-1055"}
+        Dim fa As New Dictionary(Of String, Long)
+        For i As Integer = 0 To 3
+            If Not fa.ContainsKey(bg(i)) Then fa(bg(i)) = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", äg, "Fastighetsnummer", CStr(fa.Count + 1), "Fastighetsnamn", "Kvarnen " & (fa.Count + 1), "Bankgiro", bg(i), "Kst", "10")
+            Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa(bg(i)), "Gata", "Storgatan " & (i + 1), "Postnr", "111 22", "Ort", "Staden")
+            Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa(bg(i)), "Adress-ID", adr, "Namn", "Lgh 100" & (i + 1), "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+            Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Hyresgäst " & (i + 1), "Personnummer", "70010" & (i + 1) & "-1234")
+            Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-" & (i + 1), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+            If i < 3 Then
+                DalrorioMDI.connobj.Execute("INSERT INTO Autogiro ([Hyresgäst-ID], betnr, clearing, konto, sekel, Medgivandeskickat, Makuleringskickat) VALUES (" & hg & ", '100" & (i + 1) & "', '8327', '1234567', '', '____-__-__', '____-__-__')")
+                DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (4, " & avt & ", " & hg & ", '')")
+            Else
+                DalrorioMDI.connobj.Execute("INSERT INTO Medgivande (Aktion, [Avtals-ID], [Hyresgäst-ID], sekel) VALUES (3, " & avt & ", " & hg & ", '')")
+            End If
+        Next
+        CType(M(mdi, "Avsluta"), MenuItem).PerformClick()
+        Stäng()
+        Starta()
+        Dim fil As String = IO.Path.Combine(mapp, "medgivande.txt")
+        Dim dialog As SaveFileDialog = Nothing
+        Dim fält As Func(Of String, Object) = Function(namn) GetType(FileDialog).GetField(namn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+        Using svar As New StartDialogsvar(
+                Steg("frm_inställningar", Sub(f)
+                                              dialog = CType(M(f, "SaveFileDialog1"), SaveFileDialog)
+                                              Sida(f, "Autogiro")
+                                              CType(M(f, "MaxBox1"), Control).Text = "4711"
+                                              CType(M(f, "Button5"), Button).PerformClick()
+                                              CType(M(f, "Button2"), Button).PerformClick()
+                                          End Sub),
+                Function(f As Form) f.GetType.Name = "frmAGMedg" AndAlso StartDialogsvar.Klicka(f, "OK"),
+                Function(f As Form)
+                    If dialog Is Nothing OrElse Not StartDialogsvar.Alla(f).Contains(CType(fält("openSaveButton"), Control)) Then Return False
+                    CType(fält("fileNameComboBox"), ComboBox).Text = fil
+                    f.BeginInvoke(Sub() CType(fält("openSaveButton"), Button).PerformClick())
+                    Return True
+                End Function,
+                StartDialogsvar.Meddelande("Medgivandefil", "Yes"),
+                StartDialogsvar.Meddelande("Medgivandefil", "OK"))
+            CType(M(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.True(Kastat.Count = 0, String.Join("|", Kastat))
+        Dim rader() As String = IO.File.ReadAllLines(fil)
+        Dim text As String = String.Join("|", rader)
+        Assert.True(rader.All(Function(r) r.Length = 80), text)
+        Assert.Equal({"01", "04", "04", "01", "04"}, rader.Select(Function(r) r.Substring(0, 2)).ToArray)
+        Assert.Equal({"0050501055", "0050501055", "0050501055", "0050502055", "0050502055"}, rader.Select(Function(r) If(r.StartsWith("01"), r.Substring(68, 10), r.Substring(2, 10))).ToArray)
+        Assert.Equal({"0000000000001001", "0000000000001002", "0000000000001003"}, rader.Where(Function(r) r.StartsWith("04")).Select(Function(r) r.Substring(12, 16)).OrderBy(Function(s) s).ToArray)
     End Sub
 
 End Class

@@ -211,6 +211,25 @@ Public Class MinaObjektMdiTests
         Assert.Null(Värde("SELECT [Tilläggs-ID] FROM Tillägg WHERE [Tilläggs-ID] = " & till))
     End Sub
 
+    ' Removing the current rent row, with an unlinked row starting next year, leaves no row valid today:
+    ' the latest earlier row (2025), not an older one (2024), is made open-ended.
+    <Fact>
+    Public Sub Borttagen_hyresrad_öppnar_den_senaste_tidigare_raden()
+        Dim nu As Long = CLng(Värde("SELECT [Avtalsrad-ID] FROM Avtalsrader WHERE [Avtals-ID] = " & avt1))
+        Dim r2024 As Long = StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 90000, "Fromdatum", "2024-01-01", "Tomdatum", "2024-12-31", "Textpåavi", "Hyra")
+        Dim r2025 As Long = StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 93000, "Fromdatum", "2025-01-01", "Tomdatum", "2025-12-31", "Textpåavi", "Hyra")
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 99000, "Fromdatum", (Today.Year + 1) & "-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avtal")
+        M(Of ListView)(mo, "ListView2").Items.Cast(Of ListViewItem).Single(Function(i) "d" & nu = CStr(i.Tag)).Selected = True
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort", "Yes"), StartDialogsvar.Meddelande("Öppnade avtalsrad", "OK"))
+            M(Of Button)(mo, "Tabort_Rad").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Null(Värde("SELECT [Avtalsrad-ID] FROM Avtalsrader WHERE [Avtalsrad-ID] = " & nu))
+        Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtalsrad-ID] = " & r2025)))
+        Assert.Equal("2024-12-31", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtalsrad-ID] = " & r2024)))
+    End Sub
+
     ' Rent-free months given in Mina objekt are left out of the next notices.
     <Fact>
     Public Sub Hyresfria_månader_hoppas_över_av_nästa_avisering()
@@ -423,6 +442,35 @@ Public Class MinaObjektMdiTests
             End Sub)
         Assert.Equal(DialogResult.None, resultat)
         Assert.Equal({"MessageBoxForm:Fel"}, visade.ToArray())
+    End Sub
+
+    ' Two users: Olle has Lgh 1002 open for a change when Anna renames Lgh 1001 to Lgh 1002. The name is refused,
+    ' Olle's lock stays on Lgh 1002 and Anna's on Lgh 1001 is released.
+    <Fact>
+    Public Sub Namn_som_finns_släpper_eget_lås_men_inte_en_annans()
+        Dim sökväg As String = GetSetting("Dalrorio", "Databas", "databassökväg", "")
+        StartHelper.Avsluta(mdi, gammalSökväg)
+        StartHelper.GiltigLicens(2)
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+        StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Anna", "User", "anna", "Password", "hemligt", "Admin", -1)
+        Dim olle As Long = StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Olle", "User", "olle", "Password", "pw2", "Admin", -1)
+        DalrorioMDI.connobj.Execute("UPDATE Hyresobjekt SET Låstav = " & olle & " WHERE Namn = 'Lgh 1002'")
+        DalrorioMDI.connobj.Close()
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(StartDialogsvar.Logga("anna", "hemligt"))
+            Assert.True(StartHelper.Starta(mdi))
+        End Using
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "HOInfo")
+        M(Of ListView)(mo, "ListView7").Items(2).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of cl_skapa.HOinfo)(Sub(d) K(Of Control)(d, "MaxBox1").Text = "Lgh 1002", "Button1"),
+                                          StartDialogsvar.Meddelande("Ändra hyresobjekt", "OK"))
+            M(Of Button)(mo, "Button10").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(olle, CLng(Värde("SELECT Låstav FROM Hyresobjekt WHERE Namn = 'Lgh 1002'")))
+        Assert.Equal(0L, CLng(Värde("SELECT Låstav FROM Hyresobjekt WHERE Namn = 'Lgh 1001'")))
     End Sub
 
     ' With a BRF licence an object's share is changed from its edit dialog, and BRF history shows the owners of a date.

@@ -292,6 +292,17 @@ Public Class RapporterMdiTests
         Assert.Contains("Lgh 1001", text)
     End Sub
 
+    ' The tenants' list holds one tenant: it is the one chosen when the user picks Hyresgäst.
+    <Fact>
+    Public Sub Rapporter_Avtalslista_PerTenant_TakesTheOnlyTenant()
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Avtal- och debiteringslista")
+        CType(sel.Controls.Find("RadioButton3", True)(0), RadioButton).Checked = True
+        Dim text As String = Spara(frm)
+        Assert.Contains("Eva Hyresgäst", text)
+        Assert.Contains("Lgh 1001", text)
+    End Sub
+
     ' ---- Automatic reports made from Rapporter, run and mailed by the report agent (056) ----
 
     ''' <summary>The chosen report scheduled through Skapa automatisk rapport (Button6), its wizard gone through with Nästa.</summary>
@@ -438,6 +449,24 @@ Public Class RapporterMdiTests
     End Sub
 
     <Fact>
+    Public Sub Rapportagent_AWeeklyScheduleWeeksBehind_MovesTheRunDatePastToday()
+        DalrorioMDI.progsetting.autorapporter = True
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Obetalda avier")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        Schemalägg(frm)
+        ' Every Wednesday, as frmAutorapport stores it; last due three weeks ago (the agent was not running since).
+        DalrorioMDI.connobj.Execute("UPDATE AutoGenRapporter SET intervall = 'Vecka=3'")
+        Dim logg As List(Of String) = Nothing
+        KörAgenten(False, logg, False, Today.AddDays(-21).ToString("yyyy-MM-dd"))
+        Assert.Contains("Obetalda avier: rapporten är uttagen.", logg)
+        Dim nästa As Date = CDate(Värde("SELECT Datum FROM AutoGenRapporter"))
+        Assert.True(nästa > Today AndAlso nästa <= Today.AddDays(7), "nästa körning " & nästa.ToString("yyyy-MM-dd"))
+        Assert.Equal(DayOfWeek.Wednesday, nästa.DayOfWeek)
+    End Sub
+
+    <Fact>
     Public Sub Rapportagent_Momsrapport_TakesTheNoticesOfTheScheduledMonth()
         DalrorioMDI.progsetting.autorapporter = True
         ' An unpaid notice of this month with its VAT on the VAT account (2610) of Bokföringskonton.
@@ -458,6 +487,25 @@ Public Class RapporterMdiTests
         Dim text As String = PdfText(Path.Combine(Pluginmapp("RptMoms"), "Momsrapport.pdf"))
         Assert.Contains("Period: " & första.ToString("yyyy-MM-dd") & " - " & första.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd"), text)
         Assert.Matches("7001\s+Denna månad[^\n]*2[  ]500,00", text)
+    End Sub
+
+    <Fact>
+    Public Sub Rapportagent_Felanmalningar_ADaysSelectionScheduledForTheMonth_TakesTheWholeMonth()
+        DalrorioMDI.progsetting.autorapporter = True
+        Dim dag As Date = New Date(Today.Year, Today.Month, 1).AddDays(1)
+        StartHelper.NyRad("Felanmälningar", "Fel-ID", "Fastighets-ID", 1, "Hyresobjekt-ID", 1, "Skapad", dag.ToString("yyyy-MM-dd"), "Beskrivning", "Trasig dörr", "Namn", "Eva Hyresgäst")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim sel As Control = Välj(frm, "Felanmälningar")
+        CType(sel.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree1", "Bostads AB Rapport")
+        ' One day, from and to the same; the wizard schedules it for the current month (its choice).
+        CType(sel.Controls.Find("from", True)(0), DateTimePicker).Value = dag
+        CType(sel.Controls.Find("tom", True)(0), DateTimePicker).Value = dag
+        Schemalägg(frm)
+        Dim logg As List(Of String) = Nothing
+        KörAgenten(False, logg)
+        Assert.Contains("Felanmälningar: rapporten är uttagen.", logg)
+        Assert.Contains("Trasig dörr", PdfText(Path.Combine(Pluginmapp("RptFel"), "Felanmälningar.pdf")))
     End Sub
 
     ''' <summary>

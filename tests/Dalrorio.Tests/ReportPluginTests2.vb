@@ -126,6 +126,17 @@ Public Class ReportPluginTests2
         Assert.Equal("(((Fastighetsägare.[Fastighetsägare-ID])=1))", db.Prog.genereraautorapport_mottagare)
     End Sub
 
+    ' The one cooperative flat of the database is the single flat the report is run for, without a choice to make.
+    <Fact>
+    Public Sub Lagenhetsforteckning_TheOnlyCooperativeFlat_IsTheChosenSingleFlat()
+        Dim rd = Plugin(Of Rpt_Lghförteckning.ApartmentListReport)()
+        Dim sel As Control = rd.GetRapportSelektering(db.Conn, "")
+        CType(Find(sel, "RadioButton2"), RadioButton).Checked = True
+        Dim text As String = Rapporttext(rd)
+        Assert.Contains("Lgh 2001", text)
+        Assert.Contains("PB-17", text)
+    End Sub
+
     <Fact>
     Public Sub Reskontralista_ListsTheNoticesOfThePeriod_WithRestAndPayments()
         Dim rd = Plugin(Of Rpt_ReskLista.ResklistaReport)()
@@ -139,6 +150,23 @@ Public Class ReportPluginTests2
         Assert.Contains("11 500,00", text)        ' amount 5100 + 6400
         Assert.Contains("6 500,00", text)         ' rest 5100 + 1400
         Assert.Contains("Inbetalt 2026-11-05", text)
+    End Sub
+
+    ' One tenant's list, then another tenant chosen in the list and the report run again.
+    <Fact>
+    Public Sub Reskontralista_AnotherTenantChosen_ListsThatTenantsNotices()
+        Dim rd = Plugin(Of Rpt_ReskLista.ResklistaReport)()
+        Dim sel As Control = rd.GetRapportSelektering(db.Conn, "")
+        CType(Find(sel, "RadioButton3"), RadioButton).Checked = True
+        CType(Find(sel, "DateTimePicker1"), DateTimePicker).Value = #11/1/2026#
+        CType(Find(sel, "DateTimePicker2"), DateTimePicker).Value = #11/30/2026#
+        Dim hg As ComboBox = CType(Find(sel, "ComboBox3"), ComboBox)
+        hg.SelectedIndex = hg.Items.Cast(Of cl_skapa.hyresgäst)().ToList().FindIndex(Function(h) h.Namn.StartsWith("Anna Andersson"))
+        Assert.Contains("5001", Rapporttext(rd))
+        hg.SelectedIndex = hg.Items.Cast(Of cl_skapa.hyresgäst)().ToList().FindIndex(Function(h) h.Namn.StartsWith("Bertil Berg"))
+        Dim text As String = Rapporttext(rd)
+        Assert.Contains("5002", text)
+        Assert.DoesNotContain("5001", text)
     End Sub
 
     <Fact>

@@ -151,6 +151,22 @@ Public Class StartTests
         Assert.Equal(New FileInfo(Path.Combine(mapp, "df_db.mdb")).Length, New FileInfo(kopior(0)).Length)
     End Sub
 
+    ' A database file under a name of the user's own (Inställningar's database page saves the picked file's path
+    ' as it is): the start takes that file's folder as the data folder, so the backup lands in its Backup folder.
+    <Fact>
+    Public Sub Databas_med_eget_filnamn_har_sin_mapp_som_datamapp()
+        Dim sökväg As String = Path.Combine(mapp, "fastigheter.mdb")
+        File.Move(Bestånd(), sökväg)
+        SaveSetting("Dalrorio", "Databas", "databassökväg", sökväg)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar()
+            Assert.True(StartHelper.Starta(mdi), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal(mapp & Path.DirectorySeparatorChar, DalrorioMDI.progsetting.databaspath)
+        Assert.True(DalrorioMDI.Tabackup())
+        Assert.Single(Directory.GetFiles(Path.Combine(mapp, "Backup"), "df_db_*.mdb"))
+    End Sub
+
     <Fact>
     Public Sub Registreringen_godtar_inte_ett_påhittat_produktid()
         StartHelper.GiltigLicens(1)
