@@ -20,14 +20,7 @@ Partial Public Class frm_minaobjekt
         Dim markfont As Font
         ' Keeps the list's normal font so the bold header rows below can be derived from it.
         markfont = ListView1.Font
-        Dim gamlafonter As New System.Collections.Generic.List(Of Font)
-        For Each it As ListViewItem In ListView1.Items
-            If Not it.Font Is ListView1.Font Then gamlafonter.Add(it.Font)
-        Next
-        ListView1.Items.Clear()
-        For Each gf As Font In gamlafonter
-            gf.Dispose()
-        Next
+        TömListView1()
         Button10.Enabled = False 'Används för att ändra uppgifterna i anteckningspanelen
         ' Tags are cleared with the buttons so an empty selection, or a row without a Tag, cannot
         ' leave the previous object for the edit and delete handlers to act on.
@@ -290,5 +283,16 @@ Partial Public Class frm_minaobjekt
 
     End Sub
 
+    ''' <summary>Clears ListView1 and releases the fonts its rows were given of their own.</summary>
+    Private Sub TömListView1()
+        Dim gamlafonter As New System.Collections.Generic.List(Of Font)
+        For Each it As ListViewItem In ListView1.Items
+            If Not it.Font Is ListView1.Font Then gamlafonter.Add(it.Font)
+        Next
+        ListView1.Items.Clear()
+        For Each gf As Font In gamlafonter
+            gf.Dispose()
+        Next
+    End Sub
 
 End Class

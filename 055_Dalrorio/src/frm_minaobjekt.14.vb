@@ -168,10 +168,7 @@ Partial Public Class frm_minaobjekt
             If Not fasti Is Nothing Then
                 If fasti.Save(connobj) Then
                     ListView7.Items(1).SubItems(1).Text = fasti.Nr & ", " & fasti.Namn
-                    For Each it As ListViewItem In ListView1.Items
-                        If Not it.Font Is ListView1.Font Then it.Font.Dispose()
-                    Next
-                    ListView1.Items.Clear()
+                    TömListView1()
                     ListView1.Items.Add("Nr: " & fasti.Nr)
                     ListView1.Items.Add("Beteckning: " & fasti.Namn)
                     ' adrid starts at 0, so the first address is labelled Adress1.

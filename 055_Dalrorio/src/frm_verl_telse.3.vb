@@ -318,10 +318,8 @@ Partial Public Class frmÖverlåtelse
             Next
             connobj.CommitTrans()
         Catch ex As Exception
-            If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
-            If rs3.EditMode <> ADODB.EditModeEnum.adEditNone Then rs3.CancelUpdate()
-            rs2.Close()
-            rs3.Close()
+            cl_skapa.StängRecordset(rs2)
+            cl_skapa.StängRecordset(rs3)
             connobj.RollbackTrans()
             MsgBox("Ett fel uppstod när konverteringen skulle göras. Inget sparades." & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
             Exit Sub

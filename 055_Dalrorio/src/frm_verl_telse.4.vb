@@ -949,9 +949,9 @@ Partial Public Class frmÖverlåtelse
             Me.Close()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
-            StängRecordset(recset)
-            StängRecordset(recset2)
-            StängRecordset(recs3)
+            cl_skapa.StängRecordset(recset)
+            cl_skapa.StängRecordset(recset2)
+            cl_skapa.StängRecordset(recs3)
             MsgBox("Överlåtelsen kunde inte sparas." & nl & nl & ex.Message, MsgBoxStyle.Critical, "Fel")
             Exit Function
         Finally
@@ -961,15 +961,6 @@ Partial Public Class frmÖverlåtelse
 
     End Function
 
-    Private Sub StängRecordset(ByVal rs As ADODB.Recordset)
-        Try
-            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-            End If
-        Catch
-        End Try
-    End Sub
 
 
 End Class

@@ -577,10 +577,7 @@ Public Class ActionReportData
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                If Not rsordning.EditMode = ADODB.EditModeEnum.adEditNone Then
-                    rsordning.CancelUpdate()
-                End If
-                rsordning.Close()
+                cl_skapa.StängRecordset(rsordning)
             End Try
         Else
             rsordning.Close()

@@ -635,8 +635,7 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                If recset2.EditMode <> ADODB.EditModeEnum.adEditNone Then recset2.CancelUpdate()
-                recset2.Close()
+                cl_skapa.StängRecordset(recset2)
                 recset2 = Nothing
             End Try
         Else

@@ -469,8 +469,7 @@ Public Class HoListReportProvider
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                If sqlrec.EditMode <> ADODB.EditModeEnum.adEditNone Then sqlrec.CancelUpdate()
-                sqlrec.Close()
+                cl_skapa.StängRecordset(sqlrec)
                 sqlrec = Nothing
             End Try
         Else

@@ -524,8 +524,7 @@ Public Class UnpaidNoticeReport
                 Return "0:" & ex.Message.ToString
 
             Finally
-                If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
-                rs2.Close()
+                cl_skapa.StängRecordset(rs2)
                 rs2 = Nothing
             End Try
 

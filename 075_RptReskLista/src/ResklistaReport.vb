@@ -462,8 +462,7 @@ Public Class ResklistaReport
                 ' message.
                 Return "0:" & ex.Message.ToString
             Finally
-                If myrs2.EditMode <> ADODB.EditModeEnum.adEditNone Then myrs2.CancelUpdate()
-                myrs2.Close()
+                cl_skapa.StängRecordset(myrs2)
                 myrs2 = Nothing
             End Try
         Else

@@ -509,9 +509,8 @@ Public Class RoomEquipmentReport
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                If Not rs2 Is Nothing AndAlso rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
+                cl_skapa.StängRecordset(rs2)
+                cl_skapa.StängRecordset(rs)
             End Try
         Else
             rs.Close()

@@ -684,11 +684,7 @@ Public Class ApplicantReport
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                Try
-                    If rs2.EditMode <> ADODB.EditModeEnum.adEditNone Then rs2.CancelUpdate()
-                    rs2.Close()
-                Catch exc As Exception
-                End Try
+                cl_skapa.StängRecordset(rs2)
                 rs2 = Nothing
             End Try
         Else

@@ -513,9 +513,8 @@ Public Class MovementListReport
             Catch ex As Exception
                 Return "0:" & ex.Message.ToString
             Finally
-                If Rs IsNot Nothing AndAlso Rs.State <> ObjectStateEnum.adStateClosed Then Rs.Close()
-                If Rs2.EditMode <> EditModeEnum.adEditNone Then Rs2.CancelUpdate()
-                Rs2.Close()
+                cl_skapa.StängRecordset(Rs)
+                cl_skapa.StängRecordset(Rs2)
             End Try
         Else
             Rs2.Close()
