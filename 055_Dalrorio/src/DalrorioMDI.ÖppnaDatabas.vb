@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Data.SqlClient
 
-' The program's start: the MDI sets Timer1 going once it is shown (Timer1_Tick, DalrorioMDI.7.vb, is
+' The program's start: the MDI sets Timer1 going once it is shown (Timer1_Tick, DalrorioMDI.Starta.vb, is
 ' the start sequence); opening the database the registry settings name, the first-run database,
 ' the load through the LäsDatabas splash, rights and the user timer.
 Partial Public Class DalrorioMDI
