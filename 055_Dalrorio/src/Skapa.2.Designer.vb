@@ -1,4 +1,0 @@
-Partial Public Class Skapa
-    Inherits System.Windows.Forms.Form
-
-End Class

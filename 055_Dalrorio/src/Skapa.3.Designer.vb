@@ -1,4 +1,0 @@
-Partial Class Skapa
-    Inherits System.Windows.Forms.Form
-
-End Class
