@@ -157,7 +157,7 @@ Partial Public Class frm_minaobjekt
         tc.Add(t)
         If TilläggsaviserAvtal(avt, tc, True, "Tilläggsavi") <> -1 Then Exit Sub
         ' The supplement goes on the contract as the other supplementary notices put theirs
-        ' (frm_minaobjekt.20.vb), tied to its notice (Tilläggsavi-ID -1) so the next notice leaves it out.
+        ' (frm_minaobjekt.SkapaBesiktning.vb), tied to its notice (Tilläggsavi-ID -1) so the next notice leaves it out.
         t.engång = -1
         SparaTillägg(avt, t, -1)
         VisaAvier(CurrentHOID)
@@ -189,7 +189,7 @@ Partial Public Class frm_minaobjekt
     End Sub
 
     ''' <summary>A supplement of the contract as a new Tillägg row, last in its order (Tilläggsavi-ID: its supplementary notice, or 0),
-    ''' and on the contract in memory with the row's ID, as the other supplement paths put theirs (minahyresg_ster.4.vb).</summary>
+    ''' and on the contract in memory with the row's ID, as the other supplement paths put theirs (minahyresgäster.Ny.vb).</summary>
     Private Sub SparaTillägg(ByVal avt As avtal, ByVal t As tillägg, ByVal tilläggsavi As Integer)
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, 2, 3)
