@@ -2,7 +2,7 @@ Imports cl_skapa
 Imports Avisering
 
 ''' <summary>
-''' Mina objekt's buttons that had no handler: the notice buttons of the Avier tab (on the notice
+''' The handlers of Mina objekt's buttons: the notice buttons of the Avier tab (on the notice
 ''' selected in ListView3), the object/contract buttons, the BRF buttons, the document buttons,
 ''' and the filters of the fault/inspection/action list (ListView9).
 ''' </summary>

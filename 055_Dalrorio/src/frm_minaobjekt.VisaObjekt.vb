@@ -3,7 +3,7 @@ Imports cl_skapa
 Imports Avisering
 
 ''' <summary>
-''' What Mina objekt's pieces call and none declared: the start (Sub New, Load), the grid refresh
+''' Mina objekt's start (Sub New, Load), the grid refresh
 ''' VisaObjekt with its filters, the selection of a row (owner, property, unit, contracts, notices,
 ''' documents, actions), the column set-up from MOfält and the selection box.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports ADODB
 Imports cl_skapa
 
 ''' <summary>
-''' The register list's body, which no piece held: its controls in the plainest layout (the list, the
+''' The register list's body: its controls in the plainest layout (the list, the
 ''' tree and grid some registers use, the tabs of Serviceavtal, the button row), the start that picks
 ''' the register by the caption, and the list builders each caption calls (visakat, visatyper …).
 ''' </summary>
