@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 Imports adint
 Partial Public Class Class1
     ' Conn, progsetting and stegversion are built once, as the full properties in filen.vb,
-    ' Class1.17.vb and Class1.22.vb (backing fields connobj, myprogsettings, myver).
+    ' Class1.PostLåst.vb and Class1.TabortHO.vb (backing fields connobj, myprogsettings, myver).
 
     ''' <summary>
     ''' Returns True only after the owner is saved. Returning Nothing from this Boolean function

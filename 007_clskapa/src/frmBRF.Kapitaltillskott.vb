@@ -2,7 +2,7 @@ Imports ADODB
 Partial Public Class frmBRF
     Inherits System.Windows.Forms.Form
 
-    ' ägare is the full property in frmBRF.2.vb (it fills the controls); built once there.
+    ' ägare is the full property in frmBRF.VisaÄgare.vb (it fills the controls); built once there.
 
     ''' <summary>
     ''' This rebuilds the fund list from ägare.yttrefond with a total row at the end. The edit and
