@@ -1,7 +1,7 @@
 Imports ADODB
 
 ' The pieces of frmÖverlåtelse that the other files use but nothing held: the controls InitializeComponent
-' creates (frm_verl_telse.vb), the form's Load, the file-reading step of Panel_inl1 (it fills ListView3 with
+' creates (frmÖverlåtelse.Designer.vb), the form's Load, the file-reading step of Panel_inl1 (it fills ListView3 with
 ' one cl_skapa.forbrukning per checked row, the entries Button_Nästa and Sparatillägg go on with), the
 ' handlers of the wizard's buttons and UppdaterFörbrukningboendeportal.
 Partial Public Class frmÖverlåtelse

@@ -1,4 +1,4 @@
-' The designer piece of avtrep (InitializeComponent), missing in the repo; written from what avtrep.3.vb/.4.vb
+' The designer piece of avtrep (InitializeComponent), missing in the repo; written from what avtrep.Formatering.vb/.GroupFooter2.vb
 ' fill in each section (and the provider's SQL columns). Plainest layout, one section each as the handlers use them.
 Partial Public Class avtrep
 

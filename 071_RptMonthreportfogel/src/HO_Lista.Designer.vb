@@ -1,4 +1,4 @@
-' The designer piece of HO_Lista (InitializeComponent), missing in the repo; written from what HO_Lista.2-.5 fill in each
+' The designer piece of HO_Lista (InitializeComponent), missing in the repo; written from what HO_Lista.SidhuvudSidfot/.DetailFormat/.Grupper fill in each
 ' section: one row per property (Fastighets-ID in TextBox22) with the month's figures, the owner's totals in GroupFooter1.
 ' Plainest layout, landscape for its thirteen columns.
 Partial Public Class HO_Lista
