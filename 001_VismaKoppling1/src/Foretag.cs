@@ -106,7 +106,7 @@ namespace VismaKoppling1
     }
 
     /// <summary>
-    /// The name callers use for the bridge (007 Class1.27, 055 minahyresgäster: New VismaKoppling1.Class1).
+    /// The name callers use for the bridge (007 Class1.Konton, 055 minahyresgäster: New VismaKoppling1.Class1).
     /// </summary>
     public class Class1 : VismaBridge { }
 }

@@ -5,7 +5,7 @@ using System.Diagnostics;
 namespace JalroNex
 {
     /// <summary>
-    /// Opens a contract document of the document service (055 Gl_mej: New JalroNex.Class1).
+    /// Opens a contract document of the document service (055 frmGlömej.TreeViewDoubleClick: New JalroNex.Class1).
     /// </summary>
     public class Class1
     {

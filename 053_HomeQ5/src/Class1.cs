@@ -1,7 +1,7 @@
 namespace HomeQ5
 {
     /// <summary>
-    /// The name callers use for the HomeQ client (055 S_gaUppAvtal: New HomeQ5.Class1).
+    /// The name callers use for the HomeQ client (055 frmUppsägning.SäguppAvtal: New HomeQ5.Class1).
     /// </summary>
     public class Class1 : HomeQClient { }
 }

@@ -57,7 +57,7 @@ Public Class BridgeTests
         srv = fixture
     End Sub
 
-    ' Publish a vacant object to HomeQ as 055 S_gaUppAvtal does: the estate, then its apartment.
+    ' Publish a vacant object to HomeQ as 055 frmUppsägning.SäguppAvtal does: the estate, then its apartment.
     <Fact>
     Public Sub HomeQ_creates_estate_and_apartment_with_their_data()
         Dim homeq As New HomeQ5.Class1
