@@ -133,7 +133,7 @@ Partial Public Class frm_minaobjekt
         ad.avtal = avt
         ad.AviFrom = avt.From
         ' The periods offered are the noticed ones, as for the transfer's supplementary notice
-        ' (frm_verl_telse.4.vb): from the first notice to the last that ended before this month.
+        ' (frmÖverlåtelse.Sparaöverlåtelse.vb): from the first notice to the last that ended before this month.
         Dim rsa As New ADODB.Recordset
         rsa.Open("SELECT * FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Avier.[From];", connobj, 2, 3)
         If rsa.EOF Then
