@@ -135,7 +135,7 @@ Partial Public Class frm_minaobjekt
         ' The periods offered are the noticed ones, as for the transfer's supplementary notice
         ' (frmÖverlåtelse.Sparaöverlåtelse.vb): from the first notice to the last that ended before this month.
         Dim rsa As New ADODB.Recordset
-        rsa.Open("SELECT * FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Avier.[From];", connobj, 2, 3)
+        rsa.Open("SELECT * FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Avier.[From];", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rsa.EOF Then
             rsa.Close()
             MsgBox("Det finns inga avier för detta avtal. För att kunna tilläggsaviser ett avtal" & vbCrLf & "så måste det finns minst en aviserad period att tilläggsavisera.", MsgBoxStyle.Exclamation, "Tilläggs avisera")
@@ -175,7 +175,7 @@ Partial Public Class frm_minaobjekt
         ad.AvtalTom = If(avt.Tom = "____-__-__", "9998-12-31", avt.Tom)
         ad.AviFrom = avt.From
         Dim rs As New ADODB.Recordset
-        rs.Open("SELECT Tom FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Tom DESC;", connobj, 2, 3)
+        rs.Open("SELECT Tom FROM Avier WHERE [Avtals-ID] = " & avt.ID & " AND Backad = 0 ORDER BY Tom DESC;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF AndAlso IsDate(rs.Fields("Tom").Value) Then ad.AviFrom = CDate(rs.Fields("Tom").Value).AddDays(1).ToShortDateString
         rs.Close()
         Dim cl As cl_skapa.Class1 = Klass()
@@ -192,11 +192,11 @@ Partial Public Class frm_minaobjekt
     ''' and on the contract in memory with the row's ID, as the other supplement paths put theirs (minahyresgäster.Ny.vb).</summary>
     Private Sub SparaTillägg(ByVal avt As avtal, ByVal t As tillägg, ByVal tilläggsavi As Integer)
         Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, 2, 3)
+        rs.Open("SELECT * FROM Tillägg WHERE [Avtals-ID] = " & avt.ID & " ORDER BY Ordningstal DESC;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Dim ordning As Integer = If(rs.EOF, 0, CInt(rs.Fields("Ordningstal").Value)) + 1
         rs.Close()
         rs = New ADODB.Recordset
-        rs.Open("SELECT * FROM Tillägg;", connobj, 2, 3)
+        rs.Open("SELECT * FROM Tillägg;", connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.AddNew()
         rs.Fields("Avtals-ID").Value = avt.ID
         rs.Fields("Text").Value = t.Text
