@@ -278,7 +278,8 @@ Partial Public Class NoticeService
                 rs.Fields("sapåverkan").Value = avibetalning.belopp
                 rs.Fields("Journal").Value = -100
                 rs.Fields("Journalfil").Value = ""
-                If progsetting.skrivjournalerdirekt Then
+                ' No journal is written for a deposit here, so the row is stamped only when one was.
+                If progsetting.skrivjournalerdirekt And utdatabuffert IsNot Nothing Then
                     rs.Fields("Journal").Value = edfil
                     rs.Fields("Journalfil").Value = CType(utdatabuffert.Item(1), kontorad).journalfil
                 End If
