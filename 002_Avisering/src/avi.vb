@@ -248,19 +248,18 @@ Public Class avi
         Dim myrs As ADODB.Recordset = Nothing
         Try
             If id > 0 Then
-                ' Sorted by Avirad-ID, so the row changed below is the matching row with the
-                ' lowest id.
+                ' Sorted by Avirad-ID, so the rows are changed in order of their id.
                 Sqlstr = "SELECT * FROM Avirader WHERE [Avi-ID] = " & id & " AND aviseringsrad = -1 ORDER BY [Avirad-ID];"
                 myrs = New ADODB.Recordset
                 myrs.Open(Sqlstr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-                ' Only the current (first) row is changed; any further matching rows keep their
-                ' old values.
-                If Not myrs.EOF Then
+                ' Every matching row is changed.
+                Do While Not myrs.EOF
                     myrs.Fields("inkasso").Value = inkasso
                     myrs.Fields("inkassonär").Value = inkassonär
                     myrs.Fields("anståndsdatum").Value = anståndsdatum
                     myrs.Update()
-                End If
+                    myrs.MoveNext()
+                Loop
                 myrs.Close()
                 myrs = Nothing
                 GetRader = True
