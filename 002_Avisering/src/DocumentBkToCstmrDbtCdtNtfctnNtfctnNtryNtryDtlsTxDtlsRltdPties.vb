@@ -276,7 +276,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesInitg
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     ''' <summary>
     ''' Pinned to AdrTp. The address type code is kept as text, so the serializer does not check it
@@ -293,8 +293,9 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesInitg
     End Property
 
     ''' <summary>
-    ''' Dept, SubDept, CtrySubDvsn, Ctry and AdrLine have no attribute, so their property names are
-    ''' the element names. Renaming any of them breaks reading of existing files.
+    ''' Dept, SubDept, CtrySubDvsn and Ctry have no attribute, so their property names are the
+    ''' element names. Renaming any of them breaks reading of existing files. AdrLine, which a file
+    ''' may repeat, is pinned as an element list, so each line is one entry.
     ''' </summary>
     Public Property Dept() As String
         Get
@@ -376,7 +377,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesInitg
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
