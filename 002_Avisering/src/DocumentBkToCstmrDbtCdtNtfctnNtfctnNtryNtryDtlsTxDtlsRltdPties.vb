@@ -595,7 +595,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrP
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")> _
     Public Property AddressType() As String
@@ -683,7 +683,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesDbtrP
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
@@ -956,7 +957,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesUltmt
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")> _
     Public Property AddressType() As String
@@ -1044,7 +1045,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesUltmt
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
@@ -1245,7 +1247,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesCdtrP
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")> _
     Public Property AddressType() As String
@@ -1333,7 +1335,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesCdtrP
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
@@ -1597,7 +1600,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesUltmt
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")> _
     Public Property AddressType() As String
@@ -1685,7 +1688,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesUltmt
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
