@@ -165,7 +165,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesTradg
     Private twnNmField As String
     Private ctrySubDvsnField As String
     Private ctryField As String
-    Private adrLineField As String
+    Private adrLineField As String()
     ''' <summary>
     ''' Elements are written in the order these properties are declared. The camt.054 address
     ''' children form a sequence from AdrTp to AdrLine, so keep this order when adding or moving
@@ -246,11 +246,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesTradg
             Me.ctryField = Value
         End Set
     End Property
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal Value As String)
+        Set(ByVal Value As String())
             Me.adrLineField = Value
         End Set
     End Property
@@ -433,7 +434,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesPrtry
     Private twnNmField As String
     Private ctrySubDvsnField As String
     Private ctryField As String
-    Private adrLineField As String
+    Private adrLineField As String()
     Public Property AdrTp() As String
         Get
             Return Me.adrTpField
@@ -506,11 +507,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdPtiesPrtry
             Me.ctryField = Value
         End Set
     End Property
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal Value As String)
+        Set(ByVal Value As String())
             Me.adrLineField = Value
         End Set
     End Property
@@ -831,7 +833,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdAgtsDbtrAg
     Private twnNmField As String
     Private ctrySubDvsnField As String
     Private ctryField As String
-    Private adrLineField As String
+    Private adrLineField As String()
     Public Property AdrTp() As String
         Get
             Return Me.adrTpField
@@ -904,11 +906,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdAgtsDbtrAg
             Me.ctryField = Value
         End Set
     End Property
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal Value As String)
+        Set(ByVal Value As String())
             Me.adrLineField = Value
         End Set
     End Property
@@ -1002,7 +1005,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdAgtsDbtrAg
     Private twnNmField As String
     Private ctrySubDvsnField As String
     Private ctryField As String
-    Private adrLineField As String
+    Private adrLineField As String()
     Public Property AdrTp() As String
         Get
             Return Me.adrTpField
@@ -1075,11 +1078,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRltdAgtsDbtrAg
             Me.ctryField = Value
         End Set
     End Property
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal Value As String)
+        Set(ByVal Value As String())
             Me.adrLineField = Value
         End Set
     End Property
