@@ -2,8 +2,9 @@ Imports System.ComponentModel
 Imports System.Xml.Serialization
 
 ''' <summary>
-''' Maps the account owner block of a camt.054.001.02 notification. None of the properties carries
-''' an XmlElement attribute, so each one binds to the element with the same name. Renaming a
+''' Maps the account owner block of a camt.054.001.02 notification. None of the properties but
+''' AdrLine (an element list, one entry per repeated line) carries an XmlElement attribute, so each
+''' one binds to the element with the same name. Renaming a
 ''' property therefore stops it being filled from incoming files, with no error. Reference-typed
 ''' members stay Nothing when their element is absent. DesignerCategory("code") keeps Visual Studio
 ''' from opening the class in a designer view.
@@ -99,7 +100,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctOwnrPstlAdr
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     Public Property AdrTp() As String
         Get
@@ -182,11 +183,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctOwnrPstlAdr
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal value As String)
+        Set(ByVal value As String())
             Me.adrLineField = value
         End Set
     End Property
