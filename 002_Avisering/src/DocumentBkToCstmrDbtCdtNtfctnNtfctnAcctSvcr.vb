@@ -159,7 +159,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctSvcrFinInstnIdPstlAdr
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     Public Property AdrTp() As String
         Get
@@ -242,11 +242,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctSvcrFinInstnIdPstlAdr
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal value As String)
+        Set(ByVal value As String())
             Me.adrLineField = value
         End Set
     End Property
@@ -364,7 +365,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctSvcrBrnchIdPstlAdr
 
     Private ctryField As String
 
-    Private adrLineField As String
+    Private adrLineField As String()
 
     Public Property AdrTp() As String
         Get
@@ -447,11 +448,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnAcctSvcrBrnchIdPstlAdr
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <XmlElement("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(ByVal value As String)
+        Set(ByVal value As String())
             Me.adrLineField = value
         End Set
     End Property
