@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Postal address of the branch. All members are plain strings, so the serializer keeps whatever
-''' text the file holds, with no length or code checks.
+''' Postal address of the branch. All members are plain text (AdrLine one entry per line), so the
+''' serializer keeps whatever text the file holds, with no length or code checks.
 ''' </summary>
 <System.Serializable(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -32,10 +32,9 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrdAgtBrnchIdPstlAdr
     Private ctryField As String
     
     ''' <summary>
-    ''' This is a single string. When a file repeats AdrLine, only the first line is kept and later
-    ''' ones are skipped, so multi-line addresses lose lines.
+    ''' One entry per AdrLine element, so a file that repeats AdrLine keeps every line.
     ''' </summary>
-    Private adrLineField As String
+    Private adrLineField As String()
     
     Public Property AdrTp() As String
         Get
@@ -118,7 +117,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrdAgtBrnchIdPstlAdr
         End Set
     End Property
     
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")>  _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get

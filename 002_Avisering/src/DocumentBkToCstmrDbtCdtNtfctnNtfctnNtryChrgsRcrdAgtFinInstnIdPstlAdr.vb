@@ -35,10 +35,9 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrdAgtFinInstnIdPstlAd
     Private ctryField As String
     
     ''' <summary>
-    ''' Repeated AdrLine elements do not fill a list here. The serializer binds the first and skips
-    ''' the others.
+    ''' Repeated AdrLine elements fill this list, one entry per line.
     ''' </summary>
-    Private adrLineField As String
+    Private adrLineField As String()
     
     Public Property AdrTp() As String
         Get
@@ -121,7 +120,8 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryChrgsRcrdAgtFinInstnIdPstlAd
         End Set
     End Property
     
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")>  _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
