@@ -525,7 +525,7 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnGrpHdrMsgRcptPstlAdr
     ''' <summary>
     ''' Adressrad 1-7
     ''' </summary>
-    Private adrLineField As String
+    Private adrLineField As String()
 
     Public Property AdrTp() As String
         Get
@@ -608,11 +608,12 @@ Public Class DocumentBkToCstmrDbtCdtNtfctnGrpHdrMsgRcptPstlAdr
         End Set
     End Property
 
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")> _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
-        Set(value As String)
+        Set(value As String())
             Me.adrLineField = value
         End Set
     End Property
