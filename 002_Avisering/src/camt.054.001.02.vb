@@ -97,8 +97,8 @@ End Class
 Partial Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRmtInfStrdInvcrPstlAdr
     
     ''' <summary>
-    ''' Invoicer postal address. Dept, SubDept, CtrySubDvsn, Ctry and AdrLine have no XmlElement
-    ''' attribute, so their property names are the element names and must not be renamed.
+    ''' Invoicer postal address. Dept, SubDept, CtrySubDvsn and Ctry have no XmlElement attribute,
+    ''' so their property names are the element names and must not be renamed.
     ''' </summary>
     Private adrTpField As String
     
@@ -118,7 +118,7 @@ Partial Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRmtInf
     
     Private ctryField As String
     
-    Private adrLineField As String
+    Private adrLineField As String()
     
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")>  _
     Public Property AddressType() As String
@@ -210,9 +210,10 @@ Partial Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRmtInf
     End Property
     
     ''' <summary>
-    ''' A single string, so this holds one address line value.
+    ''' One entry per AdrLine element, so every address line is kept.
     ''' </summary>
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")>  _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
@@ -418,7 +419,7 @@ Partial Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRmtInf
     
     Private ctryField As String
     
-    Private adrLineField As String
+    Private adrLineField As String()
     
     <System.Xml.Serialization.XmlElementAttribute("AdrTp")>  _
     Public Property AddressType() As String
@@ -506,7 +507,8 @@ Partial Public Class DocumentBkToCstmrDbtCdtNtfctnNtfctnNtryNtryDtlsTxDtlsRmtInf
         End Set
     End Property
     
-    Public Property AdrLine() As String
+    <System.Xml.Serialization.XmlElementAttribute("AdrLine")>  _
+    Public Property AdrLine() As String()
         Get
             Return Me.adrLineField
         End Get
