@@ -289,6 +289,37 @@ Public Class AviseringTests
         Assert.Contains("frmSparaavier", svar.Sett)
     End Sub
 
+    ' A deposit notice paid with journals written directly: the deposit row is booked against the deposit account
+    ' and the notice is paid, as without direct journals.
+    <Fact>
+    Public Sub BetalaAvi_Depositionsavi_MedDirektJournal_BokasPåDepositionskontot()
+        Dim d = NyAvi("10001", "2026-02-01")
+        d.depositionsavi = True
+        SkapaBatch(d)
+
+        Betala(d, "12500")
+
+        Läsom(d)
+        Assert.Equal(0.0, d.rest)
+        Assert.Equal(12500.0, CDbl(Värde("SELECT Belopp2 FROM Avirader WHERE betalning = 1 AND Konto2 = '2890' AND [Avi-ID] = " & d.id)))
+    End Sub
+
+    ' The debt-collection fields reach every notice row of the notice, not only the first.
+    <Fact>
+    Public Sub GetRader_InkassoPåAllaAviseringsrader()
+        Dim a = SkapaBatch(NyAvi("10001", "2026-02-01"))(0)
+        conn.Execute("UPDATE Avirader SET aviseringsrad = -1 WHERE [Avi-ID] = " & a.id)
+        a.inkasso = 1
+        a.inkassonär = "2026-03-01"
+        a.anståndsdatum = "2026-02-20"
+
+        Assert.True(a.GetRader(conn))
+
+        Dim rader = CInt(Värde("SELECT Count(*) FROM Avirader WHERE [Avi-ID] = " & a.id))
+        Assert.True(rader > 1)
+        Assert.Equal(rader, CInt(Värde("SELECT Count(*) FROM Avirader WHERE inkasso = 1 AND inkassonär = '2026-03-01' AND anståndsdatum = '2026-02-20' AND [Avi-ID] = " & a.id)))
+    End Sub
+
     ' Several notices paid at once, each by its own kontorad.
     <Fact>
     Public Sub BetalaFleraAvi_BetalarVarjeAviMedSittBelopp()
@@ -438,5 +469,40 @@ Public Class AviseringTests
         Assert.Equal("10002", tx(1).RmtInf.Strd.Single().RfrdDocInf.Nb)
         Assert.Equal(12000.5D, tx(1).RmtInf.Strd.Single().RfrdDocAmt.RmtdAmt.Value)
         Assert.Equal("Hyra mars", tx(1).RmtInf.Ustrd.Single())
+    End Sub
+
+    ' A postal address with two address lines (AdrLine repeats up to seven times) keeps both, wherever it stands in a
+    ' camt.054 file: read, then written back.
+    <Theory>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/InitgPty")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/Dbtr")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/UltmtDbtr")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/Cdtr")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/UltmtCdtr")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/TradgPty")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdPties/Prtry/Pty")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdAgts/DbtrAgt/FinInstnId")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RltdAgts/CdtrAgt/BrnchId")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RmtInf/Strd/Invcr")>
+    <InlineData("Ntfctn/Ntry/NtryDtls/TxDtls/RmtInf/Strd/Invcee")>
+    <InlineData("Ntfctn/Ntry/Chrgs/Rcrd/Agt/FinInstnId")>
+    <InlineData("Ntfctn/Ntry/Chrgs/Rcrd/Agt/BrnchId")>
+    <InlineData("Ntfctn/Acct/Ownr")>
+    <InlineData("Ntfctn/Acct/Svcr/FinInstnId")>
+    <InlineData("Ntfctn/Acct/Svcr/BrnchId")>
+    <InlineData("GrpHdr/MsgRcpt")>
+    Public Sub Camt054_AdressMedTvåAdressraderBehållerBåda(väg As String)
+        Dim namn = väg.Split("/"c)
+        Dim xml = "<Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.02""><BkToCstmrDbtCdtNtfctn>" &
+            String.Concat(namn.Select(Function(n) "<" & n & ">")) &
+            "<PstlAdr><AdrLine>Box 12</AdrLine><AdrLine>c/o Berg</AdrLine></PstlAdr>" &
+            String.Concat(namn.AsEnumerable().Reverse().Select(Function(n) "</" & n & ">")) & "</BkToCstmrDbtCdtNtfctn></Document>"
+        Dim ser As New XmlSerializer(GetType(Avisering.Document))
+        Dim doc = ser.Deserialize(New StringReader(xml))
+        Dim ut As New StringWriter
+        ser.Serialize(ut, doc)
+
+        Dim rader = XDocument.Parse(ut.ToString()).Descendants().Where(Function(e) e.Name.LocalName = "AdrLine")
+        Assert.Equal({"Box 12", "c/o Berg"}, rader.Select(Function(e) e.Value).ToArray())
     End Sub
 End Class
