@@ -166,6 +166,7 @@ Partial Public Class Class1
             rs.Dispose()
             ' The photo rows are deleted whatever happened to the individual files.
             If UtförSQLUttryck("DELETE FROM Mobilinfo_Bilder WHERE [Kund-ID] = " & progsetting.mobilinfo_kundid & " AND [Åtg-ID]=" & åtgid) = True Then
+                Return True
             End If
         Catch ex As Exception
 
