@@ -236,6 +236,7 @@ Partial Public Class Class1
             Catch ex As Exception
 
             End Try
+            Return True
         End If
 
     End Function
