@@ -167,6 +167,7 @@ Partial Public Class Form1
                         For Each fastid In fastig
                             fastbetid = fastid
                             Try
+                                avtid = MyFastCollection.GetObjektFromID(fastbetid).Ägare.mobilinfo_kundid
                                 Exit For
                             Catch ex As Exception
                                 avtid = 0
@@ -179,58 +180,58 @@ Partial Public Class Form1
                         End If
 
                         If förv Then
-                            inf = hoid
+                            inf = kundid
                         Else
                             inf = 0
-                            avtid = hoid
+                            avtid = kundid
                         End If
 
                         counter = counter + 1
 
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Fr.o.m.:" & "', '" & SqlText(rs("Fromdatum").Value) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Fr.o.m.:" & "', '" & SqlText(rs("Fromdatum").Value) & "', " & 0 & ")")
                         counter = counter + 1
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "T.o.m.:" & "', '" & SqlText(rs("Tomdatum").Value) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "T.o.m.:" & "', '" & SqlText(rs("Tomdatum").Value) & "', " & 0 & ")")
                         counter = counter + 1
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Upps.tid:" & "', '" & SqlText(GetUppsNamn(rs("Uppsägninggstid-ID").Value)) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Upps.tid:" & "', '" & SqlText(GetUppsNamn(rs("Uppsägninggstid-ID").Value)) & "', " & 0 & ")")
                         counter = counter + 1
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Förl.tid:" & "', '" & SqlText(GetFörlNamn(rs("Förlängningstid-ID").Value)) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Förl.tid:" & "', '" & SqlText(GetFörlNamn(rs("Förlängningstid-ID").Value)) & "', " & 0 & ")")
 
                         counter = counter + 1
-                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Företag:" & "', '" & SqlText(rs("Namn").Value) & "', " & 0 & ")")
+                        UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Företag:" & "', '" & SqlText(rs("Namn").Value) & "', " & 0 & ")")
 
                         Try
 
 
                             counter = counter + 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Kontakt:" & "', '" & SqlText(rs("kontaktperson").Value) & "', " & 0 & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Kontakt:" & "', '" & SqlText(rs("kontaktperson").Value) & "', " & 0 & ")")
                         Catch ex As Exception
 
                         End Try
 
                         Try
                             counter = counter + 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Tel.vx.:" & "', '" & SqlText(rs("Telefonvx").Value) & "', " & 0 & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Tel.vx.:" & "', '" & SqlText(rs("Telefonvx").Value) & "', " & 0 & ")")
                         Catch ex As Exception
 
                         End Try
 
                         Try
                             counter = counter + 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Tel.direkt:" & "', '" & SqlText(rs("Telefondirekt").Value) & "', " & 0 & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Tel.direkt:" & "', '" & SqlText(rs("Telefondirekt").Value) & "', " & 0 & ")")
                         Catch ex As Exception
 
                         End Try
 
                         Try
                             counter = counter + 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "epost:" & "', '" & SqlText(rs("epost").Value) & "', " & 0 & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "epost:" & "', '" & SqlText(rs("epost").Value) & "', " & 0 & ")")
                         Catch ex As Exception
 
                         End Try
 
                         Try
                             counter = counter + 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Mobil:" & "', '" & SqlText(rs("Mobil").Value) & "', " & 0 & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Mobil:" & "', '" & SqlText(rs("Mobil").Value) & "', " & 0 & ")")
                         Catch ex As Exception
 
                         End Try
@@ -238,10 +239,10 @@ Partial Public Class Form1
                         Try
                             If rs("Uppsagt").Value = -1 Then
                                 counter = counter + 1
-                                UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Uppsagt:" & "', '" & "Ja" & "', " & 0 & ")")
+                                UtförSQLUttryck("INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Uppsagt:" & "', '" & "Ja" & "', " & 0 & ")")
                             Else
                                 counter = counter + 1
-                                uttryck = "INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & hoid & ", " & pers.mobilinfo_kundid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Senaste upps.:" & "', '"
+                                uttryck = "INSERT INTO Mobilinfo_KIH ([ÖverKund-ID], [Kund-ID], [Hyresobjekt-ID], [Avtals-ID], Sidrubrik, Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & kundid & ", " & avtid & ", " & 0 & ", " & rs("Savtal-ID").Value & ", '" & "Serviceavtal" & "', '" & SqlText(rs("Avtalstyp").Value) & "', " & counter & ", '" & "Senaste upps.:" & "', '"
 
                                 datumen = rs("Tomdatum").Value
                                 datumen = datumen.AddMonths(-1 * GetUppsMånader(rs("Uppsägningstid-ID").Value))
