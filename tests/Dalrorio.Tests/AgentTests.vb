@@ -233,6 +233,54 @@ Public Class AgentTests
         End Using
     End Sub
 
+    ' The export against the Mobil info server (DALRORIO_MOBILHOST, the SQL Server stand-in): a service agreement due
+    ' for notice goes out as the rows of its "Serviceavtal" page, under the customer's id.
+    <Fact>
+    Public Sub ExportMobilinfo_ExportsAServiceAgreementDueForNotice()
+        Dim port As Integer = TestHelpers.LedigPort()
+        Dim sql As Process = TestHelpers.SqlServerStandIn(port)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & port)
+        Dim mobil As String = "server=127.0.0.1," & port & ";uid=test;pwd=test;database=garlalio"
+        Dim tom As String = Now.AddMonths(1).ToShortDateString
+        Try
+            FjarrvardarTests.Utför(mobil, "CREATE TABLE Mobilinfo_Kunder (KundID int, Användare nvarchar(50), Lösenord nvarchar(50), Senastuppdaterad nvarchar(25))",
+                                   "INSERT INTO Mobilinfo_Kunder VALUES (77, 'agent', 'hemligt', '')",
+                                   "CREATE TABLE Mobilinfo_KIH ([ÖverKund-ID] int, [Kund-ID] int, [Hyresobjekt-ID] int, [Avtals-ID] int, Sidrubrik nvarchar(50), Rubrik nvarchar(50), Rad int, Kolumntext1 nvarchar(50), Kolumntext2 nvarchar(50), HJ int)")
+            conn.Execute("INSERT INTO Fastigheter (Fastighetsnummer, Fastighetsnamn, [Fastighetsägare-ID]) VALUES ('1:1', 'Agenten', 1)")
+            conn.Execute("INSERT INTO Externakontakter (Namn, kontaktperson, Telefonvx, Telefondirekt, epost, Mobil) VALUES ('Städ AB', 'Sara', '08-1', '08-2', 'sara@stad.test', '070-2')")
+            conn.Execute("INSERT INTO Serviceavtal (Avtalstyp, Fastigheter, [Kontakt-ID], Fromdatum, Tomdatum, [UppsägningsTid-ID], [FörlängningsTid-ID], Uppsagt) VALUES ('Städning', '1', 1, '2020-01-01', '" & tom & "', 3, 4, 0)")
+            Using f As New export_mobilinfo.Form1
+                Dim prog As New cl_skapa.progsettings
+                prog.stegversion = 2
+                prog.maxobjekt = 10000
+                SättFält(f, "progsetting", prog)
+                SättFält(f, "logg", New Collection)
+                SättFält(f, "conn", conn)
+                ' What ÖppnaDatabas reads from the Settings row.
+                SättFält(f, "kundid", 77L)
+                SättFält(f, "user", "agent")
+                SättFält(f, "passw", "hemligt")
+                Kör(f, "Läsdbs")
+                Kör(f, "Exporteraobjekttillmobil")
+            End Using
+            Dim rader As New List(Of String)
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT [ÖverKund-ID], [Kund-ID], Kolumntext1, Kolumntext2 FROM Mobilinfo_KIH WHERE Sidrubrik = 'Serviceavtal' ORDER BY Rad", c).ExecuteReader()
+                    While r.Read()
+                        rader.Add(String.Join(" ", r(0), r(1), r(2), r(3)))
+                    End While
+                End Using
+            End Using
+            Assert.Equal({"77 77 Fr.o.m.: 2020-01-01", "77 77 T.o.m.: " & tom, "77 77 Upps.tid: 3 månader", "77 77 Förl.tid: 3 månader", "77 77 Företag: Städ AB",
+                          "77 77 Kontakt: Sara", "77 77 Tel.vx.: 08-1", "77 77 Tel.direkt: 08-2", "77 77 epost: sara@stad.test", "77 77 Mobil: 070-2",
+                          "77 77 Senaste upps.: " & CDate(tom).AddMonths(-3).ToShortDateString}, rader)
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
+
     Private Shared Function Text(ByVal sb As Text.StringBuilder) As String
         SyncLock sb
             Return sb.ToString()

@@ -350,6 +350,40 @@ Public Class ClTeknikTests
         End Try
     End Sub
 
+    ' An action's photos, then the action, on the mobile data server (DALRORIO_MOBILHOST, the SQL
+    ' Server stand-in; the files on its FTP server, DALRORIO_MOBILFTP): they go, and each delete says so.
+    <Fact>
+    Public Sub ÅtgärdOchBilder_TasBortPåMobilservern()
+        Dim sqlport As Integer = LedigPort(), ftpport As Integer = LedigPort()
+        Dim bilder As String = Path.Combine(mapp, "ftp", "Mobilinfo", "Bilder", "77")
+        Directory.CreateDirectory(bilder)
+        File.WriteAllText(Path.Combine(bilder, "dorr.jpg"), "bild")
+        Dim sql As Process = TestHelpers.SqlServerStandIn(sqlport)
+        Dim ftp As Process = FjarrvardarTests.Server("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & ftpport & " -w -d """ & Path.Combine(mapp, "ftp") & """ -u ""<FTP_USER>"" -P ""<FTP_PASSWORD>""", ftpport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILFTP", "127.0.0.1:" & ftpport)
+        Try
+            Dim mobil As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=mobilinfodb"
+            FjarrvardarTests.Utför(mobil, "CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77)",
+                                   "CREATE TABLE Mobilinfo_Åtgärder ([Kund-ID] int, [Åtgärds-ID] int, [Åtg-ID] int)", "INSERT INTO Mobilinfo_Åtgärder VALUES (77, 5, 900)",
+                                   "CREATE TABLE Mobilinfo_Bilder ([Kund-ID] int, [Åtg-ID] int, bildnamn nvarchar(50), sökväg nvarchar(100))", "INSERT INTO Mobilinfo_Bilder VALUES (77, 900, 'dorr.jpg', '77/dorr.jpg')")
+            prog.mobilinfo_kundid = 77
+            Dim åt As New cl_teknik.Åtg With {.id = 5}
+            Assert.True(New Dialoger().Kör(Function() teknik.Delete_Åtgärdsbilder(åt)))
+            Assert.False(File.Exists(Path.Combine(bilder, "dorr.jpg")))
+            Assert.True(New Dialoger().Kör(Function() teknik.Delete_MobilÅtgärd(åt)))
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Assert.Equal(0, CInt(New SqlClient.SqlCommand("SELECT COUNT(*) FROM Mobilinfo_Bilder", c).ExecuteScalar()))
+                Assert.Equal(0, CInt(New SqlClient.SqlCommand("SELECT COUNT(*) FROM Mobilinfo_Åtgärder", c).ExecuteScalar()))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILFTP", Nothing)
+            sql.Kill() : ftp.Kill()
+        End Try
+    End Sub
+
     Private Shared Function LedigPort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()

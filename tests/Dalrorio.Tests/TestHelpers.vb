@@ -59,6 +59,17 @@ Public Module TestHelpers
         Loop While Now < slut
         Return p
     End Function
+
+    ''' <summary>The SQL Server stand-in (stubs/SqlServerStandIn/server.py) on the port, once it takes connections.</summary>
+    Public Function SqlServerStandIn(ByVal port As Integer) As Process
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(root, "stubs", "SqlServerStandIn", "server.py"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim p As Process = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(root, "stubs", "SqlServerStandIn", "server.py") & """ " & port) With {.UseShellExecute = False})
+        WaitForPort(port)
+        Return p
+    End Function
 End Module
 
 ''' <summary>
