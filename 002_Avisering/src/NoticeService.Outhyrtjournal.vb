@@ -88,11 +88,12 @@ Partial Public Class NoticeService
             If ägid > 0 Then
                 strSQL = "SELECT Fastighetsägare.Namn AS ÄGNamn, Outhyrtreskontra.Period, Fastigheter.Kst, Outhyrtreskontra.[Hyresobjekt-ID], Hyresobjekt.Namn, Outhyrtreskontra.Belopp, Kategorier.KategoriNamn, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit"
                 strSQL &= " FROM (((Outhyrtreskontra INNER JOIN Hyresobjekt ON Outhyrtreskontra.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]"
-                strSQL &= " WHERE Fastighetsägare.[Fastighetsägare-ID] = " & ägid
+                strSQL &= " WHERE Fastighetsägare.[Fastighetsägare-ID] = " & ägid & " AND Outhyrtreskontra.Period >= ? AND Outhyrtreskontra.Period <= ?"
                 strSQL &= " ORDER BY Fastighetsägare.Namn, Outhyrtreskontra.Period, Fastigheter.Kst;"
             Else
                 strSQL = "SELECT Fastighetsägare.Namn AS ÄGNamn, Outhyrtreskontra.Period, Fastigheter.Kst, Outhyrtreskontra.[Hyresobjekt-ID], Hyresobjekt.Namn, Outhyrtreskontra.Belopp, Kategorier.KategoriNamn, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit"
                 strSQL &= " FROM (((Outhyrtreskontra INNER JOIN Hyresobjekt ON Outhyrtreskontra.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]"
+                strSQL &= " WHERE Outhyrtreskontra.Period >= ? AND Outhyrtreskontra.Period <= ?"
                 strSQL &= " ORDER BY Fastighetsägare.Namn, Outhyrtreskontra.Period, Fastigheter.Kst;"
             End If
 
@@ -100,6 +101,8 @@ Partial Public Class NoticeService
             ' connection string.
             objConnection = New OleDbConnection(DbConnection.ConnectionString)
             dataadapter = New OleDbDataAdapter(strSQL, objConnection)
+            dataadapter.SelectCommand.Parameters.AddWithValue("fr", fr)
+            dataadapter.SelectCommand.Parameters.AddWithValue("tm", tm)
             dataadapter.Fill(ds)
             dataadapter.Dispose()
             objConnection.Dispose()
@@ -133,12 +136,14 @@ Partial Public Class NoticeService
                 ' or credit account has no chart row for that owner is left out of these totals,
                 ' although it still appears in part 1.
                 strSQL &= " FROM (((((Outhyrtreskontra INNER JOIN Hyresobjekt ON Outhyrtreskontra.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]) INNER JOIN Kontoplan ON (Kategorier.outhyrtkonto = Kontoplan.Konto) AND (Kategorier.[Fastighetsägare-ID] = Kontoplan.[Fastighetsägare-ID])) INNER JOIN Kontoplan AS Kontoplan_1 ON (Kategorier.outhyrtkonto_kredit = Kontoplan_1.Konto) AND (Kategorier.[Fastighetsägare-ID] = Kontoplan_1.[Fastighetsägare-ID])"
+                strSQL &= " WHERE Outhyrtreskontra.Period >= ? AND Outhyrtreskontra.Period <= ?"
                 strSQL &= " GROUP BY Fastighetsägare.Bolag, Fastighetsägare.[Fastighetsägare-ID], Outhyrtreskontra.Period, Fastigheter.Kst, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit, Kontoplan.Text, Kontoplan_1.Text"
                 strSQL &= " HAVING Fastighetsägare.[Fastighetsägare-ID] = " & ägid
                 strSQL &= " ORDER BY Fastighetsägare.Bolag, Fastighetsägare.[Fastighetsägare-ID], Outhyrtreskontra.Period, Fastigheter.Kst, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit;"
             Else
                 strSQL = "SELECT Fastighetsägare.Bolag, Outhyrtreskontra.Period, Fastigheter.Kst, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit, Sum(Outhyrtreskontra.Belopp) AS SummaförBelopp, Kontoplan.Text AS Kontotext_debet, Kontoplan_1.Text AS KontoText_kredit"
                 strSQL &= " FROM (((((Outhyrtreskontra INNER JOIN Hyresobjekt ON Outhyrtreskontra.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID]) INNER JOIN Fastighetsägare ON Fastigheter.[Fastighetsägare-ID] = Fastighetsägare.[Fastighetsägare-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]) INNER JOIN Kontoplan ON (Kategorier.outhyrtkonto = Kontoplan.Konto) AND (Kategorier.[Fastighetsägare-ID] = Kontoplan.[Fastighetsägare-ID])) INNER JOIN Kontoplan AS Kontoplan_1 ON (Kategorier.outhyrtkonto_kredit = Kontoplan_1.Konto) AND (Kategorier.[Fastighetsägare-ID] = Kontoplan_1.[Fastighetsägare-ID])"
+                strSQL &= " WHERE Outhyrtreskontra.Period >= ? AND Outhyrtreskontra.Period <= ?"
                 strSQL &= " GROUP BY Fastighetsägare.Bolag, Outhyrtreskontra.Period, Fastigheter.Kst, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit, Kontoplan.Text, Kontoplan_1.Text"
                 strSQL &= " ORDER BY Fastighetsägare.Bolag, Outhyrtreskontra.Period, Fastigheter.Kst, Kategorier.outhyrtkonto, Kategorier.outhyrtkonto_kredit;"
             End If
@@ -147,6 +152,8 @@ Partial Public Class NoticeService
             ds = New DataSet()
 
             dataadapter = New OleDbDataAdapter(strSQL, objConnection)
+            dataadapter.SelectCommand.Parameters.AddWithValue("fr", fr)
+            dataadapter.SelectCommand.Parameters.AddWithValue("tm", tm)
             dataadapter.Fill(ds)
             dataadapter.Dispose()
             objConnection.Dispose()

@@ -156,10 +156,13 @@ Namespace Global.System.Data.OleDb
 
         Private ReadOnly _sql As String
         Private ReadOnly _connection As OleDbConnection
+        ''' <summary>The select command; its parameters are bound to the query's "?" in Fill.</summary>
+        Public ReadOnly Property SelectCommand As OleDbCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             _sql = selectCommandText
             _connection = selectConnection
+            SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
 
         ''' <summary>Fills (or adds to) the table "Table" of the DataSet; returns the rows added.</summary>
@@ -177,7 +180,7 @@ Namespace Global.System.Data.OleDb
             Try
                 Dim names As New List(Of String), types As New List(Of String), rows As New List(Of Object())
                 Dim affected As Integer
-                Using cmd As DbCommand = Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql)
+                Using cmd As DbCommand = Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql, SelectCommand.Parameters.Values)
                     Global.ADODB.SqliteMapping.ReadAll(cmd, names, types, rows, affected)
                 End Using
                 Dim ordinals(names.Count - 1) As Integer
