@@ -536,13 +536,18 @@ Partial Public Class Avisera
 
             Me.Cursor = Cursors.WaitCursor
             ' Nästa is disabled after a successful journal so this panel cannot book the same
-            ' range again. Each Outhyrtreskontra row is recorded in OuthyrtBokfört with this
-            ' journal number, the user ID and the current time.
+            ' range again. Each Outhyrtreskontra row the journal covers (the owner's, of the range)
+            ' is recorded in OuthyrtBokfört with this journal number, the user ID and the current time.
             If AviakI.SkrivOuthyrtjournal(ff.ID, dat1, dat2) Then
                 Button_Nästa.Enabled = False
-                Dim ors As String = "SELECT * FROM Outhyrtreskontra;"
+                Dim ors As New ADODB.Command
+                ors.ActiveConnection = connobj
+                ors.CommandText = "SELECT Outhyrtreskontra.* FROM (Outhyrtreskontra INNER JOIN Hyresobjekt ON Outhyrtreskontra.[Hyresobjekt-ID] = Hyresobjekt.[HyresObjekt-ID]) INNER JOIN Fastigheter ON Hyresobjekt.[Fastighets-ID] = Fastigheter.[Fastighets-ID] WHERE Fastigheter.[Fastighetsägare-ID] = ? AND Outhyrtreskontra.Period >= ? AND Outhyrtreskontra.Period <= ?;"
+                ors.Parameters.Append(ors.CreateParameter("id", ADODB.DataTypeEnum.adInteger, , , ff.ID))
+                ors.Parameters.Append(ors.CreateParameter("fr", ADODB.DataTypeEnum.adVarWChar, , 25, dat1))
+                ors.Parameters.Append(ors.CreateParameter("tm", ADODB.DataTypeEnum.adVarWChar, , 25, dat2))
                 Dim rs As New ADODB.Recordset
-                rs.Open(ors, connobj, 2, LockTypeEnum.adLockOptimistic)
+                rs.Open(ors, , 2, LockTypeEnum.adLockOptimistic)
 
                 Do While rs.EOF = False
                     connobj.Execute("INSERT INTO OuthyrtBokfört ([Hyresobjekt-ID], [Period], [journal], [Skapadav], [SkapadNär]) VALUES (" & rs.Fields("HyresObjekt-ID").Value & ", '" & rs.Fields("Period").Value & "', " & Outjn & ", " & AnvID & ", '" & Now.ToShortDateString & " " & Now.ToShortTimeString & "')")      '2019-06-25
