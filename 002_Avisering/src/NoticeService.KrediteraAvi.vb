@@ -335,11 +335,8 @@ Partial Public Class NoticeService
                 Try
 
 
-                    ' Only when progsetting.SQL is off are the row inserts and the Rest update
-                    ' wrapped in one transaction.
-                    If Not progsetting.SQL Then
-                        DbConnection.BeginTrans()
-                    End If
+                    ' The row inserts and the Rest update are wrapped in one transaction.
+                    DbConnection.BeginTrans()
 
                     strSQL = "SELECT * FROM Avirader;"
                     rs = New Recordset
@@ -481,9 +478,7 @@ Partial Public Class NoticeService
 
                     End Try
 
-                    If Not progsetting.SQL Then
-                        DbConnection.CommitTrans()
-                    End If
+                    DbConnection.CommitTrans()
 
                     If progsetting.skrivjournalerdirekt = True Then
                         MsgBox("Krediteringen är nu utförd." & vbCrLf &
@@ -523,9 +518,7 @@ Partial Public Class NoticeService
 
                     ' On failure the journal file already written by SkrivInbetalningsjournal is
                     ' removed as well, so no journal remains for rows that were rolled back.
-                    If Not progsetting.SQL Then
-                        DbConnection.RollbackTrans()
-                    End If
+                    DbConnection.RollbackTrans()
                     If File.Exists(CType(hoppacoll.Item(1), kontorad).journalfil) Then
                         File.Delete(CType(hoppacoll.Item(1), kontorad).journalfil)
                     End If
