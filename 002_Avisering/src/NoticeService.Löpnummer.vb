@@ -420,7 +420,7 @@ Partial Public Class NoticeService
         Dim mykonto As konto = Nothing
 
         strSQL = "SELECT Bokföringskonton.*, Kontoplan.Text, Kontoplan.kst"
-        strSQL &= " FROM Bokföringskonton INNER JOIN Kontoplan ON Bokföringskonton.IJ = Kontoplan.Konto;"
+        strSQL &= " FROM Bokföringskonton INNER JOIN Kontoplan ON Bokföringskonton." & If(typ = "YJ", "YJ", "IJ") & " = Kontoplan.Konto;"
         rs = New ADODB.Recordset
 
         rs.Open(strSQL, DbConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
