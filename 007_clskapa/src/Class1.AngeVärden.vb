@@ -270,12 +270,12 @@ loppslut:
         Dim sql As String = ""
         Dim retkonto As konto = Nothing
         sql = "SELECT Bokföringskonton.*, Kontoplan.Text, Kontoplan.kst"
-        sql = sql + " FROM Bokföringskonton INNER JOIN Kontoplan ON Bokföringskonton.IJ = Kontoplan.Konto;"
+        sql = sql + " FROM Bokföringskonton INNER JOIN Kontoplan ON Bokföringskonton." + If(typ = "YJ" Or typ = "SST", typ, "IJ") + " = Kontoplan.Konto;"
         Dim RS As ADODB.Recordset
         RS = New ADODB.Recordset
         RS.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        ' Only the first row of the join is read. The text and kst come from the Kontoplan row
-        ' joined on IJ, even when YJ or SST is requested.
+        ' Only the first row of the join is read. The text and kst come from the Kontoplan row of
+        ' the requested account (IJ, YJ or SST).
         If RS.EOF = False Then
             If typ = "IJ" Then
                 retkonto = New konto(RS.Fields("IJ").Value, RS.Fields("Text").Value, 0, 0, RS.Fields("kst").Value)
