@@ -411,28 +411,45 @@ Public Class AviseraMdiTests
         Assert.False(ändra)
     End Sub
 
-    ' With vacancy booking on (bokaouthyrt), the start records the month's vacant rental object (a month of its
-    ' yearly rent); Kom ihåg > EJ journalförd reskontra > Outhyrt writes the vacancy journal and books the period.
-    <Fact>
-    Public Sub Outhyrtjournal_bokar_månadens_outhyrda_objekt()
+    ''' <summary>
+    ''' Vacancy booking on (bokaouthyrt) with the category's vacancy accounts and a vacant Lgh 1003 (60 000 a year);
+    ''' with förra also last month's vacancy of it, not yet booked, as that month's start stored it; then a restart.
+    ''' </summary>
+    Private Sub StartaMedOuthyrt(Optional ByVal förra As String = "")
         Starta()
         Dim fa As Long = CLng(Värde("SELECT [Fastighets-ID] FROM Fastigheter"))
-        StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Namn", "Lgh 1003", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 60000)
+        Dim ho3 As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Namn", "Lgh 1003", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 60000)
         DalrorioMDI.connobj.Execute("UPDATE Settings SET bokaouthyrt = -1")
         ' The category's vacancy accounts (the category dialog with bokaouthyrt) in the owner's chart of accounts.
         Dim äg As Long = CLng(Värde("SELECT [Fastighetsägare-ID] FROM Fastighetsägare"))
         DalrorioMDI.connobj.Execute("UPDATE Kategorier SET outhyrtkonto = '3911', outhyrtkonto_kredit = '3011', [Fastighetsägare-ID] = " & äg & " WHERE [Kategori-ID] = 1")
         StartHelper.NyRad("Kontoplan", "Konto-ID", "Konto", "3911", "Text", "Hyresförluster outhyrt", "Fastighetsägare-ID", äg)
         StartHelper.NyRad("Kontoplan", "Konto-ID", "Konto", "3011", "Text", "Hyror bostäder", "Fastighetsägare-ID", äg)
+        If förra <> "" Then
+            StartHelper.NyRad("Outhyrt", "", "Fastighetsägare-ID", äg, "Period", förra, "Bokförd", 0, "SkapadNär", förra & " 08:00")
+            StartHelper.NyRad("Outhyrtreskontra", "", "Period", förra, "Belopp", 5000, "Hyresobjekt-ID", ho3)
+        End If
         Omstart()
-        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Outhyrtreskontra")))
+    End Sub
+
+    ''' <summary>Kom ihåg > EJ journalförd reskontra > Outhyrt, with the months the step proposes (this month).</summary>
+    Private Sub SkrivOuthyrtjournal()
         Komihåg("EJ journalförd", Sub(f)
-                                                                  Knapp(f, "Button_Nästa").PerformClick()
-                                                                  Knapp(f, "Button17").PerformClick()
-                                                                  Knapp(f, "Button_Nästa").PerformClick()
-                                                                  Assert.Same(StartHelper.Medlem(f, "Panel_Out2"), f.CurrentPanel)
-                                                                  Knapp(f, "Button_Nästa").PerformClick()
-                                                              End Sub, StartDialogsvar.Meddelande("Klart", "No"))
+                                      Knapp(f, "Button_Nästa").PerformClick()
+                                      Knapp(f, "Button17").PerformClick()
+                                      Knapp(f, "Button_Nästa").PerformClick()
+                                      Assert.Same(StartHelper.Medlem(f, "Panel_Out2"), f.CurrentPanel)
+                                      Knapp(f, "Button_Nästa").PerformClick()
+                                  End Sub, StartDialogsvar.Meddelande("Klart", "No"))
+    End Sub
+
+    ' With vacancy booking on (bokaouthyrt), the start records the month's vacant rental object (a month of its
+    ' yearly rent); Kom ihåg > EJ journalförd reskontra > Outhyrt writes the vacancy journal and books the period.
+    <Fact>
+    Public Sub Outhyrtjournal_bokar_månadens_outhyrda_objekt()
+        StartaMedOuthyrt()
+        Assert.Equal(5000.0, CDbl(Värde("SELECT Belopp FROM Outhyrtreskontra")))
+        SkrivOuthyrtjournal()
         Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM Outhyrt WHERE Bokförd = 0")))
         Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM OuthyrtBokfört WHERE Journal = 1")))
         Dim text As String = PdfText(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "OU*.pdf").Single())
@@ -440,6 +457,20 @@ Public Class AviseraMdiTests
         ' The booking: debit the category's vacancy account, credit its rent account.
         Assert.Contains(Today.ToString("yyyy-MM") & "-01 10 3911 Hyresförluster outhyrt", text)
         Assert.Contains("3011 Hyror bostäder 5 000,00", text)
+    End Sub
+
+    ' The journal covers the months chosen (this month): last month's vacancy, not yet booked, stays out of it and
+    ' out of what it books.
+    <Fact>
+    Public Sub Outhyrtjournal_tar_bara_med_valda_månader()
+        Dim förra As String = Today.AddMonths(-1).ToString("yyyy-MM") & "-01"
+        StartaMedOuthyrt(förra)
+        SkrivOuthyrtjournal()
+        Dim text As String = PdfText(Directory.GetFiles(Path.Combine(mapp, "Journaler"), "OU*.pdf").Single())
+        Assert.Contains(Today.ToString("yyyy-MM") & "-01 Bostads AB Test 10 Lgh 1003 Bostad 5 000,00", text)
+        Assert.DoesNotContain(förra, text)
+        Assert.Equal(förra, CStr(Värde("SELECT Period FROM Outhyrt WHERE Bokförd = 0")))
+        Assert.Equal(0, CInt(Värde("SELECT COUNT(*) FROM OuthyrtBokfört WHERE Period = '" & förra & "'")))
     End Sub
 
     ''' <summary>

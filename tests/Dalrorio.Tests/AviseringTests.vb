@@ -377,6 +377,12 @@ Public Class AviseringTests
         Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Avirader WHERE kreditering = 1")))
     End Sub
 
+    ' The booking account of the outer fund (YJ) comes with its own text from the chart, not the inner fund's (IJ).
+    <Fact>
+    Public Sub GetBokföringskonto_YJ_MedYttreFondensText()
+        Assert.Equal("2088 Yttre fond", ns.GetBokföringskonto("YJ").ToString())
+    End Sub
+
     ' Backing a notice marks it backed, empties its rest and writes the reversal rows.
     <Fact>
     Public Sub BackaAvi_MarkerasBackadOchRestNoll()

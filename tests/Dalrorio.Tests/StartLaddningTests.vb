@@ -208,6 +208,27 @@ Public Class StartLaddningTests
         Lagrad("Bokföringskonton", "Fastighetsägare-ID", ek, "HF", "3010", "YJ", "2091")
         Lagrad("Settings", "egenkontoplan", -1)
         Starta(Sub(p) p.brf = True)
+        Assert.Equal("1930 2091 5000", NyYttrefondpost())
+    End Sub
+
+    ' With the shared chart and the booking accounts saved with no inner fund account (IJ empty), the new fund row
+    ' is booked against the outer fund's account (YJ, 2088).
+    <Fact>
+    Public Sub Ny_yttrefondpost_bokas_mot_yttre_fondens_konto_utan_inre_fond()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & GetSetting("Dalrorio", "Databas", "databassökväg", "") & ";")
+        DalrorioMDI.connobj.Execute("UPDATE Bokföringskonton SET IJ = ''")
+        DalrorioMDI.connobj.Close()
+        DalrorioMDI.connobj = Nothing
+        Starta(Sub(p) p.brf = True)
+        Assert.Equal("1930 2088 5000", NyYttrefondpost())
+    End Sub
+
+    ''' <summary>
+    ''' Mina objekt, Lgh 1001's card, Brf: the association's card, Yttre fond, Lägg till 5 000 "Avsättning" against
+    ''' 1930; the fund row as stored ("debet kredit Belopp").
+    ''' </summary>
+    Private Function NyYttrefondpost() As String
         CType(StartHelper.Medlem(mdi, "Menu_Visa_MO"), MenuItem).PerformClick()
         Application.DoEvents()
         Dim mo As frm_minaobjekt = DalrorioMDI.frmMinaObjekt
@@ -238,9 +259,10 @@ Public Class StartLaddningTests
         End Using
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT debet, kredit, Belopp FROM Yttrefond;", DalrorioMDI.connobj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        Assert.Equal("1930 2091 5000", rs.Fields("debet").Value & " " & rs.Fields("kredit").Value & " " & rs.Fields("Belopp").Value)
+        Dim rad As String = If(rs.EOF, "", rs.Fields("debet").Value & " " & rs.Fields("kredit").Value & " " & rs.Fields("Belopp").Value)
         rs.Close()
-    End Sub
+        Return rad
+    End Function
 
     ' Mina objekt, the property row, Ändra (Button10, the property card, with technical management): the property's responsible
     ' external contact, stored in an earlier session, is shown after a start and kept when the name is changed.
