@@ -83,7 +83,7 @@ Partial Public Class Class1
         c = 0
         nytid = 0
         str = ""
-        If lstAvtalInklEgetobjekt.Count > 0 And Total_Belopp > 0 And Total_Storlek > 0 Then
+        If lstAvtalInklEgetobjekt.Count > 0 And Total_Belopp > 0 And Total_Storlek > 0 And A22 IsNot Nothing Then
 
             ' loopa igenom avtalen
             For Each A2 As avtal In lstAvtalInklEgetobjekt
