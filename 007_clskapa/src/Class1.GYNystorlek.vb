@@ -43,6 +43,7 @@ Partial Public Class Class1
         skapatrs = Nothing
 
         If MsgBox("Vill du öka summan för Gemensam yta?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Gemensam yta") = MsgBoxResult.No Then
+            Return False
         End If
 
 
