@@ -32,6 +32,7 @@ Partial Public Class Class1
         Dim nybelopp As Double = 0
 
         ord = 0
+        If ho.nuvarandeavtal Is Nothing Then Return False
         strSQL = "SELECT * FROM Tillägg WHERE [Avtals-ID] = " & ho.nuvarandeavtal.ID & " AND [Kod-ID] = " & kod.KodID & " ORDER BY Ordningstal DESC;"
         skapatrs = New ADODB.Recordset
         skapatrs.Open(strSQL, Me.Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
