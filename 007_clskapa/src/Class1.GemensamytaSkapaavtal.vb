@@ -8,8 +8,8 @@ Imports System.Math
 Partial Public Class Class1
 
     ''' <summary>
-    ''' Sums a lease's additions that are active on dat. With perår each amount counts in full;
-    ''' otherwise it is prorated to dat's month. VAT is added to moms and never reset here, so the
+    ''' Sums a lease's additions. With perår those active on dat count in full; otherwise those
+    ''' active in dat's month are prorated to it. VAT is added to moms and never reset here, so the
     ''' caller starts it at zero.
     ''' </summary>
     Function Summeratilläggsindex(avt As avtal, dat As String, perår As Boolean, ByRef moms As Double) As Double
@@ -51,7 +51,7 @@ Partial Public Class Class1
 
                 sql = "SELECT Tillägg.[Avtals-ID], Tillägg.Belopp, Tillägg.Fromdatum, Tillägg.Tomdatum, Tillägg.Engångsbelopp, Tillägg.period, Tillägg.Momssats"
                 sql = sql & " FROM Tillägg WHERE (((Tillägg.[Avtals-ID])=" & avt.ID & ") AND ((Tillägg.Fromdatum)<=?) AND ((Tillägg.Tomdatum)>=? Or (Tillägg.Tomdatum)='____-__-__'));"
-                Rs = ÖppnaRecordset(sql, dat, dat)
+                Rs = ÖppnaRecordset(sql, slut, start)
                 Do While Rs.EOF = False
                     ts = 0.0
                     gammalt = False
