@@ -229,10 +229,10 @@ Partial Public Class Class1
     End Function
 
     ''' <summary>
-    ''' Sums the supplements of contract avtid that are valid on dat, which must be in yyyy-mm-dd
-    ''' form. moms is only added to and never reset, so the caller starts it at zero. When perår is
-    ''' set, each valid row counts its full Belopp. Otherwise each row is prorated by the days it
-    ''' covers within dat's month.
+    ''' Sums the supplements of contract avtid, dat being in yyyy-mm-dd form. moms is only added to
+    ''' and never reset, so the caller starts it at zero. When perår is set, each row valid on dat
+    ''' counts its full Belopp. Otherwise each row valid within dat's month is prorated by the days
+    ''' it covers there.
     ''' </summary>
     Public Function Summeratillägg(avtid As Long, dat As String, perår As Boolean, ByRef moms As Double) As Double
         Dim str As String
@@ -272,9 +272,8 @@ Partial Public Class Class1
                 ' part (chars 8-9) is then the month length that the prorating divides by.
                 datum = CDate(idag).AddMonths(1).AddDays(-1).ToShortDateString
                 str = "SELECT Tillägg.[Avtals-ID], Tillägg.Belopp, Tillägg.Fromdatum, Tillägg.Tomdatum, Tillägg.Engångsbelopp, Tillägg.period, Tillägg.Momssats"
-                str = str & " FROM Tillägg WHERE (((Tillägg.[Avtals-ID])=" & avtid & ") AND ((Tillägg.Fromdatum)<='" & dat.Replace("'", "''") & "') AND ((Tillägg.Tomdatum)>='" & dat.Replace("'", "''") & "' Or (Tillägg.Tomdatum)='____-__-__'));"
-                rs = New ADODB.Recordset
-                rs.Open(str, Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                str = str & " FROM Tillägg WHERE (((Tillägg.[Avtals-ID])=" & avtid & ") AND ((Tillägg.Fromdatum)<=?) AND ((Tillägg.Tomdatum)>=? Or (Tillägg.Tomdatum)='____-__-__'));"
+                rs = ÖppnaRecordset(str, datum, idag)
                 While Not rs.EOF()
                     mybelopp = 0
                     flagga1 = False
