@@ -598,10 +598,10 @@ Public Class Efakturabanker
         Return Me.List.IndexOf(value)
     End Function
 
-    Public Function GetObjektFromID(ByVal id As Long) As Fastighet
-        Dim l As Fastighet
+    Public Function GetObjektFromID(ByVal id As Long) As efakturabank
+        Dim l As efakturabank
         For Each l In Me.List
-            If l.ID = id Then
+            If l.id = id Then
                 GetObjektFromID = l
                 Exit For
             End If
