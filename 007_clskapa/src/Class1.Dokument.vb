@@ -610,7 +610,7 @@ Partial Public Class Class1
                 Next
                 sql = ""
                 Dim dokägare As Fastägare = Nothing
-                sql = "SELECT * FROM Dokument;"
+                sql = "SELECT * FROM Dokument ORDER BY [Dokument-ID];"
                 rs = New ADODB.Recordset
 
                 rs.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
