@@ -65,7 +65,7 @@ Partial Public Class Class1
             p.rubrik = f.MaxBox1.Text.Trim
             p.text = f.MaxBox2.Text.Trim
             p.id = 0
-            sql = "SELECT * FROM Påminnelsetexter;"
+            sql = "SELECT * FROM Påminnelsetexter ORDER BY [Påmtext-ID];"
             Dim rs As New ADODB.Recordset
             rs.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             rs.AddNew()
@@ -105,7 +105,7 @@ Partial Public Class Class1
             p.rubrik = f.MaxBox1.Text.Trim
             p.text = f.MaxBox2.Text.Trim
             p.id = 0
-            sql = "SELECT * FROM Påminnelsetexter;"
+            sql = "SELECT * FROM Påminnelsetexter ORDER BY [Påmtext-ID];"
             Dim rs As New ADODB.Recordset
             rs.Open(sql, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             rs.AddNew()
