@@ -25,6 +25,7 @@ Partial Public Class Class1
         Dim Total_Belopp As Double = 0, Belopp As Double = 0
         Dim c As Integer = 0, fromdatum As String = ""
         Dim nyfromdatum As String
+        Dim egetfromdatum As String = ""
         Dim A As cl_skapa.avtal = Nothing
         Dim A22 As cl_skapa.avtal = Nothing
         Dim Total_Storlek As Double = 0
@@ -88,6 +89,7 @@ Partial Public Class Class1
             ' loopa igenom avtalen
             For Each A2 As avtal In lstAvtalInklEgetobjekt
                 Belopp = 0
+                nyfromdatum = ""
                 ' antag att endast nya prylar ska få en förhöjning
 
                 If A2.Hyresobjekt.Storlek > 0 Then
@@ -125,6 +127,7 @@ Partial Public Class Class1
                     If nyfromdatum = "" Or nyfromdatum < fromdatum Then
                         nyfromdatum = fromdatum
                     End If
+                    If A2 Is A22 Then egetfromdatum = nyfromdatum
 
                     If nyfromdatum <> "" Then
                         c = 0
@@ -208,6 +211,8 @@ Partial Public Class Class1
             'Nu är det klart, och kan börja fördela beloppet.
             nytid = 0
             Belopp = 0
+            ' The object's own rent row changes from its own contract's first unbilled day.
+            nyfromdatum = egetfromdatum
 
             strsql = "SELECT * FROM Avtalsrader WHERE [Avtals-ID] = " + CStr(A22.ID) + " AND Fromdatum <= '" + nyfromdatum + "' AND (Tomdatum >= '" + nyfromdatum + "' OR Tomdatum = '____-__-__') ORDER BY Fromdatum DESC;"
             rs = New ADODB.Recordset
