@@ -127,6 +127,7 @@ Partial Public Class Class1
 
                     If ynybelopp > 0 Then
 
+                        tldatum = ""
                         strSQL = "SELECT Avier.[From], Avier.Tom, Avier.[Avtals-ID], Avier.Backad"
                         strSQL = strSQL & " FROM Avier"
                         strSQL = strSQL & " WHERE (((Avier.[Avtals-ID])=" & avt1.ID & ") AND ((Avier.Backad)=0))"
