@@ -162,6 +162,7 @@ Partial Public Class Class1
             MsgBox("Det fanns ingen area angiven på objektet " & myavtal.Hyresobjekt.Namn & ". Ingen fördelning utfördes.", MsgBoxStyle.Exclamation, "Area saknas")
           End If
           If fordel > 0 Then
+            sqlstr3 = ""
             sqlstr = "SELECT Avier.[From], Avier.Tom, Avier.[Avtals-ID], Avier.Backad"
             sqlstr &= " FROM Avier"
             sqlstr = sqlstr + " WHERE (((Avier.[Avtals-ID])=" & myavtal.ID & ") AND ((Avier.Backad)=0))"
@@ -240,6 +241,7 @@ Partial Public Class Class1
     Dim ökning As Double = 0
     godkantid = 0
     If hyraändrad = False Then
+      sqlstr3 = ""
       sqlstr = "SELECT Avier.[From], Avier.Tom, Avier.[Avtals-ID], Avier.Backad"
       sqlstr &= " FROM Avier"
       sqlstr = sqlstr + " WHERE (((Avier.[Avtals-ID])=" & avt.ID & ") AND ((Avier.Backad)=0))"
