@@ -37,7 +37,7 @@ Partial Public Class Class1
         End If
       Next
     ElseIf Not ho.kommandeavtal Is Nothing Then
-      If Not ho.kommandeavtal(0) Is Nothing Then
+      If ho.kommandeavtal.Count > 0 AndAlso Not ho.kommandeavtal(0) Is Nothing Then
         For Each til As tillägg In ho.kommandeavtal(0).Tillägg
           If til.Kod.KodID = kod.KodID Then
             godkant = True
