@@ -294,6 +294,17 @@ Public Class ClSkapaDialogerMdiTests
         Assert.True(File.Exists(Path.Combine(mapp, "Mallar", "brevmall1.rtf")))
     End Sub
 
+    ' A month's charges (Summeratillägg, Summeratilläggsindex, not per year) count a charge that starts within the
+    ' month for its days: 3 000 kr a quarter from 2026-03-11 gives 1 000 × 21/31 for March, with A-1's 100 kr a month 777 kr.
+    <Fact>
+    Public Sub Månadens_tillägg_räknar_ett_tillägg_som_börjar_i_månaden()
+        Dim avt As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.Cast(Of cl_skapa.avtal).First
+        DalrorioRegisterTests.NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt.ID, "Kod-ID", 1, "Konto", "3011", "Text", "Parkering", "Belopp", 3000, "Fromdatum", "2026-03-11", "Tomdatum", "____-__-__", "Period", 3, "Ordningstal", 2)
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        Dim moms As Double = 0
+        Assert.Equal(New Double() {777, 777}, New Double() {c.Summeratillägg(avt.ID, "2026-03-01", False, moms), c.Summeratilläggsindex(avt, "2026-03-01", False, moms)})
+    End Sub
+
     <Fact>
     Public Sub Nytt_tillägg_läggs_på_avtalet_från_dagen_efter_sista_avin()
         Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")

@@ -171,4 +171,13 @@ Public Class ClSkapaModelTests
         Assert.Equal(400.5, jan)
         Assert.Equal(411.0, dec)
     End Sub
+
+    ' The e-invoice banks' list finds a bank by its id.
+    <Fact>
+    Public Sub Efakturabanker_GetObjektFromID_FindsTheBankWithThatId()
+        Dim banker As New cl_skapa.Efakturabanker
+        banker.Add(New cl_skapa.efakturabank With {.id = 1, .Namn = "Banken"})
+        banker.Add(New cl_skapa.efakturabank With {.id = 2, .Namn = "Sparbanken"})
+        Assert.Equal("Sparbanken", banker.GetObjektFromID(2).Namn)
+    End Sub
 End Class

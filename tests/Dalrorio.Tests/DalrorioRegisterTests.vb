@@ -332,6 +332,128 @@ Public Class DalrorioRegisterTests
         Assert.Equal(55.0, CDbl(Värde("SELECT Storlek FROM Hyresobjekt WHERE Namn = 'Lgh 1002'")))
     End Sub
 
+    ''' <summary>
+    ''' The Ralvidex company, whose operating cost (code 7, 12 000 kr) and shared area (code 6) are shared by area among
+    ''' the contracts carrying them: A-3, on a new Lgh 1003 and billed 30 days ahead, carries the operating cost (1 000 kr).
+    ''' A-3's id.
+    ''' </summary>
+    Private Function MedHyresomkostnad() As Long
+        Dim fa As Long = CLng(Värde("SELECT [Fastighets-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 1001'"))
+        Dim adr As Long = CLng(Värde("SELECT [Adress-ID] FROM Hyresobjekt WHERE Namn = 'Lgh 1001'"))
+        Dim ho As Long = NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1003", "Lghnr", "1103", "Kategori-ID", 1, "HyresobjektTyp-ID", 3, "Hyra", 80000, "Storlek", 50, "From", "1900-01-01", "Tom", "____-__-__")
+        Dim hg As Long = NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Granne", "Personnummer", "19750101-0000")
+        Dim avt As Long = NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", hg, "Avtalsnr", "A-3", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2020-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 80000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "301", "From", Today.ToShortDateString, "Tom", Today.AddDays(30).ToShortDateString, "Backad", 0)
+        NyRad("Tilläggskoder", "Kod-ID", "Kod-ID", 6, "Namn", "Gemensam yta", "Konto", "3016")
+        NyRad("Tilläggskoder", "Kod-ID", "Kod-ID", 7, "Namn", "Hyresomkostnad", "Konto", "3012")
+        NyRad("Hyresomkostnader", "Hyresomkostnad-ID", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Belopp", 12000)
+        NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", 7, "Konto", "3012", "Text", "Hyresomkostnad", "Belopp", 1000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", 1)
+        DalrorioMDI.Läskoder()
+        DalrorioMDI.LäsAvtal()
+        DalrorioMDI.progsetting.company = "Ralvidex S:t Dalrevan Sjukhus/Säkerhetstjänsten"
+        Return avt
+    End Function
+
+    ''' <summary>A charge of the code on the contract (1 000 kr since 2020), the contracts read again.</summary>
+    Private Shared Sub NyttTillägg(ByVal avt As Long, ByVal kod As Integer)
+        NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", avt, "Kod-ID", kod, "Konto", "3012", "Text", "Tillägg " & kod, "Belopp", 1000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Period", 12, "Ordningstal", kod)
+        DalrorioMDI.LäsAvtal()
+    End Sub
+
+    Private Shared ReadOnly Idag As Func(Of Form, Boolean) = Dialog(Of cl_skapa.Kalender)(Sub(d) d.Tag = Nothing, "Button1")
+
+    ''' <summary>The object given the size 66 in Mina objekt, the date asked for answered with today, then the answers svar.</summary>
+    Private Sub NyStorlek(ByVal objekt As String, ByVal ParamArray svar() As Func(Of Form, Boolean))
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        mo.VisaObjekt(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = objekt))
+        M(Of TabControl)(mo, "TabControl1").SelectedTab = M(Of TabPage)(mo, "HOInfo")
+        Application.DoEvents()
+        M(Of ListView)(mo, "ListView7").Items(2).Selected = True
+        Using s As New StartDialogsvar({Dialog(Of cl_skapa.HOinfo)(Sub(d) K(Of Control)(d, "MaxBox3").Text = "66", "Button1"), Idag}.Concat(svar).ToArray)
+            M(Of Button)(mo, "Button10").PerformClick()
+            Assert.True(s.Kvar = 0, String.Join("; ", s.Visade))
+        End Using
+        Assert.Equal(66.0, CDbl(Värde("SELECT Storlek FROM Hyresobjekt WHERE Namn = '" & objekt & "'")))
+    End Sub
+
+    ''' <summary>The newest row of the table for the contract (and condition): its start and amount.</summary>
+    Private Shared Function Senaste(ByVal tabell As String, ByVal avt As Long, Optional ByVal villkor As String = "1") As String
+        Return CStr(Värde("SELECT Fromdatum || '|' || Belopp FROM " & tabell & " WHERE [Avtals-ID] = " & avt & " AND " & villkor & " ORDER BY Fromdatum DESC"))
+    End Function
+
+    ' A new size on Lgh 1001, whose contract doesn't carry the operating cost, or on the vacant Lgh 1002 spreads nothing:
+    ' A-3's charge stays one open row.
+    <Fact>
+    Public Sub Mina_objekt_ny_storlek_utan_hyresomkostnad_lämnar_de_andras_tillägg()
+        Dim a3 As Long = MedHyresomkostnad()
+        NyStorlek("Lgh 1001")
+        NyStorlek("Lgh 1002")
+        Assert.Equal("1000.0|____-__-__", CStr(Värde("SELECT group_concat(Belopp || '|' || Tomdatum) FROM Tillägg WHERE [Avtals-ID] = " & a3)))
+    End Sub
+
+    ' With A-1 (never billed) carrying the operating cost too, Lgh 1001's new size spreads it again from each contract's
+    ' first unbilled day: A-3's share after its notice, A-1's share and rent from today.
+    <Fact>
+    Public Sub Mina_objekt_ny_storlek_fördelar_hyresomkostnaden_från_varje_avtals_första_oaviserade_dag()
+        Dim a3 As Long = MedHyresomkostnad()
+        Dim a1 As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
+        NyttTillägg(a1, 7)
+        NyStorlek("Lgh 1001")
+        Dim nu As String = Today.ToShortDateString
+        Assert.Equal(New String() {Today.AddDays(31).ToShortDateString & "|5172.0", nu & "|6828.0", nu & "|105600.0"},
+                     New String() {Senaste("Tillägg", a3), Senaste("Tillägg", a1), Senaste("Avtalsrader", a1)})
+    End Sub
+
+    ' With no operating cost but the shared area (12 000 kr) on A-1 (never billed) and A-3, Lgh 1001's 6 m² more
+    ' (9 600 kr of rent) leaves 2 400 kr to spread, from each contract's first unbilled day; A-1's rent from today.
+    <Fact>
+    Public Sub Mina_objekt_ny_storlek_fördelar_gemensam_yta_från_varje_avtals_första_oaviserade_dag()
+        Dim a3 As Long = MedHyresomkostnad()
+        Dim a1 As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
+        DalrorioMDI.connobj.Execute("DELETE FROM Hyresomkostnader")
+        NyRad("Gemensammaytor", "Gemensammaytor-ID", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Belopp", 12000)
+        NyttTillägg(a3, 6)
+        NyttTillägg(a1, 6)
+        NyStorlek("Lgh 1001", StartDialogsvar.Meddelande("Fel", "OK"), StartDialogsvar.Meddelande("Ytan ökade", "Yes"), Idag)
+        Dim nu As String = Today.ToShortDateString
+        Assert.Equal(New String() {Today.AddDays(31).ToShortDateString & "|1034.0", nu & "|1366.0", nu & "|105600.0"},
+                     New String() {Senaste("Tillägg", a3, "[Kod-ID] = 6"), Senaste("Tillägg", a1), Senaste("Avtalsrader", a1)})
+    End Sub
+
+    ' The shared-area spread on a new size that no screen calls (Ralvidex_GYvidnystorlek): No to its question changes
+    ' no charge or rent row; on an object without a contract it asks nothing.
+    <Fact>
+    Public Sub Gemensam_yta_vid_ny_storlek_ändrar_inget_på_nej_eller_utan_avtal()
+        Dim a3 As Long = MedHyresomkostnad()
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        c.avtcoll = DalrorioMDI.Database_avtalcoll
+        Dim objekt As Func(Of String, cl_skapa.hyresobjekt) = Function(namn) DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = namn)
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Gemensam yta", "No"))
+            Assert.False(c.Ralvidex_GYvidnystorlek(objekt("Lgh 1003"), 40, DalrorioMDI.Database_koder.GetObjektFromID(7)))
+            Assert.False(c.Ralvidex_GYvidnystorlek(objekt("Lgh 1002"), 40, DalrorioMDI.Database_koder.GetObjektFromID(7)))
+            Assert.Equal(New String() {"MessageBoxForm:Gemensam yta"}, svar.Visade)
+        End Using
+        Assert.Equal("1000.0|____-__-__", CStr(Värde("SELECT group_concat(Belopp || '|' || Tomdatum) FROM Tillägg WHERE [Avtals-ID] = " & a3)))
+        Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avtalsrader WHERE [Avtals-ID] = " & a3)))
+    End Sub
+
+    ' Yes to it spreads the operating cost over Lgh 1001's 60 m² and A-3's 50 from each contract's first unbilled day:
+    ' A-3's share after its notice, that of A-1, never billed, from today.
+    <Fact>
+    Public Sub Gemensam_yta_vid_ny_storlek_fördelar_från_varje_avtals_första_oaviserade_dag()
+        Dim a3 As Long = MedHyresomkostnad()
+        Dim a1 As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
+        NyttTillägg(a1, 7)
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        c.avtcoll = DalrorioMDI.Database_avtalcoll
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Gemensam yta", "Yes"), Idag)
+            c.Ralvidex_GYvidnystorlek(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"), 60, DalrorioMDI.Database_koder.GetObjektFromID(7))
+            Assert.Equal(0, svar.Kvar)
+        End Using
+        Assert.Equal(New String() {Today.AddDays(31).ToShortDateString & "|5455.0", Today.ToShortDateString & "|6545.0"}, New String() {Senaste("Tillägg", a3), Senaste("Tillägg", a1)})
+    End Sub
+
     ''' <summary>A register list opened as the Register menu opens it; test runs inside it while it is shown.</summary>
     Friend Shared Sub IRegister(ByVal rubrik As String, ByVal test As Action(Of minahyresgäster))
         Dim klar As Boolean = False
