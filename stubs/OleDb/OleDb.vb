@@ -80,7 +80,7 @@ Namespace Global.System.Data.OleDb
             _connection = connection
         End Sub
 
-        Private Function Command() As DbCommand
+        Friend Function Command() As DbCommand
             If Not _connection.IsOpen Then Throw New InvalidOperationException("The connection is not open.")
             Return Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql, Parameters.Values)
         End Function
@@ -154,13 +154,11 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbDataAdapter
         Inherits System.ComponentModel.Component
 
-        Private ReadOnly _sql As String
         Private ReadOnly _connection As OleDbConnection
         ''' <summary>The select command; its parameters are bound to the query's "?" in Fill.</summary>
         Public ReadOnly Property SelectCommand As OleDbCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
-            _sql = selectCommandText
             _connection = selectConnection
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
@@ -180,7 +178,7 @@ Namespace Global.System.Data.OleDb
             Try
                 Dim names As New List(Of String), types As New List(Of String), rows As New List(Of Object())
                 Dim affected As Integer
-                Using cmd As DbCommand = Global.ADODB.SqliteMapping.CreateCommand(_connection.Database, _sql, SelectCommand.Parameters.Values)
+                Using cmd As DbCommand = SelectCommand.Command()
                     Global.ADODB.SqliteMapping.ReadAll(cmd, names, types, rows, affected)
                 End Using
                 Dim ordinals(names.Count - 1) As Integer

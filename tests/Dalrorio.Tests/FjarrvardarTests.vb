@@ -299,12 +299,6 @@ Public Class FjarrvardarTests
         End Using
     End Sub
 
-    ''' <summary>The SQL Server stand-in (stubs/SqlServerStandIn/server.py, beside the web stand-in's folder) on port.</summary>
-    Private Function SqlServerStandIn(port As Integer) As Process
-        Dim stubs As String = Path.GetDirectoryName(Path.GetDirectoryName(webbserver.StartInfo.Arguments.Split(""""c)(1)))
-        Return Server("python3", """" & Path.Combine(stubs, "SqlServerStandIn", "server.py") & """ " & port, port)
-    End Function
-
     ''' <summary>Förvaltarportalen from the menu: Kunder, the tree row named, then Ändra (Button7); efter answers what follows.</summary>
     Friend Shared Function Förvaltarportalen(rad As String, ParamArray efter As Func(Of Form, Boolean)()) As StartDialogsvar
         Dim steg As New List(Of Func(Of Form, Boolean)) From {
