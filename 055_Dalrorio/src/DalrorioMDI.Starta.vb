@@ -30,10 +30,13 @@ Partial Public Class DalrorioMDI
         ' Svenskt språk
         Try
             ' Dates are turned into SQL text below with ToShortDateString and compared as strings.
-            ' That relies on the sv-SE short date form yyyy-MM-dd. Any error from this check is
-            ' ignored.
+            ' That relies on the sv-SE short date form yyyy-MM-dd; answering No closes the program
+            ' before the database is opened. Any error from this check is ignored.
             If Threading.Thread.CurrentThread.CurrentCulture.ToString.ToUpper <> "SV-SE" Then
-                MsgBox("Enligt datorns inställningar så verkar Ni inte ha Svenska/Sverige som språkinställning." & NL & "Det måste Ni ha för att programmet skall kunna tolka datum och belopp rätt." & NL & "Fortsätter Ni så kan detta resultera i att informationen i databasen bli fel." & NL & NL & "Fortsätt ändå?.", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Språkinställning " & Threading.Thread.CurrentThread.CurrentCulture.ToString.ToUpper)
+                If MsgBox("Enligt datorns inställningar så verkar Ni inte ha Svenska/Sverige som språkinställning." & NL & "Det måste Ni ha för att programmet skall kunna tolka datum och belopp rätt." & NL & "Fortsätter Ni så kan detta resultera i att informationen i databasen bli fel." & NL & NL & "Fortsätt ändå?.", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Språkinställning " & Threading.Thread.CurrentThread.CurrentCulture.ToString.ToUpper) = MsgBoxResult.No Then
+                    Me.Close()
+                    Exit Sub
+                End If
             End If
         Catch ex As Exception
 

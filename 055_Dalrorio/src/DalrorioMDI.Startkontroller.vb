@@ -232,16 +232,17 @@ Partial Public Class DalrorioMDI
                                 highrec += 1
                                 ' Child records are matched on the old end date, so only those
                                 ' that ended together with the contract move along. This must run
-                                ' before mydat takes the new date. Only the first matching
-                                ' contract row is moved.
+                                ' before mydat takes the new date. Every matching contract
+                                ' row is moved.
                                 strSQL = "SELECT * FROM Avtalsrader WHERE [Avtals-ID] = " & CLng(SerieRS.Fields("Avtals-ID").Value) & " AND Tomdatum = '" & mydat.Replace("'", "''") & "';"
                                 AvtalRS = New Recordset()
                                 AvtalRS.Open(strSQL, connobj, mycursor, mylockaavt)
-                                If Not AvtalRS.EOF Then
+                                Do While Not AvtalRS.EOF
                                     AvtalRS.Fields("Tomdatum").Value = mynydat
                                     avtal.Rader.GetObjektFromID(AvtalRS.Fields("Avtalsrad-ID").Value).Tom = mynydat
                                     AvtalRS.Update()
-                                End If
+                                    AvtalRS.MoveNext()
+                                Loop
                                 AvtalRS.Close()
                                 AvtalRS = Nothing
 

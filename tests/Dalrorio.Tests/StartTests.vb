@@ -119,6 +119,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Annat_språk_än_svenska_och_Nej_avbryter_starten()
+        Bestånd()
+        mdi = StartHelper.NyMDI()
+        Dim kultur As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Språkinställning EN-US", "No"))
+                Assert.False(StartHelper.Starta(mdi))
+                Assert.Equal(0, svar.Kvar)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Inloggning_nekar_fel_lösenord_och_släpper_in_rätt()
         Bestånd()
         DalrorioMDI.connobj = New ADODB.Connection
@@ -200,6 +216,9 @@ Public Class StartTests
         ' Ended last year, extended a year at a time (notice period from Uppsägning's first row).
         DalrorioMDI.connobj.Execute("UPDATE Avtal SET Tomdatum = '2025-12-31', [FörlängningsTid-ID] = (SELECT [Förlängnings-ID] FROM Förlängning WHERE månader = 12)")
         DalrorioMDI.connobj.Execute("UPDATE Hyresobjekt SET [From] = '1900-01-01', Tom = '____-__-__'")
+        ' Two rows that end with the contract: both follow it.
+        DalrorioMDI.connobj.Execute("UPDATE Avtalsrader SET Tomdatum = '2025-12-31'")
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", Värde("SELECT [Avtals-ID] FROM Avtal"), "Belopp", 1200, "Fromdatum", "2020-01-01", "Tomdatum", "2025-12-31")
         DalrorioMDI.connobj.Close()
         mdi = StartHelper.NyMDI()
         Using svar As New StartDialogsvar()
@@ -209,6 +228,7 @@ Public Class StartTests
             Assert.True(CType(StartHelper.Medlem(mdi, namn), MenuItem).Visible, namn)
         Next
         Assert.True(CDate(Värde("SELECT Tomdatum FROM Avtal")) > Now)
+        Assert.Equal(0L, CLng(Värde("SELECT COUNT(*) FROM Avtalsrader WHERE Tomdatum <> (SELECT Tomdatum FROM Avtal)")))
         Dim text As String = MinaObjektText()
         Assert.Contains("Eva Hyresgäst", text)
         Assert.DoesNotContain("Outhyrt", text)
