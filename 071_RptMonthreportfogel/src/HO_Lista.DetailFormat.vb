@@ -283,11 +283,9 @@ Partial Public Class HO_Lista
                 sqlstr &= " WHERE (((Hyresobjekt.[Fastighets-ID])=" & fnr & ") AND ((Avier.[From])>='" & datumfrom & "' And (Avier.[From])<='" & datumtom & "') AND ((Avier.Fullbetald)>='" & datumfrom & "' Or (Avier.Fullbetald)='____-__-__'));"
 
                 If Not allakategorier = "" Then
-                    sqlstr = "SELECT Hyresobjekt.[Fastighets-ID], Avier.[From], Sum(Avirader.Belopp1) AS SummaförBelopp1, Kategorier.KategoriNamn"
-                    sqlstr &= " FROM (((Hyresobjekt INNER JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal.[Avtals-ID] = Avier.[Avtals-ID]) INNER JOIN Avirader ON Avier.[Avi-ID] = Avirader.[Avi-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]"
-                    sqlstr &= " WHERE (((Avirader.Datum)<[Avier].[From]) AND ((Avirader.betalning)=1)) OR (((Avirader.Datum)<[Avier].[From]) AND ((Avirader.kreditering)=1))"
-                    sqlstr &= " GROUP BY Hyresobjekt.[Fastighets-ID], Avier.[From], Kategorier.KategoriNamn"
-                    sqlstr &= " HAVING (((Hyresobjekt.[Fastighets-ID])=" & fnr & ") AND ((Avier.[From])>='" & datumfrom & "' And (Avier.[From])<='" & datumtom & "') AND " & allakategorier & ") OR (((Hyresobjekt.[Fastighets-ID])=" & fnr & ") AND ((Avier.[From])>='" & datumfrom & "' And (Avier.[From])<='" & datumtom & "') AND " & allakategorier & ");"
+                    sqlstr = "SELECT Hyresobjekt.[Fastighets-ID], Avier.[From], Avier.Belopp, Avier.Fullbetald, Avier.[Avi-ID], Kategorier.KategoriNamn"
+                    sqlstr &= " FROM ((Hyresobjekt INNER JOIN Avtal ON Hyresobjekt.[HyresObjekt-ID] = Avtal.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal.[Avtals-ID] = Avier.[Avtals-ID]) INNER JOIN Kategorier ON Hyresobjekt.[Kategori-ID] = Kategorier.[Kategori-ID]"
+                    sqlstr &= " WHERE (((Hyresobjekt.[Fastighets-ID])=" & fnr & ") AND ((Avier.[From])>='" & datumfrom & "' And (Avier.[From])<='" & datumtom & "') AND ((Avier.Fullbetald)>='" & datumfrom & "' Or (Avier.Fullbetald)='____-__-__') AND " & allakategorier & ");"
                 End If
 
                 rs = New ADODB.Recordset

@@ -39,6 +39,10 @@ Public Class ReportPluginTests2
             rpt = rd.GetRapport(db.Conn, True)
             Assert.True(svar.Sett.Count = 0, "Meddelande: " & String.Join(" | ", svar.Sett))
         End Using
+        Return Pdftext(rpt)
+    End Function
+
+    Private Function Pdftext(rpt As GrapeCity.ActiveReports.SectionReport) As String
         Assert.NotNull(rpt)
         Dim pdf As String = Path.Combine(db.Dir, Guid.NewGuid().ToString("N") & ".pdf")
         Call New GrapeCity.ActiveReports.Export.Pdf.Section.PdfExport().Export(rpt.Document, pdf)
@@ -221,6 +225,21 @@ Public Class ReportPluginTests2
         Assert.Contains("Anna Andersson", text)
         Assert.Contains("Bertil Berg", text)
         Assert.Contains("Lgh 1002", text)
+    End Sub
+
+    ' The monthly report (071 has no provider, so it runs as made) with one category chosen: the overdue notices count.
+    <Fact>
+    Public Sub Manadsrapport_ACategoryChosen_CountsTheOverdueNotices()
+        Dim rpt As New Rpt_Monthreportfogel.HO_Lista With {.Conn = db.Conn, .progsettings = db.Prog,
+            .datum = New Rapporter.Rapportdatum With {.From = "2026-11-01", .Tom = "2026-11-30"},
+            .katcoll = New cl_skapa.KategoriCollection From {New cl_skapa.Kategori("Bostad", 1, "3011")}}
+        Dim ds As New DataSet
+        Call New OleDb.OleDbDataAdapter("SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn FROM Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID] = Fastigheter.[Fastighetsägare-ID]", New OleDb.OleDbConnection(db.Conn.ConnectionString)).Fill(ds)
+        rpt.DataSource = ds
+        rpt.DataMember = ds.Tables(0).TableName
+        rpt.Run()
+        ' Hyra, Aviserat, Inbetalt, Förfallet: notices 5001 and 5002 (5100 + 6400) unpaid before the period.
+        Assert.Matches("101\s+11500\s+11500\s+\d+\s+11500\s", Pdftext(rpt))
     End Sub
 
     <Fact>
