@@ -18,13 +18,14 @@ namespace HooverBtn
             // While pushed, hover events leave the pressed colour in place.
             if (pushed == false)
                 this.BackColor = Color.FromArgb(127, 191, 192, 184);
+            base.OnMouseEnter(eventargs);
         }
 
         protected override void OnMouseLeave(System.EventArgs eventargs)
         {
             if (pushed == false)
                 this.BackColor = Color.Transparent;
-
+            base.OnMouseLeave(eventargs);
 
         }
 
@@ -35,6 +36,7 @@ namespace HooverBtn
         {
             if (pushed == false)
             this.BackColor = Color.FromArgb(127, 191, 192, 184);
+            base.OnMouseMove(mevent);
         }
 
         private bool pushed = false;

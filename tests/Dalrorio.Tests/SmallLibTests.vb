@@ -262,6 +262,28 @@ Public Class SmallLibTests
         Assert.Equal("", Rader("SELECT inkassoskickat FROM Avier WHERE Avinummer = '1003'").Single()("inkassoskickat"))
     End Sub
 
+    ' ---- 021 HooverBtn ----------------------------------------------------------------------------
+
+    ' A form's handlers on a MaxButton: the pointer moved onto it and a click reach them.
+    <Fact>
+    Public Sub MaxButton_PointerMovedOnAndClicked_ReachesTheFormsHandlers()
+        Dim b As New HooverBtn.MaxButton With {.MaxPushButton = True, .Bounds = New Drawing.Rectangle(20, 20, 100, 40)}
+        Dim rörelser As Integer = 0, klick As Integer = 0
+        AddHandler b.MouseMove, Sub() rörelser += 1
+        AddHandler b.Click, Sub() klick += 1
+        Using f As New Form
+            f.Controls.Add(b)
+            f.Show()
+            For Each p In {New Drawing.Point(0, 0), b.PointToScreen(New Drawing.Point(50, 20))}
+                Cursor.Position = p
+                For i As Integer = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+            Next
+            b.PerformClick()
+        End Using
+        Assert.True(rörelser > 0)
+        Assert.Equal(1, klick)
+    End Sub
+
 End Class
 
 ''' <summary>
