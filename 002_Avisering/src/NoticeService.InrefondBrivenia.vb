@@ -5,8 +5,9 @@ Imports cl_skapa
 Partial Public Class NoticeService
 
     ''' <summary>
-    ''' Any exception ends the whole batch. Rows already saved with Update stay in Inrefond, and the
-    ''' objects collected so far are not reloaded.
+    ''' Any exception ends the whole batch and is shown. Rows already saved with Update are rolled
+    ''' back (when progsetting.SQL is False, as SkapaAvisering does), and the objects collected so
+    ''' far are not reloaded.
     ''' </summary>
     Public Function AvsättInrefond(batch As Avibatch) As Boolean
         Dim myreturn As Boolean
@@ -24,6 +25,7 @@ Partial Public Class NoticeService
         Dim ack As ADODB.Recordset = Nothing
 
         Try
+            If progsetting.SQL = False Then DbConnection.BeginTrans()
             ' The global IJ account comes from the first row of Bokföringskonton. If the table is
             ' empty, it stays "".
             mySQL = "SELECT IJ FROM Bokföringskonton;"
@@ -176,12 +178,15 @@ Partial Public Class NoticeService
             For Each myackobjekt In ackobj
                 myackobjekt.Läsinrefond(DbConnection)
             Next
+            If progsetting.SQL = False Then DbConnection.CommitTrans()
 
             myreturn = True
 
         Catch ex As Exception
             StängRecordset(rs)
             StängRecordset(ack)
+            If progsetting.SQL = False Then DbConnection.RollbackTrans()
+            MsgBox("Fel uppstod när avsättningen till inre fonden skulle sparas." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
         End Try
 
         Return myreturn

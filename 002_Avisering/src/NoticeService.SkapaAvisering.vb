@@ -1638,7 +1638,7 @@ Partial Public Class NoticeService
 		End If
 
 		If progsetting.brf = True Then
-			' The result is not used. The function returns True either way.
+			' The result is not used: AvsättInrefond shows its own failure, and the notices stay saved.
 			If AvsättInrefond(batch) = True Then
 
 			End If

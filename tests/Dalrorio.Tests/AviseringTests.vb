@@ -221,6 +221,23 @@ Public Class AviseringTests
         Assert.Equal(CDbl(Värde("SELECT Sum(Debet) FROM AJ2")), CDbl(Värde("SELECT Sum(Kredit) FROM AJ2")))
     End Sub
 
+    ' A brf batch whose second notice's unit came without its category: the inner-fund allocation
+    ' fails there, so the first notice's allocation is undone and the error shown, not half booked in silence.
+    <Fact>
+    Public Sub AvsättInrefond_FelPåEnAvi_IngetBokasOchFeletVisas()
+        prog.brf = True
+        ägare.brf = True
+        ägare.inrefondavstyp = 2
+        ägare.inrefondavsvärde = 300
+        avtal.Hyresobjekt.Kategori = New cl_skapa.Kategori("Bostadsrätt", 6, "3010") With {.brf = True}
+        Dim utan = NyAvi("10002", "2026-03-01")
+        utan.hyresobjekt = New cl_skapa.hyresobjekt("Lgh 1001") With {.HyresobjektID = avtal.Hyresobjekt.HyresobjektID, .Fastighet = avtal.Hyresobjekt.Fastighet}
+        SkapaBatch(NyAvi("10001", "2026-02-01"), utan)
+
+        Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Inrefond")))
+        Assert.Contains(svar.Sett, Function(s) s.StartsWith("MsgBox Fel"))
+    End Sub
+
     ' A wrong OCR check digit is caught by the same rule the engine's numbers pass.
     <Fact>
     Public Sub SkapaOCRnr_LängdsiffraOchKontrollsiffra_FelSiffraUpptäcks()
