@@ -30,9 +30,9 @@ Partial Public Class NoticeService
                 ' With the owner's own chart of accounts, the bokf argument is ignored and the
                 ' accounts are taken from the owner of the notice's property. This is decided per
                 ' notice, so one batch can post to several charts.
-                ' The try wraps one whole notice. A failure partway leaves the rows already
-                ' updated for that notice in the table, and the loop goes on with the next notice
-                ' without any message.
+                ' The try wraps one whole notice. A failure partway is shown, leaves the rows
+                ' already updated for that notice in the table, and the loop goes on with the next
+                ' notice.
                 Try
                     If progsetting.egenkontoplan Then
                         avibokf = batchavi.hyresobjekt.Fastighet.Ägare.bokföringskonton
@@ -113,6 +113,7 @@ Partial Public Class NoticeService
                     End If
                 Catch ex As Exception
                     If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                    MsgBox("Fel uppstod när avi " & batchavi.nr & " skulle sparas." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
                 End Try
             Next
         ElseIf Not avin Is Nothing Then
