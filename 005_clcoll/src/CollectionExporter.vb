@@ -107,7 +107,7 @@ Public Class Class1
                 Results.Open(SqlText, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 While Results.EOF = False
                     ' Rows with a null or empty KUNDNR are skipped entirely and add nothing to the
-                    ' file.
+                    ' file; their items are unchecked below, so they are not marked as sent.
                     If Not Results.Fields("KUNDNR").Value Is DBNull.Value Then
                         If Results.Fields("KUNDNR").Value <> "" Then
                             If kundn <> Results.Fields("KUNDNR").Value Then
@@ -231,12 +231,13 @@ Public Class Class1
                             End If
                         End If
                     End If
+                    If Results.Fields("KUNDNR").Value Is DBNull.Value OrElse Results.Fields("KUNDNR").Value = "" Then avf.ListView1.Items.Cast(Of ListViewItem).First(Function(i) CLng(i.Tag) = CLng(Results.Fields("Avi-ID").Value)).Checked = False
                     Results.MoveNext()
                 End While
-                ' If no row had a usable KUNDNR, ik is still Nothing when it is added after this.
+                ' If no row had a usable KUNDNR, ik is still Nothing and no case is added.
                 Results.Close()
                 Results = Nothing
-                ärendestartposter.Add(ik)
+                If Not ik Is Nothing Then ärendestartposter.Add(ik)
                 ' Chooses the XML writer from the same selected text that chose this branch.
                 If avf.ComboBox2.SelectedItem = "Resultat Finans" Then
                     SkrivXMLFil(avf.TextBox1.Text, ärendestartposter)
@@ -297,8 +298,8 @@ Public Class Class1
     End Sub
     ''' <summary>
     ''' Writes one semicolon-separated line of 33 columns per invoice ID, matching the optional
-    ''' header. An ID is added to okcoll whenever no exception occurs, even if it produced no line
-    ''' because the row was missing or KundnrCollector was null.
+    ''' header. An ID is added to okcoll when its line is written, and to errorcoll when it fails or
+    ''' produces no line because the row was missing or KundnrCollector was null.
     ''' </summary>
     Public Function SkrivDFfil(ByVal filpath As String, ByVal ärenden As Collection, ByRef okcoll As Collection, ByRef errorcoll As Collection) As Boolean
         Dim q As String = ChrW(34)
@@ -459,9 +460,9 @@ Public Class Class1
                         End If
                     End If
                 End If
+                If rst2.EOF = False AndAlso Not rst2.Fields("KundnrCollector").Value Is DBNull.Value Then okcoll.Add(a) Else errorcoll.Add(a)
                 rst2.Close()
                 rst2 = Nothing
-                okcoll.Add(a)
             Catch ex As Exception
                 errorcoll.Add(a)
             End Try

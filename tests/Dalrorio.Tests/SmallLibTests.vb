@@ -229,6 +229,10 @@ Public Class SmallLibTests
         Dim avi1 As Object = AddRow("Avier", "Avi-ID", "Avtals-ID", avtid, "Avinummer", "1001", "OCR", "10015", "Skapad", "2024-03-01 10:00", "FFDatum", "2024-03-31", "Belopp", 5000, "Rest", 5000, "Period", "April 2024", "Inkasso", 1)
         Dim avi2 As Object = AddRow("Avier", "Avi-ID", "Avtals-ID", avtid, "Avinummer", "1002", "OCR", "10023", "Skapad", "2024-04-01 10:00", "FFDatum", "2024-04-30", "Belopp", 5100, "Rest", 2500, "Period", "Maj 2024", "Inkasso", 1)
         AddRow("Avier", "Avi-ID", "Avtals-ID", avtid, "Avinummer", "1003", "FFDatum", "2024-05-31", "Belopp", 5100, "Rest", 5100, "Inkasso", 0)
+        ' An unpaid notice of an owner with no customer number at the agency gets no line, so it is not marked sent.
+        Dim fast2 As Object = AddRow("Fastigheter", "Fastighets-ID", "Fastighetsnamn", "Asken 1", "Fastighetsägare-ID", AddRow("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Asken"))
+        Dim ho2 As Object = AddRow("Hyresobjekt", "HyresObjekt-ID", "Namn", "Lgh 2001", "Fastighets-ID", fast2, "Adress-ID", adrid, "Kategori-ID", 6, "HyresobjektTyp-ID", 3)
+        AddRow("Avier", "Avi-ID", "Avtals-ID", AddRow("Avtal", "Avtals-ID", "Hyresgäst-ID", hgid, "Betalar-ID", hgid, "Hyresobjekt-ID", ho2), "Avinummer", "1004", "FFDatum", "2024-06-30", "Belopp", 900, "Rest", 900, "Inkasso", 1)
         Dim fil As String = Path.Combine(folder, "inkasso.txt")
 
         Dim coll As New cl_coll.Class1 With {.conn = conn, .prog = New cl_skapa.progsettings, .ägcoll = New cl_skapa.ÄGCollection}
@@ -236,7 +240,7 @@ Public Class SmallLibTests
             SmallLibDialoger.Steg("Skapa inkassofil på obetalda avier", Sub(f)
                                                                           Assert.Equal(0, Ctl(Of ComboBox)(f, "ComboBox2").SelectedIndex)
                                                                           Dim lista As ListView = Ctl(Of ListView)(f, "ListView1")
-                                                                          Assert.Equal({"1001", "1002"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+                                                                          Assert.Equal({"1001", "1002", "1004"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
                                                                           Ctl(Of TextBox)(f, "TextBox1").Text = fil
                                                                           SmallLibDialoger.Klicka(f, "Button1")
                                                                       End Sub),
@@ -259,7 +263,7 @@ Public Class SmallLibTests
         For Each id As Object In {avi1, avi2}
             Assert.NotEqual("", Rader("SELECT inkassoskickat FROM Avier WHERE [Avi-ID] = " & CLng(id)).Single()("inkassoskickat"))
         Next
-        Assert.Equal("", Rader("SELECT inkassoskickat FROM Avier WHERE Avinummer = '1003'").Single()("inkassoskickat"))
+        Assert.Equal({"", ""}, Rader("SELECT inkassoskickat FROM Avier WHERE Avinummer IN ('1003', '1004')").Select(Function(r) CStr(r("inkassoskickat"))).ToArray())
     End Sub
 
     ' ---- 021 HooverBtn ----------------------------------------------------------------------------
