@@ -285,7 +285,7 @@ Partial Public Class Class1
             End If
             rs.Close()
             rs = Nothing
-
+            Return True
         Else
             ' ge varningsmeddelande
             If lstAvtalInklEgetobjekt.Count = 0 Then

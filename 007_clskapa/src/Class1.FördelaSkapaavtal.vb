@@ -193,6 +193,7 @@ Partial Public Class Class1
 
                 End If
             Next
+            Return True
         Else
             ' Meddela att inget avtal fanns med den kod som man valt
             If colAvtal.Count = 0 Then
@@ -445,6 +446,7 @@ Partial Public Class Class1
 
                     End If
                 Next
+                Return True
             End If
         End If
         Return False

@@ -106,6 +106,7 @@ Partial Public Class Class1
 
 
             Dim tldatum As String = ""
+            Dim egettldatum As String = ""
             Dim tillaggsid As Long = 0
             Dim TomdatumTiu As String = ""
 
@@ -145,6 +146,7 @@ Partial Public Class Class1
 
 
                         If tldatum = "" Or tldatum < Datum Then tldatum = Datum
+                        If avt1.ID = ho.nuvarandeavtal.ID Then egettldatum = tldatum
                         If tldatum <> "" Then
 
                             'kolla om det är tillägg som är kopplat till indexuppräkning
@@ -249,6 +251,8 @@ Partial Public Class Class1
                 Dim TomdatumTrut As String = ""
 
                 avt = ho.nuvarandeavtal
+                ' The object's own rent row changes from its own contract's first unbilled day.
+                tldatum = egettldatum
                 atrid = 0
                 strSQL = "SELECT * FROM Avtalsrader WHERE [Avtals-ID] = " & avt.ID & " AND Fromdatum <= '" & tldatum.Replace("'", "''") & "' AND (Tomdatum >= '" & tldatum.Replace("'", "''") & "' OR Tomdatum = '____-__-__') ORDER BY Fromdatum DESC;"
 
@@ -316,7 +320,7 @@ Partial Public Class Class1
 
                 skapatrs.Close()
                 skapatrs = Nothing
-
+                Ralvidex_GYvidnystorlek = True
 
             Else
                 If avtcoll.Count = 0 Then

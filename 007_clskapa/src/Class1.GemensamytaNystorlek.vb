@@ -234,6 +234,7 @@ Partial Public Class Class1
             End If
           End If
         Next
+        retval = True
       End If
     End If
 

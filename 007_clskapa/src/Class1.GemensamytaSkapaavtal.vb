@@ -97,7 +97,7 @@ Partial Public Class Class1
 
     ''' <summary>
     ''' Reduces the shared-area cost by the new lease's amount from its start date. It then spreads
-    ''' the remainder over the leases that carry the same code, by floor area. No path returns True.
+    ''' the remainder over the leases that carry the same code, by floor area. Returns True when it was spread.
     ''' </summary>
     Function Ralvidex_Gemensamytavidskapaavtal(avt As avtal, kod As Koder) As Boolean
         Dim sql As String
@@ -199,7 +199,7 @@ Partial Public Class Class1
             Rs = ÖppnaRecordset(sql, datum, datum, datum, datum)
             Do While Rs.EOF = False
                 ' Only leases found in avtcoll get a share, and only their areas count in areatot.
-                avtal2 = avtcoll.GetObjektFromID(Rs.Fields("Avtals-ID").Value)
+                avtal2 = Me.avtcoll.GetObjektFromID(Rs.Fields("Avtals-ID").Value)
                 If avtal2 IsNot Nothing Then
                     If Not Rs.Fields("Storlek").Value Is System.DBNull.Value Then areatot += Rs.Fields("Storlek").Value
 
@@ -310,7 +310,7 @@ Partial Public Class Class1
 
                     End If
                 Next
-
+                Return True
 
             End If
         End If

@@ -438,8 +438,8 @@ Public Class DalrorioRegisterTests
         Assert.Equal(1L, CLng(Värde("SELECT COUNT(*) FROM Avtalsrader WHERE [Avtals-ID] = " & a3)))
     End Sub
 
-    ' Yes to it spreads the operating cost over Lgh 1001's 60 m² and A-3's 50 from each contract's first unbilled day:
-    ' A-3's share after its notice, that of A-1, never billed, from today.
+    ' Yes to it (reporting success) spreads the operating cost over Lgh 1003's 50 m² (40 before) and A-1's 60 from each
+    ' contract's first unbilled day: A-3's share and rent after its notice, that of A-1, never billed, from today.
     <Fact>
     Public Sub Gemensam_yta_vid_ny_storlek_fördelar_från_varje_avtals_första_oaviserade_dag()
         Dim a3 As Long = MedHyresomkostnad()
@@ -448,10 +448,29 @@ Public Class DalrorioRegisterTests
         Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
         c.avtcoll = DalrorioMDI.Database_avtalcoll
         Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Gemensam yta", "Yes"), Idag)
-            c.Ralvidex_GYvidnystorlek(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1001"), 60, DalrorioMDI.Database_koder.GetObjektFromID(7))
+            Assert.True(c.Ralvidex_GYvidnystorlek(DalrorioMDI.Database_hocoll.Cast(Of cl_skapa.hyresobjekt).First(Function(h) h.Namn = "Lgh 1003"), 40, DalrorioMDI.Database_koder.GetObjektFromID(7)))
             Assert.Equal(0, svar.Kvar)
         End Using
-        Assert.Equal(New String() {Today.AddDays(31).ToShortDateString & "|5455.0", Today.ToShortDateString & "|6545.0"}, New String() {Senaste("Tillägg", a3), Senaste("Tillägg", a1)})
+        Dim sen As String = Today.AddDays(31).ToShortDateString
+        Assert.Equal(New String() {sen & "|5455.0", Today.ToShortDateString & "|6545.0", sen & "|100000.0"},
+                     New String() {Senaste("Tillägg", a3), Senaste("Tillägg", a1), Senaste("Avtalsrader", a3)})
+    End Sub
+
+    ' A new contract carrying the shared area (Ralvidex_Gemensamytavidskapaavtal on saving it, here A-1): Yes takes its
+    ' rent (96 000 kr) off the shared area (200 000 kr) and spreads the rest over A-3's 50 m² and A-1's 60.
+    <Fact>
+    Public Sub Gemensam_yta_vid_nytt_avtal_fördelas_på_avtalen_med_tillägget()
+        Dim a3 As Long = MedHyresomkostnad()
+        Dim a1 As Long = CLng(Värde("SELECT [Avtals-ID] FROM Avtal WHERE Avtalsnr = 'A-1'"))
+        NyRad("Gemensammaytor", "Gemensammaytor-ID", "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__", "Belopp", 200000)
+        NyttTillägg(a3, 6)
+        NyttTillägg(a1, 6)
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        c.avtcoll = DalrorioMDI.Database_avtalcoll
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Avtals skapades", "Yes"))
+            Assert.True(c.Ralvidex_Gemensamytavidskapaavtal(DalrorioMDI.Database_avtalcoll.GetObjektFromID(a1), DalrorioMDI.Database_koder.GetObjektFromID(6)))
+        End Using
+        Assert.Equal("47273.0,56727.0", CStr(Värde("SELECT group_concat(Belopp) FROM Tillägg WHERE [Kod-ID] = 6")))
     End Sub
 
     ''' <summary>A register list opened as the Register menu opens it; test runs inside it while it is shown.</summary>
