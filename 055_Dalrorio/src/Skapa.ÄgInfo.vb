@@ -137,8 +137,8 @@ Partial Public Class Skapa
 
             ' All service contracts are read. The owner's properties are matched against each
             ' contract's Fastigheter list below.
-            sqlstr = "SELECT Serviceavtal.Fastigheter, Serviceavtal.Avtalstyp, Serviceavtal.Fromdatum, Serviceavtal.Tomdatum, Serviceavtal.[Uppsägningstid-ID], Serviceavtal.[Förlängningstid-ID], Serviceavtal.Belopp, Serviceavtal.Uppsagt, Uppsägning.Namn AS Uppsnamn, Förlängning.Namn AS Förlnamn"
-            sqlstr = sqlstr & " FROM (Serviceavtal INNER JOIN Uppsägning ON Serviceavtal.[Uppsägningstid-ID] = Uppsägning.[Uppsägnings-ID]) INNER JOIN Förlängning ON Serviceavtal.[Förlängningstid-ID] = Förlängning.[Förlängnings-ID]"
+            sqlstr = "SELECT Serviceavtal.Fastigheter, Serviceavtal.Avtalstyp, Serviceavtal.Fromdatum, Serviceavtal.Tomdatum, Serviceavtal.[Uppsägningstid-ID], Serviceavtal.[Förlängningstid-ID], Serviceavtal.Belopp, Serviceavtal.Uppsagt, Uppsägning.Namn AS Uppsnamn, Förlängning.Namn AS Förlnamn, Externakontakter.Namn, Externakontakter.Telefonvx"
+            sqlstr = sqlstr & " FROM ((Serviceavtal INNER JOIN Uppsägning ON Serviceavtal.[Uppsägningstid-ID] = Uppsägning.[Uppsägnings-ID]) INNER JOIN Förlängning ON Serviceavtal.[Förlängningstid-ID] = Förlängning.[Förlängnings-ID]) LEFT JOIN Externakontakter ON Serviceavtal.[Kontakt-ID] = Externakontakter.[Kontakt-ID]"
             sqlstr = sqlstr & " ORDER BY Serviceavtal.Avtalstyp;"
             katrs = New ADODB.Recordset
             katrs.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -153,9 +153,9 @@ Partial Public Class Skapa
                             rowcounter += 1
                             UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'Avtal', '" & Replace(katrs.Fields("Avtalstyp").Value & "", "'", "''") & "', " & "0" & ")")
                             rowcounter += 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'Företag', '" & Replace(katrs.Fields("Avtalstyp").Value & "", "'", "''") & "', " & "0" & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'Företag', '" & Replace(katrs.Fields("Namn").Value & "", "'", "''") & "', " & "0" & ")")
                             rowcounter += 1
-                            UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'Telefon', '" & Replace(katrs.Fields("Avtalstyp").Value & "", "'", "''") & "', " & "0" & ")")
+                            UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'Telefon', '" & Replace(katrs.Fields("Telefonvx").Value & "", "'", "''") & "', " & "0" & ")")
                             rowcounter += 1
                             UtförSQLUttryck("INSERT INTO Mobilinfo_Ägarinfo ([ÖverKund-ID], [Kund-ID], [Fastighetsägare-ID], Rubrik, Rad, Kolumntext1, Kolumntext2, HJ) VALUES (" & ökundid & ", " & kundid & ", " & fastid & ", 'Serviceavtal', " & rowcounter & ", 'FF.datum', '" & Replace(katrs.Fields("Tomdatum").Value & "", "'", "''") & "', " & "0" & ")")
                             rowcounter += 1

@@ -576,6 +576,39 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' The owner's summary for the mobile data server (Skapa's AddÄgInfo): a service agreement on one of the
+    ' owner's properties gives its contractor's name and phone on the Företag and Telefon rows.
+    <Fact>
+    Public Sub Mobilens_ägarinfo_visar_serviceavtalets_företag_och_telefon()
+        Dim sqlport As Integer = LedigPort()
+        Dim sql As Process = SqlServerStandIn(sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Dim mobil As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=mobildata"
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ek, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1")
+            Dim städ As Long = StartHelper.NyRad("Externakontakter", "Kontakt-ID", "Namn", "Städ AB", "Telefonvx", "08-123 45")
+            StartHelper.NyRad("Serviceavtal", "Savtal-ID", "Avtalstyp", "Städning", "Kontakt-ID", städ, "Fastigheter", CStr(fa), "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "UppsägningsTid-ID", 1, "FörlängningsTid-ID", 1)
+            Utför(mobil, "CREATE TABLE Mobilinfo_Ägarinfo ([ÖverKund-ID] int, [Kund-ID] int, [Fastighetsägare-ID] int, Rubrik nvarchar(50), Rad int, Kolumntext1 nvarchar(50), Kolumntext2 nvarchar(50), HJ int)")
+            Using s As New Skapa
+                Assert.True(CBool(GetType(Skapa).GetMethod("AddÄgInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s, New Object() {0L, 77L, ek})))
+            End Using
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT Kolumntext1, Kolumntext2 FROM Mobilinfo_Ägarinfo WHERE Rubrik = 'Serviceavtal' AND Kolumntext1 IN ('Företag', 'Telefon') ORDER BY Rad", c).ExecuteReader()
+                    Dim rader As New List(Of String)
+                    While r.Read()
+                        rader.Add(r(0) & " " & r(1))
+                    End While
+                    Assert.Equal({"Företag Städ AB", "Telefon 08-123 45"}, rader)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
     ' Avisering (toolbar) for January next year, with the residents' portal: saving the notices
     ' sends the notice of the owner with a portal customer (Bostads AB Ek) and its row to the
     ' portal's database (DALRORIO_FILESHOST, the SQL Server stand-in); Asp's notice stays out.
