@@ -426,7 +426,7 @@ Partial Public Class minahyresgäster
                     ty = ty.Substring(ty.IndexOf("values"), ty.Length - ty.IndexOf("values"))
                     tmp3 = ty.IndexOf("[")
                     tmp4 = ty.IndexOf(".")
-                    tmp2 = ty.Substring(tmp3 + 2, tmp4 + 2 - (tmp3 + 2))
+                    tmp2 = ty.Substring(tmp3 + 2, tmp4 + 3 - (tmp3 + 2))
                     tmp2 = tmp2.Replace(".", ",")
 
                     If tmp1 = "01" Then k1.index1 = tmp2
@@ -443,7 +443,7 @@ Partial Public Class minahyresgäster
 
                     k1.år = tmp
                     If tmp1 = "12" Or bindex Then
-                        k1.index12 = tmp2
+                        If tmp1 = "12" Then k1.index12 = tmp2
                         kc.Add(k1)
                         k1 = New kpital
                     End If

@@ -172,6 +172,18 @@ Public Class FjarrvardarTests
         End Using
         Assert.Equal("1980 40 40 40 40; 2000 100 100 100 100; 2026 160 161 162 0", Värden("SELECT År, Index1, Index2, Index3, Index4 FROM KPI ORDER BY År"))
     End Sub
+    ' The 2000-based series keeps both decimals of a figure, as the 1980-based one does, and leaves the
+    ' months of the year still to come at 0.
+    <Fact>
+    Public Sub Hämta_KPI_behåller_två_decimaler()
+        Webb("POST", "/kpi", "{""data"":[" & String.Join(",", Enumerable.Range(1, 12).Select(Function(m) "{""key"":[""2000M" & m.ToString("00") & """],""values"":[""100.00""]}")) & ",{""key"":[""2026M01""],""values"":[""123.45""]}]}")
+        SaveSetting("Dalrorio", "KPI", "Tjänst", url & "/kpi")
+        Starta()
+        Using svar As New StartDialogsvar(Dialog(Of minahyresgäster)(Sub(w) Assert.Equal("Konsumentprisindex", w.Text), "Hämta KPI"), Function(w As Form) TypeOf w Is minahyresgäster AndAlso Stäng(w))
+            CType(StartHelper.Medlem(mdi, "Visa_KPI"), MenuItem).PerformClick()
+        End Using
+        Assert.Equal("123,45 0", Värden("SELECT Index1, Index12 FROM KPI WHERE År = '2026'"))
+    End Sub
 
     Private Shared Function Stäng(w As Form) As Boolean
         w.Close()
