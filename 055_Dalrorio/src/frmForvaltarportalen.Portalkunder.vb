@@ -213,6 +213,7 @@ Partial Public Class frmForvaltarportalen
                 End If
             Next
             pk = New portalkund
+            pk.fastighetsägare = currpk.fastighetsägare
             pk.namn = pk.fastighetsägare.Namn
             pk.katalog = frm.TextBox1.Text.Trim.ToUpper
             pk.username = frm.TextBox2.Text.Trim
