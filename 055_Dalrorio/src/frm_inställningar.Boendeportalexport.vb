@@ -141,7 +141,7 @@ Partial Public Class frm_inställningar
 
                 Dim gensqlvisafelanmälan As Integer = 0
 
-                If lvi.SubItems(1).Text = "Ja" Then
+                If lvi.SubItems(2).Text = "Ja" Then
                     gensqlvisafelanmälan = True
                 End If
 
@@ -166,9 +166,9 @@ Partial Public Class frm_inställningar
                         gensqlcmd = gensql.CreateCommand
                         gensqlcmd.CommandText = "INSERT INTO Boendeportal_Kunder ([Kund-ID], Namn, password, FörvID, url, epost, telefon, visafelanmälan) VALUES (" & gensqlkundid & ", @namn, '" & gensqlkundid * 99 & "', " & gensqlid & ", @url, @epost, @telefon, " & gensqlvisafelanmälan & ")"
                         LäggTillTextparameter(gensqlcmd, "@namn", lvi.Text)
-                        LäggTillTextparameter(gensqlcmd, "@url", lvi.SubItems(4).Text)
-                        LäggTillTextparameter(gensqlcmd, "@epost", lvi.SubItems(5).Text)
-                        LäggTillTextparameter(gensqlcmd, "@telefon", lvi.SubItems(6).Text)
+                        LäggTillTextparameter(gensqlcmd, "@url", lvi.SubItems(6).Text)
+                        LäggTillTextparameter(gensqlcmd, "@epost", lvi.SubItems(7).Text)
+                        LäggTillTextparameter(gensqlcmd, "@telefon", lvi.SubItems(8).Text)
                         i = gensqlcmd.ExecuteNonQuery()
 
                         gensqlcmd = gensql.CreateCommand
