@@ -14,7 +14,7 @@ Partial Public Class frm_minaobjekt
 	''' Appends one grid row for each unit of the given property that passes the selection and
 	''' search, writing the first new row at index antalrader + 1. It returns the new row count,
 	''' so callers can chain calls across properties. A unit only starts out selected when it
-	''' has no current lease and at least one upcoming lease.
+	''' has a current lease or at least one upcoming lease.
 	''' </summary>
 	Function visabarauthyrtobjekt(ByVal antalrader As Integer, ByVal searchstr As String, ByVal fast As cl_skapa.Fastighet) As Integer
 		Dim Lana As Boolean = False
@@ -209,7 +209,7 @@ Partial Public Class frm_minaobjekt
 									ElseIf rs.Fields.Item("Namn").Value = "Nuv. hyresgäst" Then
 
 										Dim hgnamn2 As String = ""
-										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
+										If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											For Each hyresgasten In hyresobjekt.nuvarandeavtal.Hyresgäster
 												If hyresgasten.skyddadidentitet = -1 Then
 													' The red marker for protected identity goes on the
@@ -229,7 +229,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Text = hgnamn2
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Telefon" Then
-										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
+										If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											' Contact columns show the first tenant only.
 											Grid1.Cell(antalrader, radnr).Text = hyresobjekt.nuvarandeavtal.Hyresgäster.Item(0).Hemtelefon
 										Else : Grid1.Cell(antalrader, radnr).Text = ""
@@ -237,21 +237,21 @@ Partial Public Class frm_minaobjekt
 
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Telefax" Then
-										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
+										If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											Grid1.Cell(antalrader, radnr).Text = hyresobjekt.nuvarandeavtal.Hyresgäster.Item(0).fax
 										Else : Grid1.Cell(antalrader, radnr).Text = ""
 										End If
 
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Mobil" Then
-										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
+										If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											Grid1.Cell(antalrader, radnr).Text = hyresobjekt.nuvarandeavtal.Hyresgäster.Item(0).Mobil
 										Else : Grid1.Cell(antalrader, radnr).Text = ""
 										End If
 
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "e-post" Then
-										If Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
+										If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso Not hyresobjekt.nuvarandeavtal.Hyresgäster Is Nothing Then
 											Grid1.Cell(antalrader, radnr).Text = hyresobjekt.nuvarandeavtal.Hyresgäster.Item(0).epost
 										Else : Grid1.Cell(antalrader, radnr).Text = ""
 										End If
@@ -308,7 +308,7 @@ Partial Public Class frm_minaobjekt
 										' Shows the first matching address. The reference,
 										' when present, goes on its own line above the
 										' address.
-										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & hyresobjekt.nuvarandeavtal.ID & " AND Namn = 'Stödboende';"
+										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & " AND Namn = 'Stödboende';"
 										Dim rs4 As New ADODB.Recordset
 										rs4.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 										If rs4.EOF = False Then
@@ -323,7 +323,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Referensboende adress" Then
 										tempPostadress = ""
-										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & hyresobjekt.nuvarandeavtal.ID & " AND Namn = 'Referensboende';"
+										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & " AND Namn = 'Referensboende';"
 										Dim rs4 As New ADODB.Recordset
 										rs4.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 										If rs4.EOF = False Then
@@ -418,19 +418,19 @@ Partial Public Class frm_minaobjekt
 										' Monthly columns divide the yearly figure by månader.
 										' For example, 120 000 with månader 12 gives 10 000
 										' kr.
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr) / hyresobjekt.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tillägg/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix((procenttillagg / hyresobjekt.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix((procenttillagg / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Index/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix((tempindex / hyresobjekt.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix((tempindex / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Index/år" Then
 										Grid1.Cell(antalrader, radnr).Text = Format((tempindex), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Moms/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms) / hyresobjekt.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Moms/år" Then
 										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms)) + 0.5), "##,##0") & " kr"
@@ -439,7 +439,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Text = Format(temphyran + tempindex + tempuppr + procenttillagg, "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tot. hyra månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr + procenttillagg) / hyresobjekt.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr + procenttillagg) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tot. hyra år/m²" Then
 										If hyresobjekt.Storlek > 0 Then
@@ -552,7 +552,7 @@ Partial Public Class frm_minaobjekt
 
 											sqlstr = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM Avier WHERE (((Avier.anståndsdatum)<'" & demonow & "'))"
-											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & hyresobjekt.nuvarandeavtal.ID & "));"
+											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & "));"
 
 											Dim avierkolumn As New ADODB.Recordset
 											avierkolumn.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -576,7 +576,7 @@ Partial Public Class frm_minaobjekt
 										Catch ex As Exception
 											sqlstr = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM Avier WHERE (((Avier.FFDatum)<'" & demonow & "'))"
-											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & hyresobjekt.nuvarandeavtal.ID & "));"
+											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & "));"
 
 											Dim avierkolumn As New ADODB.Recordset
 											avierkolumn.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -608,7 +608,7 @@ Partial Public Class frm_minaobjekt
 											' current lease started. HAVING drops zero totals,
 											' so those show as "0 kr" through the EOF branch.
 											sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & hyresobjekt.nuvarandeavtal.ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & demonow & "'))"
+											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & demonow & "'))"
 											sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
 
 											Dim avierkolumn As New ADODB.Recordset
@@ -634,7 +634,7 @@ Partial Public Class frm_minaobjekt
 										Catch ex As Exception
 											sqlstr = "SELECT Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & hyresobjekt.nuvarandeavtal.ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & demonow & "'))"
+											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & demonow & "'))"
 											sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
 
 											Dim avierkolumn As New ADODB.Recordset
@@ -681,9 +681,10 @@ Partial Public Class frm_minaobjekt
 
 									End If
 									' Column 1's tag holds the lease and unit IDs as
-									' "A<lease>,H<unit>", for example "A57,H12". It is
-									' rewritten with the same value after each visible field.
-									Grid1.Cell(antalrader, 1).Tag = "A" & hyresobjekt.nuvarandeavtal.ID & ",H" & hyresobjekt.HyresobjektID
+									' "A<lease>,H<unit>", for example "A57,H12", or "H<unit>"
+									' alone with no current lease. It is rewritten with the
+									' same value after each visible field.
+									Grid1.Cell(antalrader, 1).Tag = If(hyresobjekt.nuvarandeavtal Is Nothing, "", "A" & hyresobjekt.nuvarandeavtal.ID & ",") & "H" & hyresobjekt.HyresobjektID
 									radnr += 1
 								End If
 								rs.MoveNext()

@@ -118,7 +118,7 @@ Partial Public Class frm_minaobjekt
                     Dim hyresgäster As String = ""
 
                     ' With no tenant list, the cell gets an empty string.
-                    If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
+                    If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                         Dim h1 As cl_skapa.hyresgäst
                         For Each h1 In ho.nuvarandeavtal.Hyresgäster
 
@@ -146,7 +146,7 @@ Partial Public Class frm_minaobjekt
 
                 ElseIf rs.Fields("Namn").Value = "Telefon" Then
                     'Hyresgäst
-                    If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
+                    If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                         ' Phone, fax, mobile and e-mail columns show only the first tenant's
                         ' details.
                         Grid1.Cell(antalrader, kc).Text = ho.nuvarandeavtal.Hyresgäster(0).Hemtelefon
@@ -156,7 +156,7 @@ Partial Public Class frm_minaobjekt
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Telefax" Then
                     'Hyresgäst
-                    If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
+                    If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                         Grid1.Cell(antalrader, kc).Text = ho.nuvarandeavtal.Hyresgäster(0).fax
                     Else
                         Grid1.Cell(antalrader, kc).Text = ""
@@ -164,7 +164,7 @@ Partial Public Class frm_minaobjekt
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Mobil" Then
                     'Hyresgäst
-                    If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
+                    If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                         Grid1.Cell(antalrader, kc).Text = ho.nuvarandeavtal.Hyresgäster(0).Mobil
                     Else
                         Grid1.Cell(antalrader, kc).Text = ""
@@ -172,7 +172,7 @@ Partial Public Class frm_minaobjekt
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "e-post" Then
                     'Hyresgäst
-                    If ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
+                    If ho.nuvarandeavtal IsNot Nothing AndAlso ho.nuvarandeavtal.Hyresgäster IsNot Nothing Then
                         Grid1.Cell(antalrader, kc).Text = ho.nuvarandeavtal.Hyresgäster(0).epost
                     Else
                         Grid1.Cell(antalrader, kc).Text = ""
@@ -246,7 +246,7 @@ Partial Public Class frm_minaobjekt
                     Dim stödboendeadress As String = ""
                     ' Only the first matching address row is shown. When Referens is not null it
                     ' comes first, followed by nl and then Adress.
-                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & ho.nuvarandeavtal.ID & " AND Namn = 'Stödboende';"
+                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & " AND Namn = 'Stödboende';"
                     rs3 = New ADODB.Recordset
                     rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
                     If rs3.EOF = False Then
@@ -263,7 +263,7 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Referensboende adress" Then
                     'Referensboende adress
                     Dim refboendeadress As String = ""
-                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & ho.nuvarandeavtal.ID & " AND Namn = 'Referensboende';"
+                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & " AND Namn = 'Referensboende';"
                     rs3 = New ADODB.Recordset
                     rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
                     If rs3.EOF = False Then
@@ -380,18 +380,18 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Hyra/månad" Then
                     'Hyra per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå) / ho.nuvarandeavtal.månader + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
 
                 ElseIf rs.Fields("Namn").Value = "Tillägg/månad" Then
                     'Tillägg per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((tilläggpå) / ho.nuvarandeavtal.månader + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((tilläggpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Index/månad" Then
                     'Index per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((indexpå) / ho.nuvarandeavtal.månader + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((indexpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Index/år" Then
                     'Index per år
@@ -401,7 +401,7 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Moms/månad" Then
                     'Moms per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((momspå) / ho.nuvarandeavtal.månader + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((momspå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Moms/år" Then
                     'Moms per år
@@ -416,7 +416,7 @@ Partial Public Class frm_minaobjekt
 
                 ElseIf rs.Fields("Namn").Value = "Tot. hyra månad" Then
                     'Hyra per månad
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå + tilläggpå) / ho.nuvarandeavtal.månader + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå + tilläggpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
 
                 ElseIf rs.Fields("Namn").Value = "Tot. hyra år/m²" Then
@@ -542,7 +542,7 @@ Partial Public Class frm_minaobjekt
                         'Summa på förfallena avier
                         strq = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM Avier WHERE (((Avier.anståndsdatum)<'" & loopdatum & "'))"
-                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & ho.nuvarandeavtal.ID
+                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID)
                         strq = strq & "));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
@@ -564,7 +564,7 @@ Partial Public Class frm_minaobjekt
                     Catch ex As Exception
                         strq = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM Avier WHERE (((Avier.FFDatum)<'" & loopdatum & "'))"
-                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & ho.nuvarandeavtal.ID
+                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID)
                         strq = strq & "));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
@@ -592,7 +592,7 @@ Partial Public Class frm_minaobjekt
                         ' the current contract's start date, and sums the rest on their notices
                         ' that are due before today.
                         strq = strq & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & ho.nuvarandeavtal.ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & loopdatum & "'))"
+                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & loopdatum & "'))"
                         ' HAVING drops a zero sum, so no row comes back and the cell shows 0 kr.
                         strq = strq & " HAVING (((Sum(Avier.Rest))<>0));"
                         rs3 = New ADODB.Recordset
@@ -613,7 +613,7 @@ Partial Public Class frm_minaobjekt
                     Catch ex As Exception
                         strq = "SELECT Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & ho.nuvarandeavtal.ID & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & loopdatum & "'))"
+                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & loopdatum & "'))"
                         strq = strq & " HAVING (((Sum(Avier.Rest))<>0));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
@@ -654,8 +654,9 @@ Partial Public Class frm_minaobjekt
                     End If
                 End If
                 ' Column 1 carries the contract and unit IDs as "A<Avtals-ID>,H<Hyresobjekt-ID>",
-                ' e.g. "A15,H7". The tag is rewritten with the same value for every visible field.
-                Grid1.Cell(antalrader, 1).Tag = "A" & ho.nuvarandeavtal.ID & ",H" & ho.HyresobjektID
+                ' e.g. "A15,H7", or "H7" alone with no current contract. The tag is rewritten with
+                ' the same value for every visible field.
+                Grid1.Cell(antalrader, 1).Tag = If(ho.nuvarandeavtal Is Nothing, "", "A" & ho.nuvarandeavtal.ID & ",") & "H" & ho.HyresobjektID
                 ' Advances only after a visible field, so hidden fields leave no gaps between
                 ' columns.
                 kc = kc + 1

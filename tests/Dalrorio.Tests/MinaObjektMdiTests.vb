@@ -115,6 +115,24 @@ Public Class MinaObjektMdiTests
         Assert.Equal(3, Rader(mo).Count)
     End Sub
 
+    ' An object with no current contract (Lgh 1003, let from next year) gets its row, tagged with the object
+    ' alone, under Uthyrda objekt and from VisaObjektRad.
+    <Fact>
+    Public Sub Objekt_utan_nuvarande_avtal_får_sin_rad()
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Nils Ny", "Personnummer", "19900101-0000")
+        Dim id As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", Objekt("Lgh 1003").HyresobjektID, "Hyresgäst-ID", hg, "Avtalsnr", "A-3", "Fromdatum", (Today.Year + 1) & "-01-01", "Tomdatum", "____-__-__", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", id, "Hyresgäst-ID", hg, "Huvudperson", 1, "PåAvi", 1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", id, "Belopp", 60000, "Fromdatum", (Today.Year + 1) & "-01-01", "Tomdatum", "____-__-__")
+        DalrorioMDI.LäsAvtal()
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        Dim g As FlexCell.Grid = M(Of FlexCell.Grid)(mo, "Grid1")
+        M(Of CheckBox)(mo, "CheckBox7").Checked = True
+        Dim tagg As String = "H" & Objekt("Lgh 1003").HyresobjektID
+        Assert.Equal(tagg, g.Cell(Rader(mo).IndexOf("Lgh 1003") + 2, 1).Tag)
+        mo.VisaObjektRad(2, Objekt("Lgh 1003"))
+        Assert.Equal(tagg, g.Cell(2, 1).Tag)
+    End Sub
+
     ' The Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
     <Fact>
     Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
