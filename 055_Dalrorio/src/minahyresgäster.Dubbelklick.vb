@@ -230,7 +230,17 @@ Partial Public Class minahyresgäster
 
 
                     End If
+                    ' The owner, its shares and properties are read again and the list shows the change.
+                    currfastg.Refresh(connobj)
+                    LäsAndelstal(currfastg.ID)
+                    If progsetting.stegversion > 1 Then
+                        For Each ägfast As cl_skapa.Fastighet In Database_fastcoll
+                            If ägfast.Ägare.ID = currfastg.ID Then ägfast.Refresh(connobj)
+                        Next
+                    End If
+                    visafastäg()
                 End If
+                DalrorioMDI.Läsinställningar()
 
                 ' hglist is passed to ÄndraÄG and then handed to the letter wizard as its
                 ' recipient list. The wizard runs only in cooperative mode. The board dialog's Brev

@@ -488,6 +488,19 @@ Public Class DalrorioRegisterTests
         Assert.True(klar)
     End Sub
 
+    ''' <summary>Register > Fastighetsägare, an owner double-clicked and renamed in its card: the list shows the new name.</summary>
+    <Fact>
+    Public Sub Registret_fastighetsägare_dubbelklick_visar_ändringen()
+        IRegister("Fastighetsägare", Sub(f)
+                                         Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                         lista.Items(0).Selected = True
+                                         Using svar As New StartDialogsvar(Dialog(Of cl_skapa.ÄGinfo)(Sub(d) K(Of Control)(d, "Owner_Namn").Text = "Bostads AB Ny", "Button1"))
+                                             f.GetType.GetMethod("ListView1_DoubleClick1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {lista, EventArgs.Empty})
+                                         End Using
+                                         Assert.Equal("Bostads AB Ny", lista.Items(0).Text)
+                                     End Sub)
+    End Sub
+
     <Fact>
     Public Sub Registret_typer_visar_lägger_till_ändrar_och_tar_bort()
         IRegister("Typer", Sub(f)
