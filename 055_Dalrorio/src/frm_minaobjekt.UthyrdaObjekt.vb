@@ -139,6 +139,9 @@ Partial Public Class frm_minaobjekt
 							tempuppr = 0
 							procenttillagg = 0
 							temphyran = 0
+							' With no current contract its queries find nothing (id 0) and the monthly columns divide by 1.
+							Dim avtalsid As Long = If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID)
+							Dim avtalsmånader As Integer = If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)
 							If Not hyresobjekt.nuvarandeavtal Is Nothing Then
 								If Not hyresobjekt.nuvarandeavtal.index Is Nothing Then
 									' tempindex is a yearly figure: "Index/år" shows it as is,
@@ -308,7 +311,7 @@ Partial Public Class frm_minaobjekt
 										' Shows the first matching address. The reference,
 										' when present, goes on its own line above the
 										' address.
-										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & " AND Namn = 'Stödboende';"
+										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & avtalsid & " AND Namn = 'Stödboende';"
 										Dim rs4 As New ADODB.Recordset
 										rs4.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 										If rs4.EOF = False Then
@@ -323,7 +326,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Referensboende adress" Then
 										tempPostadress = ""
-										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & " AND Namn = 'Referensboende';"
+										sqlstr = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & avtalsid & " AND Namn = 'Referensboende';"
 										Dim rs4 As New ADODB.Recordset
 										rs4.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 										If rs4.EOF = False Then
@@ -418,19 +421,19 @@ Partial Public Class frm_minaobjekt
 										' Monthly columns divide the yearly figure by månader.
 										' For example, 120 000 with månader 12 gives 10 000
 										' kr.
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr) / avtalsmånader) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tillägg/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix((procenttillagg / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix((procenttillagg / avtalsmånader) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Index/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix((tempindex / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix((tempindex / avtalsmånader) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Index/år" Then
 										Grid1.Cell(antalrader, radnr).Text = Format((tempindex), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Moms/månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms) / avtalsmånader) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Moms/år" Then
 										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((tempmoms)) + 0.5), "##,##0") & " kr"
@@ -439,7 +442,7 @@ Partial Public Class frm_minaobjekt
 										Grid1.Cell(antalrader, radnr).Text = Format(temphyran + tempindex + tempuppr + procenttillagg, "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tot. hyra månad" Then
-										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr + procenttillagg) / If(hyresobjekt.nuvarandeavtal Is Nothing, 1, hyresobjekt.nuvarandeavtal.månader)) + 0.5), "##,##0") & " kr"
+										Grid1.Cell(antalrader, radnr).Text = Format(Fix(((temphyran + tempindex + tempuppr + procenttillagg) / avtalsmånader) + 0.5), "##,##0") & " kr"
 										Grid1.Cell(antalrader, radnr).Locked = True
 									ElseIf rs.Fields.Item("Namn").Value = "Tot. hyra år/m²" Then
 										If hyresobjekt.Storlek > 0 Then
@@ -552,7 +555,7 @@ Partial Public Class frm_minaobjekt
 
 											sqlstr = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM Avier WHERE (((Avier.anståndsdatum)<'" & demonow & "'))"
-											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & "));"
+											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & avtalsid & "));"
 
 											Dim avierkolumn As New ADODB.Recordset
 											avierkolumn.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -576,7 +579,7 @@ Partial Public Class frm_minaobjekt
 										Catch ex As Exception
 											sqlstr = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM Avier WHERE (((Avier.FFDatum)<'" & demonow & "'))"
-											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & "));"
+											sqlstr = sqlstr & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & avtalsid & "));"
 
 											Dim avierkolumn As New ADODB.Recordset
 											avierkolumn.Open(sqlstr, DalrorioMDI.connobj, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -608,7 +611,7 @@ Partial Public Class frm_minaobjekt
 											' current lease started. HAVING drops zero totals,
 											' so those show as "0 kr" through the EOF branch.
 											sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & demonow & "'))"
+											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & avtalsid & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & demonow & "'))"
 											sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
 
 											Dim avierkolumn As New ADODB.Recordset
@@ -634,7 +637,7 @@ Partial Public Class frm_minaobjekt
 										Catch ex As Exception
 											sqlstr = "SELECT Sum(Avier.Rest) AS SummaförRest"
 											sqlstr = sqlstr & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & If(hyresobjekt.nuvarandeavtal Is Nothing, 0, hyresobjekt.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & demonow & "'))"
+											sqlstr = sqlstr & " WHERE (((Avtal.[Avtals-ID])=" & avtalsid & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & demonow & "'))"
 											sqlstr = sqlstr & " HAVING (((Sum(Avier.Rest))<>0));"
 
 											Dim avierkolumn As New ADODB.Recordset

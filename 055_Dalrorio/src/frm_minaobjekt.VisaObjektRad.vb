@@ -43,6 +43,9 @@ Partial Public Class frm_minaobjekt
         tilläggpå = 0
         momspå = 0
 
+        ' With no current contract its queries find nothing (id 0) and the monthly columns divide by 1.
+        Dim avtalsid As Long = If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID)
+        Dim avtalsmånader As Integer = If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader)
         If ho.nuvarandeavtal IsNot Nothing Then
 
             If ho.nuvarandeavtal.index IsNot Nothing Then
@@ -246,7 +249,7 @@ Partial Public Class frm_minaobjekt
                     Dim stödboendeadress As String = ""
                     ' Only the first matching address row is shown. When Referens is not null it
                     ' comes first, followed by nl and then Adress.
-                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & " AND Namn = 'Stödboende';"
+                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & avtalsid & " AND Namn = 'Stödboende';"
                     rs3 = New ADODB.Recordset
                     rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
                     If rs3.EOF = False Then
@@ -263,7 +266,7 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Referensboende adress" Then
                     'Referensboende adress
                     Dim refboendeadress As String = ""
-                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & " AND Namn = 'Referensboende';"
+                    strq = "SELECT Adress, Referens FROM Avtalaviadresser WHERE [Avtals-ID] = " & avtalsid & " AND Namn = 'Referensboende';"
                     rs3 = New ADODB.Recordset
                     rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
                     If rs3.EOF = False Then
@@ -380,18 +383,18 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Hyra/månad" Then
                     'Hyra per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå) / avtalsmånader + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
 
                 ElseIf rs.Fields("Namn").Value = "Tillägg/månad" Then
                     'Tillägg per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((tilläggpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((tilläggpå) / avtalsmånader + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Index/månad" Then
                     'Index per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((indexpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((indexpå) / avtalsmånader + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Index/år" Then
                     'Index per år
@@ -401,7 +404,7 @@ Partial Public Class frm_minaobjekt
                 ElseIf rs.Fields("Namn").Value = "Moms/månad" Then
                     'Moms per månad
 
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((momspå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((momspå) / avtalsmånader + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
                 ElseIf rs.Fields("Namn").Value = "Moms/år" Then
                     'Moms per år
@@ -416,7 +419,7 @@ Partial Public Class frm_minaobjekt
 
                 ElseIf rs.Fields("Namn").Value = "Tot. hyra månad" Then
                     'Hyra per månad
-                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå + tilläggpå) / If(ho.nuvarandeavtal Is Nothing, 1, ho.nuvarandeavtal.månader) + 0.5), "##,##0") & " kr"
+                    Grid1.Cell(antalrader, kc).Text = Format$(Fix((hyrapå + indexpå + tilläggpå) / avtalsmånader + 0.5), "##,##0") & " kr"
                     Grid1.Cell(antalrader, kc).Locked = True
 
                 ElseIf rs.Fields("Namn").Value = "Tot. hyra år/m²" Then
@@ -542,7 +545,7 @@ Partial Public Class frm_minaobjekt
                         'Summa på förfallena avier
                         strq = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM Avier WHERE (((Avier.anståndsdatum)<'" & loopdatum & "'))"
-                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID)
+                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & avtalsid
                         strq = strq & "));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
@@ -564,7 +567,7 @@ Partial Public Class frm_minaobjekt
                     Catch ex As Exception
                         strq = "SELECT Avier.[Avtals-ID], Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM Avier WHERE (((Avier.FFDatum)<'" & loopdatum & "'))"
-                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID)
+                        strq = strq & " GROUP BY Avier.[Avtals-ID] HAVING (((Avier.[Avtals-ID])=" & avtalsid
                         strq = strq & "));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
@@ -592,7 +595,7 @@ Partial Public Class frm_minaobjekt
                         ' the current contract's start date, and sums the rest on their notices
                         ' that are due before today.
                         strq = strq & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & loopdatum & "'))"
+                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & avtalsid & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.anståndsdatum)<'" & loopdatum & "'))"
                         ' HAVING drops a zero sum, so no row comes back and the cell shows 0 kr.
                         strq = strq & " HAVING (((Sum(Avier.Rest))<>0));"
                         rs3 = New ADODB.Recordset
@@ -613,7 +616,7 @@ Partial Public Class frm_minaobjekt
                     Catch ex As Exception
                         strq = "SELECT Sum(Avier.Rest) AS SummaförRest"
                         strq = strq & " FROM (Avtal INNER JOIN Avtal AS Avtal_1 ON Avtal.[Hyresobjekt-ID] = Avtal_1.[Hyresobjekt-ID]) INNER JOIN Avier ON Avtal_1.[Avtals-ID] = Avier.[Avtals-ID]"
-                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & If(ho.nuvarandeavtal Is Nothing, 0, ho.nuvarandeavtal.ID) & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & loopdatum & "'))"
+                        strq = strq & " WHERE (((Avtal.[Avtals-ID])=" & avtalsid & ") AND ((Avtal_1.Tomdatum)<[Avtal].[Fromdatum]) AND ((Avier.FFDatum)<'" & loopdatum & "'))"
                         strq = strq & " HAVING (((Sum(Avier.Rest))<>0));"
                         rs3 = New ADODB.Recordset
                         rs3.Open(strq, DalrorioMDI.connobj, 2, 3)
