@@ -512,6 +512,7 @@ Partial Public Class Form1
             While rs.EOF = False
                 If förv Then
                     inf = kundid
+                    avtid = Värde(rs, "mobilinfo_kundid", 0)
                 Else
                     inf = 0
                     avtid = kundid
@@ -548,6 +549,7 @@ Partial Public Class Form1
             While rs.EOF = False
                 If förv Then
                     inf = kundid
+                    avtid = MyHOCollection.GetObjektFromID(rs("HyresObjekt-ID").Value).Fastighet.Ägare.mobilinfo_kundid
                 Else
                     inf = 0
                     avtid = kundid

@@ -281,6 +281,60 @@ Public Class AgentTests
         End Try
     End Sub
 
+    ' In manager mode (förv) the rows of a deposit not paid back on a terminated contract, and of a notice with the
+    ' collection agency, go out under the mobile customer id of the owner of their object.
+    <Fact>
+    Public Sub ExportMobilinfo_ManagerMode_DepositAndCollectionRowsUnderTheOwnersId()
+        Dim port As Integer = TestHelpers.LedigPort()
+        Dim sql As Process = TestHelpers.SqlServerStandIn(port)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & port)
+        Dim mobil As String = "server=127.0.0.1," & port & ";uid=test;pwd=test;database=garlalio"
+        Try
+            FjarrvardarTests.Utför(mobil, "CREATE TABLE Mobilinfo_Kunder (KundID int, Användare nvarchar(50), Lösenord nvarchar(50), Senastuppdaterad nvarchar(25))",
+                                   "INSERT INTO Mobilinfo_Kunder VALUES (77, 'agent', 'hemligt', '')",
+                                   "CREATE TABLE Mobilinfo_KIH ([ÖverKund-ID] int, [Kund-ID] int, [Hyresobjekt-ID] int, [Avtals-ID] int, Sidrubrik nvarchar(50), Rubrik nvarchar(50), Rad int, Kolumntext1 nvarchar(50), Kolumntext2 nvarchar(50), HJ int)")
+            conn.Execute("INSERT INTO Fastighetsägare (Namn) VALUES ('AB Förvaltat')")
+            conn.Execute("UPDATE Fastighetsägare SET mobilinfo_kundid = 54 + [Fastighetsägare-ID]")
+            For i As Integer = 1 To 2
+                conn.Execute("INSERT INTO Fastigheter (Fastighetsnummer, Fastighetsnamn, [Fastighetsägare-ID]) VALUES ('1:" & i & "', 'Agenten', " & i & ")")
+                conn.Execute("INSERT INTO Hyresobjekt (Namn, [Fastighets-ID], [Kategori-ID], Storlek, [From], Tom) VALUES ('Lgh 100" & i & "', " & i & ", 1, 62, '2020-01-01', '____-__-__')")
+                conn.Execute("INSERT INTO Hyresgäster (Namn) VALUES ('Anna Andersson')")
+                conn.Execute("INSERT INTO Avtal ([Hyresobjekt-ID], [Hyresgäst-ID], Fromdatum, Tomdatum, Uppsagt, UppsagtDatum) VALUES (" & i & ", " & i & ", '2020-01-01', '2020-12-31', -1, '2020-09-30')")
+            Next
+            conn.Execute("INSERT INTO Deposition ([Avtals-ID], återbetaldnär, OrgBelopp, Belopp) VALUES (1, '    -  -', 5000, 5000)")
+            conn.Execute("INSERT INTO Avier ([Avtals-ID], Avinummer, Belopp, Rest, Inkasso) VALUES (2, '1001', 6000, 6000, 1)")
+            Using f As New export_mobilinfo.Form1
+                Dim prog As New cl_skapa.progsettings
+                prog.stegversion = 2
+                prog.maxobjekt = 10000
+                SättFält(f, "progsetting", prog)
+                SättFält(f, "logg", New Collection)
+                SättFält(f, "conn", conn)
+                SättFält(f, "kundid", 77L)
+                SättFält(f, "user", "agent")
+                SättFält(f, "passw", "hemligt")
+                SättFält(f, "förv", True)
+                Kör(f, "Läsdbs")
+                Kör(f, "Exporteraobjekttillmobil")
+            End Using
+            Dim rader As New List(Of String)
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Using r = New SqlClient.SqlCommand("SELECT Sidrubrik, [Kund-ID], Kolumntext1 FROM Mobilinfo_KIH WHERE Sidrubrik <> 'Serviceavtal' ORDER BY Rad", c).ExecuteReader()
+                    While r.Read()
+                        rader.Add(String.Join(" ", r(0), r(1), r(2)))
+                    End While
+                End Using
+            End Using
+            Assert.Equal({"Ej återbet. dep. på uppsagda avtal 55 Deposition:", "Ej återbet. dep. på uppsagda avtal 55 Rest. dep.:",
+                          "Avier på inkasso 56 Avinr:", "Avier på inkasso 56 Belopp:", "Avier på inkasso 56 Rest:", "Avier på inkasso 56 Telefon:",
+                          "Avier på inkasso 56 Mobil:", "Avier på inkasso 56 epost:"}, rader)
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
+
     Private Shared Function Text(ByVal sb As Text.StringBuilder) As String
         SyncLock sb
             Return sb.ToString()
