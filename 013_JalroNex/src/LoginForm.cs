@@ -43,7 +43,7 @@ namespace JalroNex
             // The server value is the base address that "/authenticate" is appended to.
             this.url = server;
         
-            var result = Authentication.Login(url + "/authenticate?webticket=true", "username=" + username + "&password=" + password + "&apikey=" + apikey);
+            var result = Authentication.Login(url + "/authenticate?webticket=true", "username=" + Uri.EscapeDataString(username) + "&password=" + Uri.EscapeDataString(password) + "&apikey=" + Uri.EscapeDataString(apikey));
 
             try
             {

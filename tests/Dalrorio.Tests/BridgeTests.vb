@@ -123,4 +123,16 @@ Public Class BridgeTests
         Dim reply As String = eavtal.SkickaEavtal(New List(Of eavt35.Attachment), parties, inst)
         Assert.Equal("Namn saknas;E-post saknas", reply)
     End Sub
+
+    ' Sign in to the document service as JalroNex.Class1 does before opening a contract: the server reads back the
+    ' user name and password as typed, also when they hold characters that a form body gives a meaning.
+    <Fact>
+    Public Sub JalroNex_login_sends_user_and_password_as_typed()
+        Dim lf As New JalroNex.LoginForm("anna.berg+hyra@exempel.se", "hemligt&1=2+3%", srv.BaseUrl)
+        lf.Login()
+        Dim body As String = srv.Received("POST", "/authenticate?webticket=true").Last()("body").ToString()
+        Dim fält As Dictionary(Of String, String) = body.Split("&"c).Select(Function(p) p.Split("="c)).ToDictionary(Function(p) p(0), Function(p) Uri.UnescapeDataString(p(1).Replace("+", " ")))
+        Assert.Equal("anna.berg+hyra@exempel.se", fält("username"))
+        Assert.Equal("hemligt&1=2+3%", fält("password"))
+    End Sub
 End Class
