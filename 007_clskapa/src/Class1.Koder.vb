@@ -391,7 +391,7 @@ Partial Public Class Class1
         Dim avradny As String = vbNewLine
 
         If progsetting.antalanvändare > 1 Then
-            If ÄrPostLåst("HyresobjektTyper", mytyp.Id, progsetting.CurrentUser) Then
+            If ÄrPostLåst("Område", mytyp.Id, progsetting.CurrentUser) Then
                 Return Nothing
             Else
                 mytyp.Refresh(Conn)

@@ -58,6 +58,9 @@ Partial Public Class Class1
             SQL = SQL & " FROM HyresobjektTyper LEFT JOIN Användare ON HyresobjektTyper.LåstAv = Användare.[Användar-ID]"
             SQL = SQL & " WHERE (((HyresobjektTyper.[HyresobjektTyp-ID])=" & id & "));"
 
+        ElseIf tabnm = "Område" Then
+            Rs = ÖppnaPost(Conn, "SELECT Område.[Område-ID], Område.LåstAv, Användare.[Användar-ID], Användare.Namn FROM Område LEFT JOIN Användare ON Område.LåstAv = Användare.[Användar-ID] WHERE Område.[Område-ID] = ?;", id)
+
         ElseIf tabnm = "Tilläggskoder" Then
             SQL = "SELECT Tilläggskoder.[Kod-ID], Tilläggskoder.LåstAv, Användare.[Användar-ID], Användare.Namn"
             SQL = SQL & " FROM Tilläggskoder LEFT JOIN Användare ON Tilläggskoder.LåstAv = Användare.[Användar-ID]"
@@ -124,8 +127,10 @@ Partial Public Class Class1
             SQL = SQL & " WHERE (((Andrahand.[Avtals-ID])=" & id & "));"
 
         End If
-        Rs = New ADODB.Recordset
-        Rs.Open(SQL, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Rs Is Nothing Then
+            Rs = New ADODB.Recordset
+            Rs.Open(SQL, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        End If
 
         If Not Rs.EOF Then
             ' Tracks whether any lock exists. The owner check comes after, so a NULL LåstAv is
@@ -208,6 +213,10 @@ Partial Public Class Class1
                     SQL = "SELECT * FROM HyresobjektTyper WHERE [HyresobjektTyp-ID] = " & id & ";"
                     Rs = New ADODB.Recordset
                     Rs.Open(SQL, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    Rs.Fields("Låstav").Value = user.ID
+                    Rs.Update()
+                ElseIf tabnm = "Område" Then
+                    Rs = ÖppnaPost(Conn, "SELECT * FROM Område WHERE [Område-ID] = ?;", id)
                     Rs.Fields("Låstav").Value = user.ID
                     Rs.Update()
 

@@ -251,6 +251,28 @@ Public Class ClSkapaDialogTests
         Assert.Same(olle, valda(0))
     End Sub
 
+    ' With several users, changing an area locks that area while its dialog is open, not the type
+    ' that has the same id; Cancel releases it.
+    <Fact>
+    Public Sub Change_Område_WithTwoUsersLocksTheAreaNotTheTypeWithItsId()
+        prog.antalanvändare = 2
+        prog.CurrentUser = New cl_skapa.user With {.ID = 4}
+        conn.Execute("INSERT INTO Område (Namn) VALUES ('Norr')")
+        Dim omr As New cl_skapa.område With {.Id = CLng(Värde("SELECT * FROM Område", "Område-ID")), .Namn = "Norr"}
+        Dim områdetsLås As Object = Nothing
+        NärVisas(Of cl_skapa.AddKategori)(
+            Sub(f)
+                områdetsLås = Värde("SELECT * FROM Område", "LåstAv")
+                Ctl(Of Button)(f, "Button2").PerformClick()
+            End Sub)
+
+        Assert.Null(c.Change_Område(omr))
+
+        Assert.Equal(4L, CLng(områdetsLås))
+        Assert.Equal(0L, CLng(Värde("SELECT * FROM Område", "LåstAv")))
+        Assert.Equal(0L, CLng(Värde("SELECT * FROM HyresobjektTyper WHERE [HyresobjektTyp-ID] = " & omr.Id, "LåstAv")))
+    End Sub
+
     <Fact>
     Public Sub Add_Tillägg_BuildsTheChargeFromTheDialog()
         Dim rs As New ADODB.Recordset
