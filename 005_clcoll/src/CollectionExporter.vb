@@ -154,7 +154,7 @@ Public Class Class1
                                 gp.postnr = hp
                                 gp.ort = Results.Fields("Ort").Value
                                 gp.orgnr = Results.Fields("Personnummer").Value
-                                gp.telefon = Results.Fields("Telefon_hem").Value
+                                gp.telefon = Results.Fields("Telefon_hem").Value & ""
                                 gp.skuldposter = New Collection
                                 gp.övrigagäldenärer = New Collection()
                                 SqlText = "SELECT Medboende.[Avtals-ID], Medboende.[Hyresgäst-ID], Hyresgäster.[Hyresgäst-ID], Hyresgäster.Personnummer, " &
@@ -188,7 +188,7 @@ Public Class Class1
                                     övgp.postnr = hp
                                     övgp.ort = Results.Fields("Ort").Value
                                     övgp.orgnr = rstg.Fields("Personnummer").Value
-                                    övgp.telefon = rstg.Fields("Telefon_hem").Value
+                                    övgp.telefon = rstg.Fields("Telefon_hem").Value & ""
                                     gp.övrigagäldenärer.Add(övgp)
                                     rstg.MoveNext()
                                 End While

@@ -266,6 +266,35 @@ Public Class SmallLibTests
         Assert.Equal({"", ""}, Rader("SELECT inkassoskickat FROM Avier WHERE Avinummer IN ('1003', '1004')").Select(Function(r) CStr(r("inkassoskickat"))).ToArray())
     End Sub
 
+    ' The agency's XML format: a tenant and a co-tenant without a home phone (null) are still written.
+    <Fact>
+    Public Sub Inkassofil_ResultatFinans_TenantsWithoutHomePhone_IsWritten()
+        Dim fastid As Object = AddRow("Fastigheter", "Fastighets-ID", "Fastighetsnamn", "Eken 1", "Fastighetsägare-ID", AddRow("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Eken", "KundnrCollector", "K100"))
+        Dim adrid As Object = AddRow("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fastid, "Gata", "Ekvägen 1", "Postnr", "123 45", "Ort", "Eken")
+        Dim hoid As Object = AddRow("Hyresobjekt", "HyresObjekt-ID", "Namn", "Lgh 1001", "Fastighets-ID", fastid, "Adress-ID", adrid, "Kategori-ID", 6, "HyresobjektTyp-ID", 3, "Storlek", 55)
+        Dim hgid As Object = AddRow("Hyresgäster", "Hyresgäst-ID", "Namn", "Svensson Anna", "Personnummer", "8001011234")
+        Dim avtid As Object = AddRow("Avtal", "Avtals-ID", "Hyresgäst-ID", hgid, "Betalar-ID", hgid, "Hyresobjekt-ID", hoid)
+        AddRow("Medboende", Nothing, "Avtals-ID", avtid, "Hyresgäst-ID", AddRow("Hyresgäster", "Hyresgäst-ID", "Namn", "Svensson Per", "Personnummer", "7901011234"), "Huvudperson", 0)
+        AddRow("Avier", "Avi-ID", "Avtals-ID", avtid, "Avinummer", "1001", "OCR", "10015", "Skapad", "2024-03-01 10:00", "FFDatum", "2024-03-31", "Belopp", 5000, "Rest", 5000, "Inkasso", 1)
+        Dim fil As String = Path.Combine(folder, "inkasso.xml")
+
+        Dim coll As New cl_coll.Class1 With {.conn = conn, .prog = New cl_skapa.progsettings With {.company = "Granlunda Bostäder HB"}, .ägcoll = New cl_skapa.ÄGCollection}
+        Using d As New SmallLibDialoger(
+            SmallLibDialoger.Steg("Avier för inkasso", Sub(f)
+                                                           Ctl(Of TextBox)(f, "TextBox1").Text = fil
+                                                           SmallLibDialoger.Klicka(f, "Button1")
+                                                       End Sub),
+            SmallLibDialoger.Svar("Klart", DialogResult.OK))
+            coll.Visaavier("")
+            d.AssertKlar()
+        End Using
+
+        Dim xml As String = File.ReadAllText(fil, System.Text.Encoding.GetEncoding("ISO-8859-15"))
+        Assert.Contains("<lastname>Svensson</lastname>", xml)
+        Assert.Contains("<referencenumber>1001</referencenumber>", xml)
+        Assert.NotEqual("", CStr(Rader("SELECT inkassoskickat FROM Avier").Single()("inkassoskickat")))
+    End Sub
+
     ' ---- 021 HooverBtn ----------------------------------------------------------------------------
 
     ' A form's handlers on a MaxButton: the pointer moved onto it and a click reach them.
