@@ -566,6 +566,7 @@ Public Class efakturabank
     Public Namn As String = ""
     Public kod As String = ""
     Public identitet As String = ""
+    Public orgid As Long = 0
     Public Overrides Function ToString() As String
         ' An entry with id 0 shows only Namn. Otherwise identitet "X" and Namn "Y" give "(X), Y".
         If id = 0 Then Return Namn
@@ -607,8 +608,8 @@ Public Class Efakturabanker
             End If
         Next
     End Function
-    Public Function GetObjektFromOrgID(ByVal id As Long) As Fastighet
-        Dim l As Fastighet
+    Public Function GetObjektFromOrgID(ByVal id As Long) As efakturabank
+        Dim l As efakturabank
         For Each l In Me.List
             If l.orgid = id Then
                 GetObjektFromOrgID = l

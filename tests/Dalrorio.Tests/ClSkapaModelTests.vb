@@ -180,4 +180,13 @@ Public Class ClSkapaModelTests
         banker.Add(New cl_skapa.efakturabank With {.id = 2, .Namn = "Sparbanken"})
         Assert.Equal("Sparbanken", banker.GetObjektFromID(2).Namn)
     End Sub
+
+    ' ... and by its orgid, looking among the banks.
+    <Fact>
+    Public Sub Efakturabanker_GetObjektFromOrgID_FindsTheBankWithThatOrgid()
+        Dim banker As New cl_skapa.Efakturabanker
+        banker.Add(New cl_skapa.efakturabank With {.id = 1, .Namn = "Banken"})
+        banker.Add(New cl_skapa.efakturabank With {.id = 2, .Namn = "Sparbanken", .orgid = 7})
+        Assert.Equal("Sparbanken", banker.GetObjektFromOrgID(7).Namn)
+    End Sub
 End Class
