@@ -286,7 +286,7 @@ Partial Public Class frmUppsägning
             End If
 
             'Ändra slutdatum i Indexuppräkning
-            If Me.AktivtAvtal.index Is Nothing = False Then
+            If Me.AktivtAvtal.index Is Nothing = False Or Me.AktivtAvtal.kommandeindex Is Nothing = False Then
                 tmpSQL = "SELECT * FROM Indexuppräkning WHERE [Avtals-ID] = " & Me.AktivtAvtal.ID & ";"
                 tmpRec = New Recordset
                 tmpRec.Open(tmpSQL, myconn, 2, 3)
@@ -295,7 +295,7 @@ Partial Public Class frmUppsägning
                     ' date are left as they are.
                     If tmpRec.Fields("Tom").Value = "____-__-__" Then
                         tmpRec.Fields("Tom").Value = Me.AktivtAvtal.Tom
-                        If Me.AktivtAvtal.index.tom > Me.AktivtAvtal.Tom Then Me.AktivtAvtal.index.tom = Me.AktivtAvtal.Tom
+                        If Me.AktivtAvtal.index IsNot Nothing AndAlso Me.AktivtAvtal.index.tom > Me.AktivtAvtal.Tom Then Me.AktivtAvtal.index.tom = Me.AktivtAvtal.Tom
                         tmpRec.Update()
                     End If
                     tmpRec.MoveNext()
@@ -305,7 +305,7 @@ Partial Public Class frmUppsägning
             End If
 
             If Me.AktivtAvtal.kommandeindex Is Nothing = False Then
-                If Me.AktivtAvtal.kommandeindex.tom > Me.AktivtAvtal.Tom Or Me.AktivtAvtal.index.tom = "____-__-__" Then Me.AktivtAvtal.kommandeindex.tom = Me.AktivtAvtal.Tom
+                If Me.AktivtAvtal.kommandeindex.tom > Me.AktivtAvtal.Tom Or Me.AktivtAvtal.kommandeindex.tom = "____-__-__" Then Me.AktivtAvtal.kommandeindex.tom = Me.AktivtAvtal.Tom
             End If
 
             Try

@@ -419,6 +419,27 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
     End Sub
 
+    ' A contract left with only its coming index (Ta bort rad took the current one) is terminated: the coming
+    ' index ends on the end date, in memory and in its row, and the contract ends.
+    <Fact>
+    Public Sub Uppsägning_med_bara_kommande_index_avslutar_det()
+        Starta()
+        For Each fr As String In {"2026-01-01", "2026-07-01"}
+            NyRad("Indexuppräkning", "", "Avtals-ID", avtid, "Bashyra", 96000, "Basår", "2024", "Procent", 100, "From", fr, "Tom", If(fr = "2026-01-01", "2026-06-30", "____-__-__"), "Tillårochmånad", "2025")
+        Next
+        DalrorioMDI.LäsAvtal(avtid)
+        Dim avtal As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.GetObjektFromID(avtid)
+        DalrorioMDI.connobj.Execute("DELETE FROM Indexuppräkning WHERE [From] = '2026-01-01'")
+        avtal.index = Nothing
+        Dim f As frmUppsägning = Uppsägning(CDate("2026-09-30"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Ta bort/Säg upp avtal", "No"))
+            Knapp(f, "Button_Nästa").PerformClick()
+        End Using
+        Assert.Equal("2026-09-30", avtal.kommandeindex.tom)
+        Assert.Equal("2026-09-30", CStr(Värde("SELECT Tom FROM Indexuppräkning WHERE [Avtals-ID] = " & avtid)))
+        Assert.Equal("2026-09-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
     ' With the shared-area spread on termination (the Ralvidex company), the shared-area charge of each other
     ' contract with that code goes on from its first unbilled day: for a contract never billed, the day after
     ' the end date, not the date another contract was billed to.
