@@ -64,14 +64,14 @@ Partial Public Class frm_minaobjekt
 
 				' The lease start and end dates only count as a match when CheckBox2,
 				' CheckBox3 and CheckBox8 are all unchecked.
-				If hyresobjekt.nuvarandeavtal.From.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
+				If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso hyresobjekt.nuvarandeavtal.From.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
 					Lana = True
-				ElseIf hyresobjekt.nuvarandeavtal.Tom.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
+				ElseIf Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso hyresobjekt.nuvarandeavtal.Tom.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
 					Lana = True
 				End If
 				' Tenant names, personal numbers and the sublet tenant's name are only
 				' searched when CheckBox3 is unchecked. The loop stops at the first match.
-				If CheckBox3.Checked = False And Lana = False Then
+				If CheckBox3.Checked = False And Lana = False AndAlso Not hyresobjekt.nuvarandeavtal Is Nothing Then
 					For Each hyresgasten In hyresobjekt.nuvarandeavtal.Hyresgäster
 						If (hyresgasten.Namn.ToUpper.IndexOf(searchstr) >= 0) Then
 							Lana = True
@@ -89,7 +89,7 @@ Partial Public Class frm_minaobjekt
 					Next
 				End If
 				' Reads the first lease row, so the current lease must have at least one row.
-				If CStr(hyresobjekt.nuvarandeavtal.Rader.Item(0).Belopp).ToUpper.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
+				If Not hyresobjekt.nuvarandeavtal Is Nothing AndAlso CStr(hyresobjekt.nuvarandeavtal.Rader.Item(0).Belopp).ToUpper.IndexOf(searchstr) >= 0 And CheckBox2.Checked = False And CheckBox3.Checked = False And CheckBox8.Checked = False Then
 					Lana = True
 				End If
 				' Invoice numbers must match the search term exactly, not as a substring. All

@@ -26,7 +26,7 @@ Partial Public Class frm_minaobjekt
             If ho.nuvarandeavtal IsNot Nothing Then
                 Exit Sub
             End If
-        ElseIf CheckBox7.Checked = True Then
+        ElseIf CheckBox5.Checked = True Then
             'allt visas
             visaallt = True
         ElseIf CheckBox7.Checked = True Then

@@ -116,7 +116,7 @@ Public Class MinaObjektMdiTests
     End Sub
 
     ' An object with no current contract (Lgh 1003, let from next year) gets its row, tagged with the object
-    ' alone, under Uthyrda objekt and from VisaObjektRad.
+    ' alone, under Uthyrda objekt, also when searched for there by name, and from VisaObjektRad with no filter ticked.
     <Fact>
     Public Sub Objekt_utan_nuvarande_avtal_får_sin_rad()
         Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Nils Ny", "Personnummer", "19900101-0000")
@@ -129,8 +129,26 @@ Public Class MinaObjektMdiTests
         M(Of CheckBox)(mo, "CheckBox7").Checked = True
         Dim tagg As String = "H" & Objekt("Lgh 1003").HyresobjektID
         Assert.Equal(tagg, g.Cell(Rader(mo).IndexOf("Lgh 1003") + 2, 1).Tag)
+        Assert.NotEqual(tagg, g.Cell(2, 1).Tag)
+        M(Of CheckBox)(mo, "CheckBox2").Checked = False
+        Assert.Equal(2, mo.visabarauthyrtobjekt(1, "LGH 1003", Objekt("Lgh 1003").Fastighet))
+        Assert.Equal(tagg, g.Cell(2, 1).Tag)
+        M(Of CheckBox)(mo, "CheckBox7").Checked = False
+        Assert.NotEqual(tagg, g.Cell(2, 1).Tag)
         mo.VisaObjektRad(2, Objekt("Lgh 1003"))
         Assert.Equal(tagg, g.Cell(2, 1).Tag)
+    End Sub
+
+    ' With Uthyrda objekt ticked, VisaObjektRad leaves a vacant object (Lgh 1003) out: row 2 keeps its let object.
+    <Fact>
+    Public Sub Uthyrda_objekt_ger_ingen_rad_för_ledigt_objekt()
+        Dim mo As frm_minaobjekt = MinaObjekt()
+        Dim g As FlexCell.Grid = M(Of FlexCell.Grid)(mo, "Grid1")
+        M(Of CheckBox)(mo, "CheckBox7").Checked = True
+        Dim tagg As Object = g.Cell(2, 1).Tag
+        mo.VisaObjektRad(2, Objekt("Lgh 1003"))
+        Assert.Equal(tagg, g.Cell(2, 1).Tag)
+        Assert.NotEqual("H" & Objekt("Lgh 1003").HyresobjektID, CStr(tagg))
     End Sub
 
     ' The Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
