@@ -122,8 +122,8 @@ Public Class EquipmentWarrantyReport
 
 
             ' The finished SQL and selection are stored on progsettings so a scheduled report can
-            ' be created from this run. PrintRapport later finds the date after
-            ' "Garantiförfaller)<='" in this SQL, so keep that text exactly as built here.
+            ' be created from this run. PrintRapport later finds the dates after
+            ' "Garantiförfaller)<='" and "Garantiförfaller)>='" in this SQL, so keep that text exactly as built here.
             progsettings.genereraautorapport_sql = selsatts
             progsettings.genereraautorapport_dat = ""
             progsettings.genereraautorapport_from = ""
@@ -352,6 +352,10 @@ Public Class EquipmentWarrantyReport
                         sql = sql.Replace(igår, Now.AddDays(progsettings.glömejdagar).ToShortDateString)
                     Loop
                 End If
+                ' A report saved without expired warranties also has a lower bound, the save date,
+                ' after "Garantiförfaller)>='"; it moves to today, so those expired since stay out.
+                startpos = sql.IndexOf("Garantiförfaller)>='")
+                If startpos <> -1 Then sql = sql.Substring(0, startpos + 20) & Now.ToShortDateString & sql.Substring(startpos + 30)
 
                 myReader = New ADODB.Recordset
                 myReader.Open(sql, conn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic, -1)

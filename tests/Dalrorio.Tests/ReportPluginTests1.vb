@@ -163,6 +163,33 @@ Public Class ReportPluginTests1
         Assert.DoesNotContain("Kylbolaget", text)
     End Sub
 
+    ' A schedule saved 30 days ago without expired warranties: a warranty that ran out since then is not in today's run.
+    <Fact>
+    Public Sub Garantitider_scheduled_run_leaves_out_a_warranty_expired_since_it_was_saved()
+        Dim d = Function(n As Integer) Now.AddDays(n).ToString("yyyy-MM-dd")
+        conn.Execute("INSERT INTO Hyresobjektsutrustning ([Hyresobjekt-ID], [Utrustning-ID], Leverantör, Modell, Installerad, Garantiförfaller, Tom) VALUES (1, 1, 'Spisbolaget', 'S-200', '2023-05-01', '" & d(-10) & "', '____-__-__')")
+        prog.glömejdagar = 90
+        Dim rd = Plugin("RptGarantitider.dll")
+        Dim sel = rd.GetRapportSelektering(conn, "")
+        CType(Del(sel, "RadioButton2"), RadioButton).Checked = True
+        Sätt(sel, "fastcoll", Fastigheter())
+        prog.genereraautorapport = True
+        rd.GetRapport(conn, False)
+        prog.genereraautorapport = False
+        Dim sparad = prog.genereraautorapport_sql.Replace(d(90), d(60)).Replace(d(0), d(-30))
+        conn.Execute("INSERT INTO AutoGenRapporter (Rapport, ersätt, visningsnamn, Datum, Tid, intervall, parametrar, rappdatum, rappfrom, rapptom, rappsql, dagar, månader, SkapadAv, Media, mottagare, mapp) " &
+                     "VALUES ('Garantitider', 0, '', '" & d(0) & "', '06:00', 'Dagligen', '', '', '', '', '" & sparad.Replace("'", "''") & "', 0, 0, 0, 'skriv', '', '')")
+        Dim förra As String = Environment.GetEnvironmentVariable("DALRORIO_PRINTDIR")
+        Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", Path.Combine(dir, "print"))
+        Try
+            Using dialoger As New DialogAnswerer
+                Assert.Equal("1:", rd.PrintRapport(conn, "1", "", "", "", ""))   ' no rows
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_PRINTDIR", förra)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Trapplista_lists_floor_flat_and_all_tenants_of_the_agreement()
         Dim rd = Plugin("RptTrapplista.dll")
