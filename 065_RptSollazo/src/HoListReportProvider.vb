@@ -290,7 +290,7 @@ Public Class HoListReportProvider
     ''' <summary>
     ''' sqlexp carries the job's Auto-ID; a non-numeric value throws before the Try. The return
     ''' prefix tells the outcome: "-1:" means handled, "1:" means the query found no rows, and "0:"
-    ''' plus a message means an error or a failed upload. If no job row matches, no value is set and
+    ''' plus a message means an error, a failed send or a failed upload. If no job row matches, no value is set and
     ''' the caller receives Nothing.
     ''' </summary>
     Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -374,6 +374,11 @@ Public Class HoListReportProvider
                         .progsetting = progsettings
                         retstr = .SendEmailDirect(path & "\" & sqlrec.Fields("Rapport").Value & ".pdf", sqlrec.Fields("Rapport").Value, sqlrec.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & sqlrec.Fields("Rapport").Value, False, -1)
                     End With
+                    ' A failed send says "FEL!" in its reply; it returns "0:" before the schedule
+                    ' below, as a failed upload does, so the job remains due.
+                    If retstr.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retstr
+                    End If
                 ElseIf sqlrec.Fields("media").Value = "skriv" And Not myrapport Is Nothing Then
                     myrapport.Document.Printer.PrinterName = sqlrec.Fields("mottagare").Value
                     Call GrapeCity.ActiveReports.PrintExtension.Print(myrapport.Document, False, False)

@@ -216,6 +216,41 @@ Public Class ReportPluginTests2
         Assert.Contains("11 500 kr", text)        ' vacant rent 5100 + 6400 + 0
     End Sub
 
+    ' A scheduled e-mail job whose mail server does not answer: the run says it failed and the job stays due.
+    <Fact>
+    Public Sub Hyresobjektlista_ScheduledMailThatFails_IsAFailureAndKeepsTheDate()
+        Dim rd = Plugin(Of Rpt_Sollazo.HoListReportProvider)()
+        Ägarurval(rd)
+        db.Prog.genereraautorapport = True
+        rd.GetRapport(db.Conn, False)
+        db.Prog.genereraautorapport = False
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()   ' nothing listens there
+        Dim idag As String = Today.ToString("yyyy-MM-dd")
+        db.Conn.Execute("INSERT INTO Settings (smtp, smtp_port, smtp_default) VALUES ('127.0.0.1', " & port & ", 0)")
+        db.Conn.Execute("INSERT INTO AutoGenRapporter (Rapport, ersätt, visningsnamn, Datum, Tid, intervall, parametrar, rappdatum, rappfrom, rapptom, rappsql, dagar, månader, SkapadAv, Media, mottagare, mapp) " &
+                        "VALUES ('Hyresobjektlista', 0, '', '" & idag & "', '06:00', 'Dagligen', '', '" & db.Prog.genereraautorapport_dat & "', '', '', '" & db.Prog.genereraautorapport_sql.Replace("'", "''") & "', 0, 0, 0, 'epost', 'styrelsen@test.local', '')")
+        Dim rs As New ADODB.Recordset
+        Try
+            db.Prog.smtp = "127.0.0.1"
+            db.Prog.portalförvaltar_epost = "forvaltare@test.local"
+            rs.Open("SELECT MAX([Auto-ID]) AS id FROM AutoGenRapporter", db.Conn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            Dim id As String = CStr(rs.Fields("id").Value)
+            rs.Close()
+            Assert.StartsWith("0:", rd.PrintRapport(db.Conn, id, "", "", "", ""))
+            rs.Open("SELECT Datum FROM AutoGenRapporter WHERE [Auto-ID] = " & id, db.Conn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            Assert.Equal(idag, CStr(rs.Fields("Datum").Value))
+            rs.Close()
+        Finally
+            db.Prog.smtp = ""
+            db.Prog.portalförvaltar_epost = ""
+            db.Conn.Execute("DELETE FROM Settings")
+            db.Conn.Execute("DELETE FROM AutoGenRapporter")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Debiteringslista_ListsTheAgreementsRunningInThePeriod()
         Dim rd = Plugin(Of Rpt_DeblistaYear.DebitListReport)()
