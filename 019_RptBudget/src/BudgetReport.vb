@@ -654,8 +654,8 @@ Public Class BudgetReport
     End Property
 
     ''' <summary>
-    ''' Returns "-1:" when done and "1:" when there was nothing to print. An error or a failed
-    ''' portal upload returns "0:" plus a message. A missing Auto-ID row, or a row with no owner
+    ''' Returns "-1:" when done and "1:" when there was nothing to print. An error, a failed send or a
+    ''' failed portal upload returns "0:" plus a message. A missing Auto-ID row, or a row with no owner
     ''' or property selection, returns Nothing.
     ''' </summary>
     Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -845,6 +845,9 @@ Public Class BudgetReport
                     sendmail.Conn = conn
                     sendmail.progsetting = progsettings
                     retur = sendmail.SendEmailDirect(mypath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
+                    If retur.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retur
+                    End If
 
                 ElseIf rs2.Fields("media").Value = "skriv" And rapport Is Nothing = False Then
                     'skickas till angiven skrivare

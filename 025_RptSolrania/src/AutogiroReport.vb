@@ -322,6 +322,9 @@ Public Class AutogiroReport : Implements Rapporter.RapportData.IRapportData
                     cl.Conn = conn
                     cl.progsetting = progsettings
                     retStr = cl.SendEmailDirect(currentFolder & "\" & rsKopia.Fields("Rapport").Value & ".pdf", rsKopia.Fields("Rapport").Value, rsKopia.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rsKopia.Fields("Rapport").Value, False, -1)
+                    If retStr.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retStr
+                    End If
                 ElseIf rsKopia.Fields("media").Value = "skriv" And Not rpt2 Is Nothing Then
                     'skriv till angiven skrivare
                     rpt2.Document.Printer.PrinterName = rsKopia.Fields("mottagare").Value

@@ -562,7 +562,7 @@ Public Class ServiceAgreementReport
     ''' <summary>
     ''' Runs one scheduled report; sqlexp is the Auto-ID of its AutoGenRapporter row. It returns
     ''' "-1:" when the report had rows, "1:" when it had none, "1" when the parameters named
-    ''' nothing, and "0:" with a message on failure or a failed portal upload. When no row has that
+    ''' nothing, and "0:" with a message on failure, a failed send or a failed portal upload. When no row has that
     ''' Auto-ID the function ends without a Return, which in VB yields Nothing.
     ''' </summary>
     Function PrintRapport(conn As Connection, sqlexp As String, dat As String, from As String, tom As String, selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -929,6 +929,9 @@ Public Class ServiceAgreementReport
                     ' progsettings; mottagare holds the recipient.
                     retmedd = MyMail.SendEmailDirect(sPath & "\" & paramrs.Fields("Rapport").Value & ".pdf", paramrs.Fields("Rapport").Value, paramrs.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost,
                                                      "Rapport " & paramrs.Fields("Rapport").Value, False, -1)
+                    If retmedd.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retmedd
+                    End If
                 ElseIf (paramrs.Fields("media").Value = "skriv") And (utrapport IsNot Nothing) Then
 
                     'skriv ut rapport

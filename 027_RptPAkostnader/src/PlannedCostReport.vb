@@ -411,6 +411,7 @@ Public Class PlannedCostReport
                     clskapa.Conn = conn
                     clskapa.progsetting = progsettings
                     resstring = clskapa.SendEmailDirect(runpath & "\" & rs.Fields("Rapport").Value & ".pdf", rs.Fields("Rapport").Value, rs.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs.Fields("Rapport").Value, False, -1)
+                    If resstring.IndexOf("FEL!") > -1 Then Return "0:" & resstring
 
                 ElseIf rs.Fields("media").Value = "skriv" And rpt IsNot Nothing Then
                     rpt.Document.Printer.PrinterName = rs.Fields("mottagare").Value

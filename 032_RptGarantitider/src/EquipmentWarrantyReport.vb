@@ -394,6 +394,9 @@ Public Class EquipmentWarrantyReport
                     eclass.Conn = conn
                     eclass.progsetting = progsettings
                     mess = eclass.SendEmailDirect(exepath & "\" & myReader2.Fields("Rapport").Value & ".pdf", myReader2.Fields("Rapport").Value, myReader2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & myReader2.Fields("Rapport").Value, False, -1)
+                    If mess.IndexOf("FEL!") > -1 Then
+                        Return "0:" & mess
+                    End If
 
                 ElseIf myReader2.Fields("media").Value = "skriv" And Not HO_Lista Is Nothing Then
                     HO_Lista.Document.Printer.PrinterName = myReader2.Fields("mottagare").Value

@@ -1235,6 +1235,10 @@ Public Class MomsReportProvider
                     ' Sends to the addresses in mottagare, with the portal manager name and
                     ' address from progsettings as sender.
                     mittmeddel = cc.SendEmailDirect(apppath & "\" & rs2("Rapport").Value & ".pdf", rs2("Rapport").Value, rs2("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2("Rapport").Value, False, -1)
+                    If mittmeddel.IndexOf("FEL!") > -1 Then
+                        PrintRapport = "0:" & mittmeddel
+                        Exit Function
+                    End If
                 ElseIf rs2("media").Value = "skriv" And rap Is Nothing = False Then
                     ' For printing, mottagare holds the printer name. Printing runs without a
                     ' print dialog.

@@ -400,6 +400,9 @@ Public Class TechnicalInfoReportProvider
                     [myclass].progsetting = progsettings
                     ' The email result does not change the return value.
                     sendMailResult = [myclass].SendEmailDirect(path2 & "\" & autokoll.Fields("Rapport").Value & ".pdf", autokoll.Fields("Rapport").Value, autokoll.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & autokoll.Fields("Rapport").Value, False, -1)
+                    If sendMailResult.IndexOf("FEL!") > -1 Then
+                        Return "0:" & sendMailResult
+                    End If
 
                 ElseIf autokoll.Fields("media").Value = "skriv" And rapp Is Nothing = False Then
                     rapp.Document.Printer.PrinterName = autokoll.Fields("mottagare").Value

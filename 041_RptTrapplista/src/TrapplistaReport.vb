@@ -355,6 +355,9 @@ Public Class TrapplistaReport
                     mail.Conn = conn
                     mail.progsetting = progsettings
                     retstr = mail.SendEmailDirect(path & "\" & autorapp.Fields("Rapport").Value & ".pdf", autorapp.Fields("Rapport").Value, autorapp.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & autorapp.Fields("Rapport").Value, False, -1)
+                    If retstr.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retstr
+                    End If
                 Else
                     If autorapp.Fields("media").Value = "skriv" And Not rapp Is Nothing Then
                         rapp.Document.Printer.PrinterName = autorapp.Fields("mottagare").Value

@@ -288,7 +288,7 @@ Partial Public Class VacantObjectsReport
     ''' <summary>
     ''' Runs one saved scheduled report, delivers it, and moves its next run date forward. The
     ''' result is "code:text". It is "-1:" after a run with rows, "1:" when the query returned none,
-    ''' and "0:" plus a message on a failed upload or an exception. When no saved row matches, the
+    ''' and "0:" plus a message on a failed send or upload or an exception. When no saved row matches, the
     ''' function ends without a Return, so the caller gets Nothing.
     ''' </summary>
     Public Function PrintRapport(dbconn As ADODB.Connection, sqlexp As String, dat As String, from As String, tom As String, selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -344,6 +344,9 @@ Partial Public Class VacantObjectsReport
                     sdhand.Conn = dbconn
                     sdhand.progsetting = progsettings
                     eres = sdhand.SendEmailDirect(appDir & "\" & rsx.Fields("Rapport").Value & ".pdf", rsx.Fields("Rapport").Value, rsx.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rsx.Fields("Rapport").Value, False, -1)
+                    If eres.IndexOf("FEL!") > -1 Then
+                        Return "0:" & eres
+                    End If
                 End If
                 If rsx.Fields("media").Value = "skriv" And Not rapp Is Nothing Then
                     'skriver ut

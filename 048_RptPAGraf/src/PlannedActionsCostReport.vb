@@ -567,6 +567,9 @@ Public Class PlannedActionsCostReport
                     ecl.Conn = conn
                     ecl.progsetting = myprog
                     ekom = ecl.SendEmailDirect(appPath & "\" & rs1.Fields("Rapport").Value & ".pdf", rs1.Fields("Rapport").Value, rs1.Fields("mottagare").Value, myprog.portalförvaltar_namn, myprog.portalförvaltar_epost, "Rapport " & rs1.Fields("Rapport").Value, False, -1)
+                    If ekom.IndexOf("FEL!") > -1 Then
+                        Return "0:" & ekom
+                    End If
 
 
                 ElseIf rs1.Fields("media").Value = "skriv" And IsNothing(rapp) = False Then

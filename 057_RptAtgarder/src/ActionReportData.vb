@@ -487,6 +487,9 @@ Public Class ActionReportData
                     [myclass].Conn = conn
                     [myclass].progsetting = progsettings
                     retval = [myclass].SendEmailDirect(p & "\" & rsordning.Fields("Rapport").Value & ".pdf", rsordning.Fields("Rapport").Value, rsordning.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rsordning.Fields("Rapport").Value, False, -1)
+                    If retval.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retval
+                    End If
                 ElseIf rsordning.Fields("media").Value = "skriv" And Not rapp Is Nothing Then
                     rapp.Document.Printer.PrinterName = rsordning.Fields("mottagare").Value
                     PrintExtension.Print(rapp.Document, False, False)

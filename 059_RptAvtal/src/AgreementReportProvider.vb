@@ -389,6 +389,9 @@ Public Class AgreementReportProvider
                     myfunc.Conn = conn
                     myfunc.progsetting = progsettings
                     returkod = myfunc.SendEmailDirect(executingAssemblyPath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
+                    If returkod.IndexOf("FEL!") > -1 Then
+                        Return "0:" & returkod
+                    End If
                 ElseIf rs2.Fields("media").Value = "skriv" And private_Avtrep IsNot Nothing Then
                     private_Avtrep.Document.Printer.PrinterName = rs2.Fields("mottagare").Value
                     GrapeCity.ActiveReports.PrintExtension.Print(private_Avtrep.Document, False, False)

@@ -305,7 +305,7 @@ Public Class DebitListReport
     ''' <summary>
     ''' sqlexp carries the schedule's Auto-ID as text, and CLng throws before any Try if it is not
     ''' numeric. The return is "-1:" when a report was produced, "1:" when the query had no rows,
-    ''' and "0:" plus a message on error or failed upload. When no schedule row exists, the result
+    ''' and "0:" plus a message on error or failed send or upload. When no schedule row exists, the result
     ''' is Nothing.
     ''' </summary>
     Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -422,6 +422,9 @@ Public Class DebitListReport
                                              "Rapport " & rs2.Fields.Item("Rapport").Value, _
                                              False, _
                                              -1)
+                    If res.IndexOf("FEL!") > -1 Then
+                        Return "0:" & res
+                    End If
                 ElseIf rs2.Fields.Item("media").Value = "skriv" And Not rpt Is Nothing Then
                     rpt.Document.Printer.PrinterName = rs2.Fields.Item("mottagare").Value
                     GrapeCity.ActiveReports.PrintExtension.Print(rpt.Document, False, False)

@@ -418,7 +418,7 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
     ''' <summary>
     ''' Runs one saved scheduled report. sqlexp holds its Auto-ID. The result is "-1:" when the
     ''' report ran, "1:" when the saved query returned no rows, and "0:" plus a message on an error
-    ''' or a failed portal upload. When no schedule row exists, the function ends without a Return
+    ''' or a failed send or portal upload. When no schedule row exists, the function ends without a Return
     ''' and gives Nothing.
     ''' </summary>
     Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String _
@@ -537,6 +537,9 @@ Public ReadOnly Property RapportBeskrivning() As String Implements Rapporter.Rap
                                                                   recset2.Fields("Rapport").Value,
                                                                   recset2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost,
                                                                                "Rapport " & recset2.Fields("Rapport").Value, False, -1)
+                    If mysvar.IndexOf("FEL!") > -1 Then
+                        Return "0:" & mysvar
+                    End If
 
                 ElseIf recset2.Fields("media").Value = "skriv" And myreport IsNot Nothing Then
                     myreport.Document.Printer.PrinterName = recset2.Fields("mottagare").Value

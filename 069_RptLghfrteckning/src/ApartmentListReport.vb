@@ -284,7 +284,7 @@ Public Class ApartmentListReport
     ''' <summary>
     ''' sqlexp carries the [Auto-ID] of the AutoGenRapporter row, converted to Long outside the Try.
     ''' The reply is "-1:" when handled, "1:" when the query had no rows, and "0:" plus a message on
-    ''' error or failed upload. When no row matches, no Return is reached and the caller gets
+    ''' error or failed send or upload. When no row matches, no Return is reached and the caller gets
     ''' Nothing.
     ''' </summary>
     Public Function PrintRapport(ByVal connection As adodb.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
@@ -374,6 +374,9 @@ Public Class ApartmentListReport
                     myinst.Conn = connection
                     myinst.progsetting = progsettings
                     eposttext = myinst.SendEmailDirect(path & "\" & myautoreader.Fields("Rapport").Value & ".pdf", myautoreader.Fields("Rapport").Value, myautoreader.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & myautoreader.Fields("Rapport").Value, False, -1)
+                    If eposttext.IndexOf("FEL!") > -1 Then
+                        Return "0:" & eposttext
+                    End If
 
                 ElseIf myautoreader.Fields("media").Value = "skriv" And myrapport Is Nothing = False Then
                     ' For printing, mottagare holds the printer name.

@@ -417,6 +417,9 @@ Public Class UnpaidNoticeReport
                     skick.Conn = conn
                     skick.progsetting = progsettings
                     retur = skick.SendEmailDirect(YOURPROG & "\" & rs2.Fields.Item("Rapport").Value & ".pdf", rs2.Fields.Item("Rapport").Value, rs2.Fields.Item("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields.Item("Rapport").Value, False, -1)
+                    If retur.IndexOf("FEL!") > -1 Then
+                        Return "0:" & retur
+                    End If
 
 
                 ElseIf rs2.Fields.Item("media").Value = "skriv" And Not rapport Is Nothing Then

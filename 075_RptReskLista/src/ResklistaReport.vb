@@ -369,6 +369,9 @@ Public Class ResklistaReport
                                                 myrs2.Fields("Rapport").Value, myrs2.Fields("mottagare").Value,
                                                 progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost,
                                                 "Rapport " & myrs2.Fields("Rapport").Value, False, -1)
+                    If returstr.IndexOf("FEL!") > -1 Then
+                        Return "0:" & returstr
+                    End If
                 ElseIf myrs2.Fields("media").Value = "skriv" And Not rpt Is Nothing Then
                     rpt.Document.Printer.PrinterName = myrs2.Fields("mottagare").Value
                     GrapeCity.ActiveReports.PrintExtension.Print(rpt.Document, False, False)

@@ -328,7 +328,7 @@ Public Class RoomEquipmentReport
     ''' <summary>
     ''' The sqlexp argument carries the AutoGenRapporter Auto-ID, not SQL. Results are "-1:"
     ''' when the report ran, "1:" when it had no rows, and "0:" plus a message on an error or a
-    ''' failed upload. When the ID has no row, Nothing is returned.
+    ''' failed send or upload. When the ID has no row, Nothing is returned.
     ''' </summary>
     Public Function PrintRapport(ByVal conn As ADODB.Connection, ByVal sqlexp As String, ByVal dat As String, ByVal from As String, ByVal tom As String, ByVal selektion As String) As String Implements Rapporter.RapportData.IRapportData.PrintRapport
         ' Sits outside the Try, so a non-numeric value throws to the caller.
@@ -401,6 +401,9 @@ Public Class RoomEquipmentReport
                     svar1.Conn = conn
                     svar1.progsetting = progsettings
                     mittacc = svar1.SendEmailDirect(s & "\" & rs.Fields("Rapport").Value & ".pdf", rs.Fields("Rapport").Value, rs.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs.Fields("Rapport").Value, False, -1)
+                    If mittacc.IndexOf("FEL!") > -1 Then
+                        Return "0:" & mittacc
+                    End If
 
 
                 ElseIf rs.Fields("media").Value = "skriv" And Not rapp Is Nothing Then

@@ -574,6 +574,9 @@ Public Class ApplicantReport
                         clEmail.Conn = connection
                         clEmail.progsetting = progsettings
                         retur2 = clEmail.SendEmailDirect(sparapath & "\" & rs2.Fields("Rapport").Value & ".pdf", rs2.Fields("Rapport").Value, rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & rs2.Fields("Rapport").Value, False, -1)
+                        If retur2.IndexOf("FEL!") > -1 Then
+                            Return "0:" & retur2
+                        End If
                     ElseIf rs2.Fields("media").Value = "skriv" And Not rpt Is Nothing Then
                         rpt.Document.Printer.PrinterName = rs2.Fields("mottagare").Value
                         rpt.Document.Print(False, False)

@@ -421,6 +421,9 @@ Public Class MovementListReport
                     cl.Conn = conn
                     cl.progsetting = progsettings
                     res = cl.SendEmailDirect(fil, Rs2.Fields("Rapport").Value, Rs2.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & Rs2.Fields("Rapport").Value, False, -1)
+                    If res.IndexOf("FEL!") > -1 Then
+                        Return "0:" & res
+                    End If
                 ElseIf Rs2.Fields("media").Value = "skriv" And rapp IsNot Nothing Then
                     ' så här skriver man ut
                     rapp.Document.Printer.PrinterName = Rs2.Fields("mottagare").Value
