@@ -443,9 +443,13 @@ Partial Public Class HO_Lista
 
                 rs = New ADODB.Recordset
                 rs.Open(sqlstr, Conn, 2, 3)
-                If Not rs.EOF Then
-                    TextBox12.Text = rs.Fields("AntalförSkapadNär").Value
-                End If
+                ' One row per SkapadNär (a demand run's minute), so the rows are summed.
+                tempvarde = 0
+                Do While Not rs.EOF
+                    tempvarde += CType(rs.Fields("AntalförSkapadNär").Value, Double)
+                    rs.MoveNext()
+                Loop
+                TextBox12.Text = tempvarde
                 rs.Close()
                 rs = Nothing
 

@@ -277,6 +277,28 @@ Public Class ReportPluginTests2
         Assert.Matches("101\s+11500\s+11500\s+\d+\s+11500\s", Pdftext(rpt))
     End Sub
 
+    ' The monthly report: demands made in two runs of the period (notice 5001's, on 5 and 12 November) count 2 in Krav.
+    <Fact>
+    Public Sub Manadsrapport_DemandsOfTwoRuns_CountInKrav()
+        db.Conn.Execute("INSERT INTO Krav ([Avi-ID], SkapadNär, Text) VALUES (1, '2026-11-05 10:00', 'Krav')")
+        db.Conn.Execute("INSERT INTO Krav ([Avi-ID], SkapadNär, Text) VALUES (1, '2026-11-12 09:30', 'Krav')")
+        Try
+            Dim rpt As New Rpt_Monthreportfogel.HO_Lista With {.Conn = db.Conn, .progsettings = db.Prog,
+                .datum = New Rapporter.Rapportdatum With {.From = "2026-11-01", .Tom = "2026-11-30"},
+                .katcoll = New cl_skapa.KategoriCollection From {New cl_skapa.Kategori("[Alla]", 0, "")}}
+            Dim ds As New DataSet
+            Call New OleDb.OleDbDataAdapter("SELECT Fastighetsägare.[Fastighetsägare-ID], Fastighetsägare.Namn, Fastigheter.[Fastighets-ID], Fastigheter.Fastighetsnummer, Fastigheter.Fastighetsnamn FROM Fastighetsägare INNER JOIN Fastigheter ON Fastighetsägare.[Fastighetsägare-ID] = Fastigheter.[Fastighetsägare-ID]", New OleDb.OleDbConnection(db.Conn.ConnectionString)).Fill(ds)
+            rpt.DataSource = ds
+            rpt.DataMember = ds.Tables(0).TableName
+            rpt.Run()
+            Dim text As String = Pdftext(rpt)
+            ' AO and Krav, the row's last two columns.
+            Assert.Matches("(?m)^\s*101\s.*\s2\s+2\s*$", text)
+        Finally
+            db.Conn.Execute("DELETE FROM Krav")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Atgarder_NoOwnerChecked_ShowsTheSelectionMessage_AndGivesNoReport()
         Dim rd = Plugin(Of Rpt_Atgarder.ActionReportData)()
