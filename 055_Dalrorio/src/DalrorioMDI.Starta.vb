@@ -338,10 +338,11 @@ Partial Public Class DalrorioMDI
 
                 If Database_Usercol.Count > 0 Then
 
-                    ' When loggain returns Nothing, the form is closed.
+                    ' When loggain returns Nothing, the form is closed and the start stops here.
                     progsetting.CurrentUser = loggain() ' Sätter CurrentUser som rättigheter kickas in i 
                     If progsetting.CurrentUser Is Nothing Then
                         Me.Close()
+                        Exit Sub
                     Else
                         Dim alert As Boolean = False
                         Try

@@ -155,6 +155,21 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Avbruten_inloggning_avbryter_starten()
+        Bestånd()
+        DalrorioMDI.connobj = New ADODB.Connection
+        DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(mapp, "df_db.mdb") & ";")
+        StartHelper.NyRad("Användare", "Användar-ID", "Namn", "Anna", "User", "anna", "Password", "hemligt", "Admin", -1)
+        DalrorioMDI.connobj.Close()
+        StartHelper.GiltigLicens(2)
+        mdi = StartHelper.NyMDI()
+        Using svar As New StartDialogsvar(Function(f) TypeOf f Is frmLoggain AndAlso StartDialogsvar.Klicka(f, "Avbryt"))
+            Assert.False(StartHelper.Starta(mdi))
+            Assert.Equal(0, svar.Kvar)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Backup_kopierar_databasen_till_Backup()
         Bestånd()
         mdi = StartHelper.NyMDI()
