@@ -180,7 +180,7 @@ Partial Public Class LäsDatabas
                     rs.Fields("Företag").Value = hg.Företag
                     rs.Fields("Attention").Value = ""
                     rs.Fields("Telefon_hem").Value = hg.Hemtelefon
-                    rs.Fields("Telefon_hem").Value = hg.Arbetstelefon
+                    rs.Fields("Telefon_arbete").Value = hg.Arbetstelefon
                     rs.Fields("Mobil").Value = hg.Mobil
                     rs.Fields("epost").Value = hg.epost
                     rs.Fields("Telefax").Value = hg.fax
