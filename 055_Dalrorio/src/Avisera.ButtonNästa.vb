@@ -424,11 +424,11 @@ Partial Public Class Avisera
                 Try
                     If akort.ångrad Then
 
-                        Str = "SELECT Journal, Journalfil FROM Avirader WHERE [Avi-ID]=" & akort.avi.id & " AND Datum = '" & akort.datum & "' AND Belopp1 = " & akort.belopp1 & " AND betalning = 0 AND (ångrad = 1 OR återbetald = 1);"        '2019-05-31
+                        Str = "SELECT Journal, Journalfil FROM Avirader WHERE [Avi-ID]=" & akort.avi.id & " AND Datum = '" & akort.datum & "' AND Belopp1 = " & akort.belopp1.ToString(Globalization.CultureInfo.InvariantCulture) & " AND betalning = 0 AND (ångrad = 1 OR återbetald = 1);"        '2019-05-31
 
                     Else
 
-                        Str = "SELECT Journal, Journalfil FROM Avirader WHERE [Avi-ID]=" & akort.avi.id & " AND Datum = '" & akort.datum & "' AND Belopp1 = " & akort.belopp1 & " AND (betalning = 1 OR kreditering = 1);"        '2019-08-09
+                        Str = "SELECT Journal, Journalfil FROM Avirader WHERE [Avi-ID]=" & akort.avi.id & " AND Datum = '" & akort.datum & "' AND Belopp1 = " & akort.belopp1.ToString(Globalization.CultureInfo.InvariantCulture) & " AND (betalning = 1 OR kreditering = 1);"        '2019-08-09
 
                     End If
 

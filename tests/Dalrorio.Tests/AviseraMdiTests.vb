@@ -291,15 +291,17 @@ Public Class AviseraMdiTests
         Return Sub() g.GetType.GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {träd, EventArgs.Empty})
     End Function
 
-    ' Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000): the journal
-    ' is written and the payment row marked with its number.
-    <Fact>
-    Public Sub Inbetalningsjournal_skrivs_och_raden_markeras()
+    ' Kom ihåg > EJ journalförd reskontra > Inbetalningsjournal with one payment (1920/1510, 8 000, or with öre): the
+    ' journal is written and the payment row marked with its number.
+    <Theory>
+    <InlineData(8000.0)>
+    <InlineData(8000.5)>
+    Public Sub Inbetalningsjournal_skrivs_och_raden_markeras(ByVal belopp As Double)
         Starta()
         Avisering(Januari, Sub(f) Spara(f))
         Dim aviid As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
         ' The payment as the payment screen stores it (a payment without a note leaves Notering NULL).
-        StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", Today.ToString("yyyy-MM-dd"), "Belopp1", 8000, "Belopp2", 8000, "Konto1", "1920", "Konto2", "1510", "betalning", 1, "Notering", DBNull.Value)
+        StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", Today.ToString("yyyy-MM-dd"), "Belopp1", belopp, "Belopp2", belopp, "Konto1", "1920", "Konto2", "1510", "betalning", 1, "Notering", DBNull.Value)
         DalrorioMDI.connobj.Execute("UPDATE Avier SET Rest = 0, Fullbetald = '" & Today.ToString("yyyy-MM-dd") & "' WHERE [Avi-ID] = " & aviid)
         Dim visade As List(Of String) = Komihåg("EJ journalförd", Sub(f)
                                                                   Knapp(f, "Button_Nästa").PerformClick()
