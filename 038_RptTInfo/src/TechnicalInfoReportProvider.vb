@@ -398,7 +398,7 @@ Public Class TechnicalInfoReportProvider
                     Dim [myclass] As New cl_skapa.Class1
                     [myclass].Conn = connection
                     [myclass].progsetting = progsettings
-                    ' The email result does not change the return value.
+                    ' A failed send (its reply holds FEL!) returns "0:" with the reply.
                     sendMailResult = [myclass].SendEmailDirect(path2 & "\" & autokoll.Fields("Rapport").Value & ".pdf", autokoll.Fields("Rapport").Value, autokoll.Fields("mottagare").Value, progsettings.portalförvaltar_namn, progsettings.portalförvaltar_epost, "Rapport " & autokoll.Fields("Rapport").Value, False, -1)
                     If sendMailResult.IndexOf("FEL!") > -1 Then
                         Return "0:" & sendMailResult
