@@ -103,7 +103,7 @@ Public Class AgentTests
 
     <Fact>
     Public Sub Rapportagent_RunsADueReport_MailsItsPdf_AndMovesItsDateOn()
-        Dim port As Integer = FreePort()
+        Dim port As Integer = LedigPort()
         Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Dim mottaget As New Text.StringBuilder
         Dim läs As DataReceivedEventHandler = Sub(s, e)
@@ -145,7 +145,7 @@ Public Class AgentTests
     <Fact>
     Public Sub Rapportagent_SundaySchedule_MovesToTheNextSunday()
         ' No mail server listens on this port: the mail fails, the run goes on to the next date as the plug-ins do.
-        Epostinställningar(FreePort())
+        Epostinställningar(LedigPort())
         Dim förra As Date = Today.AddDays(-1)
         Schemalägg(förra.ToShortDateString, "Vecka=7", "styrelsen@test.local")
         LäggInPlugin()
@@ -158,7 +158,7 @@ Public Class AgentTests
 
     <Fact>
     Public Sub Rapportagent_ReportNotInTheFolder_IsLoggedAndKeepsItsTime()
-        Epostinställningar(FreePort())
+        Epostinställningar(LedigPort())
         conn.Execute("INSERT INTO AutoGenRapporter (Rapport, Datum, Tid, intervall, Media, mottagare) VALUES ('Finns inte', '" & Now.AddDays(-1).ToShortDateString & "', '06:00', 'Dagligen', 'epost', 'a@test.local')")
         Dim f As report_manager.Form1 = Rapportagent()
         Kör(f, "KörRapporter")
@@ -346,13 +346,5 @@ Public Class AgentTests
         Dim t As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
         Return t
-    End Function
-
-    Private Shared Function FreePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return port
     End Function
 End Class

@@ -423,10 +423,7 @@ Public Class AviseraTests
     ' The notice of a tenant who takes notices by e-mail goes to the SMTP server of the settings (a local sink), the PDF attached.
     <Fact>
     Public Sub Epostavi_når_smtp_servern_med_pdf()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         Dim utdata As New Text.StringBuilder
         Using sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             AddHandler sink.OutputDataReceived, Sub(o, e)

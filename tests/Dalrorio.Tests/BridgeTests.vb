@@ -18,10 +18,7 @@ Public Class WebStandInFixture
         Do Until File.Exists(Path.Combine(dir, "stubs", "WebApiStandIn", "server.py"))
             dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         proc = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(dir, "stubs", "WebApiStandIn", "server.py") & """ " & port) With {.UseShellExecute = False})
         BaseUrl = "http://127.0.0.1:" & port
         For i As Integer = 1 To 100

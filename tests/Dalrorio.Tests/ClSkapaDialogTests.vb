@@ -327,14 +327,6 @@ Public Class ClSkapaDialogTests
         Assert.Equal(300.0, till.Belopp)
     End Sub
 
-    Private Shared Function LedigPort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim p As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
-
     <Fact>
     Public Sub SendEmailDirect_DeliversToTheSmtpServerOfTheSettings()
         Dim port As Integer = LedigPort()

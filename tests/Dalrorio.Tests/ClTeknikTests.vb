@@ -384,14 +384,6 @@ Public Class ClTeknikTests
         End Try
     End Sub
 
-    Private Shared Function LedigPort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim p As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
-
     Private ReadOnly utdata As New System.Text.StringBuilder
 
     Private Function StartaSmtp(port As Integer) As Process

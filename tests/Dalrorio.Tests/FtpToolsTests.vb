@@ -19,10 +19,7 @@ Public Class FtpToolsTests
     Private ReadOnly server As Process
 
     Public Sub New()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        port = LedigPort()
         Dim python As String = If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3")
         Dim psi As New ProcessStartInfo(python, $"-m pyftpdlib -i 127.0.0.1 -p {port} -w -d ""{serverRoot}"" -u {User} -P {Pass}") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}

@@ -158,7 +158,7 @@ Public Class RapporterTests
 
     <Fact>
     Public Sub Send_MailsTheReportToTheSmtpServerOfTheSettings()
-        Dim port As Integer = FreePort()
+        Dim port As Integer = LedigPort()
         Dim sink As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -d -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Dim received As New Text.StringBuilder
         Dim läs As DataReceivedEventHandler = Sub(s, e)
@@ -248,14 +248,6 @@ Public Class RapporterTests
         Dim text As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
         Return text
-    End Function
-
-    Private Shared Function FreePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return port
     End Function
 End Class
 

@@ -224,10 +224,7 @@ Public Class ReportPluginTests2
         db.Prog.genereraautorapport = True
         rd.GetRapport(db.Conn, False)
         db.Prog.genereraautorapport = False
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()   ' nothing listens there
+        Dim port As Integer = LedigPort()
         Dim idag As String = Today.ToString("yyyy-MM-dd")
         db.Conn.Execute("INSERT INTO Settings (smtp, smtp_port, smtp_default) VALUES ('127.0.0.1', " & port & ", 0)")
         db.Conn.Execute("INSERT INTO AutoGenRapporter (Rapport, ersätt, visningsnamn, Datum, Tid, intervall, parametrar, rappdatum, rappfrom, rapptom, rappsql, dagar, månader, SkapadAv, Media, mottagare, mapp) " &

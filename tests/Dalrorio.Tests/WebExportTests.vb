@@ -60,10 +60,7 @@ Public Class WebExportTests
         Do Until File.Exists(Path.Combine(root, "stubs", "SqlServerStandIn", "server.py"))
             root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LedigPort()
         portal = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(root, "stubs", "SqlServerStandIn", "server.py") & """ " & port) With {.UseShellExecute = False})
         For i As Integer = 1 To 100
             Try
