@@ -52,10 +52,11 @@ Partial Public Class frm_minaobjekt
                             Grid1.Cell(i, 3).Text = Format(ho.Storlek, "##,##0.00")
                             Grid1.Cell(i, 4).Text = ho.Kategori.Namn
                             Grid1.Cell(i, 6).Text = ho.Typ.Namn
-                            ' Column 7 is read back and divided by 12. Fix(x + 0.5) rounds half up
-                            ' for positive amounts, so 12 006 / 12 = 1 000.5 becomes 1 001.
-                            Grid1.Cell(i, 7).Text = Format(Fix(CDbl(Grid1.Cell(i, 7).Text) / 12 + 0.5), "##,##0.00") & " kr"
-                            Grid1.Cell(i, 9).Text = Format(Fix(CDbl(Grid1.Cell(i, 7).Text) / ho.Storlek + 0.5), "##,##0.00") & " kr"
+                            ' Column 7 is the unit's yearly rent divided by 12, and column 9 that
+                            ' monthly amount per m². Fix(x + 0.5) rounds half up for positive
+                            ' amounts, so 12 006 / 12 = 1 000.5 becomes 1 001.
+                            Grid1.Cell(i, 7).Text = Format(Fix(ho.Hyra / 12 + 0.5), "##,##0.00") & " kr"
+                            Grid1.Cell(i, 9).Text = Format(Fix(Fix(ho.Hyra / 12 + 0.5) / ho.Storlek + 0.5), "##,##0.00") & " kr"
                             retval = True
                             Exit For
                         Else
@@ -74,8 +75,8 @@ Partial Public Class frm_minaobjekt
                                     Grid1.Cell(i, 4).Text = ho.Kategori.Namn
                                     Grid1.Cell(i, 5).Text = avt.verksamhet.namn
                                     Grid1.Cell(i, 6).Text = ho.Typ.Namn
-                                    Grid1.Cell(i, 7).Text = Format(Fix(CDbl(Grid1.Cell(i, 7).Text) / 12 + 0.5), "##,##0.00") & " kr"
-                                    Grid1.Cell(i, 9).Text = Format(Fix(CDbl(Grid1.Cell(i, 7).Text) / ho.Storlek + 0.5), "##,##0.00") & " kr"
+                                    Grid1.Cell(i, 7).Text = Format(Fix(ho.Hyra / 12 + 0.5), "##,##0.00") & " kr"
+                                    Grid1.Cell(i, 9).Text = Format(Fix(Fix(ho.Hyra / 12 + 0.5) / ho.Storlek + 0.5), "##,##0.00") & " kr"
                                     retval = True
                                     Exit For
                                 End If

@@ -151,6 +151,22 @@ Public Class MinaObjektMdiTests
         Assert.NotEqual("H" & Objekt("Lgh 1003").HyresobjektID, CStr(tagg))
     End Sub
 
+    ' With the company's fixed row layout, Lgh 1003's card saved twice (Ändra information, Spara): each save refreshes
+    ' its row with the monthly rent of its 60 000 a year, 5 000 kr.
+    <Fact>
+    Public Sub Fast_radlayout_visar_månadshyran_efter_två_sparningar()
+        DalrorioMDI.progsetting.company = "Exempelkund AB123"
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1003", "HOInfo")
+        M(Of ListView)(mo, "ListView7").Items(2).Selected = True
+        For i As Integer = 1 To 2
+            Using svar As New StartDialogsvar(Function(f As Form) TypeOf f Is cl_skapa.HOinfo AndAlso StartDialogsvar.Klicka(f, "Spara"), StartDialogsvar.Meddelande("Klar", "OK"))
+                M(Of Button)(mo, "Button10").PerformClick()
+                Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            End Using
+        Next
+        Assert.Equal(Format(5000, "##,##0.00") & " kr", M(Of FlexCell.Grid)(mo, "Grid1").Cell(Rader(mo).IndexOf("Lgh 1003") + 2, 7).Text)
+    End Sub
+
     ' The Avier tab lists the wizard's notices; one is paid, the payment undone, then credited with the picker's date.
     <Fact>
     Public Sub Avilistan_visar_avierna_som_betalas_och_krediteras_med_datum()
