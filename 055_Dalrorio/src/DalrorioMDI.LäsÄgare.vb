@@ -218,8 +218,8 @@ Partial Public Class DalrorioMDI
 
                     ' Each account number in the owner's settings gets its description from the
                     ' matching chart entry. The two OCR descriptions are fixed texts and do not
-                    ' come from the chart.
-                    For Each k As konto In ä.kontoplan
+                    ' come from the chart. An owner with no chart entries gets no descriptions.
+                    For Each k As konto In If(ä.kontoplan, New KontoColl)
                         If ä.bokföringskonton.HF = k.konto Then
                             ä.bokföringskonton.HF_txt = k.text
                         End If

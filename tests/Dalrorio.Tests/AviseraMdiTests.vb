@@ -635,4 +635,21 @@ Public Class AviseraMdiTests
         Assert.True(CInt(Värde("SELECT COUNT(*) FROM Tillägg WHERE [Avtals-ID] = " & avt1)) = 0, String.Join("; ", visade))
         Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Dröjsmålsdebitering")))
     End Sub
+
+    ' A chart per owner (egenkontoplan, as the settings store it) and an owner with no accounts of its own: Verktyg >
+    ' Skriv ut avier, the owner ticked, Nästa reads the owners anew, with no error.
+    <Fact>
+    Public Sub Egen_kontoplan_ägare_utan_konton_läses_in_av_skriv_ut_avier()
+        Starta()
+        DalrorioMDI.connobj.Execute("UPDATE Settings SET egenkontoplan = -1")
+        Omstart()
+        Dim före As Object = DalrorioMDI.Database_ägarecoll
+        Dim visade As List(Of String) = Modal(Of Avisera)(Sub() M(Of MenuItem)(mdi, "Menu_Skrivutavier").PerformClick(),
+            Sub(f)
+                Knapp(f, "Button_Nästa").PerformClick()
+                M(Of TreeView)(f, "TreeView3").Nodes(0).Checked = True
+                Knapp(f, "Button_Nästa").PerformClick()
+            End Sub)
+        Assert.True(DalrorioMDI.Database_ägarecoll IsNot före AndAlso DalrorioMDI.Database_ägarecoll.Count = 1, String.Join("; ", visade))
+    End Sub
 End Class
