@@ -707,10 +707,10 @@ Partial Public Class minahyresgäster
                                     Exit Sub
                                 End If
                             End If
-                            ' Each cascade step has its own Try with an empty Catch. An error in
-                            ' one table skips the rest of that table and moves on to the next
-                            ' table and then to the account row itself. Rows already updated
-                            ' before the error stay updated.
+                            ' The cascade runs in one transaction. An error in any table undoes
+                            ' the rows already renamed, is shown, and leaves the account row as it
+                            ' was.
+                            connobj.BeginTrans()
                             Try
                                 sel = "SELECT * FROM Kategorier WHERE [Konto] = ? AND [Fastighetsägare-ID] = " & curräg.ID & ";"
                                 conn = ÖppnaMedKonto(sel, oldkonto.konto)
@@ -722,6 +722,9 @@ Partial Public Class minahyresgäster
                                 conn.Close()
                                 conn = Nothing
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
 
                             Try
@@ -736,6 +739,9 @@ Partial Public Class minahyresgäster
                                 conn.Close()
                                 conn = Nothing
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
 
                             Try
@@ -770,7 +776,11 @@ Partial Public Class minahyresgäster
                                 rs = Nothing
 
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
+                            connobj.CommitTrans()
                         End If
                         sel = "SELECT * FROM Kontoplan WHERE [Konto-ID] = " & oldkonto.id & ";"
                         conn = New ADODB.Recordset
@@ -816,6 +826,8 @@ Partial Public Class minahyresgäster
                                     Exit Sub
                                 End If
                             End If
+                            ' As in the owner case, the cascade runs in one transaction.
+                            connobj.BeginTrans()
                             Try
                                 sel = "SELECT * FROM Kategorier WHERE [Konto] = ?;"
                                 conn = ÖppnaMedKonto(sel, oldkonto.konto)
@@ -826,20 +838,10 @@ Partial Public Class minahyresgäster
                                 Loop
                                 conn.Close()
                                 conn = Nothing
-                                ' The cached categories and codes are renamed only after the
-                                ' Kategorier update has run without an error. If that update
-                                ' throws, the cache keeps the old account.
-                                For Each kat As cl_skapa.Kategori In Database_kategorier
-                                    If kat.Konto = oldkonto.konto Then
-                                        kat.Konto = currkonto.konto
-                                    End If
-                                Next
-                                For Each mk As cl_skapa.Koder In Database_koder
-                                    If mk.konto = oldkonto.konto Then
-                                        mk.konto = currkonto.konto
-                                    End If
-                                Next
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
 
                             Try
@@ -853,6 +855,9 @@ Partial Public Class minahyresgäster
                                 conn.Close()
                                 conn = Nothing
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
 
                             Try
@@ -869,7 +874,24 @@ Partial Public Class minahyresgäster
                                 conn.Close()
                                 conn = Nothing
                             Catch ex As Exception
+                                connobj.RollbackTrans()
+                                MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & rch & rch & ex.Message, MsgBoxStyle.Critical, "Fel")
+                                Exit Sub
                             End Try
+                            connobj.CommitTrans()
+                            ' The cached categories and codes are renamed only after the whole
+                            ' cascade is committed. If a step throws, the cache keeps the old
+                            ' account.
+                            For Each kat As cl_skapa.Kategori In Database_kategorier
+                                If kat.Konto = oldkonto.konto Then
+                                    kat.Konto = currkonto.konto
+                                End If
+                            Next
+                            For Each mk As cl_skapa.Koder In Database_koder
+                                If mk.konto = oldkonto.konto Then
+                                    mk.konto = currkonto.konto
+                                End If
+                            Next
                         End If
 
                         sel = "SELECT * FROM Kontoplan WHERE [Konto-ID] = " & oldkonto.id & ";"

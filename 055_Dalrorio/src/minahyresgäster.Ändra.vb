@@ -613,6 +613,10 @@ Partial Public Class minahyresgäster
                         End If
 
                         'ändra kategorikonton
+                        ' The cascade runs in one transaction. An error in any table undoes the rows
+                        ' already renamed, is shown, and leaves the account and the cached lists as
+                        ' they were.
+                        connobj.BeginTrans()
                         Try
                             'kategori
                             SQL = "SELECT * FROM Kategorier WHERE [Konto] = '" & Replace(konto1.konto, "'", "''") & "' AND [Fastighetsägare-ID] = " & curräg.ID & ";"
@@ -625,12 +629,10 @@ Partial Public Class minahyresgäster
                             End While
                             koll.Close()
                             koll = Nothing
-                            For Each kategori As cl_skapa.Kategori In curräg.kategorier
-                                If kategori.Konto = konto1.konto Then
-                                    kategori.Konto = konto.konto
-                                End If
-                            Next
                         Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
 
                         Try
@@ -645,12 +647,10 @@ Partial Public Class minahyresgäster
                             End While
                             koll.Close()
                             koll = Nothing
-                            For Each kod As cl_skapa.Koder In curräg.tilläggskoder
-                                If kod.konto = konto1.konto Then
-                                    kod.konto = konto.konto
-                                End If
-                            Next
                         Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
 
                         'tilläggket
@@ -681,8 +681,22 @@ Partial Public Class minahyresgäster
                             End While
                             konten.Close()
                             konten = Nothing
-                        Catch
+                        Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
+                        connobj.CommitTrans()
+                        For Each kategori As cl_skapa.Kategori In curräg.kategorier
+                            If kategori.Konto = konto1.konto Then
+                                kategori.Konto = konto.konto
+                            End If
+                        Next
+                        For Each kod As cl_skapa.Koder In curräg.tilläggskoder
+                            If kod.konto = konto1.konto Then
+                                kod.konto = konto.konto
+                            End If
+                        Next
                     End If
 
                     'ändra i kontoplan...
@@ -755,6 +769,10 @@ Partial Public Class minahyresgäster
                         End If
 
                         'ändra kategorikonton
+                        ' The cascade runs in one transaction. An error in any table undoes the rows
+                        ' already renamed, is shown, and leaves the account and the cached lists as
+                        ' they were.
+                        connobj.BeginTrans()
                         Try
                             'kategori
                             SQL = "SELECT * FROM Kategorier WHERE [Konto] = '" & Replace(konto1.konto, "'", "''") & "';"
@@ -767,17 +785,10 @@ Partial Public Class minahyresgäster
                             End While
                             koll.Close()
                             koll = Nothing
-                            For Each kategori As cl_skapa.Kategori In Database_kategorier
-                                If kategori.Konto = konto1.konto Then
-                                    kategori.Konto = konto.konto
-                                End If
-                            Next
-                            For Each kod As cl_skapa.Koder In Database_koder
-                                If kod.konto = konto1.konto Then
-                                    kod.konto = konto.konto
-                                End If
-                            Next
                         Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
 
                         Try
@@ -792,7 +803,10 @@ Partial Public Class minahyresgäster
                             End While
                             koll.Close()
                             koll = Nothing
-                        Catch
+                        Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
 
                         'tilläggket
@@ -809,8 +823,22 @@ Partial Public Class minahyresgäster
                             End While
                             koll.Close()
                             koll = Nothing
-                        Catch
+                        Catch ex As Exception
+                            connobj.RollbackTrans()
+                            MsgBox("Ett fel uppstod när kontot skulle ändras. Inget ändrades." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
+                            Exit Sub
                         End Try
+                        connobj.CommitTrans()
+                        For Each kategori As cl_skapa.Kategori In Database_kategorier
+                            If kategori.Konto = konto1.konto Then
+                                kategori.Konto = konto.konto
+                            End If
+                        Next
+                        For Each kod As cl_skapa.Koder In Database_koder
+                            If kod.konto = konto1.konto Then
+                                kod.konto = konto.konto
+                            End If
+                        Next
                     End If
 
                     'ändra i kontoplan...

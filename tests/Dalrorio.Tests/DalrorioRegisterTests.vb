@@ -639,6 +639,44 @@ Public Class DalrorioRegisterTests
                                End Sub)
     End Sub
 
+    ''' <summary>Kontoplan, account 3011 renumbered to 3019 with Ändra or a double-click, on the shared chart or on
+    ''' an owner's (picked in the owner box), while the database refuses to write the supplement codes: the error is
+    ''' shown, and the account, its categories and the cached categories keep 3011.</summary>
+    <Theory>
+    <InlineData(False, False)>
+    <InlineData(True, False)>
+    <InlineData(False, True)>
+    <InlineData(True, True)>
+    Public Sub Registret_kontoplan_nytt_kontonummer_som_inte_kan_skrivas_ändrar_inget(ByVal dubbelklick As Boolean, ByVal medÄgare As Boolean)
+        Dim ägare As cl_skapa.Fastägare = DalrorioMDI.Database_ägarecoll.Cast(Of cl_skapa.Fastägare).First()
+        If medÄgare Then
+            For Each tabell As String In {"Kontoplan", "Kategorier", "Tilläggskoder"}
+                DalrorioMDI.connobj.Execute("UPDATE " & tabell & " SET [Fastighetsägare-ID] = " & ägare.ID & " WHERE Konto = '3011'")
+            Next
+            ägare.kontoplan = New cl_skapa.KontoColl().Läsomkontoplan(DalrorioMDI.connobj, ägare.ID)
+            ägare.kategorier = DalrorioMDI.Database_kategorier
+            ägare.tilläggskoder = DalrorioMDI.Database_koder
+        End If
+        DalrorioMDI.connobj.Execute("CREATE TRIGGER låst BEFORE UPDATE ON Tilläggskoder BEGIN SELECT RAISE(ABORT, 'Posten är låst'); END")
+        IRegister("Kontoplan", Sub(f)
+                                   If medÄgare Then K(Of ComboBox)(f, "ComboBox1").Items.Add(ägare) : K(Of ComboBox)(f, "ComboBox1").SelectedIndex = 0
+                                   Dim lista As ListView = K(Of ListView)(f, "ListView1")
+                                   lista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "3011").Selected = True
+                                   Using svar As New StartDialogsvar(Dialog(Of cl_skapa.AddKonto)(Sub(d) K(Of Control)(d, "MaxBox2").Text = "3019", "Button1"),
+                                                                    StartDialogsvar.Meddelande("Ändra konto på kategori/tilläggskoder", "OK"), StartDialogsvar.Meddelande("Fel", "OK"))
+                                       If dubbelklick Then
+                                           f.GetType.GetMethod("ListView1_DoubleClick1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {lista, EventArgs.Empty})
+                                       Else
+                                           Klick(f, "Button3")
+                                       End If
+                                       Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                                   End Using
+                               End Sub)
+        Assert.Equal("3011", CStr(Värde("SELECT Konto FROM Kontoplan WHERE Text = 'Hyresintäkter(bostäder)'")))
+        Assert.Equal("3011", CStr(Värde("SELECT group_concat(DISTINCT Konto) FROM Kategorier WHERE KategoriNamn LIKE 'Bostad%'")))
+        Assert.DoesNotContain(DalrorioMDI.Database_kategorier.Cast(Of cl_skapa.Kategori), Function(k) k.Konto = "3019")
+    End Sub
+
     ''' <summary>Mina objekt on the let object Lgh 1001 (with its contract), at the tab named flik.</summary>
     Private Function MinaObjektPå(ByVal flik As String) As frm_minaobjekt
         Dim mo As frm_minaobjekt = MinaObjekt()
