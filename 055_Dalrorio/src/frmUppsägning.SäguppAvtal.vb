@@ -277,6 +277,9 @@ Partial Public Class frmUppsägning
                 tmpRec.Close()
                 tmpRec = Nothing
             Catch ex As Exception
+                cl_skapa.StängRecordset(tmpRec)
+                MsgBox("Avtalet kunde inte markeras som uppsagt och är inte uppsagt." & NL & NL & ex.Message, MsgBoxStyle.Critical, "Fel")
+                Exit Sub
             End Try
 
             ' Locks the unit while the tenant stays on.
@@ -565,8 +568,8 @@ Partial Public Class frmUppsägning
             frm.Timer1.Enabled = True
             frm.ShowDialog()
         End If
-        ' Reached on every path except the early exits for Cancel and for an end date before the
-        ' start date.
+        ' Reached on every path except the early exits for Cancel, for an end date before the
+        ' start date and for a contract row that could not be marked terminated.
         Me.Close()
 
     End Sub

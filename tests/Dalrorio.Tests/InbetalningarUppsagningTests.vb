@@ -394,6 +394,22 @@ Public Class InbetalningarUppsagningTests
         Assert.Equal("2026-06-30", CStr(Värde("SELECT Tomdatum FROM Avtalsrader WHERE [Avtals-ID] = " & avtid)))
     End Sub
 
+    ' A billed contract whose row the database refuses to write: the error is shown instead of "Avtalet är uppsagt.",
+    ' and the contract stays open.
+    <Fact>
+    Public Sub Uppsägning_som_inte_kan_skrivas_visar_felet()
+        Starta()
+        TvåAvier()
+        DalrorioMDI.connobj.Execute("CREATE TRIGGER låst BEFORE UPDATE ON Avtal BEGIN SELECT RAISE(ABORT, 'Posten är låst'); END")
+        Dim f As frmUppsägning = Uppsägning(CDate("2026-06-30"))
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Fel", "OK"))
+            Knapp(f, "Button_Nästa").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+            Assert.DoesNotContain(svar.Visade, Function(v) v.EndsWith(":Klart"))
+        End Using
+        Assert.Equal("____-__-__", CStr(Värde("SELECT Tomdatum FROM Avtal WHERE [Avtals-ID] = " & avtid)))
+    End Sub
+
     ' A contract never billed may be deleted with its rows.
     <Fact>
     Public Sub Uppsägning_av_oaviserat_avtal_tar_bort_det()
