@@ -44,6 +44,7 @@ Partial Public Class Class1
 
         If rsOnlineKund.HasRows = False Then
             MsgBox("Ni har angivit fel kundnummer eller så finns Ni inte upplagda som kund till garlalioer - Mobil ännu.", MsgBoxStyle.Critical, "Fel")
+            testconn.Close()
             Return False
         End If
 
@@ -85,6 +86,8 @@ Partial Public Class Class1
 
         rsOnlineKund.Close()
         rsOnlineKund.Dispose()
+        testconn.Close()
+        ÄndraÅtgärdOnline = blnOk_Online
 
     End Function
 

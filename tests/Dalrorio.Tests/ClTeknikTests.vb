@@ -384,6 +384,35 @@ Public Class ClTeknikTests
         End Try
     End Sub
 
+    ' An action changed on the mobile data server (the SQL Server stand-in): the row is updated, the call says so
+    ' and the connection it opened is closed again.
+    <Fact>
+    Public Sub ÄndradÅtgärd_UppdaterasPåMobilservernOchKopplingenStängs()
+        Dim sqlport As Integer = LedigPort()
+        Dim sql As Process = TestHelpers.SqlServerStandIn(sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Try
+            Dim mobil As String = "server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=garlalio"
+            FjarrvardarTests.Utför(mobil, "CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77)",
+                                   "CREATE TABLE Mobilinfo_Åtgärdskoder ([Kund-ID] int, [Kod-ID] int, Namn nvarchar(50), Beskrivning nvarchar(100), [ÖverKund-ID] int)",
+                                   "INSERT INTO Mobilinfo_Åtgärdskoder VALUES (77, 3, 'Målning', 'Måla', 0)",
+                                   "CREATE TABLE Mobilinfo_Åtgärder ([Kund-ID] int, [Åtgärds-ID] int, [Fastighets-ID] int, [Hyresobjekt-ID] int, Beskrivning nvarchar(100), Utförd int, UtfördNär nvarchar(20), Ansvarig nvarchar(50), [Kod-ID] int, Åtgärdskod nvarchar(50), Arbetskostnad float, Matrialkostnad float, Resekostnad float)",
+                                   "INSERT INTO Mobilinfo_Åtgärder ([Kund-ID], [Åtgärds-ID], Beskrivning) VALUES (77, 5, 'Gammal')")
+            prog.mobilinfo_kundid = 77
+            Dim åt As New cl_teknik.Åtg With {.id = 5, .HO = ho, .beskrivning = "Måla om hallen", .kod = New cl_skapa.planåtgkod("Målning", 3) With {.beskrivning = "Måla"}}
+            Assert.True(teknik.ÄndraÅtgärdOnline(åt))
+            Using c As New SqlClient.SqlConnection(mobil)
+                c.Open()
+                Assert.Equal("Måla om hallen", CStr(New SqlClient.SqlCommand("SELECT Beskrivning FROM Mobilinfo_Åtgärder WHERE [Åtgärds-ID] = 5", c).ExecuteScalar()))
+            End Using
+            Dim koppling = CType(GetType(cl_teknik.Class1).GetField("testconn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(teknik), SqlClient.SqlConnection)
+            Assert.Equal(ConnectionState.Closed, koppling.State)
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
+
     Private ReadOnly utdata As New System.Text.StringBuilder
 
     Private Function StartaSmtp(port As Integer) As Process
