@@ -97,7 +97,7 @@ Partial Public Class Class1
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing instead of throwing when the command fails. The caller owns the returned
+    ''' A failed command throws its error on to the caller. The caller owns the returned
     ''' reader and must close it before the next reader on a connection without multiple active
     ''' result sets.
     ''' </summary>
@@ -109,7 +109,7 @@ Partial Public Class Class1
             Cmd = New SqlCommand(fråga, conn)
             rs = Cmd.ExecuteReader
         Catch ex As Exception
-            rs = Nothing
+            Throw
         End Try
 
         ÖppnaSQLTabell = rs

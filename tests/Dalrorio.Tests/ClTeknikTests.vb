@@ -413,6 +413,24 @@ Public Class ClTeknikTests
         End Try
     End Sub
 
+    ' A query on the mobile data server that the server refuses (its action table not set up yet): the delete stops
+    ' with the server's own error, not a null reference that hides it.
+    <Fact>
+    Public Sub MobilÅtgärd_FrågaSomServernVägrar_GerServernsFel()
+        Dim sqlport As Integer = LedigPort()
+        Dim sql As Process = TestHelpers.SqlServerStandIn(sqlport)
+        Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", "127.0.0.1," & sqlport)
+        Try
+            FjarrvardarTests.Utför("server=127.0.0.1," & sqlport & ";uid=test;pwd=test;database=mobilinfodb", "CREATE TABLE Mobilinfo_Kunder (KundID int)", "INSERT INTO Mobilinfo_Kunder VALUES (77)")
+            prog.mobilinfo_kundid = 77
+            Dim fel = Assert.Throws(Of SqlClient.SqlException)(Function() teknik.Delete_MobilÅtgärd(New cl_teknik.Åtg With {.id = 5}))
+            Assert.Contains("Mobilinfo_Åtgärder", fel.Message)
+        Finally
+            Environment.SetEnvironmentVariable("DALRORIO_MOBILHOST", Nothing)
+            sql.Kill()
+        End Try
+    End Sub
+
     Private ReadOnly utdata As New System.Text.StringBuilder
 
     Private Function StartaSmtp(port As Integer) As Process
