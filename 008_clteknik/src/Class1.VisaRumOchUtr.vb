@@ -154,7 +154,7 @@ Partial Public Class Class1
                                     End If
                                     recHRD.Update()
                                 Catch ex As Exception
-
+                                    If recHRD.EditMode <> EditModeEnum.adEditNone Then recHRD.CancelUpdate()
                                 End Try
                             ElseIf Not RU Is Nothing Then
                                 recHU.AddNew()
