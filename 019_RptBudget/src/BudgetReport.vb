@@ -209,7 +209,7 @@ Public Class BudgetReport
     ''' <summary>
     ''' Adds one period fr..tm into budgetcoll for one owner or one property. fr and tm are
     ''' yyyy-mm-dd text, with tm the period's last day. Only the ID of äg or fast is read. An
-    ''' exception ends the period silently and keeps any items already added.
+    ''' exception ends the period and goes on to the caller, whose error handling ends the run.
     ''' </summary>
     Private Function Räknautkostnad(ByVal äg As Fastägare, ByVal fast As Fastighet, ByVal fr As String, ByVal tm As String)
         Dim mysql As String = ""
@@ -516,7 +516,7 @@ Public Class BudgetReport
 
 
         Catch
-
+            Throw
         End Try
     End Function
 

@@ -243,6 +243,32 @@ Public Class RapporterMdiTests
         Assert.Matches("Index tillägg\s+900,00", text)
     End Sub
 
+    <Fact>
+    Public Sub Rapporter_Budget_ShowsTheErrorOfAPeriodInsteadOfAReportWithoutIt()
+        ' A-1 pays a parking supplement; the Rapporter window is open while Lgh 1002 is let (Uppdatera databas reads the
+        ' new contract in, as saving it in Skapa does), so the window's contracts lack the new one and each period fails on it.
+        Dim kod As Long = StartHelper.NyRad("Tilläggskoder", "Kod-ID", "Namn", "Parkering")
+        StartHelper.NyRad("Tillägg", "Tilläggs-ID", "Avtals-ID", 1, "Kod-ID", kod, "Belopp", 6000, "Fromdatum", "2020-01-01", "Tomdatum", "____-__-__")
+        Dim frm As Rapporter.frmRapporter = Rapporter()
+        Dim hg As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Olle Hyresgäst", "Personnummer", "19800101-0000")
+        Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", 2, "Hyresgäst-ID", hg, "Avtalsnr", "A-2", "Fromdatum", "2025-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2025-01-01", "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1, "Belopp", 84000, "Månader", 12, "adressförtillägg", 0)
+        StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", hg, "Huvudperson", -1, "PåAvi", -1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 84000, "Fromdatum", "2025-01-01", "Tomdatum", "____-__-__")
+        Del(Of MenuItem)(mdi, "Refresh_dbs").PerformClick()
+        Dim sel As Control = Välj(frm, "Budgetrapport")
+        CType(sel.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        Kryssa(sel, "ComboTree2", "Kvarnen 1, Kvarnen")
+        CType(sel.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = #1/1/2025#
+        Dim pdf As String = Path.Combine(mapp, "budget.pdf")
+        Using svar As New DialogAnswerer
+            Del(Of SaveFileDialog)(frm, "SaveFileDialog1").FileName = pdf
+            Del(Of Button)(frm, "Button4").PerformClick()
+            ' The report's error message (caption Skriv ut), not Klart over a saved report lacking the supplement.
+            Assert.Equal({"Skriv ut"}, svar.Seen)
+        End Using
+        Assert.False(File.Exists(pdf))
+    End Sub
+
     ' ---- Print with no printer set up leaves a print file ----
 
     <Fact>
