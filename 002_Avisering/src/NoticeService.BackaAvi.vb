@@ -80,8 +80,8 @@ Partial Public Class NoticeService
             'kontrollera om avin har samaviserade avier och om denne ska backas med
             If avin.harsamaviseradavier And progsetting.stegversion > 1 Then
                 ' Asked only when the notice has co-billed notices and stegversion is above 1;
-                ' otherwise Skomplettering stays No. The answer is used only in the delete-instead
-                ' branch.
+                ' otherwise Skomplettering stays No. On Yes the co-billed notices are deleted with
+                ' the notice in the delete-instead branch, or else reversed with it.
                 Skomplettering = MsgBox("Avin har samaviserade avier." & cr & cr & "Vill Ni backa de samaviserade avierna också?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Backa samaviserade avier")
             End If
 
@@ -231,8 +231,7 @@ Partial Public Class NoticeService
                                 ' the same deletion rule, decided per notice by found. Their
                                 ' autogiro rows are deleted as well, and their contract date moves
                                 ' back by the main notice's interval. This branch always returns
-                                ' before the reversal loop, so that loop only ever handles the
-                                ' main notice.
+                                ' before the reversal loop.
                                 strSQL = "SELECT Avier.[Avi-ID], Avier.[Avtals-ID], Avier.Samaviseradmed FROM Avier WHERE (((Avier.Samaviseradmed)=" & avin.id & "));"
                                 rs = New ADODB.Recordset
                                 rs.Open(strSQL, DbConnection, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -346,6 +345,22 @@ Partial Public Class NoticeService
                     End If
                 End If
 
+                'backa eventuella samaviserade avier med avin
+                If Skomplettering = DialogResult.Yes Then
+                    Dim cmd As New ADODB.Command
+                    cmd.ActiveConnection = DbConnection
+                    cmd.CommandText = "SELECT [Avi-ID] FROM Avier WHERE Samaviseradmed = ?;"
+                    cmd.Parameters.Append(cmd.CreateParameter("id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , avin.id))
+                    rs = New ADODB.Recordset
+                    rs.Open(cmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                    While Not rs.EOF
+                        AVIcoll.Add(API.API_Avier_GetObjektFromID(CLng(rs.Fields("Avi-ID").Value)))
+                        rs.MoveNext()
+                    End While
+                    rs.Close()
+                    rs = Nothing
+                End If
+
                 ''''''''''''''''''''''''''''''''''''
                 'backning av själva avi-objektet
                 ''''''''''''''''''''''''''''''''''
@@ -373,6 +388,8 @@ Partial Public Class NoticeService
                 End If
 
                 For Each avix As Notice In AVIcoll 'likformade, men förekommer flera ggr. med originalavi och dess samaviserade avier.
+                    SummaHyra = 0
+                    SummaMoms = 0
 
                     'Om en Samaviserad avi läggs till 
                     If progsetting.stegversion > 1 Then

@@ -582,6 +582,31 @@ Public Class MinaObjektMdiTests
         Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & CLng(rad.Tag))))
     End Sub
 
+    ' Lgh 1002's notice joint with Lgh 1001's (Samaviseradmed, as the notice run stores it). Backa on Lgh 1001's notice,
+    ' answered Yes to backing the joint notices too: both are reversed, each with its own amount in the notice journal.
+    <Fact>
+    Public Sub Backa_avi_med_samaviserad_backar_båda()
+        Avisera(1)
+        Dim eva As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt1))
+        Dim olle As Long = CLng(Värde("SELECT [Avi-ID] FROM Avier WHERE [Avtals-ID] = " & avt2))
+        DalrorioMDI.connobj.Execute("UPDATE Avier SET Samaviseradmed = " & eva & " WHERE [Avi-ID] = " & olle)
+        ' The address supplement and century digit as the agreement and tenant screens save them (002 reads the joint notice's).
+        DalrorioMDI.connobj.Execute("UPDATE Avtal SET adressförtillägg = 0")
+        DalrorioMDI.connobj.Execute("UPDATE Hyresgäster SET bgcinvoice_sekelsiffra = 19")
+        Dim mo As frm_minaobjekt = MinaObjektPå("Lgh 1001", "Avier")
+        Avirader(mo).First(Function(i) CLng(i.Tag) = eva).Selected = True
+        Using svar As New StartDialogsvar(Dialog(Of Avisering.frmBackaavi)(Sub(d) M(Of Control)(d, "MaxBox1").Text = "Avflyttad", "Button1"),
+                                          StartDialogsvar.Meddelande("Backa samaviserade avier", "Yes"))
+            M(Of Button)(mo, "Button4").PerformClick()
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+        For Each id As Long In {eva, olle}
+            Assert.NotEqual(0L, CLng(Värde("SELECT Backad FROM Avier WHERE [Avi-ID] = " & id)))
+            Assert.Equal(0.0, CDbl(Värde("SELECT Rest FROM Avier WHERE [Avi-ID] = " & id)))
+            Assert.Equal(0.0, CDbl(Värde("SELECT SUM(Belopp) FROM AJ1 WHERE [Avi-ID] = " & id)))
+        Next
+    End Sub
+
     ' 002's calls with no caller in this program, tried as a caller would: the notice-row specification
     ' (VisaSpecAvirader) lists the wizard notice's rows, a new deposit (Angedeposition) returns the amount typed and a
     ' deposit is refunded (ÅterbetalaDeposition); address labels are printed (SkrivEtiketter3x8);
