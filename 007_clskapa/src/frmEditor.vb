@@ -487,8 +487,8 @@ Public Class frmEditor
     End Function
     ''' <summary>
     ''' With saveas the file dialog is always shown and textrtf is updated too. Otherwise the dialog
-    ''' appears only while _path is empty. A write error is swallowed, and _path then keeps its old
-    ''' value.
+    ''' appears only while _path is empty. A write error is shown to the user, and _path then keeps
+    ''' its old value.
     ''' </summary>
     Private Sub Save(ByVal saveas As Boolean)
         Try
@@ -512,6 +512,7 @@ Public Class frmEditor
                 End If
             End If
         Catch ex As Exception
+            MsgBox("Det gick inte att spara filen." & nl & ex.Message, MsgBoxStyle.Exclamation, "Spara")
         End Try
     End Sub
 #Region "Menu"

@@ -387,4 +387,17 @@ Public Class ClSkapaDialogTests
             End Try
         End Using
     End Sub
+
+    ' The text editor's Spara som to a place where no file can be made (/proc) tells the user that
+    ' the text was not saved there.
+    <Fact>
+    Public Sub ÄndraRTFText_SaveAsThatCannotBeWrittenIsShown()
+        MdiTest.IDialog(Of cl_skapa.frmEditor)(Sub() c.ÄndraRTFText("Hej"),
+            Sub(f)
+                Using svar As New StartDialogsvar(MinaObjektSkapaTests.VäljFil("/proc/dalrorio.rtf"), StartDialogsvar.Meddelande("Spara", "OK"))
+                    MdiTest.M(Of ToolStripMenuItem)(f, "mnuSaveAs").PerformClick()
+                    Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+                End Using
+            End Sub)
+    End Sub
 End Class
