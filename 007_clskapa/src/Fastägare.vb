@@ -1276,8 +1276,8 @@ Public Class Fastägare
                     visaIFpåavin = rs.Fields("visaIFpåavin").Value
                     visaIFtext = rs.Fields("visaIFtext").Value
                     inrefondavsvärde = rs.Fields("inrefondavsvärde").Value
-                    ekförvaltare.ID = rs.Fields("ekförvaltare-ID").Value
-                    tekförvaltare.ID = rs.Fields("tekförvaltare-ID").Value
+                    ekförvaltare = New extkontakt(rs.Fields("ekförvaltare-ID").Value, "")
+                    tekförvaltare = New extkontakt(rs.Fields("tekförvaltare-ID").Value, "")
                 End If
                 rs.Close()
                 rs = Nothing

@@ -189,4 +189,16 @@ Public Class ClSkapaModelTests
         banker.Add(New cl_skapa.efakturabank With {.id = 2, .Namn = "Sparbanken", .orgid = 7})
         Assert.Equal("Sparbanken", banker.GetObjektFromOrgID(7).Namn)
     End Sub
+
+    ' An association's reload reads its managers from Föreningsuppgifter, also into an owner made
+    ' without them (as the owner search and the portal export make theirs).
+    <Fact>
+    Public Sub Fastägare_Refresh_ReadsTheAssociationsManagers()
+        Dim id As Long = CLng(AddRow("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Brf Tallen", "Brf", -1, "Orgnummer", "", "Momsreg", "", "Adress", "", "Postnr", "", "Ort", "",
+                                     "Telefon", "", "Telefax", "", "Mobil", "", "Plusgiro", "", "Bankgiro", "", "epost", "", "www", "", "KundnrAG", ""))
+        AddRow("Föreningsuppgifter", Nothing, "Fastighetsägare-ID", id, "beskrivning", "", "Bildades", "2019", "visaIFtext", "", "ekförvaltare-ID", 7, "tekförvaltare-ID", 8)
+        Dim äg As New cl_skapa.Fastägare(id, "")
+        äg.Refresh(conn)
+        Assert.Equal(New Long() {7, 8}, New Long() {äg.ekförvaltare.ID, äg.tekförvaltare.ID})
+    End Sub
 End Class
