@@ -90,6 +90,7 @@ Partial Public Class Class1
             ' Rounds to whole units, with halves rounding up for positive sums: 1234.5 gives 1235.
             Return Fix(Tsum + 0.5)
         Catch ex As Exception
+            MsgBox("Det gick inte att summera avtalets tillägg." & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
             Return 0.0
         End Try
 

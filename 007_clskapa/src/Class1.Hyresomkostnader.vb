@@ -338,6 +338,7 @@ Partial Public Class Class1
             Return Fix(total + 0.5)
         Catch ex As Exception
             If rs IsNot Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+            MsgBox("Det gick inte att summera avtalets tillägg." & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fel")
             Return 0
         End Try
     End Function

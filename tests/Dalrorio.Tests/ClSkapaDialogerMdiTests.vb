@@ -305,6 +305,20 @@ Public Class ClSkapaDialogerMdiTests
         Assert.Equal(New Double() {777, 777}, New Double() {c.Summeratillägg(avt.ID, "2026-03-01", False, moms), c.Summeratilläggsindex(avt, "2026-03-01", False, moms)})
     End Sub
 
+    ' A charge stored without a VAT rate can't be summed: the user is told so, the sum isn't passed off as no charges.
+    <Fact>
+    Public Sub Tillägg_som_inte_kan_summeras_visar_felet()
+        Dim avt As cl_skapa.avtal = DalrorioMDI.Database_avtalcoll.Cast(Of cl_skapa.avtal).First
+        DalrorioMDI.connobj.Execute("UPDATE Tillägg SET Momssats = NULL")
+        Dim c As cl_skapa.Class1 = DalrorioMDI.Klass()
+        Dim moms As Double = 0
+        Using svar As New StartDialogsvar(StartDialogsvar.Meddelande("Fel", "OK"), StartDialogsvar.Meddelande("Fel", "OK"))
+            c.Summeratillägg(avt.ID, Today.ToShortDateString, True, moms)
+            c.Summeratilläggsindex(avt, Today.ToShortDateString, True, moms)
+            Assert.True(svar.Kvar = 0, String.Join("; ", svar.Visade))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Nytt_tillägg_läggs_på_avtalet_från_dagen_efter_sista_avin()
         Dim mo As frm_minaobjekt = MinaObjektPå("Avtal")
