@@ -409,7 +409,7 @@ Partial Public Class Class1
                                 ' An owner is skipped if it already has a category with this exact
                                 ' name, or if its kontoplan has no entry whose f equals kat.Konto.
                                 If Not finnsredan Then
-                                    For Each k As konto In ä.kontoplan
+                                    For Each k As konto In If(ä.kontoplan, New KontoColl)
                                         If k.f = kat.Konto Then
                                             hittade = True
                                             Exit For

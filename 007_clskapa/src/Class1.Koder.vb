@@ -124,7 +124,7 @@ Partial Public Class Class1
                                         End If
                                     Next
                                     If Not harKod Then
-                                        For Each k As konto In ä.kontoplan
+                                        For Each k As konto In If(ä.kontoplan, New KontoColl)
                                             ' An owner only gets a copy when its kontoplan has an
                                             ' account whose f equals the code's konto. Owners that
                                             ' already have a code with the same Namn are skipped

@@ -69,7 +69,7 @@ Partial Public Class Class1
                     ' progsetting is used.
                     If progsetting.egenkontoplan = True Then
                         fanns = False
-                        For Each ktoplan As konto In äg.kontoplan
+                        For Each ktoplan As konto In If(äg.kontoplan, New KontoColl)
                             ' Accounts are matched by number only. A ticked account that already
                             ' exists is skipped without a message.
                             If ktoplan.f = kont.Kontonummer Then
@@ -178,7 +178,7 @@ Partial Public Class Class1
                             Else
                                 'Kontrollera om kontot redan finns
 
-                                For Each kto As konto In ä.kontoplan
+                                For Each kto As konto In If(ä.kontoplan, New KontoColl)
                                     If kto.f = konto.f Then
                                         lyckat = True
                                         Exit For
@@ -191,7 +191,7 @@ Partial Public Class Class1
                                     konto.ägid = ä.ID
                                     konto.Save(Conn)
                                     konto.id = 0
-                                    ä.kontoplan = ä.kontoplan.Läsomkontoplan(Conn, ä.ID)
+                                    ä.kontoplan = If(ä.kontoplan, New KontoColl).Läsomkontoplan(Conn, ä.ID)
                                 End If
                             End If
                         Next

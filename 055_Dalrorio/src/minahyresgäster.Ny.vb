@@ -56,7 +56,7 @@ Partial Public Class minahyresgäster
                         curräg.kategorier.Add(kat)
                     End If
                     'Läs fastighetsägarens kontoplan
-                    curräg.kontoplan = curräg.kontoplan.Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
+                    curräg.kontoplan = If(curräg.kontoplan, New KontoColl).Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
                 Else
                     For Each katt As Kategori In DalrorioMDI.Database_kategorier
                         If katt.Namn > kat.Namn Then
@@ -388,7 +388,7 @@ Partial Public Class minahyresgäster
                 ' The charts are only reread from the database.
                 If kontot.text = "VISMA" Then
                     If Not curräg Is Nothing Then
-                        curräg.kontoplan = curräg.kontoplan.Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
+                        curräg.kontoplan = If(curräg.kontoplan, New KontoColl).Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
                         Visakontoplan(Nothing)
                     Else
                         DalrorioMDI.LäsKontoplan()
@@ -399,7 +399,7 @@ Partial Public Class minahyresgäster
                         kontot.ägid = curräg.ID
                         ' Account numbers must be unique within this owner's own chart only. A
                         ' duplicate stops the whole handler before anything is written.
-                        For Each konto As cl_skapa.konto In curräg.kontoplan
+                        For Each konto As cl_skapa.konto In If(curräg.kontoplan, New KontoColl)
                             If konto.konto = kontot.konto Then
                                 MsgBox("Det finns redan ett konto med detta nummer.", MsgBoxStyle.Exclamation, "Lägg till konto")
                                 Exit Sub
@@ -420,7 +420,7 @@ Partial Public Class minahyresgäster
                         kontot.id = DalrorioMDI.connobj.Execute("SELECT @@IDENTITY").Fields(0).Value
                         rs.Close()
                         'Läs fastighetsägarens kontoplan
-                        curräg.kontoplan = curräg.kontoplan.Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
+                        curräg.kontoplan = If(curräg.kontoplan, New KontoColl).Läsomkontoplan(DalrorioMDI.connobj, curräg.ID)
                         'Läs om kontoplanen
                         DalrorioMDI.LäsKontoplan()
                     Else

@@ -156,7 +156,7 @@ Partial Public Class minahyresgäster
 
     Public Sub Visakontoplan(ByVal sel As konto)
         Tom()
-        For Each k As konto In If(curräg Is Nothing, Database_kontoplan, curräg.kontoplan)
+        For Each k As konto In If(curräg Is Nothing, Database_kontoplan, If(curräg.kontoplan, New KontoColl))
             Dim lvi As ListViewItem = Rad(k, Nothing, k.konto, k.text, k.kst)
             If sel IsNot Nothing AndAlso sel.id = k.id Then lvi.Selected = True
         Next

@@ -112,7 +112,7 @@ Partial Public Class minahyresgäster
                     ' otherwise against the shared plan.
                     If DalrorioMDI.progsetting.egenkontoplan = True Then
                         finns = False
-                        For Each fst As cl_skapa.konto In CType(ComboBox1.SelectedItem, cl_skapa.Fastägare).kontoplan
+                        For Each fst As cl_skapa.konto In If(CType(ComboBox1.SelectedItem, cl_skapa.Fastägare).kontoplan, New KontoColl)
                             If fst.konto = knto.Kontonummer Then
                                 finns = True
                                 Exit For

@@ -237,6 +237,50 @@ Public Class HyresforandringTests
             Assert.Equal("2026-12-31", CStr(Värde("SELECT Tomdatum FROM Tillägg WHERE [Avtals-ID] = " & id)))
         Next
     End Sub
+
+    ' A chart per owner (egenkontoplan, as the settings store it) and a second owner with no accounts of its own:
+    ' Tillägg/avdrag, Lägg till, Ny kod, the account picker's Ny, and Yes to make the account for the other owners too.
+    ' The other owner gets the account, and the picker lists it for the first.
+    <Fact>
+    Public Sub Nytt_konto_för_övriga_ägare_når_ägare_utan_egna_konton()
+        Dim andra As Long
+        Starta(Sub(i)
+                   If i > 0 Then Exit Sub
+                   Rad("Settings", "", "egenkontoplan", -1)
+                   Rad("Kontoplan", "Konto-ID", "Konto", "3011", "Text", "Hyror", "Fastighetsägare-ID", äg)
+                   andra = Rad("Fastighetsägare", "Fastighetsägare-ID", "Namn", "Andra AB", "Orgnummer", "556000-0002")
+               End Sub)
+        Dim f As frmÄndrahyra = Hyresförändring("Button5")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Lista(f, "ListView8").Items(0).Checked = True
+        Knapp(f, "Button_Nästa").PerformClick()
+        ' Ny kod in the supplement dialog, the account button in the code dialog, Ny in the account picker.
+        Dim klicka = Function(typ As Type, knapp As Func(Of Form, Button)) As Func(Of Form, Boolean)
+                         Return Function(d As Form)
+                                    If Not typ.IsInstanceOfType(d) OrElse Not d.Visible Then Return False
+                                    Dim b As Button = knapp(d)
+                                    d.BeginInvoke(Sub() b.PerformClick())
+                                    Return True
+                                End Function
+                     End Function
+        Dim listade As New List(Of String)
+        Using svar As New StartDialogsvar(klicka(GetType(cl_skapa.AddTillägg), Function(d) M(Of Button)(d, "Button8")),
+                                          klicka(GetType(cl_skapa.AddKategori), Function(d) M(Of Control)(d, "TextBoxX2").Controls.OfType(Of Button).First),
+                                          klicka(GetType(cl_skapa.Sök), Function(d) M(Of Button)(d, "Button3")),
+                                          Dialog(Of cl_skapa.AddKonto)(Sub(d)
+                                                                           K(Of Control)(d, "MaxBox2").Text = "3016"
+                                                                           K(Of Control)(d, "MaxBox1").Text = "Förråd"
+                                                                       End Sub, "Button1"),
+                                          StartDialogsvar.Meddelande("Spara konto", "Yes"),
+                                          Dialog(Of cl_skapa.Sök)(Sub(d) listade.AddRange(M(Of ListView)(d, "ListView1").Items.Cast(Of ListViewItem).Select(Function(r) r.Text)), "Button2"),
+                                          Dialog(Of cl_skapa.AddKategori)(Sub(d) Return, "Button2"),
+                                          Dialog(Of cl_skapa.AddTillägg)(Sub(d) Return, "Button2"))
+            Knapp(f, "AddAvtTill").PerformClick()
+            Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+        End Using
+        Assert.Equal({"3011", "3016"}, listade.ToArray())
+        Assert.Equal(1, CInt(Värde("SELECT COUNT(*) FROM Kontoplan WHERE Konto = '3016' AND [Fastighetsägare-ID] = " & andra)))
+    End Sub
     ''' <summary>frmÖverlåtelse as its caller opens it, on the given step (the guide's step when the guide is on).</summary>
     Private Shared Function Överlåtelse(ByVal f As frmÖverlåtelse, ByVal steg As String, ByVal guidesteg As String) As frmÖverlåtelse
         Dim start As Panel = CType(StartHelper.Medlem(f, If(DalrorioMDI.progsetting.visaguide, guidesteg, steg)), Panel)
