@@ -329,9 +329,7 @@ Partial Public Class frmÄndrahyra
                                         lvi.SubItems.Add(Format(hyra, "##,##0") & " kr")
                                     End If
 
-                                    ' This branch compares with DateTimePicker2, where the other
-                                    ' three branches use DateTimePicker1.
-                                    If DateTimePicker2.Value.ToShortDateString < Avtal.From Then
+                                    If DateTimePicker1.Value.ToShortDateString < Avtal.From Then
                                         lvi.SubItems.Add("Avtal börjar gälla " & Avtal.From)
                                         hyrförändring.fördbelopp = 0
                                         hyrförändring.belopp = oförändrad

@@ -212,6 +212,28 @@ Public Class HyresforandringTests
         Utför(f, StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
         Assert.Equal(121200.0, CDbl(Värde("SELECT Belopp FROM Avtalsrader WHERE [Avtals-ID] = " & avtid(1) & " AND Fromdatum = '2026-07-01'")))
     End Sub
+
+    ' A retroactive 3 % from 2025-11-01, added from 2026-03-01: the contracts began in between (2026-01-01), so as
+    ' with the other options they get no back-pay, and carrying it out adds no supplement.
+    <Fact>
+    Public Sub Retroaktiv_procenthöjning_ger_ingen_retroaktiv_hyra_för_avtal_som_började_efter_datumet()
+        Starta(Sub(i) If i = 0 Then Rad("Tilläggskoder", "Kod-ID", "Namn", "Retroaktiv hyra", "Konto", "3011"))
+        Dim f As frmÄndrahyra = Hyresförändring("Button7")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Lista(f, "ListView13").Items.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Checked = True)
+        Knapp(f, "Button_Nästa").PerformClick()
+        CType(StartHelper.Medlem(f, "RadioButton7"), RadioButton).PerformClick()
+        CType(StartHelper.Medlem(f, "MaxBox2"), Control).Text = "3"
+        CType(StartHelper.Medlem(f, "DateTimePicker1"), DateTimePicker).Value = CDate("2025-11-01")
+        CType(StartHelper.Medlem(f, "DateTimePicker2"), DateTimePicker).Value = CDate("2026-03-01")
+        Dim koder As ComboBox = CType(StartHelper.Medlem(f, "ComboBox1"), ComboBox)
+        koder.SelectedItem = koder.Items.Cast(Of cl_skapa.Koder).Single(Function(k) k.Namn = "Retroaktiv hyra")
+        Knapp(f, "Button_Nästa").PerformClick()
+        Assert.Equal({"0 kr Avtal börjar gälla 2026-01-01", "0 kr Avtal börjar gälla 2026-01-01"},
+                     Lista(f, "ListView15").Items.Cast(Of ListViewItem).Select(Function(i) Text(i, 3) & " " & Text(i, 4)).ToArray())
+        Utför(f, StartDialogsvar.Meddelande("Utför hyresförändring", "Yes"))
+        Assert.Equal(0, CInt(Värde("SELECT Count(*) FROM Tillägg")))
+    End Sub
     ' Tillägg/avdrag: a supplement to 2026-12-31 on both contracts, the first noticed through February: each keeps that end date.
     <Fact>
     Public Sub Tillägg_med_slutdatum_behåller_det_på_varje_avtal()
