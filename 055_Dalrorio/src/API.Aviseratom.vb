@@ -220,9 +220,8 @@ Partial Module API
                             aviges.konto = ha.Kategori.Konto
 
                             ' The first rent line becomes the model for the index, percentage and
-                            ' rent-free lines, which copy its momssats and konto. If no rent line
-                            ' was made, förstarad stays Nothing. Reading it then throws, and the
-                            ' outer Catch ends the whole run.
+                            ' rent-free lines, which copy its momssats and konto. Until a rent line
+                            ' is made, förstarad stays Nothing and a window adds none of those lines.
                             If förstarad Is Nothing Then
                                 förstarad = aviges
                             End If
@@ -285,7 +284,7 @@ Partial Module API
 
                     'hämta ett index per avtal, högsta
                     ' Hyresavtal med index har ett index som skrivs ut. Dock inte vid start av avtal. Då fixas indexet var för sig.
-                    If avt.index IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
+                    If avt.index IsNot Nothing And förstarad IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
                         slutat = False
                         aviges = New avisering.avirad
                         aviges.aviid = 0
@@ -384,7 +383,7 @@ Partial Module API
                     End If
 
                     'hyresprocent
-                    If avt.procuppr IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
+                    If avt.procuppr IsNot Nothing And förstarad IsNot Nothing And avt.From <= psok.ToString And (avt.Tom > psok.ToString Or avt.Tom = "____-___-__") Then
                         slutat = False
                         aviges = New avisering.avirad
                         aviges.aviid = 0
@@ -452,7 +451,7 @@ Partial Module API
                         End If
                     End If
 
-                    If hyresfriabelopp > 0 Then
+                    If hyresfriabelopp > 0 And förstarad IsNot Nothing Then
                         ' The yearly rent-free charge is spread over the paying months of the
                         ' year. For example, hyresfriabelopp 5500 with hyresfria 1 gives 5500 / 11
                         ' = 500 per month.

@@ -539,6 +539,27 @@ Public Class AviseraMdiTests
         Assert.True(text.Contains("Hyra 9 032,00 kr"), text & " | " & String.Join("; ", visade))
     End Sub
 
+    ' A quarterly agreement with an index, noticed for January's quarter (toolbar Avisering); its rent row then ends
+    ' with last year and the next one starts in February: the reprint (Verktyg > Skriv ut avier) is made without an
+    ' error and bills the index with the rent.
+    <Fact>
+    Public Sub Kvartalsavi_med_index_skrivs_ut_igen_när_hyran_börjar_i_februari()
+        Starta(epost:=False)
+        DalrorioMDI.connobj.Execute("UPDATE Avtal SET Avisätt = 'Kvartalsvis' WHERE [Avtals-ID] = " & avt1)
+        StartHelper.NyRad("KPI", "", "År", "2025", "Index10", 400)
+        StartHelper.NyRad("KPI", "", "År", "2026", "Index10", 410)
+        StartHelper.NyRad("Indexuppräkning", "", "Avtals-ID", avt1, "Bashyra", 96000, "Basår", "2025", "Procent", 100, "From", "2026-01-01", "Tom", "____-__-__")
+        Omstart()
+        Dim visade As List(Of String) = Avisering(Januari, Sub(f) Spara(f))
+        DalrorioMDI.connobj.Execute("UPDATE Avtalsrader SET Tomdatum = '" & (Januari.Year - 1) & "-12-31' WHERE [Avtals-ID] = " & avt1)
+        StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt1, "Belopp", 96000, "Fromdatum", Januari.AddMonths(1).ToString("yyyy-MM-dd"), "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+        Omstart()
+        Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1))
+        Dim text As String = SkrivUtAvier(Januari, visade)
+        Assert.True(nr <> "" AndAlso Not visade.Any(Function(v) v.EndsWith(":Fel")), nr & " | " & String.Join("; ", visade))
+        Assert.True(text.Contains("Avinummer: " & nr) AndAlso text.Contains("Index tillägg"), text & " | " & String.Join("; ", visade))
+    End Sub
+
     ' Both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
     ' it says so and prints nothing.
     <Fact>
