@@ -407,29 +407,8 @@ Partial Public Class frm_inställningar
                                     gensqlreader.Dispose()
 
                                 Else 'resterande lägenheter
-
-                                    gensqlcmd = gensql.CreateCommand
-                                    gensqlcmd.CommandText = "INSERT INTO Boendeportal_Avtal ([Kund-ID], [Avtals-ID], Avtalsnr, [Hyresgäst-ID], HONamn, Kategori, Typ, [From], Tom, UppsTid, FörlTid, UppsagtAvHG, UppsagdAvHGNär, UppdateratAvHG, UppdateradAvHGNär, Brf) VALUES (" & gensqlkundid & ", " & ors3.Fields("Avtals-ID").Value & ", @avtalsnr, " & ors3.Fields("Hyresgäst-ID").Value & ", @honamn, @kategori, @typ, @from, @tom, @uppstid, @forltid, " & ors3.Fields("Uppsagt").Value & ", @uppsagtdatum, 0, '', " & ors3.Fields("Brf").Value & ")"
-                                    LäggTillTextparameter(gensqlcmd, "@avtalsnr", ors3.Fields("Avtalsnr").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@honamn", ors3.Fields("HONamn").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@kategori", ors3.Fields("KategoriNamn").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@typ", ors3.Fields("TypNamn").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@from", ors3.Fields("Fromdatum").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@tom", ors3.Fields("Tomdatum").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@uppstid", ors3.Fields("UppsNamn").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@forltid", ors3.Fields("FörlNamn").Value)
-                                    LäggTillTextparameter(gensqlcmd, "@uppsagtdatum", ors3.Fields("UppsagtDatum").Value)
-                                    i = gensqlcmd.ExecuteNonQuery()
-
-                                    'hämtar avtalets id
-                                    gensqlstr = "SELECT * FROM Boendeportal_Avtal WHERE [Kund-ID] = " & gensqlkundid & " AND [Avtals-ID] = " & ors3.Fields("Avtals-ID").Value & ";"
-                                    gensqlreader = DalrorioMDI.ÖppnaSQLTabell(gensql, gensqlstr)
-                                    If gensqlreader.HasRows = True Then
-                                        gensqlreader.Read()
-                                        apid = gensqlreader("AvtalID")
-                                    End If
-                                    gensqlreader.Close()
-                                    gensqlreader.Dispose()
+                                    ' A further co-tenant of the contract just exported: the contract and its
+                                    ' invoices are in the portal already, so only the tenant is added or updated.
 
                                     Dim HGTPH As String = ""
                                     Dim HGTPA As String = ""

@@ -711,4 +711,87 @@ Public Class FjarrvardarTests
             sql.Kill()
         End Try
     End Sub
+    ' Inställningar > Boendeportal, the owner with a portal customer exported (the portal's database named by
+    ' Databas\SQLconnstrBoendeportal, the SQL Server stand-in): a contract with two tenants is in the portal once,
+    ' with its notice and the notice's row once, and both tenants are residents.
+    <Fact>
+    Public Sub Boendeportalexport_tar_avtal_med_två_hyresgäster_en_gång()
+        Dim sqlport As Integer = LedigPort()
+        Dim sql As Process = SqlServerStandIn(sqlport)
+        Dim portal As String = "server=127.0.0.1," & sqlport & ";MultipleActiveResultSets=True;uid=test;pwd=test;database=Boendeportal"
+        Dim gammal As String = GetSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", "")
+        SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", portal)
+        Try
+            DalrorioMDI.connobj = New ADODB.Connection
+            DalrorioMDI.connobj.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sökväg & ";")
+            ' Ek's portal customer as an earlier export left it; Anna's contract with Bo as co-tenant and its December notice.
+            DalrorioMDI.connobj.Execute("UPDATE Fastighetsägare SET har_boendeportal = -1, boendeportal_användarnamn = '601', boendeportal_lösenord = '59499' WHERE [Fastighetsägare-ID] = " & ek)
+            Dim fa As Long = StartHelper.NyRad("Fastigheter", "Fastighets-ID", "Fastighetsägare-ID", ek, "Fastighetsnummer", "1", "Fastighetsnamn", "Kvarnen 1", "Bankgiro", "5050-1055")
+            Dim adr As Long = StartHelper.NyRad("FastighetsAdresser", "Adress-ID", "Fastighets-ID", fa, "Gata", "Storgatan 1", "Postnr", "111 22", "Ort", "Staden")
+            Dim ho As Long = StartHelper.NyRad("Hyresobjekt", "HyresObjekt-ID", "Fastighets-ID", fa, "Adress-ID", adr, "Namn", "Lgh 1001", "Kategori-ID", 1, "HyresobjektTyp-ID", 3)
+            Dim anna As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Anna Ek", "Personnummer", "19700101-0000")
+            Dim bo As Long = StartHelper.NyRad("Hyresgäster", "Hyresgäst-ID", "Namn", "Bo Ek", "Personnummer", "19710101-0000")
+            Dim avt As Long = StartHelper.NyRad("Avtal", "Avtals-ID", "Hyresobjekt-ID", ho, "Hyresgäst-ID", anna, "Avtalsnr", "A-1", "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Avisätt", "Månadsvis", "Aviserafrom", "2026-01-01", "bgpg", "bgocr", "Månader", 12, "FörlängningsTid-ID", 1, "UppsägningsTid-ID", 1)
+            StartHelper.NyRad("Avtalsrader", "Avtalsrad-ID", "Avtals-ID", avt, "Belopp", 96000, "Fromdatum", "2026-01-01", "Tomdatum", "____-__-__", "Textpåavi", "Hyra")
+            StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", anna, "Huvudperson", 1, "Procent", 50, "PåAvi", 1)
+            StartHelper.NyRad("Medboende", "", "Avtals-ID", avt, "Hyresgäst-ID", bo, "Huvudperson", 0, "Procent", 50, "PåAvi", 1)
+            Dim aviid As Long = StartHelper.NyRad("Avier", "Avi-ID", "Avtals-ID", avt, "Avinummer", "101", "Period", "202612", "From", "2026-12-01", "Tom", "2026-12-31", "FFDatum", "2026-11-30",
+                                                  "Belopp", 8000, "Rest", 8000, "Fullbetald", "", "OCR", "10155", "betsätt", "bgocr")
+            For Each text As String In {"Avi 101", "Hyra"}
+                StartHelper.NyRad("Avirader", "Avirad-ID", "Avi-ID", aviid, "Datum", "2026-12-01", "radtext", text, "Belopp1", 8000, "Belopp2", 8000, "Konto1", "1510", "Konto2", "3011")
+            Next
+            ' The settings row with the portal's manager number, as the settings dialog saves it.
+            StartHelper.NyRad("Settings", "", "boendeportal_användarnamn", "501", "boendeportal_lösenord", "hemligt")
+            DalrorioMDI.connobj.Close()
+            Utför(portal, "CREATE TABLE Boendeportal_Förvaltare (FörvID int, Förvaltarenummer nvarchar(20), Lösenord nvarchar(20))",
+                          "INSERT INTO Boendeportal_Förvaltare VALUES (3, '501', 'hemligt')",
+                          "CREATE TABLE Boendeportal_Kunder ([Kund-ID] int, Namn nvarchar(50), password nvarchar(20), FörvID int, url nvarchar(50), epost nvarchar(50), telefon nvarchar(20), visafelanmälan int)",
+                          "INSERT INTO Boendeportal_Kunder VALUES (601, 'Bostads AB Ek', '59499', 3, '', '', '', 0)",
+                          "CREATE TABLE Boendeportal_Bestunderlag ([Kund-ID] int, Rapportnamn nvarchar(50), Brf int, Boendeval int)",
+                          "INSERT INTO Boendeportal_Bestunderlag VALUES (601, 'Obetalda avier', 2, 0), (601, 'Hyresgästlista', 0, 0)",
+                          "CREATE TABLE Boendeportal_Avtal (AvtalID INTEGER PRIMARY KEY, [Kund-ID] int, [Avtals-ID] int, Avtalsnr nvarchar(20), [Hyresgäst-ID] int, HONamn nvarchar(50), Kategori nvarchar(50), Typ nvarchar(50), [From] nvarchar(10), Tom nvarchar(10), UppsTid nvarchar(50), FörlTid nvarchar(50), UppsagtAvHG int, UppsagdAvHGNär nvarchar(20), UppdateratAvHG int, UppdateradAvHGNär nvarchar(20), Brf int)",
+                          "CREATE TABLE Boendeportal_Förbrukning ([Kund-ID] int, [Avtals-ID] int, HONamn nvarchar(50), fromdatum nvarchar(10), tomdatum nvarchar(10), fromvärde float, tomvärde float, förbrukning float, apris float, Pris float, enhet nvarchar(10), [Hyresobjekt-ID] int)",
+                          "CREATE TABLE Boendeportal_Avier (AviID INTEGER PRIMARY KEY, [Kund-ID] int, [Avi-ID] int, Avinummer nvarchar(20), Period nvarchar(20), [From] nvarchar(10), Tom nvarchar(10), Belopp float, Rest float, FFDatum nvarchar(10), Fullbetald nvarchar(10), OCR nvarchar(30), avimeddelande nvarchar(100), AvtalID int, bgpg nvarchar(20), bgpgnr nvarchar(20))",
+                          "CREATE TABLE Boendeportal_Avirader (AviID int, Text nvarchar(100), Belopp float, [Kund-ID] int)",
+                          "CREATE TABLE Boendeportal_Medboende ([Kund-ID] int)", "CREATE TABLE Boendeportal_Postit ([Kund-ID] int)", "CREATE TABLE Boendeportal_Postitbilder ([Kund-ID] int)",
+                          "CREATE TABLE Boendeportal_Hyresgäster (HGID INTEGER PRIMARY KEY, [Kund-ID] int, [Hyresgäst-ID] int, Namn nvarchar(50), Personnummer nvarchar(13), Attention nvarchar(50), Telefon_hem nvarchar(20), Telefon_arbete nvarchar(20), Mobil nvarchar(20), epost nvarchar(50), Telefax nvarchar(20), UppdateradAvHG int, UppdateradAvHGNär nvarchar(20), Admin int DEFAULT 0)")
+            Starta()
+            ' The residents' portal module, as a licence key that includes it gives.
+            DalrorioMDI.progsetting.boendeportal = True
+            Dim fel As Exception = Nothing
+            Using svar As New StartDialogsvar(
+                    Function(f As Form)
+                        If Not TypeOf f Is frm_inställningar OrElse Not f.Visible Then Return False
+                        f.BeginInvoke(New Action(Sub()
+                                                     Try
+                                                         InstallningarTests.Sida(f, "Boendeportal")
+                                                         CType(StartHelper.Medlem(f, "ListView3"), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Bostads AB Ek").Checked = True
+                                                         CType(StartHelper.Medlem(f, "Button70"), Button).PerformClick()
+                                                     Catch ex As Exception
+                                                         fel = ex
+                                                     End Try
+                                                     f.Close()
+                                                 End Sub))
+                        Return True
+                    End Function,
+                    StartDialogsvar.Meddelande("Exportera", "Yes"),
+                    Dialog(Of frmVäljBoendeportaladmin)(Sub(w)
+                                                         End Sub, "Stäng"),
+                    StartDialogsvar.Meddelande("Klart", "OK"))
+                CType(StartHelper.Medlem(mdi, "Visa_Inställningar"), MenuItem).PerformClick()
+                If fel IsNot Nothing Then Throw New Exception(fel.Message & " | " & String.Join("; ", svar.Visade), fel)
+                Assert.True(svar.Kvar = 0 AndAlso Not svar.Visade.Any(Function(v) v.StartsWith("oväntad")), String.Join("; ", svar.Visade))
+            End Using
+            Using c As New SqlClient.SqlConnection(portal)
+                c.Open()
+                Dim antal = Function(tabell As String) CInt(New SqlClient.SqlCommand("SELECT COUNT(*) FROM " & tabell, c).ExecuteScalar())
+                Assert.Equal({1, 1, 1}, {antal("Boendeportal_Avtal"), antal("Boendeportal_Avier"), antal("Boendeportal_Avirader")})
+                Assert.Equal("Hyra", CStr(New SqlClient.SqlCommand("SELECT Text FROM Boendeportal_Avirader", c).ExecuteScalar()))
+                Assert.Equal(2, antal("Boendeportal_Hyresgäster"))
+            End Using
+        Finally
+            SaveSetting("Dalrorio", "Databas", "SQLconnstrBoendeportal", gammal)
+            sql.Kill()
+        End Try
+    End Sub
 End Class
