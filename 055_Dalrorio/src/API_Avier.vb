@@ -86,6 +86,7 @@ Partial Module API
 
         ' The requested notice's avisätt sets the step between periods for every lease in the
         ' group, even when a co-billed lease has another billing interval.
+        varSamAviObjekt.avisätt = varSamAviObjekt.avtal.Avisätt.Namn
         avisätt = varSamAviObjekt.avisätt
 
         'Kollar om originalavin ska uppdateras

@@ -560,6 +560,20 @@ Public Class AviseraMdiTests
         Assert.True(text.Contains("Avinummer: " & nr) AndAlso text.Contains("Index tillägg"), text & " | " & String.Join("; ", visade))
     End Sub
 
+    ' A quarterly agreement noticed for February (toolbar Avisering): its notice runs from February to the quarter's
+    ' end. The reprint of February (Verktyg > Skriv ut avier) prints it again and comes back.
+    <Fact>
+    Public Sub Kvartalsavi_från_februari_skrivs_ut_igen()
+        Starta(epost:=False)
+        DalrorioMDI.connobj.Execute("UPDATE Avtal SET Avisätt = 'Kvartalsvis' WHERE [Avtals-ID] = " & avt1)
+        Omstart()
+        Avisering(Januari.AddMonths(1), Sub(f) Spara(f))
+        Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] = '" & Januari.AddMonths(1).ToString("yyyy-MM-dd") & "'"))
+        Dim visade As New List(Of String)
+        Dim text As String = SkrivUtAvier(Januari.AddMonths(1), visade)
+        Assert.True(nr <> "" AndAlso text.Contains("Avinummer: " & nr), nr & " | " & text & " | " & String.Join("; ", visade))
+    End Sub
+
     ' Both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
     ' it says so and prints nothing.
     <Fact>
