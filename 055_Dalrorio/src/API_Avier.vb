@@ -791,9 +791,10 @@ Partial Module API
 
                                     If Avtalet.Avisätt.Namn = "Kvartalsvis" Then
                                         bestadebiteringförperiod = 0
-                                        ' Quarterly notices snap to the start of the calendar
-                                        ' quarter. For example, 2021-05-01 becomes 2021-04-01, and
-                                        ' the notice ends 2021-06-30.
+                                        ' A quarterly notice runs from its own start to the end of
+                                        ' its calendar quarter, and avDatum snaps to the quarter
+                                        ' start. For example, a notice from 2021-05-01 ends
+                                        ' 2021-06-30, and avDatum becomes 2021-04-01.
                                         If avDatum.Month <= 3 Then
                                             avDatum = CDate(avDatum.Year & "-01-01")
                                         ElseIf avDatum.Month <= 6 Then
@@ -804,9 +805,9 @@ Partial Module API
                                             avDatum = CDate(avDatum.Year & "-10-01")
                                         End If
 
-                                        aviradpage = Aviseratom(Avtalet, avDatum, avDatum.AddMonths(3).AddDays(-1).ToShortDateString.ToString, 2)
+                                        aviradpage = Aviseratom(Avtalet, SamavtalsradAviobjekt.from, avDatum.AddMonths(3).AddDays(-1).ToShortDateString.ToString, 2)
                                         av_datum.rest = SamavtalsradAviobjekt.rest
-                                        av_datum.from = avDatum
+                                        av_datum.from = SamavtalsradAviobjekt.from
                                         av_datum.tom = avDatum.AddMonths(3).AddDays(-1).ToShortDateString.ToString
 
                                     ElseIf Avtalet.Avisätt.Namn = "Halvårsvis" Then

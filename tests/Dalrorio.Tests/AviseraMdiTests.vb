@@ -561,7 +561,8 @@ Public Class AviseraMdiTests
     End Sub
 
     ' A quarterly agreement noticed for February (toolbar Avisering): its notice runs from February to the quarter's
-    ' end. The reprint of February (Verktyg > Skriv ut avier) prints it again and comes back.
+    ' end. The reprint of February (Verktyg > Skriv ut avier) comes back and prints it again as it was made: the rent
+    ' of February and March, 96 000 / 12 * 2 = 16 000 kr.
     <Fact>
     Public Sub Kvartalsavi_från_februari_skrivs_ut_igen()
         Starta(epost:=False)
@@ -571,7 +572,7 @@ Public Class AviseraMdiTests
         Dim nr As String = CStr(Värde("SELECT Avinummer FROM Avier WHERE [Avtals-ID] = " & avt1 & " AND [From] = '" & Januari.AddMonths(1).ToString("yyyy-MM-dd") & "'"))
         Dim visade As New List(Of String)
         Dim text As String = SkrivUtAvier(Januari.AddMonths(1), visade)
-        Assert.True(nr <> "" AndAlso text.Contains("Avinummer: " & nr), nr & " | " & text & " | " & String.Join("; ", visade))
+        Assert.True(nr <> "" AndAlso text.Contains("Avinummer: " & nr) AndAlso text.Contains("Hyra 16 000,00 kr"), nr & " | " & text & " | " & String.Join("; ", visade))
     End Sub
 
     ' Both agreements noticed for January; the reprint of February finds no notice of the objects for that month:
